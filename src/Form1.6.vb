@@ -1,0 +1,256 @@
+Imports System.Drawing
+Imports System.Drawing.Drawing2D
+Imports System.Drawing.Text
+Imports System.Math
+
+Partial Public Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Public mm As Double
+
+    Public Function seekelevation(ByVal x As Integer, ByVal y As Integer, ByRef h As Integer, ByRef v As Integer, ByRef elevation As String, ByVal msmodify As Boolean) As Boolean
+        Dim seekelevati As Boolean
+        Dim es, cs As Integer
+        Dim e, c, f, g As Double
+
+        For es = 1 To RoundingModule.IntSlotI
+            For cs = 0 To RoundingModule.IndexTable(es) - 1
+
+                'ตรวจสอบตำแหน่ง x
+                e = SurveyCalculator.scale * (Me.PictureBox_image.Width / SurveyCalculator.sizes * (RoundingModule.MatrixD(cs, es) - SurveyCalculator.xsum)) + (mm * SurveyCalculator.labelOffsetX(cs, es))
+                'ตรวจสอบตำแหน่ง y
+                f = SurveyCalculator.scale * (Me.PictureBox_image.Height - (Me.PictureBox_image.Height / SurveyCalculator.sizes * (RoundingModule.MatrixB(cs, es) - SurveyCalculator.ysum))) + (mm * SurveyCalculator.labelOffsetY(cs, es))
+                e -= mm * 6
+                f -= mm * 6
+                c = e + (mm * 20)
+                g = f + (mm * 20)
+                If ((x > e And x < c) Or (x < e And x > c)) And ((y > f And y < g) Or (y < f And y > g)) Then
+                    If SurveyCalculator.h0 = "total" Or SurveyCalculator.h0 = "seperate" Or SurveyCalculator.h0 = "remain" Then
+                        If SurveyCalculator.showmark Then
+                            DrawLabelBox(CInt(e + mm * 1 - mm * SurveyCalculator.labelOffsetX(cs, es)), CInt(f + mm * 1 - mm * SurveyCalculator.labelOffsetY(cs, es)), CInt(mm * 9), CInt(mm * 9))
+                            DrawMarkerBox(CInt(e), CInt(f), CInt(mm * 9), CInt(mm * 9))
+                        End If
+                    Else
+                        DrawMarkerBox(CInt(e), CInt(f), CInt(mm * 9), CInt(mm * 9))
+                        DrawLabelBox(CInt(e + mm * 1 - mm * SurveyCalculator.labelOffsetX(cs, es)), CInt(f + mm * 1 - mm * SurveyCalculator.labelOffsetY(cs, es)), CInt(mm * 9), CInt(mm * 9))
+                    End If
+                    GoTo exits
+                End If
+            Next
+        Next
+        GoTo ends
+exits:
+        seekelevati = True
+        h = cs
+        v = es
+        SurveyCalculator.elevation = RoundingModule.LabelMatrix(cs, es)
+ends:
+        seekelevation = seekelevati
+    End Function
+
+    Public Function HitTestName(ByVal x As Integer, ByVal y As Integer, ByRef h As Integer, ByRef elevation As String, ByVal msmodify As Boolean) As Boolean
+        Dim cs As Integer
+        Dim e, c, f, g As Double
+        For cs = 0 To RoundingModule.IntSlotG - 1
+            'ตรวจสอบตำแหน่ง x
+            e = SurveyCalculator.scale * (Me.PictureBox_image.Width / SurveyCalculator.sizes * (RoundingModule.SeriesL(cs) - SurveyCalculator.xsum)) + (mm * SurveyCalculator.nameOffsetX(cs))
+            'ตรวจสอบตำแหน่ง y
+            f = SurveyCalculator.scale * (Me.PictureBox_image.Height - (Me.PictureBox_image.Height / SurveyCalculator.sizes * (RoundingModule.SeriesK(cs) - SurveyCalculator.ysum))) + (mm * SurveyCalculator.nameOffsetY(cs))
+            e -= mm * 6
+            f -= mm * 6
+            c = e + (mm * 20)
+            g = f + (mm * 20)
+            If ((x > e And x < c) Or (x < e And x > c)) And ((y > f And y < g) Or (y < f And y > g)) Then
+                If SurveyCalculator.h0 = "total" Or SurveyCalculator.h0 = "seperate" Or SurveyCalculator.h0 = "remain" Then
+                    If SurveyCalculator.showmark Then
+                        DrawMarkerBox(CInt(e), CInt(f), CInt(mm * 9), CInt(mm * 9))
+                        DrawLabelBox(CInt(e + mm * 1 - mm * SurveyCalculator.nameOffsetX(cs)), CInt(f + mm * 1 - mm * SurveyCalculator.nameOffsetY(cs)), CInt(mm * 9), CInt(mm * 9))
+                    End If
+                Else
+                    DrawMarkerBox(CInt(e), CInt(f), CInt(mm * 9), CInt(mm * 9))
+                    DrawLabelBox(CInt(e + mm * 1 - mm * SurveyCalculator.nameOffsetX(cs)), CInt(f + mm * 1 - mm * SurveyCalculator.nameOffsetY(cs)), CInt(mm * 9), CInt(mm * 9))
+                End If
+                GoTo exits
+            End If
+        Next
+        GoTo ends
+exits:
+        HitTestName = True
+        h = cs
+        elevation = RoundingModule.LabelArray(cs)
+ends:
+    End Function
+
+    Private Sub BeginRename(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem43.Click
+        SurveyCalculator.h0 = "rename"
+        DisableEditControls()
+        LabelHighbar.Text = "เลือกหมุด ที่ต้องการเปลี่ยนชื่อ"
+        LabelLowbar.Text = ""
+        SurveyCalculator.touch = 1
+        SurveyCalculator.touchflag = 1
+        SurveyCalculator.modifysetupover = False
+        SurveyCalculator.modify = False
+        PictureBoxtouch.Visible = True
+    End Sub
+
+    Private Sub OnPrimaryCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem47.CheckStateChanged
+        If MenuItem47.Checked Then
+            SurveyCalculator.check = 1
+            MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+            MenuItem61.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+        Else
+            SurveyCalculator.check = 0
+            MenuItem62.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+        End If
+    End Sub
+    Private Sub OnSecondaryCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem48.CheckStateChanged
+        If MenuItem48.Checked Then
+            SurveyCalculator.check2 = 1
+            MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+            MenuItem61.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+        Else
+            SurveyCalculator.check2 = 0
+            MenuItem62.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+        End If
+    End Sub
+    Private Sub OnTertiaryCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        If MenuItem49.Checked Then
+            SurveyCalculator.check3 = 1
+            MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+            MenuItem61.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+        Else
+            SurveyCalculator.check3 = 0
+            MenuItem62.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+        End If
+    End Sub
+    Private Sub OnQuaternaryCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem50.CheckStateChanged
+        If MenuItem50.Checked Then
+            SurveyCalculator.check_detail_minute_tenthsecond = 1
+            MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+        Else
+            SurveyCalculator.check_detail_minute_tenthsecond = 0
+            MenuItem62.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+            MenuItem61.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+        End If
+    End Sub
+    Private Sub OnQuinaryCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem53.CheckStateChanged
+        If MenuItem53.Checked Then
+            SurveyCalculator.check_tenthsecond = 1
+            MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+        Else
+            SurveyCalculator.check_tenthsecond = 0
+            MenuItem62.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+            MenuItem61.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+        End If
+    End Sub
+    Private Sub OnSenaryCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem52.CheckStateChanged
+        If MenuItem52.Checked Then
+            SurveyCalculator.check_detail_second_tenthsecond = 1
+            MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+        Else
+            SurveyCalculator.check_detail_second_tenthsecond = 0
+            MenuItem62.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+            MenuItem61.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+        End If
+    End Sub
+
+    Private Sub SelectRemainingOptions(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        MenuItem47.Checked = False
+        MenuItem48.Checked = False
+        MenuItem49.Checked = False
+        MenuItem50.Checked = True
+        MenuItem53.Checked = True
+        MenuItem52.Checked = True
+    End Sub
+    Private Sub SelectAllOptions(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        MenuItem47.Checked = True
+        MenuItem48.Checked = True
+        MenuItem49.Checked = True
+        MenuItem50.Checked = True
+        MenuItem53.Checked = True
+        MenuItem52.Checked = True
+    End Sub
+
+    Private Sub ClearAllOptions(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        MenuItem47.Checked = False
+        MenuItem48.Checked = False
+        MenuItem49.Checked = False
+        MenuItem50.Checked = False
+        MenuItem53.Checked = False
+        MenuItem52.Checked = False
+    End Sub
+
+    Private Sub ApplyNumericInput(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem60.Click
+        Panel_alpha.Visible = False
+        Panel_alpha.SendToBack()
+        If IsNumeric(TextBox_alpha.Text) Then
+            SurveyCalculator.alphavalue = System.Math.Abs(CInt(TextBox_alpha.Text))
+        Else
+            SurveyCalculator.alphavalue = 2
+        End If
+        Me.Refresh()
+    End Sub
+
+    Private Sub SelectTotalMode(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem61.Click
+        MenuItem47.Checked = False
+        MenuItem48.Checked = False
+        MenuItem49.Checked = False
+        MenuItem50.Checked = True
+        MenuItem53.Checked = True
+        MenuItem52.Checked = True
+        MenuItem61.BackColor = Color.Orange
+        MenuItem62.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+        MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+    End Sub
+    Private Sub SelectSeperateMode(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem62.Click
+        MenuItem47.Checked = True
+        MenuItem48.Checked = True
+        MenuItem49.Checked = True
+        MenuItem50.Checked = True
+        MenuItem53.Checked = True
+        MenuItem52.Checked = True
+        MenuItem51.Checked = True
+        MenuItem62.BackColor = Color.Orange
+        MenuItem61.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+        MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+    End Sub
+    Private Sub SelectRemainMode(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        MenuItem47.Checked = False
+        MenuItem48.Checked = False
+        MenuItem49.Checked = False
+        MenuItem50.Checked = False
+        MenuItem53.Checked = False
+        MenuItem52.Checked = False
+        MenuItem51.Checked = False
+        MenuItem63.BackColor = Color.Orange
+        MenuItem61.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+        MenuItem62.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+
+    End Sub
+
+    Private Sub NavigateBack(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem64.Click
+
+        If SurveyCalculator.no1data = 1 Then
+            Form_setup.Visible = True
+            Me.Visible = False
+            SurveyCalculator.touch = 0
+        Else
+            MessageBox.Show("คำนวณวงรอบแล้ว ไม่สามารถป้อนวงรอบเก่าได้", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+        End If
+
+    End Sub
+
+    Private Sub ShowCycleListPanel(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Form_ResultPath.Visible = True
+    End Sub
+
+    Private Sub ShowResultPanel(ByVal sender As Object, ByVal e As System.EventArgs)
+        Form_bearing.Visible = True
+
+    End Sub
+
+    Private Sub OnResetClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_reset.Click
+        ResetView()
+    End Sub
+
+End Class

@@ -1,0 +1,125 @@
+Partial Public Class ӓ
+    Inherits System.Windows.Forms.Form
+
+    Private RowPanels() As Panel
+    Private StationTextBoxes() As TextBox
+    Private AngleTextBoxes() As TextBox
+    Private DistanceTextBoxes() As TextBox
+    Private RowLabels() As Label
+
+    Public Sub BuildControls()
+        Dim panelIndex As Short
+        Dim rowIndex As Short
+        Dim boxIndex As Short
+        Dim rowNumber As Short
+        ਲ਼.Dispose()
+        ਯ.Visible = True
+        Ո.Value = 10
+        For panelIndex = 1 To 14
+            Select Case panelIndex
+                Case 3
+                    Ո.Value = 20
+                Case 6
+                    Ո.Value = 40
+                Case 9
+                    Ո.Value = 60
+                Case 12
+                    Ո.Value = 80
+            End Select
+            RowPanels(panelIndex) = New Panel
+            Me.Controls.Add(RowPanels(panelIndex))
+            RowPanels(panelIndex).BackColor = System.Drawing.Color.FromArgb(192, 192, 255)
+            RowPanels(panelIndex).Location = New System.Drawing.Point(7, 68)
+            RowPanels(panelIndex).Name = "" & panelIndex & ")"
+            RowPanels(panelIndex).Size = New System.Drawing.Size(216, 130)
+            RowPanels(panelIndex).Visible = False
+            Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
+            Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
+            For rowIndex = 0 To 3
+                boxIndex = CShort(panelIndex * 4 + rowIndex)
+                RowLabels(boxIndex) = New Label
+                StationTextBoxes(boxIndex) = New TextBox
+                AngleTextBoxes(boxIndex) = New TextBox
+                DistanceTextBoxes(boxIndex) = New TextBox
+                RowPanels(panelIndex).Controls.Add(RowLabels(boxIndex))
+                RowPanels(panelIndex).Controls.Add(StationTextBoxes(boxIndex))
+                RowPanels(panelIndex).Controls.Add(AngleTextBoxes(boxIndex))
+                RowPanels(panelIndex).Controls.Add(DistanceTextBoxes(boxIndex))
+                AddHandler StationTextBoxes(boxIndex).GotFocus, New System.EventHandler(AddressOf OnBoxEntered)
+                AddHandler AngleTextBoxes(boxIndex).GotFocus, New System.EventHandler(AddressOf OnBoxEntered)
+                AddHandler DistanceTextBoxes(boxIndex).GotFocus, New System.EventHandler(AddressOf OnBoxEntered)
+                AddHandler StationTextBoxes(boxIndex).KeyPress, New System.Windows.Forms.KeyPressEventHandler(AddressOf OnPinNameKeyPress)
+                AddHandler AngleTextBoxes(boxIndex).KeyPress, New System.Windows.Forms.KeyPressEventHandler(AddressOf OnNumberKeyPress)
+                AddHandler DistanceTextBoxes(boxIndex).KeyPress, New System.Windows.Forms.KeyPressEventHandler(AddressOf OnValueKeyPress)
+
+                RowLabels(boxIndex).BackColor = System.Drawing.SystemColors.Control
+                RowLabels(boxIndex).ForeColor = System.Drawing.SystemColors.WindowText
+                RowLabels(boxIndex).Location = New System.Drawing.Point(0, 32 + rowIndex * 24)
+                RowLabels(boxIndex).Name = "" & boxIndex
+                RowLabels(boxIndex).Size = New System.Drawing.Size(23, 21)
+                RowLabels(boxIndex).Text = CStr(boxIndex + 1)
+                RowLabels(boxIndex).TextAlign = System.Drawing.ContentAlignment.TopCenter
+
+                StationTextBoxes(boxIndex).AcceptsReturn = True
+                StationTextBoxes(boxIndex).Location = New System.Drawing.Point(24, 32 + rowIndex * 24)
+                StationTextBoxes(boxIndex).MaxLength = 0
+                StationTextBoxes(boxIndex).Name = "txtsta" & boxIndex
+                StationTextBoxes(boxIndex).Size = New System.Drawing.Size(57, 21)
+                StationTextBoxes(boxIndex).TabIndex = 7 + boxIndex + (2 * boxIndex + 1)
+                StationTextBoxes(boxIndex).Visible = False
+
+                DistanceTextBoxes(boxIndex).AcceptsReturn = True
+                DistanceTextBoxes(boxIndex).Location = New System.Drawing.Point(144, 32 + rowIndex * 24)
+                DistanceTextBoxes(boxIndex).MaxLength = 0
+                DistanceTextBoxes(boxIndex).Name = "txtdist" & boxIndex
+                DistanceTextBoxes(boxIndex).Size = New System.Drawing.Size(57, 21)
+                DistanceTextBoxes(boxIndex).TabIndex = 7 + boxIndex + (2 * boxIndex + 1) + 2
+                DistanceTextBoxes(boxIndex).Visible = False
+
+                AngleTextBoxes(boxIndex).AcceptsReturn = True
+                AngleTextBoxes(boxIndex).Location = New System.Drawing.Point(80, 32 + rowIndex * 24)
+                AngleTextBoxes(boxIndex).MaxLength = 0
+                AngleTextBoxes(boxIndex).Name = "txtangle" & boxIndex
+                AngleTextBoxes(boxIndex).Size = New System.Drawing.Size(65, 21)
+                AngleTextBoxes(boxIndex).TabIndex = 7 + boxIndex + (2 * boxIndex + 1) + 1
+                AngleTextBoxes(boxIndex).Visible = False
+            Next rowIndex
+        Next panelIndex
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
+        RowPanels(0).BringToFront()
+        ਬ.BringToFront()
+        ਮ.BringToFront()
+        ਭ.BringToFront()
+        Ո.Value = 90
+        If RoundingModule.IntSlotP = 2 Then
+            If RoundingModule.IntSlotG > 4 Then
+                For rowNumber = 5 To RoundingModule.IntSlotG
+                    StationTextBoxes(rowNumber - 1).Text = RoundingModule.LabelArray(rowNumber - 1)
+                    AngleTextBoxes(rowNumber - 1).Text = Format(RoundingModule.SeriesN(rowNumber - 1), "0.0000")
+                    DistanceTextBoxes(rowNumber - 1).Text = Format(RoundingModule.SeriesE(rowNumber - 1), SurveyCalculator.DisplayText)
+                Next rowNumber
+            End If
+        End If
+        ਯ.Enabled = True
+        Ո.Value = 100
+        Ո.Visible = False
+    End Sub
+
+    Private Sub ShowSelectedRow(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ਯ.ValueChanged
+        Dim index As Integer
+        For index = 0 To 14
+            RowPanels(index).Visible = False
+        Next index
+        Dim firstBox As Integer = ਯ.Value * 4
+        Dim lastBox As Integer = ਯ.Value * 4 + 3
+        For index = firstBox To lastBox
+            RowPanels(ਯ.Value).Visible = True
+            StationTextBoxes(index).Visible = True
+            AngleTextBoxes(index).Visible = True
+            DistanceTextBoxes(index).Visible = True
+        Next index
+        ਯ.Focus()
+    End Sub
+
+End Class

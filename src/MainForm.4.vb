@@ -1,0 +1,74 @@
+Partial Public Class MainForm
+
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents menuItem11 As MenuItem
+
+    ' Zerlegt den Text in drei durch Kommas getrennte Teile
+    Public Sub ParseThreeParts(ByVal input As String, ByRef first As String, ByRef second As String, ByRef third As String)
+        ' The input must contain at least two commas, because each search loop below ends only
+        ' when it finds a comma.
+        Dim commaPos As Long
+        Dim rest As String
+        Dim pos As Long = 1
+        Dim ch As String
+        ch = ""
+        first = ""
+        second = ""
+        third = ""
+        ' Ermitteln der Position des ersten Kommas
+        While ch <> ","
+            ch = Mid(input, pos, 1)
+            If ch = "," Then
+                commaPos = pos
+            Else
+                pos = pos + 1
+            End If
+        End While
+        ' Mid counts from 1 and Substring from 0, so commaPos - 1 is the length of the text before
+        ' the comma.
+        first = input.Substring(0, commaPos - 1)
+        ' For "1,2,3", commaPos is 2, so rest is "2,3".
+        rest = Mid(input, commaPos + 1, Len(input) - commaPos)
+        pos = 1
+        ch = ""
+        ' Ermitteln der Position des zweiten Kommas
+        While ch <> ","
+            ch = Mid(rest, pos, 1)
+            If ch = "," Then
+                commaPos = pos
+            Else
+                pos = pos + 1
+            End If
+        End While
+        If first = "" And second = "" And third = "" Then Exit Sub
+        second = rest.Substring(0, commaPos - 1)
+        third = Mid(rest, commaPos + 1, Len(rest) - commaPos)
+    End Sub
+
+    ' Zerlegt den Text in zwei durch ein Komma getrennte Teile
+    Public Sub ParseTwoParts(ByVal input As String, ByRef first As String, ByRef second As String)
+        ' The input must contain a comma, because the search loop ends only when it finds one.
+        Dim commaPos As Long
+        Dim pos As Long = 1
+        Dim ch As String
+        ch = ""
+        first = ""
+        second = ""
+        ' Ermitteln der Position des Kommas
+        While ch <> ","
+            ch = Mid(input, pos, 1)
+            If ch = "," Then
+                commaPos = pos
+            Else
+                pos = pos + 1
+            End If
+        End While
+        first = input.Substring(0, commaPos - 1)
+        second = Mid(input, commaPos + 1, Len(input) - commaPos)
+    End Sub
+
+    Private Sub menuItem11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuItem11.Click
+        SaveFileAs()
+    End Sub
+End Class

@@ -1,0 +1,462 @@
+Imports xb9d8bb5e6df032aa
+
+Friend Module SurveyCalculator
+    Public BlackPenThick As New Pen(Color.Black, 2)
+    Public BlackPenThin As New Pen(Color.Black, 0.4)
+    Public GrayPen As New Pen(Color.Gray, 3.2)
+    Public BlackPenHeavy As New Pen(Color.Black, 4)
+    Public BluePen As New Pen(Color.Blue, 2)
+    Public RedPen As New Pen(Color.Red, 2)
+    Public GreenPen As New Pen(Color.Green, 2)
+    Public MagentaPenWide As New Pen(Color.Magenta, 6)
+    Public MagentaPen As New Pen(Color.Magenta, 2)
+    Public IndianRedPen As New Pen(Color.IndianRed, 4)
+    Public MagentaPenHeavy As New Pen(Color.Magenta, 4)
+    Public BluePenThin As New Pen(Color.Blue, 1)
+    Public TahomaBoldSmall As New Font("tahoma", 8, FontStyle.Bold)
+    Public TahomaBoldFont As New Font("tahoma", 9, FontStyle.Bold)
+    Public TahomaRegularFont As New Font("tahoma", 9, FontStyle.Regular)
+    Public BlueBrush As New SolidBrush(Color.Blue)
+    Public TahomaRegularSmall As New Font("tahoma", 8, FontStyle.Regular)
+    Public TahomaRegularTiny As New Font("tahoma", 7, FontStyle.Regular)
+    Public BlackBrush As New SolidBrush(Color.Black)
+    Public GreenBrush As New SolidBrush(Color.Green)
+    Public WhiteBrush As New SolidBrush(Color.White)
+    Public RedBrush As New SolidBrush(Color.Red)
+    Public CenterStringFormat As New StringFormat
+    Public LeftStringFormat As New StringFormat
+    Public StatusText As String
+    Public DisplayText As String
+    Public DefaultPenState As Short = 1
+    Public AreaDashText As String
+
+    Public Column50Count As Integer
+    Public Column51Count As Integer
+    Public Column52Count As Integer
+    Public Column53Count As Integer
+    Public Column54Count As Integer
+    Public Column55Count As Integer
+    Public Column56Count As Integer
+    Public Column57Count As Integer
+    Public Column58Count As Integer
+    Public Column59Count As Integer
+
+    Public Function LookupEntry(ByVal key As String, ByRef index As Integer, ByRef valueK As Double, ByRef valueL As Double) As Boolean
+        Dim position As Integer
+        For position = 1 To RoundingModule.IntSlotG
+            If RoundingModule.LabelArray(position - 1) = key Then Exit For
+        Next
+        If position <= RoundingModule.IntSlotG Then
+            index = position - 1 'มีคืนจ้า
+            valueK = RoundingModule.SeriesK(index)
+            valueL = RoundingModule.SeriesL(index) : Return True
+        Else
+            Return False 'ไม่มีจ้า
+        End If
+    End Function
+
+    Public Function ComputeCode(ByVal offset As Integer, ByVal text As String, ByVal key As String) As String
+        Dim textLength As Long = Len(text), keyLength As Long, position As Long
+        Dim sumA As Long, sumB As Long = 0
+        keyLength = Len(key)
+        sumA = 5742
+        For position = 1 To keyLength
+            sumA += position * GetSymbolValue(Mid(key, position, 1))
+        Next
+        For position = 1 To textLength
+            sumB += position * GetCharValue(Mid(text, position, 1))
+        Next
+        sumA = sumA + offset * 288 + 24 + 86793120 + 1235478
+        sumB = sumB - offset + 4440 + 35 + 234 + 1070402444
+        Return Math.Abs(CDbl(sumB + sumA - 52)) & Math.Abs(CDbl(sumA - sumB + 51))
+    End Function
+
+    Public Function GetCharValue(ByVal character As String) As Long
+        Select Case character
+            Case ResourceStrings.GetString("", 435145595) : Return 114581
+            Case ResourceStrings.GetString("", 1640176198) : Return 2545851
+            Case ResourceStrings.GetString("", 1450898661) : Return 33551
+            Case ResourceStrings.GetString("", 305844631) : Return 47751
+            Case ResourceStrings.GetString("", 68990034) : Return 5698561
+            Case ResourceStrings.GetString("", 197020589) : Return 6956461
+            Case ResourceStrings.GetString("", 866934812) : Return 5879791
+            Case ResourceStrings.GetString("", 365925153) : Return 6547651
+            Case ResourceStrings.GetString("", 1339206825) : Return 7879871
+            Case ResourceStrings.GetString("", 165811814) : Return 8974651
+            Case ResourceStrings.GetString("", 1227108503) : Return 9645651
+            Case ResourceStrings.GetString("", 1129753945) : Return 1114641
+            Case ResourceStrings.GetString("", 1812543535) : Return 12464781
+            Case ResourceStrings.GetString("", 686958090) : Return 1356451
+            Case ResourceStrings.GetString("", 252747305) : Return 5894561
+            Case ResourceStrings.GetString("", 1551690842) : Return 5696541
+            Case ResourceStrings.GetString("", 785690002) : Return 65946461
+            Case ResourceStrings.GetString("", 1624659141) : Return 6534651
+            Case ResourceStrings.GetString("", 1874591040) : Return 6396451
+            Case ResourceStrings.GetString("", 232648174) : Return 59865661
+            Case ResourceStrings.GetString("", 23008483) : Return 7896551
+            Case ResourceStrings.GetString("", 670589052) : Return 96365451
+            Case ResourceStrings.GetString("", 916387431) : Return 7012441
+            Case ResourceStrings.GetString("", 351851193) : Return 5896641
+            Case ResourceStrings.GetString("", 891398603) : Return 12536541
+            Case ResourceStrings.GetString("", 881888889) : Return 69325461
+            Case ResourceStrings.GetString("", 2073462195) : Return 25464551
+            Case ResourceStrings.GetString("", 1858623461) : Return 3656641
+            Case ResourceStrings.GetString("", 1710034182) : Return 6953651
+            Case ResourceStrings.GetString("", 530187162) : Return 6935541
+            Case ResourceStrings.GetString("", 1547280298) : Return 458541
+            Case ResourceStrings.GetString("", 922580219) : Return 5696541
+            Case ResourceStrings.GetString("", 523010578) : Return 693651
+            Case ResourceStrings.GetString("", 1051776949) : Return 255261
+            Case ResourceStrings.GetString("", 1134267353) : Return 69351
+            Case "0" : Return 58962121
+            Case ResourceStrings.GetString("", 522538878) : Return 118211
+            Case ResourceStrings.GetString("", 1197048054) : Return 258121
+            Case ResourceStrings.GetString("", 1534150249) : Return 338211
+            Case ResourceStrings.GetString("", 1643020688) : Return 474121
+            Case ResourceStrings.GetString("", 1524570327) : Return 564121
+            Case ResourceStrings.GetString("", 1204142664) : Return 69421211
+            Case ResourceStrings.GetString("", 1875035788) : Return 58421121
+            Case ResourceStrings.GetString("", 329564723) : Return 65412121
+            Case ResourceStrings.GetString("", 1326190928) : Return 78478981
+            Case ResourceStrings.GetString("", 1124511964) : Return 89421121
+            Case ResourceStrings.GetString("", 509819501) : Return 9645441
+            Case ResourceStrings.GetString("", 947117777) : Return 11134561
+            Case ResourceStrings.GetString("", 1891135797) : Return 12435441
+            Case ResourceStrings.GetString("", 1113213709) : Return 13534551
+            Case ResourceStrings.GetString("", 1953416758) : Return 58934781
+            Case ResourceStrings.GetString("", 1237344531) : Return 56939881
+            Case ResourceStrings.GetString("", 474219247) : Return 65938781
+            Case ResourceStrings.GetString("", 1419988605) : Return 65329651
+            Case ResourceStrings.GetString("", 1752095268) : Return 63925441
+            Case ResourceStrings.GetString("", 547849057) : Return 59825441
+            Case ResourceStrings.GetString("", 1569412948) : Return 78924561
+            Case ResourceStrings.GetString("", 15231429) : Return 963278851
+            Case ResourceStrings.GetString("", 500463068) : Return 70122541
+            Case ResourceStrings.GetString("", 1839994880) : Return 58962641
+            Case ResourceStrings.GetString("", 1840041277) : Return 1253254461
+            Case ResourceStrings.GetString("", 1593560361) : Return 12536541
+            Case "/" : Return 2698781
+            Case ":" : Return 6963991
+            Case Else : Return 1253251
+        End Select
+    End Function
+
+    Public Function GetSymbolValue(ByVal character As String) As Long
+        Select Case character
+            Case ResourceStrings.GetString("", 2020038866) : Return 334581
+            Case ResourceStrings.GetString("", 1927253723) : Return 4445851
+            Case ResourceStrings.GetString("", 1517376085) : Return 3355561
+            Case ResourceStrings.GetString("", 871885926) : Return 4775451
+            Case ResourceStrings.GetString("", 704582112) : Return 54788561
+            Case ResourceStrings.GetString("", 256838694) : Return 659461
+            Case ResourceStrings.GetString("", 2135319979) : Return 5858691
+            Case ResourceStrings.GetString("", 1370384625) : Return 6123651
+            Case ResourceStrings.GetString("", 1805541449) : Return 4569871
+            Case ResourceStrings.GetString("", 1704868031) : Return 3214651
+            Case ResourceStrings.GetString("", 178659042) : Return 789651
+            Case ResourceStrings.GetString("", 419010747) : Return 5624641
+            Case ResourceStrings.GetString("", 1634663167) : Return 4524781
+            Case ResourceStrings.GetString("", 2042923969) : Return 478451
+            Case ResourceStrings.GetString("", 952747861) : Return 5964561
+            Case ResourceStrings.GetString("", 1540634690) : Return 8563541
+            Case ResourceStrings.GetString("", 571506627) : Return 4123641
+            Case ResourceStrings.GetString("", 1074034771) : Return 8964651
+            Case ResourceStrings.GetString("", 869284488) : Return 5636451
+            Case ResourceStrings.GetString("", 37129276) : Return 89635661
+            Case ResourceStrings.GetString("", 998157057) : Return 8547551
+            Case ResourceStrings.GetString("", 1308308266) : Return 1265451
+            Case ResourceStrings.GetString("", 37043160) : Return 954241
+            Case ResourceStrings.GetString("", 841657917) : Return 741261
+            Case ResourceStrings.GetString("", 1882723435) : Return 624651
+            Case ResourceStrings.GetString("", 395574451) : Return 7455461
+            Case ResourceStrings.GetString("", 526936375) : Return 8964551
+            Case ResourceStrings.GetString("", 481241836) : Return 4523641
+            Case ResourceStrings.GetString("", 1048436179) : Return 86543651
+            Case ResourceStrings.GetString("", 1177896501) : Return 32568551
+            Case ResourceStrings.GetString("", 812898855) : Return 7856461
+            Case ResourceStrings.GetString("", 585553972) : Return 52396541
+            Case ResourceStrings.GetString("", 1876441606) : Return 456365781
+            Case ResourceStrings.GetString("", 991688649) : Return 85695261
+            Case ResourceStrings.GetString("", 370827357) : Return 69357451
+            Case "0" : Return 45552121
+            Case ResourceStrings.GetString("", 164262009) : Return 2356821
+            Case ResourceStrings.GetString("", 357198764) : Return 14581821
+            Case ResourceStrings.GetString("", 320171795) : Return 44482811
+            Case ResourceStrings.GetString("", 1940309921) : Return 44474121
+            Case ResourceStrings.GetString("", 447309263) : Return 5568921
+            Case ResourceStrings.GetString("", 1386717061) : Return 69421211
+            Case ResourceStrings.GetString("", 269791573) : Return 58421121
+            Case ResourceStrings.GetString("", 748460247) : Return 4578412121
+            Case ResourceStrings.GetString("", 1792840859) : Return 74547891
+            Case ResourceStrings.GetString("", 1797462934) : Return 2561121
+            Case ResourceStrings.GetString("", 18361547) : Return 41245441
+            Case ResourceStrings.GetString("", 971494490) : Return 96334561
+            Case ResourceStrings.GetString("", 1852027305) : Return 4585441
+            Case ResourceStrings.GetString("", 655601876) : Return 74564551
+            Case ResourceStrings.GetString("", 1560660939) : Return 56334781
+            Case ResourceStrings.GetString("", 772660771) : Return 74539881
+            Case ResourceStrings.GetString("", 55719174) : Return 98538781
+            Case ResourceStrings.GetString("", 1775414259) : Return 777632971
+            Case ResourceStrings.GetString("", 1965157249) : Return 8825441
+            Case ResourceStrings.GetString("", 1402073895) : Return 5525441
+            Case ResourceStrings.GetString("", 243382576) : Return 75554561
+            Case ResourceStrings.GetString("", 2091515732) : Return 45278851
+            Case ResourceStrings.GetString("", 1229084690) : Return 551822541
+            Case ResourceStrings.GetString("", 1837547880) : Return 58962641
+            Case ResourceStrings.GetString("", 497408386) : Return 8899254461
+            Case ResourceStrings.GetString("", 1643555755) : Return 78996541
+            Case "/" : Return 9698781
+            Case ":" : Return 78563991
+            Case Else : Return 87883251
+        End Select
+    End Function
+
+    Public Function CalculateBearing(ByVal x1 As Double, ByVal y1 As Double, ByVal x2 As Double, ByVal y2 As Double) As Double
+        Dim angle As Double, bearing As Double, dx As Double, dy As Double
+        dx = x2 - x1
+        dy = y2 - y1
+        angle = Math.Atan(Math.Abs(dx) / Math.Abs(dy))
+        If Math.Sign(dx) = 1 And Math.Sign(dy) = 1 Then
+            bearing = angle
+        ElseIf Math.Sign(dx) = 1 And Math.Sign(dy) = -1 Then
+            bearing = 3.14159265358979 - angle
+        ElseIf Math.Sign(dx) = -1 And Math.Sign(dy) = -1 Then
+            bearing = 3.14159265358979 + angle
+        ElseIf Math.Sign(dx) = -1 And Math.Sign(dy) = 1 Then
+            bearing = 2 * 3.14159265358979 - angle
+        ElseIf Math.Sign(dx) = 0 And Math.Sign(dy) = 1 Then
+            bearing = 0
+        ElseIf Math.Sign(dx) = 0 And Math.Sign(dy) = -1 Then
+            bearing = 3.14159265358979
+        ElseIf Math.Sign(dx) = 1 And Math.Sign(dy) = 0 Then
+            bearing = 3.14159265358979 / 2
+        ElseIf Math.Sign(dx) = -1 And Math.Sign(dy) = 0 Then
+            bearing = 3.14159265358979 * 3 / 2
+        End If
+        Return bearing
+    End Function
+
+    Public Function FormatDegreesMinutes(ByVal value As Double) As String
+        Dim degrees As Integer, minutes As Integer, seconds As Double
+        degrees = Fix(value)
+        minutes = Fix((value - degrees) * 60)
+        seconds = ((value - degrees) * 60 - minutes) * 60
+        seconds = Format(seconds, "0.0")
+        If seconds > 60 Then
+            seconds = seconds - 60 : minutes = minutes + 1
+        ElseIf seconds = 60 Then
+            seconds = 0 : minutes = minutes + 1
+        ElseIf Format(seconds, "00") = "60" Then
+            seconds = 0 : minutes = minutes + 1
+        End If
+        If Format(minutes, "00") = "60" Then
+            minutes = 0 : degrees = degrees + 1
+        End If
+        If value = 0 Then
+            FormatDegreesMinutes = "0.0000"
+        Else
+            FormatDegreesMinutes = degrees & "." & Format(minutes, "00") & Format(seconds, "00")
+        End If
+    End Function
+
+    Public Function FormatLandArea(ByVal area As Double) As String
+        Dim rai As Integer, ngan As Integer, squareWa As Double
+        rai = Fix(area / 1600)
+        ngan = Fix((area / 1600 - rai) * 4)
+        squareWa = ((area / 1600 - rai) * 4 - ngan) * 100
+        If Format(squareWa, "00.00") = "100.00" Then
+            squareWa = 0 : ngan = ngan + 1
+        End If
+        If Format(ngan, "0") = ResourceStrings.GetString("", 1325090930) Then
+            ngan = 0 : rai = rai + 1
+        End If
+        AreaDashText = rai & "-" & ngan & "-" & Format(squareWa, "00")
+        If rai <> 0 And ngan = 0 And squareWa <> 0 Then
+            FormatLandArea = rai & " ไร่  " & Format(squareWa, ResourceStrings.GetString("", 1625189022)) & " ตร.วา "
+        ElseIf rai <> 0 And ngan <> 0 And squareWa = 0 Then
+            FormatLandArea = rai & " ไร่  " & ngan & " งาน  "
+        ElseIf rai = 0 And ngan <> 0 And squareWa <> 0 Then
+            FormatLandArea = ngan & " งาน  " & Format(squareWa, ResourceStrings.GetString("", 1871708239)) & " ตร.วา  "
+        ElseIf rai = 0 And ngan = 0 And squareWa <> 0 Then
+            FormatLandArea = Format(squareWa, "0.00") & " ตร.วา  "
+        ElseIf rai = 0 And ngan <> 0 And squareWa = 0 Then
+            FormatLandArea = ngan & " งาน  "
+        ElseIf rai <> 0 And ngan = 0 And squareWa = 0 Then
+            FormatLandArea = rai & " ไร่  "
+        ElseIf rai = 0 And ngan = 0 And squareWa = 0 Then
+            FormatLandArea = Format(squareWa, "0") & " ตร.วา"
+        Else
+            FormatLandArea = rai & " ไร่  " & ngan & " งาน  " & Format(squareWa, "00") & " ตร.วา  "
+        End If
+    End Function
+
+    Public Function DegreesMinutesToDecimal(ByVal value As Double) As Double
+        Dim result As Double, minutes As Integer, minutesPart As Single, seconds As Single
+        minutesPart = (value - Fix(value)) * 100
+        minutes = Fix(minutesPart)
+        seconds = (value - Fix(value)) * 10000 - minutes * 100.0
+        result = Fix(value) + minutes / 60 + seconds / 3600.0
+        Return result
+    End Function
+
+    Public Function FormatAngleQuarter(ByVal value As Double) As String
+        Dim degrees As Integer, quarters As Integer, remainder As Double
+        degrees = Fix(value)
+        quarters = Fix((value - degrees) * 4)
+        remainder = ((value - degrees) * 4 - quarters) * 100
+        If remainder = 100 Then
+            remainder = 0 : quarters = quarters + 1
+        End If
+        If quarters = 4 Then
+            quarters = 0 : degrees = degrees + 1
+        End If
+        Return Format(degrees, "0") & "." & Format(quarters, "0") & Format(remainder, "00")
+    End Function
+
+    Public Function ExistsLabelInGrid(ByVal rowIndex As Integer, ByVal columnIndex As Integer, ByVal label As String) As Boolean
+        Dim i As Integer, j As Integer
+
+        If RoundingModule.IntSlotL > 0 Then
+            For j = 1 To RoundingModule.IntSlotL
+                For i = 0 To RoundingModule.IndexVector(j) - 1
+                    If label = RoundingModule.LabelGridB(i, j) Then Return True
+                Next
+            Next
+        End If
+        If Column59Count > 1 Then
+            For j = 1 To Column59Count - 1
+                If RoundingModule.MatrixK(j, 59) <> -9999.99999 And RoundingModule.MatrixJ(j, 59) <> -9999.99999 Then
+                    If label = RoundingModule.LabelGridB(j, 59) Then Return True
+                End If
+            Next
+        End If
+        If Column58Count > 1 Then
+            For j = 1 To Column58Count - 1
+                If RoundingModule.MatrixK(j, 58) <> -9999.99999 And RoundingModule.MatrixJ(j, 58) <> -9999.99999 Then
+                    If label = RoundingModule.LabelGridB(j, 58) Then Return True
+                End If
+            Next
+        End If
+        If Column57Count > 1 Then
+            For j = 1 To Column57Count - 1
+                If RoundingModule.MatrixK(j, 57) <> -9999.99999 And RoundingModule.MatrixJ(j, 57) <> -9999.99999 Then
+                    If label = RoundingModule.LabelGridB(j, 57) Then Return True
+                End If
+            Next
+        End If
+        If Column56Count > 1 Then
+            For j = 1 To Column56Count - 1
+                If RoundingModule.MatrixK(j, 56) <> -9999.99999 And RoundingModule.MatrixJ(j, 56) <> -9999.99999 Then
+                    If label = RoundingModule.LabelGridB(j, 56) Then Return True
+                End If
+            Next
+        End If
+        If Column55Count > 1 Then
+            For j = 1 To Column56Count - 1
+                If RoundingModule.MatrixK(j, 55) <> -9999.99999 And RoundingModule.MatrixJ(j, 55) <> -9999.99999 Then
+                    If label = RoundingModule.LabelGridB(j, 55) Then Return True
+                End If
+            Next
+        End If
+        If Column54Count > 1 Then
+            For j = 1 To Column54Count - 1
+                If RoundingModule.MatrixK(j, 54) <> -9999.99999 And RoundingModule.MatrixJ(j, 54) <> -9999.99999 Then
+                    If label = RoundingModule.LabelGridB(j, 54) Then Return True
+                End If
+            Next
+        End If
+        If Column53Count > 1 Then
+            For j = 1 To Column53Count - 1
+                If RoundingModule.MatrixK(j, 53) <> -9999.99999 And RoundingModule.MatrixJ(j, 53) <> -9999.99999 Then
+                    If label = RoundingModule.LabelGridB(j, 53) Then Return True
+                End If
+            Next
+        End If
+        If Column52Count > 1 Then
+            For j = 1 To Column52Count - 1
+                If RoundingModule.MatrixK(j, 52) <> -9999.99999 And RoundingModule.MatrixJ(j, 52) <> -9999.99999 Then
+                    If label = RoundingModule.LabelGridB(j, 52) Then Return True
+                End If
+            Next
+        End If
+        If Column51Count > 1 Then
+            For j = 1 To Column51Count - 1
+                If RoundingModule.MatrixK(j, 51) <> -9999.99999 And RoundingModule.MatrixJ(j, 51) <> -9999.99999 Then
+                    If label = RoundingModule.LabelGridB(j, 51) Then Return True
+                End If
+            Next
+        End If
+        If Column50Count > 0 Then
+            For j = 1 To Column50Count
+                If RoundingModule.MatrixK(j, 50) <> -9999.99999 And RoundingModule.MatrixJ(j, 50) <> -9999.99999 Then
+                    If label = RoundingModule.LabelGridB(j, 50) Then Return True
+                End If
+            Next
+        End If
+        Return False
+    End Function
+
+    Public Function ConvertFromCompactCode(ByVal value As Double) As Double
+        Dim whole As Long, tenths As Long, rest As Double
+        whole = Fix(value) : tenths = Fix((value - whole) * 10)
+        rest = (value * 1000 - whole * 1000) - tenths * 100
+        Return whole + tenths / 4 + rest / 400
+    End Function
+
+    Public Function ConvertFromSingleCode(ByVal value As Single) As Double
+        Dim whole As Integer, tenths As Integer, rest As Single
+        whole = Fix(value) : tenths = Fix((value - whole) * 10)
+        rest = value * 1000 - whole * 1000 - tenths * 100
+        Return (whole * 400 + tenths * 100 + rest) * 4
+    End Function
+
+    Public Function FormatDmsString(ByVal value As Double) As String
+        Dim degrees As Integer, minutes As Integer
+        Dim seconds As Single
+        Dim secondsText As String
+        Dim sign As Integer = 1
+        If Math.Sign(value) = -1 Then
+            sign = -1
+            value = -1 * value
+        End If
+        degrees = Fix(value)
+        minutes = Fix((value - degrees) * 60)
+        seconds = ((value - degrees) * 60 - minutes) * 60
+        seconds = Format(seconds, "0.0")
+        If Not (seconds < 60.0) Then
+            seconds = seconds - 60.0
+            minutes = minutes + 1
+        End If
+        If Format(minutes, "00") = ResourceStrings.GetString("", 1770270743) Then
+            minutes = 0
+            degrees = degrees + 1
+        End If
+        secondsText = Format(seconds * 10.0, "000")
+        If secondsText.Substring(Len(secondsText) - 1, 1) = "0" Then
+            secondsText = secondsText.Substring(0, 2)
+        End If
+        If value = 0 Then
+            Return Format(degrees, "0") & "  ํ   "
+        End If
+        If sign = -1 Then
+            Return "-" & Format(degrees, "0") & " ํ  " & Format(minutes, "00") & "' " & Format(seconds, "00.0") & """"
+        Else
+            Return Format(degrees, "0") & " ํ  " & Format(minutes, "00") & "' " & Format(seconds, "00.0") & """"
+        End If
+    End Function
+
+    Public Function ComputeStringCode(ByVal text As String) As String
+        Dim textLength As Long = Len(text), position As Long
+        Dim sumA As Long = 52367, sumB As Long
+        For position = 1 To textLength
+            sumB += position * GetCharValue(Mid(text, position, 1))
+        Next
+        For position = 1 To textLength
+            sumA += position * GetSymbolValue(Mid(text, position, 1))
+        Next
+        sumA = sumA + 288 + 24 + 4445 + 19680132 + 1235478
+        sumB = sumB - 456 + 4440 + 35 + 2346 + 1070402444
+        Return Math.Abs(CDbl(sumB + sumA - 52)) & Math.Abs(CDbl(sumA - sumB + 51))
+    End Function
+
+End Module

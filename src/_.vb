@@ -1,0 +1,288 @@
+Partial Public Class Ӗ
+    Inherits System.Windows.Forms.Form
+
+    Public Sub ڡ()
+        Me.ProgressBar1.Visible = True 'Show Progress Bar
+        Dim i As Integer, j As Integer
+        Dim writer As System.IO.StreamWriter 'save variable
+
+        ProgressBar1.Value = 0
+        writer = New System.IO.StreamWriter(SurveyCalculator.mh) 'sets filename to save as
+
+        writer.WriteLine("")
+        writer.WriteLine(SurveyCalculator.ࡉ & "," & SurveyCalculator.ދ)
+        writer.WriteLine(SurveyCalculator.ޏ & "," & SurveyCalculator.ސ)
+        writer.WriteLine(SurveyCalculator.ࡃ & "," & SurveyCalculator.ࡄ)
+        ڧ()
+        ڥ()
+        If SurveyCalculator.mr <> "" Then
+            writer.WriteLine(RoundingModule.UnitValue)
+        Else
+            writer.WriteLine(RoundingModule.TextKeyB & "," & RoundingModule.TextKeyA & "," & RoundingModule.UnitValue)
+            ک()
+        End If
+        writer.WriteLine(RoundingModule.IntSlotP & "," & RoundingModule.IntSlotO & "," & SurveyCalculator.क़)
+
+        If RoundingModule.IntSlotP = 1 Then
+            writer.WriteLine(RoundingModule.LabelText & "," & RoundingModule.ScalarB)
+            writer.WriteLine(RoundingModule.ScalarH & "," & RoundingModule.ScalarF)
+        ElseIf RoundingModule.IntSlotP = 2 Then
+            writer.WriteLine(RoundingModule.NameC & "," & RoundingModule.NameB)
+            writer.WriteLine(RoundingModule.NameD & "," & RoundingModule.NameA)
+            writer.WriteLine(RoundingModule.ScalarX & "," & RoundingModule.ScalarAb)
+            writer.WriteLine(RoundingModule.ScalarAa & "," & RoundingModule.ScalarZ)
+            writer.WriteLine(RoundingModule.ScalarY & "," & RoundingModule.ScalarAc)
+        End If
+
+        writer.WriteLine(RoundingModule.IntSlotG)
+        If RoundingModule.IntSlotG > 1 Then
+            If SurveyCalculator.क़ = 0 Then
+                For i = 1 To RoundingModule.IntSlotG
+                    writer.WriteLine(RoundingModule.LabelArray(i - 1) & "," & RoundingModule.SeriesN(i - 1) & "," & RoundingModule.SeriesE(i - 1))
+                Next i
+            End If
+            For i = 1 To RoundingModule.IntSlotG
+                If SurveyCalculator.क़ = 0 Then
+                    writer.WriteLine(RoundingModule.SeriesK(i - 1) & "," & RoundingModule.SeriesL(i - 1) & "," & RoundingModule.SeriesB(i - 1))
+                Else
+                    writer.WriteLine(RoundingModule.LabelArray(i - 1) & "," & RoundingModule.SeriesK(i - 1) & "," & RoundingModule.SeriesL(i - 1))
+                End If
+            Next i
+            For i = 1 To RoundingModule.IntSlotG
+                writer.WriteLine(SurveyCalculator.lv(i - 1) & "," & SurveyCalculator.lu(i - 1))
+            Next i
+        End If
+
+        writer.WriteLine(RoundingModule.IntSlotI)
+        If RoundingModule.IntSlotI > 0 Then
+            For j = 1 To RoundingModule.IntSlotI
+                writer.WriteLine(RoundingModule.IndexTable(j) & "," & RoundingModule.LabelRowsA(j) & "," & RoundingModule.VectorB(j))
+                writer.WriteLine(RoundingModule.LabelRowsB(j) & "," & RoundingModule.VectorD(j) & "," & RoundingModule.VectorA(j))
+                If RoundingModule.IndexTable(j) > 0 Then
+                    For i = 1 To RoundingModule.IndexTable(j)
+                        writer.WriteLine(RoundingModule.য়(i - 1, j) & "," & RoundingModule.MatrixG(i - 1, j) & "," & RoundingModule.MatrixH(i - 1, j))
+                        writer.WriteLine(RoundingModule.MatrixB(i - 1, j) & "," & RoundingModule.MatrixD(i - 1, j))
+                        writer.WriteLine(SurveyCalculator.lt(i - 1, j) & "," & SurveyCalculator.ls(i - 1, j))
+                    Next i
+                End If
+            Next j
+        End If
+
+        writer.WriteLine(RoundingModule.IntSlotL)
+        If RoundingModule.IntSlotL > 0 Then
+            For j = 1 To RoundingModule.IntSlotL
+                writer.WriteLine(RoundingModule.IndexVector(j) & "," & RoundingModule.LabelsD(j) & "," & RoundingModule.VectorG(j))
+                writer.WriteLine(RoundingModule.LabelsC(j) & "," & RoundingModule.VectorF(j) & "," & RoundingModule.VectorE(j))
+                If RoundingModule.IndexVector(j) > 0 Then
+                    For i = 1 To RoundingModule.IndexVector(j) 'iterates each point to write
+                        writer.WriteLine(RoundingModule.LabelGridB(i - 1, j) & "," & RoundingModule.MatrixO(i - 1, j) & "," & RoundingModule.MatrixP(i - 1, j))
+                        writer.WriteLine(RoundingModule.MatrixK(i - 1, j) & "," & RoundingModule.MatrixJ(i - 1, j))
+                        writer.WriteLine(SurveyCalculator.lr(i - 1, j) & "," & SurveyCalculator.lq(i - 1, j))
+                    Next i
+                End If
+            Next j
+        End If
+
+        ProgressBar1.Value = 50
+        writer.WriteLine(SurveyCalculator.ࣁ)
+        j = 59
+        If SurveyCalculator.ࣁ > 1 Then
+            For i = 1 To SurveyCalculator.ࣁ - 1
+                writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
+            Next i
+            For i = 1 To SurveyCalculator.ࣁ - 1
+                writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
+            Next i
+        End If
+
+        writer.WriteLine(SurveyCalculator.ࣃ)
+        j = 58
+        If SurveyCalculator.ࣃ > 1 Then
+            For i = 1 To SurveyCalculator.ࣃ - 1
+                writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
+            Next i
+            For i = 1 To SurveyCalculator.ࣃ - 1
+                writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
+            Next i
+        End If
+
+        writer.WriteLine(SurveyCalculator.jf)
+        j = 57
+        If SurveyCalculator.jf > 1 Then
+            For i = 1 To SurveyCalculator.jf - 1
+                writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
+            Next i
+            For i = 1 To SurveyCalculator.jf - 1
+                writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
+            Next i
+        End If
+
+        writer.WriteLine(SurveyCalculator.jj)
+        j = 56
+        If SurveyCalculator.jj > 1 Then
+            For i = 1 To SurveyCalculator.jj - 1
+                writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
+            Next i
+            For i = 1 To SurveyCalculator.jj - 1
+                writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
+            Next i
+        End If
+
+        writer.WriteLine(SurveyCalculator.jz)
+        j = 55
+        If SurveyCalculator.jz > 1 Then
+            j = 55
+            For i = 1 To SurveyCalculator.jz - 1
+                writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
+            Next i
+            For i = 1 To SurveyCalculator.jz - 1
+                writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
+            Next i
+        End If
+
+        writer.WriteLine(SurveyCalculator.ई)
+        j = 54
+        If SurveyCalculator.ई > 1 Then
+            For i = 1 To SurveyCalculator.ई - 1
+                writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
+            Next i
+            For i = 1 To SurveyCalculator.ई - 1
+                writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
+            Next i
+        End If
+
+        writer.WriteLine(SurveyCalculator.च)
+        j = 53
+        If SurveyCalculator.च > 1 Then
+            For i = 1 To SurveyCalculator.च - 1
+                writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
+            Next i
+            For i = 1 To SurveyCalculator.च - 1
+                writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
+            Next i
+        End If
+
+        writer.WriteLine(SurveyCalculator.झ)
+        j = 52
+        If SurveyCalculator.झ > 1 Then
+            For i = 1 To SurveyCalculator.झ - 1
+                writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
+            Next i
+            For i = 1 To SurveyCalculator.झ - 1
+                writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
+            Next i
+        End If
+
+        writer.WriteLine(SurveyCalculator.ढ)
+        j = 51
+        If SurveyCalculator.ढ > 1 Then
+            For i = 1 To SurveyCalculator.ढ - 1
+                writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
+            Next i
+            For i = 1 To SurveyCalculator.ढ - 1
+                writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
+            Next i
+        End If
+
+        writer.WriteLine(SurveyCalculator.ऱ)
+        j = 50
+        If SurveyCalculator.ऱ > 0 Then
+            For i = 1 To SurveyCalculator.ऱ
+                writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
+            Next i
+            For i = 1 To SurveyCalculator.ऱ
+                writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
+            Next i
+        End If
+
+        ProgressBar1.Value = 75
+        writer.WriteLine(SurveyCalculator.ࡰ)
+        If SurveyCalculator.ࡰ > 1 Then
+            For i = 1 To SurveyCalculator.ࡰ
+                writer.WriteLine(SurveyCalculator.ࡱ(i))
+                If SurveyCalculator.ࡱ(i) > 1 Then
+                    For j = 1 To SurveyCalculator.ࡱ(i)
+                        writer.WriteLine(SurveyCalculator.ࡳ(i, j) & "," & SurveyCalculator.ࡴ(i, j))
+                    Next j
+                End If
+            Next i
+        End If
+
+        writer.WriteLine(SurveyCalculator.ࡿ)
+        If SurveyCalculator.ࡿ > 1 Then
+            For i = 1 To SurveyCalculator.ࡿ
+                writer.WriteLine(SurveyCalculator.ࢀ(i))
+                If SurveyCalculator.ࢀ(i) > 1 Then
+                    For j = 1 To SurveyCalculator.ࢀ(i)
+                        writer.WriteLine(SurveyCalculator.ࢁ(i, j) & "," & SurveyCalculator.ࢂ(i, j))
+                    Next j
+                End If
+            Next i
+        End If
+
+        writer.WriteLine(SurveyCalculator.ib)
+        If SurveyCalculator.ib > 1 Then
+            For i = 1 To SurveyCalculator.ib
+                writer.WriteLine(SurveyCalculator.ic(i))
+                If SurveyCalculator.ic(i) > 1 Then
+                    For j = 1 To SurveyCalculator.ic(i)
+                        writer.WriteLine(SurveyCalculator.id(i, j) & "," & SurveyCalculator.ie(i, j))
+                    Next j
+                End If
+            Next i
+        End If
+
+        If SurveyCalculator.ࡰ > 1 Then
+            For i = 1 To SurveyCalculator.ࡰ
+                writer.WriteLine(SurveyCalculator.ࡺ(i) & "," & SurveyCalculator.ࡻ(i))
+            Next i
+        End If
+        If SurveyCalculator.ࡿ > 1 Then
+            For i = 1 To SurveyCalculator.ࡿ
+                writer.WriteLine(SurveyCalculator.ia(i) & "," & SurveyCalculator.ࢉ(i))
+            Next i
+        End If
+        If SurveyCalculator.ib > 1 Then
+            For i = 1 To SurveyCalculator.ib
+                writer.WriteLine(SurveyCalculator.ij(i) & "," & SurveyCalculator.ik(i))
+            Next i
+        End If
+        If SurveyCalculator.ࡰ > 1 Then
+            For i = 1 To SurveyCalculator.ࡰ
+                writer.WriteLine(SurveyCalculator.ࡾ(i))
+            Next i
+        End If
+        If SurveyCalculator.ࡿ > 1 Then
+            For i = 1 To SurveyCalculator.ࡿ
+                writer.WriteLine(SurveyCalculator.ࢍ(i) & "," & SurveyCalculator.ࢎ(i) & "," & SurveyCalculator.ࢋ(i))
+            Next i
+        End If
+        If SurveyCalculator.ib > 1 Then
+            For i = 1 To SurveyCalculator.ib
+                writer.WriteLine(SurveyCalculator.io(i) & "," & SurveyCalculator.ip(i) & "," & SurveyCalculator.im(i))
+            Next i
+        End If
+        If SurveyCalculator.ࡰ > 1 Then
+            For i = 1 To SurveyCalculator.ࡰ
+                writer.WriteLine(SurveyCalculator.iu(i))
+            Next i
+        End If
+        If SurveyCalculator.ࡿ > 1 Then
+            For i = 1 To SurveyCalculator.ࡿ
+                writer.WriteLine(SurveyCalculator.ࢄ(i) & "," & SurveyCalculator.it(i))
+            Next i
+        End If
+        If SurveyCalculator.ib > 1 Then
+            For i = 1 To SurveyCalculator.ib
+                writer.WriteLine(SurveyCalculator.ࢠ(i))
+            Next i
+        End If
+
+        ProgressBar1.Value = 100
+        ProgressBar1.Visible = False
+        Label13.Text = "บันทึกไฟล์ "
+        CurrentFileLabel.Text = SurveyCalculator.mh
+        writer.Close()
+
+    End Sub
+End Class

@@ -1,0 +1,783 @@
+Public Class ค่าพิกัดฉาก
+
+    Private RowPanels(10) As Panel
+    Private StationBoxes(60) As TextBox
+    Private AngleBoxes(60) As TextBox
+    Private DistanceBoxes(60) As TextBox
+    Private RowNumberLabels(60) As Label
+    Public SelectedRow, FirstBlankRow, FilledRowCount, LastFilledRow As Integer
+    Dim DuplicateNameFlag, HeaderErrorFlag, RowErrorFlag As Object
+
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+    End Sub
+
+    Private Sub ค่าพิกัดฉาก_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+        InsertButton.Focus()
+        Dim y As String
+        If SurveyCalculator.EntryMode = 1 Then
+            y = SurveyCalculator.SelectedTopic
+            If y = "เดินรอบ" Then
+                KValueBox.Visible = False
+                AverageHeightBox.Visible = False
+                Label5.Visible = False
+                Label6.Visible = False
+            ElseIf y = "เดินรอบ(พิกัดฉากสมบูรณ์)" Then
+                KValueBox.Visible = True
+                AverageHeightBox.Visible = True
+                Label5.Visible = True
+                Label6.Visible = True
+                If RoundingModule.TextKeyB <> "" Then
+                    KValueBox.Text = RoundingModule.TextKeyB
+                End If
+                If RoundingModule.TextKeyA <> "" Then
+                    AverageHeightBox.Text = RoundingModule.TextKeyA
+                End If
+            End If
+            If SurveyCalculator.PointCount > 0 Then
+                For RoundingModule.IntSlotF = 1 To 60
+                    StationBoxes(RoundingModule.IntSlotF - 1).Text = ""
+                    AngleBoxes(RoundingModule.IntSlotF - 1).Text = ""
+                    DistanceBoxes(RoundingModule.IntSlotF - 1).Text = ""
+                Next
+                For RoundingModule.IntSlotF = 1 To SurveyCalculator.PointCount
+                    If RoundingModule.MatrixK(RoundingModule.IntSlotF, 50) <> -9999.99999 Then
+                        StationBoxes(RoundingModule.IntSlotF - 1).Text = RoundingModule.LabelGridB(RoundingModule.IntSlotF, 50)
+                    End If
+                    If RoundingModule.MatrixK(RoundingModule.IntSlotF, 50) <> -9999.99999 Then
+                        AngleBoxes(RoundingModule.IntSlotF - 1).Text = CStr(RoundingModule.MatrixK(RoundingModule.IntSlotF, 50))
+                    End If
+                    If RoundingModule.MatrixK(RoundingModule.IntSlotF, 50) <> -9999.99999 Then
+                        DistanceBoxes(RoundingModule.IntSlotF - 1).Text = CStr(RoundingModule.MatrixJ(RoundingModule.IntSlotF, 50))
+                    End If
+                Next
+            Else
+                For RoundingModule.IntSlotF = 1 To 60
+                    StationBoxes(RoundingModule.IntSlotF - 1).Text = ""
+                    AngleBoxes(RoundingModule.IntSlotF - 1).Text = ""
+                    DistanceBoxes(RoundingModule.IntSlotF - 1).Text = ""
+                Next
+                ZoneNameBox.Text = ""
+                Label1.Font = SurveyCalculator.TahomaRegularSmall
+                Label1.Text = "รูปแบบ     ชื่อหมุด,N,E"
+            End If
+            SurveyCalculator.EntryMode = 0
+        End If
+    End Sub
+
+    Private Sub ค่าพิกัดฉาก_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Dim i As Int16
+        If SurveyCalculator.ScreenMode <> SurveyCalculator.HomeMode Then
+            Me.Visible = False
+            Exit Sub
+        End If
+        Dim topic As String
+        topic = SurveyCalculator.SelectedTopic
+        If topic = "เดินรอบ" Then
+            KValueBox.Visible = False
+            AverageHeightBox.Visible = False
+            Label5.Visible = False
+            Label6.Visible = False
+        ElseIf topic = "เดินรอบ(พิกัดฉากสมบูรณ์)" Then
+            KValueBox.Visible = True
+            AverageHeightBox.Visible = True
+            Label5.Visible = True
+            Label6.Visible = True
+            If RoundingModule.TextKeyB <> "" Then
+                KValueBox.Text = RoundingModule.TextKeyB
+            End If
+            If RoundingModule.TextKeyA <> "" Then
+                AverageHeightBox.Text = RoundingModule.TextKeyA
+            End If
+        End If
+        RebuildRows()
+        RowPanels(0).Visible = True
+        For i = 0 To 5
+            StationBoxes(i).Visible = True
+            AngleBoxes(i).Visible = True
+            DistanceBoxes(i).Visible = True
+        Next
+        Label1.Text = "รูปแบบ     ชื่อหมุด,N,E"
+        InsertButton.Focus()
+    End Sub
+
+    Public Sub RebuildRows()
+        Dim panelIndex, rowIndex, boxIndex, i As Int16
+        PinScrollBar.Visible = True
+        panelIndex = 0
+        RowPanels(panelIndex) = New Panel
+        Me.Controls.Add(RowPanels(panelIndex))
+        RowPanels(panelIndex).BackColor = Color.FromArgb(192, 255, 255)
+        RowPanels(panelIndex).Location = New Point(6, 30)
+        RowPanels(panelIndex).Name = "Panel(" & CStr(panelIndex) & ")"
+        RowPanels(panelIndex).Size = New System.Drawing.Size(215, 191)
+        RowPanels(panelIndex).Visible = False
+        Me.AutoScaleDimensions = New SizeF(96.0!, 96.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
+        For rowIndex = 0 To 5
+            boxIndex = panelIndex * 6 + rowIndex
+            RowNumberLabels(boxIndex) = New Label
+            StationBoxes(boxIndex) = New TextBox
+            AngleBoxes(boxIndex) = New TextBox
+            DistanceBoxes(boxIndex) = New TextBox
+            RowPanels(panelIndex).Controls.Add(RowNumberLabels(boxIndex))
+            RowPanels(panelIndex).Controls.Add(StationBoxes(boxIndex))
+            RowPanels(panelIndex).Controls.Add(AngleBoxes(boxIndex))
+            RowPanels(panelIndex).Controls.Add(DistanceBoxes(boxIndex))
+            AddHandler StationBoxes(boxIndex).GotFocus, AddressOf OnCellGotFocus
+            AddHandler AngleBoxes(boxIndex).GotFocus, AddressOf OnCellGotFocus
+            AddHandler DistanceBoxes(boxIndex).GotFocus, AddressOf OnCellGotFocus
+            AddHandler StationBoxes(boxIndex).KeyPress, AddressOf OnRowEnterKey
+            AddHandler AngleBoxes(boxIndex).KeyPress, AddressOf OnAngleKeyPress
+            AddHandler DistanceBoxes(boxIndex).KeyPress, AddressOf OnDistanceKeyPress
+            RowNumberLabels(boxIndex).BackColor = SystemColors.Control
+            RowNumberLabels(boxIndex).ForeColor = SystemColors.WindowText
+            RowNumberLabels(boxIndex).Location = New Point(0, 32 + rowIndex * 24)
+            RowNumberLabels(boxIndex).Name = "lblno" & CStr(boxIndex)
+            RowNumberLabels(boxIndex).Size = New System.Drawing.Size(23, 21)
+            RowNumberLabels(boxIndex).Text = CStr(boxIndex + 1)
+            RowNumberLabels(boxIndex).TextAlign = ContentAlignment.TopCenter
+            StationBoxes(boxIndex).AcceptsReturn = True
+            StationBoxes(boxIndex).Location = New Point(24, 32 + rowIndex * 24)
+            StationBoxes(boxIndex).Font = New System.Drawing.Font("Tahoma", 8.0!, FontStyle.Regular)
+            StationBoxes(boxIndex).MaxLength = 0
+            StationBoxes(boxIndex).Name = "txtsta" & CStr(boxIndex)
+            StationBoxes(boxIndex).Size = New System.Drawing.Size(55, 21)
+            StationBoxes(boxIndex).TabIndex = 7 + boxIndex + (2 * boxIndex + 1)
+            StationBoxes(boxIndex).Visible = False
+            DistanceBoxes(boxIndex).AcceptsReturn = True
+            DistanceBoxes(boxIndex).Location = New Point(147, 32 + rowIndex * 24)
+            DistanceBoxes(boxIndex).Font = New System.Drawing.Font("Tahoma", 8.0!, FontStyle.Regular)
+            DistanceBoxes(boxIndex).MaxLength = 12
+            DistanceBoxes(boxIndex).Name = "txtdist" & CStr(boxIndex)
+            DistanceBoxes(boxIndex).Size = New System.Drawing.Size(67, 21)
+            DistanceBoxes(boxIndex).TabIndex = 7 + boxIndex + (2 * boxIndex + 1) + 2
+            DistanceBoxes(boxIndex).Visible = False
+            AngleBoxes(boxIndex).AcceptsReturn = True
+            AngleBoxes(boxIndex).Location = New Point(78, 32 + rowIndex * 24)
+            AngleBoxes(boxIndex).Font = New System.Drawing.Font("Tahoma", 8.0!, FontStyle.Regular)
+            AngleBoxes(boxIndex).MaxLength = 12
+            AngleBoxes(boxIndex).Name = "txtangle" & CStr(boxIndex)
+            AngleBoxes(boxIndex).Size = New System.Drawing.Size(70, 21)
+            AngleBoxes(boxIndex).TabIndex = 7 + boxIndex + (2 * boxIndex + 1) + 1
+            AngleBoxes(boxIndex).Visible = False
+        Next
+        Me.AutoScaleDimensions = New SizeF(96.0!, 96.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
+        If SurveyCalculator.PointCount > 0 Then
+            If SurveyCalculator.PointCount > 6 Then
+                For i = 1 To 6
+                    StationBoxes(i - 1).Text = RoundingModule.LabelGridB(i, 50)
+                    AngleBoxes(i - 1).Text = CStr(RoundingModule.MatrixK(i, 50))
+                    DistanceBoxes(i - 1).Text = CStr(RoundingModule.MatrixJ(i, 50))
+                Next
+            Else
+                For i = 1 To SurveyCalculator.PointCount
+                    StationBoxes(i - 1).Text = RoundingModule.LabelGridB(i, 50)
+                    AngleBoxes(i - 1).Text = CStr(RoundingModule.MatrixK(i, 50))
+                    DistanceBoxes(i - 1).Text = CStr(RoundingModule.MatrixJ(i, 50))
+                Next
+            End If
+        End If
+        RowPanels(0).BringToFront()
+        PinLabel.BringToFront()
+        DistanceLabel.BringToFront()
+        AngleLabel.BringToFront()
+    End Sub
+
+    Public Sub BuildRowsAnimated()
+        Dim panelIndex, rowIndex, boxIndex, i As Int16
+        Timer1.Dispose()
+        PinScrollBar.Visible = True
+        CalculationProgressBar.Value = 10
+        For panelIndex = 1 To 9
+            Select Case panelIndex
+                Case 2
+                    CalculationProgressBar.Value = 20
+                Case 4
+                    CalculationProgressBar.Value = 40
+                Case 6
+                    CalculationProgressBar.Value = 60
+                Case 8
+                    CalculationProgressBar.Value = 80
+            End Select
+            RowPanels(panelIndex) = New Panel
+            Me.Controls.Add(RowPanels(panelIndex))
+            RowPanels(panelIndex).BackColor = Color.FromArgb(192, 255, 255)
+            RowPanels(panelIndex).Location = New Point(6, 30)
+            RowPanels(panelIndex).Name = "Panel(" & CStr(panelIndex) & ")"
+            RowPanels(panelIndex).Size = New System.Drawing.Size(215, 191)
+            RowPanels(panelIndex).Visible = False
+            Me.AutoScaleDimensions = New SizeF(96.0!, 96.0!)
+            Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
+            For rowIndex = 0 To 5
+                boxIndex = panelIndex * 6 + rowIndex
+                RowNumberLabels(boxIndex) = New Label
+                StationBoxes(boxIndex) = New TextBox
+                AngleBoxes(boxIndex) = New TextBox
+                DistanceBoxes(boxIndex) = New TextBox
+                RowPanels(panelIndex).Controls.Add(RowNumberLabels(boxIndex))
+                RowPanels(panelIndex).Controls.Add(StationBoxes(boxIndex))
+                RowPanels(panelIndex).Controls.Add(AngleBoxes(boxIndex))
+                RowPanels(panelIndex).Controls.Add(DistanceBoxes(boxIndex))
+                AddHandler StationBoxes(boxIndex).GotFocus, AddressOf OnCellGotFocus
+                AddHandler AngleBoxes(boxIndex).GotFocus, AddressOf OnCellGotFocus
+                AddHandler DistanceBoxes(boxIndex).GotFocus, AddressOf OnCellGotFocus
+                AddHandler StationBoxes(boxIndex).KeyPress, AddressOf OnRowEnterKey
+                AddHandler AngleBoxes(boxIndex).KeyPress, AddressOf OnAngleKeyPress
+                AddHandler DistanceBoxes(boxIndex).KeyPress, AddressOf OnDistanceKeyPress
+                RowNumberLabels(boxIndex).BackColor = SystemColors.Control
+                RowNumberLabels(boxIndex).ForeColor = SystemColors.WindowText
+                RowNumberLabels(boxIndex).Location = New Point(0, 32 + rowIndex * 24)
+                RowNumberLabels(boxIndex).Name = "lblno" & CStr(boxIndex)
+                RowNumberLabels(boxIndex).Size = New System.Drawing.Size(23, 21)
+                RowNumberLabels(boxIndex).Text = CStr(boxIndex + 1)
+                RowNumberLabels(boxIndex).TextAlign = ContentAlignment.TopCenter
+                StationBoxes(boxIndex).AcceptsReturn = True
+                StationBoxes(boxIndex).Location = New Point(24, 32 + rowIndex * 24)
+                StationBoxes(boxIndex).Font = New System.Drawing.Font("Tahoma", 8.0!, FontStyle.Regular)
+                StationBoxes(boxIndex).MaxLength = 0
+                StationBoxes(boxIndex).Name = "txtsta" & CStr(boxIndex)
+                StationBoxes(boxIndex).Size = New System.Drawing.Size(55, 21)
+                StationBoxes(boxIndex).TabIndex = 7 + boxIndex + (2 * boxIndex + 1)
+                StationBoxes(boxIndex).Visible = False
+                DistanceBoxes(boxIndex).AcceptsReturn = True
+                DistanceBoxes(boxIndex).Location = New Point(147, 32 + rowIndex * 24)
+                DistanceBoxes(boxIndex).Font = New System.Drawing.Font("Tahoma", 8.0!, FontStyle.Regular)
+                DistanceBoxes(boxIndex).MaxLength = 12
+                DistanceBoxes(boxIndex).Name = "txtdist" & CStr(boxIndex)
+                DistanceBoxes(boxIndex).Size = New System.Drawing.Size(67, 21)
+                DistanceBoxes(boxIndex).TabIndex = 7 + boxIndex + (2 * boxIndex + 1) + 2
+                DistanceBoxes(boxIndex).Visible = False
+                AngleBoxes(boxIndex).AcceptsReturn = True
+                AngleBoxes(boxIndex).Location = New Point(78, 32 + rowIndex * 24)
+                AngleBoxes(boxIndex).Font = New System.Drawing.Font("Tahoma", 8.0!, FontStyle.Regular)
+                AngleBoxes(boxIndex).MaxLength = 12
+                AngleBoxes(boxIndex).Name = "txtangle" & CStr(boxIndex)
+                AngleBoxes(boxIndex).Size = New System.Drawing.Size(70, 21)
+                AngleBoxes(boxIndex).TabIndex = 7 + boxIndex + (2 * boxIndex + 1) + 1
+                AngleBoxes(boxIndex).Visible = False
+            Next
+        Next
+        Me.AutoScaleDimensions = New SizeF(96.0!, 96.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
+        If SurveyCalculator.PointCount > 6 Then
+            For i = 7 To RoundingModule.IndexVector(rowIndex)
+                StationBoxes(i - 1).Text = RoundingModule.LabelGridB(i, 50)
+                AngleBoxes(i - 1).Text = CStr(RoundingModule.MatrixK(i, 50))
+                DistanceBoxes(i - 1).Text = CStr(RoundingModule.MatrixJ(i, 50))
+            Next
+        End If
+        CalculationProgressBar.Value = 90
+        PinScrollBar.Enabled = True
+        CalculationProgressBar.Value = 100
+        CalculationProgressBar.Visible = False
+        RowPanels(0).BringToFront()
+        PinLabel.BringToFront()
+        DistanceLabel.BringToFront()
+        AngleLabel.BringToFront()
+    End Sub
+
+    Private Sub ConfirmButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ConfirmButton.Click
+        For RoundingModule.IntSlotF = 1 To 5
+            Beep()
+        Next
+        FirstBlankRow = 0
+        FilledRowCount = 0
+        LastFilledRow = 0
+        Do
+            FirstBlankRow = FirstBlankRow + 1
+            If FirstBlankRow = 61 And StationBoxes(59).Text <> "" Then
+                Exit Do
+            End If
+        Loop Until StationBoxes(FirstBlankRow - 1).Text = ""
+        Do
+            FilledRowCount = FilledRowCount + 1
+            If FilledRowCount = 61 And AngleBoxes(59).Text <> "" Then
+                Exit Do
+            End If
+        Loop Until AngleBoxes(FilledRowCount - 1).Text = ""
+        Do
+            LastFilledRow = LastFilledRow + 1
+            If LastFilledRow = 61 And DistanceBoxes(59).Text <> "" Then
+                Exit Do
+            End If
+        Loop Until DistanceBoxes(LastFilledRow - 1).Text = "" Or LastFilledRow > 60
+        If FirstBlankRow < FilledRowCount Then
+            If FilledRowCount < LastFilledRow Then
+                SurveyCalculator.PointCount = LastFilledRow - 1
+            Else
+                SurveyCalculator.PointCount = FilledRowCount - 1
+            End If
+        ElseIf FirstBlankRow < LastFilledRow Then
+            SurveyCalculator.PointCount = LastFilledRow - 1
+        Else
+            SurveyCalculator.PointCount = FirstBlankRow - 1
+        End If
+        If SurveyCalculator.PointCount < 1 Then
+            MessageBox.Show("กรุณาป้อนหมุดตั้งแต่ 1 หมุดขึ้นไป", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            Exit Sub
+        End If
+        DuplicateNameFlag = 0
+        RowErrorFlag = 0
+        HeaderErrorFlag = 0
+        RoundingModule.TextKeyB = KValueBox.Text
+        RoundingModule.TextKeyA = AverageHeightBox.Text
+        ReDim SurveyCalculator.PointNames(SurveyCalculator.PointCount)
+        ReDim SurveyCalculator.PointNorths(SurveyCalculator.PointCount)
+        ReDim SurveyCalculator.PointEasts(SurveyCalculator.PointCount)
+        If SurveyCalculator.SelectedTopic = "เดินรอบ(พิกัดฉากสมบูรณ์)" Then
+            If KValueBox.Text = "" Then
+                HeaderErrorFlag = 1
+                MessageBox.Show("กรุณาป้อนค่า K", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                KValueBox.Focus()
+            ElseIf Not IsNumeric(KValueBox.Text) Then
+                HeaderErrorFlag = 1
+                MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                KValueBox.Focus()
+            End If
+            If AverageHeightBox.Text = "" Then
+                HeaderErrorFlag = 1
+                MessageBox.Show("กรุณาป้อนค่าความสูงเฉลี่ย", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                AverageHeightBox.Focus()
+            ElseIf Not IsNumeric(AverageHeightBox.Text) Then
+                HeaderErrorFlag = 1
+                MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                AverageHeightBox.Focus()
+            End If
+        End If
+        If SurveyCalculator.ScreenMode <> SurveyCalculator.HomeMode Then
+            Me.Visible = False
+        End If
+        If HeaderErrorFlag <> 1 Then
+            For RoundingModule.IntSlotF = 1 To SurveyCalculator.PointCount
+                If StationBoxes(RoundingModule.IntSlotF - 1).Text = "" Then
+                    RowErrorFlag = 1
+                    MessageBox.Show("กรุณาป้อนชื่อหมุด ลำดับที่ " & CStr(RoundingModule.IntSlotF), "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                    PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotF - 1) / 6))
+                    StationBoxes(RoundingModule.IntSlotF - 1).Focus()
+                    If Not InputPanel1.Enabled Then
+                        InputPanel1.Enabled = True
+                    End If
+                End If
+                If AngleBoxes(RoundingModule.IntSlotF - 1).Text = "" Then
+                    RowErrorFlag = 1
+                    MessageBox.Show("กรุณาป้อนค่า N ลำดับที่ " & CStr(RoundingModule.IntSlotF), "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                    PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotF - 1) / 6))
+                    AngleBoxes(RoundingModule.IntSlotF - 1).Focus()
+                    If Not InputPanel1.Enabled Then
+                        InputPanel1.Enabled = True
+                    End If
+                ElseIf Not IsNumeric(AngleBoxes(RoundingModule.IntSlotF - 1).Text) Then
+                    RowErrorFlag = 1
+                    MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                    PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotF - 1) / 6))
+                    AngleBoxes(RoundingModule.IntSlotF - 1).Focus()
+                    If Not InputPanel1.Enabled Then
+                        InputPanel1.Enabled = True
+                    End If
+                End If
+                If DistanceBoxes(RoundingModule.IntSlotF - 1).Text = "" Then
+                    RowErrorFlag = 1
+                    MessageBox.Show("กรุณาป้อนค่า E ลำดับที่ " & CStr(RoundingModule.IntSlotF), "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                    PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotF - 1) / 6))
+                    DistanceBoxes(RoundingModule.IntSlotF - 1).Focus()
+                    If Not InputPanel1.Enabled Then
+                        InputPanel1.Enabled = True
+                    End If
+                ElseIf Not IsNumeric(DistanceBoxes(RoundingModule.IntSlotF - 1).Text) Then
+                    RowErrorFlag = 1
+                    MessageBox.Show("กรุณาค่าตัวเลขเท่านั้น", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                    PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotF - 1) / 6))
+                    DistanceBoxes(RoundingModule.IntSlotF - 1).Focus()
+                    If Not InputPanel1.Enabled Then
+                        InputPanel1.Enabled = True
+                    End If
+                End If
+            Next
+            If SurveyCalculator.ScreenMode <> SurveyCalculator.HomeMode Then
+                Me.Visible = False
+            End If
+            If RowErrorFlag <> 1 Then
+                For RoundingModule.IntSlotF = 1 To SurveyCalculator.PointCount
+                    SurveyCalculator.PointNames(RoundingModule.IntSlotF - 1) = StationBoxes(RoundingModule.IntSlotF - 1).Text
+                    SurveyCalculator.PointNorths(RoundingModule.IntSlotF - 1) = CDbl(AngleBoxes(RoundingModule.IntSlotF - 1).Text)
+                    SurveyCalculator.PointEasts(RoundingModule.IntSlotF - 1) = CDbl(DistanceBoxes(RoundingModule.IntSlotF - 1).Text)
+                Next
+                For RoundingModule.IntSlotF = 1 To SurveyCalculator.PointCount - 1
+                    For RoundingModule.IntSlotE = RoundingModule.IntSlotF To SurveyCalculator.PointCount - 1
+                        If SurveyCalculator.PointNames(RoundingModule.IntSlotF - 1) = SurveyCalculator.PointNames(RoundingModule.IntSlotE) Then
+                            MessageBox.Show("ชื่อหมุดซ้ำ กรุณาเปลี่ยนชื่อใหม่", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                            PinScrollBar.Value = CInt(Fix(RoundingModule.IntSlotE / 6))
+                            StationBoxes(RoundingModule.IntSlotE).Focus()
+                            If Not InputPanel1.Enabled Then
+                                InputPanel1.Enabled = True
+                            End If
+                            DuplicateNameFlag = 1
+                        End If
+                    Next
+                Next
+                For RoundingModule.IntSlotE = 1 To RoundingModule.IntSlotL
+                    For RoundingModule.IntSlotF = 1 To RoundingModule.IndexVector(RoundingModule.IntSlotE)
+                        For RoundingModule.IntSlotC = 1 To SurveyCalculator.PointCount
+                            If RoundingModule.LabelGridB(RoundingModule.IntSlotF - 1, RoundingModule.IntSlotE) = SurveyCalculator.PointNames(RoundingModule.IntSlotC - 1) Then
+                                MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                                DuplicateNameFlag = 1
+                                PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotF - 1) / 6))
+                                StationBoxes(RoundingModule.IntSlotF - 1).Focus()
+                                If Not InputPanel1.Enabled Then
+                                    InputPanel1.Enabled = True
+                                End If
+                            End If
+                        Next
+                    Next
+                Next
+            End If
+            If SurveyCalculator.ScreenMode <> SurveyCalculator.HomeMode Then
+                Me.Visible = False
+            End If
+            If DuplicateNameFlag <> 1 Then
+                If SurveyCalculator.SelectedTopic = "เดินรอบ(พิกัดฉากสมบูรณ์)" Then
+                    RoundingModule.ScalarE = CDbl(KValueBox.Text)
+                    RoundingModule.ScalarI = CDbl(AverageHeightBox.Text)
+                    RoundingModule.ScalarA = 6358211.105 / (6358211.105 + RoundingModule.ScalarI)
+                    RoundingModule.UnitValue = RoundingModule.ScalarA * RoundingModule.ScalarE
+                Else
+                    RoundingModule.UnitValue = 1
+                End If
+                For RoundingModule.IntSlotF = 1 To SurveyCalculator.PointCount
+                    RoundingModule.LabelGridB(RoundingModule.IntSlotF, 50) = StationBoxes(RoundingModule.IntSlotF - 1).Text
+                    RoundingModule.MatrixK(RoundingModule.IntSlotF, 50) = Val(AngleBoxes(RoundingModule.IntSlotF - 1).Text)
+                    RoundingModule.MatrixJ(RoundingModule.IntSlotF, 50) = Val(DistanceBoxes(RoundingModule.IntSlotF - 1).Text)
+                Next
+                My.AppContext.GetForms().MainForm.CompleteMenuItem.Checked = True
+            End If
+        End If
+    End Sub
+
+    Private Sub InsertButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InsertButton.Click
+        If SelectedRow <> -1 Then
+            RoundingModule.IntSlotF = 0
+            Do
+                RoundingModule.IntSlotF = RoundingModule.IntSlotF + 1
+                If AngleBoxes(SelectedRow + RoundingModule.IntSlotF).Text = "" Then
+                    StationBoxes(SelectedRow + RoundingModule.IntSlotF).Text = StationBoxes(SelectedRow + RoundingModule.IntSlotF - 1).Text
+                    AngleBoxes(SelectedRow + RoundingModule.IntSlotF).Text = AngleBoxes(SelectedRow + RoundingModule.IntSlotF - 1).Text
+                    DistanceBoxes(SelectedRow + RoundingModule.IntSlotF).Text = DistanceBoxes(SelectedRow + RoundingModule.IntSlotF - 1).Text
+                    StationBoxes(SelectedRow + RoundingModule.IntSlotF - 1).Text = ""
+                    AngleBoxes(SelectedRow + RoundingModule.IntSlotF - 1).Text = ""
+                    DistanceBoxes(SelectedRow + RoundingModule.IntSlotF - 1).Text = ""
+                    RoundingModule.IntSlotF = 0
+                End If
+            Loop While AngleBoxes(SelectedRow).Text <> ""
+        End If
+        SelectedRow = -1
+    End Sub
+
+    Private Sub DeleteButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteButton.Click
+        Dim k As Integer
+        If SelectedRow <> -1 Then
+            StationBoxes(SelectedRow).Text = ""
+            AngleBoxes(SelectedRow).Text = ""
+            DistanceBoxes(SelectedRow).Text = ""
+            k = 0
+            Do
+                k = k + 1
+                StationBoxes(SelectedRow + k - 1).Text = StationBoxes(SelectedRow + k).Text
+                AngleBoxes(SelectedRow + k - 1).Text = AngleBoxes(SelectedRow + k).Text
+                DistanceBoxes(SelectedRow + k - 1).Text = DistanceBoxes(SelectedRow + k).Text
+            Loop While AngleBoxes(SelectedRow + k).Text <> ""
+        End If
+        SelectedRow = -1
+    End Sub
+
+    Private Sub FindFocusedRow(ByVal panelIndex As Integer)
+        Dim angleFocused, stationFocused As Boolean
+        Dim found As Boolean = False
+        Dim distanceFocused As Boolean
+        Dim count As Integer
+        Dim boxIndex As Integer
+        count = 0
+        boxIndex = 6 * panelIndex
+        Do
+            angleFocused = AngleBoxes(boxIndex).Focused
+            stationFocused = StationBoxes(boxIndex).Focused
+            distanceFocused = DistanceBoxes(boxIndex).Focused
+            If angleFocused Then
+                SelectedRow = boxIndex
+                found = True
+            ElseIf stationFocused Then
+                SelectedRow = boxIndex
+                If StationBoxes(boxIndex).Text = "" Then
+                    StationBoxes(boxIndex).Text = ZoneNameBox.Text
+                End If
+                found = True
+            ElseIf distanceFocused Then
+                SelectedRow = boxIndex
+                found = True
+            End If
+            count = count + 1
+            boxIndex = boxIndex + 1
+        Loop Until found Or count > 6
+        If SelectedRow Mod 6 = 0 And stationFocused And Not InputPanel1.Enabled Then
+            InputPanel1.Enabled = True
+        End If
+    End Sub
+
+    Private Sub InputPanel1_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles InputPanel1.EnabledChanged
+        Dim panelIndex, rowIndex As Int16
+        If Not InputPanel1.Enabled Then
+            Me.WindowState = FormWindowState.Normal
+        ElseIf PinScrollBar.Enabled Then
+            For panelIndex = 0 To 9
+                If RowPanels(panelIndex).Visible Then
+                    For rowIndex = 0 To 5
+                        If StationBoxes(6 * panelIndex + rowIndex).Focused Then
+                            Me.WindowState = FormWindowState.Maximized
+                            Exit Sub
+                        End If
+                        If AngleBoxes(6 * panelIndex + rowIndex).Focused Then
+                            Me.WindowState = FormWindowState.Maximized
+                            Exit Sub
+                        End If
+                        If DistanceBoxes(6 * panelIndex + rowIndex).Focused Then
+                            Me.WindowState = FormWindowState.Maximized
+                            Exit Sub
+                        End If
+                    Next
+                End If
+            Next
+        End If
+    End Sub
+
+    Public Sub OnCellGotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim found As Boolean
+        Dim panelIndex As Integer
+        Dim box As TextBox = CType(sender, TextBox)
+        box.Focus()
+        found = False
+        panelIndex = 0
+        Do
+            If RowPanels(panelIndex).Visible Then
+                FindFocusedRow(panelIndex)
+                found = True
+            End If
+            panelIndex = panelIndex + 1
+        Loop Until found Or panelIndex > 15
+    End Sub
+
+    Private Sub PinScrollBar_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles PinScrollBar.ValueChanged
+        Dim i As Integer
+        For i = 0 To 9
+            RowPanels(i).Visible = False
+        Next
+        For i = PinScrollBar.Value * 6 To PinScrollBar.Value * 6 + 5
+            RowPanels(PinScrollBar.Value).Visible = True
+            StationBoxes(i).Visible = True
+            AngleBoxes(i).Visible = True
+            DistanceBoxes(i).Visible = True
+        Next
+        PinScrollBar.Focus()
+    End Sub
+
+    Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
+        My.AppContext.GetForms().Form1.Visible = True
+    End Sub
+
+    Private Sub ReadFileButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReadFileButton.Click
+        Dim str, stationName, northText, rest, eastText As String
+        Dim position As Long
+        Dim MsgOF As System.Windows.Forms.OpenFileDialog
+        Dim commaPosition As Long
+        Dim ch As String
+        Dim fire As System.IO.StreamReader
+        Dim formatError As Int16 = 0
+        Dim result As DialogResult
+        MsgOF = New System.Windows.Forms.OpenFileDialog
+        MsgOF.Filter = "txt files (*.txt)|*.txt"
+        result = MsgOF.ShowDialog
+        Select Case result
+            Case DialogResult.Cancel
+                MessageBox.Show("ไม่มีไฟล์นี้ในระบบ", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            Case DialogResult.OK
+                fire = New System.IO.StreamReader(MsgOF.FileName, System.Text.Encoding.Default)
+                RoundingModule.IntSlotE = 0
+                While fire.EndOfStream = False
+                    str = fire.ReadLine
+                    position = 1
+                    ch = ""
+                    northText = ""
+                    eastText = ""
+                    Do While ch <> ","
+                        ch = Mid(str, CInt(position), 1)
+                        If ch = "," Then
+                            commaPosition = position
+                        Else
+                            position = position + 1
+                            If position > Len(str) Then
+                                formatError = 1
+                                Exit Do
+                            End If
+                        End If
+                    Loop
+                    If formatError = 1 Then
+                        MessageBox.Show("รูปแบบข้อมูลในไฟล์" & MsgOF.FileName & " ไม่ถูกต้อง", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                        Exit Sub
+                    End If
+                    stationName = str.Substring(0, CInt(commaPosition - 1))
+                    rest = Mid(str, CInt(commaPosition + 1), CInt(Len(str) - commaPosition))
+                    position = 1
+                    ch = ""
+                    Do While ch <> ","
+                        ch = Mid(rest, CInt(position), 1)
+                        If ch = "," Then
+                            commaPosition = position
+                        Else
+                            position = position + 1
+                            If position > Len(rest) Then
+                                formatError = 1
+                                Exit Do
+                            End If
+                        End If
+                    Loop
+                    If formatError = 1 Then
+                        MessageBox.Show("รูปแบบข้อมูลในไฟล์" & MsgOF.FileName & " ไม่ถูกต้อง", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                        Exit Sub
+                    End If
+                    If stationName = "" And northText = "" And eastText = "" Then
+                        Exit Sub
+                    End If
+                    northText = rest.Substring(0, CInt(commaPosition - 1))
+                    eastText = Mid(rest, CInt(commaPosition + 1), CInt(Len(rest) - commaPosition))
+                    StationBoxes(RoundingModule.IntSlotE).Text = stationName
+                    AngleBoxes(RoundingModule.IntSlotE).Text = northText
+                    DistanceBoxes(RoundingModule.IntSlotE).Text = eastText
+                    RoundingModule.IntSlotE = RoundingModule.IntSlotE + 1
+                End While
+                fire.Close()
+                Label1.Font = SurveyCalculator.TahomaRegularTiny
+                Label1.Text = MsgOF.FileName
+                MsgOF.Dispose()
+        End Select
+    End Sub
+
+    Private Sub Label1_ParentChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label1.ParentChanged
+
+    End Sub
+
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+        BuildRowsAnimated()
+    End Sub
+
+    Public Sub OnRowEnterKey(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        Dim W As TextBox
+        W = CType(sender, TextBox)
+        If e.KeyChar = ChrW(13) Then
+            AngleBoxes(SelectedRow).Focus()
+        End If
+    End Sub
+
+    Public Sub OnAngleKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        Dim W As TextBox
+        W = CType(sender, TextBox)
+        If e.KeyChar = ChrW(13) Then
+            If IsNumeric(W.Text) Then
+                DistanceBoxes(SelectedRow).Focus()
+            Else
+                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                W.Text = ""
+                W.Focus()
+            End If
+        End If
+    End Sub
+
+    Public Sub OnDistanceKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        Dim page As Int16
+        Dim C As TextBox
+        C = CType(sender, TextBox)
+        If e.KeyChar = ChrW(13) Then
+            If IsNumeric(C.Text) Then
+                If SelectedRow <> 59 Then
+                    If (SelectedRow + 1) Mod 6 <> 0 Then
+                        StationBoxes(SelectedRow + 1).Focus()
+                    Else
+                        page = CShort((SelectedRow + 1) / 6 - 1)
+                        PinScrollBar.Value = page + 1
+                        StationBoxes(SelectedRow + 1).Focus()
+                    End If
+                End If
+            Else
+                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                C.Text = ""
+                C.Focus()
+            End If
+        End If
+    End Sub
+
+    Private Sub KValueBox_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles KValueBox.GotFocus
+        InputPanel1.Enabled = True
+    End Sub
+
+    Private Sub KValueBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles KValueBox.KeyPress
+        If Asc(e.KeyChar) = 13 Then
+            If Not IsNumeric(KValueBox.Text) Then
+                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                KValueBox.Text = ""
+                KValueBox.Focus()
+            Else
+                AverageHeightBox.Focus()
+            End If
+        End If
+    End Sub
+
+    Private Sub KValueBox_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles KValueBox.LostFocus
+        InputPanel1.Enabled = False
+    End Sub
+
+    Private Sub AverageHeightBox_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles AverageHeightBox.GotFocus
+        InputPanel1.Enabled = True
+    End Sub
+
+    Private Sub AverageHeightBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles AverageHeightBox.KeyPress
+        If Asc(e.KeyChar) = 13 Then
+            If IsNumeric(AverageHeightBox.Text) Then
+                StationBoxes(0).Focus()
+            Else
+                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                AverageHeightBox.Text = ""
+                AverageHeightBox.Focus()
+            End If
+        End If
+    End Sub
+
+    Private Sub AverageHeightBox_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles AverageHeightBox.LostFocus
+        InputPanel1.Enabled = False
+    End Sub
+
+    Private Sub CloseButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseButton.Click
+        SurveyCalculator.EntryMode = 1
+        My.AppContext.GetForms().MainForm.Visible = True
+        SurveyCalculator.ProcessStep = 0
+        SurveyCalculator.ProcessDone = False
+        SurveyCalculator.ResultShown = False
+        InputPanel1.Enabled = False
+        Me.Visible = False
+    End Sub
+
+    Private Sub ZoneNameBox_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles ZoneNameBox.GotFocus
+        InputPanel1.Enabled = True
+    End Sub
+
+    Private Sub ZoneNameBox_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles ZoneNameBox.LostFocus
+        InputPanel1.Enabled = False
+    End Sub
+
+    Private Sub ZoneNameBox_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ZoneNameBox.TextChanged
+
+    End Sub
+
+End Class

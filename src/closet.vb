@@ -1,0 +1,1031 @@
+Public Class closet
+    Private Panel() As System.Windows.Forms.Panel
+    Private Txtsta() As TextBox
+    Private txtangle() As TextBox
+    Private txtDist() As TextBox
+    Private Label1() As System.Windows.Forms.Label
+    Public _selectedIndex As Integer
+    Public _staCount As Integer
+    Public _angleCount As Integer
+    Public _distCount As Integer
+    Private _duplicateFlag As Object
+    Private _headerError As Object
+    Private _remainder As Long
+    Private _rowError As Object
+
+    Sub New()
+        ReDim Panel(10)
+        ReDim Txtsta(50)
+        ReDim txtangle(50)
+        ReDim txtDist(50)
+        ReDim Label1(50)
+        Call InitializeComponent()
+
+    End Sub
+
+    Private Sub closet_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+        Dim ec, count As Integer
+        ComputeButton.Focus()
+        If SurveyCalculator.choice = 1 Then
+            ScaleButton.Text = "x1"
+            SurveyCalculator.fac = 1
+            Select Case SurveyCalculator.Method
+                Case ""
+                    KBox.Visible = False
+                    HeightBox.Visible = False
+                    Label5.Visible = False
+                    Label6.Visible = False
+                Case ""
+                    KBox.Visible = True
+                    HeightBox.Visible = True
+                    Label5.Visible = True
+                    Label6.Visible = True
+                    If RoundingModule.TextKeyB <> "" Then
+                        KBox.Text = RoundingModule.TextKeyB
+                    End If
+                    If RoundingModule.TextKeyA <> "" Then
+                        HeightBox.Text = RoundingModule.TextKeyA
+                    End If
+            End Select
+            If SurveyCalculator.NewData = 1 Then
+                For ec = 1 To 50
+                    Txtsta(ec - 1).Text = ""
+                    txtangle(ec - 1).Text = ""
+                    txtDist(ec - 1).Text = ""
+                Next
+                NorthingBox.Text = ""
+                EastingBox.Text = ""
+                QuadrantBox.Text = ""
+                NameBox.Text = ""
+            ElseIf RoundingModule.IntSlotP = 1 Or RoundingModule.IntSlotP = 0 Then
+                If RoundingModule.ScalarH <> 0 Then
+                    NorthingBox.Text = CStr(RoundingModule.ScalarH)
+                Else
+                    NorthingBox.Text = ""
+                End If
+                If RoundingModule.ScalarF = 0 Then
+                    EastingBox.Text = ""
+                Else
+                    EastingBox.Text = CStr(RoundingModule.ScalarF)
+                End If
+                If RoundingModule.ScalarB <> 0 Then
+                    QuadrantBox.Text = Format(RoundingModule.ScalarB, "0.0000")
+                Else
+                    QuadrantBox.Text = ""
+                End If
+                If RoundingModule.LabelText <> "" Then
+                    NameBox.Text = RoundingModule.LabelText
+                Else
+                    NameBox.Text = ""
+                End If
+                If RoundingModule.IntSlotG > 0 Then
+                    If RoundingModule.IntSlotG <= 5 Then
+                        count = RoundingModule.IntSlotG
+                    Else
+                        count = 5
+                    End If
+                    For ec = 1 To count
+                        Txtsta(ec - 1).Text = RoundingModule.LabelArray(ec - 1)
+                        txtangle(ec - 1).Text = Format(RoundingModule.SeriesN(ec - 1), "0.0000")
+                        txtDist(ec - 1).Text = Format(RoundingModule.SeriesE(ec - 1), SurveyCalculator.DisplayText)
+                    Next
+                Else
+                    For ec = 1 To 50
+                        Txtsta(ec - 1).Text = ""
+                        txtangle(ec - 1).Text = ""
+                        txtDist(ec - 1).Text = ""
+                    Next
+                End If
+            Else
+                For ec = 1 To 50
+                    Txtsta(ec - 1).Text = ""
+                    txtangle(ec - 1).Text = ""
+                    txtDist(ec - 1).Text = ""
+                Next
+                NorthingBox.Text = ""
+                EastingBox.Text = ""
+                QuadrantBox.Text = ""
+                NameBox.Text = ""
+            End If
+            SurveyCalculator.choice = 0
+        End If
+
+    End Sub
+
+    Private Sub closet_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+        If SurveyCalculator.Status = SurveyCalculator.Stat Then
+            ProgressGauge.BringToFront()
+            Select Case SurveyCalculator.Method
+                Case ""
+                    KBox.Visible = False
+                    HeightBox.Visible = False
+                    Label5.Visible = False
+                    Label6.Visible = False
+                Case ""
+                    KBox.Visible = True
+                    HeightBox.Visible = True
+                    Label5.Visible = True
+                    Label6.Visible = True
+                    If RoundingModule.TextKeyB <> "" Then
+                        KBox.Text = RoundingModule.TextKeyB
+                    End If
+                    If RoundingModule.TextKeyA <> "" Then
+                        HeightBox.Text = RoundingModule.TextKeyA
+                    End If
+            End Select
+            Call BuildPinGrid()
+            Panel(0).Visible = True
+            RoundingModule.IntSlotF = 0
+            Do
+                Txtsta(RoundingModule.IntSlotF).Visible = True
+                txtangle(RoundingModule.IntSlotF).Visible = True
+                txtDist(RoundingModule.IntSlotF).Visible = True
+                RoundingModule.IntSlotF = RoundingModule.IntSlotF + 1
+            Loop While RoundingModule.IntSlotF <= 4
+            ComputeButton.Focus()
+            SurveyCalculator.fac = 1
+        Else
+            Me.Visible = False
+        End If
+
+    End Sub
+
+    Public Sub BuildPinGrid()
+        Dim count, index, row, slot As Short
+        PinScrollBar.Visible = True
+        index = 0
+        Panel(index) = New System.Windows.Forms.Panel()
+        Me.Controls.Add(Panel(index))
+        Panel(index).BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
+        Panel(index).Location = New System.Drawing.Point(11, 75)
+        Panel(index).Name = "" & CStr(index) & ")"
+        Panel(index).Size = New System.Drawing.Size(209, 169)
+        Panel(index).Visible = False
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
+
+        '< label and textbox>
+        For row = 0 To 4
+            slot = index * 5 + row
+            Label1(slot) = New System.Windows.Forms.Label()
+            Txtsta(slot) = New System.Windows.Forms.TextBox()
+            txtangle(slot) = New System.Windows.Forms.TextBox()
+            txtDist(slot) = New System.Windows.Forms.TextBox()
+            Panel(index).Controls.Add(Label1(slot))
+            Panel(index).Controls.Add(Txtsta(slot))
+            Panel(index).Controls.Add(txtangle(slot))
+            Panel(index).Controls.Add(txtDist(slot))
+            AddHandler Txtsta(slot).GotFocus, AddressOf OnPinBoxGotFocus
+            AddHandler Txtsta(slot).KeyPress, AddressOf OnStaBoxKeyPress
+            AddHandler txtangle(slot).KeyPress, AddressOf OnAngleBoxKeyPress
+            AddHandler txtDist(slot).KeyPress, AddressOf OnDistBoxKeyPress
+            AddHandler txtangle(slot).GotFocus, AddressOf OnPinBoxGotFocus
+            AddHandler txtDist(slot).GotFocus, AddressOf OnPinBoxGotFocus
+            Label1(slot).BackColor = System.Drawing.SystemColors.Control
+            Label1(slot).ForeColor = System.Drawing.SystemColors.WindowText
+            Label1(slot).Location = New System.Drawing.Point(0, 32 + row * 24)
+            Label1(slot).Name = "" & CStr(slot)
+            Label1(slot).Size = New System.Drawing.Size(23, 21)
+            Label1(slot).Text = CStr(slot + 1)
+            Label1(slot).TextAlign = System.Drawing.ContentAlignment.TopCenter
+            Txtsta(slot).AcceptsReturn = True
+            Txtsta(slot).Location = New System.Drawing.Point(24, 32 + row * 24)
+            Txtsta(slot).MaxLength = 0
+            Txtsta(slot).Name = "txtsta" & CStr(slot)
+            Txtsta(slot).Size = New System.Drawing.Size(57, 21)
+            Txtsta(slot).TabIndex = 7 + slot + (2 * slot + 1)
+            Txtsta(slot).Visible = False
+            txtDist(slot).AcceptsReturn = True
+            txtDist(slot).Location = New System.Drawing.Point(144, 32 + row * 24)
+            txtDist(slot).MaxLength = 0
+            txtDist(slot).Name = "txtdist" & CStr(slot)
+            txtDist(slot).Size = New System.Drawing.Size(57, 21)
+            txtDist(slot).TabIndex = 7 + slot + (2 * slot + 1) + 2
+            txtDist(slot).Visible = False
+            txtangle(slot).AcceptsReturn = True
+            txtangle(slot).Location = New System.Drawing.Point(80, 32 + row * 24)
+            txtangle(slot).MaxLength = 0
+            txtangle(slot).Name = "txtangle" & CStr(slot)
+            txtangle(slot).Size = New System.Drawing.Size(65, 21)
+            txtangle(slot).TabIndex = 7 + slot + (2 * slot + 1) + 1
+            txtangle(slot).Visible = False
+        Next
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
+        Panel(0).BringToFront()
+        PinLabel.BringToFront()
+        DistLabel.BringToFront()
+        AngleLabel.BringToFront()
+
+        If RoundingModule.TextKeyA <> "" Then
+            HeightBox.Text = RoundingModule.TextKeyA
+        End If
+        If RoundingModule.TextKeyB <> "" Then
+            KBox.Text = RoundingModule.TextKeyB
+        End If
+        If SurveyCalculator.NewData <> 1 Then
+            If RoundingModule.IntSlotP = 1 Then
+                If RoundingModule.ScalarH <> 0 Then
+                    NorthingBox.Text = CStr(RoundingModule.ScalarH)
+                End If
+                If RoundingModule.ScalarF <> 0 Then
+                    EastingBox.Text = CStr(RoundingModule.ScalarF)
+                End If
+                If RoundingModule.ScalarB <> 0 Then
+                    QuadrantBox.Text = Format(RoundingModule.ScalarB, "0.0000")
+                End If
+                If RoundingModule.LabelText <> "" Then
+                    NameBox.Text = RoundingModule.LabelText
+                End If
+                If RoundingModule.IntSlotG > 0 Then
+                    If RoundingModule.IntSlotG <= 5 Then
+                        count = RoundingModule.IntSlotG
+                    Else
+                        count = 5
+                    End If
+                    For index = 1 To count
+                        Txtsta(index - 1).Text = RoundingModule.LabelArray(index - 1)
+                        txtangle(index - 1).Text = Format(RoundingModule.SeriesN(index - 1), "0.0000")
+                        txtDist(index - 1).Text = Format(RoundingModule.SeriesE(index - 1), SurveyCalculator.DisplayText)
+                    Next
+                End If
+            End If
+        End If
+    End Sub
+
+    Public Sub RefreshPinGrid()
+        Dim index, row, slot As Short
+        PinScrollBar.Enabled = False
+        PinScrollBar.Visible = True
+        Timer1.Dispose()
+        ProgressGauge.Value = 10
+        For index = 1 To 9
+            Select Case index
+                Case 7
+                    ProgressGauge.Value = 70
+                Case 9
+                    ProgressGauge.Value = 80
+                Case 5
+                    ProgressGauge.Value = 50
+                Case 3
+                    ProgressGauge.Value = 30
+            End Select
+            Panel(index) = New System.Windows.Forms.Panel()
+            Me.Controls.Add(Panel(index))
+            Panel(index).BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
+            Panel(index).Location = New System.Drawing.Point(11, 75)
+            Panel(index).Name = "" & CStr(index) & ")"
+            Panel(index).Size = New System.Drawing.Size(209, 169)
+            Panel(index).Visible = False
+            Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
+            Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
+
+            '< label and textbox>
+            For row = 0 To 4
+                slot = index * 5 + row
+                Label1(slot) = New System.Windows.Forms.Label()
+                Txtsta(slot) = New System.Windows.Forms.TextBox()
+                txtangle(slot) = New System.Windows.Forms.TextBox()
+                txtDist(slot) = New System.Windows.Forms.TextBox()
+                Panel(index).Controls.Add(Label1(slot))
+                Panel(index).Controls.Add(Txtsta(slot))
+                Panel(index).Controls.Add(txtangle(slot))
+                Panel(index).Controls.Add(txtDist(slot))
+                AddHandler Txtsta(slot).GotFocus, AddressOf OnPinBoxGotFocus
+                AddHandler txtangle(slot).GotFocus, AddressOf OnPinBoxGotFocus
+                AddHandler txtDist(slot).GotFocus, AddressOf OnPinBoxGotFocus
+                AddHandler Txtsta(slot).KeyPress, AddressOf OnStaBoxKeyPress
+                AddHandler txtangle(slot).KeyPress, AddressOf OnAngleBoxKeyPress
+                AddHandler txtDist(slot).KeyPress, AddressOf OnDistBoxKeyPress
+                Label1(slot).BackColor = System.Drawing.SystemColors.Control
+                Label1(slot).ForeColor = System.Drawing.SystemColors.WindowText
+                Label1(slot).Location = New System.Drawing.Point(0, 32 + row * 24)
+                Label1(slot).Name = "" & CStr(slot)
+                Label1(slot).Size = New System.Drawing.Size(23, 21)
+                Label1(slot).Text = CStr(slot + 1)
+                Label1(slot).TextAlign = System.Drawing.ContentAlignment.TopCenter
+                Txtsta(slot).AcceptsReturn = True
+                Txtsta(slot).Location = New System.Drawing.Point(24, 32 + row * 24)
+                Txtsta(slot).MaxLength = 0
+                Txtsta(slot).Name = "txtsta" & CStr(slot)
+                Txtsta(slot).Size = New System.Drawing.Size(57, 21)
+                Txtsta(slot).TabIndex = 7 + slot + (2 * slot + 1)
+                Txtsta(slot).Visible = False
+                txtDist(slot).AcceptsReturn = True
+                txtDist(slot).Location = New System.Drawing.Point(144, 32 + row * 24)
+                txtDist(slot).MaxLength = 0
+                txtDist(slot).Name = "txtdist" & CStr(slot)
+                txtDist(slot).Size = New System.Drawing.Size(57, 21)
+                txtDist(slot).TabIndex = 7 + slot + (2 * slot + 1) + 2
+                txtDist(slot).Visible = False
+                txtangle(slot).AcceptsReturn = True
+                txtangle(slot).Location = New System.Drawing.Point(80, 32 + row * 24)
+                txtangle(slot).MaxLength = 0
+                txtangle(slot).Name = "txtangle" & CStr(slot)
+                txtangle(slot).Size = New System.Drawing.Size(65, 21)
+                txtangle(slot).TabIndex = 7 + slot + (2 * slot + 1) + 1
+                txtangle(slot).Visible = False
+            Next
+        Next
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
+        Panel(0).BringToFront()
+        PinLabel.BringToFront()
+        DistLabel.BringToFront()
+        AngleLabel.BringToFront()
+        ProgressGauge.Value = 90
+        PinScrollBar.Enabled = True
+        If RoundingModule.IntSlotP = 1 Then
+            If RoundingModule.IntSlotG > 5 Then
+                For index = 6 To RoundingModule.IntSlotG
+                    Txtsta(index - 1).Text = RoundingModule.LabelArray(index - 1)
+                    txtangle(index - 1).Text = Format(RoundingModule.SeriesN(index - 1), "0.0000")
+                    txtDist(index - 1).Text = Format(RoundingModule.SeriesE(index - 1), SurveyCalculator.DisplayText)
+                Next
+            End If
+        End If
+        ProgressGauge.Value = 100
+        ProgressGauge.Visible = False
+    End Sub
+
+    Private Sub PinScrollBar_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles PinScrollBar.ValueChanged
+        Dim p As Integer
+
+        For p = 0 To 9
+            Panel(p).Visible = False
+        Next
+        For p = PinScrollBar.Value * 5 To PinScrollBar.Value * 5 + 4
+            Panel(PinScrollBar.Value).Visible = True
+            Txtsta(p).Visible = True
+            txtangle(p).Visible = True
+            txtDist(p).Visible = True
+        Next
+        PinScrollBar.Focus()
+    End Sub
+
+    Private Sub InsertButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles InsertButton.Click
+        If _selectedIndex <> -1 Then
+            RoundingModule.IntSlotF = 0
+            Do
+                RoundingModule.IntSlotF = RoundingModule.IntSlotF + 1
+                If txtangle(_selectedIndex + RoundingModule.IntSlotF).Text = "" Then
+                    Txtsta(_selectedIndex + RoundingModule.IntSlotF).Text = Txtsta(_selectedIndex + RoundingModule.IntSlotF - 1).Text
+                    txtangle(_selectedIndex + RoundingModule.IntSlotF).Text = txtangle(_selectedIndex + RoundingModule.IntSlotF - 1).Text
+                    txtDist(_selectedIndex + RoundingModule.IntSlotF).Text = txtDist(_selectedIndex + RoundingModule.IntSlotF - 1).Text
+                    Txtsta(_selectedIndex + RoundingModule.IntSlotF - 1).Text = ""
+                    txtangle(_selectedIndex + RoundingModule.IntSlotF - 1).Text = ""
+                    txtDist(_selectedIndex + RoundingModule.IntSlotF - 1).Text = ""
+                    RoundingModule.IntSlotF = 0
+                End If
+            Loop While txtangle(_selectedIndex).Text <> ""
+        End If
+        _selectedIndex = -1
+    End Sub
+
+    Private Sub DeleteButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DeleteButton.Click
+        Dim o As Integer
+        If _selectedIndex <> -1 Then
+            Txtsta(_selectedIndex).Text = ""
+            txtangle(_selectedIndex).Text = ""
+            txtDist(_selectedIndex).Text = ""
+            o = 0
+            Do
+                o = o + 1
+                Txtsta(_selectedIndex + o - 1).Text = Txtsta(_selectedIndex + o).Text
+                txtangle(_selectedIndex + o - 1).Text = txtangle(_selectedIndex + o).Text
+                txtDist(_selectedIndex + o - 1).Text = txtDist(_selectedIndex + o).Text
+            Loop While txtangle(_selectedIndex + o).Text <> ""
+        End If
+        _selectedIndex = -1
+    End Sub
+
+    Private Sub ComputeButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComputeButton.Click
+        Beep()
+        _staCount = 0
+        _angleCount = 0
+        _distCount = 0
+        Do
+            _staCount = _staCount + 1
+            If _staCount = 51 And Not Txtsta(49).Text = "" Then Exit Do
+        Loop While Txtsta(_staCount - 1).Text <> ""
+        Do
+            _angleCount = _angleCount + 1
+            If _angleCount = 51 And Not txtangle(49).Text = "" Then Exit Do
+        Loop While txtangle(_angleCount - 1).Text <> ""
+        Do
+            _distCount = _distCount + 1
+            If _distCount = 51 And Not txtDist(49).Text = "" Then Exit Do
+        Loop While txtDist(_distCount - 1).Text <> ""
+        If _staCount < _angleCount Then
+            If _angleCount < _distCount Then
+                RoundingModule.IntSlotG = _distCount - 1
+            Else
+                RoundingModule.IntSlotG = _angleCount - 1
+            End If
+        Else
+            If _staCount < _distCount Then
+                RoundingModule.IntSlotG = _distCount - 1
+            Else
+                RoundingModule.IntSlotG = _staCount - 1
+            End If
+        End If
+
+        If RoundingModule.IntSlotG <= 2 Then
+            MessageBox.Show("กรุณาป้อนหมุดตั้งแต่ 3 หมุดขึ้นไป", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            Exit Sub
+        End If
+
+        _duplicateFlag = 0
+        _rowError = 0
+        _headerError = 0
+        If SurveyCalculator.Method = "" Then
+            RoundingModule.TextKeyB = KBox.Text
+            RoundingModule.TextKeyA = HeightBox.Text
+        End If
+        RoundingModule.LabelText = NameBox.Text
+        RoundingModule.ScalarH = Val(NorthingBox.Text)
+        RoundingModule.ScalarF = Val(EastingBox.Text)
+        RoundingModule.ScalarE = Val(KBox.Text)
+        RoundingModule.ScalarI = Val(HeightBox.Text)
+        RoundingModule.ScalarB = Val(QuadrantBox.Text)
+        ReDim RoundingModule.LabelArray(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesN(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesE(RoundingModule.IntSlotG)
+        ReDim RoundingModule.DecimalAngles(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesC(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesA(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesB(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesD(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesF(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesG(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesM(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesJ(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesH(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesI(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesK(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesL(RoundingModule.IntSlotG)
+
+        If SurveyCalculator.Method = "" Then
+            If KBox.Text = "" Then
+                _headerError = 1
+                MessageBox.Show("กรุณาป้อนค่า K", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                KBox.Focus()
+            ElseIf Not IsNumeric(KBox.Text) Then
+                _headerError = 1
+                MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                KBox.Focus()
+            End If
+            If HeightBox.Text = "" Then
+                _headerError = 1
+                MessageBox.Show("กรุณาป้อนค่าความสูงเฉลี่ย", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                HeightBox.Focus()
+            ElseIf Not IsNumeric(HeightBox.Text) Then
+                _headerError = 1
+                MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                HeightBox.Focus()
+            End If
+        End If
+        If NameBox.Text = "" Then
+            _headerError = 1
+            MessageBox.Show("กรุณาป้อนชื่อหมุดธงหลัง", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            NameBox.Focus()
+        End If
+        If QuadrantBox.Text = "" Then
+            _headerError = 1
+            MessageBox.Show("กรุณาป้อนค่าภาคทิศ", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            QuadrantBox.Focus()
+        ElseIf Not IsNumeric(QuadrantBox.Text) Then
+            _headerError = 1
+            MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            QuadrantBox.Focus()
+        End If
+        If NorthingBox.Text = "" Then
+            _headerError = 1
+            MessageBox.Show("กรุณาป้อนค่าพิกัด N", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            NorthingBox.Focus()
+        ElseIf Not IsNumeric(NorthingBox.Text) Then
+            _headerError = 1
+            MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            NorthingBox.Focus()
+        End If
+        If EastingBox.Text = "" Then
+            _headerError = 1
+            MessageBox.Show("กรุณาป้อนค่าพิกัด E", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            EastingBox.Focus()
+        ElseIf Not IsNumeric(EastingBox.Text) Then
+            _headerError = 1
+            MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            EastingBox.Focus()
+        End If
+        If _headerError = 1 Then Exit Sub
+
+        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
+            If Txtsta(RoundingModule.IntSlotF - 1).Text = "" Then
+                _rowError = 1
+                MessageBox.Show("กรุณาป้อนชื่อหมุด ลำดับที่ " & CStr(RoundingModule.IntSlotF), "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotF - 1) / 5))
+                Txtsta(RoundingModule.IntSlotF - 1).Focus()
+                If Not InputPanel1.Enabled Then
+                    InputPanel1.Enabled = True
+                End If
+            End If
+            If txtangle(RoundingModule.IntSlotF - 1).Text = "" Then
+                _rowError = 1
+                MessageBox.Show("กรุณาป้อนค่ามุมราบ ลำดับที่ " & CStr(RoundingModule.IntSlotF), "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotF - 1) / 5))
+                txtangle(RoundingModule.IntSlotF - 1).Focus()
+                If Not InputPanel1.Enabled Then
+                    InputPanel1.Enabled = True
+                End If
+            ElseIf Not IsNumeric(txtangle(RoundingModule.IntSlotF - 1).Text) Then
+                _rowError = 1
+                MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotF - 1) / 5))
+                txtangle(RoundingModule.IntSlotF - 1).Focus()
+                If Not InputPanel1.Enabled Then
+                    InputPanel1.Enabled = True
+                End If
+            End If
+            If txtDist(RoundingModule.IntSlotF - 1).Text = "" Then
+                _rowError = 1
+                MessageBox.Show("กรุณาป้อนระยะทาง ลำดับที่ " & CStr(RoundingModule.IntSlotF), "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotF - 1) / 5))
+                txtDist(RoundingModule.IntSlotF - 1).Focus()
+                If Not InputPanel1.Enabled Then
+                    InputPanel1.Enabled = True
+                End If
+            ElseIf Not IsNumeric(txtDist(RoundingModule.IntSlotF - 1).Text) Then
+                _rowError = 1
+                MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotF - 1) / 5))
+                txtDist(RoundingModule.IntSlotF - 1).Focus()
+                If Not InputPanel1.Enabled Then
+                    InputPanel1.Enabled = True
+                End If
+            End If
+        Next
+        If _rowError = 1 Then Exit Sub
+
+        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
+            RoundingModule.LabelArray(RoundingModule.IntSlotF - 1) = Txtsta(RoundingModule.IntSlotF - 1).Text
+            RoundingModule.SeriesN(RoundingModule.IntSlotF - 1) = CDbl(txtangle(RoundingModule.IntSlotF - 1).Text)
+            RoundingModule.SeriesE(RoundingModule.IntSlotF - 1) = CDbl(txtDist(RoundingModule.IntSlotF - 1).Text)
+        Next
+        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG - 1
+            For RoundingModule.IntSlotE = RoundingModule.IntSlotF To RoundingModule.IntSlotG - 1
+                If RoundingModule.LabelArray(RoundingModule.IntSlotF - 1) = RoundingModule.LabelArray(RoundingModule.IntSlotE) Then
+                    MessageBox.Show("ชื่อหมุดซ้ำ กรุณาเปลี่ยนชื่อใหม่", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                    PinScrollBar.Value = CInt(Fix(RoundingModule.IntSlotE / 5))
+                    Txtsta(RoundingModule.IntSlotE).Focus()
+                    If Not InputPanel1.Enabled Then
+                        InputPanel1.Enabled = True
+                    End If
+                    _duplicateFlag = 1
+                End If
+            Next
+        Next
+        If _duplicateFlag = 1 Then Exit Sub
+
+        RoundingModule.ScalarC = SurveyCalculator.DegreesMinutesToDecimal(RoundingModule.ScalarB)
+        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
+            RoundingModule.DecimalAngles(RoundingModule.IntSlotF - 1) = SurveyCalculator.DegreesMinutesToDecimal(RoundingModule.SeriesN(RoundingModule.IntSlotF - 1))
+        Next
+        RoundingModule.DoubleSlotH = (RoundingModule.IntSlotG - 2) * 180
+        RoundingModule.ScalarD = 0
+        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
+            RoundingModule.ScalarD = RoundingModule.ScalarD + RoundingModule.DecimalAngles(RoundingModule.IntSlotF - 1)
+        Next
+        RoundingModule.ScalarG = (RoundingModule.DoubleSlotH - RoundingModule.ScalarD) / RoundingModule.IntSlotG
+        _remainder = CLng(RoundingModule.RoundToNearestWhole((RoundingModule.DoubleSlotH - RoundingModule.ScalarD) * 3600) Mod RoundingModule.IntSlotG)
+        If RoundingModule.ScalarG = 0 Then
+            For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
+                RoundingModule.SeriesC(RoundingModule.IntSlotF - 1) = RoundingModule.DecimalAngles(RoundingModule.IntSlotF - 1)
+            Next
+        ElseIf _remainder Mod RoundingModule.IntSlotG = 0 Then
+            For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
+                RoundingModule.SeriesA(RoundingModule.IntSlotF - 1) = RoundingModule.ScalarG
+                RoundingModule.SeriesC(RoundingModule.IntSlotF - 1) = RoundingModule.DecimalAngles(RoundingModule.IntSlotF - 1) + RoundingModule.SeriesA(RoundingModule.IntSlotF - 1)
+            Next
+        Else
+            For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
+                RoundingModule.SeriesA(RoundingModule.IntSlotF - 1) = Fix(RoundingModule.ScalarG * 3600) / 3600
+            Next
+            For RoundingModule.IntSlotF = 1 To CInt(Math.Abs(_remainder) Mod RoundingModule.IntSlotG)
+                If _remainder >= 0 Then
+                    RoundingModule.SeriesA(RoundingModule.IntSlotF - 1) = RoundingModule.SeriesA(RoundingModule.IntSlotF - 1) + 1 / 3600
+                Else
+                    RoundingModule.SeriesA(RoundingModule.IntSlotF - 1) = RoundingModule.SeriesA(RoundingModule.IntSlotF - 1) - 1 / 3600
+                End If
+            Next
+            For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
+                RoundingModule.SeriesC(RoundingModule.IntSlotF - 1) = RoundingModule.DecimalAngles(RoundingModule.IntSlotF - 1) + RoundingModule.SeriesA(RoundingModule.IntSlotF - 1)
+            Next
+        End If
+
+        RoundingModule.SeriesB(0) = RoundingModule.ScalarC
+        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
+            RoundingModule.SeriesB(RoundingModule.IntSlotF) = RoundingModule.SeriesB(RoundingModule.IntSlotF - 1) + RoundingModule.SeriesC(RoundingModule.IntSlotF - 1) + 180
+            Do Until RoundingModule.SeriesB(RoundingModule.IntSlotF - 1) - 360 < 0
+                RoundingModule.SeriesB(RoundingModule.IntSlotF - 1) = RoundingModule.SeriesB(RoundingModule.IntSlotF - 1) - 360
+            Loop
+        Next
+        If SurveyCalculator.Method = "" Then
+            RoundingModule.ScalarA = 6358211.105 / (6358211.105 + RoundingModule.ScalarI)
+            RoundingModule.UnitValue = RoundingModule.ScalarA * RoundingModule.ScalarE
+        Else
+            RoundingModule.UnitValue = 1
+        End If
+        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
+            RoundingModule.SeriesD(RoundingModule.IntSlotF - 1) = RoundingModule.SeriesE(RoundingModule.IntSlotF - 1) * RoundingModule.UnitValue
+        Next
+        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
+            RoundingModule.SeriesF(RoundingModule.IntSlotF - 1) = RoundingModule.SeriesD(RoundingModule.IntSlotF - 1) * Math.Cos(RoundingModule.SeriesB(RoundingModule.IntSlotF - 1) * 0.017453292519943278)
+        Next
+        RoundingModule.ScalarJ = 0
+        RoundingModule.ScalarO = 0
+        RoundingModule.ScalarAm = 0
+        RoundingModule.ScalarAl = 0
+        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
+            If RoundingModule.SeriesF(RoundingModule.IntSlotF - 1) < 0 Then
+                RoundingModule.ScalarO = RoundingModule.ScalarO + RoundingModule.SeriesF(RoundingModule.IntSlotF - 1)
+                RoundingModule.ScalarAl = RoundingModule.ScalarAl + Math.Abs(RoundingModule.SeriesF(RoundingModule.IntSlotF - 1))
+            Else
+                RoundingModule.ScalarJ = RoundingModule.ScalarJ + RoundingModule.SeriesF(RoundingModule.IntSlotF - 1)
+                RoundingModule.ScalarAm = RoundingModule.ScalarAm + Math.Abs(RoundingModule.SeriesF(RoundingModule.IntSlotF - 1))
+            End If
+        Next
+        RoundingModule.ScalarP = RoundingModule.ScalarJ + RoundingModule.ScalarO
+        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
+            RoundingModule.SeriesG(RoundingModule.IntSlotF - 1) = RoundingModule.SeriesD(RoundingModule.IntSlotF - 1) * Math.Sin(RoundingModule.SeriesB(RoundingModule.IntSlotF - 1) * 0.017453292519943278)
+        Next
+        RoundingModule.ScalarN = 0
+        RoundingModule.ScalarQ = 0
+        RoundingModule.ScalarAo = 0
+        RoundingModule.ScalarAn = 0
+        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
+            If RoundingModule.SeriesG(RoundingModule.IntSlotF - 1) < 0 Then
+                RoundingModule.ScalarQ = RoundingModule.ScalarQ + RoundingModule.SeriesG(RoundingModule.IntSlotF - 1)
+                RoundingModule.ScalarAn = RoundingModule.ScalarAn + Math.Abs(RoundingModule.SeriesG(RoundingModule.IntSlotF - 1))
+            Else
+                RoundingModule.ScalarN = RoundingModule.ScalarN + RoundingModule.SeriesG(RoundingModule.IntSlotF - 1)
+                RoundingModule.ScalarAo = RoundingModule.ScalarAo + Math.Abs(RoundingModule.SeriesG(RoundingModule.IntSlotF - 1))
+            End If
+        Next
+        RoundingModule.ScalarT = RoundingModule.ScalarN + RoundingModule.ScalarQ
+        RoundingModule.ScalarR = 0 - RoundingModule.ScalarP
+        RoundingModule.ScalarM = 0 - RoundingModule.ScalarT
+        RoundingModule.ScalarS = 0
+        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
+            RoundingModule.ScalarS = RoundingModule.ScalarS + RoundingModule.SeriesE(RoundingModule.IntSlotF - 1)
+        Next
+        If SurveyCalculator.Method = "" Then
+            For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
+                RoundingModule.SeriesH(RoundingModule.IntSlotF - 1) = RoundingModule.SeriesE(RoundingModule.IntSlotF - 1) * RoundingModule.ScalarR / RoundingModule.ScalarS
+            Next
+            For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
+                RoundingModule.SeriesI(RoundingModule.IntSlotF - 1) = RoundingModule.SeriesE(RoundingModule.IntSlotF - 1) * RoundingModule.ScalarM / RoundingModule.ScalarS
+            Next
+        Else
+            For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
+                RoundingModule.SeriesH(RoundingModule.IntSlotF - 1) = Math.Abs(RoundingModule.SeriesF(RoundingModule.IntSlotF - 1)) * RoundingModule.ScalarR / (RoundingModule.ScalarAl + RoundingModule.ScalarAm)
+            Next
+            For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
+                RoundingModule.SeriesI(RoundingModule.IntSlotF - 1) = Math.Abs(RoundingModule.SeriesG(RoundingModule.IntSlotF - 1)) * RoundingModule.ScalarM / (RoundingModule.ScalarAn + RoundingModule.ScalarAo)
+            Next
+        End If
+        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
+            RoundingModule.SeriesM(RoundingModule.IntSlotF - 1) = RoundingModule.SeriesF(RoundingModule.IntSlotF - 1) + RoundingModule.SeriesH(RoundingModule.IntSlotF - 1)
+        Next
+        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
+            RoundingModule.SeriesJ(RoundingModule.IntSlotF - 1) = RoundingModule.SeriesG(RoundingModule.IntSlotF - 1) + RoundingModule.SeriesI(RoundingModule.IntSlotF - 1)
+        Next
+        RoundingModule.SeriesK(0) = RoundingModule.ScalarH + RoundingModule.SeriesM(0)
+        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG - 1
+            RoundingModule.SeriesK(RoundingModule.IntSlotF) = RoundingModule.SeriesK(RoundingModule.IntSlotF - 1) + RoundingModule.SeriesM(RoundingModule.IntSlotF)
+        Next
+        RoundingModule.SeriesL(0) = RoundingModule.ScalarF + RoundingModule.SeriesJ(0)
+        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG - 1
+            RoundingModule.SeriesL(RoundingModule.IntSlotF) = RoundingModule.SeriesL(RoundingModule.IntSlotF - 1) + RoundingModule.SeriesJ(RoundingModule.IntSlotF)
+        Next
+        RoundingModule.ScalarK = 45 * Math.Sqrt(RoundingModule.IntSlotG)
+        RoundingModule.ScalarL = RoundingModule.RoundToNearestWhole((RoundingModule.DoubleSlotH - RoundingModule.ScalarD) * 3600)
+        RoundingModule.ScalarU = RoundingModule.RoundToNearestWhole(RoundingModule.ScalarS / RoundingModule.TruncateToTenMillionths(Math.Sqrt(RoundingModule.ScalarR ^ 2 + RoundingModule.ScalarM ^ 2)))
+
+        If RoundingModule.ScalarU >= 3000 And Math.Abs(RoundingModule.ScalarL) <= RoundingModule.ScalarK Then
+            MessageBox.Show("ACCURACY = 1: " & CStr(RoundingModule.ScalarU) &
+                vbCrLf & vbCrLf & "ค่าความคลาดเคลื่อนทางมุม " & vbCrLf & SurveyCalculator.FormatDmsString(RoundingModule.ScalarD - RoundingModule.DoubleSlotH) &
+                vbCrLf & "ค่าที่ยอมรับได้" & vbCrLf & SurveyCalculator.FormatDmsString(RoundingModule.ScalarK / 3600) &
+                vbCrLf & vbCrLf & "ผลรวมระยะฉากตั้ง  " & vbCrLf & Format(RoundingModule.ScalarP, SurveyCalculator.DisplayText) &
+                vbCrLf & "ผลรวมระยะฉากราบ " & vbCrLf & Format(RoundingModule.ScalarT, SurveyCalculator.DisplayText) &
+                vbCrLf & "ค่าความคลาดเคลื่อนบรรจบ " & vbCrLf & Format(RoundingModule.TruncateToTenMillionths(Math.Sqrt(RoundingModule.ScalarR ^ 2 + RoundingModule.ScalarM ^ 2)), SurveyCalculator.DisplayText),
+                "ผ่านเกณฑ์", MessageBoxButtons.OK, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button1)
+        ElseIf Math.Abs(RoundingModule.ScalarL) > RoundingModule.ScalarK Then
+            MessageBox.Show("ACCURACY = 1: " & CStr(RoundingModule.ScalarU) &
+                vbCrLf & vbCrLf & "ค่าความคลาดเคลื่อนทางมุม  " & vbCrLf & SurveyCalculator.FormatDmsString(RoundingModule.ScalarD - RoundingModule.DoubleSlotH) &
+                vbCrLf & "ค่าที่ยอมรับได้" & vbCrLf & SurveyCalculator.FormatDmsString(RoundingModule.ScalarK / 3600) &
+                vbCrLf & "เกินเกณฑ์" & vbCrLf & SurveyCalculator.FormatDmsString(Math.Sign(RoundingModule.ScalarD - RoundingModule.DoubleSlotH) * (Math.Abs(RoundingModule.DoubleSlotH - RoundingModule.ScalarD) - RoundingModule.ScalarK / 3600)) &
+                vbCrLf & vbCrLf & "ผลรวมระยะฉากตั้ง" & vbCrLf & Format(RoundingModule.ScalarP, SurveyCalculator.DisplayText) &
+                vbCrLf & "ผลรวมระยะฉากราบ" & vbCrLf & Format(RoundingModule.ScalarT, SurveyCalculator.DisplayText) &
+                vbCrLf & "ค่าความคลาดเคลื่อนบรรจบ" & vbCrLf & Format(RoundingModule.TruncateToTenMillionths(Math.Sqrt(RoundingModule.ScalarR ^ 2 + RoundingModule.ScalarM ^ 2)), SurveyCalculator.DisplayText),
+                "ไม่ผ่านเกณฑ์ !", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+        Else
+            MessageBox.Show("ACCURACY = 1: " & CStr(RoundingModule.ScalarU) &
+                vbCrLf & vbCrLf & "ค่าความคลาดเคลื่อนทางมุม  " & vbCrLf & SurveyCalculator.FormatDmsString(RoundingModule.ScalarD - RoundingModule.DoubleSlotH) &
+                vbCrLf & "ค่าที่ยอมรับได้" & vbCrLf & SurveyCalculator.FormatDmsString(RoundingModule.ScalarK / 3600) &
+                vbCrLf & vbCrLf & "ผลรวมระยะฉากตั้ง" & vbCrLf & Format(RoundingModule.ScalarP, SurveyCalculator.DisplayText) &
+                vbCrLf & "ผลรวมระยะฉากราบ" & vbCrLf & Format(RoundingModule.ScalarT, SurveyCalculator.DisplayText) &
+                vbCrLf & "ค่าความคลาดเคลื่อนบรรจบ" & vbCrLf & Format(RoundingModule.TruncateToTenMillionths(Math.Sqrt(RoundingModule.ScalarR ^ 2 + RoundingModule.ScalarM ^ 2)), SurveyCalculator.DisplayText),
+                "ไม่ผ่านเกณฑ์ !", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+        End If
+        RoundingModule.IntSlotP = 1
+        SurveyCalculator.NewData = 0
+        My.Forms.MainForm.TraverseMenuItem.Checked = True
+    End Sub
+
+    Private Sub NameBox_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles NameBox.GotFocus
+        InputPanel1.Enabled = True
+    End Sub
+
+    Private Sub NameBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles NameBox.KeyPress
+        If Asc(e.KeyChar) = 13 Then
+            If NameBox.Text <> "" Then
+                NorthingBox.Focus()
+            Else
+                MessageBox.Show("กรุณาป้อนชื่อหมุดธงหลัง", "Warning!!!", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                NameBox.Text = ""
+                NameBox.Focus()
+            End If
+        End If
+    End Sub
+
+    Private Sub KBox_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles KBox.GotFocus
+        InputPanel1.Enabled = True
+    End Sub
+
+    Private Sub NameBox_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles NameBox.LostFocus
+        InputPanel1.Enabled = False
+    End Sub
+
+    Private Sub KBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles KBox.KeyPress
+        If Asc(e.KeyChar) = 13 Then
+            If Not IsNumeric(KBox.Text) Then
+                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "Warning!!!", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                KBox.Text = ""
+                KBox.Focus()
+            Else
+                HeightBox.Focus()
+            End If
+        End If
+
+    End Sub
+
+    Private Sub KBox_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles KBox.LostFocus
+        InputPanel1.Enabled = False
+    End Sub
+
+    Private Sub HeightBox_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles HeightBox.GotFocus
+        InputPanel1.Enabled = True
+    End Sub
+
+    Private Sub HeightBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles HeightBox.KeyPress
+        If Asc(e.KeyChar) = 13 Then
+            If Not IsNumeric(HeightBox.Text) Then
+                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "Warning!!!", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                HeightBox.Text = ""
+                HeightBox.Focus()
+            Else
+                ScaleButton.Focus()
+                InputPanel1.Enabled = False
+            End If
+        End If
+    End Sub
+
+    Private Sub HeightBox_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles HeightBox.LostFocus
+        InputPanel1.Enabled = False
+    End Sub
+
+    Private Sub EastingBox_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles EastingBox.GotFocus
+
+        InputPanel1.Enabled = True
+    End Sub
+
+    Private Sub EastingBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles EastingBox.KeyPress
+        If Asc(e.KeyChar) = 13 Then
+            If Not IsNumeric(EastingBox.Text) Then
+                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "Warning!!!", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                EastingBox.Text = ""
+                EastingBox.Focus()
+            Else
+                QuadrantBox.Focus()
+            End If
+
+        End If
+    End Sub
+
+    Private Sub EastingBox_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles EastingBox.LostFocus
+        InputPanel1.Enabled = False
+
+    End Sub
+
+    Private Sub QuadrantBox_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles QuadrantBox.GotFocus
+        InputPanel1.Enabled = True
+    End Sub
+
+    Private Sub QuadrantBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles QuadrantBox.KeyPress
+        If Asc(e.KeyChar) = 13 Then
+            If Not IsNumeric(QuadrantBox.Text) Then
+                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                QuadrantBox.Text = ""
+                QuadrantBox.Focus()
+            Else
+                Txtsta(0).Focus()
+            End If
+        End If
+    End Sub
+
+    Private Sub QuadrantBox_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles QuadrantBox.LostFocus
+        InputPanel1.Enabled = False
+    End Sub
+
+    Private Sub NorthingBox_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles NorthingBox.GotFocus
+        InputPanel1.Enabled = True
+    End Sub
+
+    Private Sub NorthingBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles NorthingBox.KeyPress
+        If Asc(e.KeyChar) = 13 Then
+            If Not IsNumeric(NorthingBox.Text) Then
+                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "Warning!!!", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                NorthingBox.Text = ""
+                NorthingBox.Focus()
+            Else
+                EastingBox.Focus()
+            End If
+        End If
+
+    End Sub
+
+    Private Sub NorthingBox_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles NorthingBox.LostFocus
+        InputPanel1.Enabled = False
+    End Sub
+
+    Public Sub OnPinBoxGotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim found As Boolean
+        Dim index As Integer
+        Dim box As TextBox = CType(sender, TextBox)
+
+        box.Focus()
+        found = False
+        index = 0
+        Do
+            If Panel(index).Visible Then
+                LocateFocusedRow(index)
+                found = True
+            End If
+            index = index + 1
+        Loop Until found Or index > 11
+    End Sub
+
+    Public Sub OnStaBoxKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        Dim TxtOne As TextBox = CType(sender, TextBox)
+        If e.KeyChar = Chr(13) Then
+            If Txtsta(_selectedIndex).Text = "" Then
+                MessageBox.Show("กรุณาป้อนชื่อหมุด", "Warning!!!!", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                Txtsta(_selectedIndex).Text = ""
+                Txtsta(_selectedIndex).Focus()
+            Else
+                txtangle(_selectedIndex).Focus()
+            End If
+        End If
+    End Sub
+
+    Public Sub OnAngleBoxKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        Dim TxtOne As TextBox = CType(sender, TextBox)
+        If e.KeyChar = Chr(13) Then
+            If Not IsNumeric(TxtOne.Text) Then
+                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                TxtOne.Text = ""
+                TxtOne.Focus()
+            Else
+                txtDist(_selectedIndex).Focus()
+            End If
+        End If
+    End Sub
+
+    Public Sub OnDistBoxKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        Dim page As Short
+        Dim TxtOne As TextBox = CType(sender, TextBox)
+        If e.KeyChar = Chr(13) Then
+            If Not IsNumeric(TxtOne.Text) Then
+                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                TxtOne.Text = ""
+                TxtOne.Focus()
+            Else
+                If SurveyCalculator.Method = "" Then
+                    TxtOne.Text = CStr(SurveyCalculator.fac * CDbl(TxtOne.Text))
+                Else
+                    TxtOne.Text = CStr(CDbl(TxtOne.Text) / SurveyCalculator.fac)
+                End If
+                If _selectedIndex <> 49 Then
+                    If (_selectedIndex + 1) Mod 5 = 0 Then
+                        page = CShort((_selectedIndex + 1) / 5 - 1)
+                        PinScrollBar.Value = page + 1
+                        Txtsta(_selectedIndex + 1).Focus()
+                    Else
+                        Txtsta(_selectedIndex + 1).Focus()
+                    End If
+                End If
+            End If
+        End If
+    End Sub
+
+    Private Sub LocateFocusedRow(ByVal panelIndex As Integer)
+        Dim angleFocused, staFocused, distFocused, found As Boolean
+        Dim tries, index As Integer
+        found = False
+        tries = 0
+        index = 5 * panelIndex
+        Do
+            angleFocused = txtangle(index).Focused
+            staFocused = Txtsta(index).Focused
+            distFocused = txtDist(index).Focused
+            If angleFocused Then
+                _selectedIndex = index
+                found = True
+            ElseIf staFocused Then
+                _selectedIndex = index
+                found = True
+            ElseIf distFocused Then
+                _selectedIndex = index
+                found = True
+            End If
+            tries = tries + 1
+            index = index + 1
+        Loop Until found Or tries > 5
+        If _selectedIndex Mod 5 = 0 And staFocused And Not InputPanel1.Enabled Then
+            InputPanel1.Enabled = True
+        End If
+    End Sub
+
+    Private Sub CloseButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CloseButton.Click
+
+        SurveyCalculator.choice = 1
+
+        My.Forms.MainForm.Visible = True
+
+        Me.InputPanel1.Enabled = False
+
+        Me.Visible = False
+
+    End Sub
+
+    Private Sub InputPanel1_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles InputPanel1.EnabledChanged
+        Dim i, j As Short
+        If InputPanel1.Enabled = True Then
+            If PinScrollBar.Enabled = True Then
+                For i = 0 To 9
+                    If Panel(i).Visible = True Then
+                        For j = 0 To 4
+                            If Txtsta(5 * i + j).Focused Then
+                                Me.WindowState = FormWindowState.Maximized
+                                Exit Sub
+                            ElseIf txtangle(5 * i + j).Focused Then
+                                Me.WindowState = FormWindowState.Maximized
+                                Exit Sub
+                            ElseIf txtDist(5 * i + j).Focused Then
+                                Me.WindowState = FormWindowState.Maximized
+                                Exit Sub
+                            End If
+                        Next
+                    End If
+                Next
+            End If
+        Else
+            Me.WindowState = FormWindowState.Normal
+
+        End If
+    End Sub
+
+    Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
+        My.Forms.Calculator.Visible = True
+    End Sub
+
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+        RefreshPinGrid()
+
+    End Sub
+
+    Private Sub ScaleButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ScaleButton.Click
+        If ScaleButton.Text = "x1" Then
+            If SurveyCalculator.Method <> "" Then
+                ScaleButton.Text = "/40"
+            Else
+                ScaleButton.Text = "x40"
+            End If
+            SurveyCalculator.fac = 40
+        Else
+            ScaleButton.Text = "x1"
+            SurveyCalculator.fac = 1
+        End If
+    End Sub
+
+End Class

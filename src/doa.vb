@@ -1,0 +1,1375 @@
+Public Class doa
+    Dim pnl(4) As Panel
+    Dim txtstence() As TextBox
+    Dim txtangle() As TextBox
+    Dim txtdist() As TextBox
+    Dim lblno(20) As Label
+    Dim cmbpointty() As ComboBox
+    Dim cmbcode1() As ComboBox
+    Dim txtcode2() As TextBox
+    Dim txtndfb() As TextBox
+    Dim txtchang() As TextBox
+    Public act_row As Integer
+    Public chk_sta As Integer
+    Public chk_angle As Integer
+    Public chk_dist As Integer
+    Dim Form5 As Object
+    Dim page_no As Long
+    Dim Form15 As Object
+    Dim no_points As Integer
+    Dim chk_check As Integer
+    Dim cancel As Integer
+    Dim minus As Integer
+    Dim const1 As Integer
+
+    Private Sub txtcode2_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    End Sub
+
+    Private Sub txtcode2_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    End Sub
+
+    Private Sub txtcode2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    End Sub
+
+    Private Sub lblsta4_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    End Sub
+
+    Private Sub lblsta4_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    End Sub
+
+    Private Sub txtcode2_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    End Sub
+
+    Private Sub txtnfb_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    End Sub
+
+    Private Sub txtnfb_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    End Sub
+
+    Private Sub cmbcode1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    End Sub
+
+    Private Sub cmbcode1_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    End Sub
+
+    Private Sub panel1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    End Sub
+
+    Private Sub panel1_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    End Sub
+
+    Private Sub doa_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+        Dim j, i, k As Integer
+        Dim name_point As String
+        Me.btncompute.Focus()
+        If SurveyCalculator.vary_scale = 1 Then
+            Me.btn1.Text = "x1"
+            SurveyCalculator.add_scale = 1
+            If RoundingModule.IntSlotG > 2 Then
+                Me.cmbcode1(0).Text = "เลือก2"
+                Me.cmbpointty(0).Text = "เลือก1"
+            Else
+                cmbcode1(0).Text = " "
+                Me.cmbpointty(0).Text = " "
+            End If
+            name_point = SurveyCalculator.form_no
+            If name_point = "เลือกพิกัด" Then
+                Me.DataK.Visible = False
+                Me.DataHAv.Visible = False
+                Me.Label5.Visible = False
+                Me.Label6.Visible = False
+            ElseIf name_point = "" Then
+                Me.DataK.Visible = True
+                Me.DataHAv.Visible = True
+                Me.Label5.Visible = True
+                Me.Label6.Visible = True
+                If RoundingModule.TextKeyB <> "" Then
+                    Me.DataK.Text = RoundingModule.TextKeyB
+                End If
+                If RoundingModule.TextKeyA <> "" Then
+                    Me.DataHAv.Text = RoundingModule.TextKeyA
+                End If
+            End If
+            If RoundingModule.LabelRowsA(1) <> "" Then
+                cmbcode1(0).Text = RoundingModule.LabelRowsA(1)
+            Else
+                cmbcode1(0).Text = ""
+            End If
+            If RoundingModule.LabelRowsB(1) <> "" Then
+                cmbpointty(0).Text = RoundingModule.LabelRowsB(1)
+            Else
+                cmbpointty(0).Text = ""
+            End If
+            If RoundingModule.VectorA(1) <> 0 Then
+                txtndfb(0).Text = CStr(RoundingModule.VectorA(1))
+            Else
+                txtndfb(0).Text = ""
+            End If
+            If RoundingModule.VectorD(1) <> 0 Then
+                txtchang(0).Text = CStr(RoundingModule.VectorD(1))
+            Else
+                txtchang(0).Text = ""
+            End If
+            If RoundingModule.VectorB(1) <> 0 Then
+                txtcode2(0).Text = Format(RoundingModule.VectorB(1), "0.0000")
+            Else
+                txtcode2(0).Text = ""
+            End If
+            If RoundingModule.IntSlotI > 0 Then
+                i = 1
+                If RoundingModule.IndexTable(i) > 0 Then
+                    k = RoundingModule.IndexTable(i)
+                    For j = 1 To k
+                        Me.txtstence(j - 1).Text = RoundingModule.StationNames(j - 1, i)
+                        Me.txtangle(j - 1).Text = Format(RoundingModule.MatrixG(j - 1, i), "0.0000")
+                        Me.txtdist(j - 1).Text = Format(RoundingModule.MatrixH(j - 1, i), SurveyCalculator.DisplayText)
+                    Next
+                End If
+            Else
+                For j = 1 To 20
+                    Me.txtstence(j - 1).Text = ""
+                    Me.txtangle(j - 1).Text = ""
+                    Me.txtdist(j - 1).Text = ""
+                Next j
+                Me.btnaddsta.Visible = True
+            End If
+            If RoundingModule.IntSlotI <= 0 Then
+                RoundingModule.StepX = 1
+            Else
+                RoundingModule.StepX = RoundingModule.IntSlotI
+            End If
+            SurveyCalculator.vary_scale = 0
+        End If
+    End Sub
+
+    Private Sub doa_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        If SurveyCalculator.form_no_f = SurveyCalculator.form_no_f0 Then
+            Select Case SurveyCalculator.form_no
+                Case "เลือกพิกัด"
+                    Me.DataK.Visible = False
+                    DataHAv.Visible = False
+                    Me.Label5.Visible = False
+                    Me.Label6.Visible = False
+                Case ""
+                    Me.DataK.Visible = True
+                    DataHAv.Visible = True
+                    Me.Label5.Visible = True
+                    Me.Label6.Visible = True
+                    If RoundingModule.TextKeyB <> "" Then
+                        Me.DataK.Text = RoundingModule.TextKeyB
+                    End If
+                    If RoundingModule.TextKeyA <> "" Then
+                        Me.DataHAv.Text = RoundingModule.TextKeyA
+                    End If
+            End Select
+            Call draw_panel()
+            If RoundingModule.IntSlotI > 0 Then
+                RoundingModule.StepX = RoundingModule.IntSlotI
+            End If
+            SurveyCalculator.add_scale = 1
+            Me.btncompute.Focus()
+        Else
+            Me.Visible = False
+            Exit Sub
+        End If
+    End Sub
+
+    Public Sub draw_panel()
+        Dim i, j, k As Short
+        Me.VScrollBar1.Visible = True
+        ReDim txtstence(20)
+        ReDim txtangle(20)
+        ReDim txtdist(20)
+        ReDim cmbpointty(1)
+        ReDim cmbcode1(1)
+        ReDim txtcode2(1)
+        ReDim txtndfb(1)
+        ReDim txtchang(1)
+        cmbpointty(0) = New ComboBox
+        cmbcode1(0) = New ComboBox
+        txtcode2(0) = New TextBox
+        txtndfb(0) = New TextBox
+        txtchang(0) = New TextBox
+        Me.Controls.Add(cmbpointty(0))
+        Me.Controls.Add(cmbcode1(0))
+        Me.Controls.Add(txtcode2(0))
+        Me.Controls.Add(txtndfb(0))
+        Me.Controls.Add(txtchang(0))
+
+        AddHandler cmbpointty(0).GotFocus, AddressOf cmbpointty_GotFocus
+        AddHandler cmbcode1(0).SelectedIndexChanged, AddressOf cmbcode1_SelectedIndexChanged
+        AddHandler txtcode2(0).GotFocus, AddressOf txtcode2_GotFocusSip
+        AddHandler cmbcode1(0).GotFocus, AddressOf cmbcode1_GotFocusSip
+        AddHandler txtndfb(0).GotFocus, AddressOf txtndfb_GotFocusSip
+        AddHandler txtchang(0).GotFocus, AddressOf txtchang_GotFocusSip
+        AddHandler cmbpointty(0).LostFocus, AddressOf cmbpointty_LostFocus
+        AddHandler cmbcode1(0).LostFocus, AddressOf cmbcode1_LostFocusSip
+        AddHandler txtcode2(0).LostFocus, AddressOf txtcode2_LostFocusSip
+        AddHandler txtndfb(0).LostFocus, AddressOf txtndfb_LostFocusSip
+        AddHandler txtchang(0).LostFocus, AddressOf txtchang_LostFocusSip
+        AddHandler cmbpointty(0).KeyPress, AddressOf cmbpointty_KeyPress
+        AddHandler cmbcode1(0).KeyPress, AddressOf cmbcode1_KeyPress
+        AddHandler txtcode2(0).KeyPress, AddressOf txtcode2_KeyPress
+        AddHandler txtndfb(0).KeyPress, AddressOf txtndfb_KeyPress
+        AddHandler txtchang(0).KeyPress, AddressOf txtchang_KeyPress
+
+        With txtndfb(0)
+            .AcceptsReturn = True
+            .BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(255, Byte), Integer))
+            .ForeColor = System.Drawing.Color.Navy
+            .Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+            .Location = New System.Drawing.Point(146, 70)
+            .MaxLength = 0
+            .Name = "txtndfb"
+            .Size = New System.Drawing.Size(91, 21)
+            .TabIndex = 296
+        End With
+        With txtchang(0)
+            .AcceptsReturn = True
+            .BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(255, Byte), Integer))
+            .ForeColor = System.Drawing.Color.Navy
+            .Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+            .Location = New System.Drawing.Point(24, 70)
+            .MaxLength = 0
+            .Name = "txtchang"
+            .Size = New System.Drawing.Size(97, 21)
+            .TabIndex = 295
+        End With
+        txtcode2(0).AcceptsReturn = True
+        txtcode2(0).BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
+        txtcode2(0).ForeColor = System.Drawing.Color.Navy
+        txtcode2(0).Location = New System.Drawing.Point(47, 47)
+        cmbpointty(0).Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        txtcode2(0).MaxLength = 9
+        txtcode2(0).Name = "txtcode2"
+        txtcode2(0).Size = New System.Drawing.Size(74, 21)
+        txtcode2(0).TabIndex = 294
+        With cmbcode1(0)
+            .BackColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+            .Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+            .Location = New System.Drawing.Point(47, 3)
+            .Name = "cmbcode1"
+            .Size = New System.Drawing.Size(74, 21)
+            .TabIndex = 293
+            .DropDownStyle = ComboBoxStyle.DropDown
+        End With
+        With cmbpointty(0)
+            .BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(255, Byte), Integer))
+            .Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+            .Location = New System.Drawing.Point(47, 25)
+            .Name = "cmbpointty"
+            .Size = New System.Drawing.Size(74, 21)
+            .TabIndex = 292
+            .TabStop = False
+            .DropDownStyle = ComboBoxStyle.DropDown
+        End With
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
+
+        i = 0
+        pnl(i) = New Panel()
+        Me.Controls.Add(pnl(i))
+        pnl(i).BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
+        pnl(i).Location = New System.Drawing.Point(5, 95)
+        pnl(i).Name = "Panel" & "(" & i & ")"
+        pnl(i).Size = New System.Drawing.Size(218, 132)
+        pnl(i).Visible = False
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
+        For j = 0 To 3
+            k = CShort(i * 4 + j)
+            lblno(k) = New Label
+            txtstence(k) = New TextBox
+            txtangle(k) = New TextBox
+            txtdist(k) = New TextBox
+            AddHandler txtstence(k).GotFocus, AddressOf navi
+            AddHandler txtangle(k).GotFocus, AddressOf navi
+            AddHandler txtdist(k).GotFocus, AddressOf navi
+            AddHandler txtstence(k).KeyPress, AddressOf txtstence_KeyPress
+            AddHandler txtangle(k).KeyPress, AddressOf txtangle_KeyPress
+            AddHandler txtdist(k).KeyPress, AddressOf txtdist_KeyPress
+            pnl(i).Controls.Add(lblno(k))
+            pnl(i).Controls.Add(txtstence(k))
+            pnl(i).Controls.Add(txtangle(k))
+            pnl(i).Controls.Add(txtdist(k))
+            With lblno(k)
+                .BackColor = System.Drawing.SystemColors.Control
+                .ForeColor = System.Drawing.SystemColors.WindowText
+                .Location = New System.Drawing.Point(0, 32 + j * 24)
+                .Name = "lblsta" & k
+                .Size = New System.Drawing.Size(23, 21)
+                .Text = CStr(k + 1)
+                .TextAlign = System.Drawing.ContentAlignment.TopCenter
+            End With
+            With txtstence(k)
+                .AcceptsReturn = True
+                .Location = New System.Drawing.Point(24, 32 + j * 24)
+                .MaxLength = 0
+                .Name = "txtsta" & k
+                .Size = New System.Drawing.Size(57, 21)
+                .TabIndex = 7 + k + (2 * k + 1)
+                .Visible = False
+            End With
+            With txtdist(k)
+                .AcceptsReturn = True
+                .Location = New System.Drawing.Point(144, 32 + j * 24)
+                .MaxLength = 0
+                .Name = "txtdist" & k
+                .Size = New System.Drawing.Size(57, 21)
+                .TabIndex = 7 + k + (2 * k + 1) + 2
+                .Visible = False
+            End With
+            With txtangle(k)
+                .AcceptsReturn = True
+                .Location = New System.Drawing.Point(80, 32 + j * 24)
+                .MaxLength = 0
+                .Name = "txtangle" & k
+                .Size = New System.Drawing.Size(65, 21)
+                .TabIndex = 7 + k + (2 * k + 1) + 1
+                .Visible = False
+            End With
+        Next
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
+        pnl(0).BringToFront()
+        lblsta.BringToFront()
+        lbldist.BringToFront()
+        lblangle.BringToFront()
+        pnl(0).Visible = True
+        For i = 0 To 3
+            txtstence(i).Visible = True
+            txtangle(i).Visible = True
+            txtdist(i).Visible = True
+        Next
+        If RoundingModule.IntSlotG > 2 Then
+            cmbcode1(0).Text = "เลือก2"
+            cmbpointty(0).Text = "เลือก1"
+        Else
+            cmbcode1(0).Text = " "
+            cmbpointty(0).Text = " "
+        End If
+        btnaddsta.Visible = False
+        If RoundingModule.TextKeyB <> "" Then
+            Me.DataK.Text = RoundingModule.TextKeyB
+        End If
+        If RoundingModule.TextKeyA <> "" Then
+            Me.DataHAv.Text = RoundingModule.TextKeyA
+        End If
+        If RoundingModule.LabelRowsA(1) <> "" Then
+            cmbcode1(0).Text = RoundingModule.LabelRowsA(1)
+        End If
+        If RoundingModule.LabelRowsB(1) <> "" Then
+            cmbpointty(0).Text = RoundingModule.LabelRowsB(1)
+        End If
+        If RoundingModule.VectorA(1) <> 0 Then
+            txtndfb(0).Text = CStr(RoundingModule.VectorA(1))
+        End If
+        If RoundingModule.VectorD(1) <> 0 Then
+            txtchang(0).Text = CStr(RoundingModule.VectorD(1))
+        End If
+        If RoundingModule.VectorB(1) <> 0 Then
+            txtcode2(0).Text = CStr(RoundingModule.VectorB(1))
+        End If
+        If RoundingModule.IntSlotI > 0 Then
+            j = 1
+            If RoundingModule.IndexTable(j) > 0 Then
+                If RoundingModule.IndexTable(j) > 4 Then
+                    k = 4
+                Else
+                    k = CShort(RoundingModule.IndexTable(j))
+                End If
+                For i = 1 To k
+                    Me.txtstence(i - 1).Text = RoundingModule.StationNames(i - 1, j)
+                    Me.txtangle(i - 1).Text = Format(RoundingModule.MatrixG(i - 1, j), "0.0000")
+                    Me.txtdist(i - 1).Text = Format(RoundingModule.MatrixH(i - 1, j), SurveyCalculator.DisplayText)
+                Next
+            End If
+            btnaddsta.Visible = True
+        Else
+            btnaddsta.Visible = False
+        End If
+        RoundingModule.IntSlotN = 0
+        RoundingModule.StepX = 1
+        const1 = 0
+    End Sub
+
+    Public Sub progress_bar()
+        Dim i, j, k As Short
+        Timer1.Dispose()
+        VScrollBar1.Visible = True
+        ProgressBar1.Value = 10
+        For i = 1 To 4
+            Select Case i
+                Case 1
+                    ProgressBar1.Value = 20
+                Case 2
+                    ProgressBar1.Value = 40
+                Case 3
+                    ProgressBar1.Value = 60
+            End Select
+            pnl(i) = New Panel()
+            Me.Controls.Add(pnl(i))
+            pnl(i).BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
+            pnl(i).Location = New System.Drawing.Point(5, 95)
+            pnl(i).Name = "Panel" & "(" & i & ")"
+            pnl(i).Size = New System.Drawing.Size(218, 132)
+            pnl(i).Visible = False
+            Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
+            Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
+            For j = 0 To 3
+                k = CShort(i * 4 + j)
+                lblno(k) = New Label
+                txtstence(k) = New TextBox
+                txtangle(k) = New TextBox
+                txtdist(k) = New TextBox
+                AddHandler txtstence(k).GotFocus, AddressOf navi
+                AddHandler txtangle(k).GotFocus, AddressOf navi
+                AddHandler txtdist(k).GotFocus, AddressOf navi
+                AddHandler txtstence(k).KeyPress, AddressOf txtstence_KeyPress
+                AddHandler txtangle(k).KeyPress, AddressOf txtangle_KeyPress
+                AddHandler txtdist(k).KeyPress, AddressOf txtdist_KeyPress
+                pnl(i).Controls.Add(lblno(k))
+                pnl(i).Controls.Add(txtstence(k))
+                pnl(i).Controls.Add(txtangle(k))
+                pnl(i).Controls.Add(txtdist(k))
+                With lblno(k)
+                    .BackColor = System.Drawing.SystemColors.Control
+                    .ForeColor = System.Drawing.SystemColors.WindowText
+                    .Location = New System.Drawing.Point(0, 32 + j * 24)
+                    .Name = "lblsta" & k
+                    .Size = New System.Drawing.Size(23, 21)
+                    .Text = CStr(k + 1)
+                    .TextAlign = System.Drawing.ContentAlignment.TopCenter
+                End With
+                With txtstence(k)
+                    .AcceptsReturn = True
+                    .Location = New System.Drawing.Point(24, 32 + j * 24)
+                    .MaxLength = 0
+                    .Name = "txtsta" & k
+                    .Size = New System.Drawing.Size(57, 21)
+                    .TabIndex = 7 + k + (2 * k + 1)
+                    .Visible = False
+                End With
+                With txtdist(k)
+                    .AcceptsReturn = True
+                    .Location = New System.Drawing.Point(144, 32 + j * 24)
+                    .MaxLength = 0
+                    .Name = "txtdist" & k
+                    .Size = New System.Drawing.Size(57, 21)
+                    .TabIndex = 7 + k + (2 * k + 1) + 2
+                    .Visible = False
+                End With
+                With txtangle(k)
+                    .AcceptsReturn = True
+                    .Location = New System.Drawing.Point(80, 32 + j * 24)
+                    .MaxLength = 0
+                    .Name = "txtangle" & k
+                    .Size = New System.Drawing.Size(65, 21)
+                    .TabIndex = 7 + k + (2 * k + 1) + 1
+                    .Visible = False
+                End With
+            Next
+        Next
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
+        pnl(0).BringToFront()
+        lblsta.BringToFront()
+        lbldist.BringToFront()
+        lblangle.BringToFront()
+        ProgressBar1.Value = 90
+        VScrollBar1.Enabled = True
+        j = 1
+        If RoundingModule.IndexTable(j) > 4 Then
+            For i = 5 To RoundingModule.IndexTable(j)
+                txtstence(i - 1).Text = RoundingModule.StationNames(i - 1, j)
+                txtangle(i - 1).Text = Format(RoundingModule.MatrixG(i - 1, j), "0.0000")
+                txtdist(i - 1).Text = Format(RoundingModule.MatrixH(i - 1, j), SurveyCalculator.DisplayText)
+            Next
+        End If
+        ProgressBar1.Value = 100
+        ProgressBar1.Visible = False
+    End Sub
+
+    Private Sub cmbpointty_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim cmb As ComboBox
+        cmb = CType(sender, ComboBox)
+        If RoundingModule.IntSlotG >= 2 Then
+            cmb.Items.Clear()
+            For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
+                cmb.Items.Add(RoundingModule.LabelArray(RoundingModule.IntSlotF - 1))
+            Next
+            txtcode2(0).Text = ""
+            txtchang(0).Text = ""
+            txtndfb(0).Text = ""
+        Else
+            Me.InputPanel1.Enabled = True
+        End If
+    End Sub
+
+    Private Sub cmbpointty_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim cmb As ComboBox
+        Dim not_found As Short
+        cmb = CType(sender, ComboBox)
+        If RoundingModule.IntSlotG < 2 Then
+            Me.InputPanel1.Enabled = False
+        Else
+            If cmb.Text <> "" Then
+                not_found = 1
+                For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
+                    If cmb.Text = RoundingModule.LabelArray(RoundingModule.IntSlotF - 1) Then
+                        RoundingModule.IntSlotJ = RoundingModule.IntSlotF - 1
+                        not_found = 0
+                    End If
+                Next
+                cmbcode1(0).Items.Clear()
+                If RoundingModule.IntSlotP = 1 Then
+                    If RoundingModule.IntSlotJ = 0 Then
+                        cmbcode1(0).Items.Add(RoundingModule.LabelArray(RoundingModule.IntSlotG - 1))
+                        cmbcode1(0).Items.Add(RoundingModule.LabelArray(RoundingModule.IntSlotJ + 1))
+                    ElseIf RoundingModule.IntSlotJ = RoundingModule.IntSlotG - 1 Then
+                        cmbcode1(0).Items.Add(RoundingModule.LabelArray(RoundingModule.IntSlotJ - 1))
+                        cmbcode1(0).Items.Add(RoundingModule.LabelArray(0))
+                    Else
+                        cmbcode1(0).Items.Add(RoundingModule.LabelArray(RoundingModule.IntSlotJ - 1))
+                        cmbcode1(0).Items.Add(RoundingModule.LabelArray(RoundingModule.IntSlotJ + 1))
+                    End If
+                ElseIf RoundingModule.IntSlotP = 2 Then
+                    If RoundingModule.IntSlotJ = 0 Then
+                        cmbcode1(0).Items.Add(RoundingModule.LabelArray(RoundingModule.IntSlotJ + 1))
+                        If RoundingModule.NameC <> "" Then
+                            cmbcode1(0).Items.Add(RoundingModule.NameC)
+                        End If
+                    ElseIf RoundingModule.IntSlotJ = RoundingModule.IntSlotG - 1 Then
+                        cmbcode1(0).Items.Add(RoundingModule.LabelArray(RoundingModule.IntSlotJ - 1))
+                        If RoundingModule.NameA <> "" Then
+                            cmbcode1(0).Items.Add(RoundingModule.NameA)
+                        End If
+                    Else
+                        cmbcode1(0).Items.Add(RoundingModule.LabelArray(RoundingModule.IntSlotJ - 1))
+                        cmbcode1(0).Items.Add(RoundingModule.LabelArray(RoundingModule.IntSlotJ + 1))
+                    End If
+                End If
+                If not_found = 0 Then
+                    txtchang(0).Text = Format(RoundingModule.SeriesK(RoundingModule.IntSlotJ), SurveyCalculator.DisplayText)
+                    txtndfb(0).Text = Format(RoundingModule.SeriesL(RoundingModule.IntSlotJ), SurveyCalculator.DisplayText)
+                End If
+            End If
+            cmbcode1(0).Text = "เลือก2"
+        End If
+    End Sub
+
+    Private Sub cmbcode1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim az As Double
+        Dim cmb As ComboBox
+        cmb = CType(sender, ComboBox)
+        RoundingModule.DoubleSlotB = 0
+        If cmb.Text = "เลือก2" Then Exit Sub
+        If cmb.Text = "" Then Exit Sub
+        If cmbpointty(0).Text = cmb.Text Then
+            MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                MessageBoxDefaultButton.Button1)
+            cmbcode1(0).Focus()
+            Exit Sub
+        End If
+        If SurveyCalculator.lookup_mode = 1 Then
+            If SurveyCalculator.LookupEntry(cmbcode1(0).Text, SurveyCalculator.pt_no, SurveyCalculator.pt_north, SurveyCalculator.pt_east) Then
+                az = SurveyCalculator.CalculateBearing(CDbl(txtndfb(0).Text), CDbl(txtchang(0).Text), SurveyCalculator.pt_east, SurveyCalculator.pt_north)
+            End If
+            txtcode2(0).Text = SurveyCalculator.FormatDegreesMinutes(az * 180 / 3.14159265358979)
+        Else
+            If RoundingModule.IntSlotP = 1 Then
+                If cmbcode1(0).Text = RoundingModule.LabelArray(RoundingModule.IntSlotJ + 1) Then
+                    txtcode2(0).Text = CStr(RoundingModule.SeriesB(RoundingModule.IntSlotJ + 1))
+                    txtcode2(0).Text = CStr(Fix(RoundingModule.SeriesB(RoundingModule.IntSlotJ + 1))) & "." & _
+                        Format(Fix((RoundingModule.SeriesB(RoundingModule.IntSlotJ + 1) - Fix(RoundingModule.SeriesB(RoundingModule.IntSlotJ + 1))) * 60), "00") & _
+                        Format(RoundingModule.RoundToNearestWhole(((RoundingModule.SeriesB(RoundingModule.IntSlotJ + 1) - Fix(RoundingModule.SeriesB(RoundingModule.IntSlotJ + 1))) * 60 - _
+                        Fix((RoundingModule.SeriesB(RoundingModule.IntSlotJ + 1) - Fix(RoundingModule.SeriesB(RoundingModule.IntSlotJ + 1))) * 60)) * 60), "00")
+                ElseIf RoundingModule.IntSlotJ <> 0 Then
+                    If cmbcode1(0).Text = RoundingModule.LabelArray(RoundingModule.IntSlotJ - 1) Then
+                        If RoundingModule.SeriesB(RoundingModule.IntSlotJ) + 180 < 360 Then
+                            RoundingModule.DoubleSlotB = RoundingModule.SeriesB(RoundingModule.IntSlotJ) + 180
+                        Else
+                            RoundingModule.DoubleSlotB = RoundingModule.SeriesB(RoundingModule.IntSlotJ) - 180
+                        End If
+                        txtcode2(0).Text = CStr(RoundingModule.SeriesB(RoundingModule.IntSlotJ))
+                        txtcode2(0).Text = CStr(Fix(RoundingModule.DoubleSlotB)) & "." & _
+                            Format(Fix((RoundingModule.DoubleSlotB - Fix(RoundingModule.DoubleSlotB)) * 60), "00") & _
+                            Format(RoundingModule.RoundToNearestWhole(((RoundingModule.DoubleSlotB - Fix(RoundingModule.DoubleSlotB)) * 60 - _
+                            Fix((RoundingModule.DoubleSlotB - Fix(RoundingModule.DoubleSlotB)) * 60)) * 60), "00")
+                    End If
+                End If
+                If cmbpointty(0).Text = RoundingModule.LabelArray(0) Then
+                    If cmbcode1(0).Text = RoundingModule.LabelArray(RoundingModule.IntSlotG - 1) Then
+                        If RoundingModule.SeriesB(0) + 180 < 360 Then
+                            RoundingModule.DoubleSlotB = RoundingModule.SeriesB(0) + 180
+                        Else
+                            RoundingModule.DoubleSlotB = RoundingModule.SeriesB(0) - 180
+                        End If
+                        txtcode2(0).Text = CStr(RoundingModule.SeriesB(0))
+                        txtcode2(0).Text = CStr(Fix(RoundingModule.DoubleSlotB)) & "." & _
+                            Format(Fix((RoundingModule.DoubleSlotB - Fix(RoundingModule.DoubleSlotB)) * 60), "00") & _
+                            Format(RoundingModule.RoundToNearestWhole(((RoundingModule.DoubleSlotB - Fix(RoundingModule.DoubleSlotB)) * 60 - _
+                            Fix((RoundingModule.DoubleSlotB - Fix(RoundingModule.DoubleSlotB)) * 60)) * 60), "00")
+                        txtchang(0).Text = Format(RoundingModule.SeriesK(RoundingModule.IntSlotJ), SurveyCalculator.DisplayText)
+                        txtndfb(0).Text = Format(RoundingModule.SeriesL(RoundingModule.IntSlotJ), SurveyCalculator.DisplayText)
+                    End If
+                ElseIf cmbpointty(0).Text = RoundingModule.LabelArray(RoundingModule.IntSlotG - 1) Then
+                    If cmbcode1(0).Text = RoundingModule.LabelArray(0) Then
+                        txtcode2(0).Text = CStr(RoundingModule.SeriesB(0))
+                        txtcode2(0).Text = CStr(Fix(RoundingModule.SeriesB(0))) & "." & _
+                            Format(Fix((RoundingModule.SeriesB(0) - Fix(RoundingModule.SeriesB(0))) * 60), "00") & _
+                            Format(RoundingModule.RoundToNearestWhole(((RoundingModule.SeriesB(0) - Fix(RoundingModule.SeriesB(0))) * 60 - _
+                            Fix((RoundingModule.SeriesB(0) - Fix(RoundingModule.SeriesB(0))) * 60)) * 60), "00")
+                        txtchang(0).Text = Format(RoundingModule.SeriesK(RoundingModule.IntSlotJ), SurveyCalculator.DisplayText)
+                        txtndfb(0).Text = Format(RoundingModule.SeriesL(RoundingModule.IntSlotJ), SurveyCalculator.DisplayText)
+                    End If
+                End If
+            End If
+            If RoundingModule.IntSlotP = 2 Then
+                If cmbcode1(0).Text = RoundingModule.LabelArray(RoundingModule.IntSlotJ + 1) Then
+                    txtcode2(0).Text = CStr(RoundingModule.SeriesB(RoundingModule.IntSlotJ))
+                    txtcode2(0).Text = CStr(Fix(RoundingModule.SeriesB(RoundingModule.IntSlotJ))) & "." & _
+                        Format(Fix((RoundingModule.SeriesB(RoundingModule.IntSlotJ) - Fix(RoundingModule.SeriesB(RoundingModule.IntSlotJ))) * 60), "00") & _
+                        Format(RoundingModule.RoundToNearestWhole(((RoundingModule.SeriesB(RoundingModule.IntSlotJ) - Fix(RoundingModule.SeriesB(RoundingModule.IntSlotJ))) * 60 - _
+                        Fix((RoundingModule.SeriesB(RoundingModule.IntSlotJ) - Fix(RoundingModule.SeriesB(RoundingModule.IntSlotJ))) * 60)) * 60), "00")
+                ElseIf RoundingModule.IntSlotJ <> 0 Then
+                    If cmbcode1(0).Text = RoundingModule.LabelArray(RoundingModule.IntSlotJ - 1) Then
+                        txtcode2(0).Text = CStr(RoundingModule.SeriesB(RoundingModule.IntSlotJ - 1) + 180)
+                        If CDbl(txtcode2(0).Text) < 360 Then
+                            RoundingModule.DoubleSlotB = CDbl(txtcode2(0).Text)
+                        Else
+                            RoundingModule.DoubleSlotB = CDbl(txtcode2(0).Text) - 360
+                        End If
+                        txtcode2(0).Text = CStr(Fix(RoundingModule.DoubleSlotB)) & "." & _
+                            Format(Fix((RoundingModule.DoubleSlotB - Fix(RoundingModule.DoubleSlotB)) * 60), "00") & _
+                            Format(RoundingModule.RoundToNearestWhole(((RoundingModule.DoubleSlotB - Fix(RoundingModule.DoubleSlotB)) * 60 - _
+                            Fix((RoundingModule.DoubleSlotB - Fix(RoundingModule.DoubleSlotB)) * 60)) * 60), "00")
+                    End If
+                End If
+                If cmbpointty(0).Text = RoundingModule.LabelArray(0) Then
+                    If cmbcode1(0).Text = RoundingModule.NameC Then
+                        RoundingModule.DoubleSlotB = RoundingModule.ScalarX
+                        txtcode2(0).Text = Format(RoundingModule.DoubleSlotB, "0.0000")
+                        txtchang(0).Text = Format(RoundingModule.SeriesK(0), SurveyCalculator.DisplayText)
+                        txtndfb(0).Text = Format(RoundingModule.SeriesL(0), SurveyCalculator.DisplayText)
+                        Exit Sub
+                    End If
+                ElseIf cmbpointty(0).Text = RoundingModule.LabelArray(RoundingModule.IntSlotG - 1) Then
+                    If cmbcode1(0).Text = RoundingModule.NameA Then
+                        If RoundingModule.ScalarAb + 180 < 360 Then
+                            RoundingModule.DoubleSlotB = RoundingModule.ScalarAb + 180
+                        Else
+                            RoundingModule.DoubleSlotB = RoundingModule.ScalarAb - 180
+                        End If
+                        txtcode2(0).Text = Format(RoundingModule.DoubleSlotB, "0.0000")
+                        txtchang(0).Text = Format(RoundingModule.SeriesK(RoundingModule.IntSlotG - 1), SurveyCalculator.DisplayText)
+                        txtndfb(0).Text = Format(RoundingModule.SeriesL(RoundingModule.IntSlotG - 1), SurveyCalculator.DisplayText)
+                        Exit Sub
+                    End If
+                End If
+            End If
+        End If
+        If CDbl(txtcode2(0).Text) + 180 >= 360 Then
+            txtcode2(0).Text = Format(CDbl(txtcode2(0).Text) - 180, "0.0000")
+        Else
+            txtcode2(0).Text = Format(CDbl(txtcode2(0).Text) + 180, "0.0000")
+        End If
+    End Sub
+
+    Private Sub btncompute_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btncompute.Click
+        Dim i, j, k, m, sta_no As Integer
+        Beep()
+        If RoundingModule.IntSlotI < CDbl(Me.DataNoStaD.Text) Then
+            RoundingModule.IntSlotI = CInt(Me.DataNoStaD.Text)
+        End If
+        sta_no = CInt(Me.DataNoStaD.Text)
+        chk_sta = 0
+        chk_angle = 0
+        chk_dist = 0
+        chk_check = 0
+        minus = 0
+        If SurveyCalculator.form_no_f <> SurveyCalculator.form_no_f0 Then
+            Me.Visible = False
+        End If
+        Do
+            chk_sta = chk_sta + 1
+            If chk_sta = 21 And Not (txtstence(19).Text = "") Then Exit Do
+        Loop While txtstence(chk_sta - 1).Text <> ""
+        Do
+            chk_angle = chk_angle + 1
+            If chk_sta = 21 And Not (txtstence(19).Text = "") Then Exit Do
+        Loop While txtangle(chk_angle - 1).Text <> ""
+        Do
+            chk_dist = chk_dist + 1
+            If chk_sta = 21 And Not (txtstence(19).Text = "") Then Exit Do
+        Loop While txtdist(chk_dist - 1).Text <> ""
+        If chk_sta < chk_angle Then
+            If chk_angle < chk_dist Then
+                RoundingModule.IntSlotA = chk_dist - 1
+            Else
+                RoundingModule.IntSlotA = chk_angle - 1
+            End If
+        ElseIf chk_sta >= chk_dist Then
+            RoundingModule.IntSlotA = chk_sta - 1
+        Else
+            RoundingModule.IntSlotA = chk_dist - 1
+        End If
+        RoundingModule.IndexTable(CInt(Me.DataNoStaD.Text)) = RoundingModule.IntSlotA
+        If RoundingModule.IntSlotA = 0 Then
+            chk_check = 1
+            MessageBox.Show("กรุณาป้อนชื่อหมุด", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                MessageBoxDefaultButton.Button1)
+            txtstence(0).Focus()
+        Else
+            If cmbcode1(0).Text = "" Then
+                chk_check = 1
+                MessageBox.Show("กรุณาป้อนชื่อหมุดธงหลัง", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                    MessageBoxDefaultButton.Button1)
+                cmbcode1(0).Focus()
+            End If
+            If cmbpointty(0).Text = "" Then
+                chk_check = 1
+                MessageBox.Show("กรุณาป้อนชื่อหมุดธงหน้า", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                    MessageBoxDefaultButton.Button1)
+            End If
+            If txtcode2(0).Text = "" Then
+                chk_check = 1
+                MessageBox.Show("กรุณาป้อนค่าภาคทิศ", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                    MessageBoxDefaultButton.Button1)
+                txtcode2(0).Focus()
+            ElseIf Not IsNumeric(txtcode2(0).Text) Then
+                chk_check = 1
+                MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                    MessageBoxDefaultButton.Button1)
+                txtcode2(0).Focus()
+            End If
+            If txtchang(0).Text = "" Then
+                chk_check = 1
+                MessageBox.Show("กรุณาป้อนค่าพิกัดเหนือ", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                    MessageBoxDefaultButton.Button1)
+                txtchang(0).Focus()
+            ElseIf Not IsNumeric(txtchang(0).Text) Then
+                chk_check = 1
+                MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                    MessageBoxDefaultButton.Button1)
+                txtchang(0).Focus()
+            End If
+            If txtndfb(0).Text = "" Then
+                chk_check = 1
+                MessageBox.Show("กรุณาป้อนค่าพิกัดตะวันออก", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                    MessageBoxDefaultButton.Button1)
+                txtndfb(0).Focus()
+            ElseIf Not IsNumeric(txtndfb(0).Text) Then
+                chk_check = 1
+                MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                    MessageBoxDefaultButton.Button1)
+                txtndfb(0).Focus()
+            End If
+            If SurveyCalculator.form_no = "" Then
+                If DataK.Text = "" Then
+                    chk_check = 1
+                    MessageBox.Show("กรุณาป้อนค่า K", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                        MessageBoxDefaultButton.Button1)
+                    DataK.Focus()
+                ElseIf Not IsNumeric(DataK.Text) Then
+                    chk_check = 1
+                    MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                        MessageBoxDefaultButton.Button1)
+                    DataK.Focus()
+                End If
+                If DataHAv.Text = "" Then
+                    chk_check = 1
+                    MessageBox.Show("กรุณาป้อนค่าความสูงเฉลี่ย", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                        MessageBoxDefaultButton.Button1)
+                    DataHAv.Focus()
+                ElseIf Not IsNumeric(DataHAv.Text) Then
+                    chk_check = 1
+                    MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                        MessageBoxDefaultButton.Button1)
+                    DataHAv.Focus()
+                End If
+            End If
+            For i = 1 To RoundingModule.IntSlotA - 1
+                For j = i To RoundingModule.IntSlotA - 1
+                    If txtstence(i - 1).Text = txtstence(j).Text Then
+                        MessageBox.Show("ชื่อหมุดซ้ำ กรุณาเปลี่ยนชื่อใหม่", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                            MessageBoxDefaultButton.Button1)
+                        chk_check = 1
+                        VScrollBar1.Value = CInt(Fix(j / 4))
+                        txtstence(j).Focus()
+                        InputPanel1.Enabled = True
+                    End If
+                Next
+            Next
+            For i = 1 To RoundingModule.IntSlotA
+                If txtstence(i - 1).Text = "" Then
+                    chk_check = 1
+                    MessageBox.Show("กรุณาป้อนชื่อหมุด ลำดับที่" & CStr(i), "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                        MessageBoxDefaultButton.Button1)
+                    VScrollBar1.Value = CInt(Fix((i - 1) / 4))
+                    txtstence(i - 1).Focus()
+                    InputPanel1.Enabled = True
+                End If
+                If txtangle(i - 1).Text = "" Then
+                    chk_check = 1
+                    MessageBox.Show("กรุณาป้อนค่ามุมราบ  ลำดับที่" & CStr(i), "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                        MessageBoxDefaultButton.Button1)
+                    VScrollBar1.Value = CInt(Fix((i - 1) / 4))
+                    txtangle(i - 1).Focus()
+                    InputPanel1.Enabled = True
+                ElseIf Not IsNumeric(txtangle(i - 1).Text) Then
+                    chk_check = 1
+                    MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                        MessageBoxDefaultButton.Button1)
+                    VScrollBar1.Value = CInt(Fix((i - 1) / 4))
+                    txtangle(i - 1).Focus()
+                    InputPanel1.Enabled = True
+                End If
+                If txtdist(i - 1).Text = "" Then
+                    chk_check = 1
+                    MessageBox.Show("กรุณาป้อนค่าระยะทาง ลำดับที่" & CStr(i), "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                        MessageBoxDefaultButton.Button1)
+                    VScrollBar1.Value = CInt(Fix((i - 1) / 4))
+                    txtdist(i - 1).Focus()
+                    InputPanel1.Enabled = True
+                ElseIf Not IsNumeric(txtdist(i - 1).Text) Then
+                    chk_check = 1
+                    MessageBox.Show("กรุณาค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                        MessageBoxDefaultButton.Button1)
+                    VScrollBar1.Value = CInt(Fix((i - 1) / 4))
+                    txtdist(i - 1).Focus()
+                    InputPanel1.Enabled = True
+                End If
+            Next
+            If chk_check <> 1 Then
+                If SurveyCalculator.form_no = "" Then
+                    RoundingModule.ScalarI = CDbl(DataHAv.Text)
+                    RoundingModule.ScalarE = CDbl(DataK.Text)
+                End If
+                For i = 1 To RoundingModule.IntSlotA
+                    For j = sta_no To sta_no
+                        RoundingModule.StationNames(i - 1, j) = txtstence(i - 1).Text
+                        RoundingModule.MatrixG(i - 1, j) = CDbl(txtangle(i - 1).Text)
+                        RoundingModule.MatrixH(i - 1, j) = CDbl(txtdist(i - 1).Text)
+                    Next
+                Next
+                For j = 1 To sta_no
+                    For i = 1 To RoundingModule.IndexTable(j)
+                        For m = j To sta_no
+                            For k = 1 To RoundingModule.IndexTable(m)
+                                If m <> j Then
+                                    If RoundingModule.StationNames(i - 1, j) = RoundingModule.StationNames(k - 1, m) Then
+                                        MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                                            MessageBoxDefaultButton.Button1)
+                                        minus = 1
+                                        VScrollBar1.Value = CInt(Fix((k - 1) / 4))
+                                        txtstence(k - 1).Focus()
+                                        InputPanel1.Enabled = True
+                                    End If
+                                End If
+                            Next
+                        Next
+                    Next
+                Next
+                If minus <> 1 Then
+                    For j = sta_no To sta_no
+                        RoundingModule.LabelRowsA(j) = cmbcode1(0).Text
+                        RoundingModule.LabelRowsB(j) = cmbpointty(0).Text
+                        RoundingModule.VectorB(j) = CDbl(txtcode2(0).Text)
+                        RoundingModule.VectorD(j) = CDbl(txtchang(0).Text)
+                        RoundingModule.VectorA(j) = CDbl(txtndfb(0).Text)
+                        RoundingModule.VectorC(j) = SurveyCalculator.DegreesMinutesToDecimal(RoundingModule.VectorB(j))
+                    Next
+                    For i = 1 To RoundingModule.IntSlotA
+                        For j = sta_no To sta_no
+                            RoundingModule.MatrixF(i - 1, j) = SurveyCalculator.DegreesMinutesToDecimal(RoundingModule.MatrixG(i - 1, j))
+                        Next
+                    Next
+                    For i = 1 To RoundingModule.IntSlotA
+                        For j = sta_no To sta_no
+                            RoundingModule.MatrixI(i - 1, j) = RoundingModule.VectorC(j) + RoundingModule.MatrixF(i - 1, j) + 180
+                            Do While RoundingModule.MatrixI(i - 1, j) - 360 >= 0
+                                RoundingModule.MatrixI(i - 1, j) = RoundingModule.MatrixI(i - 1, j) - 360
+                            Loop
+                        Next
+                    Next
+                    If SurveyCalculator.form_no = "" Then
+                        RoundingModule.ScalarA = 6358211.105 / (6358211.105 + RoundingModule.ScalarI)
+                        RoundingModule.UnitValue = RoundingModule.ScalarA * RoundingModule.ScalarE
+                    Else
+                        RoundingModule.UnitValue = 1
+                    End If
+                    For i = 1 To RoundingModule.IntSlotA
+                        For j = sta_no To sta_no
+                            RoundingModule.MatrixE(i - 1, j) = RoundingModule.UnitValue * RoundingModule.MatrixH(i - 1, j)
+                        Next
+                    Next
+                    For i = 1 To RoundingModule.IntSlotA
+                        For j = sta_no To sta_no
+                            RoundingModule.MatrixC(i - 1, j) = Math.Cos(RoundingModule.MatrixI(i - 1, j) * 3.14159265358979 / 180) * RoundingModule.MatrixE(i - 1, j)
+                            RoundingModule.MatrixA(i - 1, j) = Math.Sin(RoundingModule.MatrixI(i - 1, j) * 3.14159265358979 / 180) * RoundingModule.MatrixE(i - 1, j)
+                        Next
+                    Next
+                    For i = 1 To RoundingModule.IntSlotA
+                        For j = sta_no To sta_no
+                            RoundingModule.MatrixB(i - 1, j) = RoundingModule.VectorD(j) + RoundingModule.MatrixC(i - 1, j)
+                            RoundingModule.MatrixD(i - 1, j) = RoundingModule.VectorA(j) + RoundingModule.MatrixA(i - 1, j)
+                        Next
+                    Next
+                    btnaddsta.Visible = True
+                    RoundingModule.IntSlotO = 3
+                    My.AppContext.Forms.Form1.chkStep3.Checked = True
+                End If
+            End If
+        End If
+        chk_check = 0
+        minus = 0
+    End Sub
+
+    Private Sub btnaddsta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnaddsta.Click
+        Dim j As Integer
+        Beep()
+        If cancel = 1 Then
+            RoundingModule.IndexTable(CInt(DataNoStaD.Text)) = RoundingModule.IntSlotA
+            If CDbl(DataNoStaD.Text) < RoundingModule.StepX Then
+                DataNoStaD.Text = CStr(CDbl(DataNoStaD.Text) + 1)
+                cmbpointty(0).Text = RoundingModule.LabelRowsB(CInt(DataNoStaD.Text))
+                cmbcode1(0).Text = RoundingModule.LabelRowsA(CInt(DataNoStaD.Text))
+                txtcode2(0).Text = CStr(RoundingModule.VectorB(CInt(DataNoStaD.Text)))
+                txtchang(0).Text = CStr(RoundingModule.VectorD(CInt(DataNoStaD.Text)))
+                txtndfb(0).Text = CStr(RoundingModule.VectorA(CInt(DataNoStaD.Text)))
+                For j = 1 To RoundingModule.IndexTable(CInt(CDbl(DataNoStaD.Text) - 1))
+                    txtstence(j - 1).Text = ""
+                    txtangle(j - 1).Text = ""
+                    txtdist(j - 1).Text = ""
+                Next
+                For j = 1 To RoundingModule.IndexTable(CInt(DataNoStaD.Text))
+                    txtstence(j - 1).Text = RoundingModule.StationNames(j - 1, CInt(DataNoStaD.Text))
+                    txtangle(j - 1).Text = CStr(RoundingModule.MatrixG(j - 1, CInt(DataNoStaD.Text)))
+                    txtdist(j - 1).Text = CStr(RoundingModule.MatrixH(j - 1, CInt(DataNoStaD.Text)))
+                Next
+            End If
+        Else
+            RoundingModule.StepX = RoundingModule.StepX + 1
+            DataNoStaD.Text = CStr(RoundingModule.StepX)
+            btnaddsta.Visible = False
+            cmbpointty(0).Text = ""
+            cmbcode1(0).Text = ""
+            txtcode2(0).Text = ""
+            txtchang(0).Text = ""
+            txtndfb(0).Text = ""
+            For j = 1 To 20
+                txtstence(j - 1).Text = ""
+                txtangle(j - 1).Text = ""
+                txtdist(j - 1).Text = ""
+            Next
+            If SurveyCalculator.form_no_f <> SurveyCalculator.form_no_f0 Then
+                Me.Visible = False
+            End If
+            cmbpointty(0).Focus()
+        End If
+        If RoundingModule.IntSlotA <> 0 Then
+            RoundingModule.IntSlotN = RoundingModule.IntSlotN + RoundingModule.IntSlotA
+        End If
+        cancel = 0
+        txtcode2(0).Text = ""
+        If RoundingModule.IntSlotG > 2 Then
+            cmbcode1(0).Text = "เลือก2"
+            cmbpointty(0).Text = "เลือก1"
+        Else
+            cmbcode1(0).Text = " "
+            cmbpointty(0).Text = " "
+            btncompute.Focus()
+        End If
+        txtndfb(0).Text = ""
+        txtchang(0).Text = ""
+    End Sub
+
+    Private Sub btnbackward_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnbackward.Click
+        Dim j As Integer
+        If CDbl(DataNoStaD.Text) > 1 Then
+            DataNoStaD.Text = CStr(CDbl(DataNoStaD.Text) - 1)
+            cmbpointty(0).Text = RoundingModule.LabelRowsB(CInt(DataNoStaD.Text))
+            cmbcode1(0).Text = RoundingModule.LabelRowsA(CInt(DataNoStaD.Text))
+            txtcode2(0).Text = CStr(RoundingModule.VectorB(CInt(DataNoStaD.Text)))
+            txtchang(0).Text = Format(RoundingModule.VectorD(CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
+            txtndfb(0).Text = Format(RoundingModule.VectorA(CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
+            For j = 1 To 20
+                txtstence(j - 1).Text = ""
+                txtangle(j - 1).Text = ""
+                txtdist(j - 1).Text = ""
+            Next
+            For j = 1 To RoundingModule.IndexTable(CInt(DataNoStaD.Text))
+                txtstence(j - 1).Text = RoundingModule.StationNames(j - 1, CInt(DataNoStaD.Text))
+                txtangle(j - 1).Text = Format(RoundingModule.MatrixG(j - 1, CInt(DataNoStaD.Text)), "0.0000")
+                txtdist(j - 1).Text = Format(RoundingModule.MatrixH(j - 1, CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
+            Next
+        End If
+    End Sub
+
+    Private Sub btnforward_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnforward.Click
+        Dim j As Integer
+        If CDbl(DataNoStaD.Text) < RoundingModule.StepX Or CDbl(DataNoStaD.Text) < RoundingModule.IntSlotI Then
+            DataNoStaD.Text = CStr(CDbl(DataNoStaD.Text) + 1)
+            cmbpointty(0).Text = RoundingModule.LabelRowsB(CInt(DataNoStaD.Text))
+            cmbcode1(0).Text = RoundingModule.LabelRowsA(CInt(DataNoStaD.Text))
+            txtcode2(0).Text = CStr(RoundingModule.VectorB(CInt(DataNoStaD.Text)))
+            txtchang(0).Text = Format(RoundingModule.VectorD(CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
+            txtndfb(0).Text = Format(RoundingModule.VectorA(CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
+            For j = 1 To 20
+                txtstence(j - 1).Text = ""
+                txtangle(j - 1).Text = ""
+                txtdist(j - 1).Text = ""
+            Next
+            For j = 1 To RoundingModule.IndexTable(CInt(DataNoStaD.Text))
+                txtstence(j - 1).Text = RoundingModule.StationNames(j - 1, CInt(DataNoStaD.Text))
+                txtangle(j - 1).Text = Format(RoundingModule.MatrixG(j - 1, CInt(DataNoStaD.Text)), "0.0000")
+                txtdist(j - 1).Text = Format(RoundingModule.MatrixH(j - 1, CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
+            Next
+        End If
+    End Sub
+
+    Private Sub VScrollBar1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles VScrollBar1.ValueChanged
+        Dim k As Integer
+        For k = 0 To 4
+            pnl(k).Visible = False
+        Next
+        Dim j1 As Integer = VScrollBar1.Value * 4
+        Dim j2 As Integer = (VScrollBar1.Value * 4) + 3
+        For k = j1 To j2
+            pnl(VScrollBar1.Value).Visible = True
+            txtstence(k).Visible = True
+            txtangle(k).Visible = True
+            txtdist(k).Visible = True
+        Next
+        VScrollBar1.Focus()
+    End Sub
+
+    Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
+        SurveyCalculator.vary_scale = 1
+        My.AppContext.Forms.Form1.Visible = True
+        InputPanel1.Enabled = False
+        Me.Visible = False
+    End Sub
+
+    Private Sub btninsert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btninsert.Click
+        Dim k As Integer
+        If act_row <> -1 Then
+            k = 0
+            Do
+                k = k + 1
+                If txtangle(act_row + k).Text = "" Then
+                    txtstence(act_row + k).Text = txtstence(act_row + k - 1).Text
+                    txtangle(act_row + k).Text = txtangle(act_row + k - 1).Text
+                    txtdist(act_row + k).Text = txtdist(act_row + k - 1).Text
+                    txtstence(act_row + k - 1).Text = ""
+                    txtangle(act_row + k - 1).Text = ""
+                    txtdist(act_row + k - 1).Text = ""
+                    k = 0
+                End If
+            Loop While txtangle(act_row).Text <> ""
+        End If
+        act_row = -1
+    End Sub
+
+    Private Sub btndel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btndel.Click
+        Dim k As Integer
+        If act_row <> -1 Then
+            txtstence(act_row).Text = ""
+            txtangle(act_row).Text = ""
+            txtdist(act_row).Text = ""
+            k = 0
+            Do
+                k = k + 1
+                txtstence(act_row + k - 1).Text = txtstence(act_row + k).Text
+                txtangle(act_row + k - 1).Text = txtangle(act_row + k).Text
+                txtdist(act_row + k - 1).Text = txtdist(act_row + k).Text
+            Loop While txtangle(act_row + k).Text <> ""
+        End If
+        act_row = -1
+    End Sub
+
+    Public Sub navi(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Dim value As Integer
+        Dim sec As Boolean
+        Dim txt As TextBox
+        txt = CType(sender, TextBox)
+        txt.Focus()
+        sec = False
+        value = 0
+        Do
+            If pnl(value).Visible Then
+                act_point(value)
+                sec = True
+            End If
+            value = value + 1
+        Loop Until sec Or value > 14
+    End Sub
+
+    Private Sub act_point(ByVal panel_no As Integer)
+        Dim on_angle, on_sta, on_dist As Boolean
+        Dim row As Integer
+        Dim chk_nav As Boolean = False
+        Dim valu As Integer
+        valu = 0
+        row = 4 * panel_no
+        Do
+            on_angle = txtangle(row).Focused
+            on_sta = txtstence(row).Focused
+            on_dist = txtdist(row).Focused
+            If on_angle Then
+                act_row = row
+                chk_nav = True
+            ElseIf on_sta Then
+                act_row = row
+                chk_nav = True
+            ElseIf on_dist Then
+                act_row = row
+                chk_nav = True
+            End If
+            valu = valu + 1
+            row = row + 1
+        Loop Until chk_nav Or valu > 5
+        If act_row Mod 4 = 0 And on_sta And Not Me.InputPanel1.Enabled Then
+            Me.InputPanel1.Enabled = True
+        End If
+    End Sub
+
+    Private Sub InputPanel1_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles InputPanel1.EnabledChanged
+        Dim i, j As Short
+        If InputPanel1.Enabled Then
+            If VScrollBar1.Enabled Then
+                For i = 0 To 4
+                    If pnl(i).Visible Then
+                        For j = 0 To 3
+                            If Me.txtstence(4 * i + j).Focused Then
+                                Me.WindowState = FormWindowState.Maximized
+                                Exit Sub
+                            ElseIf Me.txtangle(4 * i + j).Focused Then
+                                Me.WindowState = FormWindowState.Maximized
+                                Exit Sub
+                            ElseIf Me.txtdist(4 * i + j).Focused Then
+                                Me.WindowState = FormWindowState.Maximized
+                                Exit Sub
+                            End If
+                        Next
+                    End If
+                Next
+            End If
+        Else
+            Me.WindowState = FormWindowState.Normal
+        End If
+    End Sub
+
+    Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
+        My.AppContext.Forms.frmCalc.Visible = True
+    End Sub
+
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+        Call progress_bar()
+    End Sub
+
+    Public Sub txtstence_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        Dim txtdist_keypress As TextBox
+        txtdist_keypress = CType(sender, TextBox)
+        Do While e.KeyChar = Chr(13)
+            txtangle(act_row).Focus()
+            Exit Do
+        Loop
+    End Sub
+
+    Public Sub txtangle_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        Dim txtdist_keypress As TextBox
+        txtdist_keypress = CType(sender, TextBox)
+        If e.KeyChar = Chr(13) Then
+            If Not IsNumeric(txtdist_keypress.Text) Then
+                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                    MessageBoxDefaultButton.Button1)
+                txtdist_keypress.Text = ""
+                txtdist_keypress.Focus()
+            Else
+                txtdist(act_row).Focus()
+            End If
+        End If
+    End Sub
+
+    Public Sub txtdist_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        Dim txtdist_keypress As TextBox
+        Dim page As Short
+        txtdist_keypress = CType(sender, TextBox)
+        If e.KeyChar = Chr(13) Then
+            If IsNumeric(txtdist_keypress.Text) Then
+                If SurveyCalculator.form_no = "" Then
+                    txtdist_keypress.Text = CStr(SurveyCalculator.add_scale * CDbl(txtdist_keypress.Text))
+                Else
+                    txtdist_keypress.Text = CStr(CDbl(txtdist_keypress.Text) / SurveyCalculator.add_scale)
+                End If
+                If act_row <> 19 Then
+                    If (act_row + 1) Mod 4 = 0 Then
+                        page = CShort((act_row + 1) / 4 - 1)
+                        VScrollBar1.Value = page + 1
+                        txtstence(act_row + 1).Focus()
+                    Else
+                        txtstence(act_row + 1).Focus()
+                    End If
+                End If
+            Else
+                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                    MessageBoxDefaultButton.Button1)
+                txtdist_keypress.Text = ""
+                txtdist_keypress.Focus()
+            End If
+        End If
+    End Sub
+
+    Public Sub cmbcode1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        Dim cmb As ComboBox
+        cmb = CType(sender, ComboBox)
+        If RoundingModule.IntSlotG < 3 Then
+            If e.KeyChar = Chr(13) Then
+                If cmb.Text = "" Then
+                    MessageBox.Show("กรุณาป้อนชื่อหมุดธงหลัง", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                        MessageBoxDefaultButton.Button1)
+                    cmbcode1(0).Focus()
+                Else
+                    cmbpointty(0).Focus()
+                End If
+            End If
+        End If
+    End Sub
+
+    Public Sub cmbpointty_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        Dim cmb As ComboBox
+        cmb = CType(sender, ComboBox)
+        If RoundingModule.IntSlotG < 3 Then
+            If e.KeyChar = Chr(13) Then
+                If cmb.Text = "" Then
+                    MessageBox.Show("กรุณาป้อนชื่อหมุดตั้งกล้อง", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                        MessageBoxDefaultButton.Button1)
+                    cmbpointty(0).Focus()
+                Else
+                    txtcode2(0).Focus()
+                End If
+            End If
+        End If
+    End Sub
+
+    Public Sub txtcode2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        Dim txt As TextBox
+        txt = CType(sender, TextBox)
+        If RoundingModule.IntSlotG < 3 Then
+            If e.KeyChar = Chr(13) Then
+                If IsNumeric(txt.Text) Then
+                    txtchang(0).Focus()
+                Else
+                    MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                        MessageBoxDefaultButton.Button1)
+                    txtcode2(0).Text = ""
+                    txtcode2(0).Focus()
+                End If
+            End If
+        End If
+    End Sub
+
+    Public Sub txtchang_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        Dim txt As TextBox
+        txt = CType(sender, TextBox)
+        If RoundingModule.IntSlotG < 3 Then
+            If e.KeyChar = Chr(13) Then
+                If IsNumeric(txt.Text) Then
+                    txtndfb(0).Focus()
+                Else
+                    MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                        MessageBoxDefaultButton.Button1)
+                    txtchang(0).Text = ""
+                    txtchang(0).Focus()
+                End If
+            End If
+        End If
+    End Sub
+
+    Public Sub txtndfb_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        Dim txt As TextBox
+        txt = CType(sender, TextBox)
+        If RoundingModule.IntSlotG < 3 Then
+            If e.KeyChar = Chr(13) Then
+                If Not IsNumeric(txt.Text) Then
+                    MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                        MessageBoxDefaultButton.Button1)
+                    txtndfb(0).Text = ""
+                    txtndfb(0).Focus()
+                Else
+                    txtstence(0).Focus()
+                End If
+            End If
+        End If
+    End Sub
+
+    Private Sub txtchang_LostFocusSip(ByVal sender As Object, ByVal e As System.EventArgs)
+        If RoundingModule.IntSlotG < 3 Then
+            Me.InputPanel1.Enabled = False
+        End If
+    End Sub
+
+    Private Sub txtndfb_LostFocusSip(ByVal sender As Object, ByVal e As System.EventArgs)
+        If RoundingModule.IntSlotG < 3 Then
+            Me.InputPanel1.Enabled = False
+        End If
+    End Sub
+
+    Private Sub txtcode2_LostFocusSip(ByVal sender As Object, ByVal e As System.EventArgs)
+        If RoundingModule.IntSlotG < 3 Then
+            Me.InputPanel1.Enabled = False
+        End If
+    End Sub
+
+    Private Sub cmbcode1_LostFocusSip(ByVal sender As Object, ByVal e As System.EventArgs)
+        If RoundingModule.IntSlotG < 3 Then
+            Me.InputPanel1.Enabled = False
+        End If
+    End Sub
+
+    Private Sub txtchang_GotFocusSip(ByVal sender As Object, ByVal e As System.EventArgs)
+        If RoundingModule.IntSlotG < 3 Then
+            Me.InputPanel1.Enabled = True
+        End If
+    End Sub
+
+    Private Sub txtndfb_GotFocusSip(ByVal sender As Object, ByVal e As System.EventArgs)
+        If RoundingModule.IntSlotG < 3 Then
+            Me.InputPanel1.Enabled = True
+        End If
+    End Sub
+
+    Private Sub txtcode2_GotFocusSip(ByVal sender As Object, ByVal e As System.EventArgs)
+        If RoundingModule.IntSlotG < 3 Then
+            Me.InputPanel1.Enabled = True
+        End If
+    End Sub
+
+    Private Sub cmbcode1_GotFocusSip(ByVal sender As Object, ByVal e As System.EventArgs)
+        If RoundingModule.IntSlotG >= 3 Then
+            If cmbpointty(0).Text = "เลือก1" Then
+                btn1.Focus()
+                MessageBox.Show("กรุณาเลือกจุดตั้งกล้องก่อน", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                    MessageBoxDefaultButton.Button1)
+            End If
+        Else
+            Me.InputPanel1.Enabled = True
+        End If
+    End Sub
+
+    Private Sub btn1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn1.Click
+        If btn1.Text = "x1" Then
+            If SurveyCalculator.form_no = "" Then
+                btn1.Text = "x40"
+            Else
+                btn1.Text = "/40"
+            End If
+            SurveyCalculator.add_scale = 40
+        Else
+            btn1.Text = "x1"
+            SurveyCalculator.add_scale = 1
+        End If
+    End Sub
+End Class

@@ -1,0 +1,351 @@
+Partial Public Class melrolix
+
+
+    Inherits System.Windows.Forms.Form
+
+ 
+   
+    Friend WithEvents MenuItem11 As System.Windows.Forms.MenuItem
+
+    ''' <summary>
+    ''' Rebuilds the drop-down from the full list in ComboBox2 on each call. An empty prefix matches
+    ''' every name. The drop-down is shown only when at least one name matched.
+    ''' </summary>
+    Private Sub FilterPinList(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim matched As Short
+        Dim prefix As String = TextBox1.Text
+        matched = 0
+        ComboBox1.Items.Clear()
+        For i As Integer = 0 To ComboBox2.Items.Count - 1
+            If ComboBox2.Items(i).ToString().StartsWith(prefix) Then
+                ComboBox1.Items.Add(ComboBox2.Items(i))
+                matched = 1
+            End If
+        Next
+        If matched = 1 Then
+            ComboBox1.Visible = True
+        Else
+            ComboBox1.Visible = False
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Does nothing when the text is empty. The timer is stopped and focus moves to the picture box
+    ''' before the lookup.
+    ''' </summary>
+    Public Sub SearchPin()
+        Timer1.Enabled = False
+        PictureBox1.Focus()
+        SurveyCalculator.SearchText = TextBox1.Text
+        If SurveyCalculator.SearchText <> "" Then
+            If TryLocatePin(SurveyCalculator.SearchText) Then
+                Beep()
+                ' In modes m1 and m2 ViewRange is the half-width of the window; elsewhere it is
+                ' divided by 40. With TargetX 500 and ViewRange 100, m1 gives 400 to 600, any
+                ' other mode 497.5 to 502.5.
+                If SurveyCalculator.CoordinateMode = "m1" Or SurveyCalculator.CoordinateMode = "m2" Then
+                    SurveyCalculator.ViewMinX = SurveyCalculator.TargetX - SurveyCalculator.ViewRange
+                    SurveyCalculator.ViewMaxX = SurveyCalculator.TargetX + SurveyCalculator.ViewRange
+                    SurveyCalculator.ViewMinY = SurveyCalculator.TargetY - SurveyCalculator.ViewRange
+                    SurveyCalculator.ViewMaxY = SurveyCalculator.TargetY + SurveyCalculator.ViewRange
+                Else
+                    SurveyCalculator.ViewMinX = SurveyCalculator.TargetX - SurveyCalculator.ViewRange / 40
+                    SurveyCalculator.ViewMaxX = SurveyCalculator.TargetX + SurveyCalculator.ViewRange / 40
+                    SurveyCalculator.ViewMinY = SurveyCalculator.TargetY - SurveyCalculator.ViewRange / 40
+                    SurveyCalculator.ViewMaxY = SurveyCalculator.TargetY + SurveyCalculator.ViewRange / 40
+                End If
+                SurveyCalculator.ViewMode = 1
+                SurveyCalculator.PanMode = False
+                SurveyCalculator.ZoomMode = False
+                ' The window is square, so both branches give the same span: 2 * ViewRange, or
+                ' ViewRange / 20 outside m1 and m2.
+                If SurveyCalculator.ViewMaxX - SurveyCalculator.ViewMinX > SurveyCalculator.ViewMaxY - SurveyCalculator.ViewMinY Then
+                    SurveyCalculator.ViewSpan = SurveyCalculator.ViewMaxX - SurveyCalculator.ViewMinX
+                Else
+                    SurveyCalculator.ViewSpan = SurveyCalculator.ViewMaxY - SurveyCalculator.ViewMinY
+                End If
+                SurveyCalculator.ZoomRatio = 1
+                ' ViewCount counts successful searches; it is bumped before the repaint so the
+                ' redraw sees the new window.
+                SurveyCalculator.ViewCount = SurveyCalculator.ViewCount + 1
+                Me.Refresh()
+            Else
+                ' The not-found message is written into the search box itself in a tiny font,
+                ' replacing the typed name.
+                TextBox1.Font = SurveyCalculator.TahomaRegularTiny
+                TextBox1.Text = "ไม่พบหมุด"
+            End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Returns on the first match, so search order decides which coordinates win when a name
+    ''' appears in several tables: slot tables, then columns 59 down to 51, then column 50, then the
+    ''' DisplayOptionA tables. On success it writes TargetY and TargetX; on failure both are left
+    ''' untouched.
+    ''' </summary>
+    Public Function TryLocatePin(ByVal pinName As String) As Boolean
+        Dim found As Boolean = False
+        Dim k As Integer
+        Dim i As Integer
+
+        If SurveyCalculator.DisplayOptionC = 1 Then
+            If RoundingModule.IntSlotL > 0 Then
+                For k = 1 To RoundingModule.IntSlotL
+                    For i = 0 To RoundingModule.IndexVector(k) - 1
+                        ' Rows whose Y value equals -9999.99999 are treated as empty and skipped,
+                        ' so a blank slot never matches even if its label does.
+                        If RoundingModule.MatrixK(i, k) <> -9999.99999 Then
+                            If RoundingModule.LabelGridB(i, k) = pinName Then
+                                SurveyCalculator.TargetY = RoundingModule.MatrixK(i, k)
+                                SurveyCalculator.TargetX = RoundingModule.MatrixJ(i, k)
+                                found = True
+                                Return found
+                            End If
+                        End If
+                    Next
+                Next
+            End If
+
+            If SurveyCalculator.Column59Count > 1 Then
+                For k = 1 To SurveyCalculator.Column59Count - 1
+                    If RoundingModule.MatrixK(k, 59) <> -9999.99999 Then
+                        If RoundingModule.LabelGridB(k, 59) = pinName Then
+                            SurveyCalculator.TargetY = RoundingModule.MatrixK(k, 59)
+                            SurveyCalculator.TargetX = RoundingModule.MatrixJ(k, 59)
+                            found = True
+                            Return found
+                        End If
+                    End If
+                Next
+            End If
+
+            If SurveyCalculator.Column58Count > 1 Then
+                For k = 1 To SurveyCalculator.Column58Count - 1
+                    If RoundingModule.MatrixK(k, 58) <> -9999.99999 Then
+                        If RoundingModule.LabelGridB(k, 58) = pinName Then
+                            SurveyCalculator.TargetY = RoundingModule.MatrixK(k, 58)
+                            SurveyCalculator.TargetX = RoundingModule.MatrixJ(k, 58)
+                            found = True
+                            Return found
+                        End If
+                    End If
+                Next
+            End If
+
+            If SurveyCalculator.Column57Count > 1 Then
+                For k = 1 To SurveyCalculator.Column57Count - 1
+                    If RoundingModule.MatrixK(k, 57) <> -9999.99999 Then
+                        If RoundingModule.LabelGridB(k, 57) = pinName Then
+                            SurveyCalculator.TargetY = RoundingModule.MatrixK(k, 57)
+                            SurveyCalculator.TargetX = RoundingModule.MatrixJ(k, 57)
+                            found = True
+                            Return found
+                        End If
+                    End If
+                Next
+            End If
+
+            If SurveyCalculator.Column56Count > 1 Then
+                For k = 1 To SurveyCalculator.Column56Count - 1
+                    If RoundingModule.MatrixK(k, 56) <> -9999.99999 Then
+                        If RoundingModule.LabelGridB(k, 56) = pinName Then
+                            SurveyCalculator.TargetY = RoundingModule.MatrixK(k, 56)
+                            SurveyCalculator.TargetX = RoundingModule.MatrixJ(k, 56)
+                            found = True
+                            Return found
+                        End If
+                    End If
+                Next
+            End If
+
+            If SurveyCalculator.Column55Count > 1 Then
+                For k = 1 To SurveyCalculator.Column55Count - 1
+                    If RoundingModule.MatrixK(k, 55) <> -9999.99999 Then
+                        If RoundingModule.LabelGridB(k, 55) = pinName Then
+                            SurveyCalculator.TargetY = RoundingModule.MatrixK(k, 55)
+                            SurveyCalculator.TargetX = RoundingModule.MatrixJ(k, 55)
+                            found = True
+                            Return found
+                        End If
+                    End If
+                Next
+            End If
+
+            If SurveyCalculator.Column54Count > 1 Then
+                For k = 1 To SurveyCalculator.Column54Count - 1
+                    If RoundingModule.MatrixK(k, 54) <> -9999.99999 Then
+                        If RoundingModule.LabelGridB(k, 54) = pinName Then
+                            SurveyCalculator.TargetY = RoundingModule.MatrixK(k, 54)
+                            SurveyCalculator.TargetX = RoundingModule.MatrixJ(k, 54)
+                            found = True
+                            Return found
+                        End If
+                    End If
+                Next
+            End If
+
+            If SurveyCalculator.Column53Count > 1 Then
+                For k = 1 To SurveyCalculator.Column53Count - 1
+                    If RoundingModule.MatrixK(k, 53) <> -9999.99999 Then
+                        If RoundingModule.LabelGridB(k, 53) = pinName Then
+                            SurveyCalculator.TargetY = RoundingModule.MatrixK(k, 53)
+                            SurveyCalculator.TargetX = RoundingModule.MatrixJ(k, 53)
+                            found = True
+                            Return found
+                        End If
+                    End If
+                Next
+            End If
+
+            If SurveyCalculator.Column52Count > 1 Then
+                For k = 1 To SurveyCalculator.Column52Count - 1
+                    If RoundingModule.MatrixK(k, 52) <> -9999.99999 Then
+                        If RoundingModule.LabelGridB(k, 52) = pinName Then
+                            SurveyCalculator.TargetY = RoundingModule.MatrixK(k, 52)
+                            SurveyCalculator.TargetX = RoundingModule.MatrixJ(k, 52)
+                            found = True
+                            Return found
+                        End If
+                    End If
+                Next
+            End If
+
+            If SurveyCalculator.Column51Count > 1 Then
+                For k = 1 To SurveyCalculator.Column51Count - 1
+                    If RoundingModule.MatrixK(k, 51) <> -9999.99999 Then
+                        If RoundingModule.LabelGridB(k, 51) = pinName Then
+                            SurveyCalculator.TargetY = RoundingModule.MatrixK(k, 51)
+                            SurveyCalculator.TargetX = RoundingModule.MatrixJ(k, 51)
+                            found = True
+                            Return found
+                        End If
+                    End If
+                Next
+            End If
+
+            ' Unlike columns 51 to 59, which scan rows 1 to count-1, column 50 scans rows 1 to
+            ' count inclusive. Row 0 is never read in any of these columns.
+            If SurveyCalculator.Column50Count > 0 Then
+                For k = 1 To SurveyCalculator.Column50Count
+                    If RoundingModule.MatrixK(k, 50) <> -9999.99999 Then
+                        If RoundingModule.LabelGridB(k, 50) = pinName Then
+                            SurveyCalculator.TargetY = RoundingModule.MatrixK(k, 50)
+                            SurveyCalculator.TargetX = RoundingModule.MatrixJ(k, 50)
+                            found = True
+                            Return found
+                        End If
+                    End If
+                Next
+            End If
+        End If
+
+        If SurveyCalculator.DisplayOptionA = 1 Then
+            ' The series, NameC and NameA checks run only when IntSlotG is above 1, so a single
+            ' series entry or a match on NameC or NameA is not found when IntSlotG is 1 or less.
+            If RoundingModule.IntSlotG > 1 Then
+                For k = 1 To RoundingModule.IntSlotG
+                    If RoundingModule.LabelArray(k - 1) = pinName Then
+                        SurveyCalculator.TargetY = RoundingModule.SeriesK(k - 1)
+                        SurveyCalculator.TargetX = RoundingModule.SeriesL(k - 1)
+                        found = True
+                        Return found
+                    End If
+                Next
+                If RoundingModule.NameC = pinName Then
+                    SurveyCalculator.TargetY = RoundingModule.ScalarAa
+                    SurveyCalculator.TargetX = RoundingModule.ScalarZ
+                    found = True
+                    Return found
+                ElseIf RoundingModule.NameA = pinName Then
+                    SurveyCalculator.TargetY = RoundingModule.ScalarAd
+                    SurveyCalculator.TargetX = RoundingModule.ScalarAg
+                    found = True
+                    Return found
+                End If
+            End If
+
+            If RoundingModule.IntSlotI > 0 Then
+                For k = 1 To RoundingModule.IntSlotI
+                    ' These tables have no -9999.99999 check, so only the label decides a match.
+                    For i = 1 To RoundingModule.IndexTable(k)
+                        If RoundingModule.LabelGridA(i - 1, k) = pinName Then
+                            SurveyCalculator.TargetY = RoundingModule.MatrixB(i - 1, k)
+                            SurveyCalculator.TargetX = RoundingModule.MatrixD(i - 1, k)
+                            found = True
+                            Return found
+                        End If
+                    Next
+                Next
+            End If
+        End If
+
+        Return found
+    End Function
+
+    ''' <summary>
+    ''' The colour reset and hiding of the drop-down run after the search, whether or not the pin
+    ''' was found.
+    ''' </summary>
+    Private Sub OnSearchCompleted(ByVal sender As Object, ByVal e As System.EventArgs)
+        SearchPin()
+        TextBox1.BackColor = Color.White
+        TextBox1.ForeColor = Color.Black
+        ComboBox1.Visible = False
+    End Sub
+
+    Private Sub OnPinListSelected(ByVal sender As Object, ByVal e As System.EventArgs)
+        ' The chosen name is copied into the search box first because SearchPin reads its target
+        ' from TextBox1.
+        TextBox1.Text = ComboBox1.SelectedItem.ToString
+        SearchPin()
+        TextBox1.BackColor = Color.White
+        TextBox1.ForeColor = Color.Black
+        ComboBox1.Visible = False
+    End Sub
+
+    ''' <summary>
+    ''' Selection sort of ComboBox2 over indices 0 to x inclusive, so x must be the last valid index
+    ''' (Count - 1), not the count. Items are compared with &lt;, which for strings gives string
+    ''' order. It takes O(n²) comparisons.
+    ''' </summary>
+    Private Sub SortPinList(ByVal x As Long)
+        Dim y As Long
+        Dim z As Long = x
+        For y = 0 To z
+            Dim minIndex As Long = y
+            For q As Long = y + 1 To x
+                If ComboBox2.Items(CInt(q)) < ComboBox2.Items(CInt(minIndex)) Then
+                    minIndex = q
+                End If
+            Next
+            ' A swap happens only when a smaller item lies later in the list, so items already in
+            ' place are not rewritten.
+            If minIndex > y Then
+                SwapPinItems(minIndex, y)
+            End If
+        Next
+    End Sub
+
+    Private Sub SwapPinItems(ByVal a As Long, ByVal b As Long)
+        Dim t As String = ComboBox2.Items(CInt(a))
+        ComboBox2.Items(CInt(a)) = ComboBox2.Items(CInt(b))
+        ComboBox2.Items(CInt(b)) = t
+    End Sub
+
+    ''' <summary>
+    ''' The box and Button13 are always shown or hidden together, and the menu label names the
+    ''' action the next click will do.
+    ''' </summary>
+    Private Sub TogglePinSearch(ByVal sender As Object, ByVal e As System.EventArgs)
+        If TextBox1.Visible Then
+            TextBox1.Visible = False
+            Button13.Visible = False
+            MenuItem10.Text = "เปิดการค้นหาหมุด"
+        Else
+            TextBox1.Visible = True
+            Button13.Visible = True
+            MenuItem10.Text = "ปิดการค้นหาหมุด"
+        End If
+    End Sub
+End Class

@@ -1,0 +1,274 @@
+Partial Class Ӗ
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Every marker offset and size below is multiplied by this. At 0 each box collapses to a
+    ''' single point, and the strict comparisons then never register a hit.
+    ''' </summary>
+    Public ډ As Double
+
+    ''' <summary>
+    ''' Tests one tap position (x, y) against every plotted marker and stops at the first hit. It
+    ''' checks the slot groups 1 to IntSlotL first, then groups 59 down to 51, then group 50, so
+    ''' where markers overlap the earlier group wins. On a miss the ByRef outputs are left as the
+    ''' caller passed them and False is returned. The flag argument is not read.
+    ''' </summary>
+    Public Function HitTestCell(ByVal x As Integer, ByVal y As Integer, ByRef itemIndex As Integer, ByRef groupIndex As Integer, ByRef label As String, ByVal flag As Boolean) As Boolean
+        Dim found As Boolean = False
+        Dim i As Integer
+        Dim k As Integer
+        Dim boxLeft As Double
+        Dim boxTop As Double
+        Dim boxRight As Double
+        Dim boxBottom As Double
+
+        ' Slot groups index their items from 0, unlike groups 50 to 59, which start at 1.
+        If RoundingModule.IntSlotL > 0 Then
+            For i = 1 To RoundingModule.IntSlotL
+                ' IndexVector(i) is the item count of slot i, so a count of 0 skips that slot.
+                For k = 0 To RoundingModule.IndexVector(i) - 1
+                    ' The drawing position is the point's MatrixJ/MatrixK value scaled across the
+                    ' control size by ދ/ࡉ, plus a per-point nudge lq/lr scaled by ډ. The same
+                    ' formula is repeated for every group, so a change here must be copied to all
+                    ' of them.
+                    boxLeft = SurveyCalculator.ދ * (Ӻ.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(k, i) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(k, i)
+                    ' The vertical term is taken from Ӻ.Height, so a larger MatrixK value gives a
+                    ' smaller top, higher up the control.
+                    boxTop = SurveyCalculator.ދ * (Ӻ.Height - Ӻ.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(k, i) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(k, i)
+                    ' Shifting back by 6 and spanning 20 gives a tap area wider than the marker.
+                    ' For example, with ډ = 1 and a point at (100, 50), the box runs from (94, 44)
+                    ' to (114, 64).
+                    boxLeft -= ډ * 6
+                    boxTop -= ډ * 6
+                    boxRight = boxLeft + ډ * 20
+                    boxBottom = boxTop + ډ * 20
+                    ' VB And binds tighter than Or, so each axis test reads "inside left-to-right,
+                    ' or inside right-to-left". The second form only matters when ډ is negative
+                    ' and the box is reversed. The comparisons are strict, so a tap exactly on an
+                    ' edge misses. On a hit the marker is redrawn before the outputs are set. CInt
+                    ' rounds half to even and throws OverflowException if a coordinate lies
+                    ' outside the Int32 range. The second draw subtracts the lq/lr nudge again, so
+                    ' it sits at the un-nudged position plus ډ.
+                    If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
+                        ۈ(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                        ۉ(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(k, i)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(k, i)), CInt(ډ * 9), CInt(ډ * 9))
+                        found = True
+                        itemIndex = k
+                        groupIndex = i
+                        label = RoundingModule.LabelGridB(k, i)
+                        ' The first match returns at once, so later groups are never tested and
+                        ' never redrawn.
+                        Return found
+                    End If
+                Next
+            Next
+        End If
+
+        ' Groups 51 to 59 test items 1 through count − 1 only. A count of 0 or 1 tests nothing,
+        ' and item 0 is never tested.
+        If SurveyCalculator.ࣁ > 1 Then
+            For i = 1 To SurveyCalculator.ࣁ - 1
+                boxLeft = SurveyCalculator.ދ * (Ӻ.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 59) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 59)
+                boxTop = SurveyCalculator.ދ * (Ӻ.Height - Ӻ.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 59) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 59)
+                boxLeft -= ډ * 6
+                boxTop -= ډ * 6
+                boxRight = boxLeft + ډ * 20
+                boxBottom = boxTop + ډ * 20
+                If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
+                    ۈ(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    ۉ(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 59)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 59)), CInt(ډ * 9), CInt(ډ * 9))
+                    found = True
+                    itemIndex = i
+                    groupIndex = 59
+                    label = RoundingModule.LabelGridB(i, 59)
+                    Return found
+                End If
+            Next
+        End If
+
+        If SurveyCalculator.ࣃ > 1 Then
+            For i = 1 To SurveyCalculator.ࣃ - 1
+                boxLeft = SurveyCalculator.ދ * (Ӻ.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 58) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 58)
+                boxTop = SurveyCalculator.ދ * (Ӻ.Height - Ӻ.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 58) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 58)
+                boxLeft -= ډ * 6
+                boxTop -= ډ * 6
+                boxRight = boxLeft + ډ * 20
+                boxBottom = boxTop + ډ * 20
+                If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
+                    ۈ(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    ۉ(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 58)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 58)), CInt(ډ * 9), CInt(ډ * 9))
+                    found = True
+                    itemIndex = i
+                    groupIndex = 58
+                    label = RoundingModule.LabelGridB(i, 58)
+                    Return found
+                End If
+            Next
+        End If
+
+        If SurveyCalculator.jf > 1 Then
+            For i = 1 To SurveyCalculator.jf - 1
+                boxLeft = SurveyCalculator.ދ * (Ӻ.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 57) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 57)
+                boxTop = SurveyCalculator.ދ * (Ӻ.Height - Ӻ.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 57) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 57)
+                boxLeft -= ډ * 6
+                boxTop -= ډ * 6
+                boxRight = boxLeft + ډ * 20
+                boxBottom = boxTop + ډ * 20
+                If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
+                    ۈ(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    ۉ(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 57)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 57)), CInt(ډ * 9), CInt(ډ * 9))
+                    found = True
+                    itemIndex = i
+                    groupIndex = 57
+                    label = RoundingModule.LabelGridB(i, 57)
+                    Return found
+                End If
+            Next
+        End If
+
+        If SurveyCalculator.jj > 1 Then
+            For i = 1 To SurveyCalculator.jj - 1
+                boxLeft = SurveyCalculator.ދ * (Ӻ.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 56) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 56)
+                boxTop = SurveyCalculator.ދ * (Ӻ.Height - Ӻ.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 56) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 56)
+                boxLeft -= ډ * 6
+                boxTop -= ډ * 6
+                boxRight = boxLeft + ډ * 20
+                boxBottom = boxTop + ډ * 20
+                If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
+                    ۈ(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    ۉ(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 56)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 56)), CInt(ډ * 9), CInt(ډ * 9))
+                    found = True
+                    itemIndex = i
+                    groupIndex = 56
+                    label = RoundingModule.LabelGridB(i, 56)
+                    Return found
+                End If
+            Next
+        End If
+
+        If SurveyCalculator.jz > 1 Then
+            For i = 1 To SurveyCalculator.jz - 1
+                boxLeft = SurveyCalculator.ދ * (Ӻ.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 55) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 55)
+                boxTop = SurveyCalculator.ދ * (Ӻ.Height - Ӻ.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 55) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 55)
+                boxLeft -= ډ * 6
+                boxTop -= ډ * 6
+                boxRight = boxLeft + ډ * 20
+                boxBottom = boxTop + ډ * 20
+                If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
+                    ۈ(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    ۉ(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 55)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 55)), CInt(ډ * 9), CInt(ډ * 9))
+                    found = True
+                    itemIndex = i
+                    groupIndex = 55
+                    label = RoundingModule.LabelGridB(i, 55)
+                    Return found
+                End If
+            Next
+        End If
+
+        If SurveyCalculator.ई > 1 Then
+            For i = 1 To SurveyCalculator.ई - 1
+                boxLeft = SurveyCalculator.ދ * (Ӻ.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 54) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 54)
+                boxTop = SurveyCalculator.ދ * (Ӻ.Height - Ӻ.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 54) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 54)
+                boxLeft -= ډ * 6
+                boxTop -= ډ * 6
+                boxRight = boxLeft + ډ * 20
+                boxBottom = boxTop + ډ * 20
+                If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
+                    ۈ(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    ۉ(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 54)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 54)), CInt(ډ * 9), CInt(ډ * 9))
+                    found = True
+                    itemIndex = i
+                    groupIndex = 54
+                    label = RoundingModule.LabelGridB(i, 54)
+                    Return found
+                End If
+            Next
+        End If
+
+        If SurveyCalculator.च > 1 Then
+            For i = 1 To SurveyCalculator.च - 1
+                boxLeft = SurveyCalculator.ދ * (Ӻ.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 53) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 53)
+                boxTop = SurveyCalculator.ދ * (Ӻ.Height - Ӻ.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 53) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 53)
+                boxLeft -= ډ * 6
+                boxTop -= ډ * 6
+                boxRight = boxLeft + ډ * 20
+                boxBottom = boxTop + ډ * 20
+                If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
+                    ۈ(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    ۉ(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 53)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 53)), CInt(ډ * 9), CInt(ډ * 9))
+                    found = True
+                    itemIndex = i
+                    groupIndex = 53
+                    label = RoundingModule.LabelGridB(i, 53)
+                    Return found
+                End If
+            Next
+        End If
+
+        If SurveyCalculator.झ > 1 Then
+            For i = 1 To SurveyCalculator.झ - 1
+                boxLeft = SurveyCalculator.ދ * (Ӻ.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 52) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 52)
+                boxTop = SurveyCalculator.ދ * (Ӻ.Height - Ӻ.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 52) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 52)
+                boxLeft -= ډ * 6
+                boxTop -= ډ * 6
+                boxRight = boxLeft + ډ * 20
+                boxBottom = boxTop + ډ * 20
+                If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
+                    ۈ(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    ۉ(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 52)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 52)), CInt(ډ * 9), CInt(ډ * 9))
+                    found = True
+                    itemIndex = i
+                    groupIndex = 52
+                    label = RoundingModule.LabelGridB(i, 52)
+                    Return found
+                End If
+            Next
+        End If
+
+        If SurveyCalculator.ढ > 1 Then
+            For i = 1 To SurveyCalculator.ढ - 1
+                boxLeft = SurveyCalculator.ދ * (Ӻ.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 51) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 51)
+                boxTop = SurveyCalculator.ދ * (Ӻ.Height - Ӻ.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 51) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 51)
+                boxLeft -= ډ * 6
+                boxTop -= ډ * 6
+                boxRight = boxLeft + ډ * 20
+                boxBottom = boxTop + ډ * 20
+                If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
+                    ۈ(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    ۉ(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 51)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 51)), CInt(ډ * 9), CInt(ډ * 9))
+                    found = True
+                    itemIndex = i
+                    groupIndex = 51
+                    label = RoundingModule.LabelGridB(i, 51)
+                    Return found
+                End If
+            Next
+        End If
+
+        ' Group 50 differs from the others: it tests items 1 through ऱ inclusive, so a count of 1
+        ' already tests one item.
+        If SurveyCalculator.ऱ > 0 Then
+            For i = 1 To SurveyCalculator.ऱ
+                boxLeft = SurveyCalculator.ދ * (Ӻ.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 50) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 50)
+                boxTop = SurveyCalculator.ދ * (Ӻ.Height - Ӻ.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 50) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 50)
+                boxLeft -= ډ * 6
+                boxTop -= ډ * 6
+                boxRight = boxLeft + ډ * 20
+                boxBottom = boxTop + ډ * 20
+                If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
+                    ۈ(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    ۉ(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 50)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 50)), CInt(ډ * 9), CInt(ډ * 9))
+                    found = True
+                    itemIndex = i
+                    groupIndex = 50
+                    label = RoundingModule.LabelGridB(i, 50)
+                    Return found
+                End If
+            Next
+        End If
+
+        ' This is reached only when no box matched, so the result is always False here.
+        Return found
+    End Function
+End Class
