@@ -10,8 +10,8 @@ Module RoundingModule
     ''' Arrays declared with empty parentheses are Nothing until ReDim gives them a size; UnitValue
     ''' starts at 1.
     ''' </summary>
-    Public LabelArray() As String, LabelText$, SeriesA#(), SeriesB() As Double, ScalarA#, ScalarB#, SeriesC#(), UnitValue# = 1, ScalarD#, ScalarE#, SeriesD#(), ScalarF#, SeriesE#(), ScalarG#, ScalarH#
-    Public ScalarC#, ScalarI#, SeriesG#(), ScalarJ#, SeriesH#(), SeriesI() As Double, SeriesJ() As Double, SeriesK() As Double, ScalarK#, ScalarL#, SeriesL#(), SeriesM() As Double, SeriesF() As Double
+    Public LabelArray() As String, LabelText$, SeriesA#(), SeriesB#(), ScalarA#, ScalarB#, SeriesC#() : Public UnitValue# = 1, ScalarD#, ScalarE#, SeriesD#(), ScalarF#, SeriesE#(), ScalarG#, ScalarH#
+    Public ScalarC#, ScalarI#, SeriesG#(), ScalarJ#, SeriesH#(), SeriesI#(), SeriesJ#(), SeriesK#(), ScalarK#, ScalarL#, SeriesL#(), SeriesM#(), SeriesF#()
     Public ScalarM#, ScalarN#, ScalarO#, ScalarP#, ScalarQ#, ScalarR#, ScalarS#, ScalarT#, LabelGridA$(60, 60)
     Public LabelRowsA(60) As String
     Public LabelRowsB(60) As String, IndexTable(60) As Integer, RecordCount As Integer

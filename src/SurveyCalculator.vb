@@ -41,6 +41,10 @@ Friend Module SurveyCalculator
     Public Column58Count As Integer
     Public Column59Count As Integer
 
+    Public Const IoctlHalGetDeviceId As Integer = &H1010054
+    Public Const ErrorNotSupported As Integer = 50
+    Public Const ErrorInsufficientBuffer As Integer = 122
+
     Public Function LookupEntry(ByVal key As String, ByRef index As Integer, ByRef valueK As Double, ByRef valueL As Double) As Boolean
         Dim position As Integer
         For position = 1 To RoundingModule.IntSlotG
