@@ -9,115 +9,81 @@ Partial Public Class Ӗ
     Inherits System.Windows.Forms.Form
 
 	Public fpoint As String
-    Public screenDpi As Integer
 
-Private Sub OnAskDistanceClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAskDistance.Click
-Beep()
-SurveyCalculator.mde = "askdistaz"
-If SurveyCalculator.modeText = Chr(197) Then
-TextBox1.ForeColor = Blue
-Else
-TextBox1.ForeColor = OrangeRed
-End If
-TextBox1.Text = "x 1"
-TextBox1.Visible = True
-DisableEditControls()
-SurveyCalculator.nmode = 1
-SurveyCalculator.dmode = 1
-Panel2.Visible = True
-txtaction.Text = "ถามระยะ ภาคของทิศ"
-txtsecondact.Text = "เลือกหมุดแรก"
-SurveyCalculator.rsearchX = -9999.999999
-SurveyCalculator.rsearchY = -9999.999999
-End Sub
-
-Private Sub OnMovePointClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-Beep()
-SurveyCalculator.mde = "move"
-DisableEditControls()
-txtaction.Text = "เลือกชื่อหมุดที่ต้องการย้าย "
-txtsecondact.Text = ""
-SurveyCalculator.txtchkmove = 1
-SurveyCalculator.checkmove = False
-SurveyCalculator.chkfoundpoint = False
-SurveyCalculator.dmode = 1
-Panel2.Visible = True
-End Sub
-
-Private Sub OnAskAngleMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-btnAskAngle.Visible = False
+Private Sub OnAskAngleMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles askangle.MouseDown
+askangle.Visible = False
 Panel4.Visible = True
 
 End Sub
 
-Private Sub OnAskAngleMouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnAskAngle.MouseUp
-btnAskAngle.Visible = True
+Private Sub OnAskAngleMouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles askangle.MouseUp
+askangle.Visible = True
 Panel4.Visible = False
 End Sub
 
-Private Sub OnMovePointMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-btnMovePoint.Visible = False
+Private Sub OnMovePointMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnlabel.MouseDown
+btnlabel.Visible = False
 Panel3.Visible = True
 End Sub
 
-Private Sub OnMovePointMouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-btnMovePoint.Visible = True
+Private Sub OnMovePointMouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnlabel.MouseUp
+btnlabel.Visible = True
 Panel3.Visible = False
 
 End Sub
 
-Private Sub OnAskDistanceMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnAskDistance.MouseDown
-btnAskDistance.Visible = False
+Private Sub OnAskDistanceMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles askdist.MouseDown
+askdist.Visible = False
 Panel1.Visible = True
 End Sub
 
-Private Sub OnAskDistanceMouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnAskDistance.MouseUp
-btnAskDistance.Visible = True
+Private Sub OnAskDistanceMouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles askdist.MouseUp
+askdist.Visible = True
 Panel1.Visible = False
 End Sub
 
-Private Sub OnButton6MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+Private Sub OnButton6MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Button6.MouseDown
 Button6.Visible = False
 Panel6.Visible = True
 
 End Sub
 
-Private Sub OnButton6MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+Private Sub OnButton6MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Button6.MouseUp
 Button6.Visible = True
 Panel6.Visible = False
 
 End Sub
 
-Private Sub OnResetClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+Private Sub ResetView()
 Beep()
-SurveyCalculator.checkmove = False
-SurveyCalculator.ntest = 1
-SurveyCalculator.chkfoundpoint = False
-SurveyCalculator.nmode = 0
-SurveyCalculator.ex1 = SurveyCalculator.ex1 + 1
+SurveyCalculator.cpic = False
+SurveyCalculator.ދ = 1
+SurveyCalculator.ZoomDone = False
+SurveyCalculator.ࡘ = 0
+SurveyCalculator.lastestsave = SurveyCalculator.lastestsave + 1
 
 
 Me.Refresh()
 
 End Sub
 
-Private Sub OnButton7MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+Private Sub OnButton7MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Button7.MouseDown
 Button7.Visible = False
 Panel7.Visible = True
 End Sub
 
-Private Sub OnButton7MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+Private Sub OnButton7MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Button7.MouseUp
 Button7.Visible = True
 Panel7.Visible = False
 End Sub
 
-Private Sub OnDeleteFileClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+Private Sub OnDeleteFileClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteMenuItem.Click
 Dim dlgOpen As New System.Windows.Forms.OpenFileDialog()
 Dim numl As DialogResult
 
 Dim filename As String
 filename = ""
-If SurveyCalculator.modeText <> "text" Then
+If SurveyCalculator.ptype <> "text" Then
     dlgOpen.Filter = "coord files (*.coord)|*.coord|All files (*.*)|*.*"
 Else
     dlgOpen.Filter = "text files (*.txt)|*.txt"
@@ -133,25 +99,25 @@ Dim confirm As DialogResult = MessageBox.Show("ลบไฟล์" & filename, "
 
 If confirm = DialogResult.Yes Then
 File.Delete(filename)
-txtaction.Text = "ลบไฟล์  "
-txtsecondact.Text = filename
+label1.Text = "ลบไฟล์  "
+label2.Text = filename
 End If
 End Select
 End Sub
 
-Private Sub OnToggleAskButtonsClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-If btnAskDistance.Visible Then
-btnAskDistance.Visible = False
-btnAskAngle.Visible = False
-btnMovePoint.Visible = False
+Private Sub OnToggleAskButtonsClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuToggleAskButtons.Click
+If askdist.Visible Then
+askdist.Visible = False
+askangle.Visible = False
+btnlabel.Visible = False
 mnuToggleAskButtons.Text = "เปิดปุ่มถามมุม ระยะ ภาคทิศ ย้ายชื่อหมุด"
 Panel3.Visible = False
 Panel1.Visible = False
 Panel4.Visible = False
 Else
-btnAskDistance.Visible = True
-btnAskAngle.Visible = True
-btnMovePoint.Visible = True
+askdist.Visible = True
+askangle.Visible = True
+btnlabel.Visible = True
 mnuToggleAskButtons.Text = "ปิดปุ่มถามมุม ระยะ ภาคทิศ ย้ายชื่อหมุด"
 Panel3.Visible = False
 Panel1.Visible = False
@@ -159,7 +125,7 @@ Panel4.Visible = False
 End If
 End Sub
 
-Private Sub OnSaveClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+Private Sub OnSaveClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportMenuItem.Click
 Dim fdia As New SaveFileDialog()
 Dim res As System.Windows.Forms.DialogResult
 fdia.Filter = "txt files (*.txt)|*.txt"
@@ -181,8 +147,8 @@ End Sub
 Public Sub SavePoints()
 Dim chki, chky As Integer
 Dim fo As StreamWriter
-ProgressBar2.Visible = True
-ProgressBar2.Value = 0
+LoadProgressBar.Visible = True
+LoadProgressBar.Value = 0
 fo = New StreamWriter(fpoint, False, Encoding.Default)
 
 If RoundingModule.IntSlotL > 0 Then
@@ -195,10 +161,10 @@ End If
 Next
 End If
 
-ProgressBar2.Value = 25
+LoadProgressBar.Value = 25
 chky = 59
-If SurveyCalculator.pointCount59 > 1 Then
-For chki = 1 To SurveyCalculator.pointCount59 - 1
+If SurveyCalculator.Column59Count > 1 Then
+For chki = 1 To SurveyCalculator.Column59Count - 1
 If RoundingModule.MatrixK(chki, chky) <> -9999.99999 Then
 fo.WriteLine(RoundingModule.LabelGridB(chki, chky) & "," & Format(RoundingModule.MatrixK(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MatrixJ(chki, chky), SurveyCalculator.DisplayText))
 End If
@@ -206,18 +172,18 @@ Next
 End If
 
 chky = 58
-If SurveyCalculator.pointCount58 > 1 Then
-For chki = 1 To SurveyCalculator.pointCount58 - 1
+If SurveyCalculator.Column58Count > 1 Then
+For chki = 1 To SurveyCalculator.Column58Count - 1
 If RoundingModule.MatrixK(chki, chky) <> -9999.99999 Then
 fo.WriteLine(RoundingModule.LabelGridB(chki, chky) & "," & Format(RoundingModule.MatrixK(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MatrixJ(chki, chky), SurveyCalculator.DisplayText))
 End If
 Next
 End If
 
-ProgressBar2.Value = 50
+LoadProgressBar.Value = 50
 chky = 57
-If SurveyCalculator.pointCount57 > 1 Then
-For chki = 1 To SurveyCalculator.pointCount57 - 1
+If SurveyCalculator.Column57Count > 1 Then
+For chki = 1 To SurveyCalculator.Column57Count - 1
 If RoundingModule.MatrixK(chki, chky) <> -9999.99999 Then
 fo.WriteLine(RoundingModule.LabelGridB(chki, chky) & "," & Format(RoundingModule.MatrixK(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MatrixJ(chki, chky), SurveyCalculator.DisplayText))
 End If
@@ -225,8 +191,8 @@ Next
 End If
 
 chky = 56
-If SurveyCalculator.pointCount56 > 1 Then
-For chki = 1 To SurveyCalculator.pointCount56 - 1
+If SurveyCalculator.Column56Count > 1 Then
+For chki = 1 To SurveyCalculator.Column56Count - 1
 If RoundingModule.MatrixK(chki, chky) <> -9999.99999 Then
 fo.WriteLine(RoundingModule.LabelGridB(chki, chky) & "," & Format(RoundingModule.MatrixK(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MatrixJ(chki, chky), SurveyCalculator.DisplayText))
 End If
@@ -234,9 +200,9 @@ Next
 End If
 
 chky = 55
-If SurveyCalculator.pointCount55 > 1 Then
+If SurveyCalculator.Column55Count > 1 Then
 chky = 55
-For chki = 1 To SurveyCalculator.pointCount55 - 1
+For chki = 1 To SurveyCalculator.Column55Count - 1
 If RoundingModule.MatrixK(chki, chky) <> -9999.99999 Then
 fo.WriteLine(RoundingModule.LabelGridB(chki, chky) & "," & Format(RoundingModule.MatrixK(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MatrixJ(chki, chky), SurveyCalculator.DisplayText))
 End If
@@ -244,8 +210,8 @@ Next
 End If
 
 chky = 54
-If SurveyCalculator.pointCount54 > 1 Then
-For chki = 1 To SurveyCalculator.pointCount54 - 1
+If SurveyCalculator.Column54Count > 1 Then
+For chki = 1 To SurveyCalculator.Column54Count - 1
 If RoundingModule.MatrixK(chki, chky) <> -9999.99999 Then
 fo.WriteLine(RoundingModule.LabelGridB(chki, chky) & "," & Format(RoundingModule.MatrixK(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MatrixJ(chki, chky), SurveyCalculator.DisplayText))
 End If
@@ -253,18 +219,18 @@ Next
 End If
 
 chky = 53
-If SurveyCalculator.pointCount53 > 1 Then
-For chki = 1 To SurveyCalculator.pointCount53 - 1
+If SurveyCalculator.Column53Count > 1 Then
+For chki = 1 To SurveyCalculator.Column53Count - 1
 If RoundingModule.MatrixK(chki, chky) <> -9999.99999 Then
 fo.WriteLine(RoundingModule.LabelGridB(chki, chky) & "," & Format(RoundingModule.MatrixK(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MatrixJ(chki, chky), SurveyCalculator.DisplayText))
 End If
 Next
 End If
 
-ProgressBar2.Value = 75
+LoadProgressBar.Value = 75
 chky = 52
-If SurveyCalculator.pointCount52 > 1 Then
-For chki = 1 To SurveyCalculator.pointCount52 - 1
+If SurveyCalculator.Column52Count > 1 Then
+For chki = 1 To SurveyCalculator.Column52Count - 1
 If RoundingModule.MatrixK(chki, chky) <> -9999.99999 Then
 fo.WriteLine(RoundingModule.LabelGridB(chki, chky) & "," & Format(RoundingModule.MatrixK(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MatrixJ(chki, chky), SurveyCalculator.DisplayText))
 End If
@@ -272,8 +238,8 @@ Next
 End If
 
 chky = 51
-If SurveyCalculator.pointCount51 > 1 Then
-For chki = 1 To SurveyCalculator.pointCount51 - 1
+If SurveyCalculator.Column51Count > 1 Then
+For chki = 1 To SurveyCalculator.Column51Count - 1
 If RoundingModule.MatrixK(chki, chky) <> -9999.99999 Then
 fo.WriteLine(RoundingModule.LabelGridB(chki, chky) & "," & Format(RoundingModule.MatrixK(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MatrixJ(chki, chky), SurveyCalculator.DisplayText))
 End If
@@ -281,115 +247,115 @@ Next
 End If
 
 chky = 50
-If SurveyCalculator.pointCount50 > 0 Then
-For chki = 1 To SurveyCalculator.pointCount50
+If SurveyCalculator.Column50Count > 0 Then
+For chki = 1 To SurveyCalculator.Column50Count
 If RoundingModule.MatrixK(chki, chky) <> -9999.99999 Then
 fo.WriteLine(RoundingModule.LabelGridB(chki, chky) & "," & Format(RoundingModule.MatrixK(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MatrixJ(chki, chky), SurveyCalculator.DisplayText))
 End If
 Next
 End If
 
-ProgressBar2.Value = 100
-ProgressBar2.Visible = False
-txtaction.Text = "บันทึกไฟล์ "
-txtsecondact.Text = fpoint
+LoadProgressBar.Value = 100
+LoadProgressBar.Visible = False
+label1.Text = "บันทึกไฟล์ "
+label2.Text = fpoint
 fo.Close()
 End Sub
 
-Private Sub OnScaleOneLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+Private Sub OnScaleOneLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles scaleOneButton.Leave
 
-If TextBox6.Text <> "" Then
-If SurveyCalculator.modeText = "ซม." Then
-TextBox6.Text = Format(TextBox6.Text * 40, "0.000")
+If scaleOneButton.Text <> "" Then
+If SurveyCalculator.ptype = "ซม." Then
+scaleOneButton.Text = Format(scaleOneButton.Text * 40, "0.000")
 Else
-TextBox6.Text = Format(TextBox6.Text / 40, "0.0000")
+scaleOneButton.Text = Format(scaleOneButton.Text / 40, "0.0000")
 End If
 Else
-TextBox6.Focus()
-End If
-
-End Sub
-
-Private Sub OnScaleTwoLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
-
-If txtbtwo.Text <> "" Then
-If SurveyCalculator.modeText <> "ซม." Then
-txtbtwo.Text = Format(txtbtwo.Text / 40, "0.0000")
-Else
-txtbtwo.Text = Format(txtbtwo.Text * 40, "0.000")
-End If
-Else
-txtbtwo.Focus()
+scaleOneButton.Focus()
 End If
 
 End Sub
 
+Private Sub OnScaleTwoLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles scaleTwoButton.Leave
 
-Private Sub OnScaleThreeLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
-
-If TextBox10.Text <> "" Then
-If SurveyCalculator.modeText = "ซม." Then
-TextBox10.Text = Format(TextBox10.Text * 40, "0.000")
+If scaleTwoButton.Text <> "" Then
+If SurveyCalculator.ptype <> "ซม." Then
+scaleTwoButton.Text = Format(scaleTwoButton.Text / 40, "0.0000")
 Else
-TextBox10.Text = Format(TextBox10.Text / 40, "0.0000")
+scaleTwoButton.Text = Format(scaleTwoButton.Text * 40, "0.000")
 End If
 Else
-TextBox10.Focus()
-End If
-
-End Sub
-
-Private Sub OnScaleFourLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
-
-If TextBox13.Text <> "" Then
-If SurveyCalculator.modeText = "ซม." Then
-TextBox13.Text = Format(TextBox13.Text * 40, "0.000")
-Else
-TextBox13.Text = Format(TextBox13.Text / 40, "0.0000")
-End If
-Else
-TextBox13.Focus()
+scaleTwoButton.Focus()
 End If
 
 End Sub
 
 
-Private Sub OnScale500Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+Private Sub OnScaleThreeLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles scaleThreeButton.Leave
+
+If scaleThreeButton.Text <> "" Then
+If SurveyCalculator.ptype = "ซม." Then
+scaleThreeButton.Text = Format(scaleThreeButton.Text * 40, "0.000")
+Else
+scaleThreeButton.Text = Format(scaleThreeButton.Text / 40, "0.0000")
+End If
+Else
+scaleThreeButton.Focus()
+End If
+
+End Sub
+
+Private Sub OnScaleFourLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles scaleFourButton.Leave
+
+If scaleFourButton.Text <> "" Then
+If SurveyCalculator.ptype = "ซม." Then
+scaleFourButton.Text = Format(scaleFourButton.Text * 40, "0.000")
+Else
+scaleFourButton.Text = Format(scaleFourButton.Text / 40, "0.0000")
+End If
+Else
+scaleFourButton.Focus()
+End If
+
+End Sub
+
+
+Private Sub OnScale500Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles scale500Menu.Click
 Dim LoadMap As Double
-If SurveyCalculator.modeText = "ซม." Then
-LoadMap = 0.03937007874015748 * screenDpi * 2
+If SurveyCalculator.ptype = "ซม." Then
+LoadMap = 0.03937007874015748 * ClickTolerance * 2
 Else
-LoadMap = 0.03937007874015748 * screenDpi * 40 * 2
+LoadMap = 0.03937007874015748 * ClickTolerance * 40 * 2
 End If
 SaveImage(LoadMap, "1:500")
 End Sub
 
-Private Sub OnScale1000Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+Private Sub OnScale1000Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles scale1000Menu.Click
 Dim LoadMap As Double
-If SurveyCalculator.modeText = "ซม." Then
-LoadMap = 0.03937007874015748 * screenDpi
+If SurveyCalculator.ptype = "ซม." Then
+LoadMap = 0.03937007874015748 * ClickTolerance
 Else
-LoadMap = 0.03937007874015748 * screenDpi * 40
+LoadMap = 0.03937007874015748 * ClickTolerance * 40
 End If
 SaveImage(LoadMap, "1:1000")
 End Sub
 
-Private Sub OnScale2000Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+Private Sub OnScale2000Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles scale2000Menu.Click
 Dim LoadMap As Double
-If SurveyCalculator.modeText = "ซม." Then
-LoadMap = 0.03937007874015748 * screenDpi / 2
+If SurveyCalculator.ptype = "ซม." Then
+LoadMap = 0.03937007874015748 * ClickTolerance / 2
 Else
-LoadMap = 0.03937007874015748 * screenDpi * 40 / 2
+LoadMap = 0.03937007874015748 * ClickTolerance * 40 / 2
 End If
 SaveImage(LoadMap, "1:2000")
 End Sub
 
-Private Sub OnScale4000Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+Private Sub OnScale4000Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles scale4000Menu.Click
 Dim LoadMap As Double
-If SurveyCalculator.modeText = "ซม." Then
-LoadMap = 0.00984251968503937 * screenDpi
+If SurveyCalculator.ptype = "ซม." Then
+LoadMap = 0.00984251968503937 * ClickTolerance
 Else
-LoadMap = 0.03937007874015748 * screenDpi / 4 * 40
+LoadMap = 0.03937007874015748 * ClickTolerance / 4 * 40
 End If
 SaveImage(LoadMap, "1:4000")
 End Sub

@@ -1,4 +1,4 @@
-Partial Public Class AppForm
+Partial Public Class Ӗ
     Inherits System.Windows.Forms.Form
 
 #Region " Windows Form Designer generated code "
@@ -19,12 +19,6 @@ Partial Public Class AppForm
     Friend WithEvents menuItem8 As System.Windows.Forms.MenuItem
     Friend WithEvents menuItem9 As System.Windows.Forms.MenuItem
     Friend WithEvents menuItem10 As System.Windows.Forms.MenuItem
-    ''' <summary>
-    ''' The dialogs are fields like the menus, so the same instance, with whatever state it holds,
-    ''' is reused each time the form shows it.
-    ''' </summary>
-    Friend WithEvents openFileDialog1 As System.Windows.Forms.OpenFileDialog
-    Friend WithEvents saveFileDialog1 As System.Windows.Forms.SaveFileDialog
     Friend WithEvents label1 As System.Windows.Forms.Label
     Friend WithEvents menuItem12 As System.Windows.Forms.MenuItem
     Friend WithEvents menuItem13 As System.Windows.Forms.MenuItem
@@ -36,7 +30,6 @@ Partial Public Class AppForm
     Friend WithEvents label2 As System.Windows.Forms.Label
     Friend WithEvents button1 As System.Windows.Forms.Button
     Friend WithEvents escButton As System.Windows.Forms.Button
-    Friend WithEvents pictureBox1 As System.Windows.Forms.PictureBox
     Friend WithEvents menuItem17 As System.Windows.Forms.MenuItem
     Friend WithEvents menuItem18 As System.Windows.Forms.MenuItem
     Friend WithEvents menuItem19 As System.Windows.Forms.MenuItem

@@ -1,11 +1,11 @@
 Option Explicit On
 
-Partial Public Class Form1
+Partial Public Class Ӗ
     Inherits Form
 
     ''' <summary>
-    ''' Runs on pen-up. It moves the active step on, based on Freestyle (the main mode) and
-    ''' Freestyle2 (an overlay such as zoom). Most modes act only on even step values and move them
+    ''' Runs on pen-up. It moves the active step on, based on CurrentCommand (the main mode) and
+    ''' ToolMode (an overlay such as zoom). Most modes act only on even step values and move them
     ''' to the next odd one; steps not listed are left unchanged.
     ''' </summary>
     Private Sub Form1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
@@ -13,18 +13,18 @@ Partial Public Class Form1
         ' The generic hover-style hit tests are skipped while moving, renaming or setting xy, and
         ' while the move2p overlay is active. This keeps those modes from having their own picks
         ' cleared by the repaints below.
-        If SurveyCalculator.Freestyle <> "move" And SurveyCalculator.Freestyle <> "rename" And SurveyCalculator.Freestyle <> "xy" And SurveyCalculator.Freestyle2 <> "move2p" Then
+        If SurveyCalculator.CurrentCommand <> "move" And SurveyCalculator.CurrentCommand <> "rename" And SurveyCalculator.CurrentCommand <> "xy" And SurveyCalculator.ToolMode <> "move2p" Then
 
-            If SurveyCalculator.Freestyle = "" Or SurveyCalculator.Freestyle = "ask" Or SurveyCalculator.Freestyle = "askdistaz" Or SurveyCalculator.Freestyle = "rename" Then
-                If SelectTraversePoint(e.X, e.Y, SurveyCalculator.TraverseHitIndex, SurveyCalculator.TraverseHitFlag, True) Then
+            If SurveyCalculator.CurrentCommand = "" Or SurveyCalculator.CurrentCommand = "ask" Or SurveyCalculator.CurrentCommand = "askdistaz" Or SurveyCalculator.CurrentCommand = "rename" Then
+                If HitTestBenchmark(e.X, e.Y, SurveyCalculator.BenchmarkIndex, SurveyCalculator.BenchmarkName, True) Then
                     SurveyCalculator.SelectionGraphics.Dispose()
                     ' In ask and askdistaz modes no repaint happens here, because their own blocks
                     ' below repaint after updating the labels. In total, seperate and remain modes
                     ' a repaint happens only on a miss (PointHit False), because the area blocks
                     ' repaint on a hit.
-                    If SurveyCalculator.Freestyle <> "total" And SurveyCalculator.Freestyle <> "seperate" And SurveyCalculator.Freestyle <> "remain" And SurveyCalculator.Freestyle <> "ask" And SurveyCalculator.Freestyle <> "askdistaz" Then
+                    If SurveyCalculator.CurrentCommand <> "total" And SurveyCalculator.CurrentCommand <> "seperate" And SurveyCalculator.CurrentCommand <> "remain" And SurveyCalculator.CurrentCommand <> "ask" And SurveyCalculator.CurrentCommand <> "askdistaz" Then
                         Me.Refresh()
-                    ElseIf SurveyCalculator.Freestyle <> "ask" And SurveyCalculator.Freestyle <> "askdistaz" Then
+                    ElseIf SurveyCalculator.CurrentCommand <> "ask" And SurveyCalculator.CurrentCommand <> "askdistaz" Then
                         If Not SurveyCalculator.PointHit Then
                             Me.Refresh()
                         End If
@@ -35,12 +35,12 @@ Partial Public Class Form1
             ' The boundary hit test runs in most modes, including the area modes. Parcel-editing
             ' modes are excluded so that a tap on a corner does not repaint over the parcel
             ' selection.
-            If SurveyCalculator.Freestyle <> "xy" And SurveyCalculator.Freestyle <> "renameplang" And SurveyCalculator.Freestyle <> "delplang" And SurveyCalculator.Freestyle <> "changenoplang" Then
-                If SelectBoundaryPoint(e.X, e.Y, SurveyCalculator.BoundaryHitRow, SurveyCalculator.BoundaryHitColumn, SurveyCalculator.BoundaryHitFlag, True) Then
+            If SurveyCalculator.CurrentCommand <> "xy" And SurveyCalculator.CurrentCommand <> "renameplang" And SurveyCalculator.CurrentCommand <> "delplang" And SurveyCalculator.CurrentCommand <> "changenoplang" Then
+                If HitTestCell(e.X, e.Y, SurveyCalculator.PointGroup, SurveyCalculator.PointIndex, SurveyCalculator.PointName, True) Then
                     SurveyCalculator.SelectionGraphics.Dispose()
-                    If SurveyCalculator.Freestyle <> "total" And SurveyCalculator.Freestyle <> "seperate" And SurveyCalculator.Freestyle <> "remain" And SurveyCalculator.Freestyle <> "ask" And SurveyCalculator.Freestyle <> "askdistaz" Then
+                    If SurveyCalculator.CurrentCommand <> "total" And SurveyCalculator.CurrentCommand <> "seperate" And SurveyCalculator.CurrentCommand <> "remain" And SurveyCalculator.CurrentCommand <> "ask" And SurveyCalculator.CurrentCommand <> "askdistaz" Then
                         Me.Refresh()
-                    ElseIf SurveyCalculator.Freestyle <> "ask" And SurveyCalculator.Freestyle <> "askdistaz" Then
+                    ElseIf SurveyCalculator.CurrentCommand <> "ask" And SurveyCalculator.CurrentCommand <> "askdistaz" Then
                         If Not SurveyCalculator.PointHit Then
                             Me.Refresh()
                         End If
@@ -48,12 +48,12 @@ Partial Public Class Form1
                 End If
             End If
 
-            If SurveyCalculator.Freestyle = "" Or SurveyCalculator.Freestyle = "ask" Or SurveyCalculator.Freestyle = "askdistaz" Or SurveyCalculator.Freestyle = "rename" Then
-                If SelectOffsetPoint(e.X, e.Y, SurveyCalculator.OffsetHitRow, SurveyCalculator.OffsetHitColumn, SurveyCalculator.OffsetHitFlag, True) Then
+            If SurveyCalculator.CurrentCommand = "" Or SurveyCalculator.CurrentCommand = "ask" Or SurveyCalculator.CurrentCommand = "askdistaz" Or SurveyCalculator.CurrentCommand = "rename" Then
+                If HitTestStation(e.X, e.Y, SurveyCalculator.StationGroup, SurveyCalculator.StationIndex, SurveyCalculator.StationName, True) Then
                     SurveyCalculator.SelectionGraphics.Dispose()
-                    If SurveyCalculator.Freestyle <> "total" And SurveyCalculator.Freestyle <> "seperate" And SurveyCalculator.Freestyle <> "remain" And SurveyCalculator.Freestyle <> "ask" And SurveyCalculator.Freestyle <> "askdistaz" Then
+                    If SurveyCalculator.CurrentCommand <> "total" And SurveyCalculator.CurrentCommand <> "seperate" And SurveyCalculator.CurrentCommand <> "remain" And SurveyCalculator.CurrentCommand <> "ask" And SurveyCalculator.CurrentCommand <> "askdistaz" Then
                         Me.Refresh()
-                    ElseIf SurveyCalculator.Freestyle <> "ask" And SurveyCalculator.Freestyle <> "askdistaz" Then
+                    ElseIf SurveyCalculator.CurrentCommand <> "ask" And SurveyCalculator.CurrentCommand <> "askdistaz" Then
                         If Not SurveyCalculator.PointHit Then
                             Me.Refresh()
                         End If
@@ -63,8 +63,8 @@ Partial Public Class Form1
 
             ' Parcel selection runs only when idle or in a parcel-editing mode, so a tap inside a
             ' parcel does not interfere with point-picking modes.
-            If SurveyCalculator.Freestyle = "" Or SurveyCalculator.Freestyle = "delplang" Or SurveyCalculator.Freestyle = "changenoplang" Or SurveyCalculator.Freestyle = "renameplang" Then
-                If SelectParcel(e.X, e.Y, SurveyCalculator.SelectedParcelIndex, SurveyCalculator.SelectedParcelKind, True) Then
+            If SurveyCalculator.CurrentCommand = "" Or SurveyCalculator.CurrentCommand = "delplang" Or SurveyCalculator.CurrentCommand = "changenoplang" Or SurveyCalculator.CurrentCommand = "renameplang" Then
+                If HitTestParcel(e.X, e.Y, SurveyCalculator.ParcelIndex, SurveyCalculator.ParcelKind, True) Then
                     SurveyCalculator.SelectionGraphics.Dispose()
                     Me.Refresh()
                 End If
@@ -72,53 +72,53 @@ Partial Public Class Form1
 
         End If
 
-        If SurveyCalculator.Freestyle = "askdistaz" Then
-            Select Case SurveyCalculator.AskDistAzStep
+        If SurveyCalculator.CurrentCommand = "askdistaz" Then
+            Select Case SurveyCalculator.AskStep
                 Case 3
                     Me.Refresh()
-                    ' Select Case reads AskDistAzStep once. Setting it to 2 here does not run Case
+                    ' Select Case reads AskStep once. Setting it to 2 here does not run Case
                     ' 2 in the same event; Case 2 runs on the next pen-up.
-                    SurveyCalculator.AskDistAzStep = 2
-                    lblPrompt.Text = "หมุด " & SurveyCalculator.AskDistAzFrom & "  ->  " & SurveyCalculator.AskDistAzTo
+                    SurveyCalculator.AskStep = 2
+                    label1.Text = "หมุด " & SurveyCalculator.AskFromName & "  ->  " & SurveyCalculator.AskToName
                     ' Distances are shown by scale. At "x 1" the raw value uses DisplayText. For
                     ' the decoded unit it is divided by 40 and shown to four decimals, and
                     ' otherwise it is multiplied by 40 and shown to three. For example, 100
                     ' becomes "2.5000" or "4000.000".
                     If lblScale.Text = "x 1" Then
-                        lblStatus.Text = "ระยะ " & Format(SurveyCalculator.AskDistAzDistance, SurveyCalculator.DisplayText) & "    ภาคทิศ " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AskDistAzAzimuth * 180 / 3.14159265358979)
+                        label2.Text = "ระยะ " & Format(SurveyCalculator.AskDistance, SurveyCalculator.DisplayText) & "    ภาคทิศ " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AskDistAzAzimuth * 180 / 3.14159265358979)
                     ElseIf SurveyCalculator.ScaleUnit = xb9d8bb5e6df032aa.StringDecoder.Decode("appa", 1527648131) Then
-                        lblStatus.Text = "ระยะ " & Format(SurveyCalculator.AskDistAzDistance / 40, "0.0000") & "    ภาคทิศ " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AskDistAzAzimuth * 180 / 3.14159265358979)
+                        label2.Text = "ระยะ " & Format(SurveyCalculator.AskDistance / 40, "0.0000") & "    ภาคทิศ " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AskDistAzAzimuth * 180 / 3.14159265358979)
                     Else
-                        lblStatus.Text = "ระยะ " & Format(SurveyCalculator.AskDistAzDistance * 40, "0.000") & "    ภาคทิศ " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AskDistAzAzimuth * 180 / 3.14159265358979)
+                        label2.Text = "ระยะ " & Format(SurveyCalculator.AskDistance * 40, "0.000") & "    ภาคทิศ " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AskDistAzAzimuth * 180 / 3.14159265358979)
                     End If
                     ' The last target becomes the next origin, so each new pick measures the leg
                     ' from the previous point. That lets the user walk a chain of distances and
                     ' azimuths.
-                    SurveyCalculator.AskDistAzFrom = SurveyCalculator.AskDistAzTo
-                    lblHint.Visible = True
-                    lblHint.Text = " เลือกหมุดที่สองต่อไป"
+                    SurveyCalculator.AskFromName = SurveyCalculator.AskToName
+                    HintLabel.Visible = True
+                    HintLabel.Text = " เลือกหมุดที่สองต่อไป"
                 Case 2
                     Me.Refresh()
-                    lblPrompt.Text = "เลือกหมุดสอง"
-                    lblStatus.Text = " "
-                    lblHint.Visible = False
+                    label1.Text = "เลือกหมุดสอง"
+                    label2.Text = " "
+                    HintLabel.Visible = False
             End Select
         End If
 
-        If SurveyCalculator.Freestyle = "delplang" Then
+        If SurveyCalculator.CurrentCommand = "delplang" Then
             Select Case SurveyCalculator.DeleteParcelStep
                 Case 2
                     Dim buttons As MessageBoxButtons = MessageBoxButtons.YesNo
                     Dim answer As DialogResult
-                    Select Case SurveyCalculator.SelectedParcelKind
+                    Select Case SurveyCalculator.ParcelKind
                         Case 1
                             answer = MessageBox.Show("ลบแปลงรวม", "ยืนยันการลบรูปแปลงรวม", buttons, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button2)
                         Case 2
-                            answer = MessageBox.Show("ลบแปลงแยกที่ " & CStr(SurveyCalculator.SeparateParcelNumbers(SurveyCalculator.SelectedParcelIndex)), "ยืนยันการลบรูปแปลงแยก", buttons, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button2)
+                            answer = MessageBox.Show("ลบแปลงแยกที่ " & CStr(SurveyCalculator.ࢄ(SurveyCalculator.ParcelIndex)), "ยืนยันการลบรูปแปลงแยก", buttons, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button2)
                         Case 3
                             answer = MessageBox.Show("ลบแปลงคง", "ยืนยันการลบรูปแปลงคง", buttons, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button2)
                     End Select
-                    ' MessageBoxDefaultButton.Button2 makes No the default. If SelectedParcelKind
+                    ' MessageBoxDefaultButton.Button2 makes No the default. If ParcelKind
                     ' is not 1, 2 or 3, no dialog is shown and answer keeps its default value,
                     ' which is not No. The next Select then matches nothing, so only the step
                     ' reset and the repaint happen.
@@ -129,13 +129,13 @@ Partial Public Class Form1
                     End If
                     ' Deletion only clears the parcel's Active flag. The parcel's points and
                     ' numbers stay in their arrays, and its slot index is not reused.
-                    Select Case SurveyCalculator.SelectedParcelKind
+                    Select Case SurveyCalculator.ParcelKind
                         Case 3
-                            SurveyCalculator.RemainParcelActive(SurveyCalculator.SelectedParcelIndex) = 0
+                            SurveyCalculator.ࢠ(SurveyCalculator.ParcelIndex) = 0
                         Case 2
-                            SurveyCalculator.SeparateParcelActive(SurveyCalculator.SelectedParcelIndex) = 0
+                            SurveyCalculator.it(SurveyCalculator.ParcelIndex) = 0
                         Case 1
-                            SurveyCalculator.TotalParcelActive(SurveyCalculator.SelectedParcelIndex) = 0
+                            SurveyCalculator.iu(SurveyCalculator.ParcelIndex) = 0
                     End Select
                     SurveyCalculator.DeleteParcelStep = 1
                     Me.Refresh()
@@ -145,43 +145,43 @@ Partial Public Class Form1
         ' This builds a total parcel. Step 2 takes the first corner, step 3 adds each further
         ' corner in the counterclockwise order the prompt asks for, and step 4 closes the shape on
         ' the first corner.
-        If SurveyCalculator.Freestyle = "total" Then
-            If SelectBoundaryPoint(e.X, e.Y, SurveyCalculator.BoundaryHitRow, SurveyCalculator.BoundaryHitColumn, SurveyCalculator.BoundaryHitFlag, True) Then
-                ' PointPicked is set on any boundary hit, even one that PointHit does not accept
+        If SurveyCalculator.CurrentCommand = "total" Then
+            If HitTestCell(e.X, e.Y, SurveyCalculator.PointGroup, SurveyCalculator.PointIndex, SurveyCalculator.PointName, True) Then
+                ' ShowMarkers is set on any boundary hit, even one that PointHit does not accept
                 ' as a corner.
-                SurveyCalculator.PointPicked = 1
-                Select Case SurveyCalculator.AreaStep
+                SurveyCalculator.ShowMarkers = 1
+                Select Case SurveyCalculator.ParcelStep
                     Case 2
                         ' Each corner is counted only when PointHit is set, and PointHit is then
                         ' cleared. This stops one pick from being counted on two pen-ups.
                         If SurveyCalculator.PointHit Then
-                            SurveyCalculator.TotalPointCount(SurveyCalculator.TotalIndex) += 1
-                            lblPrompt.Text = "เลือกหมุดต่อไป วนทวนเข็มนาฬิกา จนบรรจบหมุดแรก"
-                            lblStatus.Text = ""
-                            SurveyCalculator.AreaStep = 3
+                            SurveyCalculator.ࡱ(SurveyCalculator.ࡰ) += 1
+                            label1.Text = "เลือกหมุดต่อไป วนทวนเข็มนาฬิกา จนบรรจบหมุดแรก"
+                            label2.Text = ""
+                            SurveyCalculator.ParcelStep = 3
                             SurveyCalculator.SelectionGraphics.Dispose()
                             SurveyCalculator.PointHit = False
                         End If
                     Case 3
                         If SurveyCalculator.PointHit Then
                             Me.Refresh()
-                            SurveyCalculator.TotalPointCount(SurveyCalculator.TotalIndex) += 1
-                            lblPrompt.Text = "เลือกหมุดต่อไป วนทวนเข็มนาฬิกา จนบรรจบหมุดแรก"
-                            lblStatus.Text = ""
+                            SurveyCalculator.ࡱ(SurveyCalculator.ࡰ) += 1
+                            label1.Text = "เลือกหมุดต่อไป วนทวนเข็มนาฬิกา จนบรรจบหมุดแรก"
+                            label2.Text = ""
                             SurveyCalculator.PointHit = False
                         End If
                     Case 4
                         If SurveyCalculator.PointHit Then
-                            SurveyCalculator.PointPicked = 1
+                            SurveyCalculator.ShowMarkers = 1
                             Me.Refresh()
                             MessageBox.Show("ได้รูปครบแล้ว", "คำนวณเนื้อที่แปลงรวม", MessageBoxButtons.OK, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button2)
-                            lblPrompt.Text = "แปลงรวม"
-                            lblStatus.Text = "เนื้อที่รวม =" & SurveyCalculator.FormatLandArea(SurveyCalculator.TotalArea(SurveyCalculator.TotalIndex))
-                            ' Finishing clears Freestyle and AreaStep and moves TotalIndex to the
+                            label1.Text = "แปลงรวม"
+                            label2.Text = "เนื้อที่รวม =" & SurveyCalculator.FormatLandArea(SurveyCalculator.ࡾ(SurveyCalculator.ࡰ))
+                            ' Finishing clears CurrentCommand and ParcelStep and moves ࡰ to the
                             ' next slot, so the next total parcel does not overwrite this one.
-                            SurveyCalculator.Freestyle = ""
-                            SurveyCalculator.TotalIndex += 1
-                            SurveyCalculator.AreaStep = 0
+                            SurveyCalculator.CurrentCommand = ""
+                            SurveyCalculator.ࡰ += 1
+                            SurveyCalculator.ParcelStep = 0
                             SurveyCalculator.PointHit = False
                             pnlTotal.Visible = False
                             lblTotal.Visible = False
@@ -191,154 +191,154 @@ Partial Public Class Form1
             End If
         End If
 
-        If SurveyCalculator.Freestyle = "seperate" Then
-            If SelectBoundaryPoint(e.X, e.Y, SurveyCalculator.BoundaryHitRow, SurveyCalculator.BoundaryHitColumn, SurveyCalculator.BoundaryHitFlag, True) Then
-                SurveyCalculator.PointPicked = 1
-                Select Case SurveyCalculator.AreaStep
+        If SurveyCalculator.CurrentCommand = "seperate" Then
+            If HitTestCell(e.X, e.Y, SurveyCalculator.PointGroup, SurveyCalculator.PointIndex, SurveyCalculator.PointName, True) Then
+                SurveyCalculator.ShowMarkers = 1
+                Select Case SurveyCalculator.ParcelStep
                     Case 2
                         If SurveyCalculator.PointHit Then
-                            SurveyCalculator.SeparatePointCount(SurveyCalculator.SeparateIndex) += 1
-                            lblPrompt.Text = "เลือกหมุดต่อไป วนทวนเข็มนาฬิกา จนบรรจบหมุดแรก"
-                            lblStatus.Text = ""
-                            SurveyCalculator.AreaStep = 3
+                            SurveyCalculator.ࢀ(SurveyCalculator.ࡿ) += 1
+                            label1.Text = "เลือกหมุดต่อไป วนทวนเข็มนาฬิกา จนบรรจบหมุดแรก"
+                            label2.Text = ""
+                            SurveyCalculator.ParcelStep = 3
                             SurveyCalculator.SelectionGraphics.Dispose()
                             SurveyCalculator.PointHit = False
                         End If
                     Case 3
                         If SurveyCalculator.PointHit Then
                             Me.Refresh()
-                            SurveyCalculator.SeparatePointCount(SurveyCalculator.SeparateIndex) += 1
-                            lblPrompt.Text = "เลือกหมุดต่อไป วนทวนเข็มนาฬิกา จนบรรจบหมุดแรก"
-                            lblStatus.Text = ""
+                            SurveyCalculator.ࢀ(SurveyCalculator.ࡿ) += 1
+                            label1.Text = "เลือกหมุดต่อไป วนทวนเข็มนาฬิกา จนบรรจบหมุดแรก"
+                            label2.Text = ""
                             SurveyCalculator.PointHit = False
                         End If
                     Case 4
                         If SurveyCalculator.PointHit Then
-                            SurveyCalculator.PointPicked = 1
+                            SurveyCalculator.ShowMarkers = 1
                             Me.Refresh()
-                            ' Unlike the total case, closing a separate parcel leaves Freestyle,
-                            ' SeparateIndex and AreaStep unchanged. It only records the id and
+                            ' Unlike the total case, closing a separate parcel leaves CurrentCommand,
+                            ' ࡿ and ParcelStep unchanged. It only records the id and
                             ' opens the input panel, prefilled with the parcel's current number.
-                            SurveyCalculator.SeparateParcelIds(SurveyCalculator.SeparateIndex) = SurveyCalculator.SeparateIndex
+                            SurveyCalculator.ࢄ(SurveyCalculator.ࡿ) = SurveyCalculator.ࡿ
                             pnlInput.Visible = True
-                            btnOk.Visible = False
+                            ActionButton.Visible = False
                             lblField2.Visible = True
-                            txtField1.Visible = True
+                            InputTextBox.Visible = True
                             txtField2.Visible = True
-                            lblInputTitle.Text = "แปลงแยก"
+                            TitleLabel.Text = "แปลงแยก"
                             lblField3.Text = "แปลงแยกที่"
                             lblField1.Text = "เลขที่ดิน"
                             lblField3.Visible = True
                             lblField2.Text = "หน้าสำรวจ"
-                            txtField3.Visible = True
-                            btnOk.Visible = True
-                            btnPenOk.Visible = False
+                            SecondInputTextBox.Visible = True
+                            ActionButton.Visible = True
+                            AddPointButton.Visible = False
                             btnCancel.Visible = True
                             btnNext.Visible = False
                             ' Focus goes to the parcel number first, because that field is
                             ' prefilled and is the one most often changed.
-                            txtField3.Text = CStr(SurveyCalculator.SeparateParcelNumbers(SurveyCalculator.SeparateIndex))
-                            txtField3.Focus()
+                            SecondInputTextBox.Text = CStr(SurveyCalculator.ࢄ(SurveyCalculator.ࡿ))
+                            SecondInputTextBox.Focus()
                             SurveyCalculator.PointHit = False
                         End If
                 End Select
             End If
         End If
 
-        If SurveyCalculator.Freestyle = "remain" Then
-            If SelectBoundaryPoint(e.X, e.Y, SurveyCalculator.BoundaryHitRow, SurveyCalculator.BoundaryHitColumn, SurveyCalculator.BoundaryHitFlag, True) Then
-                SurveyCalculator.PointPicked = 1
-                Select Case SurveyCalculator.AreaStep
+        If SurveyCalculator.CurrentCommand = "remain" Then
+            If HitTestCell(e.X, e.Y, SurveyCalculator.PointGroup, SurveyCalculator.PointIndex, SurveyCalculator.PointName, True) Then
+                SurveyCalculator.ShowMarkers = 1
+                Select Case SurveyCalculator.ParcelStep
                     Case 2
                         If SurveyCalculator.PointHit Then
-                            SurveyCalculator.RemainPointCount(SurveyCalculator.RemainIndex) += 1
-                            lblPrompt.Text = "เลือกหมุดต่อไป วนทวนเข็มนาฬิกา จนบรรจบหมุดแรก"
-                            lblStatus.Text = ""
-                            SurveyCalculator.AreaStep = 3
+                            SurveyCalculator.ic(SurveyCalculator.ib) += 1
+                            label1.Text = "เลือกหมุดต่อไป วนทวนเข็มนาฬิกา จนบรรจบหมุดแรก"
+                            label2.Text = ""
+                            SurveyCalculator.ParcelStep = 3
                             SurveyCalculator.SelectionGraphics.Dispose()
                             SurveyCalculator.PointHit = False
                         End If
                     Case 3
                         If SurveyCalculator.PointHit Then
                             Me.Refresh()
-                            SurveyCalculator.RemainPointCount(SurveyCalculator.RemainIndex) += 1
-                            lblPrompt.Text = "เลือกหมุดต่อไป วนทวนเข็มนาฬิกา จนบรรจบหมุดแรก"
-                            lblStatus.Text = ""
+                            SurveyCalculator.ic(SurveyCalculator.ib) += 1
+                            label1.Text = "เลือกหมุดต่อไป วนทวนเข็มนาฬิกา จนบรรจบหมุดแรก"
+                            label2.Text = ""
                             SurveyCalculator.PointHit = False
                         End If
                     Case 4
                         If SurveyCalculator.PointHit Then
-                            SurveyCalculator.PointPicked = 1
+                            SurveyCalculator.ShowMarkers = 1
                             Me.Refresh()
                             ' Remain parcels have no parcel-number field, so field 3 is hidden and
                             ' cleared, and input starts at the land number.
                             pnlInput.Visible = True
-                            btnOk.Visible = False
+                            ActionButton.Visible = False
                             lblField2.Visible = True
                             txtField2.Visible = True
-                            lblInputTitle.Text = "แปลงคง"
+                            TitleLabel.Text = "แปลงคง"
                             lblField1.Text = "เลขที่ดิน"
                             lblField2.Text = "หน้าสำรวจ"
                             lblField3.Visible = False
                             lblField3.Text = ""
-                            txtField3.Visible = False
-                            btnOk.Visible = True
-                            btnPenOk.Visible = False
+                            SecondInputTextBox.Visible = False
+                            ActionButton.Visible = True
+                            AddPointButton.Visible = False
                             btnCancel.Visible = True
                             btnNext.Visible = False
-                            txtField1.Focus()
+                            InputTextBox.Focus()
                             SurveyCalculator.PointHit = False
                         End If
                 End Select
             End If
         End If
 
-        If SurveyCalculator.Freestyle = "pen" Then
+        If SurveyCalculator.CurrentCommand = "pen" Then
             ' The name panel is opened only when it is hidden, so repeated pen-ups do not reset
             ' text the user is typing.
             If Not pnlInput.Visible Then
                 pnlInput.Visible = True
-                lblInputTitle.Text = "กรุณาป้อนชื่อหมุดหลักเขต"
+                TitleLabel.Text = "กรุณาป้อนชื่อหมุดหลักเขต"
                 lblField1.Text = "ชื่อหมุด"
                 lblField2.Visible = False
                 txtField2.Visible = False
                 btnCancel.Visible = False
-                btnPenOk.Visible = True
+                AddPointButton.Visible = True
                 btnNext.Visible = False
-                txtField1.Focus()
+                InputTextBox.Focus()
             End If
         End If
 
-        ' Zoom is tracked in Freestyle2, so it can finish on top of any main mode. The hint label
+        ' Zoom is tracked in ToolMode, so it can finish on top of any main mode. The hint label
         ' is shown again only for the ask modes, which use it.
-        If SurveyCalculator.Freestyle2 = "zoom" Then
+        If SurveyCalculator.ToolMode = "zoom" Then
             Select Case SurveyCalculator.ZoomStep
                 Case 2
                     SurveyCalculator.ZoomDone = True
                     SurveyCalculator.ZoomStep = 0
-                    lblZoom.Text = ""
-                    lblZoom.Visible = False
-                    If SurveyCalculator.Freestyle = "ask" Or SurveyCalculator.Freestyle = "askdistaz" Then
-                        lblHint.Visible = True
+                    ZoomLabel.Text = ""
+                    ZoomLabel.Visible = False
+                    If SurveyCalculator.CurrentCommand = "ask" Or SurveyCalculator.CurrentCommand = "askdistaz" Then
+                        HintLabel.Visible = True
                     End If
                     Me.Refresh()
-                    ' ZoomActive and Freestyle2 are cleared after the repaint, so that repaint
+                    ' ZoomActive and ToolMode are cleared after the repaint, so that repaint
                     ' still runs with the zoom state set.
                     SurveyCalculator.ZoomActive = False
-                    SurveyCalculator.Freestyle2 = ""
+                    SurveyCalculator.ToolMode = ""
             End Select
         End If
 
-        If SurveyCalculator.Freestyle = "findsta" Then
-            Select Case SurveyCalculator.FindStationStep
+        If SurveyCalculator.CurrentCommand = "findsta" Then
+            Select Case SurveyCalculator.FindStep
                 Case 2
-                    lblPrompt.Text = "เลือกหมุดธงหน้า (ด้านขวา)"
-                    lblStatus.Text = ""
-                    SurveyCalculator.FindStationStep = 3
+                    label1.Text = "เลือกหมุดธงหน้า (ด้านขวา)"
+                    label2.Text = ""
+                    SurveyCalculator.FindStep = 3
                 Case 4
-                    lblPrompt.Text = ""
-                    lblStatus.Text = ""
-                    pnlFindStation.Visible = True
+                    label1.Text = ""
+                    label2.Text = ""
+                    visidetailly.Visible = True
                     ' The x40 or /40 labels follow the decoded ScaleUnit value, in the same way as
                     ' the distance conversion in the ask modes.
                     If SurveyCalculator.ScaleUnit = xb9d8bb5e6df032aa.StringDecoder.Decode("cjdh", 1221751589) Then
@@ -348,101 +348,101 @@ Partial Public Class Form1
                         lblScaleFind2.Text = "/40"
                         lblScaleFind1.Text = "/40"
                     End If
-                    txtFindStation.Focus()
+                    wideinst.Focus()
             End Select
         End If
 
-        If SurveyCalculator.Freestyle = "inter" Then
+        If SurveyCalculator.CurrentCommand = "inter" Then
             Select Case SurveyCalculator.InterStep
                 Case 2
-                    lblPrompt.Text = "เลือกหมุดปลายของเส้นที่หนึ่ง"
-                    lblStatus.Text = ""
+                    label1.Text = "เลือกหมุดปลายของเส้นที่หนึ่ง"
+                    label2.Text = ""
                     SurveyCalculator.InterStep = 3
                 Case 4
-                    lblPrompt.Text = "เลือกหมุดแรกของเส้นที่สอง"
-                    lblStatus.Text = ""
+                    label1.Text = "เลือกหมุดแรกของเส้นที่สอง"
+                    label2.Text = ""
                     SurveyCalculator.InterStep = 5
                 Case 6
-                    lblPrompt.Text = "เลือกหมุดปลายของเส้นที่สอง"
-                    lblStatus.Text = ""
+                    label1.Text = "เลือกหมุดปลายของเส้นที่สอง"
+                    label2.Text = ""
                     SurveyCalculator.InterStep = 7
                 Case 8
                     pnlInput.Visible = True
-                    lblInputTitle.Text = "กรุณาป้อนชื่อหมุดหลักเขต"
+                    TitleLabel.Text = "กรุณาป้อนชื่อหมุดหลักเขต"
                     lblField1.Text = "ชื่อหมุด"
                     lblField2.Visible = False
                     txtField2.Visible = False
-                    btnOk.Visible = True
+                    ActionButton.Visible = True
                     btnCancel.Visible = True
-                    btnPenOk.Visible = False
+                    AddPointButton.Visible = False
                     btnNext.Visible = False
-                    txtField1.Focus()
+                    InputTextBox.Focus()
             End Select
         End If
 
-        If SurveyCalculator.Freestyle = xb9d8bb5e6df032aa.StringDecoder.Decode("bigifhni", 184583752) Then
-            Select Case SurveyCalculator.LineOffsetStep
+        If SurveyCalculator.CurrentCommand = xb9d8bb5e6df032aa.StringDecoder.Decode("bigifhni", 184583752) Then
+            Select Case SurveyCalculator.PerpStep
                 Case 2
-                    lblPrompt.Text = "เลือกหมุดธงหลัง"
-                    lblStatus.Text = ""
-                    SurveyCalculator.LineOffsetStep = 3
+                    label1.Text = "เลือกหมุดธงหลัง"
+                    label2.Text = ""
+                    SurveyCalculator.PerpStep = 3
                 Case 4
-                    lblPrompt.Text = "เลือกหมุดเริ่มต้น เส้นonline"
-                    lblStatus.Text = ""
-                    SurveyCalculator.LineOffsetStep = 5
+                    label1.Text = "เลือกหมุดเริ่มต้น เส้นonline"
+                    label2.Text = ""
+                    SurveyCalculator.PerpStep = 5
                 Case 6
-                    lblPrompt.Text = "เลือกหมุดปลาย เส้นonline"
-                    lblStatus.Text = ""
-                    SurveyCalculator.LineOffsetStep = 7
+                    label1.Text = "เลือกหมุดปลาย เส้นonline"
+                    label2.Text = ""
+                    SurveyCalculator.PerpStep = 7
                 Case 8
                     pnlInput.Visible = True
-                    lblInputTitle.Text = "กรุณาป้อนชื่อหมุดหลักเขต"
+                    TitleLabel.Text = "กรุณาป้อนชื่อหมุดหลักเขต"
                     lblField1.Text = "ชื่อหมุด"
                     lblField2.Visible = False
                     txtField2.Visible = False
-                    btnOk.Visible = True
+                    ActionButton.Visible = True
                     btnCancel.Visible = True
-                    btnPenOk.Visible = False
+                    AddPointButton.Visible = False
                     btnNext.Visible = False
-                    txtField1.Focus()
+                    InputTextBox.Focus()
             End Select
         End If
 
-        If SurveyCalculator.Freestyle = "re90" Then
-            Select Case SurveyCalculator.Re90Step
+        If SurveyCalculator.CurrentCommand = "re90" Then
+            Select Case SurveyCalculator.Right90Step
                 Case 2
-                    lblPrompt.Text = "เลือกหมุดเริ่มต้น เส้นonline"
-                    lblStatus.Text = ""
-                    SurveyCalculator.Re90Step = 3
+                    label1.Text = "เลือกหมุดเริ่มต้น เส้นonline"
+                    label2.Text = ""
+                    SurveyCalculator.Right90Step = 3
                 Case 4
-                    lblPrompt.Text = "เลือกหมุดปลายเส้น เส้นonline"
-                    lblStatus.Text = ""
-                    SurveyCalculator.Re90Step = 5
+                    label1.Text = "เลือกหมุดปลายเส้น เส้นonline"
+                    label2.Text = ""
+                    SurveyCalculator.Right90Step = 5
                 Case 6
                     pnlInput.Visible = True
-                    lblInputTitle.Text = "กรุณาป้อนชื่อหมุดหลักเขต"
+                    TitleLabel.Text = "กรุณาป้อนชื่อหมุดหลักเขต"
                     lblField1.Text = "ชื่อหมุด"
                     lblField2.Visible = False
                     txtField2.Visible = False
-                    btnOk.Visible = True
+                    ActionButton.Visible = True
                     btnCancel.Visible = True
-                    btnPenOk.Visible = False
+                    AddPointButton.Visible = False
                     btnNext.Visible = False
-                    txtField1.Focus()
+                    InputTextBox.Focus()
             End Select
         End If
 
         ' The angle and distance fields are filled after the point name, so focus starts on field
         ' 3.
-        If SurveyCalculator.Freestyle = "angdist" Then
-            Select Case SurveyCalculator.AngDistStep
+        If SurveyCalculator.CurrentCommand = "angdist" Then
+            Select Case SurveyCalculator.AngStep
                 Case 2
-                    lblPrompt.Text = "เลือกหมุดธงหลัง"
-                    lblStatus.Text = ""
-                    SurveyCalculator.AngDistStep = 3
+                    label1.Text = "เลือกหมุดธงหลัง"
+                    label2.Text = ""
+                    SurveyCalculator.AngStep = 3
                 Case 4
                     pnlInput.Visible = True
-                    lblInputTitle.Text = "กรุณาป้อนข้อมูล"
+                    TitleLabel.Text = "กรุณาป้อนข้อมูล"
                     lblField1.Text = "มุมราบ"
                     lblField2.Visible = True
                     lblField2.Text = "ระยะราบ"
@@ -458,20 +458,20 @@ Partial Public Class Form1
                     txtField2.Visible = True
                     lblField3.Visible = True
                     lblField3.Text = "ชื่อหมุด"
-                    txtField3.Visible = True
-                    btnOk.Visible = True
+                    SecondInputTextBox.Visible = True
+                    ActionButton.Visible = True
                     btnCancel.Visible = True
-                    btnPenOk.Visible = False
+                    AddPointButton.Visible = False
                     btnNext.Visible = False
-                    txtField3.Focus()
+                    SecondInputTextBox.Focus()
             End Select
         End If
 
-        If SurveyCalculator.Freestyle = "azdist" Then
-            Select Case SurveyCalculator.AzDistStep
+        If SurveyCalculator.CurrentCommand = "azdist" Then
+            Select Case SurveyCalculator.AzStep
                 Case 2
                     pnlInput.Visible = True
-                    lblInputTitle.Text = "กรุณาป้อนข้อมูล"
+                    TitleLabel.Text = "กรุณาป้อนข้อมูล"
                     lblField1.Text = "ภาคทิศ"
                     lblField2.Visible = True
                     lblField2.Text = "ระยะราบ"
@@ -487,29 +487,29 @@ Partial Public Class Form1
                     End If
                     lblField3.Visible = True
                     lblField3.Text = "ชื่อหมุด"
-                    txtField3.Visible = True
+                    SecondInputTextBox.Visible = True
                     ' The fields are cleared each time the panel opens, so values from an earlier
                     ' point are not reused.
                     txtField2.Text = ""
-                    txtField1.Text = ""
-                    txtField3.Text = ""
-                    btnOk.Visible = True
+                    InputTextBox.Text = ""
+                    SecondInputTextBox.Text = ""
+                    ActionButton.Visible = True
                     btnCancel.Visible = True
-                    btnPenOk.Visible = False
+                    AddPointButton.Visible = False
                     btnNext.Visible = False
-                    txtField3.Focus()
+                    SecondInputTextBox.Focus()
             End Select
         End If
 
         ' Case 4 does not touch lblScaleField1, so the scale label shown in case 2 stays as it
         ' was.
-        If SurveyCalculator.Freestyle = "distdist" Then
-            Select Case SurveyCalculator.DistDistStep
+        If SurveyCalculator.CurrentCommand = "distdist" Then
+            Select Case SurveyCalculator.DistStep
                 Case 2
                     pnlInput.Visible = True
-                    lblInputTitle.Text = "กรุณาป้อนข้อมูล"
+                    TitleLabel.Text = "กรุณาป้อนข้อมูล"
                     lblField1.Text = "ระยะราบ"
-                    txtField1.Width = 73
+                    InputTextBox.Width = 73
                     Me.AutoScaleDimensions = New SizeF(96.0F, 96.0F)
                     Me.AutoScaleMode = AutoScaleMode.Dpi
                     lblScaleField1.Visible = True
@@ -523,44 +523,44 @@ Partial Public Class Form1
                     txtField2.Visible = False
                     lblField3.Visible = False
                     lblField3.Text = ""
-                    txtField3.Visible = False
+                    SecondInputTextBox.Visible = False
                     txtField2.Text = ""
-                    txtField1.Text = ""
-                    txtField3.Text = ""
-                    btnOk.Visible = True
+                    InputTextBox.Text = ""
+                    SecondInputTextBox.Text = ""
+                    ActionButton.Visible = True
                     btnCancel.Visible = True
-                    btnPenOk.Visible = False
+                    AddPointButton.Visible = False
                     btnNext.Visible = False
-                    txtField1.Focus()
+                    InputTextBox.Focus()
                 Case 4
                     pnlInput.Visible = True
-                    lblInputTitle.Text = "กรุณาป้อนข้อมูล"
+                    TitleLabel.Text = "กรุณาป้อนข้อมูล"
                     lblField1.Text = "ระยะราบ"
                     lblField2.Visible = False
                     lblField2.Text = ""
                     txtField2.Visible = False
                     lblField3.Visible = False
                     lblField3.Text = ""
-                    txtField3.Visible = False
+                    SecondInputTextBox.Visible = False
                     txtField2.Text = ""
-                    txtField1.Text = ""
-                    txtField3.Text = ""
-                    btnOk.Visible = True
+                    InputTextBox.Text = ""
+                    SecondInputTextBox.Text = ""
+                    ActionButton.Visible = True
                     btnCancel.Visible = True
-                    btnPenOk.Visible = False
+                    AddPointButton.Visible = False
                     btnNext.Visible = False
-                    txtField1.Focus()
+                    InputTextBox.Focus()
             End Select
         End If
 
         ' The old angle and distance come from MatrixO and MatrixP at the edited cell. The name is
         ' only shown in lblField3, and its text box stays hidden, so the name cannot be changed
         ' here.
-        If SurveyCalculator.Freestyle = "editde" Then
+        If SurveyCalculator.CurrentCommand = "editde" Then
             Select Case SurveyCalculator.EditStep
                 Case 3
                     pnlInput.Visible = True
-                    lblInputTitle.Text = "กรุณาป้อนข้อมูลใหม่"
+                    TitleLabel.Text = "กรุณาป้อนข้อมูลใหม่"
                     lblField1.Font = SurveyCalculator.TahomaRegularTiny
                     lblField2.Font = SurveyCalculator.TahomaRegularTiny
                     lblField1.Text = "มุม(เดิม" & CStr(RoundingModule.MatrixO(SurveyCalculator.EditRow, SurveyCalculator.EditColumn)) & ")"
@@ -569,70 +569,70 @@ Partial Public Class Form1
                     txtField2.Visible = True
                     lblField3.Visible = True
                     txtField2.Text = ""
-                    txtField1.Text = ""
-                    txtField3.Text = ""
+                    InputTextBox.Text = ""
+                    SecondInputTextBox.Text = ""
                     lblField3.Text = RoundingModule.LabelGridB(SurveyCalculator.EditRow, SurveyCalculator.EditColumn)
-                    txtField3.Visible = False
-                    btnOk.Visible = True
-                    btnPenOk.Visible = False
-                    txtField1.Focus()
+                    SecondInputTextBox.Visible = False
+                    ActionButton.Visible = True
+                    AddPointButton.Visible = False
+                    InputTextBox.Focus()
             End Select
         End If
 
-        If SurveyCalculator.Freestyle = "ask" Then
-            Select Case SurveyCalculator.AskStep
+        If SurveyCalculator.CurrentCommand = "ask" Then
+            Select Case SurveyCalculator.AngleStep
                 Case 2
-                    SurveyCalculator.AskStep = 3
-                    lblPrompt.Text = "เลือกหมุดธงหลัง "
-                    lblStatus.Text = ""
+                    SurveyCalculator.AngleStep = 3
+                    label1.Text = "เลือกหมุดธงหลัง "
+                    label2.Text = ""
                     picAskStep1.Visible = True
                     Me.Refresh()
                 Case 4
-                    SurveyCalculator.AskStep = 5
-                    lblPrompt.Text = "เลือกหมุดธงหน้า "
-                    lblStatus.Text = ""
+                    SurveyCalculator.AngleStep = 5
+                    label1.Text = "เลือกหมุดธงหน้า "
+                    label2.Text = ""
                     picAskStep2.Visible = True
                     Me.Refresh()
                 Case 6
                     picAskStep3.Visible = True
                     Me.Refresh()
-                    lblPrompt.Text = "หมุด " & SurveyCalculator.AskPoint1 & "-" & SurveyCalculator.AskPoint2 & "-" & SurveyCalculator.AskPoint3
+                    label1.Text = "หมุด " & SurveyCalculator.AngleName0 & "-" & SurveyCalculator.AngleName1 & "-" & SurveyCalculator.AngleName2
                     If lblScale.Text = "x 1" Then
-                        lblStatus.Text = "ระยะ " & Format(SurveyCalculator.AskDistance, SurveyCalculator.DisplayText) & "    มุม " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AskAngle * 180 / 3.14159265358979)
+                        label2.Text = "ระยะ " & Format(SurveyCalculator.AngleDistance, SurveyCalculator.DisplayText) & "    มุม " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AngleValue * 180 / 3.14159265358979)
                     ElseIf SurveyCalculator.ScaleUnit = xb9d8bb5e6df032aa.StringDecoder.Decode("ocio", 1576462273) Then
-                        lblStatus.Text = "ระยะ " & Format(SurveyCalculator.AskDistance / 40, "0.0000") & "    มุม " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AskAngle * 180 / 3.14159265358979)
+                        label2.Text = "ระยะ " & Format(SurveyCalculator.AngleDistance / 40, "0.0000") & "    มุม " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AngleValue * 180 / 3.14159265358979)
                     Else
-                        lblStatus.Text = "ระยะ " & Format(SurveyCalculator.AskDistance * 40, "0.000") & "    มุม " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AskAngle * 180 / 3.14159265358979)
+                        label2.Text = "ระยะ " & Format(SurveyCalculator.AngleDistance * 40, "0.000") & "    มุม " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AngleValue * 180 / 3.14159265358979)
                     End If
-                    lblHint.Visible = True
-                    lblHint.Text = " เลือกหมุดธงหน้าต่อไป"
+                    HintLabel.Visible = True
+                    HintLabel.Text = " เลือกหมุดธงหน้าต่อไป"
                     ' The step goes back to 5 and not to the start, so the next fore-sight pick
                     ' reuses the same station and back-sight and gives a new angle.
-                    SurveyCalculator.AskStep = 5
+                    SurveyCalculator.AngleStep = 5
             End Select
         End If
 
         ' In 1p mode step 2 stays at 2 in this handler. Each boundary hit adds one to
-        ' OnePointCount, so the user can keep adding counterclockwise points until another handler
+        ' OnePointSlot, so the user can keep adding counterclockwise points until another handler
         ' moves the step on.
-        If SurveyCalculator.Freestyle = "1p" Then
+        If SurveyCalculator.CurrentCommand = "1p" Then
             Select Case SurveyCalculator.OnePointStep
                 Case 2
-                    If SelectBoundaryPoint(e.X, e.Y, SurveyCalculator.BoundaryHitRow, SurveyCalculator.BoundaryHitColumn, SurveyCalculator.BoundaryHitFlag, True) Then
-                        lblPrompt.Text = "เลือกหมุดต่อไป วนทวนเข็มนาฬิกา"
-                        lblStatus.Text = ""
-                        SurveyCalculator.OnePointCount += 1
+                    If HitTestCell(e.X, e.Y, SurveyCalculator.PointGroup, SurveyCalculator.PointIndex, SurveyCalculator.PointName, True) Then
+                        label1.Text = "เลือกหมุดต่อไป วนทวนเข็มนาฬิกา"
+                        label2.Text = ""
+                        SurveyCalculator.OnePointSlot += 1
                         Me.Refresh()
                         picStepMarker.Visible = True
                     End If
                 Case 4
-                    lblPrompt.Text = "เลือกหมุดปลาย บนเส้นonline"
-                    lblStatus.Text = ""
+                    label1.Text = "เลือกหมุดปลาย บนเส้นonline"
+                    label2.Text = ""
                     SurveyCalculator.OnePointStep = 5
                     picStepMarker.Visible = False
                 Case 6
                     pnlInput.Visible = True
-                    lblInputTitle.Text = "กรุณาป้อนข้อมูล"
+                    TitleLabel.Text = "กรุณาป้อนข้อมูล"
                     lblField1.Font = SurveyCalculator.TahomaRegularFont
                     lblField2.Font = SurveyCalculator.TahomaRegularFont
                     lblField1.Text = "  เนื้อที่"
@@ -641,40 +641,40 @@ Partial Public Class Form1
                     txtField2.Visible = False
                     lblField3.Visible = False
                     lblField3.Text = ""
-                    txtField3.Visible = False
-                    btnOk.Visible = True
-                    btnPenOk.Visible = False
+                    SecondInputTextBox.Visible = False
+                    ActionButton.Visible = True
+                    AddPointButton.Visible = False
                     btnCancel.Visible = True
-                    txtField1.Focus()
+                    InputTextBox.Focus()
             End Select
         End If
 
         ' In 2p mode step 2 collects points like 1p mode. Steps 4 to 8 pick the two online lines,
         ' and step 10 asks for the bearing and the area.
-        If SurveyCalculator.Freestyle = "2p" Then
+        If SurveyCalculator.CurrentCommand = "2p" Then
             Select Case SurveyCalculator.TwoPointStep
                 Case 2
-                    If SelectBoundaryPoint(e.X, e.Y, SurveyCalculator.BoundaryHitRow, SurveyCalculator.BoundaryHitColumn, SurveyCalculator.BoundaryHitFlag, True) Then
-                        lblPrompt.Text = "เลือกหมุดต่อไป วนทวนเข็มนาฬิกา "
-                        lblStatus.Text = ""
-                        SurveyCalculator.TwoPointCount += 1
+                    If HitTestCell(e.X, e.Y, SurveyCalculator.PointGroup, SurveyCalculator.PointIndex, SurveyCalculator.PointName, True) Then
+                        label1.Text = "เลือกหมุดต่อไป วนทวนเข็มนาฬิกา "
+                        label2.Text = ""
+                        SurveyCalculator.TwoPointSlot += 1
                         Me.Refresh()
                         picStepMarker.Visible = True
                     End If
                 Case 4
-                    lblPrompt.Text = "เลือกหมุดปลาย บนเส้นonline1"
-                    lblStatus.Text = ""
+                    label1.Text = "เลือกหมุดปลาย บนเส้นonline1"
+                    label2.Text = ""
                     SurveyCalculator.TwoPointStep = 5
                 Case 6
-                    lblPrompt.Text = "เลือกหมุดแรก บนเส้นonline2"
-                    lblStatus.Text = ""
+                    label1.Text = "เลือกหมุดแรก บนเส้นonline2"
+                    label2.Text = ""
                     SurveyCalculator.TwoPointStep = 7
                 Case 8
-                    lblPrompt.Text = "เลือกหมุดปลาย บนเส้นonline2"
+                    label1.Text = "เลือกหมุดปลาย บนเส้นonline2"
                     SurveyCalculator.TwoPointStep = 9
                 Case 10
                     pnlInput.Visible = True
-                    lblInputTitle.Text = "กรุณาป้อนข้อมูล"
+                    TitleLabel.Text = "กรุณาป้อนข้อมูล"
                     lblField1.Font = SurveyCalculator.TahomaRegularFont
                     lblField2.Font = SurveyCalculator.TahomaRegularFont
                     lblField2.Text = "  เนื้อที่"
@@ -684,27 +684,27 @@ Partial Public Class Form1
                     ' typed in.
                     If SurveyCalculator.PerpendicularMode = 1 Then
                         lblField1.Text = "ภาคทิศ(ตั้งฉาก)"
-                    ElseIf SurveyCalculator.TwoPointCount = 2 Then
+                    ElseIf SurveyCalculator.TwoPointSlot = 2 Then
                         lblField1.Text = "ภาคทิศ(ขนาน)"
                     Else
                         lblField1.Text = "  ภาคทิศ"
                     End If
                     txtField2.Visible = True
-                    txtField1.Visible = True
+                    InputTextBox.Visible = True
                     ' The bearing is prefilled when it can be derived. With exactly two picked
                     ' points, the parallel bearing runs from point 1 to point 2 and focus moves to
                     ' the area field. Otherwise the bearing field is left empty and takes the
                     ' focus.
                     If SurveyCalculator.PerpendicularMode = 0 Then
-                        If SurveyCalculator.TwoPointCount = 2 Then
+                        If SurveyCalculator.TwoPointSlot = 2 Then
                             ' CalculateBearing works in radians and FormatDegreesMinutes works in
                             ' degrees, so the result is multiplied by 180/π. For example,
                             ' 1.5707963 becomes 90.
-                            txtField1.Text = SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.CalculateBearing(SurveyCalculator.PickedX(1), SurveyCalculator.PickedY(1), SurveyCalculator.PickedX(2), SurveyCalculator.PickedY(2)) * 180 / 3.14159265358979)
+                            InputTextBox.Text = SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.CalculateBearing(SurveyCalculator.SlotE(1), SurveyCalculator.SlotN(1), SurveyCalculator.SlotE(2), SurveyCalculator.SlotN(2)) * 180 / 3.14159265358979)
                             txtField2.Focus()
                         Else
-                            txtField1.Text = ""
-                            txtField1.Focus()
+                            InputTextBox.Text = ""
+                            InputTextBox.Focus()
                         End If
                     Else
                         txtField2.Focus()
@@ -712,44 +712,44 @@ Partial Public Class Form1
                         ' 90 degrees and kept inside 0 to 360. Subtracting 270 is the same as
                         ' adding 90 and then taking off 360. For example, a bearing of 300 degrees
                         ' gives 390, which is shown as 30 degrees, while 120 degrees gives 210.
-                        If SurveyCalculator.CalculateBearing(SurveyCalculator.OnlineX1, SurveyCalculator.OnlineY1, SurveyCalculator.OnlineX2, SurveyCalculator.OnlineY2) * 180 / 3.14159265358979 + 90 >= 360 Then
-                            txtField1.Text = SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.CalculateBearing(SurveyCalculator.OnlineX1, SurveyCalculator.OnlineY1, SurveyCalculator.OnlineX2, SurveyCalculator.OnlineY2) * 180 / 3.14159265358979 - 270)
+                        If SurveyCalculator.CalculateBearing(SurveyCalculator.LineE3, SurveyCalculator.LineN3, SurveyCalculator.LineE4, SurveyCalculator.LineN4) * 180 / 3.14159265358979 + 90 >= 360 Then
+                            InputTextBox.Text = SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.CalculateBearing(SurveyCalculator.LineE3, SurveyCalculator.LineN3, SurveyCalculator.LineE4, SurveyCalculator.LineN4) * 180 / 3.14159265358979 - 270)
                         Else
-                            txtField1.Text = SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.CalculateBearing(SurveyCalculator.OnlineX1, SurveyCalculator.OnlineY1, SurveyCalculator.OnlineX2, SurveyCalculator.OnlineY2) * 180 / 3.14159265358979 + 90)
+                            InputTextBox.Text = SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.CalculateBearing(SurveyCalculator.LineE3, SurveyCalculator.LineN3, SurveyCalculator.LineE4, SurveyCalculator.LineN4) * 180 / 3.14159265358979 + 90)
                         End If
                     End If
                     lblField3.Visible = False
                     lblField3.Text = ""
-                    txtField3.Visible = False
-                    btnOk.Visible = True
-                    btnPenOk.Visible = False
+                    SecondInputTextBox.Visible = False
+                    ActionButton.Visible = True
+                    AddPointButton.Visible = False
                     btnCancel.Visible = True
                     btnNext.Visible = False
                     If SurveyCalculator.PerpendicularMode = 1 Then
                         lblField3.Font = SurveyCalculator.TahomaRegularFont
                         lblField3.Visible = True
                         lblField3.Text = "ตั้งฉาก Online"
-                        picPerpendicular1.Visible = True
-                        picPerpendicular2.Visible = True
+                        r1.Visible = True
+                        r2.Visible = True
                     End If
             End Select
         End If
 
         ' On the final pick this form hands over to the main form's interval or traverse panel,
         ' chosen by OnlineMode, and then hides itself.
-        If SurveyCalculator.Freestyle = "online" Then
+        If SurveyCalculator.CurrentCommand = "online" Then
             Select Case SurveyCalculator.OnlineStep
                 Case 2
                     If SurveyCalculator.OnlineMode = "interval" Then
-                        lblPrompt.Text = "เลือกหมุดปลาย online ระยะช่วง"
-                        lblStatus.Text = ""
+                        label1.Text = "เลือกหมุดปลาย online ระยะช่วง"
+                        label2.Text = ""
                     Else
-                        lblPrompt.Text = "เลือกหมุดปลาย online ระยะเดิน"
-                        lblStatus.Text = ""
+                        label1.Text = "เลือกหมุดปลาย online ระยะเดิน"
+                        label2.Text = ""
                     End If
                     SurveyCalculator.OnlineStep = 3
                 Case 4
-                    SurveyCalculator.PointPicked = 1
+                    SurveyCalculator.ShowMarkers = 1
                     If SurveyCalculator.OnlineMode = "interval" Then
                         My.AppContext.GetMainForm().pnlInterval.Visible = True
                     Else
@@ -761,7 +761,7 @@ Partial Public Class Form1
             End Select
         End If
 
-        If SurveyCalculator.Freestyle = "delete" Then
+        If SurveyCalculator.CurrentCommand = "delete" Then
             Select Case SurveyCalculator.DeleteStep
                 Case 2
                     SurveyCalculator.DeletedJ(SurveyCalculator.DeletedCount) = RoundingModule.MatrixJ(CInt(SurveyCalculator.SelectedRow), CInt(SurveyCalculator.SelectedColumn))
@@ -783,127 +783,127 @@ Partial Public Class Form1
 
         ' Step 2 asks for the new position of the chosen point. Step 4 returns to step 1, so
         ' another point can be moved without leaving the mode.
-        If SurveyCalculator.Freestyle = "move" Then
+        If SurveyCalculator.CurrentCommand = "move" Then
             Select Case SurveyCalculator.MoveStep
                 Case 2
-                    lblPrompt.Text = "เลือกตำแหน่งใหม่ของหมุด  " & SurveyCalculator.MovePointName
-                    lblStatus.Text = ""
+                    label1.Text = "เลือกตำแหน่งใหม่ของหมุด  " & SurveyCalculator.MoveLabel
+                    label2.Text = ""
                     SurveyCalculator.MoveStep = 3
                 Case 4
                     SurveyCalculator.MoveStep = 1
                     Me.Refresh()
-                    lblPrompt.Text = "เลือกชื่อหมุดที่ต้องการย้าย "
-                    lblStatus.Text = ""
+                    label1.Text = "เลือกชื่อหมุดที่ต้องการย้าย "
+                    label2.Text = ""
             End Select
         End If
 
         ' The step returns to 1 as soon as the panel opens, before the new number is entered. A
         ' further tap starts a new selection.
-        If SurveyCalculator.Freestyle = "changenoplang" Then
+        If SurveyCalculator.CurrentCommand = "changenoplang" Then
             Select Case SurveyCalculator.ChangeParcelStep
                 Case 2
                     Me.Refresh()
                     pnlInput.Visible = True
-                    lblInputTitle.Text = "กรุณาป้อนหมายเลขแปลงแยกใหม่"
+                    TitleLabel.Text = "กรุณาป้อนหมายเลขแปลงแยกใหม่"
                     lblField1.Text = "แปลงที่"
                     lblField2.Visible = True
                     lblField2.Font = SurveyCalculator.TahomaRegularTiny
-                    lblField2.Text = "(เดิม  " & CStr(SurveyCalculator.SeparateParcelNumbers(SurveyCalculator.SelectedParcelIndex)) & ")"
+                    lblField2.Text = "(เดิม  " & CStr(SurveyCalculator.ࢄ(SurveyCalculator.ParcelIndex)) & ")"
                     txtField2.Visible = False
                     lblField3.Visible = False
-                    txtField3.Visible = False
-                    btnOk.Visible = True
+                    SecondInputTextBox.Visible = False
+                    ActionButton.Visible = True
                     btnCancel.Visible = True
-                    btnPenOk.Visible = False
+                    AddPointButton.Visible = False
                     btnNext.Visible = False
-                    txtField1.Focus()
+                    InputTextBox.Focus()
                     SurveyCalculator.ChangeParcelStep = 1
             End Select
         End If
 
         ' The hit tests run in a fixed order: boundary, then traverse, then offset. The first hit
         ' wins. RenameTarget 1, 2 or 4 records which name table the entered name belongs to.
-        If SurveyCalculator.Freestyle = "rename" Then
+        If SurveyCalculator.CurrentCommand = "rename" Then
             Select Case SurveyCalculator.RenameStep
                 Case 2
-                    If SelectBoundaryPoint(e.X, e.Y, SurveyCalculator.BoundaryHitRow, SurveyCalculator.BoundaryHitColumn, SurveyCalculator.BoundaryHitFlag, True) Then
+                    If HitTestCell(e.X, e.Y, SurveyCalculator.PointGroup, SurveyCalculator.PointIndex, SurveyCalculator.PointName, True) Then
                         Me.Refresh()
                         pnlInput.Visible = True
-                        lblInputTitle.Text = "กรุณาป้อนชื่อหมุดหลักเขต"
+                        TitleLabel.Text = "กรุณาป้อนชื่อหมุดหลักเขต"
                         lblField1.Text = "ชื่อหมุด"
                         lblField2.Visible = True
                         lblField2.Font = SurveyCalculator.TahomaRegularTiny
-                        ' The old name is read with BoundaryRow and BoundaryColumn, not with the
-                        ' BoundaryHit values filled in by the call above.
-                        lblField2.Text = "(เดิม  " & RoundingModule.LabelGridB(SurveyCalculator.BoundaryRow, SurveyCalculator.BoundaryColumn) & ")"
+                        ' The old name is read with MoveGroup and MoveIndex, not with the
+                        ' PointGroup/PointIndex values filled in by the call above.
+                        lblField2.Text = "(เดิม  " & RoundingModule.LabelGridB(SurveyCalculator.MoveGroup, SurveyCalculator.MoveIndex) & ")"
                         txtField2.Visible = False
-                        btnOk.Visible = True
+                        ActionButton.Visible = True
                         btnCancel.Visible = True
                         lblField3.Visible = False
-                        txtField3.Visible = False
-                        btnPenOk.Visible = False
+                        SecondInputTextBox.Visible = False
+                        AddPointButton.Visible = False
                         btnNext.Visible = False
-                        txtField1.Focus()
+                        InputTextBox.Focus()
                         SurveyCalculator.RenameTarget = 1
-                    ElseIf SelectTraversePoint(e.X, e.Y, SurveyCalculator.TraverseHitIndex, SurveyCalculator.TraverseHitFlag, True) Then
+                    ElseIf HitTestBenchmark(e.X, e.Y, SurveyCalculator.BenchmarkIndex, SurveyCalculator.BenchmarkName, True) Then
                         Me.Refresh()
                         pnlInput.Visible = True
-                        lblInputTitle.Text = "กรุณาป้อนชื่อหมุดวงรอบ"
+                        TitleLabel.Text = "กรุณาป้อนชื่อหมุดวงรอบ"
                         lblField1.Text = "ชื่อหมุด"
                         lblField2.Visible = True
-                        lblField2.Text = "(เดิม  " & RoundingModule.LabelArray(SurveyCalculator.TraverseIndex) & ")"
+                        lblField2.Text = "(เดิม  " & RoundingModule.LabelArray(SurveyCalculator.PickKind) & ")"
                         txtField2.Visible = False
-                        btnOk.Visible = True
+                        ActionButton.Visible = True
                         lblField3.Visible = False
-                        txtField3.Visible = False
+                        SecondInputTextBox.Visible = False
                         btnCancel.Visible = True
-                        btnPenOk.Visible = False
+                        AddPointButton.Visible = False
                         btnNext.Visible = False
-                        txtField1.Focus()
+                        InputTextBox.Focus()
                         SurveyCalculator.RenameTarget = 2
-                    ElseIf SelectOffsetPoint(e.X, e.Y, SurveyCalculator.OffsetHitRow, SurveyCalculator.OffsetHitColumn, SurveyCalculator.OffsetHitFlag, True) Then
+                    ElseIf HitTestStation(e.X, e.Y, SurveyCalculator.StationGroup, SurveyCalculator.StationIndex, SurveyCalculator.StationName, True) Then
                         Me.Refresh()
                         pnlInput.Visible = True
-                        lblInputTitle.Text = "กรุณาป้อนชื่อหมุดโด่"
+                        TitleLabel.Text = "กรุณาป้อนชื่อหมุดโด่"
                         lblField1.Text = "ชื่อหมุด"
                         lblField2.Visible = True
-                        lblField2.Text = "(เดิม  " & RoundingModule.OffsetLabelGrid(SurveyCalculator.OffsetRow, SurveyCalculator.OffsetColumn) & ")"
+                        lblField2.Text = "(เดิม  " & RoundingModule.LabelGridA(SurveyCalculator.MoveStationGroup, SurveyCalculator.MoveStationIndex) & ")"
                         txtField2.Visible = False
-                        btnOk.Visible = True
+                        ActionButton.Visible = True
                         lblField3.Visible = False
-                        txtField3.Visible = False
+                        SecondInputTextBox.Visible = False
                         btnCancel.Visible = True
-                        btnPenOk.Visible = False
+                        AddPointButton.Visible = False
                         btnNext.Visible = False
-                        txtField1.Focus()
+                        InputTextBox.Focus()
                         SurveyCalculator.RenameTarget = 4
                     End If
             End Select
         End If
 
-        If SurveyCalculator.Freestyle = "renameplang" Then
+        If SurveyCalculator.CurrentCommand = "renameplang" Then
             Select Case SurveyCalculator.RenameParcelStep
                 Case 2
-                    If SelectParcel(e.X, e.Y, SurveyCalculator.SelectedParcelIndex, SurveyCalculator.SelectedParcelKind, True) Then
+                    If HitTestParcel(e.X, e.Y, SurveyCalculator.ParcelIndex, SurveyCalculator.ParcelKind, True) Then
                         ' Total parcels (kind 1) only get a repaint here. Only separate and remain
                         ' parcels open the land-number and survey-page input.
-                        If SurveyCalculator.SelectedParcelKind = 1 Then
+                        If SurveyCalculator.ParcelKind = 1 Then
                             Me.Refresh()
                         Else
                             Me.Refresh()
                             pnlInput.Visible = True
-                            lblInputTitle.Text = "กรุณาป้อนข้อมูล"
+                            TitleLabel.Text = "กรุณาป้อนข้อมูล"
                             lblField1.Text = "เลขที่ดิน"
                             lblField2.Visible = True
                             txtField2.Visible = True
                             lblField2.Text = "หน้าสำรวจ"
-                            btnOk.Visible = True
+                            ActionButton.Visible = True
                             lblField3.Visible = False
-                            txtField3.Visible = False
+                            SecondInputTextBox.Visible = False
                             btnCancel.Visible = True
-                            btnPenOk.Visible = False
+                            AddPointButton.Visible = False
                             btnNext.Visible = False
-                            txtField1.Focus()
+                            InputTextBox.Focus()
                         End If
                     End If
             End Select

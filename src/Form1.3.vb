@@ -1,57 +1,57 @@
-Partial Public Class Form1
+Partial Public Class Ӗ
     Inherits System.Windows.Forms.Form
 
-    Private Sub HandleActionClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOK.Click
+    Private Sub HandleActionClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ActionButton.Click
         Dim index As Integer
 
         ButtonBack.Enabled = False
 
         ' เปลี่ยนหมายเลขแปลงแยก
         If SurveyCalculator.CurrentCommand = "changenoplang" Then
-            If IsNumeric(TextBoxParcelNo.Text) Then
-                SurveyCalculator.SeparateNumbers(SurveyCalculator.SelectedSeparate) = CInt(TextBoxParcelNo.Text)
+            If IsNumeric(InputTextBox.Text) Then
+                SurveyCalculator.ࢄ(SurveyCalculator.ParcelIndex) = CInt(InputTextBox.Text)
                 Me.Refresh()
-                Label23.Text = "เลือกแปลงแยกต่อไป"
-                Label3.Text = ""
-                PictureBoxMap.Visible = True
+                label1.Text = "เลือกแปลงแยกต่อไป"
+                label2.Text = ""
+                btnCal.Visible = True
                 SurveyCalculator.DrawMode = 2
-                PanelInput.Visible = False
-                TextBoxParcelNo.Text = ""
-                TextBoxSheet.Text = ""
-                TextBoxExtra.Visible = False
-                LabelExtra.Visible = False
-                LabelParcelNo.Font = SurveyCalculator.TahomaRegularFont
-                LabelSheet.Font = SurveyCalculator.TahomaRegularFont
+                pnlInput.Visible = False
+                InputTextBox.Text = ""
+                txtField2.Text = ""
+                SecondInputTextBox.Visible = False
+                lblField3.Visible = False
+                lblField1.Font = SurveyCalculator.TahomaRegularFont
+                lblField2.Font = SurveyCalculator.TahomaRegularFont
                 SurveyCalculator.ParcelNumberChanged = 1
-            ElseIf TextBoxParcelNo.Text = "" Then
+            ElseIf InputTextBox.Text = "" Then
                 MessageBox.Show("กรุณาป้อนหมายเลขแปลงแยก", "ERR", _
                     MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                     MessageBoxDefaultButton.Button1)
-                TextBoxParcelNo.Focus()
+                InputTextBox.Focus()
             End If
         End If
 
         ' รหัสปลดล็อกโปรแกรม
         If SurveyCalculator.CurrentCommand = "" Then
-            If TextBoxPassword.Text = SurveyCalculator.LicenseCode Then
-                SurveyCalculator.EnteredLicenseCode = TextBoxPassword.Text
-                RegisterProgram()
+            If TextBoxPassword.Text = SurveyCalculator.serialNumber Then
+                SurveyCalculator.ez = TextBoxPassword.Text
+                setregistry()
                 SurveyCalculator.CurrentCommand = ""
-                PanelInput.Visible = False
+                pnlInput.Visible = False
                 TextBoxPassword.Text = ""
                 TextBoxPassword.Visible = False
                 LabelPassword.Visible = False
                 LabelPasswordHint.Visible = False
-                ButtonCancel.Text = "ยกเลิก"
+                btnCancel.Text = "ยกเลิก"
                 TextBoxPassword.SendToBack()
-                Label23.Text = ""
-                Label3.Text = ""
+                label1.Text = ""
+                label2.Text = ""
                 fileMenu.Enabled = True
-                editMenu.Enabled = True
-                viewMenu.Enabled = True
-                toolsMenu.Enabled = True
+                EditMenuItem.Enabled = True
+                ViewMenuItem.Enabled = True
+                ToolsMenuItem.Enabled = True
                 calculateMenu.Enabled = True
-                printMenu.Enabled = True
+                PrintMenuItem.Enabled = True
                 MessageBox.Show("", "", _
                     MessageBoxButtons.OK, MessageBoxIcon.Asterisk, _
                     MessageBoxDefaultButton.Button1)
@@ -70,81 +70,81 @@ Partial Public Class Form1
 
         ' เริ่มงานใหม่
         If SurveyCalculator.FileCommand = "" Then
-            If TextBoxParcelNo.Text = "" Then
+            If InputTextBox.Text = "" Then
                 MessageBox.Show("กรุณาป้อนชื่อไฟล์ใหม่", "ERR", _
                     MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                     MessageBoxDefaultButton.Button1)
-                TextBoxParcelNo.Focus()
+                InputTextBox.Focus()
             Else
-                If SurveyCalculator.UnitMode = "" Then
-                    SurveyCalculator.CurrentFileName = "\My Documents\" & TextBoxParcelNo.Text & ""
+                If SurveyCalculator.mr = "" Then
+                    SurveyCalculator.placename = "\My Documents\" & InputTextBox.Text & ""
                 Else
-                    SurveyCalculator.CurrentFileName = "\My Documents\" & TextBoxParcelNo.Text & ""
+                    SurveyCalculator.placename = "\My Documents\" & InputTextBox.Text & ""
                 End If
-                parcelMenu.Checked = False
-                separateMenu.Checked = False
-                remainMenu.Checked = False
-                SurveyCalculator.ViewScale = 1
+                menuTotal.Checked = False
+                mnBuatPlangSeparate.Checked = False
+                mnBuatPlangRamim.Checked = False
+                ډ = 1
                 RoundingModule.StepX = 1
                 RoundingModule.StepY = 1
                 SurveyCalculator.IsModified = 0
-                SurveyCalculator.SelectionActive = False
-                SurveyCalculator.PanOffsetX = 0
-                SurveyCalculator.PanOffsetY = 0
-                SurveyCalculator.PanStartX = 0
-                SurveyCalculator.PanStartY = 0
+                SurveyCalculator.cpic = False
+                SurveyCalculator.adplanx = 0
+                SurveyCalculator.adplany = 0
+                SurveyCalculator.adplanendx = 0
+                SurveyCalculator.adplanendy = 0
                 SurveyCalculator.CurrentCommand = ""
                 SurveyCalculator.ToolMode = 1
-                SurveyCalculator.InterCount = 1
-                SurveyCalculator.Re90Count = 1
-                SurveyCalculator.ZoomFactor = 1.0
+                SurveyCalculator.Column59Count = 1
+                SurveyCalculator.Column58Count = 1
+                SurveyCalculator.ދ = 1.0
                 SurveyCalculator.GridVisible = False
-                SurveyCalculator.AngDistCount = 1
-                SurveyCalculator.AzDistCount = 1
-                SurveyCalculator.DistDistCount = 1
-                SurveyCalculator.OnePointCount = 1
-                SurveyCalculator.TwoPointCount = 1
-                SurveyCalculator.LineCount = 1
+                SurveyCalculator.Column57Count = 1
+                SurveyCalculator.Column56Count = 1
+                SurveyCalculator.Column55Count = 1
+                SurveyCalculator.Column54Count = 1
+                SurveyCalculator.Column53Count = 1
+                SurveyCalculator.ࡰ = 1
                 SurveyCalculator.PolygonIndex = 1
                 SurveyCalculator.MarkerCount = 1
                 SurveyCalculator.IsDrawing = False
-                SurveyCalculator.PenWidth = 1
-                SurveyCalculator.PenStyle = 1
-                SurveyCalculator.FontScale = 1
-                SurveyCalculator.LabelMode = 1
-                SurveyCalculator.DistanceMode = 1
-                SurveyCalculator.AreaMode = 1
+                SurveyCalculator.check = 1
+                SurveyCalculator.check2 = 1
+                SurveyCalculator.check3 = 1
+                SurveyCalculator.check_detail_minute_tenthsecond = 1
+                SurveyCalculator.check_tenthsecond = 1
+                SurveyCalculator.check_detail_second_tenthsecond = 1
                 PanelPenColor.BackColor = Color.Orange
-                SurveyCalculator.SeparatePointCounts = New Integer(60) {}
-                SurveyCalculator.SeparatePointE = New Double(60, 60) {}
-                SurveyCalculator.SeparatePointN = New Double(60, 60) {}
-                SurveyCalculator.SeparateLabelE = New Double(60) {}
-                SurveyCalculator.SeparateLabelN = New Double(60) {}
-                SurveyCalculator.SeparateNumbers = New Integer(60) {}
+                SurveyCalculator.ࢀ = New Integer(60) {}
+                SurveyCalculator.ࢂ = New Double(60, 60) {}
+                SurveyCalculator.ࢁ = New Double(60, 60) {}
+                SurveyCalculator.ࢉ = New Double(60) {}
+                SurveyCalculator.ia = New Double(60) {}
+                SurveyCalculator.ࢄ = New Integer(60) {}
                 SurveyCalculator.SeparateFlags = New Integer(60) {}
-                SurveyCalculator.RemainPointE = New Double(60, 60) {}
-                SurveyCalculator.RemainPointN = New Double(60, 60) {}
-                SurveyCalculator.RemainLabelE = New Double(60) {}
-                SurveyCalculator.RemainLabelN = New Double(60) {}
-                SurveyCalculator.RemainPointCounts = New Integer(60) {}
-                SurveyCalculator.BoundaryPointE = New Double(60, 60) {}
-                SurveyCalculator.BoundaryPointN = New Double(60, 60) {}
-                SurveyCalculator.BoundaryLabelE = New Double(60) {}
-                SurveyCalculator.BoundaryLabelN = New Double(60) {}
-                SurveyCalculator.SeparateIndex = 1
+                SurveyCalculator.ie = New Double(60, 60) {}
+                SurveyCalculator.id = New Double(60, 60) {}
+                SurveyCalculator.ik = New Double(60) {}
+                SurveyCalculator.ij = New Double(60) {}
+                SurveyCalculator.ic = New Integer(60) {}
+                SurveyCalculator.ࡴ = New Double(60, 60) {}
+                SurveyCalculator.ࡳ = New Double(60, 60) {}
+                SurveyCalculator.ࡻ = New Double(60) {}
+                SurveyCalculator.ࡺ = New Double(60) {}
+                SurveyCalculator.ࡿ = 1
                 SurveyCalculator.SeparateStart = 1
-                SurveyCalculator.RemainIndex = 1
-                SurveyCalculator.RemainFlags = New Integer(60) {}
-                SurveyCalculator.PointFlags = New Integer(60) {}
-                SurveyCalculator.LineFlags = New Integer(60) {}
+                SurveyCalculator.ib = 1
+                SurveyCalculator.ࢠ = New Integer(60) {}
+                SurveyCalculator.it = New Integer(60) {}
+                SurveyCalculator.iu = New Integer(60) {}
                 For index = 0 To 59
-                    SurveyCalculator.RemainFlags(index) = 1
+                    SurveyCalculator.ࢠ(index) = 1
                 Next
                 For index = 0 To 59
-                    SurveyCalculator.PointFlags(index) = 1
+                    SurveyCalculator.it(index) = 1
                 Next
                 For index = 0 To 59
-                    SurveyCalculator.LineFlags(index) = 1
+                    SurveyCalculator.iu(index) = 1
                 Next
                 SurveyCalculator.CenterStringFormat.Alignment = StringAlignment.Center
                 SurveyCalculator.CenterStringFormat.LineAlignment = StringAlignment.Center
@@ -153,137 +153,137 @@ Partial Public Class Form1
                 SurveyCalculator.LeftStringFormat.Alignment = StringAlignment.Center
                 SurveyCalculator.LeftStringFormat.FormatFlags = StringFormatFlags.NoClip
                 ButtonBack.Enabled = False
-                gridMenu.Checked = False
+                GridMenuItem.Checked = False
                 snapMenu.Checked = False
                 showPointsMenu.Checked = False
                 showNamesMenu.Checked = False
                 showDistancesMenu.Checked = False
                 showAreasMenu.Checked = False
                 For RoundingModule.IntSlotF = 0 To 59
-                    SurveyCalculator.RowWidth(RoundingModule.IntSlotF) = 10
-                    SurveyCalculator.RowHeight(RoundingModule.IntSlotF) = 10
+                    SurveyCalculator.lu(RoundingModule.IntSlotF) = 10
+                    SurveyCalculator.lv(RoundingModule.IntSlotF) = 10
                 Next
                 For RoundingModule.IntSlotF = 0 To 59
                     For RoundingModule.IntSlotE = 0 To 59
-                        SurveyCalculator.GridUpper(RoundingModule.IntSlotF, RoundingModule.IntSlotE) = 11
-                        SurveyCalculator.GridLower(RoundingModule.IntSlotF, RoundingModule.IntSlotE) = 9
-                        SurveyCalculator.GridWidth(RoundingModule.IntSlotF, RoundingModule.IntSlotE) = 10
-                        SurveyCalculator.GridHeight(RoundingModule.IntSlotF, RoundingModule.IntSlotE) = 10
+                        SurveyCalculator.lq(RoundingModule.IntSlotF, RoundingModule.IntSlotE) = 11
+                        SurveyCalculator.lr(RoundingModule.IntSlotF, RoundingModule.IntSlotE) = 9
+                        SurveyCalculator.ls(RoundingModule.IntSlotF, RoundingModule.IntSlotE) = 10
+                        SurveyCalculator.lt(RoundingModule.IntSlotF, RoundingModule.IntSlotE) = 10
                     Next
                 Next
-                SurveyCalculator.ExtentMinE = -9999.999
-                SurveyCalculator.ExtentMinN = -9999.999
-                SurveyCalculator.ExtentMaxE = -9999.999
-                SurveyCalculator.ExtentMaxN = -9999.999
-                SurveyCalculator.ExtentMidE = -9999.999
-                SurveyCalculator.ExtentMidN = -9999.999
-                PanelInput.Visible = False
-                ButtonCancel.Visible = True
-                LabelSheet.Visible = True
-                TextBoxSheet.Visible = False
-                TextBoxSheet.Text = ""
-                LabelTitle.Text = ""
-                LabelParcelNo.Text = ""
-                LabelSheet.Text = ""
-                TextBoxParcelNo.Text = ""
-                LabelExtra.Visible = False
-                LabelExtra.Text = ""
-                TextBoxExtra.Visible = False
-                ButtonAccept.Visible = False
-                ButtonOK.Visible = True
-                ButtonOption.Visible = False
+                SurveyCalculator.AngleE0 = -9999.999
+                SurveyCalculator.AngleN0 = -9999.999
+                SurveyCalculator.AngleE1 = -9999.999
+                SurveyCalculator.AngleN1 = -9999.999
+                SurveyCalculator.AngleE2 = -9999.999
+                SurveyCalculator.AngleN2 = -9999.999
+                pnlInput.Visible = False
+                btnCancel.Visible = True
+                lblField2.Visible = True
+                txtField2.Visible = False
+                txtField2.Text = ""
+                TitleLabel.Text = ""
+                lblField1.Text = ""
+                lblField2.Text = ""
+                InputTextBox.Text = ""
+                lblField3.Visible = False
+                lblField3.Text = ""
+                SecondInputTextBox.Visible = False
+                AddPointButton.Visible = False
+                ActionButton.Visible = True
+                btnNext.Visible = False
                 ResetGrid()
-                saveMenu.Enabled = True
+                SaveMenuItem.Enabled = True
                 SurveyCalculator.FileCommand = ""
                 Me.Refresh()
-                Label23.Text = "เริ่มงานใหม่ "
-                Label3.Text = SurveyCalculator.CurrentFileName
+                label1.Text = "เริ่มงานใหม่ "
+                label2.Text = SurveyCalculator.placename
             End If
         End If
 
         ' แปลงแยก
         If SurveyCalculator.CurrentCommand = "seperate" Then
-            If IsNumeric(TextBoxParcelNo.Text) And IsNumeric(TextBoxSheet.Text) And IsNumeric(TextBoxExtra.Text) Or _
-                IsNumeric(TextBoxExtra.Text) And TextBoxParcelNo.Text = "" And TextBoxSheet.Text = "" Then
-                SurveyCalculator.SeparateNumbers(SurveyCalculator.SeparateIndex) = CInt(TextBoxExtra.Text)
-                If TextBoxParcelNo.Text = "" Then
-                    SurveyCalculator.SeparateParcelNos(SurveyCalculator.SeparateIndex) = 0
+            If IsNumeric(InputTextBox.Text) And IsNumeric(txtField2.Text) And IsNumeric(SecondInputTextBox.Text) Or _
+                IsNumeric(SecondInputTextBox.Text) And InputTextBox.Text = "" And txtField2.Text = "" Then
+                SurveyCalculator.ࢄ(SurveyCalculator.ࡿ) = CInt(SecondInputTextBox.Text)
+                If InputTextBox.Text = "" Then
+                    SurveyCalculator.ࢍ(SurveyCalculator.ࡿ) = 0
                 Else
-                    SurveyCalculator.SeparateParcelNos(SurveyCalculator.SeparateIndex) = CLng(TextBoxParcelNo.Text)
+                    SurveyCalculator.ࢍ(SurveyCalculator.ࡿ) = CLng(InputTextBox.Text)
                 End If
-                If TextBoxSheet.Text = "" Then
-                    SurveyCalculator.SeparateSheetNos(SurveyCalculator.SeparateIndex) = 0
+                If txtField2.Text = "" Then
+                    SurveyCalculator.ࢎ(SurveyCalculator.ࡿ) = 0
                 Else
-                    SurveyCalculator.SeparateSheetNos(SurveyCalculator.SeparateIndex) = CLng(TextBoxSheet.Text)
+                    SurveyCalculator.ࢎ(SurveyCalculator.ࡿ) = CLng(txtField2.Text)
                 End If
-                If SurveyCalculator.SeparateParcelNos(SurveyCalculator.SeparateIndex) = 0 And _
-                    SurveyCalculator.SeparateSheetNos(SurveyCalculator.SeparateIndex) = 0 Then
-                    Label23.Text = "แปลงที่ " & SurveyCalculator.SeparateNumbers(SurveyCalculator.SeparateIndex)
+                If SurveyCalculator.ࢍ(SurveyCalculator.ࡿ) = 0 And _
+                    SurveyCalculator.ࢎ(SurveyCalculator.ࡿ) = 0 Then
+                    label1.Text = "แปลงที่ " & SurveyCalculator.ࢄ(SurveyCalculator.ࡿ)
                 Else
-                    Label23.Text = "แปลงที่ " & SurveyCalculator.SeparateNumbers(SurveyCalculator.SeparateIndex) & _
-                        " เลขที่ดิน " & SurveyCalculator.SeparateParcelNos(SurveyCalculator.SeparateIndex) & _
-                        " หน้าสำรวจ  " & SurveyCalculator.SeparateSheetNos(SurveyCalculator.SeparateIndex)
+                    label1.Text = "แปลงที่ " & SurveyCalculator.ࢄ(SurveyCalculator.ࡿ) & _
+                        " เลขที่ดิน " & SurveyCalculator.ࢍ(SurveyCalculator.ࡿ) & _
+                        " หน้าสำรวจ  " & SurveyCalculator.ࢎ(SurveyCalculator.ࡿ)
                 End If
-                Label3.Text = "เนื้อที่ = " & SurveyCalculator.FormatLandArea(SurveyCalculator.SeparateAreas(SurveyCalculator.SeparateIndex))
+                label2.Text = "เนื้อที่ = " & SurveyCalculator.FormatLandArea(SurveyCalculator.ࢋ(SurveyCalculator.ࡿ))
                 SurveyCalculator.SeparateClosed = 1
-                SurveyCalculator.SeparateNumbers(SurveyCalculator.SeparateIndex + 1) = SurveyCalculator.SeparateNumbers(SurveyCalculator.SeparateIndex) + 1
-                SurveyCalculator.SeparateIndex = SurveyCalculator.SeparateIndex + 1
-                SurveyCalculator.SeparatePointCounts(SurveyCalculator.SeparateIndex) = 1
-                SurveyCalculator.SeparateSumA = 0
-                SurveyCalculator.SeparateAreas(SurveyCalculator.SeparateIndex) = 0
+                SurveyCalculator.ࢄ(SurveyCalculator.ࡿ + 1) = SurveyCalculator.ࢄ(SurveyCalculator.ࡿ) + 1
+                SurveyCalculator.ࡿ = SurveyCalculator.ࡿ + 1
+                SurveyCalculator.ࢀ(SurveyCalculator.ࡿ) = 1
+                SurveyCalculator.SeparateDoubleArea = 0
+                SurveyCalculator.ࢋ(SurveyCalculator.ࡿ) = 0
                 SurveyCalculator.SeparateSumE = 0
                 SurveyCalculator.SeparateSumN = 0
                 SurveyCalculator.IsDrawing = False
-                PanelInput.Visible = False
-                ButtonCancel.Visible = True
-                LabelSheet.Visible = True
-                TextBoxSheet.Visible = False
-                TextBoxSheet.Text = ""
-                LabelTitle.Text = ""
-                LabelParcelNo.Text = ""
-                LabelSheet.Text = ""
-                TextBoxParcelNo.Text = ""
-                TextBoxExtra.Text = ""
-                LabelExtra.Visible = False
-                LabelExtra.Text = ""
-                TextBoxExtra.Visible = False
-                ButtonAccept.Visible = False
-                ButtonOK.Visible = True
-                ButtonOption.Visible = False
-                separateMenu.Checked = True
+                pnlInput.Visible = False
+                btnCancel.Visible = True
+                lblField2.Visible = True
+                txtField2.Visible = False
+                txtField2.Text = ""
+                TitleLabel.Text = ""
+                lblField1.Text = ""
+                lblField2.Text = ""
+                InputTextBox.Text = ""
+                SecondInputTextBox.Text = ""
+                lblField3.Visible = False
+                lblField3.Text = ""
+                SecondInputTextBox.Visible = False
+                AddPointButton.Visible = False
+                ActionButton.Visible = True
+                btnNext.Visible = False
+                mnBuatPlangSeparate.Checked = True
             Else
-                If Not IsNumeric(TextBoxExtra.Text) Then
+                If Not IsNumeric(SecondInputTextBox.Text) Then
                     MessageBox.Show("กรุณาป้อนแปลงแยกที่ เป็นตัวเลขเท่านั้น", "ERR", _
                         MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                         MessageBoxDefaultButton.Button1)
-                    TextBoxExtra.Focus()
+                    SecondInputTextBox.Focus()
                 End If
-                If Not IsNumeric(TextBoxParcelNo.Text) Then
-                    If TextBoxParcelNo.Text <> "" Then
+                If Not IsNumeric(InputTextBox.Text) Then
+                    If InputTextBox.Text <> "" Then
                         MessageBox.Show("กรุณาป้อนเลขที่ดิน เป็นตัวเลขเท่านั้น", "ERR", _
                             MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                             MessageBoxDefaultButton.Button1)
-                        TextBoxParcelNo.Focus()
-                    ElseIf IsNumeric(TextBoxSheet.Text) Then
+                        InputTextBox.Focus()
+                    ElseIf IsNumeric(txtField2.Text) Then
                         MessageBox.Show("กรุณาป้อนเลขที่ดิน เป็นตัวเลขเท่านั้น", "ERR", _
                             MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                             MessageBoxDefaultButton.Button1)
-                        TextBoxParcelNo.Focus()
+                        InputTextBox.Focus()
                     End If
                 End If
-                If Not IsNumeric(TextBoxSheet.Text) Then
-                    If TextBoxSheet.Text = "" Then
-                        If IsNumeric(TextBoxParcelNo.Text) Then
+                If Not IsNumeric(txtField2.Text) Then
+                    If txtField2.Text = "" Then
+                        If IsNumeric(InputTextBox.Text) Then
                             MessageBox.Show("กรุณาป้อนหน้าสำรวจ เป็นตัวเลขเท่านั้น", "ERR", _
                                 MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                                 MessageBoxDefaultButton.Button1)
-                            TextBoxSheet.Focus()
+                            txtField2.Focus()
                         End If
                     Else
                         MessageBox.Show("กรุณาป้อนหน้าสำรวจ เป็นตัวเลขเท่านั้น", "ERR", _
                             MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                             MessageBoxDefaultButton.Button1)
-                        TextBoxSheet.Focus()
+                        txtField2.Focus()
                     End If
                 End If
             End If
@@ -291,79 +291,79 @@ Partial Public Class Form1
 
         ' แปลงคง
         If SurveyCalculator.CurrentCommand = "remain" Then
-            If IsNumeric(TextBoxParcelNo.Text) And IsNumeric(TextBoxSheet.Text) Or _
-                TextBoxParcelNo.Text = "" And TextBoxSheet.Text = "" Then
-                If TextBoxParcelNo.Text = "" Then
-                    SurveyCalculator.RemainParcelNos(SurveyCalculator.RemainIndex) = 0
+            If IsNumeric(InputTextBox.Text) And IsNumeric(txtField2.Text) Or _
+                InputTextBox.Text = "" And txtField2.Text = "" Then
+                If InputTextBox.Text = "" Then
+                    SurveyCalculator.io(SurveyCalculator.ib) = 0
                 Else
-                    SurveyCalculator.RemainParcelNos(SurveyCalculator.RemainIndex) = CLng(TextBoxParcelNo.Text)
+                    SurveyCalculator.io(SurveyCalculator.ib) = CLng(InputTextBox.Text)
                 End If
-                If TextBoxSheet.Text = "" Then
-                    SurveyCalculator.RemainSheetNos(SurveyCalculator.RemainIndex) = 0
+                If txtField2.Text = "" Then
+                    SurveyCalculator.ip(SurveyCalculator.ib) = 0
                 Else
-                    SurveyCalculator.RemainSheetNos(SurveyCalculator.RemainIndex) = CLng(TextBoxSheet.Text)
+                    SurveyCalculator.ip(SurveyCalculator.ib) = CLng(txtField2.Text)
                 End If
-                If SurveyCalculator.RemainParcelNos(SurveyCalculator.RemainIndex) = 0 And _
-                    SurveyCalculator.RemainSheetNos(SurveyCalculator.RemainIndex) = 0 Then
-                    Label23.Text = "แปลงคง"
+                If SurveyCalculator.io(SurveyCalculator.ib) = 0 And _
+                    SurveyCalculator.ip(SurveyCalculator.ib) = 0 Then
+                    label1.Text = "แปลงคง"
                 Else
-                    Label23.Text = "แปลงคง เลขที่ดิน " & SurveyCalculator.RemainParcelNos(SurveyCalculator.RemainIndex) & _
-                        " หน้าสำรวจ  " & SurveyCalculator.RemainSheetNos(SurveyCalculator.RemainIndex)
+                    label1.Text = "แปลงคง เลขที่ดิน " & SurveyCalculator.io(SurveyCalculator.ib) & _
+                        " หน้าสำรวจ  " & SurveyCalculator.ip(SurveyCalculator.ib)
                 End If
-                Label3.Text = "เนื้อที่=" & SurveyCalculator.FormatLandArea(SurveyCalculator.RemainAreas(SurveyCalculator.RemainIndex))
+                label2.Text = "เนื้อที่=" & SurveyCalculator.FormatLandArea(SurveyCalculator.im(SurveyCalculator.ib))
                 SurveyCalculator.CurrentCommand = ""
-                SurveyCalculator.RemainIndex = SurveyCalculator.RemainIndex + 1
+                SurveyCalculator.ib = SurveyCalculator.ib + 1
                 SurveyCalculator.SeparateClosed = 0
                 SurveyCalculator.IsDrawing = False
                 SurveyCalculator.IsModified = 1
-                PictureBoxMap.Visible = False
-                PanelToolbar.Visible = False
+                btnCal.Visible = False
+                btnYesPlang.Visible = False
                 EnableEditControls()
-                PanelInput.Visible = False
-                ButtonCancel.Visible = True
-                LabelSheet.Visible = True
-                TextBoxSheet.Visible = False
-                TextBoxSheet.Text = ""
-                LabelTitle.Text = ""
-                LabelParcelNo.Text = ""
-                LabelSheet.Text = ""
-                TextBoxParcelNo.Text = ""
-                LabelExtra.Visible = False
-                LabelExtra.Text = ""
-                TextBoxExtra.Visible = False
-                ButtonAccept.Visible = False
-                ButtonOK.Visible = True
-                ButtonOption.Visible = False
-                remainMenu.Checked = True
+                pnlInput.Visible = False
+                btnCancel.Visible = True
+                lblField2.Visible = True
+                txtField2.Visible = False
+                txtField2.Text = ""
+                TitleLabel.Text = ""
+                lblField1.Text = ""
+                lblField2.Text = ""
+                InputTextBox.Text = ""
+                lblField3.Visible = False
+                lblField3.Text = ""
+                SecondInputTextBox.Visible = False
+                AddPointButton.Visible = False
+                ActionButton.Visible = True
+                btnNext.Visible = False
+                mnBuatPlangRamim.Checked = True
             Else
-                If Not IsNumeric(TextBoxParcelNo.Text) Then
-                    If TextBoxParcelNo.Text = "" Then
-                        If IsNumeric(TextBoxSheet.Text) Then
+                If Not IsNumeric(InputTextBox.Text) Then
+                    If InputTextBox.Text = "" Then
+                        If IsNumeric(txtField2.Text) Then
                             MessageBox.Show("กรุณาป้อนเลขที่ดิน เป็นตัวเลขเท่านั้น", "ERR", _
                                 MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                                 MessageBoxDefaultButton.Button1)
-                            TextBoxParcelNo.Focus()
+                            InputTextBox.Focus()
                         End If
                     Else
                         MessageBox.Show("กรุณาป้อนเลขที่ดิน เป็นตัวเลขเท่านั้น", "ERR", _
                             MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                             MessageBoxDefaultButton.Button1)
-                        TextBoxParcelNo.Focus()
+                        InputTextBox.Focus()
                     End If
                 End If
-                If Not IsNumeric(TextBoxSheet.Text) Then
-                    If TextBoxSheet.Text = "" Then
-                        If IsNumeric(TextBoxParcelNo.Text) Then
+                If Not IsNumeric(txtField2.Text) Then
+                    If txtField2.Text = "" Then
+                        If IsNumeric(InputTextBox.Text) Then
                             MessageBox.Show("กรุณาป้อนหน้าสำรวจ เป็นตัวเลขเท่านั้น", "ERR", _
                                 MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                                 MessageBoxDefaultButton.Button1)
-                            TextBoxSheet.Focus()
+                            txtField2.Focus()
                         End If
                     Else
                         MessageBox.Show("กรุณาป้อนหน้าสำรวจ เป็นตัวเลขเท่านั้น", "ERR", _
                             MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                             MessageBoxDefaultButton.Button1)
-                        TextBoxSheet.Focus()
+                        txtField2.Focus()
                     End If
                 End If
             End If
@@ -371,19 +371,19 @@ Partial Public Class Form1
 
         ' หมุดจุดตัด
         If SurveyCalculator.CurrentCommand = "inter" Then
-            If TextBoxParcelNo.Text = "" Then
+            If InputTextBox.Text = "" Then
                 MessageBox.Show("กรุณาป้อนชื่อหมุด", "ERR", _
                     MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                     MessageBoxDefaultButton.Button1)
-                TextBoxParcelNo.Focus()
-            ElseIf Not SurveyCalculator.ExistsLabelInGrid(59, SurveyCalculator.InterCount, TextBoxParcelNo.Text) Or _
+                InputTextBox.Focus()
+            ElseIf Not SurveyCalculator.ExistsLabelInGrid(59, SurveyCalculator.Column59Count, InputTextBox.Text) Or _
                 SurveyCalculator.AllowDuplicateNames = 1 Then
-                RoundingModule.LabelGridB(SurveyCalculator.InterCount, 59) = TextBoxParcelNo.Text
-                PanelInput.Visible = False
-                TextBoxParcelNo.Text = ""
-                SurveyCalculator.InterCount = SurveyCalculator.InterCount + 1
+                RoundingModule.LabelGridB(SurveyCalculator.Column59Count, 59) = InputTextBox.Text
+                pnlInput.Visible = False
+                InputTextBox.Text = ""
+                SurveyCalculator.Column59Count = SurveyCalculator.Column59Count + 1
                 SurveyCalculator.IsModified = 1
-                PictureBoxMap.Visible = False
+                btnCal.Visible = False
                 EnableEditControls()
                 Me.Refresh()
                 SurveyCalculator.CurrentCommand = ""
@@ -391,26 +391,26 @@ Partial Public Class Form1
                 MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "ERR", _
                     MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                     MessageBoxDefaultButton.Button1)
-                TextBoxParcelNo.Focus()
+                InputTextBox.Focus()
             End If
-            Label23.Text = ""
-            Label3.Text = ""
+            label1.Text = ""
+            label2.Text = ""
         End If
 
         If SurveyCalculator.CurrentCommand = "" Or SurveyCalculator.CurrentCommand = "re90" Then
-            If TextBoxParcelNo.Text = "" Then
+            If InputTextBox.Text = "" Then
                 MessageBox.Show("กรุณาป้อนชื่อหมุด", "ERR", _
                     MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                     MessageBoxDefaultButton.Button1)
-                TextBoxParcelNo.Focus()
-            ElseIf Not SurveyCalculator.ExistsLabelInGrid(58, SurveyCalculator.Re90Count, TextBoxParcelNo.Text) Or _
+                InputTextBox.Focus()
+            ElseIf Not SurveyCalculator.ExistsLabelInGrid(58, SurveyCalculator.Column58Count, InputTextBox.Text) Or _
                 SurveyCalculator.AllowDuplicateNames = 1 Then
-                RoundingModule.LabelGridB(SurveyCalculator.Re90Count, 58) = TextBoxParcelNo.Text
-                PanelInput.Visible = False
-                TextBoxParcelNo.Text = ""
-                SurveyCalculator.Re90Count = SurveyCalculator.Re90Count + 1
+                RoundingModule.LabelGridB(SurveyCalculator.Column58Count, 58) = InputTextBox.Text
+                pnlInput.Visible = False
+                InputTextBox.Text = ""
+                SurveyCalculator.Column58Count = SurveyCalculator.Column58Count + 1
                 SurveyCalculator.IsModified = 1
-                PictureBoxMap.Visible = False
+                btnCal.Visible = False
                 EnableEditControls()
                 Me.Refresh()
                 SurveyCalculator.CurrentCommand = ""
@@ -418,149 +418,149 @@ Partial Public Class Form1
                 MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "ERR", _
                     MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                     MessageBoxDefaultButton.Button1)
-                TextBoxParcelNo.Focus()
+                InputTextBox.Focus()
             End If
-            Label23.Text = ""
-            Label3.Text = ""
+            label1.Text = ""
+            label2.Text = ""
         End If
 
         ' มุมราบ + ระยะทาง
         If SurveyCalculator.CurrentCommand = "angdist" Then
-            If IsNumeric(TextBoxParcelNo.Text) And IsNumeric(TextBoxSheet.Text) And Not TextBoxExtra.Text = "" Then
-                If Not SurveyCalculator.ExistsLabelInGrid(57, SurveyCalculator.AngDistCount, TextBoxExtra.Text) Or _
+            If IsNumeric(InputTextBox.Text) And IsNumeric(txtField2.Text) And Not SecondInputTextBox.Text = "" Then
+                If Not SurveyCalculator.ExistsLabelInGrid(57, SurveyCalculator.Column57Count, SecondInputTextBox.Text) Or _
                     SurveyCalculator.AllowDuplicateNames = 1 Then
-                    RoundingModule.LabelGridB(SurveyCalculator.AngDistCount, 57) = TextBoxExtra.Text
-                    SurveyCalculator.InputAngle = CDbl(TextBoxParcelNo.Text)
+                    RoundingModule.LabelGridB(SurveyCalculator.Column57Count, 57) = SecondInputTextBox.Text
+                    SurveyCalculator.InputAngle = CDbl(InputTextBox.Text)
                     SurveyCalculator.AngleDecimal = SurveyCalculator.DegreesMinutesToDecimal(SurveyCalculator.InputAngle)
-                    SurveyCalculator.AngDistance = CDbl(TextBoxSheet.Text)
-                    SurveyCalculator.AngBearing = 57.29577951308238 * SurveyCalculator.CalculateBearing(SurveyCalculator.BackE1, _
-                        SurveyCalculator.BackN1, SurveyCalculator.BackE2, SurveyCalculator.BackN2)
+                    SurveyCalculator.AngDistance = CDbl(txtField2.Text)
+                    SurveyCalculator.AngBearing = 57.29577951308238 * SurveyCalculator.CalculateBearing(SurveyCalculator.AngE1, _
+                        SurveyCalculator.AngN1, SurveyCalculator.AngE2, SurveyCalculator.AngN2)
                     SurveyCalculator.AngBearing += SurveyCalculator.AngleDecimal
-                    RoundingModule.MatrixJ(SurveyCalculator.AngDistCount, 57) = SurveyCalculator.BackE1 + SurveyCalculator.AngDistance * _
+                    RoundingModule.MatrixJ(SurveyCalculator.Column57Count, 57) = SurveyCalculator.AngE1 + SurveyCalculator.AngDistance * _
                         RoundingModule.UnitValue * Math.Sin(SurveyCalculator.AngBearing * 3.14159265358979 / 180)
-                    RoundingModule.MatrixK(SurveyCalculator.AngDistCount, 57) = SurveyCalculator.BackN1 + SurveyCalculator.AngDistance * _
+                    RoundingModule.MatrixK(SurveyCalculator.Column57Count, 57) = SurveyCalculator.AngN1 + SurveyCalculator.AngDistance * _
                         RoundingModule.UnitValue * Math.Cos(SurveyCalculator.AngBearing * 3.14159265358979 / 180)
-                    SurveyCalculator.AngDistCount = SurveyCalculator.AngDistCount + 1
+                    SurveyCalculator.Column57Count = SurveyCalculator.Column57Count + 1
                     SurveyCalculator.AngDistDone = 1
-                    PanelInput.Visible = False
-                    TextBoxParcelNo.Text = ""
-                    TextBoxSheet.Text = ""
-                    TextBoxExtra.Text = ""
-                    LabelExtra.Text = ""
+                    pnlInput.Visible = False
+                    InputTextBox.Text = ""
+                    txtField2.Text = ""
+                    SecondInputTextBox.Text = ""
+                    lblField3.Text = ""
                     ButtonFinish.Visible = True
                     Me.Refresh()
                 Else
                     MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "ERR", _
                         MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                         MessageBoxDefaultButton.Button1)
-                    TextBoxExtra.Focus()
+                    SecondInputTextBox.Focus()
                 End If
             Else
-                If Not IsNumeric(TextBoxParcelNo.Text) Then
+                If Not IsNumeric(InputTextBox.Text) Then
                     MessageBox.Show("กรุณาป้อนมุมราบ เป็นตัวเลขเท่านั้น", "ERR", _
                         MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                         MessageBoxDefaultButton.Button1)
-                    TextBoxParcelNo.Focus()
+                    InputTextBox.Focus()
                 End If
-                If Not IsNumeric(TextBoxSheet.Text) Then
+                If Not IsNumeric(txtField2.Text) Then
                     MessageBox.Show("กรุณาป้อนระยะทาง เป็นตัวเลขเท่านั้น", "ERR", _
                         MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                         MessageBoxDefaultButton.Button1)
-                    TextBoxSheet.Focus()
+                    txtField2.Focus()
                 End If
-                If TextBoxExtra.Text = "" Then
+                If SecondInputTextBox.Text = "" Then
                     MessageBox.Show("กรุณาป้อนชื่อหมุด", "ERR", _
                         MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                         MessageBoxDefaultButton.Button1)
-                    TextBoxExtra.Focus()
+                    SecondInputTextBox.Focus()
                 End If
             End If
         End If
 
         ' ภาคทิศ + ระยะทาง
         If SurveyCalculator.CurrentCommand = "azdist" Then
-            If IsNumeric(TextBoxParcelNo.Text) And IsNumeric(TextBoxSheet.Text) And Not TextBoxExtra.Text = "" Then
-                If Not SurveyCalculator.ExistsLabelInGrid(56, SurveyCalculator.AzDistCount, TextBoxExtra.Text) Or _
+            If IsNumeric(InputTextBox.Text) And IsNumeric(txtField2.Text) And Not SecondInputTextBox.Text = "" Then
+                If Not SurveyCalculator.ExistsLabelInGrid(56, SurveyCalculator.Column56Count, SecondInputTextBox.Text) Or _
                     SurveyCalculator.AllowDuplicateNames = 1 Then
-                    RoundingModule.LabelGridB(SurveyCalculator.AzDistCount, 56) = TextBoxExtra.Text
-                    SurveyCalculator.InputAngle = CDbl(TextBoxParcelNo.Text)
+                    RoundingModule.LabelGridB(SurveyCalculator.Column56Count, 56) = SecondInputTextBox.Text
+                    SurveyCalculator.InputAngle = CDbl(InputTextBox.Text)
                     SurveyCalculator.AzimuthDeg = SurveyCalculator.DegreesMinutesToDecimal(SurveyCalculator.InputAngle)
-                    SurveyCalculator.InputDistance = CDbl(TextBoxSheet.Text)
-                    RoundingModule.MatrixJ(SurveyCalculator.AzDistCount, 56) = SurveyCalculator.StationE + SurveyCalculator.InputDistance * _
+                    SurveyCalculator.InputDistance = CDbl(txtField2.Text)
+                    RoundingModule.MatrixJ(SurveyCalculator.Column56Count, 56) = SurveyCalculator.AzE + SurveyCalculator.InputDistance * _
                         RoundingModule.UnitValue * Math.Sin(SurveyCalculator.AzimuthDeg * 3.14159265358979 / 180)
-                    RoundingModule.MatrixK(SurveyCalculator.AzDistCount, 56) = SurveyCalculator.StationN + SurveyCalculator.InputDistance * _
+                    RoundingModule.MatrixK(SurveyCalculator.Column56Count, 56) = SurveyCalculator.AzN + SurveyCalculator.InputDistance * _
                         RoundingModule.UnitValue * Math.Cos(SurveyCalculator.AzimuthDeg * 3.14159265358979 / 180)
                     SurveyCalculator.AzDistDone = 1
-                    SurveyCalculator.AzDistCount = SurveyCalculator.AzDistCount + 1
-                    PanelInput.Visible = False
-                    TextBoxParcelNo.Text = ""
-                    TextBoxSheet.Text = ""
-                    TextBoxExtra.Text = ""
-                    LabelExtra.Text = ""
+                    SurveyCalculator.Column56Count = SurveyCalculator.Column56Count + 1
+                    pnlInput.Visible = False
+                    InputTextBox.Text = ""
+                    txtField2.Text = ""
+                    SecondInputTextBox.Text = ""
+                    lblField3.Text = ""
                     ButtonFinish.Visible = True
                     Me.Refresh()
                 Else
                     MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "ERR", _
                         MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                         MessageBoxDefaultButton.Button1)
-                    TextBoxExtra.Focus()
+                    SecondInputTextBox.Focus()
                 End If
             Else
-                If Not IsNumeric(TextBoxParcelNo.Text) Then
+                If Not IsNumeric(InputTextBox.Text) Then
                     MessageBox.Show("กรุณาป้อนค่าภาคทิศ เป็นตัวเลขเท่านั้น", "ERR", _
                         MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                         MessageBoxDefaultButton.Button1)
-                    TextBoxParcelNo.Focus()
+                    InputTextBox.Focus()
                 End If
-                If Not IsNumeric(TextBoxSheet.Text) Then
+                If Not IsNumeric(txtField2.Text) Then
                     MessageBox.Show("กรุณาป้อนมุมราบ เป็นตัวเลขเท่านั้น", "ERR", _
                         MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                         MessageBoxDefaultButton.Button1)
-                    TextBoxSheet.Focus()
+                    txtField2.Focus()
                 End If
-                If TextBoxExtra.Text = "" Then
+                If SecondInputTextBox.Text = "" Then
                     MessageBox.Show("กรุณาป้อนชื่อหมุด", "ERR", _
                         MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                         MessageBoxDefaultButton.Button1)
-                    TextBoxExtra.Focus()
+                    SecondInputTextBox.Focus()
                 End If
             End If
         End If
 
         ' ระยะทาง + ระยะทาง
         If SurveyCalculator.CurrentCommand = "distdist" Then
-            If IsNumeric(TextBoxParcelNo.Text) Then
+            If IsNumeric(InputTextBox.Text) Then
                 If SurveyCalculator.DistStep = 2 Then
-                    SurveyCalculator.DistA = CDbl(TextBoxParcelNo.Text)
-                    Label23.Text = "เลือกหมุด (ด้านขวา)"
-                    Label3.Text = ""
+                    SurveyCalculator.DistA = CDbl(InputTextBox.Text)
+                    label1.Text = "เลือกหมุด (ด้านขวา)"
+                    label2.Text = ""
                     SurveyCalculator.DistStep = 3
-                    PanelInput.Visible = False
-                    PictureBoxMap.Visible = False
+                    pnlInput.Visible = False
+                    btnCal.Visible = False
                     EnableEditControls()
-                    TextBoxParcelNo.Text = ""
+                    InputTextBox.Text = ""
                 End If
                 If SurveyCalculator.DistStep = 4 Then
-                    SurveyCalculator.DistB = CDbl(TextBoxParcelNo.Text)
-                    SurveyCalculator.DistBase = Math.Sqrt((SurveyCalculator.BaseE2 - SurveyCalculator.BaseE1) ^ 2 + _
-                        (SurveyCalculator.BaseN2 - SurveyCalculator.BaseN1) ^ 2) / RoundingModule.UnitValue
+                    SurveyCalculator.DistB = CDbl(InputTextBox.Text)
+                    SurveyCalculator.DistBase = Math.Sqrt((SurveyCalculator.DistE2 - SurveyCalculator.DistE1) ^ 2 + _
+                        (SurveyCalculator.DistN2 - SurveyCalculator.DistN1) ^ 2) / RoundingModule.UnitValue
                     SurveyCalculator.CosAngle = (SurveyCalculator.DistA ^ 2 - SurveyCalculator.DistB ^ 2 + SurveyCalculator.DistBase ^ 2) / _
                         (2 * SurveyCalculator.DistA * SurveyCalculator.DistBase)
                     If SurveyCalculator.CosAngle > 1 Or SurveyCalculator.CosAngle < -1 Then
                         MessageBox.Show(" ความยาวด้านไม่ถูกต้อง", "ERR", _
                             MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                             MessageBoxDefaultButton.Button1)
-                        PanelInput.Visible = False
-                        TextBoxParcelNo.Text = ""
-                        TextBoxSheet.Text = ""
-                        TextBoxSheet.Visible = True
-                        LabelSheet.Visible = True
-                        TextBoxParcelNo.Width = 98
-                        TextBoxSheet.Width = 98
+                        pnlInput.Visible = False
+                        InputTextBox.Text = ""
+                        txtField2.Text = ""
+                        txtField2.Visible = True
+                        lblField2.Visible = True
+                        InputTextBox.Width = 98
+                        txtField2.Width = 98
                         Me.AutoScaleDimensions = New SizeF(96.0F, 96.0F)
                         Me.AutoScaleMode = AutoScaleMode.Dpi
-                        LabelUnitB.Visible = False
-                        LabelUnitA.Visible = False
+                        lblScaleField2.Visible = False
+                        lblScaleField1.Visible = False
                         SurveyCalculator.DistStep = 1
                         SurveyCalculator.CurrentCommand = ""
                     Else
@@ -572,45 +572,45 @@ Partial Public Class Form1
                             SurveyCalculator.AngleDeg = (3.14159265358979 - Math.Atan(Math.Sqrt(1 - SurveyCalculator.CosAngle ^ 2) / _
                                 Math.Abs(SurveyCalculator.CosAngle))) * 180 / 3.14159265358979
                         End If
-                        SurveyCalculator.BearingDeg = 57.29577951308238 * SurveyCalculator.CalculateBearing(SurveyCalculator.BaseE1, _
-                            SurveyCalculator.BaseN1, SurveyCalculator.BaseE2, SurveyCalculator.BaseN2)
+                        SurveyCalculator.BearingDeg = 57.29577951308238 * SurveyCalculator.CalculateBearing(SurveyCalculator.DistE1, _
+                            SurveyCalculator.DistN1, SurveyCalculator.DistE2, SurveyCalculator.DistN2)
                         SurveyCalculator.BearingDeg += SurveyCalculator.AngleDeg
-                        RoundingModule.MatrixJ(SurveyCalculator.DistDistCount, 55) = SurveyCalculator.BaseE1 + SurveyCalculator.DistA * _
+                        RoundingModule.MatrixJ(SurveyCalculator.Column55Count, 55) = SurveyCalculator.DistE1 + SurveyCalculator.DistA * _
                             RoundingModule.UnitValue * Math.Sin(SurveyCalculator.BearingDeg * 3.14159265358979 / 180)
-                        RoundingModule.MatrixK(SurveyCalculator.DistDistCount, 55) = SurveyCalculator.BaseN1 + SurveyCalculator.DistA * _
+                        RoundingModule.MatrixK(SurveyCalculator.Column55Count, 55) = SurveyCalculator.DistN1 + SurveyCalculator.DistA * _
                             RoundingModule.UnitValue * Math.Cos(SurveyCalculator.BearingDeg * 3.14159265358979 / 180)
-                        LabelTitle.Text = "กรุณาป้อนข้อมูล"
-                        LabelParcelNo.Text = "ชื่อหมุด"
-                        LabelSheet.Text = ""
-                        TextBoxParcelNo.Width = 98
-                        LabelUnitA.Visible = False
-                        TextBoxSheet.Width = 98
+                        TitleLabel.Text = "กรุณาป้อนข้อมูล"
+                        lblField1.Text = "ชื่อหมุด"
+                        lblField2.Text = ""
+                        InputTextBox.Width = 98
+                        lblScaleField1.Visible = False
+                        txtField2.Width = 98
                         Me.AutoScaleDimensions = New SizeF(96.0F, 96.0F)
                         Me.AutoScaleMode = AutoScaleMode.Dpi
-                        LabelUnitB.Visible = False
-                        TextBoxSheet.Visible = False
-                        TextBoxParcelNo.Text = ""
-                        LabelExtra.Text = ""
-                        TextBoxExtra.Visible = False
-                        ButtonCancel.Visible = True
-                        ButtonOK.Visible = False
-                        ButtonAccept.Visible = True
-                        TextBoxParcelNo.Focus()
+                        lblScaleField2.Visible = False
+                        txtField2.Visible = False
+                        InputTextBox.Text = ""
+                        lblField3.Text = ""
+                        SecondInputTextBox.Visible = False
+                        btnCancel.Visible = True
+                        ActionButton.Visible = False
+                        AddPointButton.Visible = True
+                        InputTextBox.Focus()
                     End If
                 End If
             Else
                 MessageBox.Show("กรุณาป้อนระยะทาง เป็นตัวเลขเท่านั้น", "ERR", _
                     MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                     MessageBoxDefaultButton.Button1)
-                TextBoxParcelNo.Focus()
+                InputTextBox.Focus()
             End If
         End If
 
         ' แก้ไขมุมและระยะหมุดหลักเขต
         If SurveyCalculator.CurrentCommand = "editde" Then
-            If IsNumeric(TextBoxParcelNo.Text) And IsNumeric(TextBoxSheet.Text) Then
-                RoundingModule.MatrixO(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) = CDbl(TextBoxParcelNo.Text)
-                RoundingModule.MatrixP(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) = CDbl(TextBoxSheet.Text)
+            If IsNumeric(InputTextBox.Text) And IsNumeric(txtField2.Text) Then
+                RoundingModule.MatrixO(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) = CDbl(InputTextBox.Text)
+                RoundingModule.MatrixP(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) = CDbl(txtField2.Text)
                 SurveyCalculator.EditAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) = _
                     SurveyCalculator.DegreesMinutesToDecimal(RoundingModule.VectorG(SurveyCalculator.EditColumn)) + _
                     SurveyCalculator.DegreesMinutesToDecimal(RoundingModule.MatrixO(SurveyCalculator.EditRow, SurveyCalculator.EditColumn))
@@ -634,145 +634,145 @@ Partial Public Class Form1
                     RoundingModule.UnitValue * RoundingModule.MatrixP(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) * _
                     Math.Sin(SurveyCalculator.EditAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) * 3.14159265358979 / 180)
                 Me.Refresh()
-                Label23.Text = "เลือกหมุดหลักเขตที่ต้องการต่อไป "
-                Label3.Text = ""
-                PictureBoxMap.Visible = True
+                label1.Text = "เลือกหมุดหลักเขตที่ต้องการต่อไป "
+                label2.Text = ""
+                btnCal.Visible = True
                 SurveyCalculator.DrawMode = 2
-                PanelInput.Visible = False
-                TextBoxParcelNo.Text = ""
-                TextBoxSheet.Text = ""
-                TextBoxExtra.Visible = False
-                LabelExtra.Visible = False
-                LabelParcelNo.Font = SurveyCalculator.TahomaRegularFont
-                LabelSheet.Font = SurveyCalculator.TahomaRegularFont
+                pnlInput.Visible = False
+                InputTextBox.Text = ""
+                txtField2.Text = ""
+                SecondInputTextBox.Visible = False
+                lblField3.Visible = False
+                lblField1.Font = SurveyCalculator.TahomaRegularFont
+                lblField2.Font = SurveyCalculator.TahomaRegularFont
             Else
-                If Not IsNumeric(TextBoxParcelNo.Text) Then
+                If Not IsNumeric(InputTextBox.Text) Then
                     MessageBox.Show("กรุณาป้อนค่ามุม", "ERR", _
                         MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                         MessageBoxDefaultButton.Button1)
-                    TextBoxParcelNo.Focus()
+                    InputTextBox.Focus()
                 End If
-                If Not IsNumeric(TextBoxSheet.Text) Then
+                If Not IsNumeric(txtField2.Text) Then
                     MessageBox.Show("กรุณาป้อนค่าระยะราบ", "ERR", _
                         MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                         MessageBoxDefaultButton.Button1)
-                    TextBoxSheet.Focus()
+                    txtField2.Focus()
                 End If
             End If
         End If
 
         ' แบ่งแปลงตามเนื้อที่ แนวขนานเส้นเดียว
         If SurveyCalculator.CurrentCommand = "1p" Then
-            If IsNumeric(TextBoxParcelNo.Text) Then
-                If SurveyCalculator.UnitMode = "" Then
-                    SurveyCalculator.TargetArea = SurveyCalculator.ConvertFromSingleCode(CSng(TextBoxParcelNo.Text)) * RoundingModule.UnitValue ^ 2
+            If IsNumeric(InputTextBox.Text) Then
+                If SurveyCalculator.mr = "" Then
+                    SurveyCalculator.TargetArea = SurveyCalculator.ConvertFromSingleCode(CSng(InputTextBox.Text)) * RoundingModule.UnitValue ^ 2
                 Else
-                    SurveyCalculator.TargetArea = SurveyCalculator.ConvertFromCompactCode(CDbl(TextBoxParcelNo.Text))
+                    SurveyCalculator.TargetArea = SurveyCalculator.ConvertFromCompactCode(CDbl(InputTextBox.Text))
                 End If
                 SurveyCalculator.TargetArea -= SurveyCalculator.AreaOffset
                 SurveyCalculator.LineSlope = (SurveyCalculator.LineE2 - SurveyCalculator.LineE1) / (SurveyCalculator.LineN2 - SurveyCalculator.LineN1)
                 SurveyCalculator.LineIntercept = -SurveyCalculator.LineSlope * SurveyCalculator.LineN1 + SurveyCalculator.LineE1
-                SurveyCalculator.AreaTerm = 2 * SurveyCalculator.TargetArea - SurveyCalculator.LineIntercept * SurveyCalculator.PolygonN(1) + _
-                    SurveyCalculator.LineIntercept * SurveyCalculator.PolygonN(SurveyCalculator.PolygonCount)
+                SurveyCalculator.AreaTerm = 2 * SurveyCalculator.TargetArea - SurveyCalculator.LineIntercept * SurveyCalculator.SlotN(1) + _
+                    SurveyCalculator.LineIntercept * SurveyCalculator.SlotN(SurveyCalculator.OnePointSlot)
                 If SurveyCalculator.LineE1 = SurveyCalculator.LineE2 Then
-                    SurveyCalculator.RootA = (2 * SurveyCalculator.TargetArea - SurveyCalculator.LineE1 * SurveyCalculator.PolygonN(1) + _
-                        SurveyCalculator.PolygonN(SurveyCalculator.PolygonCount) * SurveyCalculator.LineE1) / _
-                        (SurveyCalculator.PolygonE(SurveyCalculator.PolygonCount) - SurveyCalculator.PolygonE(1))
+                    SurveyCalculator.RootA = (2 * SurveyCalculator.TargetArea - SurveyCalculator.LineE1 * SurveyCalculator.SlotN(1) + _
+                        SurveyCalculator.SlotN(SurveyCalculator.OnePointSlot) * SurveyCalculator.LineE1) / _
+                        (SurveyCalculator.SlotE(SurveyCalculator.OnePointSlot) - SurveyCalculator.SlotE(1))
                     If SurveyCalculator.RootA > SurveyCalculator.LineN1 And SurveyCalculator.RootA < SurveyCalculator.LineN2 Or _
                         SurveyCalculator.RootA > SurveyCalculator.LineN2 And SurveyCalculator.RootA < SurveyCalculator.LineN1 Then
-                        RoundingModule.MatrixK(SurveyCalculator.OnePointCount, 54) = SurveyCalculator.RootA
-                        RoundingModule.MatrixJ(SurveyCalculator.OnePointCount, 54) = SurveyCalculator.LineE1
-                        LabelTitle.Text = "กรุณาป้อนข้อมูล"
-                        LabelParcelNo.Text = "ชื่อหมุด"
-                        LabelSheet.Text = ""
-                        TextBoxSheet.Visible = False
-                        TextBoxParcelNo.Text = ""
-                        LabelExtra.Text = ""
-                        TextBoxExtra.Visible = False
-                        ButtonCancel.Visible = True
-                        ButtonOK.Visible = False
-                        ButtonAccept.Visible = True
-                        TextBoxParcelNo.Focus()
+                        RoundingModule.MatrixK(SurveyCalculator.Column54Count, 54) = SurveyCalculator.RootA
+                        RoundingModule.MatrixJ(SurveyCalculator.Column54Count, 54) = SurveyCalculator.LineE1
+                        TitleLabel.Text = "กรุณาป้อนข้อมูล"
+                        lblField1.Text = "ชื่อหมุด"
+                        lblField2.Text = ""
+                        txtField2.Visible = False
+                        InputTextBox.Text = ""
+                        lblField3.Text = ""
+                        SecondInputTextBox.Visible = False
+                        btnCancel.Visible = True
+                        ActionButton.Visible = False
+                        AddPointButton.Visible = True
+                        InputTextBox.Focus()
                     Else
                         MessageBox.Show("ค่าที่คำนวณได้ ไม่อยู่ในเส้นonline ที่กำหนด ", "ERR", _
                             MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                             MessageBoxDefaultButton.Button1)
-                        TextBoxParcelNo.Focus()
+                        InputTextBox.Focus()
                     End If
                 ElseIf SurveyCalculator.LineN1 = SurveyCalculator.LineN2 Then
-                    SurveyCalculator.RootA = (2 * SurveyCalculator.TargetArea - SurveyCalculator.PolygonE(SurveyCalculator.PolygonCount) * SurveyCalculator.LineN1 + _
-                        SurveyCalculator.PolygonE(1) * SurveyCalculator.LineN1) / _
-                        (SurveyCalculator.PolygonN(1) - SurveyCalculator.PolygonN(SurveyCalculator.PolygonCount))
+                    SurveyCalculator.RootA = (2 * SurveyCalculator.TargetArea - SurveyCalculator.SlotE(SurveyCalculator.OnePointSlot) * SurveyCalculator.LineN1 + _
+                        SurveyCalculator.SlotE(1) * SurveyCalculator.LineN1) / _
+                        (SurveyCalculator.SlotN(1) - SurveyCalculator.SlotN(SurveyCalculator.OnePointSlot))
                     If SurveyCalculator.RootA > SurveyCalculator.LineE1 And SurveyCalculator.RootA < SurveyCalculator.LineE2 Or _
                         SurveyCalculator.RootA > SurveyCalculator.LineE2 And SurveyCalculator.RootA < SurveyCalculator.LineE1 Then
-                        RoundingModule.MatrixJ(SurveyCalculator.OnePointCount, 54) = SurveyCalculator.RootA
-                        RoundingModule.MatrixK(SurveyCalculator.OnePointCount, 54) = SurveyCalculator.LineN1
-                        LabelTitle.Text = "กรุณาป้อนข้อมูล"
-                        LabelParcelNo.Text = "ชื่อหมุด"
-                        LabelSheet.Text = ""
-                        TextBoxSheet.Visible = False
-                        TextBoxParcelNo.Text = ""
-                        LabelExtra.Text = ""
-                        TextBoxExtra.Visible = False
-                        ButtonCancel.Visible = True
-                        ButtonOK.Visible = False
-                        ButtonAccept.Visible = True
-                        TextBoxParcelNo.Focus()
+                        RoundingModule.MatrixJ(SurveyCalculator.Column54Count, 54) = SurveyCalculator.RootA
+                        RoundingModule.MatrixK(SurveyCalculator.Column54Count, 54) = SurveyCalculator.LineN1
+                        TitleLabel.Text = "กรุณาป้อนข้อมูล"
+                        lblField1.Text = "ชื่อหมุด"
+                        lblField2.Text = ""
+                        txtField2.Visible = False
+                        InputTextBox.Text = ""
+                        lblField3.Text = ""
+                        SecondInputTextBox.Visible = False
+                        btnCancel.Visible = True
+                        ActionButton.Visible = False
+                        AddPointButton.Visible = True
+                        InputTextBox.Focus()
                     Else
                         MessageBox.Show("ค่าที่คำนวณได้ ไม่อยู่ในเส้นonline ที่กำหนด ", "ERR", _
                             MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                             MessageBoxDefaultButton.Button1)
-                        TextBoxParcelNo.Focus()
+                        InputTextBox.Focus()
                     End If
                 Else
-                    SurveyCalculator.RootA = SurveyCalculator.AreaTerm / (SurveyCalculator.PolygonE(SurveyCalculator.PolygonCount) + _
-                        SurveyCalculator.LineSlope * SurveyCalculator.PolygonN(1) - _
-                        SurveyCalculator.LineSlope * SurveyCalculator.PolygonN(SurveyCalculator.PolygonCount) - SurveyCalculator.PolygonE(1))
+                    SurveyCalculator.RootA = SurveyCalculator.AreaTerm / (SurveyCalculator.SlotE(SurveyCalculator.OnePointSlot) + _
+                        SurveyCalculator.LineSlope * SurveyCalculator.SlotN(1) - _
+                        SurveyCalculator.LineSlope * SurveyCalculator.SlotN(SurveyCalculator.OnePointSlot) - SurveyCalculator.SlotE(1))
                     If SurveyCalculator.RootA > SurveyCalculator.LineN1 And SurveyCalculator.RootA < SurveyCalculator.LineN2 Or _
                         SurveyCalculator.RootA > SurveyCalculator.LineN2 And SurveyCalculator.RootA < SurveyCalculator.LineN1 Then
-                        RoundingModule.MatrixK(SurveyCalculator.OnePointCount, 54) = SurveyCalculator.RootA
-                        RoundingModule.MatrixJ(SurveyCalculator.OnePointCount, 54) = SurveyCalculator.LineSlope * _
-                            RoundingModule.MatrixK(SurveyCalculator.OnePointCount, 54) + SurveyCalculator.LineIntercept
-                        LabelTitle.Text = "กรุณาป้อนข้อมูล"
-                        LabelParcelNo.Text = "ชื่อหมุด"
-                        LabelSheet.Text = ""
-                        TextBoxSheet.Visible = False
-                        TextBoxParcelNo.Text = ""
-                        LabelExtra.Text = ""
-                        TextBoxExtra.Visible = False
-                        ButtonCancel.Visible = True
-                        ButtonOK.Visible = False
-                        ButtonAccept.Visible = True
-                        TextBoxParcelNo.Focus()
+                        RoundingModule.MatrixK(SurveyCalculator.Column54Count, 54) = SurveyCalculator.RootA
+                        RoundingModule.MatrixJ(SurveyCalculator.Column54Count, 54) = SurveyCalculator.LineSlope * _
+                            RoundingModule.MatrixK(SurveyCalculator.Column54Count, 54) + SurveyCalculator.LineIntercept
+                        TitleLabel.Text = "กรุณาป้อนข้อมูล"
+                        lblField1.Text = "ชื่อหมุด"
+                        lblField2.Text = ""
+                        txtField2.Visible = False
+                        InputTextBox.Text = ""
+                        lblField3.Text = ""
+                        SecondInputTextBox.Visible = False
+                        btnCancel.Visible = True
+                        ActionButton.Visible = False
+                        AddPointButton.Visible = True
+                        InputTextBox.Focus()
                     Else
                         MessageBox.Show("ค่าที่คำนวณได้ ไม่อยู่ในเส้นonline ที่กำหนด ", "ERR", _
                             MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                             MessageBoxDefaultButton.Button1)
-                        TextBoxParcelNo.Focus()
+                        InputTextBox.Focus()
                     End If
                 End If
             Else
                 MessageBox.Show("กรุณาป้อนเนื้อที่ เป็นตัวเลขเท่านั้น", "ERR", _
                     MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                     MessageBoxDefaultButton.Button1)
-                TextBoxParcelNo.Focus()
+                InputTextBox.Focus()
             End If
         End If
 
         ' แบ่งแปลงตามเนื้อที่ และภาคทิศ
         If SurveyCalculator.CurrentCommand = "2p" Then
-            If IsNumeric(TextBoxParcelNo.Text) And IsNumeric(TextBoxSheet.Text) Then
-                If SurveyCalculator.UnitMode = "" Then
-                    SurveyCalculator.SplitArea = SurveyCalculator.ConvertFromSingleCode(CSng(TextBoxSheet.Text)) * RoundingModule.UnitValue ^ 2
+            If IsNumeric(InputTextBox.Text) And IsNumeric(txtField2.Text) Then
+                If SurveyCalculator.mr = "" Then
+                    SurveyCalculator.SplitArea = SurveyCalculator.ConvertFromSingleCode(CSng(txtField2.Text)) * RoundingModule.UnitValue ^ 2
                 Else
-                    SurveyCalculator.SplitArea = SurveyCalculator.ConvertFromCompactCode(CDbl(TextBoxSheet.Text))
+                    SurveyCalculator.SplitArea = SurveyCalculator.ConvertFromCompactCode(CDbl(txtField2.Text))
                 End If
-                SurveyCalculator.SplitAzimuth = SurveyCalculator.DegreesMinutesToDecimal(CDbl(TextBoxParcelNo.Text))
+                SurveyCalculator.SplitAzimuth = SurveyCalculator.DegreesMinutesToDecimal(CDbl(InputTextBox.Text))
                 SurveyCalculator.SplitArea -= SurveyCalculator.SplitAreaOffset
                 SurveyCalculator.LineSlope = (SurveyCalculator.LineE1 - SurveyCalculator.LineE2) / (SurveyCalculator.LineN1 - SurveyCalculator.LineN2)
-                SurveyCalculator.Line2Slope = (SurveyCalculator.Line2E1 - SurveyCalculator.Line2E2) / (SurveyCalculator.Line2N1 - SurveyCalculator.Line2N2)
+                SurveyCalculator.Line2Slope = (SurveyCalculator.LineE3 - SurveyCalculator.LineE4) / (SurveyCalculator.LineN3 - SurveyCalculator.LineN4)
                 SurveyCalculator.LineConstant = -SurveyCalculator.LineSlope * SurveyCalculator.LineN1 + SurveyCalculator.LineE1
-                SurveyCalculator.Line2Constant = -SurveyCalculator.Line2Slope * SurveyCalculator.Line2N1 + SurveyCalculator.Line2E1
+                SurveyCalculator.Line2Constant = -SurveyCalculator.Line2Slope * SurveyCalculator.LineN3 + SurveyCalculator.LineE3
                 SurveyCalculator.CoefP = (SurveyCalculator.LineSlope - Math.Tan(SurveyCalculator.SplitAzimuth * 3.14159265358979 / 180)) / _
                     (SurveyCalculator.Line2Slope - Math.Tan(SurveyCalculator.SplitAzimuth * 3.14159265358979 / 180))
                 SurveyCalculator.CoefQ = (SurveyCalculator.LineConstant - SurveyCalculator.Line2Constant) / _
@@ -780,14 +780,14 @@ Partial Public Class Form1
                 SurveyCalculator.CoefR = SurveyCalculator.Line2Slope * SurveyCalculator.CoefP
                 SurveyCalculator.CoefS = SurveyCalculator.Line2Slope * SurveyCalculator.CoefQ + SurveyCalculator.Line2Constant
                 SurveyCalculator.QuadA = SurveyCalculator.CoefR - SurveyCalculator.CoefP * SurveyCalculator.LineSlope
-                SurveyCalculator.QuadB = SurveyCalculator.PolygonE(SurveyCalculator.PolygonCountB) * SurveyCalculator.CoefP + SurveyCalculator.CoefS + _
-                    SurveyCalculator.LineSlope * SurveyCalculator.PolygonN(1) - _
-                    SurveyCalculator.PolygonN(SurveyCalculator.PolygonCountB) * SurveyCalculator.CoefR - _
+                SurveyCalculator.QuadB = SurveyCalculator.SlotE(SurveyCalculator.TwoPointSlot) * SurveyCalculator.CoefP + SurveyCalculator.CoefS + _
+                    SurveyCalculator.LineSlope * SurveyCalculator.SlotN(1) - _
+                    SurveyCalculator.SlotN(SurveyCalculator.TwoPointSlot) * SurveyCalculator.CoefR - _
                     SurveyCalculator.CoefQ * SurveyCalculator.LineSlope - SurveyCalculator.CoefP * SurveyCalculator.LineConstant - _
-                    SurveyCalculator.PolygonE(1)
-                SurveyCalculator.QuadC = SurveyCalculator.CoefQ * SurveyCalculator.PolygonE(SurveyCalculator.PolygonCountB) + _
-                    SurveyCalculator.LineConstant * SurveyCalculator.PolygonN(1) - _
-                    SurveyCalculator.CoefS * SurveyCalculator.PolygonN(SurveyCalculator.PolygonCountB) - _
+                    SurveyCalculator.SlotE(1)
+                SurveyCalculator.QuadC = SurveyCalculator.CoefQ * SurveyCalculator.SlotE(SurveyCalculator.TwoPointSlot) + _
+                    SurveyCalculator.LineConstant * SurveyCalculator.SlotN(1) - _
+                    SurveyCalculator.CoefS * SurveyCalculator.SlotN(SurveyCalculator.TwoPointSlot) - _
                     SurveyCalculator.CoefQ * SurveyCalculator.LineConstant - 2 * SurveyCalculator.SplitArea
                 SurveyCalculator.Discriminant = SurveyCalculator.QuadB ^ 2 - 4 * SurveyCalculator.QuadA * SurveyCalculator.QuadC
                 If SurveyCalculator.Discriminant <= 0 Then
@@ -795,125 +795,125 @@ Partial Public Class Form1
                         SurveyCalculator.RootA = -SurveyCalculator.QuadB / (2 * SurveyCalculator.QuadA)
                         If SurveyCalculator.RootA > SurveyCalculator.LineN1 And SurveyCalculator.RootA < SurveyCalculator.LineN2 Or _
                             SurveyCalculator.RootA > SurveyCalculator.LineN2 And SurveyCalculator.RootA < SurveyCalculator.LineN1 Then
-                            RoundingModule.MatrixK(SurveyCalculator.TwoPointCount, 53) = SurveyCalculator.RootA
-                            RoundingModule.MatrixJ(SurveyCalculator.TwoPointCount, 53) = SurveyCalculator.LineSlope * _
-                                RoundingModule.MatrixK(SurveyCalculator.TwoPointCount, 53) + SurveyCalculator.LineConstant
-                            LabelTitle.Text = "กรุณาป้อนข้อมูล"
-                            LabelParcelNo.Text = "ชื่อหมุด"
-                            LabelSheet.Text = ""
-                            TextBoxSheet.Visible = False
-                            TextBoxParcelNo.Text = ""
-                            LabelExtra.Text = ""
-                            TextBoxExtra.Visible = False
-                            ButtonCancel.Visible = True
-                            ButtonOK.Visible = False
-                            ButtonAccept.Visible = True
-                            TextBoxParcelNo.Focus()
-                            LabelInfoA.Visible = False
+                            RoundingModule.MatrixK(SurveyCalculator.Column53Count, 53) = SurveyCalculator.RootA
+                            RoundingModule.MatrixJ(SurveyCalculator.Column53Count, 53) = SurveyCalculator.LineSlope * _
+                                RoundingModule.MatrixK(SurveyCalculator.Column53Count, 53) + SurveyCalculator.LineConstant
+                            TitleLabel.Text = "กรุณาป้อนข้อมูล"
+                            lblField1.Text = "ชื่อหมุด"
+                            lblField2.Text = ""
+                            txtField2.Visible = False
+                            InputTextBox.Text = ""
+                            lblField3.Text = ""
+                            SecondInputTextBox.Visible = False
+                            btnCancel.Visible = True
+                            ActionButton.Visible = False
+                            AddPointButton.Visible = True
+                            InputTextBox.Focus()
+                            InfoLabel.Visible = False
                             LabelInfoB.Visible = False
                         Else
                             MessageBox.Show("ค่าที่คำนวณได้ ไม่อยู่ในเส้นonline ที่กำหนด ", "ERR", _
                                 MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                                 MessageBoxDefaultButton.Button1)
-                            TextBoxParcelNo.Focus()
+                            InputTextBox.Focus()
                         End If
                     Else
                         MessageBox.Show("ค่าที่คำนวณได้ ไม่อยู่ในเส้นonline ที่กำหนด ", "ERR", _
                             MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                             MessageBoxDefaultButton.Button1)
-                        TextBoxParcelNo.Focus()
+                        InputTextBox.Focus()
                     End If
                 Else
                     SurveyCalculator.RootA = (-SurveyCalculator.QuadB - Math.Sqrt(SurveyCalculator.Discriminant)) / (2 * SurveyCalculator.QuadA)
                     SurveyCalculator.RootB = (-SurveyCalculator.QuadB + Math.Sqrt(SurveyCalculator.Discriminant)) / (2 * SurveyCalculator.QuadA)
                     If SurveyCalculator.RootA > SurveyCalculator.LineN1 And SurveyCalculator.RootA < SurveyCalculator.LineN2 Or _
                         SurveyCalculator.RootA > SurveyCalculator.LineN2 And SurveyCalculator.RootA < SurveyCalculator.LineN1 Then
-                        RoundingModule.MatrixK(SurveyCalculator.TwoPointCount, 53) = SurveyCalculator.RootA
-                        RoundingModule.MatrixJ(SurveyCalculator.TwoPointCount, 53) = SurveyCalculator.LineSlope * _
-                            RoundingModule.MatrixK(SurveyCalculator.TwoPointCount, 53) + SurveyCalculator.LineConstant
-                        LabelTitle.Text = "กรุณาป้อนข้อมูล"
-                        LabelParcelNo.Text = "ชื่อหมุด"
-                        LabelSheet.Text = ""
-                        TextBoxSheet.Visible = False
-                        TextBoxParcelNo.Text = ""
-                        LabelExtra.Text = ""
-                        TextBoxExtra.Visible = False
-                        ButtonCancel.Visible = True
-                        ButtonOK.Visible = False
-                        ButtonAccept.Visible = True
-                        ButtonOption.Visible = False
-                        TextBoxParcelNo.Focus()
-                        LabelInfoA.Visible = False
+                        RoundingModule.MatrixK(SurveyCalculator.Column53Count, 53) = SurveyCalculator.RootA
+                        RoundingModule.MatrixJ(SurveyCalculator.Column53Count, 53) = SurveyCalculator.LineSlope * _
+                            RoundingModule.MatrixK(SurveyCalculator.Column53Count, 53) + SurveyCalculator.LineConstant
+                        TitleLabel.Text = "กรุณาป้อนข้อมูล"
+                        lblField1.Text = "ชื่อหมุด"
+                        lblField2.Text = ""
+                        txtField2.Visible = False
+                        InputTextBox.Text = ""
+                        lblField3.Text = ""
+                        SecondInputTextBox.Visible = False
+                        btnCancel.Visible = True
+                        ActionButton.Visible = False
+                        AddPointButton.Visible = True
+                        btnNext.Visible = False
+                        InputTextBox.Focus()
+                        InfoLabel.Visible = False
                         LabelInfoB.Visible = False
                     ElseIf SurveyCalculator.RootB > SurveyCalculator.LineN1 And SurveyCalculator.RootB < SurveyCalculator.LineN2 Or _
                         SurveyCalculator.RootB > SurveyCalculator.LineN2 And SurveyCalculator.RootB < SurveyCalculator.LineN1 Then
-                        RoundingModule.MatrixK(SurveyCalculator.TwoPointCount, 53) = SurveyCalculator.RootB
-                        RoundingModule.MatrixJ(SurveyCalculator.TwoPointCount, 53) = SurveyCalculator.LineSlope * _
-                            RoundingModule.MatrixK(SurveyCalculator.TwoPointCount, 53) + SurveyCalculator.LineConstant
-                        LabelTitle.Text = "กรุณาป้อนข้อมูล"
-                        LabelParcelNo.Text = "ชื่อหมุด"
-                        LabelSheet.Text = ""
-                        TextBoxSheet.Visible = False
-                        TextBoxParcelNo.Text = ""
-                        LabelExtra.Text = ""
-                        TextBoxExtra.Visible = False
-                        ButtonCancel.Visible = True
-                        ButtonOK.Visible = False
-                        ButtonAccept.Visible = True
-                        TextBoxParcelNo.Focus()
-                        LabelInfoA.Visible = False
+                        RoundingModule.MatrixK(SurveyCalculator.Column53Count, 53) = SurveyCalculator.RootB
+                        RoundingModule.MatrixJ(SurveyCalculator.Column53Count, 53) = SurveyCalculator.LineSlope * _
+                            RoundingModule.MatrixK(SurveyCalculator.Column53Count, 53) + SurveyCalculator.LineConstant
+                        TitleLabel.Text = "กรุณาป้อนข้อมูล"
+                        lblField1.Text = "ชื่อหมุด"
+                        lblField2.Text = ""
+                        txtField2.Visible = False
+                        InputTextBox.Text = ""
+                        lblField3.Text = ""
+                        SecondInputTextBox.Visible = False
+                        btnCancel.Visible = True
+                        ActionButton.Visible = False
+                        AddPointButton.Visible = True
+                        InputTextBox.Focus()
+                        InfoLabel.Visible = False
                         LabelInfoB.Visible = False
                     Else
                         MessageBox.Show("ค่าที่คำนวณได้ ไม่อยู่ในเส้นonline ที่กำหนด ", "ERR", _
                             MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                             MessageBoxDefaultButton.Button1)
-                        TextBoxParcelNo.Focus()
+                        InputTextBox.Focus()
                     End If
                 End If
             Else
-                If Not IsNumeric(TextBoxSheet.Text) Then
+                If Not IsNumeric(txtField2.Text) Then
                     MessageBox.Show("กรุณาป้อนเนื้อที่ เป็นตัวเลขเท่านั้น", "ERR", _
                         MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                         MessageBoxDefaultButton.Button1)
-                    TextBoxParcelNo.Focus()
+                    InputTextBox.Focus()
                 End If
-                If Not IsNumeric(TextBoxParcelNo.Text) Then
+                If Not IsNumeric(InputTextBox.Text) Then
                     MessageBox.Show("กรุณาป้อนภาคทิศ เป็นตัวเลขเท่านั้น", "ERR", _
                         MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                         MessageBoxDefaultButton.Button1)
-                    TextBoxSheet.Focus()
+                    txtField2.Focus()
                 End If
             End If
         End If
 
         ' ค่า k และความสูงเฉลี่ย
         If SurveyCalculator.CurrentCommand = "pen" Then
-            If IsNumeric(TextBoxParcelNo.Text) And IsNumeric(TextBoxSheet.Text) Then
-                RoundingModule.TextKeyB = CStr(Val(TextBoxParcelNo.Text))
-                RoundingModule.TextKeyA = CStr(Val(TextBoxSheet.Text))
-                RoundingModule.ScalarE = Val(TextBoxParcelNo.Text)
-                RoundingModule.ScalarI = Val(TextBoxSheet.Text)
+            If IsNumeric(InputTextBox.Text) And IsNumeric(txtField2.Text) Then
+                RoundingModule.TextKeyB = CStr(Val(InputTextBox.Text))
+                RoundingModule.TextKeyA = CStr(Val(txtField2.Text))
+                RoundingModule.ScalarE = Val(InputTextBox.Text)
+                RoundingModule.ScalarI = Val(txtField2.Text)
                 RoundingModule.ScalarA = 6358211.105 / (6358211.105 + RoundingModule.ScalarI)
                 RoundingModule.UnitValue = RoundingModule.ScalarA * RoundingModule.ScalarE
-                PanelInput.Visible = False
-                TextBoxExtra.Visible = False
-                LabelExtra.Visible = False
-                TextBoxParcelNo.Text = ""
-                TextBoxSheet.Text = ""
-                TextBoxExtra.Text = ""
-                ButtonCancel.Visible = True
+                pnlInput.Visible = False
+                SecondInputTextBox.Visible = False
+                lblField3.Visible = False
+                InputTextBox.Text = ""
+                txtField2.Text = ""
+                SecondInputTextBox.Text = ""
+                btnCancel.Visible = True
             Else
-                If Not IsNumeric(TextBoxParcelNo.Text) Then
+                If Not IsNumeric(InputTextBox.Text) Then
                     MessageBox.Show("กรุณาป้อนค่า k เป็นตัวเลขเท่านั้น", "ERR", _
                         MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                         MessageBoxDefaultButton.Button1)
-                    TextBoxParcelNo.Focus()
+                    InputTextBox.Focus()
                 End If
-                If Not IsNumeric(TextBoxSheet.Text) Then
+                If Not IsNumeric(txtField2.Text) Then
                     MessageBox.Show("กรุณาป้อนค่าความสูงเฉลี่ย เป็นตัวเลขเท่านั้น", "ERR", _
                         MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                         MessageBoxDefaultButton.Button1)
-                    TextBoxSheet.Focus()
+                    txtField2.Focus()
                 End If
             End If
         End If
@@ -922,85 +922,85 @@ Partial Public Class Form1
         If SurveyCalculator.CurrentCommand = "rename" Then
             Select Case SurveyCalculator.RenameTarget
                 Case 1
-                    If TextBoxParcelNo.Text = "" Then
+                    If InputTextBox.Text = "" Then
                         MessageBox.Show("กรุณาป้อนชื่อหมุดหลักเขต", "ERR", _
                             MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                             MessageBoxDefaultButton.Button1)
-                        TextBoxParcelNo.Focus()
-                    ElseIf Not SurveyCalculator.ExistsLabelInGrid(SurveyCalculator.SelectedGridColumn, SurveyCalculator.SelectedGridColumn, _
-                        TextBoxParcelNo.Text) Or SurveyCalculator.AllowDuplicateNames = 1 Then
-                        RoundingModule.LabelGridB(SurveyCalculator.SelectedGridRow, SurveyCalculator.SelectedGridColumn) = TextBoxParcelNo.Text
+                        InputTextBox.Focus()
+                    ElseIf Not SurveyCalculator.ExistsLabelInGrid(SurveyCalculator.MoveIndex, SurveyCalculator.MoveIndex, _
+                        InputTextBox.Text) Or SurveyCalculator.AllowDuplicateNames = 1 Then
+                        RoundingModule.LabelGridB(SurveyCalculator.MoveGroup, SurveyCalculator.MoveIndex) = InputTextBox.Text
                         Me.Refresh()
-                        Label23.Text = "เลือกหมุด ที่ต้องการเปลี่ยนชื่อต่อไป"
-                        Label3.Text = ""
-                        PictureBoxMap.Visible = True
+                        label1.Text = "เลือกหมุด ที่ต้องการเปลี่ยนชื่อต่อไป"
+                        label2.Text = ""
+                        btnCal.Visible = True
                         SurveyCalculator.DrawMode = 2
-                        PanelInput.Visible = False
-                        TextBoxParcelNo.Text = ""
-                        TextBoxSheet.Text = ""
-                        TextBoxExtra.Visible = False
-                        LabelExtra.Visible = False
-                        LabelParcelNo.Font = SurveyCalculator.TahomaRegularFont
-                        LabelSheet.Font = SurveyCalculator.TahomaRegularFont
+                        pnlInput.Visible = False
+                        InputTextBox.Text = ""
+                        txtField2.Text = ""
+                        SecondInputTextBox.Visible = False
+                        lblField3.Visible = False
+                        lblField1.Font = SurveyCalculator.TahomaRegularFont
+                        lblField2.Font = SurveyCalculator.TahomaRegularFont
                         SurveyCalculator.LabelRenamed = 1
                     Else
                         MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "ERR", _
                             MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                             MessageBoxDefaultButton.Button1)
-                        TextBoxParcelNo.Focus()
+                        InputTextBox.Focus()
                     End If
                 Case 2
-                    If TextBoxParcelNo.Text = "" Then
+                    If InputTextBox.Text = "" Then
                         MessageBox.Show("กรุณาป้อนชื่อหมุดวงรอบ", "ERR", _
                             MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                             MessageBoxDefaultButton.Button1)
-                        TextBoxParcelNo.Focus()
-                    ElseIf ContainsName(TextBoxParcelNo.Text) Then
+                        InputTextBox.Focus()
+                    ElseIf ContainsName(InputTextBox.Text) Then
                         MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "ERR", _
                             MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                             MessageBoxDefaultButton.Button1)
-                        TextBoxParcelNo.Focus()
+                        InputTextBox.Focus()
                     Else
-                        RoundingModule.LabelArray(SurveyCalculator.SelectedLabelIndex) = TextBoxParcelNo.Text
+                        RoundingModule.LabelArray(SurveyCalculator.PickKind) = InputTextBox.Text
                         Me.Refresh()
-                        Label23.Text = "เลือกหมุด ที่ต้องการเปลี่ยนชื่อต่อไป"
-                        Label3.Text = ""
-                        PictureBoxMap.Visible = True
+                        label1.Text = "เลือกหมุด ที่ต้องการเปลี่ยนชื่อต่อไป"
+                        label2.Text = ""
+                        btnCal.Visible = True
                         SurveyCalculator.DrawMode = 2
-                        PanelInput.Visible = False
-                        TextBoxParcelNo.Text = ""
-                        TextBoxSheet.Text = ""
-                        TextBoxExtra.Visible = False
-                        LabelExtra.Visible = False
-                        LabelParcelNo.Font = SurveyCalculator.TahomaRegularFont
-                        LabelSheet.Font = SurveyCalculator.TahomaRegularFont
+                        pnlInput.Visible = False
+                        InputTextBox.Text = ""
+                        txtField2.Text = ""
+                        SecondInputTextBox.Visible = False
+                        lblField3.Visible = False
+                        lblField1.Font = SurveyCalculator.TahomaRegularFont
+                        lblField2.Font = SurveyCalculator.TahomaRegularFont
                         SurveyCalculator.LabelRenamed = 1
                     End If
                 Case 4
-                    If TextBoxParcelNo.Text = "" Then
+                    If InputTextBox.Text = "" Then
                         MessageBox.Show("กรุณาป้อนชื่อหมุดโด่", "ERR", _
                             MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                             MessageBoxDefaultButton.Button1)
-                        TextBoxParcelNo.Focus()
-                    ElseIf ContainsNameInGrid(TextBoxParcelNo.Text) Then
+                        InputTextBox.Focus()
+                    ElseIf ContainsNameInGrid(InputTextBox.Text) Then
                         MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "ERR", _
                             MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                             MessageBoxDefaultButton.Button1)
-                        TextBoxParcelNo.Focus()
+                        InputTextBox.Focus()
                     Else
-                        RoundingModule.LabelGridA(SurveyCalculator.SelectedInnerRow, SurveyCalculator.SelectedInnerColumn) = TextBoxParcelNo.Text
+                        RoundingModule.LabelGridA(SurveyCalculator.MoveStationGroup, SurveyCalculator.MoveStationIndex) = InputTextBox.Text
                         Me.Refresh()
-                        Label23.Text = "เลือกหมุด ที่ต้องการเปลี่ยนชื่อต่อไป"
-                        Label3.Text = ""
-                        PictureBoxMap.Visible = True
+                        label1.Text = "เลือกหมุด ที่ต้องการเปลี่ยนชื่อต่อไป"
+                        label2.Text = ""
+                        btnCal.Visible = True
                         SurveyCalculator.DrawMode = 2
-                        PanelInput.Visible = False
-                        TextBoxParcelNo.Text = ""
-                        TextBoxSheet.Text = ""
-                        TextBoxExtra.Visible = False
-                        LabelExtra.Visible = False
-                        LabelParcelNo.Font = SurveyCalculator.TahomaRegularFont
-                        LabelSheet.Font = SurveyCalculator.TahomaRegularFont
+                        pnlInput.Visible = False
+                        InputTextBox.Text = ""
+                        txtField2.Text = ""
+                        SecondInputTextBox.Visible = False
+                        lblField3.Visible = False
+                        lblField1.Font = SurveyCalculator.TahomaRegularFont
+                        lblField2.Font = SurveyCalculator.TahomaRegularFont
                         SurveyCalculator.LabelRenamed = 1
                     End If
             End Select
@@ -1008,39 +1008,39 @@ Partial Public Class Form1
 
         ' เปลี่ยนเลขที่ดินและหน้าสำรวจของแปลง
         If SurveyCalculator.CurrentCommand = "renameplang" Then
-            If IsNumeric(TextBoxParcelNo.Text) And IsNumeric(TextBoxSheet.Text) Then
-                If SurveyCalculator.SelectedParcelType = 2 Then
-                    SurveyCalculator.SeparateParcelNos(SurveyCalculator.SelectedParcel) = CLng(Val(TextBoxParcelNo.Text))
-                    SurveyCalculator.SeparateSheetNos(SurveyCalculator.SelectedParcel) = CLng(Val(TextBoxSheet.Text))
-                ElseIf SurveyCalculator.SelectedParcelType = 3 Then
-                    SurveyCalculator.RemainParcelNos(SurveyCalculator.SelectedParcel) = CLng(Val(TextBoxParcelNo.Text))
-                    SurveyCalculator.RemainSheetNos(SurveyCalculator.SelectedParcel) = CLng(Val(TextBoxSheet.Text))
+            If IsNumeric(InputTextBox.Text) And IsNumeric(txtField2.Text) Then
+                If SurveyCalculator.ParcelKind = 2 Then
+                    SurveyCalculator.ࢍ(SurveyCalculator.ParcelIndex) = CLng(Val(InputTextBox.Text))
+                    SurveyCalculator.ࢎ(SurveyCalculator.ParcelIndex) = CLng(Val(txtField2.Text))
+                ElseIf SurveyCalculator.ParcelKind = 3 Then
+                    SurveyCalculator.io(SurveyCalculator.ParcelIndex) = CLng(Val(InputTextBox.Text))
+                    SurveyCalculator.ip(SurveyCalculator.ParcelIndex) = CLng(Val(txtField2.Text))
                 End If
                 Me.Refresh()
-                Label23.Text = "เลือกแปลงที่ดิน ต่อไป"
-                Label3.Text = ""
-                PictureBoxMap.Visible = True
+                label1.Text = "เลือกแปลงที่ดิน ต่อไป"
+                label2.Text = ""
+                btnCal.Visible = True
                 SurveyCalculator.DrawMode = 2
-                PanelInput.Visible = False
-                TextBoxParcelNo.Text = ""
-                TextBoxSheet.Text = ""
-                TextBoxExtra.Visible = False
-                LabelExtra.Visible = False
-                LabelParcelNo.Font = SurveyCalculator.TahomaRegularFont
-                LabelSheet.Font = SurveyCalculator.TahomaRegularFont
+                pnlInput.Visible = False
+                InputTextBox.Text = ""
+                txtField2.Text = ""
+                SecondInputTextBox.Visible = False
+                lblField3.Visible = False
+                lblField1.Font = SurveyCalculator.TahomaRegularFont
+                lblField2.Font = SurveyCalculator.TahomaRegularFont
                 SurveyCalculator.ParcelRenamed = 1
             Else
-                If Not IsNumeric(TextBoxParcelNo.Text) Then
+                If Not IsNumeric(InputTextBox.Text) Then
                     MessageBox.Show("กรุณาป้อนเลขที่ดิน เป็นตัวเลขเท่านั้น", "ERR", _
                         MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                         MessageBoxDefaultButton.Button1)
-                    TextBoxParcelNo.Focus()
+                    InputTextBox.Focus()
                 End If
-                If Not IsNumeric(TextBoxSheet.Text) Then
+                If Not IsNumeric(txtField2.Text) Then
                     MessageBox.Show("กรุณาป้อนหน้าสำรวจ เป็นตัวเลขเท่านั้น", "ERR", _
                         MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                         MessageBoxDefaultButton.Button1)
-                    TextBoxParcelNo.Focus()
+                    InputTextBox.Focus()
                 End If
             End If
         End If

@@ -3,10 +3,9 @@ Imports System.Drawing.Drawing2D
 Imports System.Drawing.Text
 Imports System.Math
 
-Partial Public Class Form1
+Partial Public Class Ӗ
     Inherits System.Windows.Forms.Form
 
-    Public mm As Double
 
     Public Function seekelevation(ByVal x As Integer, ByVal y As Integer, ByRef h As Integer, ByRef v As Integer, ByRef elevation As String, ByVal msmodify As Boolean) As Boolean
         Dim seekelevati As Boolean
@@ -17,22 +16,22 @@ Partial Public Class Form1
             For cs = 0 To RoundingModule.IndexTable(es) - 1
 
                 'ตรวจสอบตำแหน่ง x
-                e = SurveyCalculator.scale * (Me.PictureBox_image.Width / SurveyCalculator.sizes * (RoundingModule.MatrixD(cs, es) - SurveyCalculator.xsum)) + (mm * SurveyCalculator.labelOffsetX(cs, es))
+                e = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixD(cs, es) - SurveyCalculator.ޏ)) + (ډ * SurveyCalculator.ls(cs, es))
                 'ตรวจสอบตำแหน่ง y
-                f = SurveyCalculator.scale * (Me.PictureBox_image.Height - (Me.PictureBox_image.Height / SurveyCalculator.sizes * (RoundingModule.MatrixB(cs, es) - SurveyCalculator.ysum))) + (mm * SurveyCalculator.labelOffsetY(cs, es))
-                e -= mm * 6
-                f -= mm * 6
-                c = e + (mm * 20)
-                g = f + (mm * 20)
+                f = SurveyCalculator.ދ * (Me.CanvasPicture.Height - (Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixB(cs, es) - SurveyCalculator.ސ))) + (ډ * SurveyCalculator.lt(cs, es))
+                e -= ډ * 6
+                f -= ډ * 6
+                c = e + (ډ * 20)
+                g = f + (ډ * 20)
                 If ((x > e And x < c) Or (x < e And x > c)) And ((y > f And y < g) Or (y < f And y > g)) Then
-                    If SurveyCalculator.h0 = "total" Or SurveyCalculator.h0 = "seperate" Or SurveyCalculator.h0 = "remain" Then
-                        If SurveyCalculator.showmark Then
-                            DrawLabelBox(CInt(e + mm * 1 - mm * SurveyCalculator.labelOffsetX(cs, es)), CInt(f + mm * 1 - mm * SurveyCalculator.labelOffsetY(cs, es)), CInt(mm * 9), CInt(mm * 9))
-                            DrawMarkerBox(CInt(e), CInt(f), CInt(mm * 9), CInt(mm * 9))
+                    If SurveyCalculator.CurrentCommand = "total" Or SurveyCalculator.CurrentCommand = "seperate" Or SurveyCalculator.CurrentCommand = "remain" Then
+                        If SurveyCalculator.ShowMarkers Then
+                            bitmaps2(CInt(e + ډ * 1 - ډ * SurveyCalculator.ls(cs, es)), CInt(f + ډ * 1 - ډ * SurveyCalculator.lt(cs, es)), CInt(ډ * 9), CInt(ډ * 9))
+                            bitmaps(CInt(e), CInt(f), CInt(ډ * 9), CInt(ډ * 9))
                         End If
                     Else
-                        DrawMarkerBox(CInt(e), CInt(f), CInt(mm * 9), CInt(mm * 9))
-                        DrawLabelBox(CInt(e + mm * 1 - mm * SurveyCalculator.labelOffsetX(cs, es)), CInt(f + mm * 1 - mm * SurveyCalculator.labelOffsetY(cs, es)), CInt(mm * 9), CInt(mm * 9))
+                        bitmaps(CInt(e), CInt(f), CInt(ډ * 9), CInt(ډ * 9))
+                        bitmaps2(CInt(e + ډ * 1 - ډ * SurveyCalculator.ls(cs, es)), CInt(f + ډ * 1 - ډ * SurveyCalculator.lt(cs, es)), CInt(ډ * 9), CInt(ډ * 9))
                     End If
                     GoTo exits
                 End If
@@ -43,7 +42,7 @@ exits:
         seekelevati = True
         h = cs
         v = es
-        SurveyCalculator.elevation = RoundingModule.LabelMatrix(cs, es)
+        elevation = RoundingModule.LabelGridA(cs, es)
 ends:
         seekelevation = seekelevati
     End Function
@@ -53,22 +52,22 @@ ends:
         Dim e, c, f, g As Double
         For cs = 0 To RoundingModule.IntSlotG - 1
             'ตรวจสอบตำแหน่ง x
-            e = SurveyCalculator.scale * (Me.PictureBox_image.Width / SurveyCalculator.sizes * (RoundingModule.SeriesL(cs) - SurveyCalculator.xsum)) + (mm * SurveyCalculator.nameOffsetX(cs))
+            e = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.SeriesL(cs) - SurveyCalculator.ޏ)) + (ډ * SurveyCalculator.lu(cs))
             'ตรวจสอบตำแหน่ง y
-            f = SurveyCalculator.scale * (Me.PictureBox_image.Height - (Me.PictureBox_image.Height / SurveyCalculator.sizes * (RoundingModule.SeriesK(cs) - SurveyCalculator.ysum))) + (mm * SurveyCalculator.nameOffsetY(cs))
-            e -= mm * 6
-            f -= mm * 6
-            c = e + (mm * 20)
-            g = f + (mm * 20)
+            f = SurveyCalculator.ދ * (Me.CanvasPicture.Height - (Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.SeriesK(cs) - SurveyCalculator.ސ))) + (ډ * SurveyCalculator.lv(cs))
+            e -= ډ * 6
+            f -= ډ * 6
+            c = e + (ډ * 20)
+            g = f + (ډ * 20)
             If ((x > e And x < c) Or (x < e And x > c)) And ((y > f And y < g) Or (y < f And y > g)) Then
-                If SurveyCalculator.h0 = "total" Or SurveyCalculator.h0 = "seperate" Or SurveyCalculator.h0 = "remain" Then
-                    If SurveyCalculator.showmark Then
-                        DrawMarkerBox(CInt(e), CInt(f), CInt(mm * 9), CInt(mm * 9))
-                        DrawLabelBox(CInt(e + mm * 1 - mm * SurveyCalculator.nameOffsetX(cs)), CInt(f + mm * 1 - mm * SurveyCalculator.nameOffsetY(cs)), CInt(mm * 9), CInt(mm * 9))
+                If SurveyCalculator.CurrentCommand = "total" Or SurveyCalculator.CurrentCommand = "seperate" Or SurveyCalculator.CurrentCommand = "remain" Then
+                    If SurveyCalculator.ShowMarkers Then
+                        bitmaps(CInt(e), CInt(f), CInt(ډ * 9), CInt(ډ * 9))
+                        bitmaps2(CInt(e + ډ * 1 - ډ * SurveyCalculator.lu(cs)), CInt(f + ډ * 1 - ډ * SurveyCalculator.lv(cs)), CInt(ډ * 9), CInt(ډ * 9))
                     End If
                 Else
-                    DrawMarkerBox(CInt(e), CInt(f), CInt(mm * 9), CInt(mm * 9))
-                    DrawLabelBox(CInt(e + mm * 1 - mm * SurveyCalculator.nameOffsetX(cs)), CInt(f + mm * 1 - mm * SurveyCalculator.nameOffsetY(cs)), CInt(mm * 9), CInt(mm * 9))
+                    bitmaps(CInt(e), CInt(f), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps2(CInt(e + ډ * 1 - ډ * SurveyCalculator.lu(cs)), CInt(f + ډ * 1 - ډ * SurveyCalculator.lv(cs)), CInt(ډ * 9), CInt(ډ * 9))
                 End If
                 GoTo exits
             End If
@@ -81,16 +80,16 @@ exits:
 ends:
     End Function
 
-    Private Sub BeginRename(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem43.Click
-        SurveyCalculator.h0 = "rename"
+    Private Sub BeginRename(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles renameMenuItem.Click
+        SurveyCalculator.CurrentCommand = "rename"
         DisableEditControls()
-        LabelHighbar.Text = "เลือกหมุด ที่ต้องการเปลี่ยนชื่อ"
-        LabelLowbar.Text = ""
-        SurveyCalculator.touch = 1
-        SurveyCalculator.touchflag = 1
-        SurveyCalculator.modifysetupover = False
-        SurveyCalculator.modify = False
-        PictureBoxtouch.Visible = True
+        label1.Text = "เลือกหมุด ที่ต้องการเปลี่ยนชื่อ"
+        label2.Text = ""
+        SurveyCalculator.ࡘ = 1
+        SurveyCalculator.RenameStep = 1
+        SurveyCalculator.cpic = False
+        SurveyCalculator.ZoomDone = False
+        btnCal.Visible = True
     End Sub
 
     Private Sub OnPrimaryCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem47.CheckStateChanged
@@ -113,7 +112,7 @@ ends:
             MenuItem62.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
         End If
     End Sub
-    Private Sub OnTertiaryCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnTertiaryCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem49.CheckStateChanged
         If MenuItem49.Checked Then
             SurveyCalculator.check3 = 1
             MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -154,32 +153,6 @@ ends:
         End If
     End Sub
 
-    Private Sub SelectRemainingOptions(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        MenuItem47.Checked = False
-        MenuItem48.Checked = False
-        MenuItem49.Checked = False
-        MenuItem50.Checked = True
-        MenuItem53.Checked = True
-        MenuItem52.Checked = True
-    End Sub
-    Private Sub SelectAllOptions(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        MenuItem47.Checked = True
-        MenuItem48.Checked = True
-        MenuItem49.Checked = True
-        MenuItem50.Checked = True
-        MenuItem53.Checked = True
-        MenuItem52.Checked = True
-    End Sub
-
-    Private Sub ClearAllOptions(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        MenuItem47.Checked = False
-        MenuItem48.Checked = False
-        MenuItem49.Checked = False
-        MenuItem50.Checked = False
-        MenuItem53.Checked = False
-        MenuItem52.Checked = False
-    End Sub
-
     Private Sub ApplyNumericInput(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem60.Click
         Panel_alpha.Visible = False
         Panel_alpha.SendToBack()
@@ -214,7 +187,7 @@ ends:
         MenuItem61.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
         MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
     End Sub
-    Private Sub SelectRemainMode(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SelectRemainMode(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem63.Click
         MenuItem47.Checked = False
         MenuItem48.Checked = False
         MenuItem49.Checked = False
@@ -228,12 +201,12 @@ ends:
 
     End Sub
 
-    Private Sub NavigateBack(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem64.Click
+    Private Sub NavigateBack(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles backMenuItem.Click
 
         If SurveyCalculator.no1data = 1 Then
-            Form_setup.Visible = True
+            My.Forms.Form_setup.Visible = True
             Me.Visible = False
-            SurveyCalculator.touch = 0
+            SurveyCalculator.ࡘ = 0
         Else
             MessageBox.Show("คำนวณวงรอบแล้ว ไม่สามารถป้อนวงรอบเก่าได้", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
         End If
@@ -241,15 +214,15 @@ ends:
     End Sub
 
     Private Sub ShowCycleListPanel(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Form_ResultPath.Visible = True
+        My.Forms.Form_ResultPath.Visible = True
     End Sub
 
     Private Sub ShowResultPanel(ByVal sender As Object, ByVal e As System.EventArgs)
-        Form_bearing.Visible = True
+        My.Forms.Form_bearing.Visible = True
 
     End Sub
 
-    Private Sub OnResetClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_reset.Click
+    Private Sub OnResetClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResetButton.Click, resetMeasurementMenuItem.Click, backview3.Click
         ResetView()
     End Sub
 

@@ -7,27 +7,27 @@ Partial Public Class Ӗ
     ''' the old entries in place.
     ''' </summary>
     Public Sub ResetGrid()
-        SurveyCalculator.StateIndex = 0
-        SurveyCalculator.FlagA = False
-        SurveyCalculator.FlagB = False
-        ResultsList.Visible = False
-        ResultsList.Items.Clear()
-        PointsList.Items.Clear()
-        EntryField.Focus()
-        SurveyCalculator.ScaleValue = 1
+        SurveyCalculator.ࡘ = 0
+        SurveyCalculator.cpic = False
+        SurveyCalculator.ZoomDone = False
+        pinList.Visible = False
+        pinList.Items.Clear()
+        itemList.Items.Clear()
+        pinSearchTextBox.Focus()
+        SurveyCalculator.ދ = 1
         UnitValue = 1
-        SurveyCalculator.SumA = 0
-        SurveyCalculator.SumB = 0
-        SurveyCalculator.SumC = 0
-        SurveyCalculator.SumD = 0
+        SurveyCalculator.adplanx = 0
+        SurveyCalculator.adplany = 0
+        SurveyCalculator.adplanendx = 0
+        SurveyCalculator.adplanendy = 0
         IntSlotP = 0
         IntSlotO = 0
         ScalarH = 0
         ScalarF = 0
         ScalarB = 0
         LabelText = ""
-        SurveyCalculator.CountA = 1
-        SurveyCalculator.CountB = 1
+        RoundingModule.StepX = 1
+        RoundingModule.StepY = 1
         NameC = "" : NameB = ""
         NameD = "" : NameA = ""
         ScalarX = 0
@@ -36,15 +36,15 @@ Partial Public Class Ӗ
         ' IntSlotF and IntSlotE are not declared here, so these loops overwrite whatever
         ' values they held.
         For IntSlotF = 0 To 59
-            SurveyCalculator.RowDefaultsA(IntSlotF) = 10
-            SurveyCalculator.RowDefaultsB(IntSlotF) = 10
+            SurveyCalculator.lu(IntSlotF) = 10
+            SurveyCalculator.lv(IntSlotF) = 10
         Next
         For IntSlotF = 0 To 59
             For IntSlotE = 0 To 59
-                SurveyCalculator.GridDefaultsA(IntSlotF, IntSlotE) = 11
-                SurveyCalculator.GridDefaultsB(IntSlotF, IntSlotE) = 9
-                SurveyCalculator.GridDefaultsC(IntSlotF, IntSlotE) = 10
-                SurveyCalculator.GridDefaultsD(IntSlotF, IntSlotE) = 10
+                SurveyCalculator.lq(IntSlotF, IntSlotE) = 11
+                SurveyCalculator.lr(IntSlotF, IntSlotE) = 9
+                SurveyCalculator.ls(IntSlotF, IntSlotE) = 10
+                SurveyCalculator.lt(IntSlotF, IntSlotE) = 10
             Next
         Next
         ' Entries 1..IntSlotG map to zero-based indexes 0..IntSlotG-1.
@@ -107,150 +107,150 @@ Partial Public Class Ӗ
         End If
         IntSlotL = 0
         ' Rows 59 down to 51 keep a count of 1 after reset. Only indexes 1..count-1 are
-        ' cleared, so index 0 of each row stays. For example, RowCount59 = 4 clears indexes 1,
+        ' cleared, so index 0 of each row stays. For example, Column59Count = 4 clears indexes 1,
         ' 2 and 3.
         IntSlotE = 59
-        If (SurveyCalculator.RowCount59 > 1) Then
-            For IntSlotF = 1 To SurveyCalculator.RowCount59 - 1
+        If (SurveyCalculator.Column59Count > 1) Then
+            For IntSlotF = 1 To SurveyCalculator.Column59Count - 1
                 LabelGridB(IntSlotF, IntSlotE) = ""
                 MatrixK(IntSlotF, IntSlotE) = 0
                 MatrixJ(IntSlotF, IntSlotE) = 0
             Next
         End If
-        SurveyCalculator.RowCount59 = 1
+        SurveyCalculator.Column59Count = 1
         IntSlotE = 58
-        If (SurveyCalculator.RowCount58 > 1) Then
-            For IntSlotF = 1 To SurveyCalculator.RowCount58 - 1
+        If (SurveyCalculator.Column58Count > 1) Then
+            For IntSlotF = 1 To SurveyCalculator.Column58Count - 1
                 LabelGridB(IntSlotF, IntSlotE) = ""
                 MatrixK(IntSlotF, IntSlotE) = 0
                 MatrixJ(IntSlotF, IntSlotE) = 0
             Next
         End If
-        SurveyCalculator.RowCount58 = 1
+        SurveyCalculator.Column58Count = 1
         IntSlotE = 57
-        If (SurveyCalculator.RowCount57 > 1) Then
-            For IntSlotF = 1 To SurveyCalculator.RowCount57 - 1
+        If (SurveyCalculator.Column57Count > 1) Then
+            For IntSlotF = 1 To SurveyCalculator.Column57Count - 1
                 LabelGridB(IntSlotF, IntSlotE) = ""
                 MatrixK(IntSlotF, IntSlotE) = 0
                 MatrixJ(IntSlotF, IntSlotE) = 0
             Next
         End If
-        SurveyCalculator.RowCount57 = 1
+        SurveyCalculator.Column57Count = 1
         IntSlotE = 56
-        If (SurveyCalculator.RowCount56 > 1) Then
-            For IntSlotF = 1 To SurveyCalculator.RowCount56 - 1
+        If (SurveyCalculator.Column56Count > 1) Then
+            For IntSlotF = 1 To SurveyCalculator.Column56Count - 1
                 LabelGridB(IntSlotF, IntSlotE) = ""
                 MatrixK(IntSlotF, IntSlotE) = 0
                 MatrixJ(IntSlotF, IntSlotE) = 0
             Next
         End If
-        SurveyCalculator.RowCount56 = 1
+        SurveyCalculator.Column56Count = 1
         IntSlotE = 55
-        If (SurveyCalculator.RowCount55 > 1) Then
+        If (SurveyCalculator.Column55Count > 1) Then
             ' This repeats the assignment just above and has no effect.
             IntSlotE = 55
-            For IntSlotF = 1 To SurveyCalculator.RowCount55 - 1
+            For IntSlotF = 1 To SurveyCalculator.Column55Count - 1
                 LabelGridB(IntSlotF, IntSlotE) = ""
                 MatrixK(IntSlotF, IntSlotE) = 0
                 MatrixJ(IntSlotF, IntSlotE) = 0
             Next
         End If
-        SurveyCalculator.RowCount55 = 1
+        SurveyCalculator.Column55Count = 1
         IntSlotE = 54
-        If (SurveyCalculator.RowCount54 > 1) Then
-            For IntSlotF = 1 To SurveyCalculator.RowCount54 - 1
+        If (SurveyCalculator.Column54Count > 1) Then
+            For IntSlotF = 1 To SurveyCalculator.Column54Count - 1
                 LabelGridB(IntSlotF, IntSlotE) = ""
                 MatrixK(IntSlotF, IntSlotE) = 0
                 MatrixJ(IntSlotF, IntSlotE) = 0
             Next
         End If
-        SurveyCalculator.RowCount54 = 1
+        SurveyCalculator.Column54Count = 1
         IntSlotE = 53
-        If (SurveyCalculator.RowCount53 > 1) Then
-            For IntSlotF = 1 To SurveyCalculator.RowCount53 - 1
+        If (SurveyCalculator.Column53Count > 1) Then
+            For IntSlotF = 1 To SurveyCalculator.Column53Count - 1
                 LabelGridB(IntSlotF, IntSlotE) = ""
                 MatrixK(IntSlotF, IntSlotE) = 0
                 MatrixJ(IntSlotF, IntSlotE) = 0
             Next
         End If
-        SurveyCalculator.RowCount53 = 1
+        SurveyCalculator.Column53Count = 1
         IntSlotE = 52
-        If (SurveyCalculator.RowCount52 > 1) Then
-            For IntSlotF = 1 To SurveyCalculator.RowCount52 - 1
+        If (SurveyCalculator.Column52Count > 1) Then
+            For IntSlotF = 1 To SurveyCalculator.Column52Count - 1
                 LabelGridB(IntSlotF, IntSlotE) = ""
                 MatrixK(IntSlotF, IntSlotE) = 0
                 MatrixJ(IntSlotF, IntSlotE) = 0
             Next
         End If
-        SurveyCalculator.RowCount52 = 1
+        SurveyCalculator.Column52Count = 1
         IntSlotE = 51
-        If (SurveyCalculator.RowCount51 > 1) Then
-            For IntSlotF = 1 To SurveyCalculator.RowCount51 - 1
+        If (SurveyCalculator.Column51Count > 1) Then
+            For IntSlotF = 1 To SurveyCalculator.Column51Count - 1
                 LabelGridB(IntSlotF, IntSlotE) = ""
                 MatrixK(IntSlotF, IntSlotE) = 0
                 MatrixJ(IntSlotF, IntSlotE) = 0
             Next
         End If
-        SurveyCalculator.RowCount51 = 1
+        SurveyCalculator.Column51Count = 1
         IntSlotE = 50
-        ' Row 50 differs from rows 51 to 59. It clears indexes 1..RowCount50 and resets its
+        ' Row 50 differs from rows 51 to 59. It clears indexes 1..Column50Count and resets its
         ' count to 0, not 1.
-        If (SurveyCalculator.RowCount50 > 0) Then
-            For IntSlotF = 1 To SurveyCalculator.RowCount50
+        If (SurveyCalculator.Column50Count > 0) Then
+            For IntSlotF = 1 To SurveyCalculator.Column50Count
                 LabelGridB(IntSlotF, IntSlotE) = ""
                 MatrixK(IntSlotF, IntSlotE) = 0
                 MatrixJ(IntSlotF, IntSlotE) = 0
             Next
         End If
-        SurveyCalculator.RowCount50 = 0
-        ' Stations, groups and sets are one-based and reset to a count of 1. Each entry's flag
+        SurveyCalculator.Column50Count = 0
+        ' Total, separate and remaining parcels are one-based and reset to a count of 1. Each entry's flag
         ' becomes 1, and its point grid is cleared up to its own point count.
-        If (SurveyCalculator.StationCount > 1) Then
-            For IntSlotF = 1 To SurveyCalculator.StationCount
-                SurveyCalculator.StationValueA(IntSlotF) = 0
-                SurveyCalculator.StationValueB(IntSlotF) = 0
-                SurveyCalculator.StationValueC(IntSlotF) = 0
-                SurveyCalculator.StationFlag(IntSlotF) = 1
-                ' StationPointCount is not reset here, so the old point counts remain.
-                For IntSlotE = 1 To SurveyCalculator.StationPointCount(IntSlotF)
-                    SurveyCalculator.StationGridA(IntSlotF, IntSlotE) = 0
-                    SurveyCalculator.StationGridB(IntSlotF, IntSlotE) = 0
+        If (SurveyCalculator.ࡰ > 1) Then
+            For IntSlotF = 1 To SurveyCalculator.ࡰ
+                SurveyCalculator.ࡺ(IntSlotF) = 0
+                SurveyCalculator.ࡻ(IntSlotF) = 0
+                SurveyCalculator.ࡾ(IntSlotF) = 0
+                SurveyCalculator.iu(IntSlotF) = 1
+                ' ࡱ (vertex count) is not reset here, so the old point counts remain.
+                For IntSlotE = 1 To SurveyCalculator.ࡱ(IntSlotF)
+                    SurveyCalculator.ࡳ(IntSlotF, IntSlotE) = 0
+                    SurveyCalculator.ࡴ(IntSlotF, IntSlotE) = 0
                 Next
             Next
         End If
-        SurveyCalculator.StationCount = 1
-        If (SurveyCalculator.GroupCount > 1) Then
-            For IntSlotF = 1 To SurveyCalculator.GroupCount
-                SurveyCalculator.GroupValueA(IntSlotF) = 0
-                SurveyCalculator.GroupValueB(IntSlotF) = 0
-                SurveyCalculator.GroupLongA(IntSlotF) = 0
-                SurveyCalculator.GroupLongB(IntSlotF) = 0
-                SurveyCalculator.GroupValueC(IntSlotF) = 0
-                SurveyCalculator.GroupFlag(IntSlotF) = 1
-                ' GroupPointCount is not reset, matching the station case.
-                For IntSlotE = 1 To SurveyCalculator.GroupPointCount(IntSlotF)
-                    SurveyCalculator.GroupGridA(IntSlotF, IntSlotE) = 0
-                    SurveyCalculator.GroupGridB(IntSlotF, IntSlotE) = 0
+        SurveyCalculator.ࡰ = 1
+        If (SurveyCalculator.ࡿ > 1) Then
+            For IntSlotF = 1 To SurveyCalculator.ࡿ
+                SurveyCalculator.ia(IntSlotF) = 0
+                SurveyCalculator.ࢉ(IntSlotF) = 0
+                SurveyCalculator.ࢍ(IntSlotF) = 0
+                SurveyCalculator.ࢎ(IntSlotF) = 0
+                SurveyCalculator.ࢋ(IntSlotF) = 0
+                SurveyCalculator.it(IntSlotF) = 1
+                ' ࢀ is not reset, matching the total parcels.
+                For IntSlotE = 1 To SurveyCalculator.ࢀ(IntSlotF)
+                    SurveyCalculator.ࢁ(IntSlotF, IntSlotE) = 0
+                    SurveyCalculator.ࢂ(IntSlotF, IntSlotE) = 0
                 Next
             Next
         End If
-        SurveyCalculator.GroupCount = 1
-        If (SurveyCalculator.SetCount > 1) Then
-            For IntSlotF = 1 To SurveyCalculator.SetCount
-                SurveyCalculator.SetValueA(IntSlotF) = 0
-                SurveyCalculator.SetValueB(IntSlotF) = 0
-                SurveyCalculator.SetLongA(IntSlotF) = 0
-                SurveyCalculator.SetLongB(IntSlotF) = 0
-                SurveyCalculator.SetValueC(IntSlotF) = 0
-                SurveyCalculator.SetFlag(IntSlotF) = 1
-                ' SetPointCount is not reset, matching the station case.
-                For IntSlotE = 1 To SurveyCalculator.SetPointCount(IntSlotF)
-                    SurveyCalculator.SetGridA(IntSlotF, IntSlotE) = 0
-                    SurveyCalculator.SetGridB(IntSlotF, IntSlotE) = 0
+        SurveyCalculator.ࡿ = 1
+        If (SurveyCalculator.ib > 1) Then
+            For IntSlotF = 1 To SurveyCalculator.ib
+                SurveyCalculator.ij(IntSlotF) = 0
+                SurveyCalculator.ik(IntSlotF) = 0
+                SurveyCalculator.io(IntSlotF) = 0
+                SurveyCalculator.ip(IntSlotF) = 0
+                SurveyCalculator.im(IntSlotF) = 0
+                SurveyCalculator.ࢠ(IntSlotF) = 1
+                ' ic is not reset, matching the total parcels.
+                For IntSlotE = 1 To SurveyCalculator.ic(IntSlotF)
+                    SurveyCalculator.id(IntSlotF, IntSlotE) = 0
+                    SurveyCalculator.ie(IntSlotF, IntSlotE) = 0
                 Next
             Next
         End If
-        SurveyCalculator.SetCount = 1
+        SurveyCalculator.ib = 1
     End Sub
 
     ''' <summary>

@@ -1,25 +1,8 @@
 Imports System.Reflection
-Partial Public Class Form1
+Partial Public Class Ӗ
     Inherits System.Windows.Forms.Form
 
-    Private Sub GoBack(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnbackview.Click
-        If SurveyCalculator.totalpage > 1 Then
-            SurveyCalculator.totalpage = SurveyCalculator.totalpage - 1
-            SurveyCalculator.namepageshow = SurveyCalculator.pagenamearr(SurveyCalculator.totalpage)
-            SurveyCalculator.pagestartshow = SurveyCalculator.Pagestartarr(SurveyCalculator.totalpage)
-            SurveyCalculator.startdrawpage = SurveyCalculator.startdrawpagearr(SurveyCalculator.totalpage)
-            SurveyCalculator.pagelistShow = SurveyCalculator.PagelistArr(SurveyCalculator.totalpage)
-            SurveyCalculator.scaleshow = SurveyCalculator.Scalearr(SurveyCalculator.totalpage)
-            SurveyCalculator.XCshow = SurveyCalculator.xcarr(SurveyCalculator.totalpage)
-            SurveyCalculator.drawRecord = 1
-            SurveyCalculator.drageN = False
-            SurveyCalculator.dragasid = False
-            SurveyCalculator.start = 1
-            Me.Refresh()
-        End If
-    End Sub
-
-    Private Sub ToggleButtons(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToggleButtons(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btngro.Click
         If btnup.Visible = True Then
             btnup.Visible = False
             btndown.Visible = False
@@ -35,7 +18,7 @@ Partial Public Class Form1
             Me.btnlabel.Visible = False
             Me.backview3.Visible = False
             Me.btngro.Text = "เปิดทุกปุ่ม"
-            Me.btnsave.Text = "เปิดปุ่มถามมุม ระยะ ภาคทิศ ย้ายชื่อหมุด"
+            Me.mnuToggleAskButtons.Text = "เปิดปุ่มถามมุม ระยะ ภาคทิศ ย้ายชื่อหมุด"
             Me.also.Visible = False
             Me.also2.Visible = False
             Me.also3.Visible = False
@@ -50,7 +33,7 @@ Partial Public Class Form1
             Me.Label9.Visible = False
             Me.btnfind1.Visible = False
             Me.btnfind2.Visible = False
-            Me.btnfindclose.Text = "เปิดการค้นหาหมุด"
+            Me.pinSearchMenu.Text = "เปิดการค้นหาหมุด"
         Else
             btnup.Visible = True
             btndown.Visible = True
@@ -66,7 +49,7 @@ Partial Public Class Form1
             Me.btncacculator.Visible = True
             Me.btnlabel.Visible = True
             Me.btngro.Text = "ปิดทุกปุ่ม"
-            Me.btnsave.Text = "ปิดปุ่มถามมุม ระยะ ภาคทิศ ย้ายชื่อหมุด"
+            Me.mnuToggleAskButtons.Text = "ปิดปุ่มถามมุม ระยะ ภาคทิศ ย้ายชื่อหมุด"
             Me.also.Visible = True
             Me.also2.Visible = True
             Me.also3.Visible = True
@@ -81,47 +64,47 @@ Partial Public Class Form1
             Me.Label9.Visible = False
             Me.btnfind1.Visible = True
             Me.btnfind2.Visible = True
-            Me.btnfindclose.Text = "ปิดการค้นหาหมุด"
+            Me.pinSearchMenu.Text = "ปิดการค้นหาหมุด"
         End If
     End Sub
 
-    Private Sub UpdateMeasureLabel(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label20.Click
-        If Me.Label20.Text = "x 1" Then
-            If SurveyCalculator.scaletype = "/40" Then
-                Me.Label20.ForeColor = Color.OrangeRed
-                Me.Label20.Text = "/40"
+    Private Sub UpdateMeasureLabel(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblScale.Click
+        If Me.lblScale.Text = "x 1" Then
+            If SurveyCalculator.ScaleUnit = "/40" Then
+                Me.lblScale.ForeColor = Color.OrangeRed
+                Me.lblScale.Text = "/40"
             Else
-                Me.Label20.ForeColor = Color.Blue
-                Me.Label20.Text = "x40"
+                Me.lblScale.ForeColor = Color.Blue
+                Me.lblScale.Text = "x40"
             End If
         Else
-            If SurveyCalculator.scaletype = "/40" Then
-                Me.Label20.ForeColor = Color.Blue
+            If SurveyCalculator.ScaleUnit = "/40" Then
+                Me.lblScale.ForeColor = Color.Blue
             Else
-                Me.Label20.ForeColor = Color.OrangeRed
+                Me.lblScale.ForeColor = Color.OrangeRed
             End If
-            Me.Label20.Text = "x 1"
+            Me.lblScale.Text = "x 1"
         End If
-        If SurveyCalculator.needslogy = "askdistaz" Then
-            Me.askybox.Text = "หมุด " & SurveyCalculator.azstart & "  ->  " & SurveyCalculator.azend
-            If Me.Label20.Text = "x 1" Then
-                aski.Text = "ระยะ " & Format(SurveyCalculator.distaz, SurveyCalculator.DisplayText) & "    ภาคทิศ " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.ozimk * 180 / 3.14159265358979)
+        If SurveyCalculator.CurrentCommand = "askdistaz" Then
+            Me.label1.Text = "หมุด " & SurveyCalculator.AskFromName & "  ->  " & SurveyCalculator.AskToName
+            If Me.lblScale.Text = "x 1" Then
+                label2.Text = "ระยะ " & Format(SurveyCalculator.AskDistance, SurveyCalculator.DisplayText) & "    ภาคทิศ " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AskDistAzAzimuth * 180 / 3.14159265358979)
             Else
-                If SurveyCalculator.scaletype = "/40" Then
-                    aski.Text = "ระยะ " & Format((SurveyCalculator.distaz / 40), "0.0000") & "    ภาคทิศ " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.ozimk * 180 / 3.14159265358979)
+                If SurveyCalculator.ScaleUnit = "/40" Then
+                    label2.Text = "ระยะ " & Format((SurveyCalculator.AskDistance / 40), "0.0000") & "    ภาคทิศ " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AskDistAzAzimuth * 180 / 3.14159265358979)
                 Else
-                    aski.Text = "ระยะ " & Format((SurveyCalculator.distaz * 40), "0.000") & "    ภาคทิศ " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.ozimk * 180 / 3.14159265358979)
+                    label2.Text = "ระยะ " & Format((SurveyCalculator.AskDistance * 40), "0.000") & "    ภาคทิศ " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AskDistAzAzimuth * 180 / 3.14159265358979)
                 End If
             End If
-        ElseIf SurveyCalculator.needslogy = "ask" Then
-            Me.askybox.Text = "หมุด " & SurveyCalculator.askangle & "-" & SurveyCalculator.endpointS & "-" & SurveyCalculator.ending
-            If Me.Label20.Text = "x 1" Then
-                aski.Text = "ระยะ " & Format(SurveyCalculator.dist, SurveyCalculator.DisplayText) & "    มุม " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.oz * 180 / 3.14159265358979)
+        ElseIf SurveyCalculator.CurrentCommand = "ask" Then
+            Me.label1.Text = "หมุด " & SurveyCalculator.AngleName0 & "-" & SurveyCalculator.AngleName1 & "-" & SurveyCalculator.AngleName2
+            If Me.lblScale.Text = "x 1" Then
+                label2.Text = "ระยะ " & Format(SurveyCalculator.AngleDistance, SurveyCalculator.DisplayText) & "    มุม " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AngleValue * 180 / 3.14159265358979)
             Else
-                If SurveyCalculator.scaletype = "/40" Then
-                    aski.Text = "ระยะ " & Format((SurveyCalculator.dist / 40), "0.0000") & "    มุม " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.oz * 180 / 3.14159265358979)
+                If SurveyCalculator.ScaleUnit = "/40" Then
+                    label2.Text = "ระยะ " & Format((SurveyCalculator.AngleDistance / 40), "0.0000") & "    มุม " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AngleValue * 180 / 3.14159265358979)
                 Else
-                    aski.Text = "ระยะ " & Format((SurveyCalculator.dist * 40), "0.000") & "    มุม " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.oz * 180 / 3.14159265358979)
+                    label2.Text = "ระยะ " & Format((SurveyCalculator.AngleDistance * 40), "0.000") & "    มุม " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AngleValue * 180 / 3.14159265358979)
                 End If
             End If
         End If
@@ -151,28 +134,6 @@ Partial Public Class Form1
         also8.BackColor = SystemColors.Control
     End Sub
 
-    Private Sub ToggleZoom2(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Beep()
-        If SurveyCalculator.copyzoom = "zoom" Then
-            SurveyCalculator.copyzoom = ""
-            If SurveyCalculator.needslogy = "ask" Or SurveyCalculator.needslogy = "askdistaz" Then
-                Me.chktotake.Visible = True
-            End If
-            Me.lblzoom.Text = ""
-            Me.lblzoom.Visible = False
-        Else
-            SurveyCalculator.copyzoom = "zoom"
-            Me.lblzoom.Visible = True
-            If SurveyCalculator.needslogy = "ask" Or SurveyCalculator.needslogy = "askdistaz" Then
-                Me.chktotake.Visible = False
-            End If
-            Me.lblzoom.Text = "เลือกมุมบนซ้ายของสี่เหลี่ยม"
-            SurveyCalculator.zoomstep = 1
-            SurveyCalculator.drageN = False
-            SurveyCalculator.drawRecord = 1
-        End If
-    End Sub
-
     Private Sub BackviewMouseEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnbackview.MouseDown
         Me.btnbackview.Visible = False
     End Sub
@@ -185,16 +146,16 @@ Partial Public Class Form1
     Private Sub InMouseLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnin.MouseUp
         Me.btnin.Visible = True
     End Sub
-    Private Sub OutMouseEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub OutMouseEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnout.MouseDown
         Me.btnout.Visible = False
     End Sub
-    Private Sub OutMouseLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub OutMouseLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnout.MouseUp
         Me.btnout.Visible = True
     End Sub
     Private Sub MoveMouseEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnmove.MouseDown
         Me.btnmove.Visible = False
     End Sub
-    Private Sub LeftMouseEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub LeftMouseEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnleft.MouseDown
         Me.btnleft.Visible = False
     End Sub
     Private Sub LeftMouseLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnleft.MouseUp
@@ -212,16 +173,16 @@ Partial Public Class Form1
     Private Sub DownMouseLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btndown.MouseUp
         Me.btndown.Visible = True
     End Sub
-    Private Sub UpMouseEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub UpMouseEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnup.MouseDown
         Me.btnup.Visible = False
     End Sub
-    Private Sub UpMouseLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub UpMouseLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnup.MouseUp
         Me.btnup.Visible = True
     End Sub
-    Private Sub BoxMouseEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub BoxMouseEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnbox.MouseDown
         Me.btnbox.Visible = False
     End Sub
-    Private Sub BoxMouseLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub BoxMouseLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnbox.MouseUp
         Me.btnbox.Visible = True
     End Sub
 
@@ -237,69 +198,69 @@ Partial Public Class Form1
     End Sub
 
     Private Sub inch(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        SurveyCalculator.needslogy = "2p"
-        SurveyCalculator.mainset2p = 1
+        SurveyCalculator.CurrentCommand = "2p"
+        SurveyCalculator.PerpendicularMode = 1
         SurveyCalculator.subset2p = 1
         Me.r1.BackColor = Color.Yellow
         Me.r2.BackColor = Color.White
         DisableEditControls()
-        SurveyCalculator.L_ms = 1
-        SurveyCalculator.g_ms = 1
-        SurveyCalculator.Eomx0 = 0
-        SurveyCalculator.Eomy0 = 0
-        SurveyCalculator.drawRecord = 1
-        Me.analyinst2p.Visible = True
-        Me.askybox.Text = "จำกัดเนื้อที่ 2 จุดแบบตั้งฉาก"
-        Me.aski.Text = "เลือกหมุดเเรก"
-        SurveyCalculator.drageN = False
-        SurveyCalculator.dragasid = False
+        SurveyCalculator.TwoPointStep = 1
+        SurveyCalculator.TwoPointSlot = 1
+        SurveyCalculator.LimitedArea = 0
+        SurveyCalculator.TwoPointArea = 0
+        SurveyCalculator.ࡘ = 1
+        Me.btnCal.Visible = True
+        Me.label1.Text = "จำกัดเนื้อที่ 2 จุดแบบตั้งฉาก"
+        Me.label2.Text = "เลือกหมุดเเรก"
+        SurveyCalculator.cpic = False
+        SurveyCalculator.ZoomDone = False
     End Sub
 
     Private Sub roundR1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles r1.Click
         SurveyCalculator.subset2p = 1
-        Me.txtang1.Focus()
+        Me.txtField2.Focus()
         Me.r1.BackColor = Color.Yellow
         Me.r2.BackColor = Color.White
-        If (SurveyCalculator.CalculateBearing(SurveyCalculator.pointAx, SurveyCalculator.pointAy, SurveyCalculator.pointBx, SurveyCalculator.pointBy) * 180 / 3.14159265358979) + 90 < 360 Then
-            Me.ang19.Text = SurveyCalculator.FormatDegreesMinutes((SurveyCalculator.CalculateBearing(SurveyCalculator.pointAx, SurveyCalculator.pointAy, SurveyCalculator.pointBx, SurveyCalculator.pointBy) * 180 / 3.14159265358979) + 90)
+        If (SurveyCalculator.CalculateBearing(SurveyCalculator.LineE3, SurveyCalculator.LineN3, SurveyCalculator.LineE4, SurveyCalculator.LineN4) * 180 / 3.14159265358979) + 90 < 360 Then
+            Me.InputTextBox.Text = SurveyCalculator.FormatDegreesMinutes((SurveyCalculator.CalculateBearing(SurveyCalculator.LineE3, SurveyCalculator.LineN3, SurveyCalculator.LineE4, SurveyCalculator.LineN4) * 180 / 3.14159265358979) + 90)
         Else
-            Me.ang19.Text = SurveyCalculator.FormatDegreesMinutes((SurveyCalculator.CalculateBearing(SurveyCalculator.pointAx, SurveyCalculator.pointAy, SurveyCalculator.pointBx, SurveyCalculator.pointBy) * 180 / 3.14159265358979) - 270)
+            Me.InputTextBox.Text = SurveyCalculator.FormatDegreesMinutes((SurveyCalculator.CalculateBearing(SurveyCalculator.LineE3, SurveyCalculator.LineN3, SurveyCalculator.LineE4, SurveyCalculator.LineN4) * 180 / 3.14159265358979) - 270)
         End If
     End Sub
 
     Private Sub roundR2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles r2.Click
         SurveyCalculator.subset2p = 2
-        Me.txtang1.Focus()
+        Me.txtField2.Focus()
         Me.r2.BackColor = Color.Yellow
         Me.r1.BackColor = Color.White
-        If (SurveyCalculator.CalculateBearing(SurveyCalculator.pointCx, SurveyCalculator.pointCy, SurveyCalculator.pointDx, SurveyCalculator.pointDy) * 180 / 3.14159265358979) + 90 < 360 Then
-            Me.ang19.Text = SurveyCalculator.FormatDegreesMinutes((SurveyCalculator.CalculateBearing(SurveyCalculator.pointCx, SurveyCalculator.pointCy, SurveyCalculator.pointDx, SurveyCalculator.pointDy) * 180 / 3.14159265358979) + 90)
+        If (SurveyCalculator.CalculateBearing(SurveyCalculator.LineE1, SurveyCalculator.LineN1, SurveyCalculator.LineE2, SurveyCalculator.LineN2) * 180 / 3.14159265358979) + 90 < 360 Then
+            Me.InputTextBox.Text = SurveyCalculator.FormatDegreesMinutes((SurveyCalculator.CalculateBearing(SurveyCalculator.LineE1, SurveyCalculator.LineN1, SurveyCalculator.LineE2, SurveyCalculator.LineN2) * 180 / 3.14159265358979) + 90)
         Else
-            Me.ang19.Text = SurveyCalculator.FormatDegreesMinutes((SurveyCalculator.CalculateBearing(SurveyCalculator.pointCx, SurveyCalculator.pointCy, SurveyCalculator.pointDx, SurveyCalculator.pointDy) * 180 / 3.14159265358979) - 270)
+            Me.InputTextBox.Text = SurveyCalculator.FormatDegreesMinutes((SurveyCalculator.CalculateBearing(SurveyCalculator.LineE1, SurveyCalculator.LineN1, SurveyCalculator.LineE2, SurveyCalculator.LineN2) * 180 / 3.14159265358979) - 270)
         End If
     End Sub
 
-    Private Sub getangleA(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ang19.TextChanged
-        If SurveyCalculator.needslogy = "2p" And SurveyCalculator.mainset2p = 0 And SurveyCalculator.g_ms = 2 And Me.txtang1.Visible Then
-            If (Me.ang19.Text <> SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.CalculateBearing(SurveyCalculator.xline2p(1), SurveyCalculator.yline2p(1), SurveyCalculator.xline2p(2), SurveyCalculator.yline2p(2)) * 180 / 3.14159265358979)) Then
-                Me.lblcaption.Text = "  ภาคทิศ"
+    Private Sub getangleA(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InputTextBox.TextChanged
+        If SurveyCalculator.CurrentCommand = "2p" And SurveyCalculator.PerpendicularMode = 0 And SurveyCalculator.TwoPointSlot = 2 And Me.txtField2.Visible Then
+            If (Me.InputTextBox.Text <> SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.CalculateBearing(SurveyCalculator.SlotE(1), SurveyCalculator.SlotN(1), SurveyCalculator.SlotE(2), SurveyCalculator.SlotN(2)) * 180 / 3.14159265358979)) Then
+                Me.lblField1.Text = "  ภาคทิศ"
             Else
-                Me.lblcaption.Text = "ภาคทิศ(ขนาน)"
+                Me.lblField1.Text = "ภาคทิศ(ขนาน)"
             End If
         End If
     End Sub
 
     Private Sub Findstarton(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnfindstart.Click
-        SurveyCalculator.needslogy = "findsta"
+        SurveyCalculator.CurrentCommand = "findsta"
         DisableEditControls()
-        SurveyCalculator.sub73 = 1
-        SurveyCalculator.drawRecord = 1
-        Me.analyinst2p.Visible = True
-        Me.askybox.Text = "หาพิกัดจุดตั้งกล้อง"
-        Me.aski.Text = "เลือกหมุดธงหลัง (ด้านซ้าย)"
+        SurveyCalculator.FindStep = 1
+        SurveyCalculator.ࡘ = 1
+        Me.btnCal.Visible = True
+        Me.label1.Text = "หาพิกัดจุดตั้งกล้อง"
+        Me.label2.Text = "เลือกหมุดธงหลัง (ด้านซ้าย)"
         SurveyCalculator.sub3 = 0
-        SurveyCalculator.drageN = False
-        SurveyCalculator.dragasid = False
+        SurveyCalculator.cpic = False
+        SurveyCalculator.ZoomDone = False
     End Sub
 
     Private Sub getstationEK(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnfindstation.Click
@@ -316,7 +277,7 @@ Partial Public Class Form1
             se = (dis1stadAK ^ 2 - dis2stadAK ^ 2 + dis3stadAK ^ 2) / (2 * dis1stadAK * dis3stadAK)
         End If
 
-        If SurveyCalculator.cosineTest > 1 Or SurveyCalculator.cosineTest < -1 Then
+        If se > 1 Or se < -1 Then
             MessageBox.Show(" ความยาวด้านไม่ถูกต้อง", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             Me.visidetailly.Visible = False
             Me.wideinst.Text = ""
@@ -325,29 +286,29 @@ Partial Public Class Form1
             SurveyCalculator.sub3 = 0
             Me.KAllSave.BackColor = Color.Yellow
             Me.EXS.BackColor = Color.White
-            SurveyCalculator.sub73 = 1
-            SurveyCalculator.needslogy = ""
+            SurveyCalculator.FindStep = 1
+            SurveyCalculator.CurrentCommand = ""
         ElseIf se > 0 Then
             su2 = Math.Atan(Math.Sqrt(1 - (se ^ 2)) / se)
-        ElseIf SurveyCalculator.cosineTest <> 0 Then
+        ElseIf se <> 0 Then
             su2 = 3.14159265358979 - Math.Atan(Math.Sqrt(1 - (se ^ 2)) / Math.Abs(se))
         Else
             su2 = (90 * 3.14159265358979) / 180
         End If
 
         If SurveyCalculator.sub3 = 0 Then
-            b = SurveyCalculator.CalculateBearing(SurveyCalculator.pin1x, SurveyCalculator.pin1y, SurveyCalculator.pin2x, SurveyCalculator.pin2y)
+            b = SurveyCalculator.CalculateBearing(SurveyCalculator.FindE1, SurveyCalculator.FindN1, SurveyCalculator.FindE2, SurveyCalculator.FindN2)
             b += su2
-            RoundingModule.MatrixJ(SurveyCalculator.routeindex, 59) = SurveyCalculator.pin1x + dis1stadAK * RoundingModule.UnitValue * Math.Sin(b)
-            RoundingModule.MatrixK(SurveyCalculator.routeindex, 59) = SurveyCalculator.pin1y + dis1stadAK * RoundingModule.UnitValue * Math.Cos(b)
+            RoundingModule.MatrixJ(SurveyCalculator.Column59Count, 59) = SurveyCalculator.FindE1 + dis1stadAK * RoundingModule.UnitValue * Math.Sin(b)
+            RoundingModule.MatrixK(SurveyCalculator.Column59Count, 59) = SurveyCalculator.FindN1 + dis1stadAK * RoundingModule.UnitValue * Math.Cos(b)
         Else
-            b = SurveyCalculator.CalculateBearing(SurveyCalculator.pin2x, SurveyCalculator.pin2y, SurveyCalculator.pin1x, SurveyCalculator.pin1y)
+            b = SurveyCalculator.CalculateBearing(SurveyCalculator.FindE2, SurveyCalculator.FindN2, SurveyCalculator.FindE1, SurveyCalculator.FindN1)
             b = b + 6.28318530717958 - su2
-            RoundingModule.MatrixJ(SurveyCalculator.routeindex, 59) = SurveyCalculator.pin2x + dis2stadAK * RoundingModule.UnitValue * Math.Sin(b)
-            RoundingModule.MatrixK(SurveyCalculator.routeindex, 59) = SurveyCalculator.pin2y + dis2stadAK * RoundingModule.UnitValue * Math.Cos(b)
+            RoundingModule.MatrixJ(SurveyCalculator.Column59Count, 59) = SurveyCalculator.FindE2 + dis2stadAK * RoundingModule.UnitValue * Math.Sin(b)
+            RoundingModule.MatrixK(SurveyCalculator.Column59Count, 59) = SurveyCalculator.FindN2 + dis2stadAK * RoundingModule.UnitValue * Math.Cos(b)
         End If
 
-        If Not Me.smallform.Visible Then
+        If Not Me.pnlInput.Visible Then
             Me.visidetailly.Visible = False
             Me.wideinst.Text = ""
             Me.idthry.Text = ""
@@ -355,16 +316,16 @@ Partial Public Class Form1
             SurveyCalculator.sub3 = 0
             Me.KAllSave.BackColor = Color.Yellow
             Me.EXS.BackColor = Color.White
-            SurveyCalculator.sub73 = 1
-            Me.smallform.Visible = True
-            Me.lbltitle.Text = "กรุณาป้อนชื่อหมุดหลักเขต"
-            Me.lblcaption.Text = "ชื่อหมุด"
+            SurveyCalculator.FindStep = 1
+            Me.pnlInput.Visible = True
+            Me.TitleLabel.Text = "กรุณาป้อนชื่อหมุดหลักเขต"
+            Me.lblField1.Text = "ชื่อหมุด"
             Me.askydetail.Visible = False
-            Me.txtang1.Visible = False
-            Me.lblang1.Visible = False
-            Me.btnsetname.Visible = True
+            Me.txtField2.Visible = False
+            Me.lblField2.Visible = False
+            Me.AddPointButton.Visible = True
             Me.btnsetangle.Visible = False
-            Me.ang19.Focus()
+            Me.InputTextBox.Focus()
         End If
     End Sub
 
@@ -388,25 +349,25 @@ Partial Public Class Form1
         SurveyCalculator.sub3 = 0
         Me.KAllSave.BackColor = Color.Yellow
         Me.EXS.BackColor = Color.White
-        SurveyCalculator.sub73 = 1
-        Me.askybox.Text = "หาพิกัดจุดตั้งกล้อง"
-        Me.aski.Text = "เลือกหมุดธงหลัง (ด้านซ้าย)"
+        SurveyCalculator.FindStep = 1
+        Me.label1.Text = "หาพิกัดจุดตั้งกล้อง"
+        Me.label2.Text = "เลือกหมุดธงหลัง (ด้านซ้าย)"
         Me.btnfindok.Enabled = False
     End Sub
 
-    Private Sub EnableFindOk1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub EnableFindOk1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles wideinst.TextChanged
         Me.btnfindok.Enabled = True
     End Sub
 
-    Private Sub EnableFindOk2(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub EnableFindOk2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles idthry.TextChanged
         Me.btnfindok.Enabled = True
     End Sub
 
-    Private Sub EnableFindOk3(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub EnableFindOk3(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles height1.TextChanged
         Me.btnfindok.Enabled = True
     End Sub
 
-    Private Sub rispg1(ByVal sender As Object, ByVal str As KeyPressEventArgs)
+    Private Sub rispg1(ByVal sender As Object, ByVal str As KeyPressEventArgs) Handles wideinst.KeyPress
         If (Asc(str.KeyChar) = 13) Then
             If IsNumeric(wideinst.Text) Then
                 idthry.Focus()
@@ -417,7 +378,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub rispg2(ByVal sender As Object, ByVal str As KeyPressEventArgs)
+    Private Sub rispg2(ByVal sender As Object, ByVal str As KeyPressEventArgs) Handles idthry.KeyPress
         If (Asc(str.KeyChar) = 13) Then
             If IsNumeric(idthry.Text) Then
                 height1.Focus()
@@ -447,21 +408,4 @@ Partial Public Class Form1
         My.AppContext.Forms.screencenter.Visible = True
     End Sub
 
-    Private Sub askposition1(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Beep()
-        SurveyCalculator.needslogy = "ask"
-        DisableEditControls()
-        SurveyCalculator.askstep = 1
-        SurveyCalculator.drawRecord = 1
-        If SurveyCalculator.scaletype <> "/40" Then
-            Me.Label20.ForeColor = Color.OrangeRed
-        Else
-            Me.Label20.ForeColor = Color.Blue
-        End If
-        Me.Label20.Text = "x 1"
-        Me.analyinst2p.Visible = True
-        Me.Label20.Visible = True
-        Me.askybox.Text = "ถามมุมกับระยะ"
-        Me.aski.Text = "เลือกจุดตั้งกล้อง"
-    End Sub
 End Class

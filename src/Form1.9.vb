@@ -1,30 +1,24 @@
 Partial Public Class ӓ
     Inherits System.Windows.Forms.Form
 
-    Private RowPanels() As Panel
-    Private StationTextBoxes() As TextBox
-    Private AngleTextBoxes() As TextBox
-    Private DistanceTextBoxes() As TextBox
-    Private RowLabels() As Label
-
     Public Sub BuildControls()
         Dim panelIndex As Short
         Dim rowIndex As Short
         Dim boxIndex As Short
         Dim rowNumber As Short
-        ਲ਼.Dispose()
-        ਯ.Visible = True
-        Ո.Value = 10
+        Timer1.Dispose()
+        VScrollBar1.Visible = True
+        ProgressBar1.Value = 10
         For panelIndex = 1 To 14
             Select Case panelIndex
                 Case 3
-                    Ո.Value = 20
+                    ProgressBar1.Value = 20
                 Case 6
-                    Ո.Value = 40
+                    ProgressBar1.Value = 40
                 Case 9
-                    Ո.Value = 60
+                    ProgressBar1.Value = 60
                 Case 12
-                    Ո.Value = 80
+                    ProgressBar1.Value = 80
             End Select
             RowPanels(panelIndex) = New Panel
             Me.Controls.Add(RowPanels(panelIndex))
@@ -38,17 +32,17 @@ Partial Public Class ӓ
             For rowIndex = 0 To 3
                 boxIndex = CShort(panelIndex * 4 + rowIndex)
                 RowLabels(boxIndex) = New Label
-                StationTextBoxes(boxIndex) = New TextBox
+                TB11(boxIndex) = New TextBox
                 AngleTextBoxes(boxIndex) = New TextBox
                 DistanceTextBoxes(boxIndex) = New TextBox
                 RowPanels(panelIndex).Controls.Add(RowLabels(boxIndex))
-                RowPanels(panelIndex).Controls.Add(StationTextBoxes(boxIndex))
+                RowPanels(panelIndex).Controls.Add(TB11(boxIndex))
                 RowPanels(panelIndex).Controls.Add(AngleTextBoxes(boxIndex))
                 RowPanels(panelIndex).Controls.Add(DistanceTextBoxes(boxIndex))
-                AddHandler StationTextBoxes(boxIndex).GotFocus, New System.EventHandler(AddressOf OnBoxEntered)
+                AddHandler TB11(boxIndex).GotFocus, New System.EventHandler(AddressOf OnBoxEntered)
                 AddHandler AngleTextBoxes(boxIndex).GotFocus, New System.EventHandler(AddressOf OnBoxEntered)
                 AddHandler DistanceTextBoxes(boxIndex).GotFocus, New System.EventHandler(AddressOf OnBoxEntered)
-                AddHandler StationTextBoxes(boxIndex).KeyPress, New System.Windows.Forms.KeyPressEventHandler(AddressOf OnPinNameKeyPress)
+                AddHandler TB11(boxIndex).KeyPress, New System.Windows.Forms.KeyPressEventHandler(AddressOf OnPinNameKeyPress)
                 AddHandler AngleTextBoxes(boxIndex).KeyPress, New System.Windows.Forms.KeyPressEventHandler(AddressOf OnNumberKeyPress)
                 AddHandler DistanceTextBoxes(boxIndex).KeyPress, New System.Windows.Forms.KeyPressEventHandler(AddressOf OnValueKeyPress)
 
@@ -60,13 +54,13 @@ Partial Public Class ӓ
                 RowLabels(boxIndex).Text = CStr(boxIndex + 1)
                 RowLabels(boxIndex).TextAlign = System.Drawing.ContentAlignment.TopCenter
 
-                StationTextBoxes(boxIndex).AcceptsReturn = True
-                StationTextBoxes(boxIndex).Location = New System.Drawing.Point(24, 32 + rowIndex * 24)
-                StationTextBoxes(boxIndex).MaxLength = 0
-                StationTextBoxes(boxIndex).Name = "txtsta" & boxIndex
-                StationTextBoxes(boxIndex).Size = New System.Drawing.Size(57, 21)
-                StationTextBoxes(boxIndex).TabIndex = 7 + boxIndex + (2 * boxIndex + 1)
-                StationTextBoxes(boxIndex).Visible = False
+                TB11(boxIndex).AcceptsReturn = True
+                TB11(boxIndex).Location = New System.Drawing.Point(24, 32 + rowIndex * 24)
+                TB11(boxIndex).MaxLength = 0
+                TB11(boxIndex).Name = "txtsta" & boxIndex
+                TB11(boxIndex).Size = New System.Drawing.Size(57, 21)
+                TB11(boxIndex).TabIndex = 7 + boxIndex + (2 * boxIndex + 1)
+                TB11(boxIndex).Visible = False
 
                 DistanceTextBoxes(boxIndex).AcceptsReturn = True
                 DistanceTextBoxes(boxIndex).Location = New System.Drawing.Point(144, 32 + rowIndex * 24)
@@ -85,41 +79,45 @@ Partial Public Class ӓ
                 AngleTextBoxes(boxIndex).Visible = False
             Next rowIndex
         Next panelIndex
+        ' slot 60: an unseen, always empty row after row 59, so a full page can be probed and shifted up
+        TB11(60) = New TextBox
+        AngleTextBoxes(60) = New TextBox
+        DistanceTextBoxes(60) = New TextBox
         Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
         RowPanels(0).BringToFront()
-        ਬ.BringToFront()
-        ਮ.BringToFront()
-        ਭ.BringToFront()
-        Ո.Value = 90
+        lblst.BringToFront()
+        lblangle.BringToFront()
+        lbldist.BringToFront()
+        ProgressBar1.Value = 90
         If RoundingModule.IntSlotP = 2 Then
             If RoundingModule.IntSlotG > 4 Then
                 For rowNumber = 5 To RoundingModule.IntSlotG
-                    StationTextBoxes(rowNumber - 1).Text = RoundingModule.LabelArray(rowNumber - 1)
+                    TB11(rowNumber - 1).Text = RoundingModule.LabelArray(rowNumber - 1)
                     AngleTextBoxes(rowNumber - 1).Text = Format(RoundingModule.SeriesN(rowNumber - 1), "0.0000")
                     DistanceTextBoxes(rowNumber - 1).Text = Format(RoundingModule.SeriesE(rowNumber - 1), SurveyCalculator.DisplayText)
                 Next rowNumber
             End If
         End If
-        ਯ.Enabled = True
-        Ո.Value = 100
-        Ո.Visible = False
+        VScrollBar1.Enabled = True
+        ProgressBar1.Value = 100
+        ProgressBar1.Visible = False
     End Sub
 
-    Private Sub ShowSelectedRow(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ਯ.ValueChanged
+    Private Sub ShowSelectedRow(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VScrollBar1.ValueChanged
         Dim index As Integer
         For index = 0 To 14
             RowPanels(index).Visible = False
         Next index
-        Dim firstBox As Integer = ਯ.Value * 4
-        Dim lastBox As Integer = ਯ.Value * 4 + 3
+        Dim firstBox As Integer = VScrollBar1.Value * 4
+        Dim lastBox As Integer = VScrollBar1.Value * 4 + 3
         For index = firstBox To lastBox
-            RowPanels(ਯ.Value).Visible = True
-            StationTextBoxes(index).Visible = True
+            RowPanels(VScrollBar1.Value).Visible = True
+            TB11(index).Visible = True
             AngleTextBoxes(index).Visible = True
             DistanceTextBoxes(index).Visible = True
         Next index
-        ਯ.Focus()
+        VScrollBar1.Focus()
     End Sub
 
 End Class

@@ -1,28 +1,28 @@
 Imports Microsoft.VisualBasic
-Partial Public Class Form10
+Partial Public Class ӓ
     Inherits System.Windows.Forms.Form
 
-    Private Sub OnCalculateClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+    Private Sub OnCalculateClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btncompute.Click
         Beep()
         SelectedIndex = 0
-        AngleCount = 0
+        BLK3 = 0
         PointCount = 0
         Do
             SelectedIndex = SelectedIndex + 1
-            If SelectedIndex = 61 And StationNameTextBoxes(59).Text <> "" Then Exit Do
-        Loop While StationNameTextBoxes(SelectedIndex - 1).Text <> ""
+            If SelectedIndex = 61 And TB11(59).Text <> "" Then Exit Do
+        Loop While TB11(SelectedIndex - 1).Text <> ""
         Do
-            AngleCount = AngleCount + 1
-            If AngleCount = 61 And AngleTextBoxes(59).Text <> "" Then Exit Do
-        Loop While AngleTextBoxes(AngleCount - 1).Text <> ""
+            BLK3 = BLK3 + 1
+            If BLK3 = 61 And AngleTextBoxes(59).Text <> "" Then Exit Do
+        Loop While AngleTextBoxes(BLK3 - 1).Text <> ""
         Do
             PointCount = PointCount + 1
             If PointCount = 61 And DistanceTextBoxes(59).Text <> "" Then Exit Do
         Loop While DistanceTextBoxes(PointCount - 1).Text <> ""
 
-        If SelectedIndex < AngleCount Then
-            If AngleCount >= PointCount Then
-                IntSlotG = AngleCount - 1
+        If SelectedIndex < BLK3 Then
+            If BLK3 >= PointCount Then
+                IntSlotG = BLK3 - 1
             Else
                 IntSlotG = PointCount - 1
             End If
@@ -42,129 +42,129 @@ Partial Public Class Form10
         _savedStateB = 0
         _savedStateA = 0
         _savedStateC = 0
-        TextKeyB = KFactorTextBox.Text
-        TextKeyA = MeanHeightTextBox.Text
-        NameC = BacksightTextBox.Text
-        NameB = StartStationTextBox.Text
-        NameD = CloseStationTextBox.Text
-        NameA = ForesightTextBox.Text
+        TextKeyB = DataK.Text
+        TextKeyA = DataHAv.Text
+        NameC = DataName1.Text
+        NameB = DataName2.Text
+        NameD = DataName3.Text
+        NameA = DataName4.Text
         If SurveyCalculator.EnteredCode <> SurveyCalculator.ExpectedCode Then
             Me.Visible = False
         End If
 
-        If BacksightTextBox.Text = "" Then
+        If DataName1.Text = "" Then
             _savedStateB = 1
             MessageBox.Show("กรุณาป้อนชื่อหมุดธงหลัง", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1581175435), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            BacksightTextBox.Focus()
+            DataName1.Focus()
         End If
-        If StartStationTextBox.Text = "" Then
+        If DataName2.Text = "" Then
             _savedStateB = 1
             MessageBox.Show("กรุณาป้อนชื่อหมุดแรกออก", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 844715634), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            StartStationTextBox.Focus()
+            DataName2.Focus()
         End If
-        If CloseStationTextBox.Text = "" Then
+        If DataName3.Text = "" Then
             _savedStateB = 1
             MessageBox.Show("กรุณาป้อนชื่อหมุดแรกเข้าบรรจบ", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 2057998221), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            CloseStationTextBox.Focus()
+            DataName3.Focus()
         End If
-        If ForesightTextBox.Text = "" Then
+        If DataName4.Text = "" Then
             _savedStateB = 1
             MessageBox.Show("กรุณาป้อนชื่อหมุดธงหน้า", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 531442984), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            ForesightTextBox.Focus()
+            DataName4.Focus()
         End If
-        If StartAzimuthTextBox.Text = "" Then
+        If ElevNOut.Text = "" Then
             _savedStateB = 1
             MessageBox.Show("กรุณาป้อนค่าภาคทิศแรกออก", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 622686804), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            StartAzimuthTextBox.Focus()
-        ElseIf Not IsNumeric(StartAzimuthTextBox.Text) Then
+            ElevNOut.Focus()
+        ElseIf Not IsNumeric(ElevNOut.Text) Then
             _savedStateB = 1
             MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1124278534), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            StartAzimuthTextBox.Focus()
+            ElevNOut.Focus()
         End If
-        If StartNorthingTextBox.Text = "" Then
+        If DataNOut.Text = "" Then
             _savedStateB = 1
             MessageBox.Show("กรุณาป้อนค่าพิกัดทิศเหนือของหมุดแรกออก", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1700085687), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            StartNorthingTextBox.Focus()
-        ElseIf Not IsNumeric(StartNorthingTextBox.Text) Then
+            DataNOut.Focus()
+        ElseIf Not IsNumeric(DataNOut.Text) Then
             _savedStateB = 1
             MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1429134379), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            StartNorthingTextBox.Focus()
+            DataNOut.Focus()
         End If
-        If StartEastingTextBox.Text = "" Then
+        If DataEOut.Text = "" Then
             _savedStateB = 1
             MessageBox.Show("กรุณาป้อนค่าพิกัดทิศตะวันออกของหมุดแรกออก", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1208137392), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            StartEastingTextBox.Focus()
-        ElseIf Not IsNumeric(StartEastingTextBox.Text) Then
+            DataEOut.Focus()
+        ElseIf Not IsNumeric(DataEOut.Text) Then
             _savedStateB = 1
             MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1769615596), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            StartEastingTextBox.Focus()
+            DataEOut.Focus()
         End If
-        If CloseAzimuthTextBox.Text = "" Then
+        If ElevNIn.Text = "" Then
             _savedStateB = 1
             MessageBox.Show("กรุณาป้อนค่าภาคทิศเข้าบรรจบ", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1947478524), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            CloseAzimuthTextBox.Focus()
-        ElseIf Not IsNumeric(CloseAzimuthTextBox.Text) Then
+            ElevNIn.Focus()
+        ElseIf Not IsNumeric(ElevNIn.Text) Then
             _savedStateB = 1
             MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 951459086), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            CloseAzimuthTextBox.Focus()
+            ElevNIn.Focus()
         End If
-        If KFactorTextBox.Text = "" Then
+        If DataK.Text = "" Then
             _savedStateB = 1
             MessageBox.Show("กรุณาป้อนค่า K", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 977502125), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            KFactorTextBox.Focus()
-        ElseIf Not IsNumeric(KFactorTextBox.Text) Then
+            DataK.Focus()
+        ElseIf Not IsNumeric(DataK.Text) Then
             _savedStateB = 1
             MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 142564321), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            KFactorTextBox.Focus()
+            DataK.Focus()
         End If
-        If MeanHeightTextBox.Text = "" Then
+        If DataHAv.Text = "" Then
             _savedStateB = 1
             MessageBox.Show("กรุณาป้อนค่าความสูงเฉลี่ย", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1149416279), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            MeanHeightTextBox.Focus()
-        ElseIf Not IsNumeric(MeanHeightTextBox.Text) Then
+            DataHAv.Focus()
+        ElseIf Not IsNumeric(DataHAv.Text) Then
             _savedStateB = 1
             MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1762085686), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            MeanHeightTextBox.Focus()
+            DataHAv.Focus()
         End If
         If SurveyCalculator.EnteredCode <> SurveyCalculator.ExpectedCode Then
             Me.Visible = False
         End If
-        If CloseNorthingTextBox.Text = "" Then
+        If DataNIn.Text = "" Then
             _savedStateB = 1
             MessageBox.Show("กรุณาป้อนค่าพิกัดทิศเหนือของหมุดเข้าบรรจบ", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1419452829), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            CloseNorthingTextBox.Focus()
-        ElseIf Not IsNumeric(CloseNorthingTextBox.Text) Then
+            DataNIn.Focus()
+        ElseIf Not IsNumeric(DataNIn.Text) Then
             _savedStateB = 1
             MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1490639320), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            CloseNorthingTextBox.Focus()
+            DataNIn.Focus()
         End If
-        If CloseEastingTextBox.Text = "" Then
+        If DataEIn.Text = "" Then
             _savedStateB = 1
             MessageBox.Show("กรุณาป้อนค่าพิกัดทิศตะวันออกของหมุดเข้าบรรจบ", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1345930730), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            CloseEastingTextBox.Focus()
-        ElseIf Not IsNumeric(CloseEastingTextBox.Text) Then
+            DataEIn.Focus()
+        ElseIf Not IsNumeric(DataEIn.Text) Then
             _savedStateB = 1
             MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 23395075), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            CloseEastingTextBox.Focus()
+            DataEIn.Focus()
         End If
         If SurveyCalculator.EnteredCode <> SurveyCalculator.ExpectedCode Then
             Me.Visible = False
         End If
 
         If _savedStateB <> 1 Then
-            ScalarX = CDbl(StartAzimuthTextBox.Text)
-            ScalarAb = CDbl(CloseAzimuthTextBox.Text)
-            ScalarE = CDbl(KFactorTextBox.Text)
-            ScalarI = CDbl(MeanHeightTextBox.Text)
-            ScalarAa = CDbl(StartNorthingTextBox.Text)
-            ScalarZ = CDbl(StartEastingTextBox.Text)
-            ScalarY = CDbl(CloseNorthingTextBox.Text)
-            ScalarAc = CDbl(CloseEastingTextBox.Text)
+            ScalarX = CDbl(ElevNOut.Text)
+            ScalarAb = CDbl(ElevNIn.Text)
+            ScalarE = CDbl(DataK.Text)
+            ScalarI = CDbl(DataHAv.Text)
+            ScalarAa = CDbl(DataNOut.Text)
+            ScalarZ = CDbl(DataEOut.Text)
+            ScalarY = CDbl(DataNIn.Text)
+            ScalarAc = CDbl(DataEIn.Text)
 
             ReDim LabelArray(IntSlotG)
             ReDim SeriesN(IntSlotG)
             ReDim SeriesE(IntSlotG)
-            ReDim DecimalAngles(IntSlotG)
+            ReDim SeriesO(IntSlotG)
             ReDim SeriesP(IntSlotG)
             ReDim SeriesC(IntSlotG)
             ReDim SeriesB(IntSlotG)
@@ -179,21 +179,21 @@ Partial Public Class Form10
             ReDim SeriesL(IntSlotG)
 
             For IntSlotF = 1 To IntSlotG
-                If StationNameTextBoxes(IntSlotF - 1).Text = "" Then
+                If TB11(IntSlotF - 1).Text = "" Then
                     _savedStateC = 1
                     MessageBox.Show("กรุณาป้อนชื่อหมุด ลำดับที่ " & IntSlotF, xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1380318059), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                    If Not PreviousPageButton.Enabled Then
-                        PreviousPageButton.Enabled = True
+                    If Not InputPanel1.Enabled Then
+                        InputPanel1.Enabled = True
                     End If
                 End If
                 If AngleTextBoxes(IntSlotF - 1).Text <> "" Then
                     If Not IsNumeric(AngleTextBoxes(IntSlotF - 1).Text) Then
                         _savedStateC = 1
                         MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 30794842), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                        PageScrollBar.Value = CInt(Fix((IntSlotF - 1) / 4))
+                        VScrollBar1.Value = CInt(Fix((IntSlotF - 1) / 4))
                         AngleTextBoxes(IntSlotF - 1).Focus()
-                        If Not PreviousPageButton.Enabled Then
-                            PreviousPageButton.Enabled = True
+                        If Not InputPanel1.Enabled Then
+                            InputPanel1.Enabled = True
                         End If
                     End If
                 Else
@@ -205,23 +205,23 @@ Partial Public Class Form10
                 If DistanceTextBoxes(IntSlotF - 1).Text = "" Then
                     _savedStateC = 1
                     MessageBox.Show("กรุณาป้อนระยะทาง ลำดับที่ " & IntSlotF, xb9d8bb5e6df032aa.ResourceStrings.GetText("", 192789061), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                    If Not PreviousPageButton.Enabled Then
-                        PreviousPageButton.Enabled = True
+                    If Not InputPanel1.Enabled Then
+                        InputPanel1.Enabled = True
                     End If
                 ElseIf Not IsNumeric(DistanceTextBoxes(IntSlotF - 1).Text) Then
                     _savedStateC = 1
                     MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1952121052), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                    PageScrollBar.Value = CInt(Fix((IntSlotF - 1) / 4))
+                    VScrollBar1.Value = CInt(Fix((IntSlotF - 1) / 4))
                     DistanceTextBoxes(IntSlotF - 1).Focus()
-                    If Not PreviousPageButton.Enabled Then
-                        PreviousPageButton.Enabled = True
+                    If Not InputPanel1.Enabled Then
+                        InputPanel1.Enabled = True
                     End If
                 End If
             Next
 
             If _savedStateC <> 1 Then
                 For IntSlotF = 1 To IntSlotG
-                    LabelArray(IntSlotF - 1) = StationNameTextBoxes(IntSlotF - 1).Text
+                    LabelArray(IntSlotF - 1) = TB11(IntSlotF - 1).Text
                     SeriesN(IntSlotF - 1) = CDbl(AngleTextBoxes(IntSlotF - 1).Text)
                     SeriesE(IntSlotF - 1) = CDbl(DistanceTextBoxes(IntSlotF - 1).Text)
                 Next
@@ -231,26 +231,26 @@ Partial Public Class Form10
                             If LabelArray(IntSlotE) <> LabelArray(IntSlotG - 1) Then
                                 _savedStateA = 2
                                 MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อหมุดใหม่", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 837405601), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                                PageScrollBar.Value = CInt(Fix(IntSlotE / 4))
-                                StationNameTextBoxes(IntSlotE).Focus()
-                                If Not PreviousPageButton.Enabled Then
-                                    PreviousPageButton.Enabled = True
+                                VScrollBar1.Value = CInt(Fix(IntSlotE / 4))
+                                TB11(IntSlotE).Focus()
+                                If Not InputPanel1.Enabled Then
+                                    InputPanel1.Enabled = True
                                 End If
                             ElseIf LabelArray(IntSlotF - 1) = LabelArray(0) Then
                                 _savedStateA = 2
                                 MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อหมุดใหม่", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 684741001), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                                PageScrollBar.Value = CInt(Fix((IntSlotG - 1) / 4))
-                                StationNameTextBoxes(IntSlotG - 1).Focus()
-                                If Not PreviousPageButton.Enabled Then
-                                    PreviousPageButton.Enabled = True
+                                VScrollBar1.Value = CInt(Fix((IntSlotG - 1) / 4))
+                                TB11(IntSlotG - 1).Focus()
+                                If Not InputPanel1.Enabled Then
+                                    InputPanel1.Enabled = True
                                 End If
                             Else
                                 _savedStateA = 2
                                 MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อหมุดใหม่", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 360004855), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                                PageScrollBar.Value = CInt(Fix((IntSlotF - 1) / 4))
-                                StationNameTextBoxes(IntSlotF - 1).Focus()
-                                If Not PreviousPageButton.Enabled Then
-                                    PreviousPageButton.Enabled = True
+                                VScrollBar1.Value = CInt(Fix((IntSlotF - 1) / 4))
+                                TB11(IntSlotF - 1).Focus()
+                                If Not InputPanel1.Enabled Then
+                                    InputPanel1.Enabled = True
                                 End If
                             End If
                         End If
@@ -261,11 +261,11 @@ Partial Public Class Form10
                     ScalarW = SurveyCalculator.DegreesMinutesToDecimal(ScalarX)
                     ScalarAi = SurveyCalculator.DegreesMinutesToDecimal(ScalarAb)
                     For IntSlotF = 1 To IntSlotG
-                        DecimalAngles(IntSlotF - 1) = SurveyCalculator.DegreesMinutesToDecimal(SeriesN(IntSlotF - 1))
+                        SeriesO(IntSlotF - 1) = SurveyCalculator.DegreesMinutesToDecimal(SeriesN(IntSlotF - 1))
                     Next
                     ScalarD = 0
                     For IntSlotF = 1 To IntSlotG
-                        ScalarD += DecimalAngles(IntSlotF - 1)
+                        ScalarD += SeriesO(IntSlotF - 1)
                     Next
                     ScalarV = ScalarW + IntSlotG * 180 + ScalarD
                     Do
@@ -277,7 +277,7 @@ Partial Public Class Form10
                         If RoundToNearestWhole(ScalarAh * 3600) Mod IntSlotG = 0 Then
                             For IntSlotF = 1 To IntSlotG
                                 SeriesP(IntSlotF - 1) = ScalarAh / IntSlotG
-                                SeriesC(IntSlotF - 1) = DecimalAngles(IntSlotF - 1) + SeriesP(IntSlotF - 1)
+                                SeriesC(IntSlotF - 1) = SeriesO(IntSlotF - 1) + SeriesP(IntSlotF - 1)
                             Next
                         Else
                             For IntSlotF = 1 To IntSlotG
@@ -291,13 +291,13 @@ Partial Public Class Form10
                                 End If
                             Next
                             For IntSlotF = 1 To IntSlotG
-                                SeriesC(IntSlotF - 1) = DecimalAngles(IntSlotF - 1) + SeriesP(IntSlotF - 1)
+                                SeriesC(IntSlotF - 1) = SeriesO(IntSlotF - 1) + SeriesP(IntSlotF - 1)
                             Next
                         End If
                     Else
                         For IntSlotF = 1 To IntSlotG
                             SeriesP(IntSlotF - 1) = 0
-                            SeriesC(IntSlotF - 1) = DecimalAngles(IntSlotF - 1) + SeriesP(IntSlotF - 1)
+                            SeriesC(IntSlotF - 1) = SeriesO(IntSlotF - 1) + SeriesP(IntSlotF - 1)
                         Next
                     End If
 
@@ -357,9 +357,9 @@ Partial Public Class Form10
                     Next
                     ScalarP = ScalarJ + ScalarO
                     ScalarT = ScalarN + ScalarQ
-                    NorthingSpan = ScalarY - ScalarAa
+                    ScalarAk = ScalarY - ScalarAa
                     ScalarAj = ScalarAc - ScalarZ
-                    ScalarR = NorthingSpan - ScalarP
+                    ScalarR = ScalarAk - ScalarP
                     ScalarM = ScalarAj - ScalarT
 
                     If SurveyCalculator.AdjustmentMode = xb9d8bb5e6df032aa.ResourceStrings.GetText("", 796164497) Then
@@ -389,7 +389,7 @@ Partial Public Class Form10
                         SeriesL(IntSlotF) = SeriesL(IntSlotF - 1) + SeriesJ(IntSlotF)
                     Next
 
-                    If StationNameTextBoxes(IntSlotG - 1).Text = CloseStationTextBox.Text Then
+                    If TB11(IntSlotG - 1).Text = DataName3.Text Then
                         ScalarK = 45 * Math.Sqrt(IntSlotG)
                         ScalarL = RoundToNearestWhole(ScalarAh * 3600)
                         ScalarU = Fix(ScalarS / TruncateToTenMillionths(Math.Sqrt(ScalarR ^ 2 + ScalarM ^ 2)))
@@ -436,11 +436,11 @@ Partial Public Class Form10
                                 "ไม่ผ่านเกณฑ์ !", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                         End If
                         IntSlotP = 2
-                        SurveyCalculator.ResultFlag = 0
+                        SurveyCalculator.ClearFlag = 0
                         My.AppContext.Forms.MainForm.ResultOption.Checked = True
                     Else
                         MessageBox.Show("กรุณาป้อนชื่อหมุดเข้าบรรจบใหม่", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1517816811), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                        StationNameTextBoxes(IntSlotG - 1).Focus()
+                        TB11(IntSlotG - 1).Focus()
                     End If
                 End If
             End If

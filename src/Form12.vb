@@ -1,136 +1,130 @@
-Partial Public Class Form1
+Partial Public Class ӓ
     Inherits Form
-
-    Private RowPanels() As Panel
-    Private StationTextBoxes() As TextBox
-    Private AngleTextBoxes() As TextBox
-    Private DistanceTextBoxes() As TextBox
-    Private RowLabels() As Label
 
     Private Sub ShowDataFields(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Activated
         Dim i As Integer
         Dim mode As String
-        StartTextBox.Focus()
+        btncompute.Focus()
         If SurveyCalculator.RefreshFlag = 1 Then
-            ScaleLabel.Text = "x1"
-            SurveyCalculator.ZoomLevel = 1
+            btn1.Text = "x1"
+            SurveyCalculator.UnitFactor = 1
             mode = SurveyCalculator.DisplayMode
             If mode = "ModeA" Then
-                KeyBTextBox.Visible = False
-                KeyATextBox.Visible = False
+                DataK.Visible = False
+                DataHAv.Visible = False
                 Label5.Visible = False
                 Label6.Visible = False
             ElseIf mode = "ModeB" Then
-                KeyBTextBox.Visible = True
-                KeyATextBox.Visible = True
+                DataK.Visible = True
+                DataHAv.Visible = True
                 Label5.Visible = True
                 Label6.Visible = True
                 If RoundingModule.TextKeyB <> "" Then
-                    KeyBTextBox.Text = RoundingModule.TextKeyB
+                    DataK.Text = RoundingModule.TextKeyB
                 End If
                 If RoundingModule.TextKeyA <> "" Then
-                    KeyATextBox.Text = RoundingModule.TextKeyA
+                    DataHAv.Text = RoundingModule.TextKeyA
                 End If
             End If
 
             If SurveyCalculator.ClearFlag = 1 Then
                 For i = 1 To 60
-                    StationTextBoxes(i - 1).Text = ""
+                    TB11(i - 1).Text = ""
                     AngleTextBoxes(i - 1).Text = ""
                     DistanceTextBoxes(i - 1).Text = ""
                 Next i
-                NameCTextBox.Text = ""
-                NameBTextBox.Text = ""
-                NameDTextBox.Text = ""
-                NameATextBox.Text = ""
-                ScalarXTextBox.Text = ""
-                ScalarAbTextBox.Text = ""
-                ScalarYTextBox.Text = ""
-                ScalarAcTextBox.Text = ""
-                ScalarAaTextBox.Text = ""
-                ScalarZTextBox.Text = ""
-                ExtraTextBox.Text = ""
+                DataName1.Text = ""
+                DataName2.Text = ""
+                DataName3.Text = ""
+                DataName4.Text = ""
+                ElevNOut.Text = ""
+                ElevNIn.Text = ""
+                DataNIn.Text = ""
+                DataEIn.Text = ""
+                DataNOut.Text = ""
+                DataEOut.Text = ""
+                NameLine.Text = ""
             ElseIf RoundingModule.IntSlotP = 2 Or RoundingModule.IntSlotP = 0 Then
                 If RoundingModule.ScalarY = 0 Then
-                    ScalarYTextBox.Text = ""
+                    DataNIn.Text = ""
                 Else
-                    ScalarYTextBox.Text = CStr(RoundingModule.ScalarY)
+                    DataNIn.Text = CStr(RoundingModule.ScalarY)
                 End If
                 If RoundingModule.ScalarAc = 0 Then
-                    ScalarAcTextBox.Text = ""
+                    DataEIn.Text = ""
                 Else
-                    ScalarAcTextBox.Text = CStr(RoundingModule.ScalarAc)
+                    DataEIn.Text = CStr(RoundingModule.ScalarAc)
                 End If
                 If RoundingModule.ScalarAa = 0 Then
-                    ScalarAaTextBox.Text = ""
+                    DataNOut.Text = ""
                 Else
-                    ScalarAaTextBox.Text = CStr(RoundingModule.ScalarAa)
+                    DataNOut.Text = CStr(RoundingModule.ScalarAa)
                 End If
                 If RoundingModule.ScalarZ = 0 Then
-                    ScalarZTextBox.Text = ""
+                    DataEOut.Text = ""
                 Else
-                    ScalarZTextBox.Text = CStr(RoundingModule.ScalarZ)
+                    DataEOut.Text = CStr(RoundingModule.ScalarZ)
                 End If
                 If RoundingModule.ScalarAb = 0 Then
-                    ScalarAbTextBox.Text = ""
+                    ElevNIn.Text = ""
                 Else
-                    ScalarAbTextBox.Text = Format(RoundingModule.ScalarAb, "0.0000")
+                    ElevNIn.Text = Format(RoundingModule.ScalarAb, "0.0000")
                 End If
                 If RoundingModule.ScalarX = 0 Then
-                    ScalarXTextBox.Text = ""
+                    ElevNOut.Text = ""
                 Else
-                    ScalarXTextBox.Text = Format(RoundingModule.ScalarX, "0.0000")
+                    ElevNOut.Text = Format(RoundingModule.ScalarX, "0.0000")
                 End If
                 If RoundingModule.NameC = "" Then
-                    NameCTextBox.Text = ""
+                    DataName1.Text = ""
                 Else
-                    NameCTextBox.Text = RoundingModule.NameC
+                    DataName1.Text = RoundingModule.NameC
                 End If
                 If RoundingModule.NameB = "" Then
-                    NameBTextBox.Text = ""
+                    DataName2.Text = ""
                 Else
-                    NameBTextBox.Text = RoundingModule.NameB
+                    DataName2.Text = RoundingModule.NameB
                 End If
                 If RoundingModule.NameD = "" Then
-                    NameDTextBox.Text = ""
+                    DataName3.Text = ""
                 Else
-                    NameDTextBox.Text = RoundingModule.NameD
+                    DataName3.Text = RoundingModule.NameD
                 End If
                 If RoundingModule.NameA = "" Then
-                    NameATextBox.Text = ""
+                    DataName4.Text = ""
                 Else
-                    NameATextBox.Text = RoundingModule.NameA
+                    DataName4.Text = RoundingModule.NameA
                 End If
                 If RoundingModule.IntSlotG > 0 Then
                     For i = 1 To RoundingModule.IntSlotG
-                        StationTextBoxes(i - 1).Text = RoundingModule.LabelArray(i - 1)
+                        TB11(i - 1).Text = RoundingModule.LabelArray(i - 1)
                         AngleTextBoxes(i - 1).Text = Format(RoundingModule.SeriesN(i - 1), "0.0000")
                         DistanceTextBoxes(i - 1).Text = Format(RoundingModule.SeriesE(i - 1), SurveyCalculator.DisplayText)
                     Next i
                 Else
                     For i = 1 To 60
-                        StationTextBoxes(i - 1).Text = ""
+                        TB11(i - 1).Text = ""
                         AngleTextBoxes(i - 1).Text = ""
                         DistanceTextBoxes(i - 1).Text = ""
                     Next i
                 End If
             Else
                 For i = 1 To 60
-                    StationTextBoxes(i - 1).Text = ""
+                    TB11(i - 1).Text = ""
                     AngleTextBoxes(i - 1).Text = ""
                     DistanceTextBoxes(i - 1).Text = ""
                 Next i
-                NameCTextBox.Text = ""
-                NameBTextBox.Text = ""
-                NameDTextBox.Text = ""
-                NameATextBox.Text = ""
-                ScalarXTextBox.Text = ""
-                ScalarAbTextBox.Text = ""
-                ScalarYTextBox.Text = ""
-                ScalarAcTextBox.Text = ""
-                ScalarAaTextBox.Text = ""
-                ScalarZTextBox.Text = ""
-                ExtraTextBox.Text = ""
+                DataName1.Text = ""
+                DataName2.Text = ""
+                DataName3.Text = ""
+                DataName4.Text = ""
+                ElevNOut.Text = ""
+                ElevNIn.Text = ""
+                DataNIn.Text = ""
+                DataEIn.Text = ""
+                DataNOut.Text = ""
+                DataEOut.Text = ""
+                NameLine.Text = ""
             End If
             SurveyCalculator.RefreshFlag = 0
         End If
@@ -143,30 +137,30 @@ Partial Public Class Form1
             BuildRowControls()
             mode = SurveyCalculator.DisplayMode
             If mode = "ModeA" Then
-                KeyBTextBox.Visible = False
-                KeyATextBox.Visible = False
+                DataK.Visible = False
+                DataHAv.Visible = False
                 Label5.Visible = False
                 Label6.Visible = False
             ElseIf mode = "ModeB" Then
-                KeyBTextBox.Visible = True
-                KeyATextBox.Visible = True
+                DataK.Visible = True
+                DataHAv.Visible = True
                 Label5.Visible = True
                 Label6.Visible = True
                 If RoundingModule.TextKeyB <> "" Then
-                    KeyBTextBox.Text = RoundingModule.TextKeyB
+                    DataK.Text = RoundingModule.TextKeyB
                 End If
                 If RoundingModule.TextKeyA <> "" Then
-                    KeyATextBox.Text = RoundingModule.TextKeyA
+                    DataHAv.Text = RoundingModule.TextKeyA
                 End If
             End If
             RowPanels(0).Visible = True
             For i = 0 To 3
-                StationTextBoxes(i).Visible = True
+                TB11(i).Visible = True
                 AngleTextBoxes(i).Visible = True
                 DistanceTextBoxes(i).Visible = True
             Next i
-            SurveyCalculator.ZoomLevel = 1
-            StartTextBox.Focus()
+            SurveyCalculator.UnitFactor = 1
+            btncompute.Focus()
         Else
             Me.Visible = False
         End If
@@ -178,7 +172,7 @@ Partial Public Class Form1
         Dim slot As Short
         Dim rowCount As Short
         Dim i As Short
-        HeaderPanel.Visible = True
+        VScrollBar1.Visible = True
         panelIndex = 0
         RowPanels(panelIndex) = New Panel
         Me.Controls.Add(RowPanels(panelIndex))
@@ -192,17 +186,17 @@ Partial Public Class Form1
         For row = 0 To 3
             slot = panelIndex * 4 + row
             RowLabels(slot) = New Label
-            StationTextBoxes(slot) = New TextBox
+            TB11(slot) = New TextBox
             AngleTextBoxes(slot) = New TextBox
             DistanceTextBoxes(slot) = New TextBox
             RowPanels(panelIndex).Controls.Add(RowLabels(slot))
-            RowPanels(panelIndex).Controls.Add(StationTextBoxes(slot))
+            RowPanels(panelIndex).Controls.Add(TB11(slot))
             RowPanels(panelIndex).Controls.Add(AngleTextBoxes(slot))
             RowPanels(panelIndex).Controls.Add(DistanceTextBoxes(slot))
-            AddHandler StationTextBoxes(slot).GotFocus, AddressOf OnBoxEntered
+            AddHandler TB11(slot).GotFocus, AddressOf OnBoxEntered
             AddHandler AngleTextBoxes(slot).GotFocus, AddressOf OnBoxEntered
             AddHandler DistanceTextBoxes(slot).GotFocus, AddressOf OnBoxEntered
-            AddHandler StationTextBoxes(slot).KeyPress, AddressOf OnPinNameKeyPress
+            AddHandler TB11(slot).KeyPress, AddressOf OnPinNameKeyPress
             AddHandler AngleTextBoxes(slot).KeyPress, AddressOf OnNumberKeyPress
             AddHandler DistanceTextBoxes(slot).KeyPress, AddressOf OnValueKeyPress
             RowLabels(slot).BackColor = SystemColors.Control
@@ -212,13 +206,13 @@ Partial Public Class Form1
             RowLabels(slot).Size = New Size(23, 21)
             RowLabels(slot).Text = CStr(slot + 1)
             RowLabels(slot).TextAlign = ContentAlignment.TopCenter
-            StationTextBoxes(slot).AcceptsReturn = True
-            StationTextBoxes(slot).Location = New Point(24, 32 + row * 24)
-            StationTextBoxes(slot).MaxLength = 0
-            StationTextBoxes(slot).Name = "txtsta" & CStr(slot)
-            StationTextBoxes(slot).Size = New Size(57, 21)
-            StationTextBoxes(slot).TabIndex = 7 + slot + (2 * slot + 1)
-            StationTextBoxes(slot).Visible = False
+            TB11(slot).AcceptsReturn = True
+            TB11(slot).Location = New Point(24, 32 + row * 24)
+            TB11(slot).MaxLength = 0
+            TB11(slot).Name = "txtsta" & CStr(slot)
+            TB11(slot).Size = New Size(57, 21)
+            TB11(slot).TabIndex = 7 + slot + (2 * slot + 1)
+            TB11(slot).Visible = False
             DistanceTextBoxes(slot).AcceptsReturn = True
             DistanceTextBoxes(slot).Location = New Point(144, 32 + row * 24)
             DistanceTextBoxes(slot).MaxLength = 0
@@ -237,46 +231,46 @@ Partial Public Class Form1
         Me.AutoScaleDimensions = New SizeF(96.0F, 96.0F)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
         RowPanels(0).BringToFront()
-        TopControlA.BringToFront()
-        TopControlB.BringToFront()
-        TopControlC.BringToFront()
+        lblst.BringToFront()
+        lblangle.BringToFront()
+        lbldist.BringToFront()
         If RoundingModule.TextKeyA <> "" Then
-            KeyATextBox.Text = RoundingModule.TextKeyA
+            DataHAv.Text = RoundingModule.TextKeyA
         End If
         If RoundingModule.TextKeyB <> "" Then
-            KeyBTextBox.Text = RoundingModule.TextKeyB
+            DataK.Text = RoundingModule.TextKeyB
         End If
         If SurveyCalculator.ClearFlag <> 1 Then
             If RoundingModule.IntSlotP = 2 Then
                 If RoundingModule.ScalarY <> 0 Then
-                    ScalarYTextBox.Text = CStr(RoundingModule.ScalarY)
+                    DataNIn.Text = CStr(RoundingModule.ScalarY)
                 End If
                 If RoundingModule.ScalarAc <> 0 Then
-                    ScalarAcTextBox.Text = CStr(RoundingModule.ScalarAc)
+                    DataEIn.Text = CStr(RoundingModule.ScalarAc)
                 End If
                 If RoundingModule.ScalarAb <> 0 Then
-                    ScalarAbTextBox.Text = Format(RoundingModule.ScalarAb, "0.0000")
+                    ElevNIn.Text = Format(RoundingModule.ScalarAb, "0.0000")
                 End If
                 If RoundingModule.ScalarAa <> 0 Then
-                    ScalarAaTextBox.Text = CStr(RoundingModule.ScalarAa)
+                    DataNOut.Text = CStr(RoundingModule.ScalarAa)
                 End If
                 If RoundingModule.ScalarZ <> 0 Then
-                    ScalarZTextBox.Text = CStr(RoundingModule.ScalarZ)
+                    DataEOut.Text = CStr(RoundingModule.ScalarZ)
                 End If
                 If RoundingModule.ScalarX <> 0 Then
-                    ScalarXTextBox.Text = Format(RoundingModule.ScalarX, "0.0000")
+                    ElevNOut.Text = Format(RoundingModule.ScalarX, "0.0000")
                 End If
                 If RoundingModule.NameC <> "" Then
-                    NameCTextBox.Text = RoundingModule.NameC
+                    DataName1.Text = RoundingModule.NameC
                 End If
                 If RoundingModule.NameB <> "" Then
-                    NameBTextBox.Text = RoundingModule.NameB
+                    DataName2.Text = RoundingModule.NameB
                 End If
                 If RoundingModule.NameD <> "" Then
-                    NameDTextBox.Text = RoundingModule.NameD
+                    DataName3.Text = RoundingModule.NameD
                 End If
                 If RoundingModule.NameA <> "" Then
-                    NameATextBox.Text = RoundingModule.NameA
+                    DataName4.Text = RoundingModule.NameA
                 End If
                 If RoundingModule.IntSlotG > 0 Then
                     If RoundingModule.IntSlotG <= 4 Then
@@ -285,7 +279,7 @@ Partial Public Class Form1
                         rowCount = 4
                     End If
                     For i = 1 To rowCount
-                        StationTextBoxes(i - 1).Text = RoundingModule.LabelArray(i - 1)
+                        TB11(i - 1).Text = RoundingModule.LabelArray(i - 1)
                         AngleTextBoxes(i - 1).Text = Format(RoundingModule.SeriesN(i - 1), "0.0000")
                         DistanceTextBoxes(i - 1).Text = Format(RoundingModule.SeriesE(i - 1), SurveyCalculator.DisplayText)
                     Next i

@@ -1,21 +1,15 @@
 Option Strict Off
 Option Explicit On
 Imports VB = Microsoft.VisualBasic
-Partial Public Class Form2
+Partial Public Class Ӗ
     Inherits System.Windows.Forms.Form
-    Friend WithEvents MenuItem11 As System.Windows.Forms.MenuItem
-    ''' <summary>
-    ''' Scale factor for the hit box and highlight size in checkplang5. At 0 the box collapses and
-    ''' nothing can be hit.
-    ''' </summary>
-    Public multiple As Double
     ''' <summary>
     ''' Hit test for points in the RoundingModule tables. It only scans when holelast, holeselect1
     ''' or holeselect2 is 1, and it returns the first point whose box contains (x1, y1). On a hit,
     ''' x2 is the column x7, y2 is the row y7 and result is the point's name. On a miss it returns
     ''' False and leaves x2, y2 and result unchanged.
     ''' </summary>
-    Public Function checkplang5(ByVal x1 As Integer, ByVal y1 As Integer, ByRef x2 As Integer, ByRef y2 As Integer, ByRef result As String, ByVal result2 As Boolean) As Boolean
+    Public Function HitTestStation(ByVal x1 As Integer, ByVal y1 As Integer, ByRef x2 As Integer, ByRef y2 As Integer, ByRef result As String, ByVal result2 As Boolean) As Boolean
 
         Dim test1 As Boolean
         Dim y7 As Integer
@@ -27,39 +21,39 @@ Partial Public Class Form2
 
             For y7 = 1 To RoundingModule.IntSlotI
                 For x7 = 0 To RoundingModule.IndexTable(y7) - 1
-                    ' Map x to screen. Example: Width 400, holesize 100, holex 0, unit 1, map x 25
+                    ' Map x to screen. Example: Width 400, ࡉ 100, ޏ 0, ދ 1, map x 25
                     ' gives 100.
-                    x8 = SurveyCalculator.unit * (PictureBox2.Width / SurveyCalculator.holesize * (RoundingModule.MatrixD(x7, y7) - SurveyCalculator.holex))
+                    x8 = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixD(x7, y7) - SurveyCalculator.ޏ))
                     ' Screen y is flipped so larger map y is higher on screen. Example: Height
-                    ' 400, holesize 100, holey 0, unit 1, map y 25 gives 400 - 100 = 300.
-                    y9 = SurveyCalculator.unit * (PictureBox2.Height - PictureBox2.Height / SurveyCalculator.holesize * (RoundingModule.MatrixB(x7, y7) - SurveyCalculator.holey))
-                    ' The hit box spans 20 * multiple and starts 6 * multiple left of and above
-                    ' the point. Example: multiple 1, point (100, 50) gives x 94..114 and y
+                    ' 400, ࡉ 100, ސ 0, ދ 1, map y 25 gives 400 - 100 = 300.
+                    y9 = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixB(x7, y7) - SurveyCalculator.ސ))
+                    ' The hit box spans 20 * ډ and starts 6 * ډ left of and above
+                    ' the point. Example: ډ 1, point (100, 50) gives x 94..114 and y
                     ' 44..64.
-                    x8 = x8 - multiple * 6
-                    y9 = y9 - multiple * 6
-                    y8 = x8 + multiple * 20
+                    x8 = x8 - ډ * 6
+                    y9 = y9 - ډ * 6
+                    y8 = x8 + ډ * 20
 
-                    ' Edges are excluded. The reversed comparisons still match when multiple is
+                    ' Edges are excluded. The reversed comparisons still match when ډ is
                     ' negative and the box bounds swap.
-                    If ((x1 > x8 And x1 < y8) Or (x1 < x8 And x1 > y8)) And ((y1 > y9 And y1 < y9 + multiple * 20) Or (y1 < y9 And y1 > y9 + multiple * 20)) Then
+                    If ((x1 > x8 And x1 < y8) Or (x1 < x8 And x1 > y8)) And ((y1 > y9 And y1 < y9 + ډ * 20) Or (y1 < y9 And y1 > y9 + ډ * 20)) Then
                         ' Outside the plot-building modes every hit is ringed except in "move";
-                        ' inside them, only once last is set.
-                        If SurveyCalculator.startaply <> "total" And SurveyCalculator.startaply <> "seperate" And SurveyCalculator.startaply <> "remain" Then
-                            If SurveyCalculator.startaply <> "move" Then
-                                ' The wide circle spans 9 * multiple, starting 5 * multiple left
+                        ' inside them, only once ShowMarkers is set.
+                        If SurveyCalculator.CurrentCommand <> "total" And SurveyCalculator.CurrentCommand <> "seperate" And SurveyCalculator.CurrentCommand <> "remain" Then
+                            If SurveyCalculator.CurrentCommand <> "move" Then
+                                ' The wide circle spans 9 * ډ, starting 5 * ډ left
                                 ' of and above the point.
-                                bitmaps2(CInt(x8 + multiple * 1), CInt(y9 + multiple * 1), CInt(multiple * 9), CInt(multiple * 9))
+                                bitmaps2(CInt(x8 + ډ * 1), CInt(y9 + ډ * 1), CInt(ډ * 9), CInt(ډ * 9))
                             End If
                         Else
-                            If SurveyCalculator.last Then
-                                bitmaps2(CInt(x8 + multiple * 1), CInt(y9 + multiple * 1), CInt(multiple * 9), CInt(multiple * 9))
+                            If SurveyCalculator.ShowMarkers Then
+                                bitmaps2(CInt(x8 + ډ * 1), CInt(y9 + ډ * 1), CInt(ډ * 9), CInt(ډ * 9))
                             End If
                         End If
                         test1 = True
                         x2 = x7
                         y2 = y7
-                        result = RoundingModule.PointNames(x7, y7)
+                        result = RoundingModule.LabelGridA(x7, y7)
                         ' Jump straight to the return so an earlier hit is never replaced by a
                         ' later one.
                         GoTo 16
@@ -80,52 +74,52 @@ Partial Public Class Form2
 
         ' Drawing goes to a fresh Graphics for the form surface and is not kept, so the next
         ' repaint of that area erases it.
-        SurveyCalculator.draw = Me.CreateGraphics
-        SurveyCalculator.draw.DrawLine(SurveyCalculator.IndianRedPen, x1, y1, x2, y2)
+        SurveyCalculator.SelectionGraphics = Me.CreateGraphics
+        SurveyCalculator.SelectionGraphics.DrawLine(SurveyCalculator.IndianRedPen, x1, y1, x2, y2)
 
     End Sub
     Public Sub drawline2(ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer)
-        SurveyCalculator.draw = Me.CreateGraphics
-        SurveyCalculator.draw.DrawLine(SurveyCalculator.MagentaPen, x1, y1, x2, y2)
+        SurveyCalculator.SelectionGraphics = Me.CreateGraphics
+        SurveyCalculator.SelectionGraphics.DrawLine(SurveyCalculator.MagentaPen, x1, y1, x2, y2)
     End Sub
     Public Sub bitmaps(ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer)
 
-        SurveyCalculator.draw = Me.CreateGraphics
-        SurveyCalculator.draw.DrawEllipse(SurveyCalculator.MagentaPen, x1, y1, x2, y2)
+        SurveyCalculator.SelectionGraphics = Me.CreateGraphics
+        SurveyCalculator.SelectionGraphics.DrawEllipse(SurveyCalculator.MagentaPen, x1, y1, x2, y2)
 
     End Sub
     Public Sub bitmaps2(ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer)
-        SurveyCalculator.draw = Me.CreateGraphics
-        SurveyCalculator.draw.DrawEllipse(SurveyCalculator.MagentaPenWide, x1, y1, x2, y2)
+        SurveyCalculator.SelectionGraphics = Me.CreateGraphics
+        SurveyCalculator.SelectionGraphics.DrawEllipse(SurveyCalculator.MagentaPenWide, x1, y1, x2, y2)
     End Sub
-    Private Sub MenuItem11_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MenuItem11.Click
+    Private Sub menuTotal_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles menuTotal.Click
 
 
-        MenuItem11.Checked = True
+        menuTotal.Checked = True
         ' "total" puts the hit tests into plot-building mode.
-        SurveyCalculator.startaply = "total"
+        SurveyCalculator.CurrentCommand = "total"
         DisableEditControls()
-        Me.TextBox1.Text = "ขึ้นรูปแปลงรวม เลือกหมุดแรก "
-        Me.TextBox2.Text = ""
-        SurveyCalculator.typeplang = 1
-        SurveyCalculator.checklineofplang = 1
-        ' The plot being built starts with one corner, so checkplang draws at most one boundary
+        Me.label1.Text = "ขึ้นรูปแปลงรวม เลือกหมุดแรก "
+        Me.label2.Text = ""
+        SurveyCalculator.ParcelStep = 1
+        SurveyCalculator.ࡘ = 1
+        ' The plot being built starts with one corner, so HitTestParcel draws at most one boundary
         ' line for it.
-        SurveyCalculator.plangj(SurveyCalculator.plangn) = 1
+        SurveyCalculator.ࡱ(SurveyCalculator.ࡰ) = 1
         SurveyCalculator.select1 = 0
-        ' Clearing selectlang for the plot being built keeps checkplang from returning it as a
+        ' Clearing selectlang for the plot being built keeps HitTestParcel from returning it as a
         ' hit.
-        SurveyCalculator.selectlang(SurveyCalculator.plangn) = 0
+        SurveyCalculator.selectlang(SurveyCalculator.ࡰ) = 0
         SurveyCalculator.select2 = 0
         SurveyCalculator.select3 = 0
         Me.MenuItem14.Visible = True
         Me.MenuItem13.Visible = True
         ' The current plot's start pin is reset until the first pin is chosen.
-        SurveyCalculator.stapointplangx(SurveyCalculator.plangn) = 0
-        SurveyCalculator.stapointplangy(SurveyCalculator.plangn) = 0
-        ' With last False, the hit tests draw no highlight in "total" mode until last is set,
+        SurveyCalculator.ࡺ(SurveyCalculator.ࡰ) = 0
+        SurveyCalculator.ࡻ(SurveyCalculator.ࡰ) = 0
+        ' With ShowMarkers False, the hit tests draw no highlight in "total" mode until ShowMarkers is set,
         ' while still reporting hits.
-        SurveyCalculator.last = False
+        SurveyCalculator.ShowMarkers = False
     End Sub
     ''' <summary>
     ''' Hit test over three kinds of marker in a fixed order: area starts first, then plot start
@@ -133,7 +127,7 @@ Partial Public Class Form2
     ''' area, 1 for a plot, 2 for a hole) and x2 its index. On a miss it returns False and leaves x2
     ''' and y2 unchanged.
     ''' </summary>
-    Function checkplang(ByVal x1 As Integer, ByVal y1 As Integer, ByRef x2 As Integer, ByRef y2 As Integer, ByVal result2 As Boolean) As Boolean
+    Function HitTestParcel(ByVal x1 As Integer, ByVal y1 As Integer, ByRef x2 As Integer, ByRef y2 As Integer, ByVal result2 As Boolean) As Boolean
         '------------------------------------------------------------
         Dim x As Integer
         Dim y As Integer
@@ -145,10 +139,10 @@ Partial Public Class Form2
         Dim y4 As Double
         Dim y5 As Double
 
-        For x = 1 To SurveyCalculator.totalarea 'check เลือกพื้นทั้งหมดแล้วกดลบ
-            x3 = SurveyCalculator.unit * (PictureBox2.Width / SurveyCalculator.holesize * (SurveyCalculator.areastartx(x) - SurveyCalculator.holex))
-            y3 = SurveyCalculator.unit * (PictureBox2.Height - PictureBox2.Height / SurveyCalculator.holesize * (SurveyCalculator.areastarty(x) - SurveyCalculator.holey))
-            ' Unlike checkplang5, this box is a fixed 20 pixels and is not scaled by multiple.
+        For x = 1 To SurveyCalculator.ib 'check เลือกพื้นทั้งหมดแล้วกดลบ
+            x3 = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ik(x) - SurveyCalculator.ޏ))
+            y3 = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ij(x) - SurveyCalculator.ސ))
+            ' Unlike HitTestStation, this box is a fixed 20 pixels and is not scaled by ډ.
             x3 = x3 - 6
             y3 = y3 - 6
             x5 = x3 + 20
@@ -156,44 +150,44 @@ Partial Public Class Form2
 
             If ((x1 > x3 And x1 < x5) Or (x1 < x3 And x1 > x5)) And ((y1 > y3 And y1 < y5) Or (y1 < y3 And y1 > y5)) Then
                 ' Outside the plot-building modes, the start marker and its lines are drawn for
-                ' any active hit. Inside them, drawing waits until last is set and the mode is not
+                ' any active hit. Inside them, drawing waits until ShowMarkers is set and the mode is not
                 ' "move".
-                If SurveyCalculator.startaply <> "total" And SurveyCalculator.startaply <> "seperate" And SurveyCalculator.startaply <> "remain" Then
-                    If SurveyCalculator.areaactive(x) <> 0 Then
+                If SurveyCalculator.CurrentCommand <> "total" And SurveyCalculator.CurrentCommand <> "seperate" And SurveyCalculator.CurrentCommand <> "remain" Then
+                    If SurveyCalculator.ࢠ(x) <> 0 Then
                         bitmaps(CInt(x3 + 1), CInt(y3 + 1), 9, 9)
                     End If
-                    For y = 1 To SurveyCalculator.areaj(x)
-                        x4 = SurveyCalculator.unit * (PictureBox2.Width / SurveyCalculator.holesize * (SurveyCalculator.areax(x, y) - SurveyCalculator.holex))
-                        y4 = SurveyCalculator.unit * (PictureBox2.Height - PictureBox2.Height / SurveyCalculator.holesize * (SurveyCalculator.areay(x, y) - SurveyCalculator.holey))
+                    For y = 1 To SurveyCalculator.ic(x)
+                        x4 = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ie(x, y) - SurveyCalculator.ޏ))
+                        y4 = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.id(x, y) - SurveyCalculator.ސ))
                         ' Boundary lines use the IndianRed pen in "delplang" mode and the magenta
                         ' pen otherwise.
-                        If SurveyCalculator.startaply = "delplang" Then
-                            If SurveyCalculator.areaactive(x) <> 0 Then
+                        If SurveyCalculator.CurrentCommand = "delplang" Then
+                            If SurveyCalculator.ࢠ(x) <> 0 Then
                                 ' Lines run from the marker's screen point, since x3 + 6 undoes
                                 ' the box offset.
                                 drawline1(CInt(x3 + 6), CInt(y3 + 6), CInt(x4), CInt(y4))
                             End If
                         Else
-                            If SurveyCalculator.areaactive(x) <> 0 Then
+                            If SurveyCalculator.ࢠ(x) <> 0 Then
                                 drawline2(CInt(x3 + 6), CInt(y3 + 6), CInt(x4), CInt(y4))
                             End If
                         End If
                     Next y
                 Else
-                    If SurveyCalculator.last Then
-                        If SurveyCalculator.startaply <> "move" Then
-                            If SurveyCalculator.areaactive(x) <> 0 And SurveyCalculator.areaselect(x) <> 0 Then
+                    If SurveyCalculator.ShowMarkers Then
+                        If SurveyCalculator.CurrentCommand <> "move" Then
+                            If SurveyCalculator.ࢠ(x) <> 0 And SurveyCalculator.areaselect(x) <> 0 Then
                                 bitmaps(CInt(x3 + 1), CInt(y3 + 1), 9, 9)
                             End If
-                            For y = 1 To SurveyCalculator.areaj(x)
-                                x4 = SurveyCalculator.unit * (PictureBox2.Width / SurveyCalculator.holesize * (SurveyCalculator.areax(x, y) - SurveyCalculator.holex))
-                                y4 = SurveyCalculator.unit * (PictureBox2.Height - PictureBox2.Height / SurveyCalculator.holesize * (SurveyCalculator.areay(x, y) - SurveyCalculator.holey))
-                                If SurveyCalculator.startaply = "delplang" Then
-                                    If SurveyCalculator.areaactive(x) <> 0 Then
+                            For y = 1 To SurveyCalculator.ic(x)
+                                x4 = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ie(x, y) - SurveyCalculator.ޏ))
+                                y4 = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.id(x, y) - SurveyCalculator.ސ))
+                                If SurveyCalculator.CurrentCommand = "delplang" Then
+                                    If SurveyCalculator.ࢠ(x) <> 0 Then
                                         drawline1(CInt(x3 + 6), CInt(y3 + 6), CInt(x4), CInt(y4))
                                     End If
                                 Else
-                                    If SurveyCalculator.areaactive(x) <> 0 Then
+                                    If SurveyCalculator.ࢠ(x) <> 0 Then
                                         drawline2(CInt(x3 + 6), CInt(y3 + 6), CInt(x4), CInt(y4))
                                     End If
                                 End If
@@ -204,7 +198,7 @@ Partial Public Class Form2
 
                 ' An area that is hit but not both active and selected still gets its highlight
                 ' drawn, yet the scan goes on to later areas, plots and holes.
-                If SurveyCalculator.areaactive(x) <> 0 And SurveyCalculator.areaselect(x) <> 0 Then
+                If SurveyCalculator.ࢠ(x) <> 0 And SurveyCalculator.areaselect(x) <> 0 Then
                     result = True
                     y2 = 3
                     x2 = x
@@ -213,47 +207,47 @@ Partial Public Class Form2
             End If
         Next x
 
-        For x = 1 To SurveyCalculator.plangn
-            x3 = SurveyCalculator.unit * (PictureBox2.Width / SurveyCalculator.holesize * (SurveyCalculator.stapointplangy(x) - SurveyCalculator.holex))
-            y3 = SurveyCalculator.unit * (PictureBox2.Height - PictureBox2.Height / SurveyCalculator.holesize * (SurveyCalculator.stapointplangx(x) - SurveyCalculator.holey))
+        For x = 1 To SurveyCalculator.ࡰ
+            x3 = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࡻ(x) - SurveyCalculator.ޏ))
+            y3 = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࡺ(x) - SurveyCalculator.ސ))
             x3 = x3 - 6
             y3 = y3 - 6
             x5 = x3 + 20
             y5 = y3 + 20
 
             If ((x1 > x3 And x1 < x5) Or (x1 < x3 And x1 > x5)) And ((y1 > y3 And y1 < y5) Or (y1 < y3 And y1 > y5)) Then
-                If SurveyCalculator.startaply <> "total" And SurveyCalculator.startaply <> "seperate" And SurveyCalculator.startaply <> "remain" Then
-                    If SurveyCalculator.plangactive(x) <> 0 Then
+                If SurveyCalculator.CurrentCommand <> "total" And SurveyCalculator.CurrentCommand <> "seperate" And SurveyCalculator.CurrentCommand <> "remain" Then
+                    If SurveyCalculator.iu(x) <> 0 Then
                         bitmaps(CInt(x3 + 1), CInt(y3 + 1), 9, 9)
                     End If
-                    For y = 1 To SurveyCalculator.plangj(x)
-                        x4 = SurveyCalculator.unit * (PictureBox2.Width / SurveyCalculator.holesize * (SurveyCalculator.plangx(x, y) - SurveyCalculator.holex))
-                        y4 = SurveyCalculator.unit * (PictureBox2.Height - PictureBox2.Height / SurveyCalculator.holesize * (SurveyCalculator.plangy(x, y) - SurveyCalculator.holey))
-                        If SurveyCalculator.startaply = "delplang" Then
-                            If SurveyCalculator.plangactive(x) <> 0 Then
+                    For y = 1 To SurveyCalculator.ࡱ(x)
+                        x4 = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࡴ(x, y) - SurveyCalculator.ޏ))
+                        y4 = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࡳ(x, y) - SurveyCalculator.ސ))
+                        If SurveyCalculator.CurrentCommand = "delplang" Then
+                            If SurveyCalculator.iu(x) <> 0 Then
                                 drawline1(CInt(x3 + 6), CInt(y3 + 6), CInt(x4), CInt(y4))
                             End If
                         Else
-                            If SurveyCalculator.plangactive(x) <> 0 Then
+                            If SurveyCalculator.iu(x) <> 0 Then
                                 drawline2(CInt(x3 + 6), CInt(y3 + 6), CInt(x4), CInt(y4))
                             End If
                         End If
                     Next y
                 Else
-                    If SurveyCalculator.last Then
-                        If SurveyCalculator.startaply <> "move" Then
-                            If SurveyCalculator.plangactive(x) <> 0 And SurveyCalculator.selectlang(x) <> 0 Then
+                    If SurveyCalculator.ShowMarkers Then
+                        If SurveyCalculator.CurrentCommand <> "move" Then
+                            If SurveyCalculator.iu(x) <> 0 And SurveyCalculator.selectlang(x) <> 0 Then
                                 bitmaps(CInt(x3 + 1), CInt(y3 + 1), 9, 9)
                             End If
-                            For y = 1 To SurveyCalculator.plangj(x)
-                                x4 = SurveyCalculator.unit * (PictureBox2.Width / SurveyCalculator.holesize * (SurveyCalculator.plangx(x, y) - SurveyCalculator.holex))
-                                y4 = SurveyCalculator.unit * (PictureBox2.Height - PictureBox2.Height / SurveyCalculator.holesize * (SurveyCalculator.plangy(x, y) - SurveyCalculator.holey))
-                                If SurveyCalculator.startaply = "delplang" Then
-                                    If SurveyCalculator.plangactive(x) <> 0 Then
+                            For y = 1 To SurveyCalculator.ࡱ(x)
+                                x4 = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࡴ(x, y) - SurveyCalculator.ޏ))
+                                y4 = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࡳ(x, y) - SurveyCalculator.ސ))
+                                If SurveyCalculator.CurrentCommand = "delplang" Then
+                                    If SurveyCalculator.iu(x) <> 0 Then
                                         drawline1(CInt(x3 + 6), CInt(y3 + 6), CInt(x4), CInt(y4))
                                     End If
                                 Else
-                                    If SurveyCalculator.plangactive(x) <> 0 Then
+                                    If SurveyCalculator.iu(x) <> 0 Then
                                         drawline2(CInt(x3 + 6), CInt(y3 + 6), CInt(x4), CInt(y4))
                                     End If
                                 End If
@@ -263,7 +257,7 @@ Partial Public Class Form2
                 End If
 
                 ' A plot counts as a hit only when it is both active and selected.
-                If SurveyCalculator.plangactive(x) <> 0 And SurveyCalculator.selectlang(x) <> 0 Then
+                If SurveyCalculator.iu(x) <> 0 And SurveyCalculator.selectlang(x) <> 0 Then
                     result = True
                     y2 = 1
                     x2 = x
@@ -272,47 +266,47 @@ Partial Public Class Form2
             End If
         Next x
 
-        For x = 1 To SurveyCalculator.holenumber
-            x3 = SurveyCalculator.unit * (PictureBox2.Width / SurveyCalculator.holesize * (SurveyCalculator.holestartx(x) - SurveyCalculator.holex))
-            y3 = SurveyCalculator.unit * (PictureBox2.Height - PictureBox2.Height / SurveyCalculator.holesize * (SurveyCalculator.holestarty(x) - SurveyCalculator.holey))
+        For x = 1 To SurveyCalculator.ࡿ
+            x3 = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࢉ(x) - SurveyCalculator.ޏ))
+            y3 = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ia(x) - SurveyCalculator.ސ))
             x3 = x3 - 6
             y3 = y3 - 6
             x5 = x3 + 20
             y5 = y3 + 20
 
             If ((x1 > x3 And x1 < x5) Or (x1 < x3 And x1 > x5)) And ((y1 > y3 And y1 < y5) Or (y1 < y3 And y1 > y5)) Then
-                If SurveyCalculator.startaply <> "total" And SurveyCalculator.startaply <> "seperate" And SurveyCalculator.startaply <> "remain" Then
-                    If SurveyCalculator.hole(x) <> 0 And SurveyCalculator.pendstart(x) <> 0 Then
+                If SurveyCalculator.CurrentCommand <> "total" And SurveyCalculator.CurrentCommand <> "seperate" And SurveyCalculator.CurrentCommand <> "remain" Then
+                    If SurveyCalculator.it(x) <> 0 And SurveyCalculator.ࢄ(x) <> 0 Then
                         bitmaps(CInt(x3 + 1), CInt(y3 + 1), 9, 9)
                     End If
-                    For y = 1 To SurveyCalculator.holej(x)
-                        x4 = SurveyCalculator.unit * (PictureBox2.Width / SurveyCalculator.holesize * (SurveyCalculator.holepointx(x, y) - SurveyCalculator.holex))
-                        y4 = SurveyCalculator.unit * (PictureBox2.Height - PictureBox2.Height / SurveyCalculator.holesize * (SurveyCalculator.holepointy(x, y) - SurveyCalculator.holey))
-                        If SurveyCalculator.startaply = "delplang" Then
-                            If SurveyCalculator.hole(x) <> 0 Then
+                    For y = 1 To SurveyCalculator.ࢀ(x)
+                        x4 = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࢂ(x, y) - SurveyCalculator.ޏ))
+                        y4 = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࢁ(x, y) - SurveyCalculator.ސ))
+                        If SurveyCalculator.CurrentCommand = "delplang" Then
+                            If SurveyCalculator.it(x) <> 0 Then
                                 drawline1(CInt(x3 + 6), CInt(y3 + 6), CInt(x4), CInt(y4))
                             End If
                         Else
-                            If SurveyCalculator.hole(x) <> 0 Then
+                            If SurveyCalculator.it(x) <> 0 Then
                                 drawline2(CInt(x3 + 6), CInt(y3 + 6), CInt(x4), CInt(y4))
                             End If
                         End If
                     Next y
                 Else
-                    If SurveyCalculator.last Then
-                        If SurveyCalculator.startaply <> "move" Then
-                            If SurveyCalculator.hole(x) <> 0 And SurveyCalculator.pendstart(x) <> 0 Then
+                    If SurveyCalculator.ShowMarkers Then
+                        If SurveyCalculator.CurrentCommand <> "move" Then
+                            If SurveyCalculator.it(x) <> 0 And SurveyCalculator.ࢄ(x) <> 0 Then
                                 bitmaps(CInt(x3 + 1), CInt(y3 + 1), 9, 9)
                             End If
-                            For y = 1 To SurveyCalculator.holej(x)
-                                x4 = SurveyCalculator.unit * (PictureBox2.Width / SurveyCalculator.holesize * (SurveyCalculator.holepointx(x, y) - SurveyCalculator.holex))
-                                y4 = SurveyCalculator.unit * (PictureBox2.Height - PictureBox2.Height / SurveyCalculator.holesize * (SurveyCalculator.holepointy(x, y) - SurveyCalculator.holey))
-                                If SurveyCalculator.startaply = "delplang" Then
-                                    If SurveyCalculator.hole(x) <> 0 Then
+                            For y = 1 To SurveyCalculator.ࢀ(x)
+                                x4 = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࢂ(x, y) - SurveyCalculator.ޏ))
+                                y4 = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࢁ(x, y) - SurveyCalculator.ސ))
+                                If SurveyCalculator.CurrentCommand = "delplang" Then
+                                    If SurveyCalculator.it(x) <> 0 Then
                                         drawline1(CInt(x3 + 6), CInt(y3 + 6), CInt(x4), CInt(y4))
                                     End If
                                 Else
-                                    If SurveyCalculator.hole(x) <> 0 Then
+                                    If SurveyCalculator.it(x) <> 0 Then
                                         drawline2(CInt(x3 + 6), CInt(y3 + 6), CInt(x4), CInt(y4))
                                     End If
                                 End If
@@ -322,7 +316,7 @@ Partial Public Class Form2
                 End If
 
                 ' A hole counts only when it is set and has a nonzero pendstart.
-                If SurveyCalculator.hole(x) <> 0 AndAlso SurveyCalculator.pendstart(x) <> 0 Then
+                If SurveyCalculator.it(x) <> 0 AndAlso SurveyCalculator.ࢄ(x) <> 0 Then
                     result = True
                     y2 = 2
                     x2 = x

@@ -1,15 +1,15 @@
-Partial Public Class Form3
+Partial Public Class Ӗ
     Inherits System.Windows.Forms.Form
 
     Private Sub Form3_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim z As Integer
 
-        MainMenu11.Enabled = False
-        MenuItem4.Enabled = False
-        MenuItem5.Enabled = False
-        MenuItem6.Enabled = False
-        MenuItem2.Enabled = False
-        MenuItem3.Enabled = False
+        fileMenu.Enabled = False
+        EditMenuItem.Enabled = False
+        ViewMenuItem.Enabled = False
+        ToolsMenuItem.Enabled = False
+        calculateMenu.Enabled = False
+        PrintMenuItem.Enabled = False
 
         SurveyCalculator.serialNumber = ""
 
@@ -29,7 +29,7 @@ Partial Public Class Form3
 
         getSerial()
 
-        firstname = readUserName()
+        firstname = GetDeviceId()
 
         SurveyCalculator.serialNumber = SurveyCalculator.ComputeCode(2511, SurveyCalculator.ComputeStringCode(firstname), TextBox3.Text)
         TextBox3.Text = ""
@@ -69,11 +69,11 @@ Partial Public Class Form3
             Me.Label2.Text = ""
 
             Dim bm11 As New Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("lanrenix.psta.gif"))
-            Me.PictureBox40.Image = bm11
+            Me.picAskStep1.Image = bm11
             Dim bm12 As New Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("lanrenix.pback.gif"))
-            Me.PictureBox38.Image = bm12
+            Me.picAskStep2.Image = bm12
             Dim bm13 As New Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("lanrenix.pfore.gif"))
-            Me.PictureBox37.Image = bm13
+            Me.picAskStep3.Image = bm13
             Dim bm14 As New Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("lanrenix.rensarel.jpg"))
             Me.PictureBox41.Image = bm14
             Dim bm15 As New Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("lanrenix.north.jpg"))
@@ -101,34 +101,34 @@ Partial Public Class Form3
 
             LoadImages()
 
-            SurveyCalculator.status_change_indicator = 0
-            SurveyCalculator.status_change_0_to_1 = False
-            SurveyCalculator.status_change_1_to_1 = 0
-            SurveyCalculator.status_change_1_to_0 = 0
-            SurveyCalculator.status_change_0_to_0 = 0
-            SurveyCalculator.total_learning_time = 0
-            SurveyCalculator.status_change_message = ""
-            SurveyCalculator.basic_level_count = 1
+            SurveyCalculator.IsModified = 0
+            SurveyCalculator.cpic = False
+            SurveyCalculator.adplanx = 0
+            SurveyCalculator.adplany = 0
+            SurveyCalculator.adplanendx = 0
+            SurveyCalculator.adplanendy = 0
+            SurveyCalculator.CurrentCommand = ""
+            SurveyCalculator.ToolMode = 1
 
-            SurveyCalculator.setting1 = 1
-            SurveyCalculator.setting2 = 1
-            SurveyCalculator.factor1 = 1
-            SurveyCalculator.flag1 = False
-            SurveyCalculator.setting3 = 1
-            SurveyCalculator.setting4 = 1
-            SurveyCalculator.setting5 = 1
-            SurveyCalculator.setting6 = 1
-            SurveyCalculator.setting7 = 1
-            SurveyCalculator.setting8 = 1
-            SurveyCalculator.setting9 = 1
-            SurveyCalculator.setting10 = 1
-            SurveyCalculator.flag2 = False
-            SurveyCalculator.setting11 = 1
-            SurveyCalculator.setting12 = 1
-            SurveyCalculator.setting13 = 1
-            SurveyCalculator.setting14 = 1
-            SurveyCalculator.setting15 = 1
-            SurveyCalculator.setting16 = 1
+            SurveyCalculator.Column59Count = 1
+            SurveyCalculator.Column58Count = 1
+            SurveyCalculator.ދ = 1
+            SurveyCalculator.GridVisible = False
+            SurveyCalculator.Column57Count = 1
+            SurveyCalculator.Column56Count = 1
+            SurveyCalculator.Column55Count = 1
+            SurveyCalculator.Column54Count = 1
+            SurveyCalculator.Column53Count = 1
+            SurveyCalculator.ࡰ = 1
+            SurveyCalculator.PolygonIndex = 1
+            SurveyCalculator.MarkerCount = 1
+            SurveyCalculator.IsDrawing = False
+            SurveyCalculator.check = 1
+            SurveyCalculator.check2 = 1
+            SurveyCalculator.check3 = 1
+            SurveyCalculator.check_detail_minute_tenthsecond = 1
+            SurveyCalculator.check_tenthsecond = 1
+            SurveyCalculator.check_detail_second_tenthsecond = 1
             SurveyCalculator.setting17 = 1
             SurveyCalculator.counter1 = 0
             SurveyCalculator.counter2 = 0
@@ -140,41 +140,41 @@ Partial Public Class Form3
             seteZ()
 
             SurveyCalculator.setting18 = 1
-            Panel4.BackColor = Color.Orange
+            PanelPenColor.BackColor = Color.Orange
 
-            ReDim SurveyCalculator.intList1(60)
-            ReDim SurveyCalculator.matrix1(60, 60)
-            ReDim SurveyCalculator.matrix2(60, 60)
-            ReDim SurveyCalculator.values1(60)
-            ReDim SurveyCalculator.values2(60)
-            ReDim SurveyCalculator.intList2(60)
-            ReDim SurveyCalculator.intList3(60)
-            ReDim SurveyCalculator.matrix3(60, 60)
-            ReDim SurveyCalculator.matrix4(60, 60)
-            ReDim SurveyCalculator.values3(60)
-            ReDim SurveyCalculator.values4(60)
-            ReDim SurveyCalculator.intList4(60)
-            ReDim SurveyCalculator.matrix5(60, 60)
-            ReDim SurveyCalculator.matrix6(60, 60)
-            ReDim SurveyCalculator.values5(60)
-            ReDim SurveyCalculator.values6(60)
-            SurveyCalculator.setting19 = 1
-            SurveyCalculator.setting20 = 1
-            SurveyCalculator.setting21 = 1
-            ReDim SurveyCalculator.indexRole(60)
-            ReDim SurveyCalculator.indexRole2(60)
-            ReDim SurveyCalculator.indexRole3(60)
+            ReDim SurveyCalculator.ࢀ(60)
+            ReDim SurveyCalculator.ࢂ(60, 60)
+            ReDim SurveyCalculator.ࢁ(60, 60)
+            ReDim SurveyCalculator.ࢉ(60)
+            ReDim SurveyCalculator.ia(60)
+            ReDim SurveyCalculator.ࢄ(60)
+            ReDim SurveyCalculator.SeparateFlags(60)
+            ReDim SurveyCalculator.ie(60, 60)
+            ReDim SurveyCalculator.id(60, 60)
+            ReDim SurveyCalculator.ik(60)
+            ReDim SurveyCalculator.ij(60)
+            ReDim SurveyCalculator.ic(60)
+            ReDim SurveyCalculator.ࡴ(60, 60)
+            ReDim SurveyCalculator.ࡳ(60, 60)
+            ReDim SurveyCalculator.ࡻ(60)
+            ReDim SurveyCalculator.ࡺ(60)
+            SurveyCalculator.ࡿ = 1
+            SurveyCalculator.SeparateStart = 1
+            SurveyCalculator.ib = 1
+            ReDim SurveyCalculator.ࢠ(60)
+            ReDim SurveyCalculator.it(60)
+            ReDim SurveyCalculator.iu(60)
 
             For z = 0 To 59
-                SurveyCalculator.indexRole(z) = 1
+                SurveyCalculator.ࢠ(z) = 1
             Next z
 
             For z = 0 To 59
-                SurveyCalculator.indexRole2(z) = 1
+                SurveyCalculator.it(z) = 1
             Next z
 
             For z = 0 To 59
-                SurveyCalculator.indexRole3(z) = 1
+                SurveyCalculator.iu(z) = 1
             Next z
 
             SurveyCalculator.CenterStringFormat.Alignment = StringAlignment.Center
@@ -184,31 +184,31 @@ Partial Public Class Form3
             SurveyCalculator.LeftStringFormat.Alignment = StringAlignment.Center
             SurveyCalculator.LeftStringFormat.FormatFlags = StringFormatFlags.NoClip
 
-            Button11.Enabled = False
+            ButtonBack.Enabled = False
 
             For RoundingModule.IntSlotF = 0 To 59
-                SurveyCalculator.pxm110(RoundingModule.IntSlotF) = 10
-                SurveyCalculator.pxm1(RoundingModule.IntSlotF) = 10
+                SurveyCalculator.lu(RoundingModule.IntSlotF) = 10
+                SurveyCalculator.lv(RoundingModule.IntSlotF) = 10
             Next
 
             For RoundingModule.IntSlotF = 0 To 59
                 For RoundingModule.IntSlotE = 0 To 59
-                    SurveyCalculator.pjm101(RoundingModule.IntSlotF, RoundingModule.IntSlotE) = 11
-                    SurveyCalculator.pjm102(RoundingModule.IntSlotF, RoundingModule.IntSlotE) = 9
-                    SurveyCalculator.pjm103(RoundingModule.IntSlotF, RoundingModule.IntSlotE) = 10
-                    SurveyCalculator.pjm104(RoundingModule.IntSlotF, RoundingModule.IntSlotE) = 10
+                    SurveyCalculator.lq(RoundingModule.IntSlotF, RoundingModule.IntSlotE) = 11
+                    SurveyCalculator.lr(RoundingModule.IntSlotF, RoundingModule.IntSlotE) = 9
+                    SurveyCalculator.ls(RoundingModule.IntSlotF, RoundingModule.IntSlotE) = 10
+                    SurveyCalculator.lt(RoundingModule.IntSlotF, RoundingModule.IntSlotE) = 10
                 Next
             Next
 
-            SurveyCalculator.transitInterval1 = -9999.999
-            SurveyCalculator.transitInterval2 = -9999.999
-            SurveyCalculator.transitInterval3 = -9999.999
-            SurveyCalculator.transitInterval4 = -9999.999
-            SurveyCalculator.transitInterval5 = -9999.999
-            SurveyCalculator.transitInterval6 = -9999.999
+            SurveyCalculator.AngleE0 = -9999.999
+            SurveyCalculator.AngleN0 = -9999.999
+            SurveyCalculator.AngleE1 = -9999.999
+            SurveyCalculator.AngleN1 = -9999.999
+            SurveyCalculator.AngleE2 = -9999.999
+            SurveyCalculator.AngleN2 = -9999.999
         Else
             PictureBox43.Visible = False
-            Panel3.Visible = True
+            pnlInput.Visible = True
             Label5.Text = ""
             Label4.Text = ""
             TextBox3.Text = ""
@@ -221,21 +221,20 @@ Partial Public Class Form3
             Label6.Text = ""
             Label21.Visible = True
             Label20.Visible = True
-            TextBox4.Visible = True
+            TextBoxPassword.Visible = True
             Label20.Text = addstr
             Label21.Text = SurveyCalculator.ComputeStringCode(firstname)
-            TextBox4.Text = ""
-            TextBox4.BringToFront()
-            SurveyCalculator.status_change_message = ""
+            TextBoxPassword.Text = ""
+            TextBoxPassword.BringToFront()
+            SurveyCalculator.CurrentCommand = ""
             TextBox3.MaxLength = 100
             Me.Label1.Text = ""
             Me.Label2.Text = ""
-            TextBox4.Focus()
+            TextBoxPassword.Focus()
         End If
 
     End Sub
 
-    Friend WithEvents MenuItem11 As System.Windows.Forms.MenuItem
     Public key As Microsoft.Win32.RegistryKey
     Public addKey As Microsoft.Win32.RegistryKey
     Public firstname As String
@@ -354,6 +353,13 @@ Partial Public Class Form3
         End Select
 
         Return outp
+    End Function
+
+    ' decodeSerial reads the stored serial back block by block. The first commit has no decoder, and the
+    ' code table it would invert (changeinp2out) is blanked, so no block decodes: serialNumber1 stays "",
+    ' never equals serialNumber, and an unregistered start shows the registration panel.
+    Public Function decodeBlock(ByVal block As String) As String
+        Return ""
     End Function
 
 End Class

@@ -2,10 +2,9 @@ Imports System.Runtime.InteropServices
 Imports System.ComponentModel
 Imports System.Text
 
-Partial Public Class Form7
+Partial Public Class Ӗ
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents MenuItem11 As System.Windows.Forms.MenuItem
 
     Public Function GetDeviceId() As String
 
@@ -64,7 +63,7 @@ Partial Public Class Form7
         Me.Visible = False
     End Sub
 
-    Private Sub MenuItem11_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub DataMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles dataMenuItem.Click
         My.AppContext.Forms.DataForm.Visible = True
         Me.Visible = False
     End Sub

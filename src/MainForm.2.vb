@@ -1,6 +1,6 @@
 Imports System.Runtime.InteropServices
 
-Partial Public Class MainForm
+Partial Public Class Ӗ
     Inherits System.Windows.Forms.Form
 
 #Region " Windows Form Designer generated code "
@@ -16,6 +16,13 @@ Partial Public Class MainForm
         InitializeComponent()
 
         'Add any initialization after the InitializeComponent() call
+    End Sub
+
+    ''' <summary>
+    ''' A job form hides itself and shows the map again: the map redraws what it has just computed.
+    ''' </summary>
+    Private Sub MainForm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+        Me.Refresh()
     End Sub
 
     Dim initializing As Boolean
@@ -39,7 +46,6 @@ Partial Public Class MainForm
     Friend WithEvents RectanglePicture As System.Windows.Forms.PictureBox
     Friend WithEvents EllipsePicture As System.Windows.Forms.PictureBox
     Friend WithEvents ExitMenuItem2 As System.Windows.Forms.MenuItem
-    Friend WithEvents StatusLabel As System.Windows.Forms.Label
     Friend WithEvents PrintButton As System.Windows.Forms.Button
     Friend WithEvents CoordinatesLabel As System.Windows.Forms.Label
     Friend WithEvents AboutMenuItem2 As System.Windows.Forms.MenuItem

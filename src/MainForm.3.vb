@@ -1,14 +1,14 @@
-Partial Public Class MainForm
+Partial Public Class Ӗ
     Inherits System.Windows.Forms.Form
 
-    Private Sub OpenProjectFile_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles openButton.Click
+    Private Sub OpenProjectFile_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles openButton.Click, openMenu.Click
         Dim line, part1, part2, part3 As String
         Dim i As Integer
         Dim reader As System.IO.StreamReader
         Dim result As System.Windows.Forms.DialogResult
         Dim openDialog As New OpenFileDialog
 
-        If SurveyCalculator.ModeKey = "16f493d95e0ec30dd8399ea4654a5b8d1970a6f38521fa5d7509a13f0ed86333" Then
+        If SurveyCalculator.mr = "16f493d95e0ec30dd8399ea4654a5b8d1970a6f38521fa5d7509a13f0ed86333" Then
             openDialog.Filter = ""
         Else
             openDialog.Filter = ""
@@ -19,15 +19,15 @@ Partial Public Class MainForm
         Select Case result
             Case DialogResult.OK
                 ResetGrid()
-                blockACheck.Checked = False
-                blockBCheck.Checked = False
-                blockCCheck.Checked = False
+                menuTotal.Checked = False
+                mnBuatPlangSeparate.Checked = False
+                mnBuatPlangRamim.Checked = False
                 seriesCheck.Checked = False
-                modeTwoCheck.Checked = False
-                table50Check.Checked = False
-                modeOneCheck.Checked = False
-                profileCheck.Checked = False
-                groupCheck.Checked = False
+                ResultOption.Checked = False
+                CompleteMenuItem.Checked = False
+                TraverseMenuItem.Checked = False
+                chkStep3.Checked = False
+                DetailMenuItem.Checked = False
 
                 ' อ่าน
                 reader = New System.IO.StreamReader(openDialog.FileName)
@@ -43,21 +43,21 @@ Partial Public Class MainForm
 
                 line = reader.ReadLine
                 SplitPair(line, part1, part2)
-                SurveyCalculator.HeaderA = CDbl(part1)
-                SurveyCalculator.HeaderB = CDbl(part2)
+                SurveyCalculator.ࡉ = CDbl(part1)
+                SurveyCalculator.ދ = CDbl(part2)
 
                 line = reader.ReadLine
                 SplitPair(line, part1, part2)
-                SurveyCalculator.HeaderC = CDbl(part1)
-                SurveyCalculator.HeaderD = CDbl(part2)
+                SurveyCalculator.ޏ = CDbl(part1)
+                SurveyCalculator.ސ = CDbl(part2)
 
                 line = reader.ReadLine
                 SplitPair(line, part1, part2)
-                SurveyCalculator.HeaderE = CDbl(part1)
-                SurveyCalculator.HeaderF = CDbl(part2)
+                SurveyCalculator.ࡃ = CDbl(part1)
+                SurveyCalculator.ࡄ = CDbl(part2)
 
                 line = reader.ReadLine
-                If SurveyCalculator.ModeKey = "e2b5574bfcb2d6dc7d81b91ef6cfed391ac89ed637e3ce4281176b067c599449" Then
+                If SurveyCalculator.mr = "" Then
                     SplitTriple(line, part1, part2, part3)
                     RoundingModule.TextKeyB = part1
                     RoundingModule.TextKeyA = part2
@@ -71,14 +71,14 @@ Partial Public Class MainForm
                 RoundingModule.IntSlotP = CInt(part1)
                 RoundingModule.IntSlotO = CInt(part2)
                 If RoundingModule.IntSlotO = 3 Then
-                    profileCheck.Checked = True
+                    chkStep3.Checked = True
                 End If
-                SurveyCalculator.LabelMode = CInt(part3)
-                If RoundingModule.IntSlotP = 1 And SurveyCalculator.LabelMode = 0 Then
-                    modeOneCheck.Checked = True
+                SurveyCalculator.क़ = CInt(part3)
+                If RoundingModule.IntSlotP = 1 And SurveyCalculator.क़ = 0 Then
+                    TraverseMenuItem.Checked = True
                 End If
-                If RoundingModule.IntSlotP = 2 And SurveyCalculator.LabelMode = 0 Then
-                    modeTwoCheck.Checked = True
+                If RoundingModule.IntSlotP = 2 And SurveyCalculator.क़ = 0 Then
+                    ResultOption.Checked = True
                 End If
 
                 If RoundingModule.IntSlotP = 1 Then
@@ -122,12 +122,12 @@ Partial Public Class MainForm
                 ReDim RoundingModule.SeriesL(RoundingModule.IntSlotG)
                 ReDim RoundingModule.SeriesB(RoundingModule.IntSlotG)
 
-                If SurveyCalculator.LabelMode = 1 And RoundingModule.IntSlotG > 0 Then
+                If SurveyCalculator.क़ = 1 And RoundingModule.IntSlotG > 0 Then
                     seriesCheck.Checked = True
                 End If
 
                 If RoundingModule.IntSlotG > 1 Then
-                    If SurveyCalculator.LabelMode = 0 Then
+                    If SurveyCalculator.क़ = 0 Then
                         For i = 1 To RoundingModule.IntSlotG
                             line = reader.ReadLine
                             SplitTriple(line, part1, part2, part3)
@@ -139,7 +139,7 @@ Partial Public Class MainForm
 
                     For i = 1 To RoundingModule.IntSlotG
                         line = reader.ReadLine
-                        If SurveyCalculator.LabelMode = 0 Then
+                        If SurveyCalculator.क़ = 0 Then
                             SplitTriple(line, part1, part2, part3)
                             RoundingModule.SeriesK(i - 1) = CDbl(part1)
                             RoundingModule.SeriesL(i - 1) = CDbl(part2)
@@ -155,15 +155,15 @@ Partial Public Class MainForm
                     For i = 1 To RoundingModule.IntSlotG
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.PointX(i - 1) = CDbl(part1)
-                        SurveyCalculator.PointY(i - 1) = CDbl(part2)
+                        SurveyCalculator.lv(i - 1) = CDbl(part1)
+                        SurveyCalculator.lu(i - 1) = CDbl(part2)
                     Next
                 End If
 
                 line = reader.ReadLine
                 RoundingModule.IntSlotI = CInt(line)
                 If RoundingModule.IntSlotI > 0 Then
-                    profileCheck.Checked = True
+                    chkStep3.Checked = True
                     For RoundingModule.IntSlotE = 1 To RoundingModule.IntSlotI
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
@@ -188,8 +188,8 @@ Partial Public Class MainForm
                                 RoundingModule.MatrixD(i - 1, RoundingModule.IntSlotE) = CDbl(part2)
                                 line = reader.ReadLine
                                 SplitPair(line, part1, part2)
-                                SurveyCalculator.ProfileX(i - 1, RoundingModule.IntSlotE) = CDbl(part1)
-                                SurveyCalculator.ProfileY(i - 1, RoundingModule.IntSlotE) = CDbl(part2)
+                                SurveyCalculator.lt(i - 1, RoundingModule.IntSlotE) = CDbl(part1)
+                                SurveyCalculator.ls(i - 1, RoundingModule.IntSlotE) = CDbl(part2)
                             Next
                         End If
                     Next
@@ -198,7 +198,7 @@ Partial Public Class MainForm
                 line = reader.ReadLine
                 RoundingModule.IntSlotL = CInt(line)
                 If RoundingModule.IntSlotL > 0 Then
-                    groupCheck.Checked = True
+                    DetailMenuItem.Checked = True
                     For RoundingModule.IntSlotE = 1 To RoundingModule.IntSlotL
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
@@ -223,347 +223,347 @@ Partial Public Class MainForm
                                 RoundingModule.MatrixJ(i - 1, RoundingModule.IntSlotE) = CDbl(part2)
                                 line = reader.ReadLine
                                 SplitPair(line, part1, part2)
-                                SurveyCalculator.GridX(i - 1, RoundingModule.IntSlotE) = CDbl(part1)
-                                SurveyCalculator.GridY(i - 1, RoundingModule.IntSlotE) = CDbl(part2)
+                                SurveyCalculator.lr(i - 1, RoundingModule.IntSlotE) = CDbl(part1)
+                                SurveyCalculator.lq(i - 1, RoundingModule.IntSlotE) = CDbl(part2)
                             Next
                         End If
                     Next
                 End If
 
                 line = reader.ReadLine
-                SurveyCalculator.Count59 = CInt(line)
+                SurveyCalculator.Column59Count = CInt(line)
                 RoundingModule.IntSlotE = 59
-                If SurveyCalculator.Count59 > 1 Then
-                    For i = 1 To SurveyCalculator.Count59 - 1
+                If SurveyCalculator.Column59Count > 1 Then
+                    For i = 1 To SurveyCalculator.Column59Count - 1
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
                         RoundingModule.LabelGridB(i, RoundingModule.IntSlotE) = part1
                         RoundingModule.MatrixK(i, RoundingModule.IntSlotE) = CDbl(part2)
                         RoundingModule.MatrixJ(i, RoundingModule.IntSlotE) = CDbl(part3)
                     Next
-                    For i = 1 To SurveyCalculator.Count59 - 1
+                    For i = 1 To SurveyCalculator.Column59Count - 1
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.GridX(i, RoundingModule.IntSlotE) = CDbl(part1)
-                        SurveyCalculator.GridY(i, RoundingModule.IntSlotE) = CDbl(part2)
+                        SurveyCalculator.lr(i, RoundingModule.IntSlotE) = CDbl(part1)
+                        SurveyCalculator.lq(i, RoundingModule.IntSlotE) = CDbl(part2)
                     Next
                 End If
 
                 line = reader.ReadLine
-                SurveyCalculator.Count58 = CInt(line)
+                SurveyCalculator.Column58Count = CInt(line)
                 RoundingModule.IntSlotE = 58
-                If SurveyCalculator.Count58 > 1 Then
-                    For i = 1 To SurveyCalculator.Count58 - 1
+                If SurveyCalculator.Column58Count > 1 Then
+                    For i = 1 To SurveyCalculator.Column58Count - 1
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
                         RoundingModule.LabelGridB(i, RoundingModule.IntSlotE) = part1
                         RoundingModule.MatrixK(i, RoundingModule.IntSlotE) = CDbl(part2)
                         RoundingModule.MatrixJ(i, RoundingModule.IntSlotE) = CDbl(part3)
                     Next
-                    For i = 1 To SurveyCalculator.Count58 - 1
+                    For i = 1 To SurveyCalculator.Column58Count - 1
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.GridX(i, RoundingModule.IntSlotE) = CDbl(part1)
-                        SurveyCalculator.GridY(i, RoundingModule.IntSlotE) = CDbl(part2)
+                        SurveyCalculator.lr(i, RoundingModule.IntSlotE) = CDbl(part1)
+                        SurveyCalculator.lq(i, RoundingModule.IntSlotE) = CDbl(part2)
                     Next
                 End If
 
                 line = reader.ReadLine
-                SurveyCalculator.Count57 = CInt(line)
+                SurveyCalculator.Column57Count = CInt(line)
                 RoundingModule.IntSlotE = 57
-                If SurveyCalculator.Count57 > 1 Then
-                    For i = 1 To SurveyCalculator.Count57 - 1
+                If SurveyCalculator.Column57Count > 1 Then
+                    For i = 1 To SurveyCalculator.Column57Count - 1
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
                         RoundingModule.LabelGridB(i, RoundingModule.IntSlotE) = part1
                         RoundingModule.MatrixK(i, RoundingModule.IntSlotE) = CDbl(part2)
                         RoundingModule.MatrixJ(i, RoundingModule.IntSlotE) = CDbl(part3)
                     Next
-                    For i = 1 To SurveyCalculator.Count57 - 1
+                    For i = 1 To SurveyCalculator.Column57Count - 1
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.GridX(i, RoundingModule.IntSlotE) = CDbl(part1)
-                        SurveyCalculator.GridY(i, RoundingModule.IntSlotE) = CDbl(part2)
+                        SurveyCalculator.lr(i, RoundingModule.IntSlotE) = CDbl(part1)
+                        SurveyCalculator.lq(i, RoundingModule.IntSlotE) = CDbl(part2)
                     Next
                 End If
 
                 line = reader.ReadLine
-                SurveyCalculator.Count56 = CInt(line)
+                SurveyCalculator.Column56Count = CInt(line)
                 RoundingModule.IntSlotE = 56
-                If SurveyCalculator.Count56 > 1 Then
-                    For i = 1 To SurveyCalculator.Count56 - 1
+                If SurveyCalculator.Column56Count > 1 Then
+                    For i = 1 To SurveyCalculator.Column56Count - 1
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
                         RoundingModule.LabelGridB(i, RoundingModule.IntSlotE) = part1
                         RoundingModule.MatrixK(i, RoundingModule.IntSlotE) = CDbl(part2)
                         RoundingModule.MatrixJ(i, RoundingModule.IntSlotE) = CDbl(part3)
                     Next
-                    For i = 1 To SurveyCalculator.Count56 - 1
+                    For i = 1 To SurveyCalculator.Column56Count - 1
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.GridX(i, RoundingModule.IntSlotE) = CDbl(part1)
-                        SurveyCalculator.GridY(i, RoundingModule.IntSlotE) = CDbl(part2)
+                        SurveyCalculator.lr(i, RoundingModule.IntSlotE) = CDbl(part1)
+                        SurveyCalculator.lq(i, RoundingModule.IntSlotE) = CDbl(part2)
                     Next
                 End If
 
                 line = reader.ReadLine
-                SurveyCalculator.Count55 = CInt(line)
+                SurveyCalculator.Column55Count = CInt(line)
                 RoundingModule.IntSlotE = 55
-                If SurveyCalculator.Count55 > 1 Then
-                    For i = 1 To SurveyCalculator.Count55 - 1
+                If SurveyCalculator.Column55Count > 1 Then
+                    For i = 1 To SurveyCalculator.Column55Count - 1
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
                         RoundingModule.LabelGridB(i, RoundingModule.IntSlotE) = part1
                         RoundingModule.MatrixK(i, RoundingModule.IntSlotE) = CDbl(part2)
                         RoundingModule.MatrixJ(i, RoundingModule.IntSlotE) = CDbl(part3)
                     Next
-                    For i = 1 To SurveyCalculator.Count55 - 1
+                    For i = 1 To SurveyCalculator.Column55Count - 1
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.GridX(i, RoundingModule.IntSlotE) = CDbl(part1)
-                        SurveyCalculator.GridY(i, RoundingModule.IntSlotE) = CDbl(part2)
+                        SurveyCalculator.lr(i, RoundingModule.IntSlotE) = CDbl(part1)
+                        SurveyCalculator.lq(i, RoundingModule.IntSlotE) = CDbl(part2)
                     Next
                 End If
 
                 line = reader.ReadLine
-                SurveyCalculator.Count54 = CInt(line)
+                SurveyCalculator.Column54Count = CInt(line)
                 RoundingModule.IntSlotE = 54
-                If SurveyCalculator.Count54 > 1 Then
-                    For i = 1 To SurveyCalculator.Count54 - 1
+                If SurveyCalculator.Column54Count > 1 Then
+                    For i = 1 To SurveyCalculator.Column54Count - 1
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
                         RoundingModule.LabelGridB(i, RoundingModule.IntSlotE) = part1
                         RoundingModule.MatrixK(i, RoundingModule.IntSlotE) = CDbl(part2)
                         RoundingModule.MatrixJ(i, RoundingModule.IntSlotE) = CDbl(part3)
                     Next
-                    For i = 1 To SurveyCalculator.Count54 - 1
+                    For i = 1 To SurveyCalculator.Column54Count - 1
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.GridX(i, RoundingModule.IntSlotE) = CDbl(part1)
-                        SurveyCalculator.GridY(i, RoundingModule.IntSlotE) = CDbl(part2)
+                        SurveyCalculator.lr(i, RoundingModule.IntSlotE) = CDbl(part1)
+                        SurveyCalculator.lq(i, RoundingModule.IntSlotE) = CDbl(part2)
                     Next
                 End If
 
                 line = reader.ReadLine
-                SurveyCalculator.Count53 = CInt(line)
+                SurveyCalculator.Column53Count = CInt(line)
                 RoundingModule.IntSlotE = 53
-                If SurveyCalculator.Count53 > 1 Then
-                    For i = 1 To SurveyCalculator.Count53 - 1
+                If SurveyCalculator.Column53Count > 1 Then
+                    For i = 1 To SurveyCalculator.Column53Count - 1
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
                         RoundingModule.LabelGridB(i, RoundingModule.IntSlotE) = part1
                         RoundingModule.MatrixK(i, RoundingModule.IntSlotE) = CDbl(part2)
                         RoundingModule.MatrixJ(i, RoundingModule.IntSlotE) = CDbl(part3)
                     Next
-                    For i = 1 To SurveyCalculator.Count53 - 1
+                    For i = 1 To SurveyCalculator.Column53Count - 1
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.GridX(i, RoundingModule.IntSlotE) = CDbl(part1)
-                        SurveyCalculator.GridY(i, RoundingModule.IntSlotE) = CDbl(part2)
+                        SurveyCalculator.lr(i, RoundingModule.IntSlotE) = CDbl(part1)
+                        SurveyCalculator.lq(i, RoundingModule.IntSlotE) = CDbl(part2)
                     Next
                 End If
 
                 line = reader.ReadLine
-                SurveyCalculator.Count52 = CInt(line)
+                SurveyCalculator.Column52Count = CInt(line)
                 RoundingModule.IntSlotE = 52
-                If SurveyCalculator.Count52 > 1 Then
+                If SurveyCalculator.Column52Count > 1 Then
                     table52Check.Checked = True
-                    For i = 1 To SurveyCalculator.Count52 - 1
+                    For i = 1 To SurveyCalculator.Column52Count - 1
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
                         RoundingModule.LabelGridB(i, RoundingModule.IntSlotE) = part1
                         RoundingModule.MatrixK(i, RoundingModule.IntSlotE) = CDbl(part2)
                         RoundingModule.MatrixJ(i, RoundingModule.IntSlotE) = CDbl(part3)
                     Next
-                    For i = 1 To SurveyCalculator.Count52 - 1
+                    For i = 1 To SurveyCalculator.Column52Count - 1
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.GridX(i, RoundingModule.IntSlotE) = CDbl(part1)
-                        SurveyCalculator.GridY(i, RoundingModule.IntSlotE) = CDbl(part2)
+                        SurveyCalculator.lr(i, RoundingModule.IntSlotE) = CDbl(part1)
+                        SurveyCalculator.lq(i, RoundingModule.IntSlotE) = CDbl(part2)
                     Next
                 End If
 
                 line = reader.ReadLine
-                SurveyCalculator.Count51 = CInt(line)
+                SurveyCalculator.Column51Count = CInt(line)
                 RoundingModule.IntSlotE = 51
-                If SurveyCalculator.Count51 > 1 Then
-                    table51Check.Checked = True
-                    For i = 1 To SurveyCalculator.Count51 - 1
+                If SurveyCalculator.Column51Count > 1 Then
+                    Ԍ.Checked = True
+                    For i = 1 To SurveyCalculator.Column51Count - 1
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
                         RoundingModule.LabelGridB(i, RoundingModule.IntSlotE) = part1
                         RoundingModule.MatrixK(i, RoundingModule.IntSlotE) = CDbl(part2)
                         RoundingModule.MatrixJ(i, RoundingModule.IntSlotE) = CDbl(part3)
                     Next
-                    For i = 1 To SurveyCalculator.Count51 - 1
+                    For i = 1 To SurveyCalculator.Column51Count - 1
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.GridX(i, RoundingModule.IntSlotE) = CDbl(part1)
-                        SurveyCalculator.GridY(i, RoundingModule.IntSlotE) = CDbl(part2)
+                        SurveyCalculator.lr(i, RoundingModule.IntSlotE) = CDbl(part1)
+                        SurveyCalculator.lq(i, RoundingModule.IntSlotE) = CDbl(part2)
                     Next
                 End If
 
                 line = reader.ReadLine
-                SurveyCalculator.Count50 = CInt(line)
+                SurveyCalculator.Column50Count = CInt(line)
                 RoundingModule.IntSlotE = 50
-                If SurveyCalculator.Count50 > 0 Then
-                    table50Check.Checked = True
-                    For i = 1 To SurveyCalculator.Count50
+                If SurveyCalculator.Column50Count > 0 Then
+                    CompleteMenuItem.Checked = True
+                    For i = 1 To SurveyCalculator.Column50Count
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
                         RoundingModule.LabelGridB(i, RoundingModule.IntSlotE) = part1
                         RoundingModule.MatrixK(i, RoundingModule.IntSlotE) = CDbl(part2)
                         RoundingModule.MatrixJ(i, RoundingModule.IntSlotE) = CDbl(part3)
                     Next
-                    For i = 1 To SurveyCalculator.Count50
+                    For i = 1 To SurveyCalculator.Column50Count
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.GridX(i, RoundingModule.IntSlotE) = CDbl(part1)
-                        SurveyCalculator.GridY(i, RoundingModule.IntSlotE) = CDbl(part2)
+                        SurveyCalculator.lr(i, RoundingModule.IntSlotE) = CDbl(part1)
+                        SurveyCalculator.lq(i, RoundingModule.IntSlotE) = CDbl(part2)
                     Next
                 End If
 
                 line = reader.ReadLine
-                SurveyCalculator.BlockCountA = CInt(line)
-                If SurveyCalculator.BlockCountA > 1 Then
-                    blockACheck.Checked = True
-                    For i = 1 To SurveyCalculator.BlockCountA
+                SurveyCalculator.ࡰ = CInt(line)
+                If SurveyCalculator.ࡰ > 1 Then
+                    menuTotal.Checked = True
+                    For i = 1 To SurveyCalculator.ࡰ
                         line = reader.ReadLine
-                        SurveyCalculator.BlockSizesA(i) = CInt(line)
-                        If SurveyCalculator.BlockSizesA(i) > 1 Then
-                            For RoundingModule.IntSlotE = 1 To SurveyCalculator.BlockSizesA(i)
+                        SurveyCalculator.ࡱ(i) = CInt(line)
+                        If SurveyCalculator.ࡱ(i) > 1 Then
+                            For RoundingModule.IntSlotE = 1 To SurveyCalculator.ࡱ(i)
                                 line = reader.ReadLine
                                 SplitPair(line, part1, part2)
-                                SurveyCalculator.BlockAX(i, RoundingModule.IntSlotE) = CDbl(part1)
-                                SurveyCalculator.BlockAY(i, RoundingModule.IntSlotE) = CDbl(part2)
+                                SurveyCalculator.ࡳ(i, RoundingModule.IntSlotE) = CDbl(part1)
+                                SurveyCalculator.ࡴ(i, RoundingModule.IntSlotE) = CDbl(part2)
                             Next
                         End If
                     Next
                 End If
 
                 line = reader.ReadLine
-                SurveyCalculator.BlockCountB = CInt(line)
-                If SurveyCalculator.BlockCountB > 1 Then
-                    blockBCheck.Checked = True
-                    For i = 1 To SurveyCalculator.BlockCountB
+                SurveyCalculator.ࡿ = CInt(line)
+                If SurveyCalculator.ࡿ > 1 Then
+                    mnBuatPlangSeparate.Checked = True
+                    For i = 1 To SurveyCalculator.ࡿ
                         line = reader.ReadLine
-                        SurveyCalculator.BlockSizesB(i) = CInt(line)
-                        If SurveyCalculator.BlockSizesB(i) > 1 Then
-                            For RoundingModule.IntSlotE = 1 To SurveyCalculator.BlockSizesB(i)
+                        SurveyCalculator.ࢀ(i) = CInt(line)
+                        If SurveyCalculator.ࢀ(i) > 1 Then
+                            For RoundingModule.IntSlotE = 1 To SurveyCalculator.ࢀ(i)
                                 line = reader.ReadLine
                                 SplitPair(line, part1, part2)
-                                SurveyCalculator.BlockBX(i, RoundingModule.IntSlotE) = CDbl(part1)
-                                SurveyCalculator.BlockBY(i, RoundingModule.IntSlotE) = CDbl(part2)
+                                SurveyCalculator.ࢁ(i, RoundingModule.IntSlotE) = CDbl(part1)
+                                SurveyCalculator.ࢂ(i, RoundingModule.IntSlotE) = CDbl(part2)
                             Next
                         End If
                     Next
                 End If
 
                 line = reader.ReadLine
-                SurveyCalculator.BlockCountC = CInt(line)
-                If SurveyCalculator.BlockCountC > 1 Then
-                    blockCCheck.Checked = True
-                    For i = 1 To SurveyCalculator.BlockCountC
+                SurveyCalculator.ib = CInt(line)
+                If SurveyCalculator.ib > 1 Then
+                    mnBuatPlangRamim.Checked = True
+                    For i = 1 To SurveyCalculator.ib
                         line = reader.ReadLine
-                        SurveyCalculator.BlockSizesC(i) = CInt(line)
-                        If SurveyCalculator.BlockSizesC(i) > 1 Then
-                            For RoundingModule.IntSlotE = 1 To SurveyCalculator.BlockSizesC(i)
+                        SurveyCalculator.ic(i) = CInt(line)
+                        If SurveyCalculator.ic(i) > 1 Then
+                            For RoundingModule.IntSlotE = 1 To SurveyCalculator.ic(i)
                                 line = reader.ReadLine
                                 SplitPair(line, part1, part2)
-                                SurveyCalculator.BlockCX(i, RoundingModule.IntSlotE) = CDbl(part1)
-                                SurveyCalculator.BlockCY(i, RoundingModule.IntSlotE) = CDbl(part2)
+                                SurveyCalculator.id(i, RoundingModule.IntSlotE) = CDbl(part1)
+                                SurveyCalculator.ie(i, RoundingModule.IntSlotE) = CDbl(part2)
                             Next
                         End If
                     Next
                 End If
 
-                If SurveyCalculator.BlockCountA > 1 Then
-                    For i = 1 To SurveyCalculator.BlockCountA
+                If SurveyCalculator.ࡰ > 1 Then
+                    For i = 1 To SurveyCalculator.ࡰ
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.StartXA(i) = CDbl(part1)
-                        SurveyCalculator.StartYA(i) = CDbl(part2)
+                        SurveyCalculator.ࡺ(i) = CDbl(part1)
+                        SurveyCalculator.ࡻ(i) = CDbl(part2)
                     Next
                 End If
 
-                If SurveyCalculator.BlockCountB > 1 Then
-                    For i = 1 To SurveyCalculator.BlockCountB
+                If SurveyCalculator.ࡿ > 1 Then
+                    For i = 1 To SurveyCalculator.ࡿ
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.StartXB(i) = CDbl(part1)
-                        SurveyCalculator.StartYB(i) = CDbl(part2)
+                        SurveyCalculator.ia(i) = CDbl(part1)
+                        SurveyCalculator.ࢉ(i) = CDbl(part2)
                     Next
                 End If
 
-                If SurveyCalculator.BlockCountC > 1 Then
-                    For i = 1 To SurveyCalculator.BlockCountC
+                If SurveyCalculator.ib > 1 Then
+                    For i = 1 To SurveyCalculator.ib
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.StartXC(i) = CDbl(part1)
-                        SurveyCalculator.StartYC(i) = CDbl(part2)
+                        SurveyCalculator.ij(i) = CDbl(part1)
+                        SurveyCalculator.ik(i) = CDbl(part2)
                     Next
                 End If
 
-                If SurveyCalculator.BlockCountA > 1 Then
-                    For i = 1 To SurveyCalculator.BlockCountA
+                If SurveyCalculator.ࡰ > 1 Then
+                    For i = 1 To SurveyCalculator.ࡰ
                         line = reader.ReadLine
-                        SurveyCalculator.ValueA(i) = CDbl(line)
+                        SurveyCalculator.ࡾ(i) = CDbl(line)
                     Next
                 End If
 
-                If SurveyCalculator.BlockCountB > 1 Then
-                    For i = 1 To SurveyCalculator.BlockCountB
+                If SurveyCalculator.ࡿ > 1 Then
+                    For i = 1 To SurveyCalculator.ࡿ
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
-                        SurveyCalculator.CodeB1(i) = CLng(part1)
-                        SurveyCalculator.CodeB2(i) = CLng(part2)
-                        SurveyCalculator.ValueB(i) = CDbl(part3)
+                        SurveyCalculator.ࢍ(i) = CLng(part1)
+                        SurveyCalculator.ࢎ(i) = CLng(part2)
+                        SurveyCalculator.ࢋ(i) = CDbl(part3)
                     Next
                 End If
 
-                If SurveyCalculator.BlockCountC > 1 Then
-                    For i = 1 To SurveyCalculator.BlockCountC
+                If SurveyCalculator.ib > 1 Then
+                    For i = 1 To SurveyCalculator.ib
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
-                        SurveyCalculator.CodeC1(i) = CLng(part1)
-                        SurveyCalculator.CodeC2(i) = CLng(part2)
-                        SurveyCalculator.ValueC(i) = CDbl(part3)
+                        SurveyCalculator.io(i) = CLng(part1)
+                        SurveyCalculator.ip(i) = CLng(part2)
+                        SurveyCalculator.im(i) = CDbl(part3)
                     Next
                 End If
 
-                If SurveyCalculator.BlockCountA > 1 Then
-                    For i = 1 To SurveyCalculator.BlockCountA
+                If SurveyCalculator.ࡰ > 1 Then
+                    For i = 1 To SurveyCalculator.ࡰ
                         line = reader.ReadLine
-                        SurveyCalculator.FlagA(i) = CInt(line)
+                        SurveyCalculator.iu(i) = CInt(line)
                     Next
                 End If
 
-                If SurveyCalculator.BlockCountB > 1 Then
-                    For i = 1 To SurveyCalculator.BlockCountB
+                If SurveyCalculator.ࡿ > 1 Then
+                    For i = 1 To SurveyCalculator.ࡿ
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.FlagB1(i) = CInt(part1)
-                        SurveyCalculator.FlagB2(i) = CInt(part2)
+                        SurveyCalculator.ࢄ(i) = CInt(part1)
+                        SurveyCalculator.it(i) = CInt(part2)
                     Next
                 End If
 
-                If SurveyCalculator.BlockCountC > 1 Then
-                    For i = 1 To SurveyCalculator.BlockCountC
+                If SurveyCalculator.ib > 1 Then
+                    For i = 1 To SurveyCalculator.ib
                         line = reader.ReadLine
-                        SurveyCalculator.FlagC(i) = CInt(line)
+                        SurveyCalculator.ࢠ(i) = CInt(line)
                     Next
                 End If
 
                 reader.Close()
 
-                SurveyCalculator.FilePath = openDialog.FileName
+                SurveyCalculator.placename = openDialog.FileName
                 openDialog.Dispose()
-                SurveyCalculator.FileLoadedFlag = 1
+                SurveyCalculator.ࡘ = 1
                 Me.Refresh()
 
                 workPanel.Enabled = True
-                statusLabel.Text = "เปิดไฟล์  "
-                fileNameLabel.Text = SurveyCalculator.FilePath
+                label1.Text = "เปิดไฟล์  "
+                label2.Text = SurveyCalculator.placename
 
             Case DialogResult.Cancel
                 MessageBox.Show("มันไม่ได้เป็นไฟล์ VPS เวอร์ชันปัจจุบัน", "VPS: รุ่นเก่า", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)

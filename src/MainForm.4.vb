@@ -1,11 +1,10 @@
-Partial Public Class MainForm
+Partial Public Class Ӗ
 
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents menuItem11 As MenuItem
 
     ' Zerlegt den Text in drei durch Kommas getrennte Teile
-    Public Sub ParseThreeParts(ByVal input As String, ByRef first As String, ByRef second As String, ByRef third As String)
+    Public Sub SplitTriple(ByVal input As String, ByRef first As String, ByRef second As String, ByRef third As String)
         ' The input must contain at least two commas, because each search loop below ends only
         ' when it finds a comma.
         Dim commaPos As Long
@@ -47,7 +46,7 @@ Partial Public Class MainForm
     End Sub
 
     ' Zerlegt den Text in zwei durch ein Komma getrennte Teile
-    Public Sub ParseTwoParts(ByVal input As String, ByRef first As String, ByRef second As String)
+    Public Sub SplitPair(ByVal input As String, ByRef first As String, ByRef second As String)
         ' The input must contain a comma, because the search loop ends only when it finds one.
         Dim commaPos As Long
         Dim pos As Long = 1
@@ -70,5 +69,41 @@ Partial Public Class MainForm
 
     Private Sub menuItem11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuItem11.Click
         SaveFileAs()
+    End Sub
+
+    ' Each job form marks its result on one of these items and shows the map again when it closes;
+    ' the item opens the form and hides the map.
+    Private Sub TraverseMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TraverseMenuItem.Click
+        My.Forms.closet.Visible = True
+        Me.Visible = False
+    End Sub
+
+    Private Sub ResultOption_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResultOption.Click
+        My.Forms.ӓ.Visible = True
+        Me.Visible = False
+    End Sub
+
+    Private Sub chkStep3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkStep3.Click
+        My.Forms.doa.Visible = True
+        Me.Visible = False
+    End Sub
+
+    Private Sub DetailMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DetailMenuItem.Click
+        My.Forms.detail.Visible = True
+        Me.Visible = False
+    End Sub
+
+    Private Sub CompleteMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CompleteMenuItem.Click
+        My.Forms.ค่าพิกัดฉาก.Visible = True
+        Me.Visible = False
+    End Sub
+
+    Private Sub Ԍ_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Ԍ.Click
+        My.Forms.Ӛ.Visible = True
+        Me.Visible = False
+    End Sub
+
+    Private Sub btncacculator_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btncacculator.Click
+        My.Forms.Calculator.Visible = True
     End Sub
 End Class

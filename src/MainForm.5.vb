@@ -3,7 +3,7 @@ Imports System
 Imports System.Windows.Forms
 Imports System.Drawing
 Imports Microsoft.VisualBasic
-Partial Public Class MainForm
+Partial Public Class Ӗ
     Inherits System.Windows.Forms.Form
 
     Private Sub MainForm_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
@@ -12,21 +12,21 @@ Partial Public Class MainForm
 
         ' Runs at most once, since every path exits the sub, so the selection code below is
         ' reached only in zoom mode.
-        While SurveyCalculator.Mode <> "zoom"
+        While SurveyCalculator.ToolMode <> "zoom"
 
             If SurveyCalculator.ZoomButtonDown = 1 Then
-                SurveyCalculator.ZoomEndX = e.X
-                SurveyCalculator.ZoomEndY = e.Y
+                SurveyCalculator.adplanendx = e.X
+                SurveyCalculator.adplanendy = e.Y
 
                 ' Hides only when both offsets are under 30; start (10,10) and end (35,50) give 25
                 ' and 40, so the rectangle shows.
-                If Math.Abs(SurveyCalculator.ZoomEndX - SurveyCalculator.ZoomStartX) < 30 And Math.Abs(SurveyCalculator.ZoomEndY - SurveyCalculator.ZoomStartY) < 30 Then
-                    SurveyCalculator.ZoomRectVisible = False
+                If Math.Abs(SurveyCalculator.adplanendx - SurveyCalculator.adplanx) < 30 And Math.Abs(SurveyCalculator.adplanendy - SurveyCalculator.adplany) < 30 Then
+                    SurveyCalculator.cpic = False
                     Exit Sub
                 End If
 
-                SurveyCalculator.ZoomRectVisible = True
-                SurveyCalculator.ZoomDrawFlag = 1
+                SurveyCalculator.cpic = True
+                SurveyCalculator.ࡘ = 1
                 Me.Refresh()
             End If
 
@@ -34,14 +34,14 @@ Partial Public Class MainForm
         End While
 
         If e.Button <> MouseButtons.Left Then Exit Sub
-        SurveyCalculator.SelectEndX = e.X
-        SurveyCalculator.SelectEndY = e.Y
-        SurveyCalculator.SelectDone = False
-        SurveyCalculator.ZoomRectVisible = False
+        SurveyCalculator.ZoomEndX = e.X
+        SurveyCalculator.ZoomEndY = e.Y
+        SurveyCalculator.ZoomDone = False
+        SurveyCalculator.cpic = False
         ' Repaint first so the outline drawn next is not erased.
         Me.Refresh()
 
-        g.DrawRectangle(SurveyCalculator.MagentaPen, CInt(SurveyCalculator.SelectStartX), CInt(SurveyCalculator.SelectStartY), CInt(Math.Abs(SurveyCalculator.SelectEndX - SurveyCalculator.SelectStartX)), CInt(Math.Abs(SurveyCalculator.SelectEndY - SurveyCalculator.SelectStartY)))
+        g.DrawRectangle(SurveyCalculator.MagentaPen, CInt(SurveyCalculator.ZoomStartX), CInt(SurveyCalculator.ZoomStartY), CInt(Math.Abs(SurveyCalculator.ZoomEndX - SurveyCalculator.ZoomStartX)), CInt(Math.Abs(SurveyCalculator.ZoomEndY - SurveyCalculator.ZoomStartY)))
 
         g.Dispose()
 

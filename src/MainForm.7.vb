@@ -1,38 +1,36 @@
-Partial Public Class MainForm
+Partial Public Class Ӗ
     Inherits System.Windows.Forms.Form
 
-    Public OriginY As Integer
-    Public Dpi As Integer
 
     Public Sub ComputeExtremes(ByVal intx As Integer, ByVal inting As Integer)
 
         If RoundingModule.MatrixJ(1, inting) <> -9999.99999 Then
-            If SurveyCalculator.MinX = 0 Then
-                SurveyCalculator.MinX = RoundingModule.MatrixJ(1, inting)
+            If SurveyCalculator.MinEast = 0 Then
+                SurveyCalculator.MinEast = RoundingModule.MatrixJ(1, inting)
             End If
-            If SurveyCalculator.MinY = 0 Then
-                SurveyCalculator.MinY = RoundingModule.MatrixK(1, inting)
+            If SurveyCalculator.MinNorth = 0 Then
+                SurveyCalculator.MinNorth = RoundingModule.MatrixK(1, inting)
             End If
-            If SurveyCalculator.MaxX = 0 Then
-                SurveyCalculator.MaxX = RoundingModule.MatrixJ(1, inting)
+            If SurveyCalculator.MaxEast = 0 Then
+                SurveyCalculator.MaxEast = RoundingModule.MatrixJ(1, inting)
             End If
-            If SurveyCalculator.MaxY = 0 Then
-                SurveyCalculator.MaxY = RoundingModule.MatrixK(1, inting)
+            If SurveyCalculator.MaxNorth = 0 Then
+                SurveyCalculator.MaxNorth = RoundingModule.MatrixK(1, inting)
             End If
         End If
         For RoundingModule.IntSlotE = 1 To intx
             If RoundingModule.MatrixJ(RoundingModule.IntSlotE, inting) <> -9999.99999 Then
-                If RoundingModule.MatrixJ(RoundingModule.IntSlotE, inting) >= SurveyCalculator.MaxX Then
-                    SurveyCalculator.MaxX = RoundingModule.MatrixJ(RoundingModule.IntSlotE, inting)
+                If RoundingModule.MatrixJ(RoundingModule.IntSlotE, inting) >= SurveyCalculator.MaxEast Then
+                    SurveyCalculator.MaxEast = RoundingModule.MatrixJ(RoundingModule.IntSlotE, inting)
                 End If
-                If RoundingModule.MatrixJ(RoundingModule.IntSlotE, inting) <= SurveyCalculator.MinX Then
-                    SurveyCalculator.MinX = RoundingModule.MatrixJ(RoundingModule.IntSlotE, inting)
+                If RoundingModule.MatrixJ(RoundingModule.IntSlotE, inting) <= SurveyCalculator.MinEast Then
+                    SurveyCalculator.MinEast = RoundingModule.MatrixJ(RoundingModule.IntSlotE, inting)
                 End If
-                If RoundingModule.MatrixK(RoundingModule.IntSlotE, inting) >= SurveyCalculator.MaxY Then
-                    SurveyCalculator.MaxY = RoundingModule.MatrixK(RoundingModule.IntSlotE, inting)
+                If RoundingModule.MatrixK(RoundingModule.IntSlotE, inting) >= SurveyCalculator.MaxNorth Then
+                    SurveyCalculator.MaxNorth = RoundingModule.MatrixK(RoundingModule.IntSlotE, inting)
                 End If
-                If RoundingModule.MatrixK(RoundingModule.IntSlotE, inting) <= SurveyCalculator.MinY Then
-                    SurveyCalculator.MinY = RoundingModule.MatrixK(RoundingModule.IntSlotE, inting)
+                If RoundingModule.MatrixK(RoundingModule.IntSlotE, inting) <= SurveyCalculator.MinNorth Then
+                    SurveyCalculator.MinNorth = RoundingModule.MatrixK(RoundingModule.IntSlotE, inting)
                 End If
             End If
         Next
@@ -48,15 +46,15 @@ Partial Public Class MainForm
         Dim firstPart As String
         Dim secondPart As String
         Dim ch As String
-        m = Dpi / 96
+        m = ClickTolerance / 96
         labelFont = New System.Drawing.Font("tahoma", 8 * m, System.Drawing.FontStyle.Regular)
         dotPen = New System.Drawing.Pen(Color.Black, 1 * m)
         For RoundingModule.IntSlotE = 1 To arg
             If RoundingModule.MatrixJ(RoundingModule.IntSlotE, Arg2) <> -9999.99999 And RoundingModule.MatrixK(RoundingModule.IntSlotE, Arg2) <> -9999.99999 Then
-                SurveyCalculator.PointX = scaleFactor * (RoundingModule.MatrixJ(RoundingModule.IntSlotE, Arg2) - offsetX)
-                SurveyCalculator.PointY = OriginY - scaleFactor * (RoundingModule.MatrixK(RoundingModule.IntSlotE, Arg2) - offsetY)
-                g.DrawEllipse(dotPen, CInt(SurveyCalculator.PointX - 0.03937007874015748 * Dpi), CInt(SurveyCalculator.PointY - 0.03937007874015748 * Dpi), CInt(0.07874015748031496 * Dpi), CInt(0.07874015748031496 * Dpi))
-                g.DrawEllipse(dotPen, CInt(SurveyCalculator.PointX), CInt(SurveyCalculator.PointY), 1, 1)
+                SurveyCalculator.ScreenX1 = scaleFactor * (RoundingModule.MatrixJ(RoundingModule.IntSlotE, Arg2) - offsetX)
+                SurveyCalculator.ScreenY1 = GridHeight - scaleFactor * (RoundingModule.MatrixK(RoundingModule.IntSlotE, Arg2) - offsetY)
+                g.DrawEllipse(dotPen, CInt(SurveyCalculator.ScreenX1 - 0.03937007874015748 * ClickTolerance), CInt(SurveyCalculator.ScreenY1 - 0.03937007874015748 * ClickTolerance), CInt(0.07874015748031496 * ClickTolerance), CInt(0.07874015748031496 * ClickTolerance))
+                g.DrawEllipse(dotPen, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), 1, 1)
                 charPos = 1
                 firstPart = ""
                 secondPart = ""
@@ -76,10 +74,10 @@ Partial Public Class MainForm
                 If hasDash Then
                     firstPart = RoundingModule.LabelGridB(RoundingModule.IntSlotE, Arg2).Substring(0, dashPos - 1)
                     secondPart = Mid(RoundingModule.LabelGridB(RoundingModule.IntSlotE, Arg2), dashPos + 1, Len(RoundingModule.LabelGridB(RoundingModule.IntSlotE, Arg2)) - dashPos)
-                    g.DrawString(firstPart, labelFont, SurveyCalculator.BlackBrush, SurveyCalculator.PointX + SurveyCalculator.LabelOffsetX(RoundingModule.IntSlotE, Arg2) * m, SurveyCalculator.PointY + SurveyCalculator.LabelOffsetY(RoundingModule.IntSlotE, Arg2) * m, SurveyCalculator.CenterStringFormat)
-                    g.DrawString(secondPart, labelFont, SurveyCalculator.BlackBrush, SurveyCalculator.PointX + SurveyCalculator.LabelOffsetX(RoundingModule.IntSlotE, Arg2) * m - 1 * m, SurveyCalculator.PointY + SurveyCalculator.LabelOffsetY(RoundingModule.IntSlotE, Arg2) * m + 10 * m, SurveyCalculator.CenterStringFormat)
+                    g.DrawString(firstPart, labelFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + SurveyCalculator.lq(RoundingModule.IntSlotE, Arg2) * m, SurveyCalculator.ScreenY1 + SurveyCalculator.lr(RoundingModule.IntSlotE, Arg2) * m, SurveyCalculator.CenterStringFormat)
+                    g.DrawString(secondPart, labelFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + SurveyCalculator.lq(RoundingModule.IntSlotE, Arg2) * m - 1 * m, SurveyCalculator.ScreenY1 + SurveyCalculator.lr(RoundingModule.IntSlotE, Arg2) * m + 10 * m, SurveyCalculator.CenterStringFormat)
                 Else
-                    g.DrawString(RoundingModule.LabelGridB(RoundingModule.IntSlotE, Arg2), labelFont, SurveyCalculator.BlackBrush, SurveyCalculator.PointX + SurveyCalculator.LabelOffsetX(RoundingModule.IntSlotE, Arg2) * m, SurveyCalculator.PointY + SurveyCalculator.LabelOffsetY(RoundingModule.IntSlotE, Arg2) * m, SurveyCalculator.CenterStringFormat)
+                    g.DrawString(RoundingModule.LabelGridB(RoundingModule.IntSlotE, Arg2), labelFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + SurveyCalculator.lq(RoundingModule.IntSlotE, Arg2) * m, SurveyCalculator.ScreenY1 + SurveyCalculator.lr(RoundingModule.IntSlotE, Arg2) * m, SurveyCalculator.CenterStringFormat)
                 End If
             End If
         Next
@@ -170,53 +168,53 @@ Partial Public Class MainForm
     Private Sub ReservedHandler14(ByVal sender As Object, ByVal e As System.EventArgs)
     End Sub
 
-    Private Sub HighlightInputOnEnter(ByVal sender As Object, ByVal e As System.EventArgs)
-        TextBox3.Enabled = True
-        ComboBox1.Font = New System.Drawing.Font("tahoma", 8, System.Drawing.FontStyle.Bold)
-        ComboBox1.ForeColor = Color.FromArgb(255, 0, 0)
-        ComboBox1.BackColor = Color.FromArgb(255, 255, 192)
+    Private Sub HighlightInputOnEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles UnitComboBox.GotFocus
+        SoftInputPanel.Enabled = True
+        UnitComboBox.Font = New System.Drawing.Font("tahoma", 8, System.Drawing.FontStyle.Bold)
+        UnitComboBox.ForeColor = Color.FromArgb(255, 0, 0)
+        UnitComboBox.BackColor = Color.FromArgb(255, 255, 192)
     End Sub
 
-    Private Sub ValidateInputOnEnterKey(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub ValidateInputOnEnterKey(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles UnitComboBox.KeyPress
         If Asc(e.KeyChar) = Keys.Enter Then
-            While IsNumeric(ComboBox1.Text) = False
+            While IsNumeric(UnitComboBox.Text) = False
                 MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "ฟังก์ชั่นแปลงหน่วย", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                ComboBox1.Text = ""
-                ComboBox1.Focus()
+                UnitComboBox.Text = ""
+                UnitComboBox.Focus()
                 Exit Sub
             End While
-            TextBox3.Enabled = False
-            Button3.Focus()
+            SoftInputPanel.Enabled = False
+            searchButton.Focus()
         End If
     End Sub
 
-    Private Sub ResetInputOnLeave(ByVal sender As Object, ByVal e As System.EventArgs)
-        TextBox3.Enabled = False
-        ComboBox1.ForeColor = Color.Black
-        ComboBox1.BackColor = Color.White
+    Private Sub ResetInputOnLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles UnitComboBox.LostFocus
+        SoftInputPanel.Enabled = False
+        UnitComboBox.ForeColor = Color.Black
+        UnitComboBox.BackColor = Color.White
 
     End Sub
 
-    Private Sub ValidateNumericInput(ByVal sender As Object, ByVal e As System.EventArgs)
-        If IsNumeric(ComboBox1.Text) = False Then
+    Private Sub ValidateNumericInput(ByVal sender As Object, ByVal e As System.EventArgs) Handles UnitComboBox.Leave
+        If IsNumeric(UnitComboBox.Text) = False Then
             MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "ฟังก์ชั่นแปลงหน่วย", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            ComboBox1.Text = ""
-            ComboBox1.Focus()
+            UnitComboBox.Text = ""
+            UnitComboBox.Focus()
             Exit Sub
         End If
 
     End Sub
 
-    Private Sub RefreshItemList(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RefreshItemList(ByVal sender As Object, ByVal e As System.EventArgs) Handles pinSearchTextBox.GotFocus
         Dim i As Integer
         Dim col As Integer
-        TextBox3.Enabled = True
-        TextBox4.Text = ""
+        SoftInputPanel.Enabled = True
+        pinSearchTextBox.Text = ""
 
         If RoundingModule.IntSlotG > 1 Then
             For i = 1 To RoundingModule.IntSlotG
-                If Not ListBox2.Items.Contains(RoundingModule.LabelArray(i - 1)) Then
-                    ListBox2.Items.Add(RoundingModule.LabelArray(i - 1))
+                If Not itemList.Items.Contains(RoundingModule.LabelArray(i - 1)) Then
+                    itemList.Items.Add(RoundingModule.LabelArray(i - 1))
                 End If
             Next
         End If
@@ -225,8 +223,8 @@ Partial Public Class MainForm
             For col = 1 To RoundingModule.IntSlotI
                 If RoundingModule.IndexTable(col) > 0 Then
                     For i = 1 To RoundingModule.IndexTable(col)
-                        If Not ListBox2.Items.Contains(RoundingModule.LabelGridC(i - 1, col)) Then
-                            ListBox2.Items.Add(RoundingModule.LabelGridC(i - 1, col))
+                        If Not itemList.Items.Contains(RoundingModule.LabelGridA(i - 1, col)) Then
+                            itemList.Items.Add(RoundingModule.LabelGridA(i - 1, col))
                         End If
                     Next
                 End If
@@ -237,8 +235,8 @@ Partial Public Class MainForm
             For col = 1 To RoundingModule.IntSlotL
                 If RoundingModule.IndexVector(col) > 0 Then
                     For i = 1 To RoundingModule.IndexVector(col)
-                        If Not ListBox2.Items.Contains(RoundingModule.LabelGridB(i - 1, col)) Then
-                            ListBox2.Items.Add(RoundingModule.LabelGridB(i - 1, col))
+                        If Not itemList.Items.Contains(RoundingModule.LabelGridB(i - 1, col)) Then
+                            itemList.Items.Add(RoundingModule.LabelGridB(i - 1, col))
                         End If
                     Next
                 End If
@@ -246,136 +244,136 @@ Partial Public Class MainForm
         End If
 
         col = 59
-        If SurveyCalculator.RowCount59 > 1 Then
-            For i = 1 To SurveyCalculator.RowCount59 - 1
+        If SurveyCalculator.Column59Count > 1 Then
+            For i = 1 To SurveyCalculator.Column59Count - 1
                 If RoundingModule.MatrixK(i, col) <> -9999.99999 Then
-                    If Not ListBox2.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
-                        ListBox2.Items.Add(RoundingModule.LabelGridB(i, col))
+                    If Not itemList.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
+                        itemList.Items.Add(RoundingModule.LabelGridB(i, col))
                     End If
                 End If
             Next
         End If
 
         col = 58
-        If SurveyCalculator.RowCount58 > 1 Then
-            For i = 1 To SurveyCalculator.RowCount58 - 1
+        If SurveyCalculator.Column58Count > 1 Then
+            For i = 1 To SurveyCalculator.Column58Count - 1
                 If RoundingModule.MatrixK(i, col) <> -9999.99999 Then
-                    If Not ListBox2.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
-                        ListBox2.Items.Add(RoundingModule.LabelGridB(i, col))
+                    If Not itemList.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
+                        itemList.Items.Add(RoundingModule.LabelGridB(i, col))
                     End If
                 End If
             Next
         End If
 
         col = 52
-        If SurveyCalculator.RowCount52 > 1 Then
-            For i = 1 To SurveyCalculator.RowCount52 - 1
+        If SurveyCalculator.Column52Count > 1 Then
+            For i = 1 To SurveyCalculator.Column52Count - 1
                 If RoundingModule.MatrixK(i, col) <> -9999.99999 Then
-                    If Not ListBox2.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
-                        ListBox2.Items.Add(RoundingModule.LabelGridB(i, col))
+                    If Not itemList.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
+                        itemList.Items.Add(RoundingModule.LabelGridB(i, col))
                     End If
                 End If
             Next
         End If
 
         col = 51
-        If SurveyCalculator.RowCount51 > 1 Then
-            For i = 1 To SurveyCalculator.RowCount51 - 1
+        If SurveyCalculator.Column51Count > 1 Then
+            For i = 1 To SurveyCalculator.Column51Count - 1
                 If RoundingModule.MatrixK(i, col) <> -9999.99999 Then
-                    If Not ListBox2.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
-                        ListBox2.Items.Add(RoundingModule.LabelGridB(i, col))
+                    If Not itemList.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
+                        itemList.Items.Add(RoundingModule.LabelGridB(i, col))
                     End If
                 End If
             Next
         End If
 
         col = 57
-        If SurveyCalculator.RowCount57 > 1 Then
-            For i = 1 To SurveyCalculator.RowCount57 - 1
+        If SurveyCalculator.Column57Count > 1 Then
+            For i = 1 To SurveyCalculator.Column57Count - 1
                 If RoundingModule.MatrixK(i, col) <> -9999.99999 Then
-                    If Not ListBox2.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
-                        ListBox2.Items.Add(RoundingModule.LabelGridB(i, col))
+                    If Not itemList.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
+                        itemList.Items.Add(RoundingModule.LabelGridB(i, col))
                     End If
                 End If
             Next
         End If
 
         col = 56
-        If SurveyCalculator.RowCount56 > 1 Then
-            For i = 1 To SurveyCalculator.RowCount56 - 1
+        If SurveyCalculator.Column56Count > 1 Then
+            For i = 1 To SurveyCalculator.Column56Count - 1
                 If RoundingModule.MatrixK(i, col) <> -9999.99999 Then
-                    If Not ListBox2.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
-                        ListBox2.Items.Add(RoundingModule.LabelGridB(i, col))
+                    If Not itemList.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
+                        itemList.Items.Add(RoundingModule.LabelGridB(i, col))
                     End If
                 End If
             Next
         End If
 
         col = 55
-        If SurveyCalculator.RowCount55 > 1 Then
+        If SurveyCalculator.Column55Count > 1 Then
             col = 55
-            For i = 1 To SurveyCalculator.RowCount55 - 1
+            For i = 1 To SurveyCalculator.Column55Count - 1
                 If RoundingModule.MatrixK(i, col) <> -9999.99999 Then
-                    If Not ListBox2.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
-                        ListBox2.Items.Add(RoundingModule.LabelGridB(i, col))
+                    If Not itemList.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
+                        itemList.Items.Add(RoundingModule.LabelGridB(i, col))
                     End If
                 End If
             Next
         End If
 
         col = 54
-        If SurveyCalculator.RowCount54 > 1 Then
-            For i = 1 To SurveyCalculator.RowCount54 - 1
+        If SurveyCalculator.Column54Count > 1 Then
+            For i = 1 To SurveyCalculator.Column54Count - 1
                 If RoundingModule.MatrixK(i, col) <> -9999.99999 Then
-                    If Not ListBox2.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
-                        ListBox2.Items.Add(RoundingModule.LabelGridB(i, col))
+                    If Not itemList.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
+                        itemList.Items.Add(RoundingModule.LabelGridB(i, col))
                     End If
                 End If
             Next
         End If
 
         col = 53
-        If SurveyCalculator.RowCount53 > 1 Then
-            For i = 1 To SurveyCalculator.RowCount53 - 1
+        If SurveyCalculator.Column53Count > 1 Then
+            For i = 1 To SurveyCalculator.Column53Count - 1
                 If RoundingModule.MatrixK(i, col) <> -9999.99999 Then
-                    If Not ListBox2.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
-                        ListBox2.Items.Add(RoundingModule.LabelGridB(i, col))
+                    If Not itemList.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
+                        itemList.Items.Add(RoundingModule.LabelGridB(i, col))
                     End If
                 End If
             Next
         End If
 
         col = 50
-        If SurveyCalculator.RowCount50 > 0 Then
-            For i = 1 To SurveyCalculator.RowCount50
-                If RoundingModule.MatrixK(i, col) <> -9999.99999 AndAlso Not ListBox2.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
-                    ListBox2.Items.Add(RoundingModule.LabelGridB(i, col))
+        If SurveyCalculator.Column50Count > 0 Then
+            For i = 1 To SurveyCalculator.Column50Count
+                If RoundingModule.MatrixK(i, col) <> -9999.99999 AndAlso Not itemList.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
+                    itemList.Items.Add(RoundingModule.LabelGridB(i, col))
                 End If
             Next
         End If
 
-        TextBox4.Font = New System.Drawing.Font("tahoma", 8, System.Drawing.FontStyle.Bold)
-        TextBox4.ForeColor = Color.FromArgb(255, 0, 0)
-        TextBox4.BackColor = Color.FromArgb(255, 255, 192)
-        ListBox3.Items.Clear()
-        SortPinList(ListBox2.Items.Count - 1)
-        For i = 0 To ListBox2.Items.Count - 1
-            ListBox3.Items.Add(ListBox2.Items(i))
+        pinSearchTextBox.Font = New System.Drawing.Font("tahoma", 8, System.Drawing.FontStyle.Bold)
+        pinSearchTextBox.ForeColor = Color.FromArgb(255, 0, 0)
+        pinSearchTextBox.BackColor = Color.FromArgb(255, 255, 192)
+        pinList.Items.Clear()
+        SortPinList(itemList.Items.Count - 1)
+        For i = 0 To itemList.Items.Count - 1
+            pinList.Items.Add(itemList.Items(i))
         Next
-        If ListBox3.Items.Count > 0 Then ListBox3.Visible = True
+        If pinList.Items.Count > 0 Then pinList.Visible = True
     End Sub
 
-    Private Sub CommitOnEnterKey(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub CommitOnEnterKey(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles pinSearchTextBox.KeyPress
         If Asc(e.KeyChar) = Keys.Enter Then
             SearchPin()
-            TextBox4.BackColor = Color.White
-            TextBox4.ForeColor = Color.Black
+            pinSearchTextBox.BackColor = Color.White
+            pinSearchTextBox.ForeColor = Color.Black
         End If
     End Sub
 
-    Private Sub ResetOutputOnLeave(ByVal sender As Object, ByVal e As System.EventArgs)
-        TextBox3.Enabled = False
-        TextBox4.BackColor = Color.White
+    Private Sub ResetOutputOnLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles pinSearchTextBox.LostFocus
+        SoftInputPanel.Enabled = False
+        pinSearchTextBox.BackColor = Color.White
 
     End Sub
 End Class

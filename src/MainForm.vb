@@ -1,4 +1,4 @@
-Partial Public Class MainForm
+Partial Public Class Ӗ
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
@@ -67,7 +67,6 @@ Partial Public Class MainForm
     Friend WithEvents SettingsMenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents AboutMenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents HelpMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents FileMenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents EditMenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents ViewMenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents ToolsMenuItem As System.Windows.Forms.MenuItem

@@ -1,20 +1,5 @@
-Partial Class OpenForm
+Partial Public Class ӓ
     Inherits System.Windows.Forms.Form
-
-    Private _mainMenu As System.Windows.Forms.MainMenu
-    Public WithEvents NameLine As System.Windows.Forms.TextBox
-    Public WithEvents DataHAv As System.Windows.Forms.TextBox
-    Public WithEvents Label1 As System.Windows.Forms.Label
-    Public WithEvents Label10 As System.Windows.Forms.Label
-    Public WithEvents Label9 As System.Windows.Forms.Label
-    Public WithEvents Label7 As System.Windows.Forms.Label
-    Public WithEvents Label6 As System.Windows.Forms.Label
-    Public WithEvents Label5 As System.Windows.Forms.Label
-    Public WithEvents Label21 As System.Windows.Forms.Label
-    Public WithEvents Label20 As System.Windows.Forms.Label
-    Public WithEvents Label19 As System.Windows.Forms.Label
-    Public WithEvents ForeText As System.Windows.Forms.Label
-    Public WithEvents Label8 As System.Windows.Forms.Label
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()

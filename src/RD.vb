@@ -1,15 +1,5 @@
-Partial Public Class RD
+Partial Public Class ӓ
     Inherits Form
-
-#Region "Member Variables"
-    Private RowPanels() As Panel
-    Private PinNameTextBoxes() As TextBox
-    Private AngleTextBoxes() As TextBox
-    Private DistanceTextBoxes() As TextBox ' controls
-
-    ' variable ที่ใช้เก็บตำแหน่ง row ปัจจุบันในการเรียกดูข้อมูล[ต้องเปลี่ยน เมื่อมีการ Edit ข้อมูลใน controls]
-    Public CurrentIndex As Integer
-#End Region
 
     Public Sub OnBoxEntered(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim found As Boolean
@@ -44,15 +34,15 @@ Partial Public Class RD
 
         Do ' สร้าง loop ให้จับครบทุก textbox ใน Panel
             k = AngleTextBoxes(intControlReference).Focused
-            l = PinNameTextBoxes(intControlReference).Focused
+            l = TB11(intControlReference).Focused
             ish = DistanceTextBoxes(intControlReference).Focused
             If k Then
                 CurrentIndex = intControlReference
                 found = True
             ElseIf l Then
                 CurrentIndex = intControlReference
-                Do While PinNameTextBoxes(intControlReference).Text = ""
-                    PinNameTextBoxes(intControlReference).Text = txtDefaultPin.Text
+                Do While TB11(intControlReference).Text = ""
+                    TB11(intControlReference).Text = NameLine.Text
                     Exit Do
                 Loop
                 found = True
@@ -64,12 +54,12 @@ Partial Public Class RD
             intControlReference += 1
         Loop Until found Or i > 4
 
-        If CurrentIndex Mod 4 = 0 And l And Not btnAdd.Enabled Then
-            btnAdd.Enabled = True
+        If CurrentIndex Mod 4 = 0 And l And Not InputPanel1.Enabled Then
+            InputPanel1.Enabled = True
         End If
     End Sub
 
-    Private Sub InsertRow(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnInsert.Click
+    Private Sub InsertRow(ByVal sender As Object, ByVal e As System.EventArgs) Handles btninsert.Click
         If CurrentIndex = -1 Then
             Exit Sub
         End If
@@ -77,14 +67,15 @@ Partial Public Class RD
         RoundingModule.IntSlotF = 0
         Do
             RoundingModule.IntSlotF = RoundingModule.IntSlotF + 1
+            If CurrentIndex + RoundingModule.IntSlotF > 59 Then Exit Do ' all 60 rows full: no row may be pushed out
             If AngleTextBoxes(CurrentIndex + RoundingModule.IntSlotF).Text = "" Then
                 'shift text to the next row
-                PinNameTextBoxes(CurrentIndex + RoundingModule.IntSlotF).Text = PinNameTextBoxes(CurrentIndex + RoundingModule.IntSlotF - 1).Text
+                TB11(CurrentIndex + RoundingModule.IntSlotF).Text = TB11(CurrentIndex + RoundingModule.IntSlotF - 1).Text
                 AngleTextBoxes(CurrentIndex + RoundingModule.IntSlotF).Text = AngleTextBoxes(CurrentIndex + RoundingModule.IntSlotF - 1).Text
                 DistanceTextBoxes(CurrentIndex + RoundingModule.IntSlotF).Text = DistanceTextBoxes(CurrentIndex + RoundingModule.IntSlotF - 1).Text
 
                 ' clear last text
-                PinNameTextBoxes(CurrentIndex + RoundingModule.IntSlotF - 1).Text = ""
+                TB11(CurrentIndex + RoundingModule.IntSlotF - 1).Text = ""
                 AngleTextBoxes(CurrentIndex + RoundingModule.IntSlotF - 1).Text = ""
                 DistanceTextBoxes(CurrentIndex + RoundingModule.IntSlotF - 1).Text = ""
                 RoundingModule.IntSlotF = 0
@@ -94,7 +85,7 @@ Partial Public Class RD
         CurrentIndex = -1
     End Sub
 
-    Private Sub RemoveRow(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDelete.Click
+    Private Sub RemoveRow(ByVal sender As Object, ByVal e As System.EventArgs) Handles btndel.Click
         Dim i As Integer
 
         If CurrentIndex = -1 Then
@@ -102,7 +93,7 @@ Partial Public Class RD
         End If
 
         ' Clear current row
-        PinNameTextBoxes(CurrentIndex).Text = ""
+        TB11(CurrentIndex).Text = ""
         AngleTextBoxes(CurrentIndex).Text = ""
         DistanceTextBoxes(CurrentIndex).Text = ""
 
@@ -110,7 +101,7 @@ Partial Public Class RD
         i = 0
         Do
             i = i + 1
-            PinNameTextBoxes(CurrentIndex + i - 1).Text = PinNameTextBoxes(CurrentIndex + i).Text
+            TB11(CurrentIndex + i - 1).Text = TB11(CurrentIndex + i).Text
             AngleTextBoxes(CurrentIndex + i - 1).Text = AngleTextBoxes(CurrentIndex + i).Text
             DistanceTextBoxes(CurrentIndex + i - 1).Text = DistanceTextBoxes(CurrentIndex + i).Text
         Loop Until AngleTextBoxes(CurrentIndex + i).Text = ""
@@ -118,32 +109,32 @@ Partial Public Class RD
         CurrentIndex = -1
     End Sub
 
-    Private Sub ReturnToMenu(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBack.Click
+    Private Sub ReturnToMenu(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
         My.AppContext.GetForms().MainMenu.Visible = True
-        SurveyCalculator.ActivePage = 1
-        btnAdd.Enabled = False
+        SurveyCalculator.RefreshFlag = 1
+        InputPanel1.Enabled = False
         Me.Visible = False
     End Sub
 
-    Private Sub ShowInstructions(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHelp.Click
+    Private Sub ShowInstructions(ByVal sender As Object, ByVal e As System.EventArgs) Handles CalculatorMenuItem.Click
         My.AppContext.GetForms().Instructions.Visible = True
     End Sub
 
-    Private Sub ResetEntries(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrReset.Tick
+    Private Sub ResetEntries(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         Call BuildControls()
     End Sub
 
-    Private Sub MaximizeWhenFilled(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAdd.EnabledChanged
+    Private Sub MaximizeWhenFilled(ByVal sender As Object, ByVal e As System.EventArgs) Handles InputPanel1.EnabledChanged
         Dim i As Int16
         Dim j As Int16
 
-        If btnAdd.Enabled Then
+        If InputPanel1.Enabled Then
             ' ถ้าหากมีการ Enable ปุ่ม "เพิ่ม" ให้ โปรแกรมจะทำการ Resize Form หลักให้ใหญ่ขึ้น เพื่อที่จะแสดง row ที่ใส่เพิ่ม
-            If numRow.Enabled Then
+            If VScrollBar1.Enabled Then
                 For i = 0 To 14
                     If RowPanels(i).Visible = True Then
                         For j = 0 To 3
-                            If PinNameTextBoxes(4 * i + j).Focused = True Then
+                            If TB11(4 * i + j).Focused = True Then
                                 WindowState = FormWindowState.Maximized
                                 Exit Sub
                             End If
@@ -160,13 +151,13 @@ Partial Public Class RD
                 Next
             End If
 
-            If txtFrontFlag.Focused Then
+            If DataName3.Focused Then
                 WindowState = FormWindowState.Maximized
             End If
-            If txtTotal.Focused Then
+            If DataNIn.Focused Then
                 WindowState = FormWindowState.Maximized
             End If
-            If txtLevel.Focused Then
+            If DataEIn.Focused Then
                 WindowState = FormWindowState.Maximized
             End If
         Else
@@ -179,12 +170,12 @@ Partial Public Class RD
         Dim box As TextBox = CType(sender, TextBox)
 
         If e.KeyChar = ControlChars.Cr Then ' If Enter Pressed
-            If PinNameTextBoxes(CurrentIndex).Text <> "" Then
+            If TB11(CurrentIndex).Text <> "" Then
                 AngleTextBoxes(CurrentIndex).Focus()
             Else
                 MessageBox.Show("กรุณาป้อนชื่อหมุด", xb9d8bb5e6df032aa.StringTable.GetString("", 1455975007), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                PinNameTextBoxes(CurrentIndex).Text = ""
-                PinNameTextBoxes(CurrentIndex).Focus()
+                TB11(CurrentIndex).Text = ""
+                TB11(CurrentIndex).Focus()
             End If
         End If
     End Sub
@@ -201,7 +192,7 @@ Partial Public Class RD
                 DistanceTextBoxes(CurrentIndex).Focus()
             Else
                 DistanceTextBoxes(0).Text = CStr(0)
-                PinNameTextBoxes(1).Focus()
+                TB11(1).Focus()
             End If
         End If
     End Sub
@@ -213,7 +204,7 @@ Partial Public Class RD
         If e.KeyChar = ControlChars.Cr Then ' If Enter Pressed
             If CurrentIndex = 0 Then
                 DistanceTextBoxes(0).Text = CStr(0)
-                PinNameTextBoxes(1).Focus()
+                TB11(1).Focus()
                 Exit Sub
             End If
 
@@ -224,7 +215,7 @@ Partial Public Class RD
                 Exit Sub
             End If
 
-            If SurveyCalculator.UnitType = xb9d8bb5e6df032aa.StringTable.GetString("", 1383041906) Then
+            If SurveyCalculator.ScaleUnit = xb9d8bb5e6df032aa.StringTable.GetString("", 1383041906) Then
                 box.Text = CStr(SurveyCalculator.UnitFactor * CDbl(box.Text))
             Else
                 box.Text = CStr(CDbl(box.Text) / SurveyCalculator.UnitFactor)
@@ -233,272 +224,272 @@ Partial Public Class RD
             ' Checking the last row in the array
             If CurrentIndex <> 59 Then
                 If (CurrentIndex + 1) Mod 4 <> 0 Then
-                    PinNameTextBoxes(CurrentIndex + 1).Focus()
+                    TB11(CurrentIndex + 1).Focus()
                 Else ' first row of the next panel
                     shortCurrentRDNo = CShort((CurrentIndex + 1) / 4 - 1) ' No of current suite
-                    numRow.Value = shortCurrentRDNo + 1
+                    VScrollBar1.Value = shortCurrentRDNo + 1
 
-                    PinNameTextBoxes(CurrentIndex + 1).Focus()
+                    TB11(CurrentIndex + 1).Focus()
                 End If
             End If
         End If
     End Sub
 
-    Private Sub EnableTimerOnEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtRearFlag.GotFocus
-        btnAdd.Enabled = True
+    Private Sub EnableTimerOnEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataName1.GotFocus
+        InputPanel1.Enabled = True
     End Sub
 
-    Private Sub OnRearFlagKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtRearFlag.KeyPress
+    Private Sub OnRearFlagKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataName1.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
-            Do While txtRearFlag.Text <> ""
-                txtFirstFlag.Focus()
+            Do While DataName1.Text <> ""
+                DataName2.Focus()
                 Exit Sub
             Loop
             MessageBox.Show("กรุณาป้อนชื่อหมุดธงหลัง", xb9d8bb5e6df032aa.StringTable.GetString("", 1887977250), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            txtRearFlag.Text = ""
-            txtRearFlag.Focus()
+            DataName1.Text = ""
+            DataName1.Focus()
         End If
     End Sub
 
-    Private Sub EnableTimerOnRearFlag(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtFirstFlag.GotFocus
-        btnAdd.Enabled = True
+    Private Sub EnableTimerOnRearFlag(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataName2.GotFocus
+        InputPanel1.Enabled = True
     End Sub
 
-    Private Sub OnFirstFlagKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtFirstFlag.KeyPress
+    Private Sub OnFirstFlagKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataName2.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
-            If txtFirstFlag.Text = "" Then
+            If DataName2.Text = "" Then
                 MessageBox.Show("กรุณาป้อนชื่อหมุดแรกออก", xb9d8bb5e6df032aa.StringTable.GetString("", 378863628), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                txtFirstFlag.Text = ""
-                txtFirstFlag.Focus()
+                DataName2.Text = ""
+                DataName2.Focus()
             Else
-                txtEntry.Focus()
+                ElevNOut.Focus()
             End If
         End If
     End Sub
 
-    Private Sub EnableTimerOnFirstFlag(ByVal sender As Object, ByVal e As System.EventArgs)
-        btnAdd.Enabled = True
+    Private Sub EnableTimerOnFirstFlag(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataNOut.GotFocus
+        InputPanel1.Enabled = True
     End Sub
 
-    Private Sub OnRowCountKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub OnRowCountKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataNOut.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
-            If IsNumeric(txtRowCount.Text) Then
-                txtTarget.Focus()
+            If IsNumeric(DataNOut.Text) Then
+                DataEOut.Focus()
             Else
                 MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.StringTable.GetString("", 9304310), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                txtRowCount.Text = ""
-                txtRowCount.Focus()
+                DataNOut.Text = ""
+                DataNOut.Focus()
             End If
         End If
     End Sub
 
-    Private Sub EnableTimerOnRowCount(ByVal sender As Object, ByVal e As System.EventArgs)
-        btnAdd.Enabled = True
+    Private Sub EnableTimerOnRowCount(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataEOut.GotFocus
+        InputPanel1.Enabled = True
     End Sub
 
-    Private Sub OnTargetKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub OnTargetKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataEOut.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
-            Do Until IsNumeric(txtTarget.Text)
+            Do Until IsNumeric(DataEOut.Text)
                 MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.StringTable.GetString("", 1678562654), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                txtTarget.Text = ""
-                txtTarget.Focus()
+                DataEOut.Text = ""
+                DataEOut.Focus()
                 Exit Sub
             Loop
-            PinNameTextBoxes(0).Text = txtFirstFlag.Text
+            TB11(0).Text = DataName2.Text
             DistanceTextBoxes(0).Text = CStr(0)
-            txtFrontFlag.Focus()
+            DataName3.Focus()
         End If
     End Sub
 
-    Private Sub EnableTimerOnTarget(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtEntry.GotFocus
-        btnAdd.Enabled = True
+    Private Sub EnableTimerOnTarget(ByVal sender As Object, ByVal e As System.EventArgs) Handles ElevNOut.GotFocus
+        InputPanel1.Enabled = True
     End Sub
 
-    Private Sub OnEntryKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtEntry.KeyPress
+    Private Sub OnEntryKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ElevNOut.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
-            Do While IsNumeric(txtEntry.Text)
-                txtRowCount.Focus()
+            Do While IsNumeric(ElevNOut.Text)
+                DataNOut.Focus()
                 Exit Sub
             Loop
             MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.StringTable.GetString("", 1892692977), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            txtEntry.Text = ""
-            txtEntry.Focus()
+            ElevNOut.Text = ""
+            ElevNOut.Focus()
         End If
     End Sub
 
-    Private Sub EnableTimerOnEntry(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtItem.GotFocus
-        btnAdd.Enabled = True
+    Private Sub EnableTimerOnEntry(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataK.GotFocus
+        InputPanel1.Enabled = True
     End Sub
 
-    Private Sub OnItemKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtItem.KeyPress
+    Private Sub OnItemKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataK.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
-            Do Until IsNumeric(txtItem.Text)
+            Do Until IsNumeric(DataK.Text)
                 MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.StringTable.GetString("", 1075242140), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                txtItem.Text = ""
-                txtItem.Focus()
+                DataK.Text = ""
+                DataK.Focus()
                 Exit Sub
             Loop
-            txtScore.Focus()
+            DataHAv.Focus()
         End If
     End Sub
 
-    Private Sub EnableTimerOnItem(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtScore.GotFocus
-        btnAdd.Enabled = True
+    Private Sub EnableTimerOnItem(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataHAv.GotFocus
+        InputPanel1.Enabled = True
     End Sub
 
-    Private Sub OnScoreKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtScore.KeyPress
+    Private Sub OnScoreKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataHAv.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
-            If Not IsNumeric(txtScore.Text) Then
+            If Not IsNumeric(DataHAv.Text) Then
                 MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.StringTable.GetString("", 1151283932), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                txtScore.Text = ""
-                txtScore.Focus()
+                DataHAv.Text = ""
+                DataHAv.Focus()
             Else
-                btnAdd.Enabled = False
+                InputPanel1.Enabled = False
             End If
         End If
     End Sub
 
-    Private Sub EnableTimerOnScore(ByVal sender As Object, ByVal e As System.EventArgs)
-        btnAdd.Enabled = True
+    Private Sub EnableTimerOnScore(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataName3.GotFocus
+        InputPanel1.Enabled = True
     End Sub
 
-    Private Sub OnFrontFlagKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub OnFrontFlagKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataName3.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
-            Do While txtFrontFlag.Text = ""
-                MessageBox.Show("กรุณาป้อนชื่อหมุดธงหน้า", xb9d8bb5e6df032aa.StringTable.GetString("", 1148394302), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                txtFrontFlag.Text = ""
-                txtFrontFlag.Focus()
+            Do While DataName3.Text = ""
+                MessageBox.Show("กรุณาป้อนชื่อหมุดเข้าบรรจบ", xb9d8bb5e6df032aa.StringTable.GetString("", 1148394302), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                DataName3.Text = ""
+                DataName3.Focus()
                 Exit Sub
             Loop
-            txtTotal.Focus()
+            DataNIn.Focus()
         End If
     End Sub
 
-    Private Sub EnableTimerOnFrontFlag(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtFinish.GotFocus
-        btnAdd.Enabled = True
+    Private Sub EnableTimerOnFrontFlag(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataName4.GotFocus
+        InputPanel1.Enabled = True
     End Sub
 
-    Private Sub OnFinishKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtFinish.KeyPress
+    Private Sub OnFinishKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataName4.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
-            Do While txtFinish.Text <> ""
-                btnAdd.Enabled = False
+            Do While DataName4.Text <> ""
+                InputPanel1.Enabled = False
                 Exit Sub
             Loop
-            MessageBox.Show("กรุณาป้อนชื่อหมุดเข้าบรรจบ", xb9d8bb5e6df032aa.StringTable.GetString("", 481643253), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            txtFinish.Text = ""
-            btnUnit.Focus()
-            btnAdd.Enabled = False
+            MessageBox.Show("กรุณาป้อนชื่อหมุดธงหน้า", xb9d8bb5e6df032aa.StringTable.GetString("", 481643253), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            DataName4.Text = ""
+            btn1.Focus()
+            InputPanel1.Enabled = False
         End If
     End Sub
 
-    Private Sub EnableTimerOnFinish(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTotal.GotFocus
-        btnAdd.Enabled = True
+    Private Sub EnableTimerOnFinish(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataNIn.GotFocus
+        InputPanel1.Enabled = True
     End Sub
 
-    Private Sub OnTotalKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtTotal.KeyPress
+    Private Sub OnTotalKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataNIn.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
-            If Not IsNumeric(txtTotal.Text) Then
+            If Not IsNumeric(DataNIn.Text) Then
                 MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.StringTable.GetString("", 1011221960), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                txtTotal.Text = ""
-                txtTotal.Focus()
+                DataNIn.Text = ""
+                DataNIn.Focus()
             Else
-                txtLevel.Focus()
+                DataEIn.Focus()
             End If
         End If
     End Sub
 
-    Private Sub EnableTimerOnLevel(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtLevel.GotFocus
-        btnAdd.Enabled = True
+    Private Sub EnableTimerOnLevel(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataEIn.GotFocus
+        InputPanel1.Enabled = True
     End Sub
 
-    Private Sub OnLevelKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtLevel.KeyPress
+    Private Sub OnLevelKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataEIn.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
-            If Not IsNumeric(txtLevel.Text) Then
+            If Not IsNumeric(DataEIn.Text) Then
                 MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.StringTable.GetString("", 793118476), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                txtLevel.Text = ""
-                txtLevel.Focus()
+                DataEIn.Text = ""
+                DataEIn.Focus()
             Else
-                btnAdd.Enabled = False
+                InputPanel1.Enabled = False
             End If
         End If
     End Sub
 
-    Private Sub EnableTimerOnBonus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtLast.GotFocus
-        btnAdd.Enabled = True
+    Private Sub EnableTimerOnBonus(ByVal sender As Object, ByVal e As System.EventArgs) Handles ElevNIn.GotFocus
+        InputPanel1.Enabled = True
     End Sub
 
-    Private Sub OnLastKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtLast.KeyPress
+    Private Sub OnLastKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ElevNIn.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
-            Do Until IsNumeric(txtLast.Text)
+            Do Until IsNumeric(ElevNIn.Text)
                 MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.StringTable.GetString("", 352776655), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                txtLast.Text = ""
-                btnUnit.Focus()
-                btnAdd.Enabled = False
+                ElevNIn.Text = ""
+                btn1.Focus()
+                InputPanel1.Enabled = False
                 Exit Sub
             Loop
-            btnAdd.Enabled = False
+            InputPanel1.Enabled = False
         End If
     End Sub
 
-    Private Sub DisableTimerOnLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtRearFlag.LostFocus
-        btnAdd.Enabled = False
+    Private Sub DisableTimerOnLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataName1.LostFocus
+        InputPanel1.Enabled = False
     End Sub
 
-    Private Sub DisableTimerOnPaint(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtFirstFlag.LostFocus
-        btnAdd.Enabled = False
+    Private Sub DisableTimerOnPaint(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataName2.LostFocus
+        InputPanel1.Enabled = False
     End Sub
 
-    Private Sub DisableTimerOnResize(ByVal sender As Object, ByVal e As System.EventArgs)
-        btnAdd.Enabled = False
+    Private Sub DisableTimerOnResize(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataNOut.LostFocus
+        InputPanel1.Enabled = False
     End Sub
 
-    Private Sub DisableTimerOnMove(ByVal sender As Object, ByVal e As System.EventArgs)
-        btnAdd.Enabled = False
+    Private Sub DisableTimerOnMove(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataEOut.LostFocus
+        InputPanel1.Enabled = False
     End Sub
 
-    Private Sub DisableTimerOnActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtEntry.LostFocus
-        btnAdd.Enabled = False
+    Private Sub DisableTimerOnActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles ElevNOut.LostFocus
+        InputPanel1.Enabled = False
     End Sub
 
-    Private Sub DisableTimerOnDeactivate(ByVal sender As Object, ByVal e As System.EventArgs)
-        btnAdd.Enabled = False
+    Private Sub DisableTimerOnDeactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataK.LostFocus
+        InputPanel1.Enabled = False
     End Sub
 
-    Private Sub DisableTimerOnClose(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtFinish.LostFocus
-        btnAdd.Enabled = False
+    Private Sub DisableTimerOnClose(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataName4.LostFocus
+        InputPanel1.Enabled = False
     End Sub
 
-    Private Sub DisableTimerOnShown(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtLast.LostFocus
-        btnAdd.Enabled = False
+    Private Sub DisableTimerOnShown(ByVal sender As Object, ByVal e As System.EventArgs) Handles ElevNIn.LostFocus
+        InputPanel1.Enabled = False
     End Sub
 
-    Private Sub DisableTimerOnGotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTotal.LostFocus
-        btnAdd.Enabled = False
+    Private Sub DisableTimerOnGotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataNIn.LostFocus
+        InputPanel1.Enabled = False
     End Sub
 
-    Private Sub DisableTimerOnLostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtLevel.LostFocus
-        btnAdd.Enabled = False
+    Private Sub DisableTimerOnLostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataEIn.LostFocus
+        InputPanel1.Enabled = False
     End Sub
 
-    Private Sub EnableTimerOnClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        btnAdd.Enabled = True
+    Private Sub EnableTimerOnClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles NameLine.GotFocus
+        InputPanel1.Enabled = True
     End Sub
 
-    Private Sub DisableTimerOnKeyDown(ByVal sender As Object, ByVal e As System.EventArgs)
-        btnAdd.Enabled = False
+    Private Sub DisableTimerOnKeyDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles NameLine.LostFocus
+        InputPanel1.Enabled = False
     End Sub
 
-    Private Sub OnUnitButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnUnit.Click
+    Private Sub OnUnitButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn1.Click
         ' Changing the unit button between x1 and the scaled unit
-        If btnUnit.Text = "x1" Then
-            If SurveyCalculator.UnitType = xb9d8bb5e6df032aa.StringTable.GetString("", 1057577243) Then
-                btnUnit.Text = "x40"
+        If btn1.Text = "x1" Then
+            If SurveyCalculator.ScaleUnit = xb9d8bb5e6df032aa.StringTable.GetString("", 1057577243) Then
+                btn1.Text = "x40"
             Else
-                btnUnit.Text = "/40"
+                btn1.Text = "/40"
             End If
             SurveyCalculator.UnitFactor = 40
         Else
-            btnUnit.Text = "x1"
+            btn1.Text = "x1"
             SurveyCalculator.UnitFactor = 1
         End If
     End Sub

@@ -463,4 +463,192 @@ Friend Module SurveyCalculator
         Return Math.Abs(CDbl(sumB + sumA - 52)) & Math.Abs(CDbl(sumA - sumB + 51))
     End Function
 
+    ' the running command
+    Public CurrentCommand As String = ""
+    Public ScaleUnit As String = ""
+    ' steps of the commands (pen-down in Form1.vb moves odd steps on, pen-up in Form1.2.vb the even ones)
+    Public AskStep As Integer, AngleStep As Integer, ParcelStep As Integer, DeleteParcelStep As Integer, ChangeParcelStep As Integer
+    Public FindStep As Integer, PerpStep As Integer, Right90Step As Integer, AngStep As Integer, AzStep As Integer, DistStep As Integer
+    Public InterStep As Integer, OnePointStep As Integer, TwoPointStep As Integer, OnlineStep As Integer, DeleteStep As Integer
+    Public EditStep As Integer, MoveStep As Integer, RenameStep As Integer, RenameParcelStep As Integer
+    ' corner picked on pen-down, counted on pen-up; highlight shown in the parcel modes
+    Public PointHit As Boolean, ShowMarkers As Boolean
+    ' zoom window state that pen-up clears after the repaint (Form1.2.vb:327; no file sets it)
+    Public ZoomActive As Boolean
+    Public MouseX As Integer, MouseY As Integer, CursorE As Double, CursorN As Double
+    ' hit-test outputs: traverse point, detail/column point, station shot, parcel
+    Public BenchmarkIndex As Integer, BenchmarkName As String
+    Public PointGroup As Integer, PointIndex As Integer, PointName As String
+    Public StationGroup As Integer, StationIndex As Integer, StationName As String
+    Public ParcelIndex As Integer, ParcelKind As Integer
+    ' picked targets (move, rename, delete, edit)
+    Public MoveGroup As Integer, MoveIndex As Integer, MoveStationGroup As Integer, MoveStationIndex As Integer, MoveBenchmark As Integer
+    Public PickKind As Short, MoveLabel As String, SelectedRow As String, SelectedColumn As String, EditRow As Integer, EditColumn As Integer
+    Public MoveCellGroup As Integer, MoveCellIndex As Integer, MoveCellName As String, MoveNameIndex As Integer, MoveNameText As String
+    Public MoveMarkerGroup As Integer, MoveMarkerIndex As Integer, MoveMarkerName As String, RenameParcelIndex As Integer
+    ' "ask" and "askdistaz" results
+    Public AngleName0 As String, AngleName1 As String, AngleName2 As String, AngleDistance As Double, AngleValue As Double
+    Public AngleBearing1 As Double, AngleBearing2 As Double
+    Public AskFromName As String, AskToName As String, AskDistance As Double, AskDistAzAzimuth As Double
+    ' picked points of the point commands
+    Public LineE1 As Double, LineN1 As Double, LineE2 As Double, LineN2 As Double, LineE3 As Double, LineN3 As Double, LineE4 As Double, LineN4 As Double
+    Public SlopeA As Double, SlopeB As Double, SlopeLine As Double, SlopePerp As Double
+    Public BaseE As Double, BaseN As Double, FromE As Double, FromN As Double, ToE As Double, ToN As Double
+    Public FindE1 As Double, FindN1 As Double, FindE2 As Double, FindN2 As Double
+    Public AngE1 As Double, AngN1 As Double, AngE2 As Double, AngN2 As Double, AzE As Double, AzN As Double
+    Public DistE1 As Double, DistN1 As Double, DistE2 As Double, DistN2 As Double
+    Public OnlineName1 As String, OnlineName2 As String, OnlineE1 As Double, OnlineN1 As Double, OnlineE2 As Double, OnlineN2 As Double, OnlineDistance As Double
+    Public OnlineMode As String = "", PerpendicularMode As Integer
+    ' parcel being built (first corner, running sums, corner names)
+    Public FirstGroup As Integer, FirstIndex As Integer, AreaTerm As Double
+    Public TotalSumE As Double, TotalSumN As Double, TotalDoubleArea As Double, TotalNames(60, 60) As String
+    Public SeparateSumE As Double, SeparateSumN As Double, SeparateDoubleArea As Double, SeparateNames(60, 60) As String
+    Public RemainSumE As Double, RemainSumN As Double, RemainDoubleArea As Double, RemainNames(60, 60) As String
+    ' deleted points (undo stack)
+    Public DeletedCount As Integer, DeletedJ(100) As Double, DeletedK(100) As Double, DeletedRows(100) As Integer, DeletedColumns(100) As Integer
+    Public RenameTarget As Integer
+    ' Graphics of the hit-test highlight (Form2 bitmaps/bitmaps2/drawline1/2 create it; pen-up disposes it)
+    Public SelectionGraphics As System.Drawing.Graphics
+    ' HitTestParcel / HitTestStation / HitTestBenchmark gates: set by no file, so they start where a tap can hit
+    ' (a total/remaining parcel is selectable unless its build has just started: menuTotal_Click clears its slot)
+    Public selectlang() As Integer = System.Linq.Enumerable.ToArray(System.Linq.Enumerable.Repeat(1, 61))
+    Public areaselect() As Integer = System.Linq.Enumerable.ToArray(System.Linq.Enumerable.Repeat(1, 61))
+    Public select1 As Integer, select2 As Integer, select3 As Integer
+    Public holelast As Integer = 1, holeselect1 As Integer, holeselect2 As Integer, PointLayerA As Integer = 1, PointLayerB As Integer, PointLayerC As Integer
+
+    ' licence: the code Form3_Load computes (Form1.3 compares the typed password with it) and the code setregistry saves
+    Public serialNumber As String, ez As String
+    ' current survey file path (placename; _.vb calls it mh)
+    Public placename As String = ""
+    ' overlay tool ("zoom") and its step; drag-pan button state (no setter in the first commit)
+    Public ToolMode As String = "", ZoomStep As Integer, ZoomButtonDown As Integer
+    ' 1 = a typed point name may repeat an existing one
+    Public AllowDuplicateNames As Integer
+    ' 1p / 2p: running double area, totals and the part cut off before the online line(s)
+    Public LimitedArea As Double, OnePointArea As Double, TwoPointArea As Double, Area_1p_sub As Double, Area1_sub As Double
+    Public AreaOffset As Double, SplitAreaOffset As Double, TargetArea As Double, SplitArea As Double, SplitAzimuth As Double
+    Public LineSlope As Double, LineIntercept As Double, LineConstant As Double, Line2Slope As Double, Line2Constant As Double
+    Public CoefP As Double, CoefQ As Double, CoefR As Double, CoefS As Double, QuadA As Double, QuadB As Double, QuadC As Double
+    Public Discriminant As Double, RootA As Double, RootB As Double
+    ' angle+distance, azimuth+distance, triangle sides
+    Public InputAngle As Double, AngleDecimal As Double, AngDistance As Double, AngBearing As Double, AngDistDone As Integer
+    Public AzimuthDeg As Double, InputDistance As Double, AzDistDone As Integer
+    Public DistA As Double, DistB As Double, DistBase As Double, CosAngle As Double, AngleDeg As Double, BearingDeg As Double
+    ' edit tie angle/distance
+    Public EditAzimuths(60, 100) As Double
+    ' Form1.3 states with no counterpart found
+    Public FileCommand As String = "", DrawMode As Integer, IsModified As Integer, IsDrawing As Boolean, GridVisible As Boolean
+    Public LabelRenamed As Integer, ParcelRenamed As Integer, ParcelNumberChanged As Integer, SeparateClosed As Integer
+    Public SeparateFlags(60) As Integer, SeparateStart As Integer, PolygonIndex As Integer, MarkerCount As Integer
+    ' Form1.4 / Form1.5 / frmMap / Form1.6 states with no counterpart found
+    Public lastmod As String = "", lastmodData As String = "", invbri As Integer, disable_down_bri As Boolean, disable_up_bri As Boolean
+    Public minus_type As String = "", auto_prename As Integer, edit_mode As Integer, check_dis_ok As Boolean, find_zero As Boolean
+    ' no1data: 1 = the traverse may still be entered again (NavigateBack); set nowhere, so it starts 1
+    Public alphavalue As Integer = 2, no1data As Integer = 1
+
+    ' view: extent, zoom factor (starts 1: the paint divides by it), left E / bottom N, right E / top N
+    Public ࡉ As Double, ދ As Double = 1, ޏ As Double, ސ As Double, ࡃ As Double, ࡄ As Double
+    Public ࡘ As Integer
+    Public mr As String = ""
+    Public cpic As Boolean, ZoomDone As Boolean
+    Public adplanx As Double, adplany As Double, adplanendx As Double, adplanendy As Double
+    Public ZoomStartX As Integer, ZoomEndX As Integer, ZoomStartY As Integer, ZoomEndY As Integer
+    Public zoomdir As Integer, lastestsave As Integer, undoFlag As Integer
+    Public viewStateHistory(29) As Double, originXHistory(29) As Double, originYHistory(29) As Double, panXHistory(29) As Double, panYHistory(29) As Double, usepicHistory(29) As Double
+    Public ࢤ As Double, ࢥ As Double, ࢦ As Double, ࢧ As Double, ࢢ As Double, ࢣ As Double, ࢱ As Double, ࢲ As Double, ࢳ As Double
+    Public MinEast As Double, MinNorth As Double, MaxEast As Double, MaxNorth As Double
+    Public ScreenX1 As Single, ScreenY1 As Single, ScreenX2 As Single, ScreenY2 As Single
+    Public OffsetX As Single, OffsetY As Single
+    Public InsideFlag As Short, BoundaryFlag As Short
+    ' label offsets: details and columns (as MatrixJ), shots (as MatrixD), traverse
+    Public lq(60, 100) As Double, lr(60, 100) As Double, ls(60, 60) As Double, lt(60, 60) As Double, lu(60) As Double, lv(60) As Double
+    ' parcels: total, separate, remaining (count, vertex counts, vertices E/N, area, label E/N, active)
+    Public ࡰ As Integer, ࡱ(60) As Integer, ࡴ(60, 60) As Double, ࡳ(60, 60) As Double, ࡾ(60) As Double, ࡻ(60) As Double, ࡺ(60) As Double, iu(60) As Integer
+    Public ࡿ As Integer, ࢀ(60) As Integer, ࢂ(60, 60) As Double, ࢁ(60, 60) As Double, ࢋ(60) As Double, ࢉ(60) As Double, ia(60) As Double, it(60) As Integer, ࢍ(60) As Long, ࢎ(60) As Long, ࢄ(60) As Integer
+    Public ib As Integer, ic(60) As Integer, ie(60, 60) As Double, id(60, 60) As Double, im(60) As Double, ik(60) As Double, ij(60) As Double, ࢠ(60) As Integer, io(60) As Long, ip(60) As Long
+    ' "ask" (station, backsight, foresight), "askdistaz", 1p/2p polygon
+    Public AngleE0 As Double, AngleN0 As Double, AngleSign0 As Short, AngleE1 As Double, AngleN1 As Double, AngleSign1 As Short, AngleE2 As Double, AngleN2 As Double, AngleSign2 As Short
+    Public AskFromE As Double, AskFromN As Double, AskToE As Double, AskToN As Double
+    Public SlotE(60) As Double, SlotN(60) As Double, OnePointSlot As Integer, TwoPointSlot As Integer
+    ' display flags (option CheckBoxes MenuItem47/48/49/50/53/52); the paint reads them before any box changes
+    Public check As Integer = 1, check2 As Integer = 1, check3 As Integer = 1, check_detail_minute_tenthsecond As Integer = 1, check_tenthsecond As Integer = 1, check_detail_second_tenthsecond As Integer = 1
+    ' pin search
+    Public TargetX As Double, TargetY As Double, SearchText As String, CoordinateMode As String = "", ViewRange As Double = 100
+    Public SaveFileName As String
+
+    ' work system: "" = metre, "m" = เส้น (_.2 ConfirmModeChange; ANNEX1's modeText)
+    Public ptype As String = ""
+    ' parcels/columns flag written as the 3rd value of the IntSlotP line (_.vb writer; MainForm.3's LabelMode)
+    Public क़ As Integer
+    ' parcel labels shown (chk27/chk28)
+    Public initpllab As Integer
+    ' default name of the point export (ANNEX1 OnSaveClick)
+    Public thaititle As String = ""
+    ' Form7 new-file panel message
+    Public ExistingFileMessage As String = ""
+    ' licence screen (Form3): serial read back from the registry, level and admin flags
+    Public serialNumber1 As String = ""
+    Public levelOrder As Integer
+    Public administratorOnly As Short
+    Public setting17 As Integer, setting18 As Integer
+    Public counter1 As Integer, counter2 As Integer, counter3 As Integer, counter4 As Integer, counter5 As Integer, counter6 As Integer
+    ' find-station side (0 = left/backsight, 1 = right) and the rotate option (Form1.8)
+    Public sub3 As Integer, rotatetype As Integer
+    ' "2p" perpendicular start: which online line the typed azimuth belongs to (1 / 2; r1 / r2, Form1.8)
+    Public subset2p As Integer
+
+    ' ӓ's refill flag (ActivePage in RD.vb): its close sets 1, its Activated refills the boxes and sets 0.
+    Public RefreshFlag As Integer
+    ' ӓ's distance multiplier, 1 or 40 (ZoomLevel in Form12.vb), switched by its x1/x40 button.
+    Public UnitFactor As Integer
+    ' 1: ӓ opens with empty boxes (ResultFlag in Form10.vb); its compute sets 0.
+    Public ClearFlag As Integer
+    ' "ModeA" hides K and H on ӓ, "ModeB" shows them.
+    Public DisplayMode As String
+    ' Compared by ӓ's compute: scale the distances by K and R/(R+H); compass or transit rule.
+    Public AdjustmentMode As String
+    ' Licence pairs: declared, set nowhere.
+    Public CurrentSystem, LastSystem As String
+    Public EnteredCode, ExpectedCode As String
+
+    ' closet: job mode (K,H shown and used unless "เดินรอบ"), x1/x40 factor, refill flag, new-job flag
+    Public Method As String
+    Public fac As Double = 1
+    Public choice As Integer
+    Public NewData As Integer
+    ' detail: x1/x40 factor and its mode, its own refill flag, open flag
+    Public ScaleFactor As Double = 1
+    Public ScaleMode As String
+    Public DetailResetFlag As Integer
+    Public DetailActive As Integer
+    ' doa: job mode (K,H hidden for "เลือกพิกัด"), x1/x40 factor, refill flag
+    Public form_no As String
+    Public add_scale As Double = 1
+    Public vary_scale As Integer
+    ' detail and doa: backsight looked up by name (LookupEntry) when LookupMode is 1
+    Public LookupMode As Integer
+    Public LookupIndex As Integer
+    Public LookupNorth As Double
+    Public LookupEast As Double
+    ' licence pairs the forms compare: declared, set nowhere
+    Public Status As String, Stat As String
+    Public RegisteredCode As String
+    Public form_no_f As String, form_no_f0 As String
+
+    ' ค่าพิกัดฉาก: refill flag (its close sets 1), mode string, licence pair (set nowhere), copies of the rows it checks
+    Public EntryMode As Integer
+    Public SelectedTopic As String
+    Public ScreenMode, HomeMode As String
+    Public ProcessStep As Integer
+    Public ProcessDone, ResultShown As Boolean
+    Public PointNames() As String, PointNorths() As Double, PointEasts() As Double
+
+    ' Ӛ: refill flag, licence pair (set nowhere), rows it checks and marks, running distances
+    Public ॠ As Integer
+    Public mp, mo As String
+    Public य(60) As String, र(60) As Double, ब(60) As Double, भ As Double
+
+    ' sincos, TriangleForm
+    Public dcfs As Graphics
+    Public TriangleResetFlag As Integer
 End Module

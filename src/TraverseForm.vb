@@ -1,34 +1,34 @@
 <Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Public Class TraverseForm
+Partial Public Class ӓ
     Inherits System.Windows.Forms.Form
     Private _components As System.ComponentModel.IContainer
 
     Private _mainMenu As System.Windows.Forms.MainMenu
-    Friend WithEvents nameLine As System.Windows.Forms.TextBox
-    Friend WithEvents _dataHAv As System.Windows.Forms.TextBox
-    Friend WithEvents dataName2Box As System.Windows.Forms.TextBox
-    Friend WithEvents dataName1Box As System.Windows.Forms.TextBox
+    Friend WithEvents NameLine As System.Windows.Forms.TextBox
+    Friend WithEvents DataHAv As System.Windows.Forms.TextBox
+    Friend WithEvents DataName2 As System.Windows.Forms.TextBox
+    Friend WithEvents DataName1 As System.Windows.Forms.TextBox
     Friend WithEvents DataK As System.Windows.Forms.TextBox
-    Friend WithEvents azimuthOutBox As System.Windows.Forms.TextBox
-    Friend WithEvents dataEOutBox As System.Windows.Forms.TextBox
-    Friend WithEvents dataNOutBox As System.Windows.Forms.TextBox
-    Friend WithEvents _label1 As System.Windows.Forms.Label
-    Friend WithEvents staOutLabel As System.Windows.Forms.Label
-    Friend WithEvents backTextLabel As System.Windows.Forms.Label
+    Friend WithEvents ElevNOut As System.Windows.Forms.TextBox
+    Friend WithEvents DataEOut As System.Windows.Forms.TextBox
+    Friend WithEvents DataNOut As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents StaOutText As System.Windows.Forms.Label
+    Friend WithEvents BackText As System.Windows.Forms.Label
     Friend WithEvents Label10 As System.Windows.Forms.Label
     Friend WithEvents Label9 As System.Windows.Forms.Label
     Friend WithEvents Label7 As System.Windows.Forms.Label
-    Friend WithEvents _label6 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
     Friend WithEvents Label5 As System.Windows.Forms.Label
-    Friend WithEvents dataName3Box As System.Windows.Forms.TextBox
-    Friend WithEvents dataNInBox As System.Windows.Forms.TextBox
-    Friend WithEvents dataEInBox As System.Windows.Forms.TextBox
-    Friend WithEvents azimuthInBox As System.Windows.Forms.TextBox
-    Friend WithEvents dataName4Box As System.Windows.Forms.TextBox
-    Friend WithEvents label21 As System.Windows.Forms.Label
-    Friend WithEvents label20 As System.Windows.Forms.Label
-    Friend WithEvents label19 As System.Windows.Forms.Label
-    Friend WithEvents _foreTextLabel As System.Windows.Forms.Label
+    Friend WithEvents DataName3 As System.Windows.Forms.TextBox
+    Friend WithEvents DataNIn As System.Windows.Forms.TextBox
+    Friend WithEvents DataEIn As System.Windows.Forms.TextBox
+    Friend WithEvents ElevNIn As System.Windows.Forms.TextBox
+    Friend WithEvents DataName4 As System.Windows.Forms.TextBox
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents ForeText As System.Windows.Forms.Label
     Friend WithEvents Label8 As System.Windows.Forms.Label
     Friend WithEvents VScrollBar1 As System.Windows.Forms.VScrollBar
     ''' <summary>
@@ -40,10 +40,10 @@ Partial Public Class TraverseForm
     Dim AngleTextBoxes(60) As System.Windows.Forms.TextBox
     Dim DistanceTextBoxes(60) As System.Windows.Forms.TextBox
     Dim RowLabels(60) As System.Windows.Forms.Label
-    Friend WithEvents lblsta As System.Windows.Forms.Label
+    Friend WithEvents lblst As System.Windows.Forms.Label
     Friend WithEvents lblangle As System.Windows.Forms.Label
     Friend WithEvents lbldist As System.Windows.Forms.Label
-    Friend WithEvents _computeButton As System.Windows.Forms.Button
+    Friend WithEvents btncompute As System.Windows.Forms.Button
     Friend WithEvents btndel As System.Windows.Forms.Button
     Friend WithEvents btninsert As System.Windows.Forms.Button
     ''' <summary>
@@ -54,12 +54,12 @@ Partial Public Class TraverseForm
     Dim _timestampTicks As Long
     Dim _savedStateC As Object
     Friend WithEvents Button1 As System.Windows.Forms.Button
-    Friend WithEvents _inputPanel As Microsoft.WindowsCE.Forms.InputPanel
-    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
-    Friend WithEvents _refreshTimer As System.Windows.Forms.Timer
+    Friend WithEvents InputPanel1 As Microsoft.WindowsCE.Forms.InputPanel
+    Friend WithEvents OpenTraverseMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents CalculatorMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
     Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
-    Friend WithEvents _extraButton As System.Windows.Forms.Button
+    Friend WithEvents btn1 As System.Windows.Forms.Button
 
     ''' <summary>
     ''' InitializeComponent must run first; until it does, every WithEvents control field is

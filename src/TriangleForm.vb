@@ -1,7 +1,7 @@
 Imports System.Math
 Imports Microsoft.WindowsCE.Forms
 
-Public Class TriangleForm
+Partial Public Class TriangleForm
 
 
     Public _areas(40) As Double
@@ -98,7 +98,7 @@ Public Class TriangleForm
 
     Private Sub TriangleForm_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Activated
 
-        If SurveyCalculator.ResetFlag = 1 Then
+        If SurveyCalculator.TriangleResetFlag = 1 Then
             ResultListBox.Items.Clear()
             itemCount = 1
             itemIndex = 1
@@ -110,7 +110,7 @@ Public Class TriangleForm
             Me.SideThreeTextBox.Text = ""
             Me.SideOneTextBox.Focus()
         End If
-        SurveyCalculator.ResetFlag = 0
+        SurveyCalculator.TriangleResetFlag = 0
 
     End Sub
 
@@ -166,6 +166,7 @@ Public Class TriangleForm
 
 
         Me.AreaSumLabel.Text = ""
+        Me._totalArea = 0
         Me.AreaValueLabel.Text = ""
         Me.SideOneTextBox.Text = ""
         Me.SideTwoTextBox.Text = ""
@@ -201,6 +202,7 @@ Public Class TriangleForm
             Exit Sub
         Else   ' User chose Yes.
             ResultListBox.Items.RemoveAt(ResultListBox.SelectedIndex)
+            ResultListBox_SelectedIndexChanged(ResultListBox, EventArgs.Empty)
         End If
 
     End Sub
@@ -247,7 +249,7 @@ Public Class TriangleForm
     End Sub
 
     Private Sub CloseButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseButton.Click
-        SurveyCalculator.ResetFlag = 1
+        SurveyCalculator.TriangleResetFlag = 1
         Me.Visible = False
         Me.InputPanel1.Enabled = False
     End Sub

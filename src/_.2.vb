@@ -2,18 +2,16 @@ Partial Public Class Ӗ
 
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents MenuItem11 As System.Windows.Forms.MenuItem
-    Friend WithEvents Panel1 As System.Windows.Forms.Panel
 
     Public Sub TestPointInside(ByVal by1x As Double, ByVal by1y As Double, ByVal by2x As Double, ByVal by2y As Double, ByRef countplang As Short)
         Dim i As Short
         Dim j As Short
         countplang = 0
-        For i = 1 To SurveyCalculator.pc
-            If SurveyCalculator.plangActive(i) <> 0 Then
-                For j = 1 To SurveyCalculator.dtc(i)
-                    If by1x = SurveyCalculator.bp(i, j) And by1y = SurveyCalculator.bh(i, j) Then
-                        If by2x = SurveyCalculator.bp(i, j + 1) And by2y = SurveyCalculator.bh(i, j + 1) Then
+        For i = 1 To SurveyCalculator.ࡰ
+            If SurveyCalculator.iu(i) <> 0 Then
+                For j = 1 To SurveyCalculator.ࡱ(i)
+                    If by1x = SurveyCalculator.ࡴ(i, j) And by1y = SurveyCalculator.ࡳ(i, j) Then
+                        If by2x = SurveyCalculator.ࡴ(i, j + 1) And by2y = SurveyCalculator.ࡳ(i, j + 1) Then
                             countplang = 1
                             Exit Sub
                         End If
@@ -28,10 +26,10 @@ Partial Public Class Ӗ
         Dim j As Short
         countplang = 0
         For i = 1 To bb - 1
-            If SurveyCalculator.lineActive(i) <> 0 Then
-                For j = SurveyCalculator.linePointCount(i) To 2 Step -1
-                    If by1x = SurveyCalculator.bn(i, j) And by1y = SurveyCalculator.bg(i, j) Then
-                        If by2x = SurveyCalculator.bn(i, j - 1) And by2y = SurveyCalculator.bg(i, j - 1) Then
+            If SurveyCalculator.it(i) <> 0 Then
+                For j = SurveyCalculator.ࢀ(i) To 2 Step -1
+                    If by1x = SurveyCalculator.ࢂ(i, j) And by1y = SurveyCalculator.ࢁ(i, j) Then
+                        If by2x = SurveyCalculator.ࢂ(i, j - 1) And by2y = SurveyCalculator.ࢁ(i, j - 1) Then
                             countplang = 1
                             Exit Sub
                         End If
@@ -41,13 +39,13 @@ Partial Public Class Ӗ
         Next i
     End Sub
 
-    Private Sub EnableInputPanel(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.GotFocus
-        InputPanel1.Enabled = True
+    Private Sub EnableInputPanel(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InputTextBox.GotFocus
+        SoftInputPanel.Enabled = True
     End Sub
     Private Sub ShowSidePanel(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chk35.Click
-        Panel1.Visible = True
-        Panel1.BringToFront()
-        SurveyCalculator.da = 1
+        SidePanel.Visible = True
+        SidePanel.BringToFront()
+        SurveyCalculator.ࡘ = 1
     End Sub
     Private Sub SwitchToLineWork(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
         MenuItem11.Enabled = True
@@ -58,7 +56,7 @@ Partial Public Class Ӗ
         MenuItem21.Enabled = True
         lblpochange.Visible = False
         MenuItem25.Text = "เปลี่ยนเป็นงานเส้น"
-        lblx.ForeColor = Color.Blue
+        lblScale.ForeColor = Color.Blue
         SurveyCalculator.ptype = ""
         SurveyCalculator.DisplayText = "0.000"
         lblpochange.Visible = False
@@ -76,7 +74,7 @@ Partial Public Class Ӗ
         MenuItem21.Enabled = True
         lblpochange.Visible = False
         MenuItem25.Text = "เปลี่ยนเป็นงานเมตร"
-        lblx.ForeColor = Color.Orange
+        lblScale.ForeColor = Color.Orange
         SurveyCalculator.ptype = "m"
         SurveyCalculator.DisplayText = "0.0000"
         lblpochange.Visible = False
@@ -93,19 +91,19 @@ Partial Public Class Ӗ
             Select Case MessageBox.Show("เปลี่ยนเป็นงานเส้น", "ยืนยันการเปลี่ยนระบบงาน", mymsgbtn, MessageBoxIcon.Information, MessageBoxDefaultButton.Button2)
                 Case Windows.Forms.DialogResult.Yes
 
-                    lblx.ForeColor = Color.OrangeRed
-                    lblx.Text = "x 1"
+                    lblScale.ForeColor = Color.OrangeRed
+                    lblScale.Text = "x 1"
                     SurveyCalculator.DisplayText = "0.0000"
                     lblpochange.Visible = False
-                    MenuItem2.Checked = False
-                    MenuItem7.Checked = False
-                    MenuItem10.Checked = False
-                    MenuItem18.Checked = False
-                    MenuItem4.Checked = False
-                    MenuItem14.Checked = False
-                    MenuItem16.Checked = False
-                    MenuItem23.Checked = False
-                    MenuItem8.Checked = False
+                    menuTotal.Checked = False
+                    mnBuatPlangSeparate.Checked = False
+                    mnBuatPlangRamim.Checked = False
+                    seriesCheck.Checked = False
+                    ResultOption.Checked = False
+                    CompleteMenuItem.Checked = False
+                    TraverseMenuItem.Checked = False
+                    chkStep3.Checked = False
+                    DetailMenuItem.Checked = False
                     Call PromptForSaveFile()
                     SurveyCalculator.ptype = "m"
                     Button1.Visible = True
@@ -113,7 +111,7 @@ Partial Public Class Ӗ
                     MenuItem25.Text = "เปลี่ยนเป็นงานเมตร"
                     Button1.BackColor = Color.OrangeRed
                     Button1.ForeColor = Color.Black
-                    Button2.Enabled = False
+                    SaveMenuItem.Enabled = False
                 Case Windows.Forms.DialogResult.No
                     MessageBox.Show("ทำงานเมตรเหมือนเดิม", "คำร้อง", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
 
@@ -122,19 +120,19 @@ Partial Public Class Ӗ
             Select Case MessageBox.Show("ยืนยันการเปลี่ยนระบบงาน", "เปลี่ยนเป็นงานเมตร", mymsgbtn, MessageBoxIcon.Information, MessageBoxDefaultButton.Button2)
                 Case Windows.Forms.DialogResult.Yes
 
-                    lblx.ForeColor = Color.Blue
-                    lblx.Text = "x 1"
+                    lblScale.ForeColor = Color.Blue
+                    lblScale.Text = "x 1"
                     SurveyCalculator.DisplayText = "0.000"
                     lblpochange.Visible = False
-                    MenuItem2.Checked = False
-                    MenuItem7.Checked = False
-                    MenuItem10.Checked = False
-                    MenuItem18.Checked = False
-                    MenuItem4.Checked = False
-                    MenuItem14.Checked = False
-                    MenuItem16.Checked = False
-                    MenuItem23.Checked = False
-                    MenuItem8.Checked = False
+                    menuTotal.Checked = False
+                    mnBuatPlangSeparate.Checked = False
+                    mnBuatPlangRamim.Checked = False
+                    seriesCheck.Checked = False
+                    ResultOption.Checked = False
+                    CompleteMenuItem.Checked = False
+                    TraverseMenuItem.Checked = False
+                    chkStep3.Checked = False
+                    DetailMenuItem.Checked = False
                     Call PromptForSaveFile()
                     SurveyCalculator.ptype = ""
                     MenuItem25.Text = "เปลี่ยนเป็นงานเส้น"
@@ -142,7 +140,7 @@ Partial Public Class Ӗ
                     Button1.Text = "เมตร"
                     Button1.BackColor = Color.Blue
                     Button1.ForeColor = Color.White
-                    Button2.Enabled = False
+                    SaveMenuItem.Enabled = False
                 Case Windows.Forms.DialogResult.No
                     MessageBox.Show("ทำงานเส้นเหมือนเดิม", "คำร้อง", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
 
@@ -172,7 +170,7 @@ Partial Public Class Ӗ
                 Exit Sub
         End Select
         myDialog.Dispose()
-        Button2.Enabled = False
+        SaveMenuItem.Enabled = False
 
         Call ResetGrid()
     End Sub
@@ -189,15 +187,15 @@ Partial Public Class Ӗ
         End Select
         Me.Dispose()
     End Sub
-    Private Sub HandleInputKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles tdistmeter.KeyPress
+    Private Sub HandleInputKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles InputTextBox.KeyPress
         If Asc(e.KeyChar) = 13 Then
-            If tdistmeter.Text = "" Then
+            If InputTextBox.Text = "" Then
                 MessageBox.Show("กรุณาป้อนข้อมูล", "คำร้อง", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
-                tdistmeter.Focus()
+                InputTextBox.Focus()
                 Exit Sub
             End If
-            If txtangmin.Visible = True Then
-                txtangmin.Focus()
+            If txtField2.Visible = True Then
+                txtField2.Focus()
                 Exit Sub
             End If
 
@@ -205,29 +203,29 @@ Partial Public Class Ӗ
         End If
     End Sub
 
-    Private Sub DisableInputPanel(ByVal sender As Object, ByVal e As System.EventArgs) Handles tdistmeter.LostFocus
-        InputPanel1.Enabled = False
+    Private Sub DisableInputPanel(ByVal sender As Object, ByVal e As System.EventArgs) Handles InputTextBox.LostFocus
+        SoftInputPanel.Enabled = False
 
     End Sub
 
-    Private Sub HandleSecondInputKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub HandleSecondInputKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles SecondInputTextBox.KeyPress
         If Asc(e.KeyChar) = 13 Then
-            If tdistwidetmeter.Text = "" Then
+            If SecondInputTextBox.Text = "" Then
                 MessageBox.Show("กรุณาป้อนข้อมูล", "คำร้อง", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
-                tdistwidetmeter.Focus()
+                SecondInputTextBox.Focus()
                 Exit Sub
             End If
-            If tdistmeter.Visible = True Then
-                tdistmeter.Focus()
+            If InputTextBox.Visible = True Then
+                InputTextBox.Focus()
                 Exit Sub
             End If
         End If
     End Sub
-    Private Sub DisableInputPanelOnLeave(ByVal sender As Object, ByVal e As System.EventArgs)
-        InputPanel1.Enabled = False
+    Private Sub DisableInputPanelOnLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles SecondInputTextBox.LostFocus
+        SoftInputPanel.Enabled = False
     End Sub
-    Private Sub DisableInputPanelOnHide(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtangmin.LostFocus
-        InputPanel1.Enabled = False
+    Private Sub DisableInputPanelOnHide(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtField2.LostFocus
+        SoftInputPanel.Enabled = False
 
     End Sub
 
@@ -250,7 +248,7 @@ Partial Public Class Ӗ
         condition = False
         For i = 1 To RoundingModule.IntSlotI
             For j = 1 To RoundingModule.IndexTable(i)
-                If RoundingModule.NameGrid(j - 1, i) = mystr Then
+                If RoundingModule.LabelGridA(j - 1, i) = mystr Then
                     condition = True
                     ContainsNameInGrid = condition
                     Exit Function
@@ -261,7 +259,7 @@ Partial Public Class Ӗ
     End Function
 
     Private Sub SaveDocument(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        If Button2.Enabled Then
+        If SaveMenuItem.Enabled Then
             Button1.Text = "บันทึก"
             WriteSurveyFile()
             If SurveyCalculator.ptype = "" Then
@@ -289,7 +287,7 @@ Partial Public Class Ӗ
                 SurveyCalculator.placename = myDialog.FileName
                 WriteSurveyFile()
                 myDialog.Dispose()
-                Button2.Enabled = True
+                SaveMenuItem.Enabled = True
             Case Windows.Forms.DialogResult.Cancel
                 MessageBox.Show("ยังไม่ได้บันทึก", "คำร้อง", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
         End Select
@@ -303,7 +301,7 @@ Partial Public Class Ӗ
             SurveyCalculator.adplany = 60
             SurveyCalculator.adplanendy = 40
             SurveyCalculator.cpic = True
-            SurveyCalculator.da = 1
+            SurveyCalculator.ࡘ = 1
             Me.Refresh()
         End If
         If e.KeyCode = Keys.Down Then
@@ -313,7 +311,7 @@ Partial Public Class Ӗ
             SurveyCalculator.adplany = 40
             SurveyCalculator.adplanendy = 60
             SurveyCalculator.cpic = True
-            SurveyCalculator.da = 1
+            SurveyCalculator.ࡘ = 1
             Me.Refresh()
         End If
         If e.KeyCode = Keys.Left Then
@@ -323,7 +321,7 @@ Partial Public Class Ӗ
             SurveyCalculator.adplany = 0
             SurveyCalculator.adplanendy = 0
             SurveyCalculator.cpic = True
-            SurveyCalculator.da = 1
+            SurveyCalculator.ࡘ = 1
             Me.Refresh()
         End If
         If e.KeyCode = Keys.Right Then
@@ -333,41 +331,41 @@ Partial Public Class Ӗ
             SurveyCalculator.adplany = 0
             SurveyCalculator.adplanendy = 0
             SurveyCalculator.cpic = True
-            SurveyCalculator.da = 1
+            SurveyCalculator.ࡘ = 1
             Me.Refresh()
         End If
         If e.KeyCode = Keys.Enter Then
 
             SurveyCalculator.cpic = False
-            SurveyCalculator.usepic = 1
-            SurveyCalculator.se = False
-            SurveyCalculator.da = 0
+            SurveyCalculator.ދ = 1
+            SurveyCalculator.ZoomDone = False
+            SurveyCalculator.ࡘ = 0
             SurveyCalculator.lastestsave = SurveyCalculator.lastestsave + 1
             Me.Refresh()
         End If
 
     End Sub
     Private Sub BeginChangePlot(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem27.Click
-        SurveyCalculator.bb = "changenoplang"
+        SurveyCalculator.CurrentCommand = "changenoplang"
         Call DisableEditControls()
         Label1.Text = "เลือกแปลงแยกที่ต้องการแก้ไข"
         Label2.Text = ""
-        SurveyCalculator.da = 1
-        SurveyCalculator.ci = 1
+        SurveyCalculator.ࡘ = 1
+        SurveyCalculator.ChangeParcelStep = 1
         SurveyCalculator.cpic = False
-        SurveyCalculator.se = False
-        btnok.Visible = True
+        SurveyCalculator.ZoomDone = False
+        btnCal.Visible = True
     End Sub
     Private Sub BeginDeletePlot(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem28.Click
-        SurveyCalculator.bb = "delplang"
+        SurveyCalculator.CurrentCommand = "delplang"
         Call DisableEditControls()
-        SurveyCalculator.cz = 1
-        SurveyCalculator.da = 1
-        btnok.Visible = True
+        SurveyCalculator.DeleteParcelStep = 1
+        SurveyCalculator.ࡘ = 1
+        btnCal.Visible = True
         Label1.Text = "ลบแปลง"
         Label2.Text = "เลือกแปลงที่ต้องการ"
         SurveyCalculator.cpic = False
-        SurveyCalculator.se = False
+        SurveyCalculator.ZoomDone = False
     End Sub
 
     Private Sub ShowFirstPanel(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chk27.Click
@@ -381,100 +379,100 @@ Partial Public Class Ӗ
         chk27.Visible = True
         SurveyCalculator.initpllab = 0
     End Sub
-    Private Sub ShowHelpForm(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ShowHelpForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpMenuItem.Click
         My.Forms.HelpForm.Visible = True
 
     End Sub
     Private Sub ConfigureDistanceInputs(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chk22.Click
-        If SurveyCalculator.bb = "angdist" Then
-            Panel2.Visible = True
-            Label6.Text = "กรุณาป้อนข้อมูล"
-            Label5.Text = "มุมราบ"
-            Label4.Visible = True
-            Label4.Text = "ระยะราบ"
-            Me.txtangmin.Width = 73
+        If SurveyCalculator.CurrentCommand = "angdist" Then
+            pnlInput.Visible = True
+            TitleLabel.Text = "กรุณาป้อนข้อมูล"
+            lblField1.Text = "มุมราบ"
+            lblField2.Visible = True
+            lblField2.Text = "ระยะราบ"
+            Me.txtField2.Width = 73
             Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
             Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
-            Label8.Visible = True
+            lblScaleField1.Visible = True
             If SurveyCalculator.ptype = "m" Then
-                Label8.Text = "x40"
+                lblScaleField1.Text = "x40"
             Else
-                Label8.Text = "/40"
+                lblScaleField1.Text = "/40"
             End If
 
-            txtangmin.Visible = True
-            txtangmin.Text = ""
-            tdistmeter.Text = ""
-            tdistwidetmeter.Text = ""
-            Label3.Visible = True
-            Label3.Text = "ชื่อหมุด"
-            tdistwidetmeter.Visible = True
+            txtField2.Visible = True
+            txtField2.Text = ""
+            InputTextBox.Text = ""
+            SecondInputTextBox.Text = ""
+            lblField3.Visible = True
+            lblField3.Text = "ชื่อหมุด"
+            SecondInputTextBox.Visible = True
             Label7.Visible = True
             Label9.Visible = True
             Label12.Visible = False
             Label11.Visible = False
-            tdistwidetmeter.Focus()
+            SecondInputTextBox.Focus()
 
-        ElseIf SurveyCalculator.bb = "azdist" Then
-            Panel2.Visible = True
-            Label6.Text = "กรุณาป้อนข้อมูล"
-            Label5.Text = "ภาคทิศ"
-            Label4.Visible = True
-            Label4.Text = "ระยะราบ"
-            Me.txtangmin.Width = 73
+        ElseIf SurveyCalculator.CurrentCommand = "azdist" Then
+            pnlInput.Visible = True
+            TitleLabel.Text = "กรุณาป้อนข้อมูล"
+            lblField1.Text = "ภาคทิศ"
+            lblField2.Visible = True
+            lblField2.Text = "ระยะราบ"
+            Me.txtField2.Width = 73
             Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
             Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
-            Label8.Visible = True
+            lblScaleField1.Visible = True
 
             If SurveyCalculator.ptype = "m" Then
-                Label8.Text = "x40"
+                lblScaleField1.Text = "x40"
             Else
-                Label8.Text = "/40"
+                lblScaleField1.Text = "/40"
             End If
 
-            txtangmin.Visible = True
-            Label3.Visible = True
-            Label3.Text = "ชื่อหมุด"
-            tdistwidetmeter.Visible = True
-            txtangmin.Text = ""
-            tdistmeter.Text = ""
-            tdistwidetmeter.Text = ""
+            txtField2.Visible = True
+            lblField3.Visible = True
+            lblField3.Text = "ชื่อหมุด"
+            SecondInputTextBox.Visible = True
+            txtField2.Text = ""
+            InputTextBox.Text = ""
+            SecondInputTextBox.Text = ""
             Label7.Visible = True
             Label9.Visible = True
             Label12.Visible = False
             Label11.Visible = False
-            tdistwidetmeter.Focus()
+            SecondInputTextBox.Focus()
         End If
 
     End Sub
 
-    Private Sub GoBackOneStep(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub GoBackOneStep(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnbackview.Click
         If SurveyCalculator.lastestsave > 1 Then
             SurveyCalculator.lastestsave = SurveyCalculator.lastestsave - 1
-            SurveyCalculator.viewState = SurveyCalculator.viewStateHistory(SurveyCalculator.lastestsave)
-            SurveyCalculator.originX = SurveyCalculator.originXHistory(SurveyCalculator.lastestsave)
-            SurveyCalculator.originY = SurveyCalculator.originYHistory(SurveyCalculator.lastestsave)
-            SurveyCalculator.panX = SurveyCalculator.panXHistory(SurveyCalculator.lastestsave)
-            SurveyCalculator.panY = SurveyCalculator.panYHistory(SurveyCalculator.lastestsave)
-            SurveyCalculator.usepic = SurveyCalculator.usepicHistory(SurveyCalculator.lastestsave)
-            SurveyCalculator.da = 1
+            SurveyCalculator.ࡉ = SurveyCalculator.viewStateHistory(SurveyCalculator.lastestsave)
+            SurveyCalculator.ޏ = SurveyCalculator.originXHistory(SurveyCalculator.lastestsave)
+            SurveyCalculator.ސ = SurveyCalculator.originYHistory(SurveyCalculator.lastestsave)
+            SurveyCalculator.ࡃ = SurveyCalculator.panXHistory(SurveyCalculator.lastestsave)
+            SurveyCalculator.ࡄ = SurveyCalculator.panYHistory(SurveyCalculator.lastestsave)
+            SurveyCalculator.ދ = SurveyCalculator.usepicHistory(SurveyCalculator.lastestsave)
+            SurveyCalculator.ࡘ = 1
             SurveyCalculator.cpic = False
-            SurveyCalculator.se = False
+            SurveyCalculator.ZoomDone = False
             SurveyCalculator.undoFlag = 1
             Me.Refresh()
         End If
     End Sub
 
     Private Sub BeginRenamePlot(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles renamePlotMenu.Click
-        SurveyCalculator.bb = "renameplang"
+        SurveyCalculator.CurrentCommand = "renameplang"
         Call DisableEditControls()
         Label1.Text = "เลือกแปลงที่ดินที่ต้องการแก้ไข"
         Label2.Text = ""
-        SurveyCalculator.da = 1
-        SurveyCalculator.renameStep = 1
+        SurveyCalculator.ࡘ = 1
+        SurveyCalculator.RenameParcelStep = 1
         SurveyCalculator.cpic = False
-        SurveyCalculator.se = False
-        btnok.Visible = True
+        SurveyCalculator.ZoomDone = False
+        btnCal.Visible = True
     End Sub
 
     Private Sub DisableEditControls()
@@ -511,85 +509,63 @@ Partial Public Class Ӗ
         MenuItem33.Enabled = True
     End Sub
 
-    Private Sub BeginAskDistance(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles askDistanceMenu.Click
-        SurveyCalculator.bb = "askdistaz"
+    Private Sub BeginAskDistance(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles askDistanceMenu.Click, askdist.Click
+        SurveyCalculator.CurrentCommand = "askdistaz"
         If SurveyCalculator.ptype = "" Then
-            lblx.ForeColor = Color.Blue
+            lblScale.ForeColor = Color.Blue
         Else
-            lblx.ForeColor = Color.OrangeRed
+            lblScale.ForeColor = Color.OrangeRed
         End If
-        lblx.Text = "x 1"
-        lblx.Visible = True
+        lblScale.Text = "x 1"
+        lblScale.Visible = True
         Call DisableEditControls()
         SurveyCalculator.askStep = 1
-        SurveyCalculator.da = 1
-        btnok.Visible = True
+        SurveyCalculator.ࡘ = 1
+        btnCal.Visible = True
         Label1.Text = "ถามระยะ ภาคของทิศ"
         Label2.Text = "เลือกหมุดแรก"
-        SurveyCalculator.firstPointX = -9999.999999
-        SurveyCalculator.firstPointY = -9999.999999
+        SurveyCalculator.AskToE = -9999.999999
+        SurveyCalculator.AskToN = -9999.999999
     End Sub
 
-    Private Sub SetLayoutLeftHeavy(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SetLayoutLeftHeavy(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnleft.Click
         SurveyCalculator.adplanx = 60
         SurveyCalculator.adplanendx = 40
         SurveyCalculator.adplany = 0
         SurveyCalculator.adplanendy = 0
         SurveyCalculator.cpic = True
-        SurveyCalculator.da = 1
+        SurveyCalculator.ࡘ = 1
         Me.Refresh()
     End Sub
 
-    Private Sub SetLayoutRightHeavy(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rightLayoutMenu.Click
+    Private Sub SetLayoutRightHeavy(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rightLayoutMenu.Click, btnright.Click
         SurveyCalculator.adplanx = 40
         SurveyCalculator.adplanendx = 60
         SurveyCalculator.adplany = 0
         SurveyCalculator.adplanendy = 0
         SurveyCalculator.cpic = True
-        SurveyCalculator.da = 1
+        SurveyCalculator.ࡘ = 1
         Me.Refresh()
     End Sub
 
-    Private Sub SetLayoutTopHeavy(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SetLayoutTopHeavy(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnup.Click
         SurveyCalculator.adplanx = 0
         SurveyCalculator.adplanendx = 0
         SurveyCalculator.adplany = 60
         SurveyCalculator.adplanendy = 40
         SurveyCalculator.cpic = True
-        SurveyCalculator.da = 1
+        SurveyCalculator.ࡘ = 1
         Me.Refresh()
     End Sub
 
-    Private Sub SetLayoutBottomHeavy(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bottomLayoutMenu.Click
+    Private Sub SetLayoutBottomHeavy(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bottomLayoutMenu.Click, btndown.Click
         SurveyCalculator.adplanx = 0
         SurveyCalculator.adplanendx = 0
         SurveyCalculator.adplany = 40
         SurveyCalculator.adplanendy = 60
         SurveyCalculator.cpic = True
-        SurveyCalculator.da = 1
+        SurveyCalculator.ࡘ = 1
         Me.Refresh()
-    End Sub
-
-    Private Sub ZoomOut2(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        If Not SurveyCalculator.se AndAlso Not (SurveyCalculator.usepic < 0.4) Then
-            SurveyCalculator.usepic = SurveyCalculator.usepic - 0.2
-            SurveyCalculator.zoomdir = -1
-            SurveyCalculator.da = 1
-            Me.Refresh()
-        End If
-        SurveyCalculator.cpic = False
-        SurveyCalculator.se = False
-        SurveyCalculator.da = 1
-        SurveyCalculator.zoomdir = 0
-    End Sub
-
-    Private Sub ZoomIn2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles zoomInMenu.Click
-        SurveyCalculator.se = False
-        SurveyCalculator.usepic = SurveyCalculator.usepic + 0.2
-        SurveyCalculator.zoomdir = 1
-        SurveyCalculator.da = 1
-        Me.Refresh()
-        SurveyCalculator.zoomdir = 0
     End Sub
 
 End Class

@@ -5,13 +5,13 @@ Partial Public Class Ӗ
 
     Public Sub SaveImage(ByVal pixelsPerUnit As Double, ByVal scaleText As String)
         Dim bmp As Bitmap
-        bmp = New Bitmap(ImageWidth, ImageHeight)
+        bmp = New Bitmap(GridWidth, GridHeight)
         Dim g As Graphics
         g = Graphics.FromImage(bmp)
         Dim redPen As Pen
         redPen = New Pen(Color.Red)
         Dim scaleFactor As Single
-        scaleFactor = ImageDpi / 96
+        scaleFactor = ClickTolerance / 96
         Dim smallFont As Font
         smallFont = New Font("tahoma", 8 * scaleFactor, FontStyle.Regular)
         Dim blackPen As Pen
@@ -57,8 +57,8 @@ Partial Public Class Ӗ
             Next
         End If
 
-        If SurveyCalculator.LayerCount50 > 0 Then
-            If SurveyCalculator.LayerCount50 = 1 And RoundingModule.IntSlotG < 2 And RoundingModule.IntSlotI = 0 Then
+        If SurveyCalculator.Column50Count > 0 Then
+            If SurveyCalculator.Column50Count = 1 And RoundingModule.IntSlotG < 2 And RoundingModule.IntSlotI = 0 Then
                 If RoundingModule.MatrixJ(1, 50) <> -9999.99999 Then
                     SurveyCalculator.MinEast = RoundingModule.MatrixJ(1, 50)
                     SurveyCalculator.MinNorth = RoundingModule.MatrixK(1, 50)
@@ -79,7 +79,7 @@ Partial Public Class Ӗ
                     If SurveyCalculator.MaxNorth = 0 Then
                         SurveyCalculator.MaxNorth = RoundingModule.MatrixK(1, 50)
                     End If
-                    For RoundingModule.IntSlotF = 1 To SurveyCalculator.LayerCount50
+                    For RoundingModule.IntSlotF = 1 To SurveyCalculator.Column50Count
                         If RoundingModule.MatrixJ(RoundingModule.IntSlotF, 50) >= SurveyCalculator.MaxEast Then
                             SurveyCalculator.MaxEast = RoundingModule.MatrixJ(RoundingModule.IntSlotF, 50)
                         End If
@@ -97,43 +97,43 @@ Partial Public Class Ӗ
             End If
         End If
 
-        If SurveyCalculator.LayerCount59 > 1 Then
-            ComputeExtremes(SurveyCalculator.LayerCount59 - 1, 59)
+        If SurveyCalculator.Column59Count > 1 Then
+            ComputeExtremes(SurveyCalculator.Column59Count - 1, 59)
         End If
-        If SurveyCalculator.LayerCount58 > 1 Then
-            ComputeExtremes(SurveyCalculator.LayerCount58 - 1, 58)
+        If SurveyCalculator.Column58Count > 1 Then
+            ComputeExtremes(SurveyCalculator.Column58Count - 1, 58)
         End If
-        If SurveyCalculator.LayerCount57 > 1 Then
-            ComputeExtremes(SurveyCalculator.LayerCount57 - 1, 57)
+        If SurveyCalculator.Column57Count > 1 Then
+            ComputeExtremes(SurveyCalculator.Column57Count - 1, 57)
         End If
-        If SurveyCalculator.LayerCount56 > 1 Then
-            ComputeExtremes(SurveyCalculator.LayerCount56 - 1, 56)
+        If SurveyCalculator.Column56Count > 1 Then
+            ComputeExtremes(SurveyCalculator.Column56Count - 1, 56)
         End If
-        If SurveyCalculator.LayerCount55 > 1 Then
-            ComputeExtremes(SurveyCalculator.LayerCount55 - 1, 55)
+        If SurveyCalculator.Column55Count > 1 Then
+            ComputeExtremes(SurveyCalculator.Column55Count - 1, 55)
         End If
-        If SurveyCalculator.LayerCount54 > 1 Then
-            ComputeExtremes(SurveyCalculator.LayerCount54 - 1, 54)
+        If SurveyCalculator.Column54Count > 1 Then
+            ComputeExtremes(SurveyCalculator.Column54Count - 1, 54)
         End If
-        If SurveyCalculator.LayerCount53 > 1 Then
-            ComputeExtremes(SurveyCalculator.LayerCount53 - 1, 53)
+        If SurveyCalculator.Column53Count > 1 Then
+            ComputeExtremes(SurveyCalculator.Column53Count - 1, 53)
         End If
-        If SurveyCalculator.LayerCount52 > 1 Then
-            ComputeExtremes(SurveyCalculator.LayerCount52 - 1, 52)
+        If SurveyCalculator.Column52Count > 1 Then
+            ComputeExtremes(SurveyCalculator.Column52Count - 1, 52)
         End If
-        If SurveyCalculator.LayerCount51 > 1 Then
-            ComputeExtremes(SurveyCalculator.LayerCount51 - 1, 51)
+        If SurveyCalculator.Column51Count > 1 Then
+            ComputeExtremes(SurveyCalculator.Column51Count - 1, 51)
         End If
 
-        originEast = SurveyCalculator.MinEast - ((ImageWidth / pixelsPerUnit) - (SurveyCalculator.MaxEast - SurveyCalculator.MinEast)) / 2
-        originNorth = SurveyCalculator.MinNorth - ((ImageHeight / pixelsPerUnit) - (SurveyCalculator.MaxNorth - SurveyCalculator.MinNorth)) / 2
+        originEast = SurveyCalculator.MinEast - ((GridWidth / pixelsPerUnit) - (SurveyCalculator.MaxEast - SurveyCalculator.MinEast)) / 2
+        originNorth = SurveyCalculator.MinNorth - ((GridHeight / pixelsPerUnit) - (SurveyCalculator.MaxNorth - SurveyCalculator.MinNorth)) / 2
 
         If RoundingModule.IntSlotL > 0 Then
             For RoundingModule.IntSlotE = 1 To RoundingModule.IntSlotL
                 For RoundingModule.IntSlotF = 0 To RoundingModule.IndexVector(RoundingModule.IntSlotE) - 1
                     SurveyCalculator.ScreenX1 = pixelsPerUnit * (RoundingModule.MatrixJ(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - originEast)
-                    SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (RoundingModule.MatrixK(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - originNorth)
-                    g.DrawEllipse(blackPen, CInt(SurveyCalculator.ScreenX1 - 0.03937007874015748 * ImageDpi), CInt(SurveyCalculator.ScreenY1 - 0.03937007874015748 * ImageDpi), CInt(0.07874015748031496 * ImageDpi), CInt(0.07874015748031496 * ImageDpi))
+                    SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (RoundingModule.MatrixK(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - originNorth)
+                    g.DrawEllipse(blackPen, CInt(SurveyCalculator.ScreenX1 - 0.03937007874015748 * ClickTolerance), CInt(SurveyCalculator.ScreenY1 - 0.03937007874015748 * ClickTolerance), CInt(0.07874015748031496 * ClickTolerance), CInt(0.07874015748031496 * ClickTolerance))
                     g.DrawEllipse(blackPen, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), 1, 1)
                     currentChar = ""
                     charIndex = 1
@@ -154,45 +154,45 @@ Partial Public Class Ӗ
                     If hasDash Then
                         firstPart = RoundingModule.LabelGridB(RoundingModule.IntSlotF, RoundingModule.IntSlotE).Substring(0, dashIndex - 1)
                         secondPart = Mid(RoundingModule.LabelGridB(RoundingModule.IntSlotF, RoundingModule.IntSlotE), dashIndex + 1, Len(RoundingModule.LabelGridB(RoundingModule.IntSlotF, RoundingModule.IntSlotE)) - dashIndex)
-                        g.DrawString(firstPart, smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + SurveyCalculator.LabelOffsetX(RoundingModule.IntSlotF, RoundingModule.IntSlotE) * scaleFactor, SurveyCalculator.ScreenY1 + SurveyCalculator.LabelOffsetY(RoundingModule.IntSlotF, RoundingModule.IntSlotE) * scaleFactor, SurveyCalculator.CenterStringFormat)
-                        g.DrawString(secondPart, smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + SurveyCalculator.LabelOffsetX(RoundingModule.IntSlotF, RoundingModule.IntSlotE) * scaleFactor - 1 * scaleFactor, SurveyCalculator.ScreenY1 + SurveyCalculator.LabelOffsetY(RoundingModule.IntSlotF, RoundingModule.IntSlotE) * scaleFactor + 10 * scaleFactor, SurveyCalculator.CenterStringFormat)
+                        g.DrawString(firstPart, smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + SurveyCalculator.lq(RoundingModule.IntSlotF, RoundingModule.IntSlotE) * scaleFactor, SurveyCalculator.ScreenY1 + SurveyCalculator.lr(RoundingModule.IntSlotF, RoundingModule.IntSlotE) * scaleFactor, SurveyCalculator.CenterStringFormat)
+                        g.DrawString(secondPart, smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + SurveyCalculator.lq(RoundingModule.IntSlotF, RoundingModule.IntSlotE) * scaleFactor - 1 * scaleFactor, SurveyCalculator.ScreenY1 + SurveyCalculator.lr(RoundingModule.IntSlotF, RoundingModule.IntSlotE) * scaleFactor + 10 * scaleFactor, SurveyCalculator.CenterStringFormat)
                     Else
-                        g.DrawString(RoundingModule.LabelGridB(RoundingModule.IntSlotF, RoundingModule.IntSlotE), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + SurveyCalculator.LabelOffsetX(RoundingModule.IntSlotF, RoundingModule.IntSlotE) * scaleFactor, SurveyCalculator.ScreenY1 + SurveyCalculator.LabelOffsetY(RoundingModule.IntSlotF, RoundingModule.IntSlotE) * scaleFactor, SurveyCalculator.CenterStringFormat)
+                        g.DrawString(RoundingModule.LabelGridB(RoundingModule.IntSlotF, RoundingModule.IntSlotE), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + SurveyCalculator.lq(RoundingModule.IntSlotF, RoundingModule.IntSlotE) * scaleFactor, SurveyCalculator.ScreenY1 + SurveyCalculator.lr(RoundingModule.IntSlotF, RoundingModule.IntSlotE) * scaleFactor, SurveyCalculator.CenterStringFormat)
                     End If
                 Next
             Next
         End If
 
-        If LinesMenuItem.Checked Then
-            For RoundingModule.IntSlotF = 1 To SurveyCalculator.LineCount
-                If SurveyCalculator.LineVisible(RoundingModule.IntSlotF) = 1 Then
-                    If SurveyCalculator.LineVertexCount(RoundingModule.IntSlotF) = 2 Then
-                        If SurveyCalculator.LineEast(RoundingModule.IntSlotF, 2) <> 0 And SurveyCalculator.LineNorth(RoundingModule.IntSlotF, 2) <> 0 Then
-                            SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.LineEast(RoundingModule.IntSlotF, 1) - originEast)
-                            SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.LineNorth(RoundingModule.IntSlotF, 1) - originNorth)
-                            SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.LineEast(RoundingModule.IntSlotF, 2) - originEast)
-                            SurveyCalculator.ScreenY2 = ImageHeight - pixelsPerUnit * (SurveyCalculator.LineNorth(RoundingModule.IntSlotF, 2) - originNorth)
-                            If SurveyCalculator.LineStyle(RoundingModule.IntSlotF) = 0 Then
+        If menuTotal.Checked Then
+            For RoundingModule.IntSlotF = 1 To SurveyCalculator.ࡰ
+                If SurveyCalculator.iu(RoundingModule.IntSlotF) = 1 Then
+                    If SurveyCalculator.ࡱ(RoundingModule.IntSlotF) = 2 Then
+                        If SurveyCalculator.ࡴ(RoundingModule.IntSlotF, 2) <> 0 And SurveyCalculator.ࡳ(RoundingModule.IntSlotF, 2) <> 0 Then
+                            SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ࡴ(RoundingModule.IntSlotF, 1) - originEast)
+                            SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࡳ(RoundingModule.IntSlotF, 1) - originNorth)
+                            SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ࡴ(RoundingModule.IntSlotF, 2) - originEast)
+                            SurveyCalculator.ScreenY2 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࡳ(RoundingModule.IntSlotF, 2) - originNorth)
+                            If SurveyCalculator.ࡾ(RoundingModule.IntSlotF) = 0 Then
                                 g.DrawLine(SurveyCalculator.MagentaPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                             Else
                                 g.DrawLine(SurveyCalculator.BlackPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                             End If
                         End If
-                    ElseIf SurveyCalculator.LineVertexCount(RoundingModule.IntSlotF) > 2 Then
-                        For RoundingModule.IntSlotE = 1 To SurveyCalculator.LineVertexCount(RoundingModule.IntSlotF) - 1
-                            If SurveyCalculator.LineEast(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) <> 0 And SurveyCalculator.LineNorth(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) <> 0 Then
-                                SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.LineEast(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - originEast)
-                                SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.LineNorth(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - originNorth)
-                                SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.LineEast(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) - originEast)
-                                SurveyCalculator.ScreenY2 = ImageHeight - pixelsPerUnit * (SurveyCalculator.LineNorth(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) - originNorth)
-                                If SurveyCalculator.LineStyle(RoundingModule.IntSlotF) = 0 Then
+                    ElseIf SurveyCalculator.ࡱ(RoundingModule.IntSlotF) > 2 Then
+                        For RoundingModule.IntSlotE = 1 To SurveyCalculator.ࡱ(RoundingModule.IntSlotF) - 1
+                            If SurveyCalculator.ࡴ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) <> 0 And SurveyCalculator.ࡳ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) <> 0 Then
+                                SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ࡴ(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - originEast)
+                                SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࡳ(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - originNorth)
+                                SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ࡴ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) - originEast)
+                                SurveyCalculator.ScreenY2 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࡳ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) - originNorth)
+                                If SurveyCalculator.ࡾ(RoundingModule.IntSlotF) = 0 Then
                                     g.DrawLine(SurveyCalculator.MagentaPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                                 Else
                                     g.DrawLine(SurveyCalculator.BlackPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
-                                    GetQuadrantSigns(SurveyCalculator.CalculateBearing(SurveyCalculator.LineEast(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.LineNorth(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.LineEast(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), SurveyCalculator.LineNorth(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
-                                    g.DrawLine(SurveyCalculator.RedPen, CInt(SurveyCalculator.ScreenX1 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ImageDpi), CInt(SurveyCalculator.ScreenY1 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ImageDpi), CInt(SurveyCalculator.ScreenX2 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ImageDpi), CInt(SurveyCalculator.ScreenY2 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ImageDpi))
-                                    g.FillEllipse(SurveyCalculator.WhiteBrush, CInt(SurveyCalculator.ScreenX2 - 0.03149606299212599 * ImageDpi), CInt(SurveyCalculator.ScreenY2 - 0.03149606299212599 * ImageDpi), CInt(0.06299212598425198 * ImageDpi), CInt(0.06299212598425198 * ImageDpi))
-                                    g.FillEllipse(SurveyCalculator.WhiteBrush, CInt(SurveyCalculator.ScreenX1 - 0.03149606299212599 * ImageDpi), CInt(SurveyCalculator.ScreenY1 - 0.03149606299212599 * ImageDpi), CInt(0.06299212598425198 * ImageDpi), CInt(0.06299212598425198 * ImageDpi))
+                                    GetQuadrantSigns(SurveyCalculator.CalculateBearing(SurveyCalculator.ࡴ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࡳ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࡴ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), SurveyCalculator.ࡳ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
+                                    g.DrawLine(SurveyCalculator.RedPen, CInt(SurveyCalculator.ScreenX1 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ClickTolerance), CInt(SurveyCalculator.ScreenY1 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ClickTolerance), CInt(SurveyCalculator.ScreenX2 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ClickTolerance), CInt(SurveyCalculator.ScreenY2 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ClickTolerance))
+                                    g.FillEllipse(SurveyCalculator.WhiteBrush, CInt(SurveyCalculator.ScreenX2 - 0.03149606299212599 * ClickTolerance), CInt(SurveyCalculator.ScreenY2 - 0.03149606299212599 * ClickTolerance), CInt(0.06299212598425198 * ClickTolerance), CInt(0.06299212598425198 * ClickTolerance))
+                                    g.FillEllipse(SurveyCalculator.WhiteBrush, CInt(SurveyCalculator.ScreenX1 - 0.03149606299212599 * ClickTolerance), CInt(SurveyCalculator.ScreenY1 - 0.03149606299212599 * ClickTolerance), CInt(0.06299212598425198 * ClickTolerance), CInt(0.06299212598425198 * ClickTolerance))
                                     g.DrawEllipse(blackPen, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), 1, 1)
                                     g.DrawEllipse(blackPen, CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2), 1, 1)
                                 End If
@@ -203,153 +203,153 @@ Partial Public Class Ӗ
             Next
         End If
 
-        If PlotsMenuItem.Checked Then
-            For RoundingModule.IntSlotF = 1 To SurveyCalculator.PlotCount
-                If SurveyCalculator.PlotVisible(RoundingModule.IntSlotF) = 1 Then
-                    If SurveyCalculator.PlotVertexCount(RoundingModule.IntSlotF) = 2 Then
-                        If SurveyCalculator.PlotEast(RoundingModule.IntSlotF, 2) <> 0 And SurveyCalculator.PlotNorth(RoundingModule.IntSlotF, 2) <> 0 Then
-                            SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.PlotEast(RoundingModule.IntSlotF, 1) - originEast)
-                            SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.PlotNorth(RoundingModule.IntSlotF, 1) - originNorth)
-                            SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.PlotEast(RoundingModule.IntSlotF, 2) - originEast)
-                            SurveyCalculator.ScreenY2 = ImageHeight - pixelsPerUnit * (SurveyCalculator.PlotNorth(RoundingModule.IntSlotF, 2) - originNorth)
-                            If SurveyCalculator.PlotArea(RoundingModule.IntSlotF) = 0 Then
+        If mnBuatPlangSeparate.Checked Then
+            For RoundingModule.IntSlotF = 1 To SurveyCalculator.ࡿ
+                If SurveyCalculator.it(RoundingModule.IntSlotF) = 1 Then
+                    If SurveyCalculator.ࢀ(RoundingModule.IntSlotF) = 2 Then
+                        If SurveyCalculator.ࢂ(RoundingModule.IntSlotF, 2) <> 0 And SurveyCalculator.ࢁ(RoundingModule.IntSlotF, 2) <> 0 Then
+                            SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ࢂ(RoundingModule.IntSlotF, 1) - originEast)
+                            SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࢁ(RoundingModule.IntSlotF, 1) - originNorth)
+                            SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ࢂ(RoundingModule.IntSlotF, 2) - originEast)
+                            SurveyCalculator.ScreenY2 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࢁ(RoundingModule.IntSlotF, 2) - originNorth)
+                            If SurveyCalculator.ࢋ(RoundingModule.IntSlotF) = 0 Then
                                 g.DrawLine(SurveyCalculator.MagentaPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                             Else
-                                GetQuadrantSignsAlt(SurveyCalculator.CalculateBearing(SurveyCalculator.PlotEast(RoundingModule.IntSlotF, 1), SurveyCalculator.PlotNorth(RoundingModule.IntSlotF, 1), SurveyCalculator.PlotEast(RoundingModule.IntSlotF, 2), SurveyCalculator.PlotNorth(RoundingModule.IntSlotF, 2)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
-                                g.DrawLine(SurveyCalculator.GreenPen, CInt(SurveyCalculator.ScreenX1 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ImageDpi), CInt(SurveyCalculator.ScreenY1 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ImageDpi), CInt(SurveyCalculator.ScreenX2 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ImageDpi), CInt(SurveyCalculator.ScreenY2 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ImageDpi))
+                                GetQuadrantSignsAlt(SurveyCalculator.CalculateBearing(SurveyCalculator.ࢂ(RoundingModule.IntSlotF, 1), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, 1), SurveyCalculator.ࢂ(RoundingModule.IntSlotF, 2), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, 2)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
+                                g.DrawLine(SurveyCalculator.GreenPen, CInt(SurveyCalculator.ScreenX1 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ClickTolerance), CInt(SurveyCalculator.ScreenY1 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ClickTolerance), CInt(SurveyCalculator.ScreenX2 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ClickTolerance), CInt(SurveyCalculator.ScreenY2 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ClickTolerance))
                             End If
                         End If
-                    ElseIf SurveyCalculator.PlotVertexCount(RoundingModule.IntSlotF) > 2 Then
-                        For RoundingModule.IntSlotE = 1 To SurveyCalculator.PlotVertexCount(RoundingModule.IntSlotF) - 1
-                            If SurveyCalculator.PlotEast(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) <> 0 And SurveyCalculator.PlotNorth(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) <> 0 Then
-                                SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.PlotEast(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - originEast)
-                                SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.PlotNorth(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - originNorth)
-                                SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.PlotEast(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) - originEast)
-                                SurveyCalculator.ScreenY2 = ImageHeight - pixelsPerUnit * (SurveyCalculator.PlotNorth(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) - originNorth)
-                                If SurveyCalculator.PlotArea(RoundingModule.IntSlotF) = 0 Then
+                    ElseIf SurveyCalculator.ࢀ(RoundingModule.IntSlotF) > 2 Then
+                        For RoundingModule.IntSlotE = 1 To SurveyCalculator.ࢀ(RoundingModule.IntSlotF) - 1
+                            If SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) <> 0 And SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) <> 0 Then
+                                SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - originEast)
+                                SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - originNorth)
+                                SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) - originEast)
+                                SurveyCalculator.ScreenY2 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) - originNorth)
+                                If SurveyCalculator.ࢋ(RoundingModule.IntSlotF) = 0 Then
                                     g.DrawLine(SurveyCalculator.MagentaPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                                 Else
                                     SurveyCalculator.InsideFlag = 0
                                     SurveyCalculator.BoundaryFlag = 0
-                                    TestPointInside(SurveyCalculator.PlotEast(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.PlotNorth(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.PlotEast(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), SurveyCalculator.PlotNorth(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), SurveyCalculator.InsideFlag)
+                                    TestPointInside(SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), SurveyCalculator.InsideFlag)
                                     If SurveyCalculator.InsideFlag = 1 Then
-                                        GetQuadrantSignsAlt(SurveyCalculator.CalculateBearing(SurveyCalculator.PlotEast(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.PlotNorth(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.PlotEast(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), SurveyCalculator.PlotNorth(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
+                                        GetQuadrantSignsAlt(SurveyCalculator.CalculateBearing(SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
                                     Else
                                         g.DrawLine(SurveyCalculator.BlackPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
-                                        TestPointOnBoundary(SurveyCalculator.PlotEast(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.PlotNorth(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.PlotEast(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), SurveyCalculator.PlotNorth(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), CShort(RoundingModule.IntSlotF), SurveyCalculator.BoundaryFlag)
+                                        TestPointOnBoundary(SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), CShort(RoundingModule.IntSlotF), SurveyCalculator.BoundaryFlag)
                                         If SurveyCalculator.BoundaryFlag = 0 Then
-                                            GetQuadrantSigns(SurveyCalculator.CalculateBearing(SurveyCalculator.PlotEast(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.PlotNorth(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.PlotEast(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), SurveyCalculator.PlotNorth(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
+                                            GetQuadrantSigns(SurveyCalculator.CalculateBearing(SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
                                         ElseIf SurveyCalculator.BoundaryFlag = 1 Then
-                                            GetQuadrantSignsAlt(SurveyCalculator.CalculateBearing(SurveyCalculator.PlotEast(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.PlotNorth(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.PlotEast(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), SurveyCalculator.PlotNorth(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
+                                            GetQuadrantSignsAlt(SurveyCalculator.CalculateBearing(SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
                                         End If
                                     End If
-                                    g.DrawLine(SurveyCalculator.GreenPen, CInt(SurveyCalculator.ScreenX1 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ImageDpi), CInt(SurveyCalculator.ScreenY1 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ImageDpi), CInt(SurveyCalculator.ScreenX2 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ImageDpi), CInt(SurveyCalculator.ScreenY2 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ImageDpi))
-                                    g.FillEllipse(SurveyCalculator.WhiteBrush, CInt(SurveyCalculator.ScreenX2 - 0.03149606299212599 * ImageDpi), CInt(SurveyCalculator.ScreenY2 - 0.03149606299212599 * ImageDpi), CInt(0.06299212598425198 * ImageDpi), CInt(0.06299212598425198 * ImageDpi))
-                                    g.FillEllipse(SurveyCalculator.WhiteBrush, CInt(SurveyCalculator.ScreenX1 - 0.03149606299212599 * ImageDpi), CInt(SurveyCalculator.ScreenY1 - 0.03149606299212599 * ImageDpi), CInt(0.06299212598425198 * ImageDpi), CInt(0.06299212598425198 * ImageDpi))
+                                    g.DrawLine(SurveyCalculator.GreenPen, CInt(SurveyCalculator.ScreenX1 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ClickTolerance), CInt(SurveyCalculator.ScreenY1 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ClickTolerance), CInt(SurveyCalculator.ScreenX2 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ClickTolerance), CInt(SurveyCalculator.ScreenY2 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ClickTolerance))
+                                    g.FillEllipse(SurveyCalculator.WhiteBrush, CInt(SurveyCalculator.ScreenX2 - 0.03149606299212599 * ClickTolerance), CInt(SurveyCalculator.ScreenY2 - 0.03149606299212599 * ClickTolerance), CInt(0.06299212598425198 * ClickTolerance), CInt(0.06299212598425198 * ClickTolerance))
+                                    g.FillEllipse(SurveyCalculator.WhiteBrush, CInt(SurveyCalculator.ScreenX1 - 0.03149606299212599 * ClickTolerance), CInt(SurveyCalculator.ScreenY1 - 0.03149606299212599 * ClickTolerance), CInt(0.06299212598425198 * ClickTolerance), CInt(0.06299212598425198 * ClickTolerance))
                                     g.DrawEllipse(blackPen, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), 1, 1)
                                     g.DrawEllipse(blackPen, CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2), 1, 1)
                                 End If
                             End If
                         Next
                     End If
-                    If SurveyCalculator.PlotLabelEast(RoundingModule.IntSlotF) <> 0 Then
-                        SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.PlotLabelEast(RoundingModule.IntSlotF) - originEast)
-                        SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.PlotLabelNorth(RoundingModule.IntSlotF) - originNorth)
-                        plotAreaText = SurveyCalculator.FormatLandArea(SurveyCalculator.PlotArea(RoundingModule.IntSlotF))
-                        If SurveyCalculator.PlotNumber(RoundingModule.IntSlotF) = 0 And SurveyCalculator.PlotSubNumber(RoundingModule.IntSlotF) = 0 Then
-                            g.DrawString(ToThaiDigits(SurveyCalculator.AreaText), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.CenterStringFormat)
+                    If SurveyCalculator.ࢉ(RoundingModule.IntSlotF) <> 0 Then
+                        SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ࢉ(RoundingModule.IntSlotF) - originEast)
+                        SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.ia(RoundingModule.IntSlotF) - originNorth)
+                        plotAreaText = SurveyCalculator.FormatLandArea(SurveyCalculator.ࢋ(RoundingModule.IntSlotF))
+                        If SurveyCalculator.ࢍ(RoundingModule.IntSlotF) = 0 And SurveyCalculator.ࢎ(RoundingModule.IntSlotF) = 0 Then
+                            g.DrawString(ToThaiDigits(SurveyCalculator.AreaDashText), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.CenterStringFormat)
                         Else
-                            g.DrawString(ToThaiDigits(SurveyCalculator.PlotNumber(RoundingModule.IntSlotF) & " (" & SurveyCalculator.PlotSubNumber(RoundingModule.IntSlotF) & ")"), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.CenterStringFormat)
-                            g.DrawString(ToThaiDigits(SurveyCalculator.AreaText), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1 + 10 * scaleFactor, SurveyCalculator.CenterStringFormat)
+                            g.DrawString(ToThaiDigits(SurveyCalculator.ࢍ(RoundingModule.IntSlotF) & " (" & SurveyCalculator.ࢎ(RoundingModule.IntSlotF) & ")"), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.CenterStringFormat)
+                            g.DrawString(ToThaiDigits(SurveyCalculator.AreaDashText), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1 + 10 * scaleFactor, SurveyCalculator.CenterStringFormat)
                         End If
                     End If
                 End If
             Next
         End If
 
-        If ParcelsMenuItem.Checked Then
-            For RoundingModule.IntSlotF = 1 To SurveyCalculator.ParcelCount
-                If SurveyCalculator.ParcelVisible(RoundingModule.IntSlotF) = 1 Then
-                    If SurveyCalculator.ParcelVertexCount(RoundingModule.IntSlotF) = 2 Then
-                        If SurveyCalculator.ParcelEast(RoundingModule.IntSlotF, 2) <> 0 And SurveyCalculator.ParcelNorth(RoundingModule.IntSlotF, 2) <> 0 Then
-                            SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ParcelEast(RoundingModule.IntSlotF, 1) - originEast)
-                            SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.ParcelNorth(RoundingModule.IntSlotF, 1) - originNorth)
-                            SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ParcelEast(RoundingModule.IntSlotF, 2) - originEast)
-                            SurveyCalculator.ScreenY2 = ImageHeight - pixelsPerUnit * (SurveyCalculator.ParcelNorth(RoundingModule.IntSlotF, 2) - originNorth)
-                            If SurveyCalculator.ParcelArea(RoundingModule.IntSlotF) = 0 Then
+        If mnBuatPlangRamim.Checked Then
+            For RoundingModule.IntSlotF = 1 To SurveyCalculator.ib
+                If SurveyCalculator.ࢠ(RoundingModule.IntSlotF) = 1 Then
+                    If SurveyCalculator.ic(RoundingModule.IntSlotF) = 2 Then
+                        If SurveyCalculator.ie(RoundingModule.IntSlotF, 2) <> 0 And SurveyCalculator.id(RoundingModule.IntSlotF, 2) <> 0 Then
+                            SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ie(RoundingModule.IntSlotF, 1) - originEast)
+                            SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.id(RoundingModule.IntSlotF, 1) - originNorth)
+                            SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ie(RoundingModule.IntSlotF, 2) - originEast)
+                            SurveyCalculator.ScreenY2 = GridHeight - pixelsPerUnit * (SurveyCalculator.id(RoundingModule.IntSlotF, 2) - originNorth)
+                            If SurveyCalculator.im(RoundingModule.IntSlotF) = 0 Then
                                 g.DrawLine(SurveyCalculator.MagentaPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                             Else
                                 g.DrawLine(blackPen, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                             End If
                         End If
-                    ElseIf SurveyCalculator.ParcelVertexCount(RoundingModule.IntSlotF) > 2 Then
-                        For RoundingModule.IntSlotE = 1 To SurveyCalculator.ParcelVertexCount(RoundingModule.IntSlotF) - 1
-                            If SurveyCalculator.ParcelEast(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) <> 0 And SurveyCalculator.ParcelNorth(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) <> 0 Then
-                                SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ParcelEast(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - originEast)
-                                SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.ParcelNorth(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - originNorth)
-                                SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ParcelEast(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) - originEast)
-                                SurveyCalculator.ScreenY2 = ImageHeight - pixelsPerUnit * (SurveyCalculator.ParcelNorth(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) - originNorth)
-                                If SurveyCalculator.ParcelArea(RoundingModule.IntSlotF) = 0 Then
+                    ElseIf SurveyCalculator.ic(RoundingModule.IntSlotF) > 2 Then
+                        For RoundingModule.IntSlotE = 1 To SurveyCalculator.ic(RoundingModule.IntSlotF) - 1
+                            If SurveyCalculator.ie(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) <> 0 And SurveyCalculator.id(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) <> 0 Then
+                                SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ie(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - originEast)
+                                SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.id(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - originNorth)
+                                SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ie(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) - originEast)
+                                SurveyCalculator.ScreenY2 = GridHeight - pixelsPerUnit * (SurveyCalculator.id(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) - originNorth)
+                                If SurveyCalculator.im(RoundingModule.IntSlotF) = 0 Then
                                     g.DrawLine(SurveyCalculator.MagentaPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                                 Else
                                     g.DrawLine(blackPen, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
-                                    g.FillEllipse(SurveyCalculator.WhiteBrush, CInt(SurveyCalculator.ScreenX2 - 0.03149606299212599 * ImageDpi), CInt(SurveyCalculator.ScreenY2 - 0.03149606299212599 * ImageDpi), CInt(0.06299212598425198 * ImageDpi), CInt(0.06299212598425198 * ImageDpi))
-                                    g.FillEllipse(SurveyCalculator.WhiteBrush, CInt(SurveyCalculator.ScreenX1 - 0.03149606299212599 * ImageDpi), CInt(SurveyCalculator.ScreenY1 - 0.03149606299212599 * ImageDpi), CInt(0.06299212598425198 * ImageDpi), CInt(0.06299212598425198 * ImageDpi))
+                                    g.FillEllipse(SurveyCalculator.WhiteBrush, CInt(SurveyCalculator.ScreenX2 - 0.03149606299212599 * ClickTolerance), CInt(SurveyCalculator.ScreenY2 - 0.03149606299212599 * ClickTolerance), CInt(0.06299212598425198 * ClickTolerance), CInt(0.06299212598425198 * ClickTolerance))
+                                    g.FillEllipse(SurveyCalculator.WhiteBrush, CInt(SurveyCalculator.ScreenX1 - 0.03149606299212599 * ClickTolerance), CInt(SurveyCalculator.ScreenY1 - 0.03149606299212599 * ClickTolerance), CInt(0.06299212598425198 * ClickTolerance), CInt(0.06299212598425198 * ClickTolerance))
                                     g.DrawEllipse(blackPen, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), 1, 1)
                                     g.DrawEllipse(blackPen, CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2), 1, 1)
                                 End If
                             End If
                         Next
                     End If
-                    If SurveyCalculator.ParcelLabelEast(RoundingModule.IntSlotF) <> 0 Then
-                        SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ParcelLabelEast(RoundingModule.IntSlotF) - originEast)
-                        SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.ParcelLabelNorth(RoundingModule.IntSlotF) - originNorth)
-                        parcelAreaText = SurveyCalculator.FormatLandArea(SurveyCalculator.ParcelArea(RoundingModule.IntSlotF))
-                        If SurveyCalculator.ParcelNumber(RoundingModule.IntSlotF) = 0 And SurveyCalculator.ParcelSubNumber(RoundingModule.IntSlotF) = 0 Then
-                            g.DrawString(ToThaiDigits(SurveyCalculator.AreaText), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.CenterStringFormat)
+                    If SurveyCalculator.ik(RoundingModule.IntSlotF) <> 0 Then
+                        SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ik(RoundingModule.IntSlotF) - originEast)
+                        SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.ij(RoundingModule.IntSlotF) - originNorth)
+                        parcelAreaText = SurveyCalculator.FormatLandArea(SurveyCalculator.im(RoundingModule.IntSlotF))
+                        If SurveyCalculator.io(RoundingModule.IntSlotF) = 0 And SurveyCalculator.ip(RoundingModule.IntSlotF) = 0 Then
+                            g.DrawString(ToThaiDigits(SurveyCalculator.AreaDashText), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.CenterStringFormat)
                         Else
-                            g.DrawString(ToThaiDigits(SurveyCalculator.ParcelNumber(RoundingModule.IntSlotF) & " (" & SurveyCalculator.ParcelSubNumber(RoundingModule.IntSlotF) & ")"), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.CenterStringFormat)
-                            g.DrawString(ToThaiDigits(SurveyCalculator.AreaText), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1 + 10 * scaleFactor, SurveyCalculator.CenterStringFormat)
+                            g.DrawString(ToThaiDigits(SurveyCalculator.io(RoundingModule.IntSlotF) & " (" & SurveyCalculator.ip(RoundingModule.IntSlotF) & ")"), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.CenterStringFormat)
+                            g.DrawString(ToThaiDigits(SurveyCalculator.AreaDashText), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1 + 10 * scaleFactor, SurveyCalculator.CenterStringFormat)
                         End If
                     End If
                 End If
             Next
         End If
 
-        If SurveyCalculator.LayerCount59 > 1 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.LayerCount59 - 1, 59)
+        If SurveyCalculator.Column59Count > 1 Then
+            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.Column59Count - 1, 59)
         End If
-        If SurveyCalculator.LayerCount58 > 1 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.LayerCount58 - 1, 58)
+        If SurveyCalculator.Column58Count > 1 Then
+            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.Column58Count - 1, 58)
         End If
-        If SurveyCalculator.LayerCount57 > 1 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.LayerCount57 - 1, 57)
+        If SurveyCalculator.Column57Count > 1 Then
+            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.Column57Count - 1, 57)
         End If
-        If SurveyCalculator.LayerCount56 > 1 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.LayerCount56 - 1, 56)
+        If SurveyCalculator.Column56Count > 1 Then
+            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.Column56Count - 1, 56)
         End If
-        If SurveyCalculator.LayerCount55 > 1 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.LayerCount55 - 1, 55)
+        If SurveyCalculator.Column55Count > 1 Then
+            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.Column55Count - 1, 55)
         End If
-        If SurveyCalculator.LayerCount54 > 1 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.LayerCount54 - 1, 54)
+        If SurveyCalculator.Column54Count > 1 Then
+            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.Column54Count - 1, 54)
         End If
-        If SurveyCalculator.LayerCount53 > 1 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.LayerCount53 - 1, 53)
+        If SurveyCalculator.Column53Count > 1 Then
+            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.Column53Count - 1, 53)
         End If
-        If SurveyCalculator.LayerCount52 > 1 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.LayerCount52 - 1, 52)
+        If SurveyCalculator.Column52Count > 1 Then
+            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.Column52Count - 1, 52)
         End If
-        If SurveyCalculator.LayerCount51 > 1 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.LayerCount51 - 1, 51)
+        If SurveyCalculator.Column51Count > 1 Then
+            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.Column51Count - 1, 51)
         End If
-        If SurveyCalculator.LayerCount50 > 0 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.LayerCount50, 50)
+        If SurveyCalculator.Column50Count > 0 Then
+            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.Column50Count, 50)
         End If
 
         Dim largeFont As Font
         largeFont = New Font("tahoma", 24.0!, FontStyle.Regular)
-        g.DrawString("มาตราส่วน   " & scaleText, largeFont, SurveyCalculator.BlackBrush, ImageWidth - 3 * ImageDpi, ImageHeight - 1.8 * ImageDpi, SurveyCalculator.CenterStringFormat)
+        g.DrawString("มาตราส่วน   " & scaleText, largeFont, SurveyCalculator.BlackBrush, GridWidth - 3 * ClickTolerance, GridHeight - 1.8 * ClickTolerance, SurveyCalculator.CenterStringFormat)
 
         Dim saveDialog As SaveFileDialog
         saveDialog = New SaveFileDialog()

@@ -1,25 +1,25 @@
 Partial Public Class Ӗ
     Inherits System.Windows.Forms.Form
 
-    Public Sub ڡ()
-        Me.ProgressBar1.Visible = True 'Show Progress Bar
+    Public Sub WriteSurveyFile()
+        Me.LoadProgressBar.Visible = True 'Show Progress Bar
         Dim i As Integer, j As Integer
         Dim writer As System.IO.StreamWriter 'save variable
 
-        ProgressBar1.Value = 0
-        writer = New System.IO.StreamWriter(SurveyCalculator.mh) 'sets filename to save as
+        LoadProgressBar.Value = 0
+        writer = New System.IO.StreamWriter(SurveyCalculator.placename) 'sets filename to save as
 
         writer.WriteLine("")
         writer.WriteLine(SurveyCalculator.ࡉ & "," & SurveyCalculator.ދ)
         writer.WriteLine(SurveyCalculator.ޏ & "," & SurveyCalculator.ސ)
         writer.WriteLine(SurveyCalculator.ࡃ & "," & SurveyCalculator.ࡄ)
-        ڧ()
-        ڥ()
+        setstatus()
+        setAdmin()
         If SurveyCalculator.mr <> "" Then
             writer.WriteLine(RoundingModule.UnitValue)
         Else
             writer.WriteLine(RoundingModule.TextKeyB & "," & RoundingModule.TextKeyA & "," & RoundingModule.UnitValue)
-            ک()
+            saveeZ()
         End If
         writer.WriteLine(RoundingModule.IntSlotP & "," & RoundingModule.IntSlotO & "," & SurveyCalculator.क़)
 
@@ -60,7 +60,7 @@ Partial Public Class Ӗ
                 writer.WriteLine(RoundingModule.LabelRowsB(j) & "," & RoundingModule.VectorD(j) & "," & RoundingModule.VectorA(j))
                 If RoundingModule.IndexTable(j) > 0 Then
                     For i = 1 To RoundingModule.IndexTable(j)
-                        writer.WriteLine(RoundingModule.য়(i - 1, j) & "," & RoundingModule.MatrixG(i - 1, j) & "," & RoundingModule.MatrixH(i - 1, j))
+                        writer.WriteLine(RoundingModule.LabelGridA(i - 1, j) & "," & RoundingModule.MatrixG(i - 1, j) & "," & RoundingModule.MatrixH(i - 1, j))
                         writer.WriteLine(RoundingModule.MatrixB(i - 1, j) & "," & RoundingModule.MatrixD(i - 1, j))
                         writer.WriteLine(SurveyCalculator.lt(i - 1, j) & "," & SurveyCalculator.ls(i - 1, j))
                     Next i
@@ -83,119 +83,119 @@ Partial Public Class Ӗ
             Next j
         End If
 
-        ProgressBar1.Value = 50
-        writer.WriteLine(SurveyCalculator.ࣁ)
+        LoadProgressBar.Value = 50
+        writer.WriteLine(SurveyCalculator.Column59Count)
         j = 59
-        If SurveyCalculator.ࣁ > 1 Then
-            For i = 1 To SurveyCalculator.ࣁ - 1
+        If SurveyCalculator.Column59Count > 1 Then
+            For i = 1 To SurveyCalculator.Column59Count - 1
                 writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
             Next i
-            For i = 1 To SurveyCalculator.ࣁ - 1
+            For i = 1 To SurveyCalculator.Column59Count - 1
                 writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
             Next i
         End If
 
-        writer.WriteLine(SurveyCalculator.ࣃ)
+        writer.WriteLine(SurveyCalculator.Column58Count)
         j = 58
-        If SurveyCalculator.ࣃ > 1 Then
-            For i = 1 To SurveyCalculator.ࣃ - 1
+        If SurveyCalculator.Column58Count > 1 Then
+            For i = 1 To SurveyCalculator.Column58Count - 1
                 writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
             Next i
-            For i = 1 To SurveyCalculator.ࣃ - 1
+            For i = 1 To SurveyCalculator.Column58Count - 1
                 writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
             Next i
         End If
 
-        writer.WriteLine(SurveyCalculator.jf)
+        writer.WriteLine(SurveyCalculator.Column57Count)
         j = 57
-        If SurveyCalculator.jf > 1 Then
-            For i = 1 To SurveyCalculator.jf - 1
+        If SurveyCalculator.Column57Count > 1 Then
+            For i = 1 To SurveyCalculator.Column57Count - 1
                 writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
             Next i
-            For i = 1 To SurveyCalculator.jf - 1
+            For i = 1 To SurveyCalculator.Column57Count - 1
                 writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
             Next i
         End If
 
-        writer.WriteLine(SurveyCalculator.jj)
+        writer.WriteLine(SurveyCalculator.Column56Count)
         j = 56
-        If SurveyCalculator.jj > 1 Then
-            For i = 1 To SurveyCalculator.jj - 1
+        If SurveyCalculator.Column56Count > 1 Then
+            For i = 1 To SurveyCalculator.Column56Count - 1
                 writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
             Next i
-            For i = 1 To SurveyCalculator.jj - 1
+            For i = 1 To SurveyCalculator.Column56Count - 1
                 writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
             Next i
         End If
 
-        writer.WriteLine(SurveyCalculator.jz)
+        writer.WriteLine(SurveyCalculator.Column55Count)
         j = 55
-        If SurveyCalculator.jz > 1 Then
+        If SurveyCalculator.Column55Count > 1 Then
             j = 55
-            For i = 1 To SurveyCalculator.jz - 1
+            For i = 1 To SurveyCalculator.Column55Count - 1
                 writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
             Next i
-            For i = 1 To SurveyCalculator.jz - 1
+            For i = 1 To SurveyCalculator.Column55Count - 1
                 writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
             Next i
         End If
 
-        writer.WriteLine(SurveyCalculator.ई)
+        writer.WriteLine(SurveyCalculator.Column54Count)
         j = 54
-        If SurveyCalculator.ई > 1 Then
-            For i = 1 To SurveyCalculator.ई - 1
+        If SurveyCalculator.Column54Count > 1 Then
+            For i = 1 To SurveyCalculator.Column54Count - 1
                 writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
             Next i
-            For i = 1 To SurveyCalculator.ई - 1
+            For i = 1 To SurveyCalculator.Column54Count - 1
                 writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
             Next i
         End If
 
-        writer.WriteLine(SurveyCalculator.च)
+        writer.WriteLine(SurveyCalculator.Column53Count)
         j = 53
-        If SurveyCalculator.च > 1 Then
-            For i = 1 To SurveyCalculator.च - 1
+        If SurveyCalculator.Column53Count > 1 Then
+            For i = 1 To SurveyCalculator.Column53Count - 1
                 writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
             Next i
-            For i = 1 To SurveyCalculator.च - 1
+            For i = 1 To SurveyCalculator.Column53Count - 1
                 writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
             Next i
         End If
 
-        writer.WriteLine(SurveyCalculator.झ)
+        writer.WriteLine(SurveyCalculator.Column52Count)
         j = 52
-        If SurveyCalculator.झ > 1 Then
-            For i = 1 To SurveyCalculator.झ - 1
+        If SurveyCalculator.Column52Count > 1 Then
+            For i = 1 To SurveyCalculator.Column52Count - 1
                 writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
             Next i
-            For i = 1 To SurveyCalculator.झ - 1
+            For i = 1 To SurveyCalculator.Column52Count - 1
                 writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
             Next i
         End If
 
-        writer.WriteLine(SurveyCalculator.ढ)
+        writer.WriteLine(SurveyCalculator.Column51Count)
         j = 51
-        If SurveyCalculator.ढ > 1 Then
-            For i = 1 To SurveyCalculator.ढ - 1
+        If SurveyCalculator.Column51Count > 1 Then
+            For i = 1 To SurveyCalculator.Column51Count - 1
                 writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
             Next i
-            For i = 1 To SurveyCalculator.ढ - 1
+            For i = 1 To SurveyCalculator.Column51Count - 1
                 writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
             Next i
         End If
 
-        writer.WriteLine(SurveyCalculator.ऱ)
+        writer.WriteLine(SurveyCalculator.Column50Count)
         j = 50
-        If SurveyCalculator.ऱ > 0 Then
-            For i = 1 To SurveyCalculator.ऱ
+        If SurveyCalculator.Column50Count > 0 Then
+            For i = 1 To SurveyCalculator.Column50Count
                 writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
             Next i
-            For i = 1 To SurveyCalculator.ऱ
+            For i = 1 To SurveyCalculator.Column50Count
                 writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
             Next i
         End If
 
-        ProgressBar1.Value = 75
+        LoadProgressBar.Value = 75
         writer.WriteLine(SurveyCalculator.ࡰ)
         If SurveyCalculator.ࡰ > 1 Then
             For i = 1 To SurveyCalculator.ࡰ
@@ -278,10 +278,10 @@ Partial Public Class Ӗ
             Next i
         End If
 
-        ProgressBar1.Value = 100
-        ProgressBar1.Visible = False
-        Label13.Text = "บันทึกไฟล์ "
-        CurrentFileLabel.Text = SurveyCalculator.mh
+        LoadProgressBar.Value = 100
+        LoadProgressBar.Visible = False
+        label1.Text = "บันทึกไฟล์ "
+        label2.Text = SurveyCalculator.placename
         writer.Close()
 
     End Sub

@@ -1,4 +1,4 @@
-Public Class ค่าพิกัดฉาก
+Partial Public Class ค่าพิกัดฉาก
 
     Private RowPanels(10) As Panel
     Private StationBoxes(60) As TextBox
@@ -38,13 +38,13 @@ Public Class ค่าพิกัดฉาก
                     AverageHeightBox.Text = RoundingModule.TextKeyA
                 End If
             End If
-            If SurveyCalculator.PointCount > 0 Then
+            If SurveyCalculator.Column50Count > 0 Then
                 For RoundingModule.IntSlotF = 1 To 60
                     StationBoxes(RoundingModule.IntSlotF - 1).Text = ""
                     AngleBoxes(RoundingModule.IntSlotF - 1).Text = ""
                     DistanceBoxes(RoundingModule.IntSlotF - 1).Text = ""
                 Next
-                For RoundingModule.IntSlotF = 1 To SurveyCalculator.PointCount
+                For RoundingModule.IntSlotF = 1 To SurveyCalculator.Column50Count
                     If RoundingModule.MatrixK(RoundingModule.IntSlotF, 50) <> -9999.99999 Then
                         StationBoxes(RoundingModule.IntSlotF - 1).Text = RoundingModule.LabelGridB(RoundingModule.IntSlotF, 50)
                     End If
@@ -168,15 +168,15 @@ Public Class ค่าพิกัดฉาก
         Next
         Me.AutoScaleDimensions = New SizeF(96.0!, 96.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
-        If SurveyCalculator.PointCount > 0 Then
-            If SurveyCalculator.PointCount > 6 Then
+        If SurveyCalculator.Column50Count > 0 Then
+            If SurveyCalculator.Column50Count > 6 Then
                 For i = 1 To 6
                     StationBoxes(i - 1).Text = RoundingModule.LabelGridB(i, 50)
                     AngleBoxes(i - 1).Text = CStr(RoundingModule.MatrixK(i, 50))
                     DistanceBoxes(i - 1).Text = CStr(RoundingModule.MatrixJ(i, 50))
                 Next
             Else
-                For i = 1 To SurveyCalculator.PointCount
+                For i = 1 To SurveyCalculator.Column50Count
                     StationBoxes(i - 1).Text = RoundingModule.LabelGridB(i, 50)
                     AngleBoxes(i - 1).Text = CStr(RoundingModule.MatrixK(i, 50))
                     DistanceBoxes(i - 1).Text = CStr(RoundingModule.MatrixJ(i, 50))
@@ -265,8 +265,8 @@ Public Class ค่าพิกัดฉาก
         Next
         Me.AutoScaleDimensions = New SizeF(96.0!, 96.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
-        If SurveyCalculator.PointCount > 6 Then
-            For i = 7 To RoundingModule.IndexVector(rowIndex)
+        If SurveyCalculator.Column50Count > 6 Then
+            For i = 7 To SurveyCalculator.Column50Count
                 StationBoxes(i - 1).Text = RoundingModule.LabelGridB(i, 50)
                 AngleBoxes(i - 1).Text = CStr(RoundingModule.MatrixK(i, 50))
                 DistanceBoxes(i - 1).Text = CStr(RoundingModule.MatrixJ(i, 50))
@@ -309,16 +309,16 @@ Public Class ค่าพิกัดฉาก
         Loop Until DistanceBoxes(LastFilledRow - 1).Text = "" Or LastFilledRow > 60
         If FirstBlankRow < FilledRowCount Then
             If FilledRowCount < LastFilledRow Then
-                SurveyCalculator.PointCount = LastFilledRow - 1
+                SurveyCalculator.Column50Count = LastFilledRow - 1
             Else
-                SurveyCalculator.PointCount = FilledRowCount - 1
+                SurveyCalculator.Column50Count = FilledRowCount - 1
             End If
         ElseIf FirstBlankRow < LastFilledRow Then
-            SurveyCalculator.PointCount = LastFilledRow - 1
+            SurveyCalculator.Column50Count = LastFilledRow - 1
         Else
-            SurveyCalculator.PointCount = FirstBlankRow - 1
+            SurveyCalculator.Column50Count = FirstBlankRow - 1
         End If
-        If SurveyCalculator.PointCount < 1 Then
+        If SurveyCalculator.Column50Count < 1 Then
             MessageBox.Show("กรุณาป้อนหมุดตั้งแต่ 1 หมุดขึ้นไป", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             Exit Sub
         End If
@@ -327,9 +327,9 @@ Public Class ค่าพิกัดฉาก
         HeaderErrorFlag = 0
         RoundingModule.TextKeyB = KValueBox.Text
         RoundingModule.TextKeyA = AverageHeightBox.Text
-        ReDim SurveyCalculator.PointNames(SurveyCalculator.PointCount)
-        ReDim SurveyCalculator.PointNorths(SurveyCalculator.PointCount)
-        ReDim SurveyCalculator.PointEasts(SurveyCalculator.PointCount)
+        ReDim SurveyCalculator.PointNames(SurveyCalculator.Column50Count)
+        ReDim SurveyCalculator.PointNorths(SurveyCalculator.Column50Count)
+        ReDim SurveyCalculator.PointEasts(SurveyCalculator.Column50Count)
         If SurveyCalculator.SelectedTopic = "เดินรอบ(พิกัดฉากสมบูรณ์)" Then
             If KValueBox.Text = "" Then
                 HeaderErrorFlag = 1
@@ -354,7 +354,7 @@ Public Class ค่าพิกัดฉาก
             Me.Visible = False
         End If
         If HeaderErrorFlag <> 1 Then
-            For RoundingModule.IntSlotF = 1 To SurveyCalculator.PointCount
+            For RoundingModule.IntSlotF = 1 To SurveyCalculator.Column50Count
                 If StationBoxes(RoundingModule.IntSlotF - 1).Text = "" Then
                     RowErrorFlag = 1
                     MessageBox.Show("กรุณาป้อนชื่อหมุด ลำดับที่ " & CStr(RoundingModule.IntSlotF), "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
@@ -403,13 +403,13 @@ Public Class ค่าพิกัดฉาก
                 Me.Visible = False
             End If
             If RowErrorFlag <> 1 Then
-                For RoundingModule.IntSlotF = 1 To SurveyCalculator.PointCount
+                For RoundingModule.IntSlotF = 1 To SurveyCalculator.Column50Count
                     SurveyCalculator.PointNames(RoundingModule.IntSlotF - 1) = StationBoxes(RoundingModule.IntSlotF - 1).Text
                     SurveyCalculator.PointNorths(RoundingModule.IntSlotF - 1) = CDbl(AngleBoxes(RoundingModule.IntSlotF - 1).Text)
                     SurveyCalculator.PointEasts(RoundingModule.IntSlotF - 1) = CDbl(DistanceBoxes(RoundingModule.IntSlotF - 1).Text)
                 Next
-                For RoundingModule.IntSlotF = 1 To SurveyCalculator.PointCount - 1
-                    For RoundingModule.IntSlotE = RoundingModule.IntSlotF To SurveyCalculator.PointCount - 1
+                For RoundingModule.IntSlotF = 1 To SurveyCalculator.Column50Count - 1
+                    For RoundingModule.IntSlotE = RoundingModule.IntSlotF To SurveyCalculator.Column50Count - 1
                         If SurveyCalculator.PointNames(RoundingModule.IntSlotF - 1) = SurveyCalculator.PointNames(RoundingModule.IntSlotE) Then
                             MessageBox.Show("ชื่อหมุดซ้ำ กรุณาเปลี่ยนชื่อใหม่", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                             PinScrollBar.Value = CInt(Fix(RoundingModule.IntSlotE / 6))
@@ -423,7 +423,7 @@ Public Class ค่าพิกัดฉาก
                 Next
                 For RoundingModule.IntSlotE = 1 To RoundingModule.IntSlotL
                     For RoundingModule.IntSlotF = 1 To RoundingModule.IndexVector(RoundingModule.IntSlotE)
-                        For RoundingModule.IntSlotC = 1 To SurveyCalculator.PointCount
+                        For RoundingModule.IntSlotC = 1 To SurveyCalculator.Column50Count
                             If RoundingModule.LabelGridB(RoundingModule.IntSlotF - 1, RoundingModule.IntSlotE) = SurveyCalculator.PointNames(RoundingModule.IntSlotC - 1) Then
                                 MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                                 DuplicateNameFlag = 1
@@ -449,7 +449,7 @@ Public Class ค่าพิกัดฉาก
                 Else
                     RoundingModule.UnitValue = 1
                 End If
-                For RoundingModule.IntSlotF = 1 To SurveyCalculator.PointCount
+                For RoundingModule.IntSlotF = 1 To SurveyCalculator.Column50Count
                     RoundingModule.LabelGridB(RoundingModule.IntSlotF, 50) = StationBoxes(RoundingModule.IntSlotF - 1).Text
                     RoundingModule.MatrixK(RoundingModule.IntSlotF, 50) = Val(AngleBoxes(RoundingModule.IntSlotF - 1).Text)
                     RoundingModule.MatrixJ(RoundingModule.IntSlotF, 50) = Val(DistanceBoxes(RoundingModule.IntSlotF - 1).Text)
@@ -585,7 +585,7 @@ Public Class ค่าพิกัดฉาก
     End Sub
 
     Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
-        My.AppContext.GetForms().Form1.Visible = True
+        My.AppContext.GetForms().Calculator.Visible = True
     End Sub
 
     Private Sub ReadFileButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReadFileButton.Click

@@ -1,4 +1,4 @@
-Public Class Ӛ
+Partial Public Class Ӛ
     Inherits System.Windows.Forms.Form
 
     Private szlb(15) As System.Windows.Forms.Panel
@@ -44,13 +44,13 @@ Public Class Ӛ
     Private Sub Walk_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         Dim ss As Integer
         If SurveyCalculator.ॠ = 1 Then
-            StartPinLabel.Text = SurveyCalculator.द
-            StartNorthingLabel.Text = Format(SurveyCalculator.थ, SurveyCalculator.DisplayText)
-            StartEastingLabel.Text = Format(SurveyCalculator.त, SurveyCalculator.DisplayText)
-            EndPinLabel.Text = SurveyCalculator.ऩ
-            EndNorthingLabel.Text = Format(SurveyCalculator.न, SurveyCalculator.DisplayText)
-            EndEastingLabel.Text = Format(SurveyCalculator.ध, SurveyCalculator.DisplayText)
-            txtanglefinal.Text = Format(SurveyCalculator.प, SurveyCalculator.DisplayText)
+            StartPinLabel.Text = SurveyCalculator.OnlineName1
+            StartNorthingLabel.Text = Format(SurveyCalculator.OnlineN1, SurveyCalculator.DisplayText)
+            StartEastingLabel.Text = Format(SurveyCalculator.OnlineE1, SurveyCalculator.DisplayText)
+            EndPinLabel.Text = SurveyCalculator.OnlineName2
+            EndNorthingLabel.Text = Format(SurveyCalculator.OnlineN2, SurveyCalculator.DisplayText)
+            EndEastingLabel.Text = Format(SurveyCalculator.OnlineE2, SurveyCalculator.DisplayText)
+            txtanglefinal.Text = Format(SurveyCalculator.OnlineDistance, SurveyCalculator.DisplayText)
             For ss = 1 To 60
                 szstart(ss - 1).Text = ""
                 szAngle(ss - 1).Text = ""
@@ -73,14 +73,14 @@ Public Class Ӛ
             szAngle(i).Visible = True
             szDist(i).Visible = True
         Next
-        StartPinLabel.Text = SurveyCalculator.द
-        StartNorthingLabel.Text = Format(SurveyCalculator.थ, SurveyCalculator.DisplayText)
-        StartEastingLabel.Text = Format(SurveyCalculator.त, SurveyCalculator.DisplayText)
-        EndPinLabel.Text = SurveyCalculator.ऩ
-        EndNorthingLabel.Text = Format(SurveyCalculator.न, SurveyCalculator.DisplayText)
-        EndEastingLabel.Text = Format(SurveyCalculator.ध, SurveyCalculator.DisplayText)
-        txtanglefinal.Text = Format(SurveyCalculator.प, SurveyCalculator.DisplayText)
-        FinalDistanceTextBox.Text = Format(SurveyCalculator.प, SurveyCalculator.DisplayText)
+        StartPinLabel.Text = SurveyCalculator.OnlineName1
+        StartNorthingLabel.Text = Format(SurveyCalculator.OnlineN1, SurveyCalculator.DisplayText)
+        StartEastingLabel.Text = Format(SurveyCalculator.OnlineE1, SurveyCalculator.DisplayText)
+        EndPinLabel.Text = SurveyCalculator.OnlineName2
+        EndNorthingLabel.Text = Format(SurveyCalculator.OnlineN2, SurveyCalculator.DisplayText)
+        EndEastingLabel.Text = Format(SurveyCalculator.OnlineE2, SurveyCalculator.DisplayText)
+        txtanglefinal.Text = Format(SurveyCalculator.OnlineDistance, SurveyCalculator.DisplayText)
+        FinalDistanceTextBox.Text = Format(SurveyCalculator.OnlineDistance, SurveyCalculator.DisplayText)
     End Sub
 #End Region
 #Region "การตั้งข้อความกรอก"
@@ -365,7 +365,7 @@ Public Class Ӛ
             Next
 
             For RoundingModule.IntSlotC = 1 To max
-                If SurveyCalculator.ExistsLabelInGrid(51, RoundingModule.IntSlotC, SurveyCalculator.य(RoundingModule.IntSlotC - 1)) And SurveyCalculator.mf = 0 Then
+                If SurveyCalculator.ExistsLabelInGrid(51, RoundingModule.IntSlotC, SurveyCalculator.य(RoundingModule.IntSlotC - 1)) And SurveyCalculator.AllowDuplicateNames = 0 Then
                     MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                     sz = 1
                     sts = 1
@@ -391,42 +391,42 @@ Public Class Ӛ
             Exit Sub
         End If
 
-        If Val(txtanglefinal.Text) <> SurveyCalculator.प Then
+        If Val(txtanglefinal.Text) <> SurveyCalculator.OnlineDistance Then
             SurveyCalculator.ब(0) = 0
             For RoundingModule.IntSlotF = 1 To max
-                SurveyCalculator.ब(RoundingModule.IntSlotF) = SurveyCalculator.प / CDbl(txtanglefinal.Text) * CDbl(szDist(RoundingModule.IntSlotF - 1).Text) + SurveyCalculator.ब(RoundingModule.IntSlotF - 1)
+                SurveyCalculator.ब(RoundingModule.IntSlotF) = SurveyCalculator.OnlineDistance / CDbl(txtanglefinal.Text) * CDbl(szDist(RoundingModule.IntSlotF - 1).Text) + SurveyCalculator.ब(RoundingModule.IntSlotF - 1)
             Next
         End If
 
         If max = 1 Then
-            RoundingModule.LabelGridB(SurveyCalculator.ढ, 51) = szstart(0).Text
-            SurveyCalculator.भ = Math.Abs(SurveyCalculator.प - SurveyCalculator.ब(1))
-            If Math.Sign(SurveyCalculator.प - SurveyCalculator.ब(1)) <> -1 Then
-                RoundingModule.MatrixK(SurveyCalculator.ढ, 51) = (SurveyCalculator.ब(1) * SurveyCalculator.न + SurveyCalculator.भ * SurveyCalculator.थ) / SurveyCalculator.प
-                RoundingModule.MatrixJ(SurveyCalculator.ढ, 51) = (SurveyCalculator.ब(1) * SurveyCalculator.ध + SurveyCalculator.भ * SurveyCalculator.त) / SurveyCalculator.प
+            RoundingModule.LabelGridB(SurveyCalculator.Column51Count, 51) = szstart(0).Text
+            SurveyCalculator.भ = Math.Abs(SurveyCalculator.OnlineDistance - SurveyCalculator.ब(1))
+            If Math.Sign(SurveyCalculator.OnlineDistance - SurveyCalculator.ब(1)) <> -1 Then
+                RoundingModule.MatrixK(SurveyCalculator.Column51Count, 51) = (SurveyCalculator.ब(1) * SurveyCalculator.OnlineN2 + SurveyCalculator.भ * SurveyCalculator.OnlineN1) / SurveyCalculator.OnlineDistance
+                RoundingModule.MatrixJ(SurveyCalculator.Column51Count, 51) = (SurveyCalculator.ब(1) * SurveyCalculator.OnlineE2 + SurveyCalculator.भ * SurveyCalculator.OnlineE1) / SurveyCalculator.OnlineDistance
             Else
-                RoundingModule.MatrixK(SurveyCalculator.ढ, 51) = (SurveyCalculator.ब(1) * SurveyCalculator.न - SurveyCalculator.भ * SurveyCalculator.थ) / SurveyCalculator.प
-                RoundingModule.MatrixJ(SurveyCalculator.ढ, 51) = (SurveyCalculator.ब(1) * SurveyCalculator.ध - SurveyCalculator.भ * SurveyCalculator.त) / SurveyCalculator.प
+                RoundingModule.MatrixK(SurveyCalculator.Column51Count, 51) = (SurveyCalculator.ब(1) * SurveyCalculator.OnlineN2 - SurveyCalculator.भ * SurveyCalculator.OnlineN1) / SurveyCalculator.OnlineDistance
+                RoundingModule.MatrixJ(SurveyCalculator.Column51Count, 51) = (SurveyCalculator.ब(1) * SurveyCalculator.OnlineE2 - SurveyCalculator.भ * SurveyCalculator.OnlineE1) / SurveyCalculator.OnlineDistance
             End If
-            SurveyCalculator.ढ = SurveyCalculator.ढ + 1
+            SurveyCalculator.Column51Count = SurveyCalculator.Column51Count + 1
         Else
             For RoundingModule.IntSlotF = 1 To max
-                RoundingModule.LabelGridB(SurveyCalculator.ढ, 51) = szstart(RoundingModule.IntSlotF - 1).Text
-                SurveyCalculator.भ = Math.Abs(SurveyCalculator.प - SurveyCalculator.ब(RoundingModule.IntSlotF))
-                If Math.Sign(SurveyCalculator.प - SurveyCalculator.ब(RoundingModule.IntSlotF)) <> -1 Then
-                    RoundingModule.MatrixK(SurveyCalculator.ढ, 51) = (SurveyCalculator.ब(RoundingModule.IntSlotF) * SurveyCalculator.न + SurveyCalculator.भ * SurveyCalculator.थ) / SurveyCalculator.प
-                    RoundingModule.MatrixJ(SurveyCalculator.ढ, 51) = (SurveyCalculator.ब(RoundingModule.IntSlotF) * SurveyCalculator.ध + SurveyCalculator.भ * SurveyCalculator.त) / SurveyCalculator.प
+                RoundingModule.LabelGridB(SurveyCalculator.Column51Count, 51) = szstart(RoundingModule.IntSlotF - 1).Text
+                SurveyCalculator.भ = Math.Abs(SurveyCalculator.OnlineDistance - SurveyCalculator.ब(RoundingModule.IntSlotF))
+                If Math.Sign(SurveyCalculator.OnlineDistance - SurveyCalculator.ब(RoundingModule.IntSlotF)) <> -1 Then
+                    RoundingModule.MatrixK(SurveyCalculator.Column51Count, 51) = (SurveyCalculator.ब(RoundingModule.IntSlotF) * SurveyCalculator.OnlineN2 + SurveyCalculator.भ * SurveyCalculator.OnlineN1) / SurveyCalculator.OnlineDistance
+                    RoundingModule.MatrixJ(SurveyCalculator.Column51Count, 51) = (SurveyCalculator.ब(RoundingModule.IntSlotF) * SurveyCalculator.OnlineE2 + SurveyCalculator.भ * SurveyCalculator.OnlineE1) / SurveyCalculator.OnlineDistance
                 Else
-                    RoundingModule.MatrixK(SurveyCalculator.ढ, 51) = (SurveyCalculator.ब(RoundingModule.IntSlotF) * SurveyCalculator.न - SurveyCalculator.भ * SurveyCalculator.थ) / SurveyCalculator.प
-                    RoundingModule.MatrixJ(SurveyCalculator.ढ, 51) = (SurveyCalculator.ब(RoundingModule.IntSlotF) * SurveyCalculator.ध - SurveyCalculator.भ * SurveyCalculator.त) / SurveyCalculator.प
+                    RoundingModule.MatrixK(SurveyCalculator.Column51Count, 51) = (SurveyCalculator.ब(RoundingModule.IntSlotF) * SurveyCalculator.OnlineN2 - SurveyCalculator.भ * SurveyCalculator.OnlineN1) / SurveyCalculator.OnlineDistance
+                    RoundingModule.MatrixJ(SurveyCalculator.Column51Count, 51) = (SurveyCalculator.ब(RoundingModule.IntSlotF) * SurveyCalculator.OnlineE2 - SurveyCalculator.भ * SurveyCalculator.OnlineE1) / SurveyCalculator.OnlineDistance
                 End If
-                SurveyCalculator.ढ = SurveyCalculator.ढ + 1
+                SurveyCalculator.Column51Count = SurveyCalculator.Column51Count + 1
             Next
         End If
 
         My.AppContext.ex().Ӗ.Ԍ.Checked = True
-        SurveyCalculator.ࡡ = ""
-        My.AppContext.ex().Ӗ.ӹ.Visible = False
+        SurveyCalculator.CurrentCommand = ""
+        My.AppContext.ex().Ӗ.btnCal.Visible = False
         SurveyCalculator.ࡘ = 1
         SurveyCalculator.ॠ = 1
         My.AppContext.ex().Ӗ.Visible = True
@@ -437,8 +437,8 @@ Public Class Ӛ
 #End Region
 
     Private Sub btncancel_click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CloseButton.Click
-        SurveyCalculator.ࡡ = ""
-        My.AppContext.ex().Ӗ.ӹ.Visible = False
+        SurveyCalculator.CurrentCommand = ""
+        My.AppContext.ex().Ӗ.btnCal.Visible = False
         SurveyCalculator.ॠ = 1
         InputPanel1.Enabled = False
         My.AppContext.ex().Ӗ.Visible = True
@@ -461,7 +461,7 @@ Public Class Ӛ
             End If
             i = i + 1
         Loop
-        FinalDistanceTextBox.Text = Format(SurveyCalculator.प - Val(szAngle(i - 1).Text), SurveyCalculator.DisplayText)
+        FinalDistanceTextBox.Text = Format(SurveyCalculator.OnlineDistance - Val(szAngle(i - 1).Text), SurveyCalculator.DisplayText)
     End Sub
 
     Public Sub OnDistanceTextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -480,7 +480,7 @@ Public Class Ӛ
             End If
             k = k + 1
         Loop
-        FinalDistanceTextBox.Text = Format(SurveyCalculator.प - Val(szAngle(k - 1).Text), SurveyCalculator.DisplayText)
+        FinalDistanceTextBox.Text = Format(SurveyCalculator.OnlineDistance - Val(szAngle(k - 1).Text), SurveyCalculator.DisplayText)
     End Sub
 
     Private Sub SelectFocusedRow(ByVal page As Integer)
@@ -722,10 +722,10 @@ Public Class Ӛ
         Dim measured As Double
         If SurveyCalculator.mr <> "" Then
             measured = CDbl(txtanglefinal.Text) / 40
-            expected = SurveyCalculator.प / 40
+            expected = SurveyCalculator.OnlineDistance / 40
         Else
             measured = CDbl(txtanglefinal.Text)
-            expected = SurveyCalculator.प
+            expected = SurveyCalculator.OnlineDistance
         End If
         tolerance = 0.0013 * Math.Sqrt(measured) + 0.0003 * measured + 0.00125
         If Math.Abs(measured - expected) <= tolerance Then
@@ -734,13 +734,13 @@ Public Class Ӛ
             If SurveyCalculator.mr = "" Then
                 MessageBox.Show("ความคลาดเคลื่อนเกินเกณฑ์" & vbCrLf & "ค่าแตกต่างที่ยอมรับได้ " & vbCrLf & _
                     Format(tolerance, "0.000000") & " เส้น" & vbCrLf & vbCrLf & "ระยะที่คำนวณได้" & vbCrLf & _
-                    Format(SurveyCalculator.प, SurveyCalculator.DisplayText) & "เส้น" & vbCrLf & vbCrLf & "ระยะที่วัดได้ต้องมีค่า " & vbCrLf & "ระหว่าง " & _
+                    Format(SurveyCalculator.OnlineDistance, SurveyCalculator.DisplayText) & "เส้น" & vbCrLf & vbCrLf & "ระยะที่วัดได้ต้องมีค่า " & vbCrLf & "ระหว่าง " & _
                     Format(expected - tolerance, SurveyCalculator.DisplayText) & " เส้น" & vbCrLf & "    ถึง " & _
                     Format(expected + tolerance, SurveyCalculator.DisplayText) & " เส้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             Else
                 MessageBox.Show("ความคลาดเคลื่อนเกินเกณฑ์" & vbCrLf & "ค่าแตกต่างที่ยอมรับได้ " & vbCrLf & _
                     Format(tolerance * 40, "0.000000") & " เมตร" & vbCrLf & vbCrLf & "ระยะที่คำนวณได้" & vbCrLf & _
-                    Format(SurveyCalculator.प, SurveyCalculator.DisplayText) & "เมตร" & vbCrLf & vbCrLf & "ระยะที่วัดได้ต้องมีค่า " & vbCrLf & "ระหว่าง " & _
+                    Format(SurveyCalculator.OnlineDistance, SurveyCalculator.DisplayText) & "เมตร" & vbCrLf & vbCrLf & "ระยะที่วัดได้ต้องมีค่า " & vbCrLf & "ระหว่าง " & _
                     Format(40 * (expected - tolerance), SurveyCalculator.DisplayText) & " เมตร" & vbCrLf & "    ถึง " & _
                     Format(40 * (expected + tolerance), SurveyCalculator.DisplayText) & " เมตร", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             End If

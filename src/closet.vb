@@ -30,7 +30,7 @@ Public Class closet
             ScaleButton.Text = "x1"
             SurveyCalculator.fac = 1
             Select Case SurveyCalculator.Method
-                Case ""
+                Case "เดินรอบ"
                     KBox.Visible = False
                     HeightBox.Visible = False
                     Label5.Visible = False
@@ -116,7 +116,7 @@ Public Class closet
         If SurveyCalculator.Status = SurveyCalculator.Stat Then
             ProgressGauge.BringToFront()
             Select Case SurveyCalculator.Method
-                Case ""
+                Case "เดินรอบ"
                     KBox.Visible = False
                     HeightBox.Visible = False
                     Label5.Visible = False
@@ -451,7 +451,7 @@ Public Class closet
         ReDim RoundingModule.LabelArray(RoundingModule.IntSlotG)
         ReDim RoundingModule.SeriesN(RoundingModule.IntSlotG)
         ReDim RoundingModule.SeriesE(RoundingModule.IntSlotG)
-        ReDim RoundingModule.DecimalAngles(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesO(RoundingModule.IntSlotG)
         ReDim RoundingModule.SeriesC(RoundingModule.IntSlotG)
         ReDim RoundingModule.SeriesA(RoundingModule.IntSlotG)
         ReDim RoundingModule.SeriesB(RoundingModule.IntSlotG)
@@ -588,23 +588,23 @@ Public Class closet
 
         RoundingModule.ScalarC = SurveyCalculator.DegreesMinutesToDecimal(RoundingModule.ScalarB)
         For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
-            RoundingModule.DecimalAngles(RoundingModule.IntSlotF - 1) = SurveyCalculator.DegreesMinutesToDecimal(RoundingModule.SeriesN(RoundingModule.IntSlotF - 1))
+            RoundingModule.SeriesO(RoundingModule.IntSlotF - 1) = SurveyCalculator.DegreesMinutesToDecimal(RoundingModule.SeriesN(RoundingModule.IntSlotF - 1))
         Next
         RoundingModule.DoubleSlotH = (RoundingModule.IntSlotG - 2) * 180
         RoundingModule.ScalarD = 0
         For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
-            RoundingModule.ScalarD = RoundingModule.ScalarD + RoundingModule.DecimalAngles(RoundingModule.IntSlotF - 1)
+            RoundingModule.ScalarD = RoundingModule.ScalarD + RoundingModule.SeriesO(RoundingModule.IntSlotF - 1)
         Next
         RoundingModule.ScalarG = (RoundingModule.DoubleSlotH - RoundingModule.ScalarD) / RoundingModule.IntSlotG
         _remainder = CLng(RoundingModule.RoundToNearestWhole((RoundingModule.DoubleSlotH - RoundingModule.ScalarD) * 3600) Mod RoundingModule.IntSlotG)
         If RoundingModule.ScalarG = 0 Then
             For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
-                RoundingModule.SeriesC(RoundingModule.IntSlotF - 1) = RoundingModule.DecimalAngles(RoundingModule.IntSlotF - 1)
+                RoundingModule.SeriesC(RoundingModule.IntSlotF - 1) = RoundingModule.SeriesO(RoundingModule.IntSlotF - 1)
             Next
         ElseIf _remainder Mod RoundingModule.IntSlotG = 0 Then
             For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
                 RoundingModule.SeriesA(RoundingModule.IntSlotF - 1) = RoundingModule.ScalarG
-                RoundingModule.SeriesC(RoundingModule.IntSlotF - 1) = RoundingModule.DecimalAngles(RoundingModule.IntSlotF - 1) + RoundingModule.SeriesA(RoundingModule.IntSlotF - 1)
+                RoundingModule.SeriesC(RoundingModule.IntSlotF - 1) = RoundingModule.SeriesO(RoundingModule.IntSlotF - 1) + RoundingModule.SeriesA(RoundingModule.IntSlotF - 1)
             Next
         Else
             For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
@@ -618,7 +618,7 @@ Public Class closet
                 End If
             Next
             For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
-                RoundingModule.SeriesC(RoundingModule.IntSlotF - 1) = RoundingModule.DecimalAngles(RoundingModule.IntSlotF - 1) + RoundingModule.SeriesA(RoundingModule.IntSlotF - 1)
+                RoundingModule.SeriesC(RoundingModule.IntSlotF - 1) = RoundingModule.SeriesO(RoundingModule.IntSlotF - 1) + RoundingModule.SeriesA(RoundingModule.IntSlotF - 1)
             Next
         End If
 

@@ -55,7 +55,7 @@ Partial Class detail
         Me.PointNumberLabel.Location = New System.Drawing.Point(190, 2)
         Me.PointNumberLabel.Name = ""
         Me.PointNumberLabel.Size = New System.Drawing.Size(19, 19)
-        Me.PointNumberLabel.Text = ""
+        Me.PointNumberLabel.Text = "1"
         Me.PointNumberLabel.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'Label81

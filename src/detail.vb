@@ -27,19 +27,19 @@ Public Class detail
         InitializeComponent()
     End Sub
 
-    Private Sub detail_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub detail_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Click
 
     End Sub
 
     Private Sub detail_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         Dim i As Integer
         Dim sta As Integer
-        If SurveyCalculator.ResetFlag = 1 Then
+        If SurveyCalculator.DetailResetFlag = 1 Then
             ScaleButton.Text = "x1"
             SurveyCalculator.ScaleFactor = 1
             backsightCombo(0).Text = "เลือก2"
             stationCombo(0).Text = "เลือก1"
-            PointNumberLabel.Text = ""
+            PointNumberLabel.Text = "1"
             If LabelsD(1) <> "" Then
                 backsightCombo(0).Text = LabelsD(1)
             Else
@@ -87,7 +87,7 @@ Public Class detail
             Else
                 StepY = IntSlotL
             End If
-            SurveyCalculator.ResetFlag = 0
+            SurveyCalculator.DetailResetFlag = 0
         End If
     End Sub
 
@@ -281,7 +281,7 @@ Public Class detail
         End If
     End Sub
 
-    Private Sub detail_Paint(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub detail_Paint(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Paint
 
     End Sub
 
@@ -1005,7 +1005,7 @@ Public Class detail
     End Sub
 
     Private Sub CloseButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseButton.Click
-        SurveyCalculator.ResetFlag = 1
+        SurveyCalculator.DetailResetFlag = 1
         My.AppContext.Forms.MainForm.Visible = True
         SurveyCalculator.DetailActive = 0
         InputPanel1.Enabled = False
@@ -1039,7 +1039,7 @@ Public Class detail
         End If
     End Sub
 
-    Private Sub Timer1_Tick_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Timer1_Tick_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
 
     End Sub
 
@@ -1047,7 +1047,7 @@ Public Class detail
         My.AppContext.Forms.CalculatorForm.Visible = True
     End Sub
 
-    Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
         My.AppContext.Forms.TieForm.Visible = True
     End Sub
 

@@ -101,7 +101,7 @@ Partial Class doa
         Me.DataNoStaD.Location = New System.Drawing.Point(181, 3)
         Me.DataNoStaD.Name = ""
         Me.DataNoStaD.Size = New System.Drawing.Size(25, 16)
-        Me.DataNoStaD.Text = ""
+        Me.DataNoStaD.Text = "1"
         Me.DataNoStaD.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'Label11

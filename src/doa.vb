@@ -120,7 +120,7 @@ Public Class doa
                 If RoundingModule.IndexTable(i) > 0 Then
                     k = RoundingModule.IndexTable(i)
                     For j = 1 To k
-                        Me.txtstence(j - 1).Text = RoundingModule.StationNames(j - 1, i)
+                        Me.txtstence(j - 1).Text = RoundingModule.LabelGridA(j - 1, i)
                         Me.txtangle(j - 1).Text = Format(RoundingModule.MatrixG(j - 1, i), "0.0000")
                         Me.txtdist(j - 1).Text = Format(RoundingModule.MatrixH(j - 1, i), SurveyCalculator.DisplayText)
                     Next
@@ -379,7 +379,7 @@ Public Class doa
                     k = CShort(RoundingModule.IndexTable(j))
                 End If
                 For i = 1 To k
-                    Me.txtstence(i - 1).Text = RoundingModule.StationNames(i - 1, j)
+                    Me.txtstence(i - 1).Text = RoundingModule.LabelGridA(i - 1, j)
                     Me.txtangle(i - 1).Text = Format(RoundingModule.MatrixG(i - 1, j), "0.0000")
                     Me.txtdist(i - 1).Text = Format(RoundingModule.MatrixH(i - 1, j), SurveyCalculator.DisplayText)
                 Next
@@ -481,7 +481,7 @@ Public Class doa
         j = 1
         If RoundingModule.IndexTable(j) > 4 Then
             For i = 5 To RoundingModule.IndexTable(j)
-                txtstence(i - 1).Text = RoundingModule.StationNames(i - 1, j)
+                txtstence(i - 1).Text = RoundingModule.LabelGridA(i - 1, j)
                 txtangle(i - 1).Text = Format(RoundingModule.MatrixG(i - 1, j), "0.0000")
                 txtdist(i - 1).Text = Format(RoundingModule.MatrixH(i - 1, j), SurveyCalculator.DisplayText)
             Next
@@ -571,9 +571,9 @@ Public Class doa
             cmbcode1(0).Focus()
             Exit Sub
         End If
-        If SurveyCalculator.lookup_mode = 1 Then
-            If SurveyCalculator.LookupEntry(cmbcode1(0).Text, SurveyCalculator.pt_no, SurveyCalculator.pt_north, SurveyCalculator.pt_east) Then
-                az = SurveyCalculator.CalculateBearing(CDbl(txtndfb(0).Text), CDbl(txtchang(0).Text), SurveyCalculator.pt_east, SurveyCalculator.pt_north)
+        If SurveyCalculator.LookupMode = 1 Then
+            If SurveyCalculator.LookupEntry(cmbcode1(0).Text, SurveyCalculator.LookupIndex, SurveyCalculator.LookupNorth, SurveyCalculator.LookupEast) Then
+                az = SurveyCalculator.CalculateBearing(CDbl(txtndfb(0).Text), CDbl(txtchang(0).Text), SurveyCalculator.LookupEast, SurveyCalculator.LookupNorth)
             End If
             txtcode2(0).Text = SurveyCalculator.FormatDegreesMinutes(az * 180 / 3.14159265358979)
         Else
@@ -848,7 +848,7 @@ Public Class doa
                 End If
                 For i = 1 To RoundingModule.IntSlotA
                     For j = sta_no To sta_no
-                        RoundingModule.StationNames(i - 1, j) = txtstence(i - 1).Text
+                        RoundingModule.LabelGridA(i - 1, j) = txtstence(i - 1).Text
                         RoundingModule.MatrixG(i - 1, j) = CDbl(txtangle(i - 1).Text)
                         RoundingModule.MatrixH(i - 1, j) = CDbl(txtdist(i - 1).Text)
                     Next
@@ -858,7 +858,7 @@ Public Class doa
                         For m = j To sta_no
                             For k = 1 To RoundingModule.IndexTable(m)
                                 If m <> j Then
-                                    If RoundingModule.StationNames(i - 1, j) = RoundingModule.StationNames(k - 1, m) Then
+                                    If RoundingModule.LabelGridA(i - 1, j) = RoundingModule.LabelGridA(k - 1, m) Then
                                         MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                                             MessageBoxDefaultButton.Button1)
                                         minus = 1
@@ -944,7 +944,7 @@ Public Class doa
                     txtdist(j - 1).Text = ""
                 Next
                 For j = 1 To RoundingModule.IndexTable(CInt(DataNoStaD.Text))
-                    txtstence(j - 1).Text = RoundingModule.StationNames(j - 1, CInt(DataNoStaD.Text))
+                    txtstence(j - 1).Text = RoundingModule.LabelGridA(j - 1, CInt(DataNoStaD.Text))
                     txtangle(j - 1).Text = CStr(RoundingModule.MatrixG(j - 1, CInt(DataNoStaD.Text)))
                     txtdist(j - 1).Text = CStr(RoundingModule.MatrixH(j - 1, CInt(DataNoStaD.Text)))
                 Next
@@ -1000,7 +1000,7 @@ Public Class doa
                 txtdist(j - 1).Text = ""
             Next
             For j = 1 To RoundingModule.IndexTable(CInt(DataNoStaD.Text))
-                txtstence(j - 1).Text = RoundingModule.StationNames(j - 1, CInt(DataNoStaD.Text))
+                txtstence(j - 1).Text = RoundingModule.LabelGridA(j - 1, CInt(DataNoStaD.Text))
                 txtangle(j - 1).Text = Format(RoundingModule.MatrixG(j - 1, CInt(DataNoStaD.Text)), "0.0000")
                 txtdist(j - 1).Text = Format(RoundingModule.MatrixH(j - 1, CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
             Next
@@ -1022,7 +1022,7 @@ Public Class doa
                 txtdist(j - 1).Text = ""
             Next
             For j = 1 To RoundingModule.IndexTable(CInt(DataNoStaD.Text))
-                txtstence(j - 1).Text = RoundingModule.StationNames(j - 1, CInt(DataNoStaD.Text))
+                txtstence(j - 1).Text = RoundingModule.LabelGridA(j - 1, CInt(DataNoStaD.Text))
                 txtangle(j - 1).Text = Format(RoundingModule.MatrixG(j - 1, CInt(DataNoStaD.Text)), "0.0000")
                 txtdist(j - 1).Text = Format(RoundingModule.MatrixH(j - 1, CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
             Next

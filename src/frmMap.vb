@@ -1,28 +1,24 @@
-Partial Public Class frmMap
+Partial Public Class Ӗ
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents menuTotal As System.Windows.Forms.MenuItem
-    Friend WithEvents escButton As System.Windows.Forms.Button
-    Friend WithEvents menuItem11 As System.Windows.Forms.MenuItem
-    Public r_cal As Double
 
     Private Sub mnBuatPlangSeparate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnBuatPlangSeparate.Click
         If Me.menuTotal.Checked = True Then
-            prv_sbar = "seperate"
+            CurrentCommand = "seperate"
             DisableEditControls()
             Me.Label1.Text = "ขึ้นรูปแปลงแยก เลือกหมุดแรก "
             Me.Label2.Text = ""
-            ind_check_f = 1
-            ind_select = 1
-            arr_no_plang_link(cur_plang_link) = cur_plang_link
-            arr_num_link(cur_plang_link) = 1
-            sum_xleft = 0.0
-            arr_sum_xright(cur_plang_link) = 0.0
-            sum_y_top = 0.0
-            sum_y_buttom = 0.0
+            ParcelStep = 1
+            ࡘ = 1
+            ࢄ(ࡿ) = ࡿ
+            ࢀ(ࡿ) = 1
+            SeparateSumE = 0.0
+            ࢋ(ࡿ) = 0.0
+            SeparateSumN = 0.0
+            SeparateDoubleArea = 0.0
             Me.btnCal.Visible = True
             Me.btnYesPlang.Visible = True
-            b_found_area = False
+            ShowMarkers = False
             Me.mnBuatPlangSeparate.Checked = True
         Else
             MessageBox.Show("ต้องขึ้นรูปแปลงรวมก่อน", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
@@ -33,19 +29,19 @@ Partial Public Class frmMap
         If Me.menuTotal.Checked = True Then
             DisableEditControls()
             Me.mnBuatPlangRamim.Checked = True
-            prv_sbar = "remain"
-            arr_sum_x_left_sp(cur_plang_sp) = 0.0
-            arr_sum_y_top_sp(cur_plang_sp) = 0.0
+            CurrentCommand = "remain"
+            ik(ib) = 0.0
+            ij(ib) = 0.0
             Me.Label1.Text = "ขึ้นรูปแปลงคง เลือกหมุดแรก "
             Me.Label2.Text = ""
-            ind_check_f = 1
-            ind_select = 1
-            arr_no_plang_sp(cur_plang_sp) = 1
-            sum_x_left_sl = 0.0
-            arr_sum_x_right_sp(cur_plang_sp) = 0.0
-            sum_y_top_sl = 0.0
-            sum_y_buttom_sl = 0.0
-            b_found_area = False
+            ParcelStep = 1
+            ࡘ = 1
+            ic(ib) = 1
+            RemainSumE = 0.0
+            im(ib) = 0.0
+            RemainSumN = 0.0
+            RemainDoubleArea = 0.0
+            ShowMarkers = False
             Me.btnCal.Visible = True
             Me.btnYesPlang.Visible = True
         Else
@@ -55,47 +51,47 @@ Partial Public Class frmMap
 
     Private Sub btnYesPlang_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnYesPlang.Click
         Dim i As Integer
-        If prv_sbar = "total" Or prv_sbar = "seperate" Or prv_sbar = "remain" Then
+        If CurrentCommand = "total" Or CurrentCommand = "seperate" Or CurrentCommand = "remain" Then
             Me.Label2.Text = ""
-            Select Case prv_sbar
+            Select Case CurrentCommand
                 Case "total"
-                    For i = 1 To arr_num_total(cur_plang_total)
-                        arr_x_total(cur_plang_total, i) = 0.0
-                        arr_y_total(cur_plang_total, i) = 0.0
+                    For i = 1 To ࡱ(ࡰ)
+                        ࡴ(ࡰ, i) = 0.0
+                        ࡳ(ࡰ, i) = 0.0
                     Next
-                    arr_num_total(cur_plang_total) = 1
-                    sum_x_left_total = 0.0
-                    arr_sum_x_right_total(cur_plang_total) = 0.0
-                    sum_y_top_total = 0.0
-                    sum_y_buttom_total = 0.0
-                    ind_check_f = 1
+                    ࡱ(ࡰ) = 1
+                    TotalSumE = 0.0
+                    ࡾ(ࡰ) = 0.0
+                    TotalSumN = 0.0
+                    TotalDoubleArea = 0.0
+                    ParcelStep = 1
                     Me.Label1.Text = "ขึ้นรูปแปลงรวม เลือกหมุดแรก "
                 Case "seperate"
-                    For i = 1 To arr_num_link(cur_plang_link)
-                        arr_x_link(cur_plang_link, i) = 0.0
-                        arr_y_link(cur_plang_link, i) = 0.0
+                    For i = 1 To ࢀ(ࡿ)
+                        ࢂ(ࡿ, i) = 0.0
+                        ࢁ(ࡿ, i) = 0.0
                     Next
-                    arr_num_link(cur_plang_link) = 1
-                    sum_xleft = 0.0
-                    arr_sum_xright(cur_plang_link) = 0.0
-                    sum_y_top = 0.0
-                    sum_y_buttom = 0.0
-                    ind_check_f = 1
+                    ࢀ(ࡿ) = 1
+                    SeparateSumE = 0.0
+                    ࢋ(ࡿ) = 0.0
+                    SeparateSumN = 0.0
+                    SeparateDoubleArea = 0.0
+                    ParcelStep = 1
                     Me.Label1.Text = "ขึ้นรูปแปลงแยก เลือกหมุดแรก "
                 Case "remain"
-                    For i = 1 To arr_no_plang_sp(cur_plang_sp)
-                        arr_x_sp(cur_plang_sp, i) = 0.0
-                        arr_y_sp(cur_plang_sp, i) = 0.0
+                    For i = 1 To ic(ib)
+                        ie(ib, i) = 0.0
+                        id(ib, i) = 0.0
                     Next
-                    arr_no_plang_sp(cur_plang_sp) = 1
-                    sum_x_left_sl = 0.0
-                    arr_sum_x_right_sp(cur_plang_sp) = 0.0
-                    sum_y_top_sl = 0.0
-                    sum_y_buttom_sl = 0.0
-                    ind_check_f = 1
+                    ic(ib) = 1
+                    RemainSumE = 0.0
+                    im(ib) = 0.0
+                    RemainSumN = 0.0
+                    RemainDoubleArea = 0.0
+                    ParcelStep = 1
                     Me.Label1.Text = "ขึ้นรูปแปลงคง เลือกหมุดแรก "
             End Select
-            ind_select = 1
+            ࡘ = 1
             Me.Refresh()
         End If
     End Sub
@@ -104,130 +100,130 @@ Partial Public Class frmMap
         Dim i As Integer
 
         EnableEditControls()
-        If prv_sbar = "total" Or prv_sbar = "seperate" Or prv_sbar = "remain" Then
+        If CurrentCommand = "total" Or CurrentCommand = "seperate" Or CurrentCommand = "remain" Then
             Me.Label1.Text = ""
             Me.Label2.Text = ""
-            Select Case prv_sbar
+            Select Case CurrentCommand
                 Case "total"
-                    prv_sbar = ""
+                    CurrentCommand = ""
                     Me.btnCal.Visible = False
                     Me.btnYesPlang.Visible = False
-                    ind_select = 1
-                    For i = 1 To arr_num_total(cur_plang_total)
-                        arr_x_total(cur_plang_total, i) = 0.0
-                        arr_y_total(cur_plang_total, i) = 0.0
+                    ࡘ = 1
+                    For i = 1 To ࡱ(ࡰ)
+                        ࡴ(ࡰ, i) = 0.0
+                        ࡳ(ࡰ, i) = 0.0
                     Next
-                    arr_num_total(cur_plang_total) = 1
-                    sum_x_left_total = 0.0
-                    arr_sum_x_right_total(cur_plang_total) = 0.0
-                    sum_y_top_total = 0.0
-                    sum_y_buttom_total = 0.0
+                    ࡱ(ࡰ) = 1
+                    TotalSumE = 0.0
+                    ࡾ(ࡰ) = 0.0
+                    TotalSumN = 0.0
+                    TotalDoubleArea = 0.0
                 Case "seperate"
-                    prv_sbar = ""
+                    CurrentCommand = ""
                     Me.btnCal.Visible = False
                     Me.btnYesPlang.Visible = False
-                    For i = 1 To arr_num_link(cur_plang_link)
-                        arr_x_link(cur_plang_link, i) = 0.0
-                        arr_y_link(cur_plang_link, i) = 0.0
+                    For i = 1 To ࢀ(ࡿ)
+                        ࢂ(ࡿ, i) = 0.0
+                        ࢁ(ࡿ, i) = 0.0
                     Next
-                    arr_num_link(cur_plang_link) = 1
-                    sum_xleft = 0.0
-                    arr_sum_xright(cur_plang_link) = 0.0
-                    sum_y_top = 0.0
-                    sum_y_buttom = 0.0
-                    ind_select = 1
+                    ࢀ(ࡿ) = 1
+                    SeparateSumE = 0.0
+                    ࢋ(ࡿ) = 0.0
+                    SeparateSumN = 0.0
+                    SeparateDoubleArea = 0.0
+                    ࡘ = 1
                     Me.Label1.Text = ""
                     Me.Label2.Text = ""
-                    Me.btnOkPlang.Enabled = False
+                    Me.AddPointButton.Enabled = False
                 Case "remain"
-                    prv_sbar = ""
+                    CurrentCommand = ""
                     Me.btnCal.Visible = False
                     Me.btnYesPlang.Visible = False
-                    ind_select = 1
-                    For i = 1 To arr_no_plang_sp(cur_plang_sp)
-                        arr_x_sp(cur_plang_sp, i) = 0.0
-                        arr_y_sp(cur_plang_sp, i) = 0.0
+                    ࡘ = 1
+                    For i = 1 To ic(ib)
+                        ie(ib, i) = 0.0
+                        id(ib, i) = 0.0
                     Next
-                    arr_no_plang_sp(cur_plang_sp) = 1
-                    sum_x_left_sl = 0.0
-                    arr_sum_x_right_sp(cur_plang_sp) = 0.0
-                    sum_y_top_sl = 0.0
-                    sum_y_buttom_sl = 0.0
+                    ic(ib) = 1
+                    RemainSumE = 0.0
+                    im(ib) = 0.0
+                    RemainSumN = 0.0
+                    RemainDoubleArea = 0.0
             End Select
             Me.Refresh()
-            ind_select = 1
+            ࡘ = 1
         End If
 
-        If prv_sbar = "pen" Or prv_sbar = "move" _
-                Or prv_sbar = "rename" Or prv_sbar = "renameplang" _
-                Or prv_sbar = "xy" _
-                Or prv_sbar = "editde" Or prv_sbar = "ask" Or prv_sbar = "1p" Or prv_sbar = "interval" _
-                Or prv_sbar = "re90" Or prv_sbar = "reangdist" Or prv_sbar = "inter" Or prv_sbar = "online" _
-                Or prv_sbar = "angdist" Or prv_sbar = "azdist" Or prv_sbar = "distdist" Or prv_sbar = "2p" _
-                Or prv_sbar = "delete" Or prv_sbar = "intersect" _
-                Or prv_sbar = "changenoplang" _
-                Or prv_sbar = "delplang" Or prv_sbar = "askdistaz" Or prv_sbar = "findsta" Then
+        If CurrentCommand = "pen" Or CurrentCommand = "move" _
+                Or CurrentCommand = "rename" Or CurrentCommand = "renameplang" _
+                Or CurrentCommand = "xy" _
+                Or CurrentCommand = "editde" Or CurrentCommand = "ask" Or CurrentCommand = "1p" Or CurrentCommand = "interval" _
+                Or CurrentCommand = "re90" Or CurrentCommand = "reangdist" Or CurrentCommand = "inter" Or CurrentCommand = "online" _
+                Or CurrentCommand = "angdist" Or CurrentCommand = "azdist" Or CurrentCommand = "distdist" Or CurrentCommand = "2p" _
+                Or CurrentCommand = "delete" Or CurrentCommand = "intersect" _
+                Or CurrentCommand = "changenoplang" _
+                Or CurrentCommand = "delplang" Or CurrentCommand = "askdistaz" Or CurrentCommand = "findsta" Then
 
-            If prv_sbar = "ask" Then
-                Me.lblAskInfo.Visible = False
-                Me.lblAskTitle.Visible = False
-                Me.txtAskValue.Visible = False
-                Me.lblDistAz.Visible = False
+            If CurrentCommand = "ask" Then
+                Me.picAskStep1.Visible = False
+                Me.picAskStep2.Visible = False
+                Me.picAskStep3.Visible = False
+                Me.HintLabel.Visible = False
                 Me.txtDistAz.Visible = False
             End If
-            If prv_sbar = "askdistaz" Then
-                ind_ask = 0
-                Me.lblDistAz.Visible = False
+            If CurrentCommand = "askdistaz" Then
+                AskStep = 0
+                Me.HintLabel.Visible = False
                 Me.txtDistAz.Visible = False
             End If
-            Me.lblDistAz.Visible = False
+            Me.HintLabel.Visible = False
 
-            If prv_sbar = "1p" Or prv_sbar = "2p" Then
-                Me.lblPointLimit.Visible = False
-                Me.lblPoint1.Visible = False
-                Me.lblPoint2.Visible = False
-                Select Case prv_sbar
+            If CurrentCommand = "1p" Or CurrentCommand = "2p" Then
+                Me.picStepMarker.Visible = False
+                Me.r1.Visible = False
+                Me.r2.Visible = False
+                Select Case CurrentCommand
                     Case "1p"
-                        For i = 1 To num_1p
-                            arr_x_pt(i) = 0.0
-                            arr_y_pt(i) = 0.0
+                        For i = 1 To OnePointSlot
+                            SlotE(i) = 0.0
+                            SlotN(i) = 0.0
                         Next
                     Case "2p"
-                        For i = 1 To num_2p
-                            arr_x_pt(i) = 0.0
-                            arr_y_pt(i) = 0.0
+                        For i = 1 To TwoPointSlot
+                            SlotE(i) = 0.0
+                            SlotN(i) = 0.0
                         Next
                 End Select
             End If
 
-            If prv_sbar = "ask" Then
-                askinfo = -9999.999
-                distazinfo = -9999.999
-                distaz_unit = -9999.999
-                distaz_round = -9999.999
-                ask_x = -9999.999
-                ask_y = -9999.999
+            If CurrentCommand = "ask" Then
+                AngleE0 = -9999.999
+                AngleN0 = -9999.999
+                AngleE1 = -9999.999
+                AngleN1 = -9999.999
+                AngleE2 = -9999.999
+                AngleN2 = -9999.999
             End If
 
-            If prv_sbar = "angdist" Or prv_sbar = "azdist" Then
+            If CurrentCommand = "angdist" Or CurrentCommand = "azdist" Then
                 Me.txtAngDist.Visible = False
-                Me.lblAngDist.Visible = False
-                Me.txtStationName.Width = 98
+                Me.lblScaleField2.Visible = False
+                Me.txtField2.Width = 98
                 Me.AutoScaleDimensions = New SizeF(96.0!, 96.0!)
                 Me.AutoScaleMode = AutoScaleMode.Dpi
             End If
 
-            If prv_sbar = "distdist" Then
-                Me.lblDistDist.Visible = False
-                Me.txtX.Width = 98
+            If CurrentCommand = "distdist" Then
+                Me.lblScaleField1.Visible = False
+                Me.InputTextBox.Width = 98
                 Me.AutoScaleDimensions = New SizeF(96.0!, 96.0!)
                 Me.AutoScaleMode = AutoScaleMode.Dpi
             End If
 
             Me.btnCal.Visible = False
-            prv_sbar = ""
+            CurrentCommand = ""
             Me.Refresh()
-            ind_select = 1
+            ࡘ = 1
             Me.Label1.Text = ""
             Me.Label2.Text = ""
             Me.Label5.Visible = False
@@ -242,9 +238,9 @@ Partial Public Class frmMap
     End Sub
 
     Private Sub btnPen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnPen.Click
-        prv_sbar = "pen"
+        CurrentCommand = "pen"
         DisableEditControls()
-        ind_select = 1
+        ࡘ = 1
         Me.Label1.Text = "เลือกตำแหน่งที่ต้องการ  "
         Me.Label2.Text = ""
         Me.btnCal.Visible = True
@@ -252,28 +248,28 @@ Partial Public Class frmMap
             If auto_prename = 1 And IntSlotP = 0 And IntSlotO = 0 And edit_mode = 0 Then
                 Me.lblAutoNumber.Visible = True
                 If TextKeyB = "" Then
-                    Me.txtX.Text = ""
+                    Me.InputTextBox.Text = ""
                 Else
-                    Me.txtX.Text = TextKeyB
+                    Me.InputTextBox.Text = TextKeyB
                 End If
                 If TextKeyA = "" Then
-                    Me.txtStationName.Text = ""
+                    Me.txtField2.Text = ""
                 Else
-                    Me.txtStationName.Text = TextKeyA
+                    Me.txtField2.Text = TextKeyA
                 End If
 
                 Me.Label4.Text = ""
-                Me.lblmsg1.Text = "กรุณาป้อนข้อมูล"
-                Me.txtStationName.Visible = True
-                Me.lblPrename.Visible = True
+                Me.TitleLabel.Text = "กรุณาป้อนข้อมูล"
+                Me.txtField2.Visible = True
+                Me.lblField2.Visible = True
                 Me.Label4.Visible = False
                 Me.Label5.Visible = False
-                Me.lblXY.Visible = True
-                Me.lblPrename.Visible = True
-                Me.lblXY.Text = "      k"
-                Me.lblPrename.Text = "      H"
-                Me.txtX.Focus()
-                Me.btnOkPlang.Enabled = True
+                Me.lblField1.Visible = True
+                Me.lblField2.Visible = True
+                Me.lblField1.Text = "      k"
+                Me.lblField2.Text = "      H"
+                Me.InputTextBox.Focus()
+                Me.AddPointButton.Enabled = True
                 Me.lbl_X.Visible = False
                 Me.lbl_Y.Visible = True
                 Me.txtY.Visible = False
@@ -293,12 +289,12 @@ Partial Public Class frmMap
 
         For IntSlotE = 1 To num_row
             If MatrixJ(IntSlotE, link) <> -9999.99999 And MatrixK(IntSlotE, link) <> -9999.99999 Then
-                p_x = zoom_factor * (pctMap.Width / bdy * (MatrixJ(IntSlotE, link) - x_left))
-                p_y = zoom_factor * (pctMap.Height - pctMap.Height / bdy * (MatrixK(IntSlotE, link) - y_top))
-                If circle_draw = 1 Then
-                    g.DrawEllipse(BlackPenThick, CInt(p_x - r_cal * 3.0), CInt(p_y - r_cal * 3.0), CInt(r_cal * 7.0), CInt(r_cal * 7.0))
+                ScreenX1 = ދ * (CanvasPicture.Width / ࡉ * (MatrixJ(IntSlotE, link) - ޏ))
+                ScreenY1 = ދ * (CanvasPicture.Height - CanvasPicture.Height / ࡉ * (MatrixK(IntSlotE, link) - ސ))
+                If check_detail_minute_tenthsecond = 1 Then
+                    g.DrawEllipse(BlackPenThick, CInt(ScreenX1 - ډ * 3.0), CInt(ScreenY1 - ډ * 3.0), CInt(ډ * 7.0), CInt(ډ * 7.0))
                 End If
-                If md_draw = 1 Then
+                If check_detail_second_tenthsecond = 1 Then
                     num_pos = 1
                     str_l = ""
                     str_r = ""
@@ -317,26 +313,26 @@ Partial Public Class frmMap
                     If sr = True Then
                         str_l = LabelGridB(IntSlotE, link).Substring(0, num_start - 1)
                         str_r = Mid(LabelGridB(IntSlotE, link), num_start + 1, Len(LabelGridB(IntSlotE, link)) - num_start)
-                        g.DrawString(str_l, TahomaRegularSmall, BlackBrush, CSng(p_x + r_cal * dis_m_x(IntSlotE, link)), CSng(p_y + r_cal * dis_m_y(IntSlotE, link)), CenterStringFormat)
-                        g.DrawString(str_r, TahomaRegularSmall, BlackBrush, CSng(p_x + r_cal * dis_m_x(IntSlotE, link) - r_cal * 1.0), CSng(p_y + r_cal * dis_m_y(IntSlotE, link) + r_cal * 10.0), CenterStringFormat)
+                        g.DrawString(str_l, TahomaRegularSmall, BlackBrush, CSng(ScreenX1 + ډ * lq(IntSlotE, link)), CSng(ScreenY1 + ډ * lr(IntSlotE, link)), CenterStringFormat)
+                        g.DrawString(str_r, TahomaRegularSmall, BlackBrush, CSng(ScreenX1 + ډ * lq(IntSlotE, link) - ډ * 1.0), CSng(ScreenY1 + ډ * lr(IntSlotE, link) + ډ * 10.0), CenterStringFormat)
                     Else
-                        g.DrawString(LabelGridB(IntSlotE, link), TahomaRegularSmall, BlackBrush, CSng(p_x + r_cal * dis_m_x(IntSlotE, link)), CSng(p_y + r_cal * dis_m_y(IntSlotE, link)), CenterStringFormat)
+                        g.DrawString(LabelGridB(IntSlotE, link), TahomaRegularSmall, BlackBrush, CSng(ScreenX1 + ډ * lq(IntSlotE, link)), CSng(ScreenY1 + ډ * lr(IntSlotE, link)), CenterStringFormat)
                     End If
                 End If
             End If
         Next
     End Sub
 
-    Private Sub OneDotLimitClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        prv_sbar = "1p"
+    Private Sub OneDotLimitClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles oneDotLimitMenuItem.Click
+        CurrentCommand = "1p"
         DisableEditControls()
-        ind_intersect = 1
-        num_1p = 1
+        OnePointStep = 1
+        OnePointSlot = 1
 
-        sum_x1p = 0.0
-        sum_x2p = 0.0
+        LimitedArea = 0.0
+        OnePointArea = 0.0
 
-        ind_select = 1
+        ࡘ = 1
         Me.btnCal.Visible = True
         Me.Label1.Text = "จำกัดเนื้อที่1จุด"
         Me.Label2.Text = "เลือกหมุดเเรก"

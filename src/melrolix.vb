@@ -1,31 +1,30 @@
-Partial Public Class melrolix
+Partial Public Class Ӗ
 
 
     Inherits System.Windows.Forms.Form
 
  
    
-    Friend WithEvents MenuItem11 As System.Windows.Forms.MenuItem
 
     ''' <summary>
-    ''' Rebuilds the drop-down from the full list in ComboBox2 on each call. An empty prefix matches
+    ''' Rebuilds the drop-down from the full list in itemList on each call. An empty prefix matches
     ''' every name. The drop-down is shown only when at least one name matched.
     ''' </summary>
-    Private Sub FilterPinList(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FilterPinList(ByVal sender As Object, ByVal e As System.EventArgs) Handles pinSearchTextBox.TextChanged
         Dim matched As Short
-        Dim prefix As String = TextBox1.Text
+        Dim prefix As String = pinSearchTextBox.Text
         matched = 0
-        ComboBox1.Items.Clear()
-        For i As Integer = 0 To ComboBox2.Items.Count - 1
-            If ComboBox2.Items(i).ToString().StartsWith(prefix) Then
-                ComboBox1.Items.Add(ComboBox2.Items(i))
+        pinList.Items.Clear()
+        For i As Integer = 0 To itemList.Items.Count - 1
+            If itemList.Items(i).ToString().StartsWith(prefix) Then
+                pinList.Items.Add(itemList.Items(i))
                 matched = 1
             End If
         Next
         If matched = 1 Then
-            ComboBox1.Visible = True
+            pinList.Visible = True
         Else
-            ComboBox1.Visible = False
+            pinList.Visible = False
         End If
     End Sub
 
@@ -36,7 +35,7 @@ Partial Public Class melrolix
     Public Sub SearchPin()
         Timer1.Enabled = False
         PictureBox1.Focus()
-        SurveyCalculator.SearchText = TextBox1.Text
+        SurveyCalculator.SearchText = pinSearchTextBox.Text
         If SurveyCalculator.SearchText <> "" Then
             If TryLocatePin(SurveyCalculator.SearchText) Then
                 Beep()
@@ -44,36 +43,36 @@ Partial Public Class melrolix
                 ' divided by 40. With TargetX 500 and ViewRange 100, m1 gives 400 to 600, any
                 ' other mode 497.5 to 502.5.
                 If SurveyCalculator.CoordinateMode = "m1" Or SurveyCalculator.CoordinateMode = "m2" Then
-                    SurveyCalculator.ViewMinX = SurveyCalculator.TargetX - SurveyCalculator.ViewRange
-                    SurveyCalculator.ViewMaxX = SurveyCalculator.TargetX + SurveyCalculator.ViewRange
-                    SurveyCalculator.ViewMinY = SurveyCalculator.TargetY - SurveyCalculator.ViewRange
-                    SurveyCalculator.ViewMaxY = SurveyCalculator.TargetY + SurveyCalculator.ViewRange
+                    SurveyCalculator.ޏ = SurveyCalculator.TargetX - SurveyCalculator.ViewRange
+                    SurveyCalculator.ࡃ = SurveyCalculator.TargetX + SurveyCalculator.ViewRange
+                    SurveyCalculator.ސ = SurveyCalculator.TargetY - SurveyCalculator.ViewRange
+                    SurveyCalculator.ࡄ = SurveyCalculator.TargetY + SurveyCalculator.ViewRange
                 Else
-                    SurveyCalculator.ViewMinX = SurveyCalculator.TargetX - SurveyCalculator.ViewRange / 40
-                    SurveyCalculator.ViewMaxX = SurveyCalculator.TargetX + SurveyCalculator.ViewRange / 40
-                    SurveyCalculator.ViewMinY = SurveyCalculator.TargetY - SurveyCalculator.ViewRange / 40
-                    SurveyCalculator.ViewMaxY = SurveyCalculator.TargetY + SurveyCalculator.ViewRange / 40
+                    SurveyCalculator.ޏ = SurveyCalculator.TargetX - SurveyCalculator.ViewRange / 40
+                    SurveyCalculator.ࡃ = SurveyCalculator.TargetX + SurveyCalculator.ViewRange / 40
+                    SurveyCalculator.ސ = SurveyCalculator.TargetY - SurveyCalculator.ViewRange / 40
+                    SurveyCalculator.ࡄ = SurveyCalculator.TargetY + SurveyCalculator.ViewRange / 40
                 End If
-                SurveyCalculator.ViewMode = 1
-                SurveyCalculator.PanMode = False
-                SurveyCalculator.ZoomMode = False
+                SurveyCalculator.ࡘ = 1
+                SurveyCalculator.cpic = False
+                SurveyCalculator.ZoomDone = False
                 ' The window is square, so both branches give the same span: 2 * ViewRange, or
                 ' ViewRange / 20 outside m1 and m2.
-                If SurveyCalculator.ViewMaxX - SurveyCalculator.ViewMinX > SurveyCalculator.ViewMaxY - SurveyCalculator.ViewMinY Then
-                    SurveyCalculator.ViewSpan = SurveyCalculator.ViewMaxX - SurveyCalculator.ViewMinX
+                If SurveyCalculator.ࡃ - SurveyCalculator.ޏ > SurveyCalculator.ࡄ - SurveyCalculator.ސ Then
+                    SurveyCalculator.ࡉ = SurveyCalculator.ࡃ - SurveyCalculator.ޏ
                 Else
-                    SurveyCalculator.ViewSpan = SurveyCalculator.ViewMaxY - SurveyCalculator.ViewMinY
+                    SurveyCalculator.ࡉ = SurveyCalculator.ࡄ - SurveyCalculator.ސ
                 End If
-                SurveyCalculator.ZoomRatio = 1
-                ' ViewCount counts successful searches; it is bumped before the repaint so the
-                ' redraw sees the new window.
-                SurveyCalculator.ViewCount = SurveyCalculator.ViewCount + 1
+                SurveyCalculator.ދ = 1
+                ' lastestsave (the view-history slot) is bumped before the repaint so the
+                ' redraw records the new window in its own slot.
+                SurveyCalculator.lastestsave = SurveyCalculator.lastestsave + 1
                 Me.Refresh()
             Else
                 ' The not-found message is written into the search box itself in a tiny font,
                 ' replacing the typed name.
-                TextBox1.Font = SurveyCalculator.TahomaRegularTiny
-                TextBox1.Text = "ไม่พบหมุด"
+                pinSearchTextBox.Font = SurveyCalculator.TahomaRegularTiny
+                pinSearchTextBox.Text = "ไม่พบหมุด"
             End If
         End If
     End Sub
@@ -81,7 +80,7 @@ Partial Public Class melrolix
     ''' <summary>
     ''' Returns on the first match, so search order decides which coordinates win when a name
     ''' appears in several tables: slot tables, then columns 59 down to 51, then column 50, then the
-    ''' DisplayOptionA tables. On success it writes TargetY and TargetX; on failure both are left
+    ''' traverse and shot tables (searched when check is 1). On success it writes TargetY and TargetX; on failure both are left
     ''' untouched.
     ''' </summary>
     Public Function TryLocatePin(ByVal pinName As String) As Boolean
@@ -89,7 +88,7 @@ Partial Public Class melrolix
         Dim k As Integer
         Dim i As Integer
 
-        If SurveyCalculator.DisplayOptionC = 1 Then
+        If SurveyCalculator.check3 = 1 Then
             If RoundingModule.IntSlotL > 0 Then
                 For k = 1 To RoundingModule.IntSlotL
                     For i = 0 To RoundingModule.IndexVector(k) - 1
@@ -240,7 +239,7 @@ Partial Public Class melrolix
             End If
         End If
 
-        If SurveyCalculator.DisplayOptionA = 1 Then
+        If SurveyCalculator.check = 1 Then
             ' The series, NameC and NameA checks run only when IntSlotG is above 1, so a single
             ' series entry or a match on NameC or NameA is not found when IntSlotG is 1 or less.
             If RoundingModule.IntSlotG > 1 Then
@@ -287,25 +286,25 @@ Partial Public Class melrolix
     ''' The colour reset and hiding of the drop-down run after the search, whether or not the pin
     ''' was found.
     ''' </summary>
-    Private Sub OnSearchCompleted(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnSearchCompleted(ByVal sender As Object, ByVal e As System.EventArgs) Handles searchButton.Click
         SearchPin()
-        TextBox1.BackColor = Color.White
-        TextBox1.ForeColor = Color.Black
-        ComboBox1.Visible = False
+        pinSearchTextBox.BackColor = Color.White
+        pinSearchTextBox.ForeColor = Color.Black
+        pinList.Visible = False
     End Sub
 
-    Private Sub OnPinListSelected(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnPinListSelected(ByVal sender As Object, ByVal e As System.EventArgs) Handles pinList.Click
         ' The chosen name is copied into the search box first because SearchPin reads its target
-        ' from TextBox1.
-        TextBox1.Text = ComboBox1.SelectedItem.ToString
+        ' from pinSearchTextBox.
+        pinSearchTextBox.Text = pinList.SelectedItem.ToString
         SearchPin()
-        TextBox1.BackColor = Color.White
-        TextBox1.ForeColor = Color.Black
-        ComboBox1.Visible = False
+        pinSearchTextBox.BackColor = Color.White
+        pinSearchTextBox.ForeColor = Color.Black
+        pinList.Visible = False
     End Sub
 
     ''' <summary>
-    ''' Selection sort of ComboBox2 over indices 0 to x inclusive, so x must be the last valid index
+    ''' Selection sort of itemList over indices 0 to x inclusive, so x must be the last valid index
     ''' (Count - 1), not the count. Items are compared with &lt;, which for strings gives string
     ''' order. It takes O(n²) comparisons.
     ''' </summary>
@@ -315,7 +314,7 @@ Partial Public Class melrolix
         For y = 0 To z
             Dim minIndex As Long = y
             For q As Long = y + 1 To x
-                If ComboBox2.Items(CInt(q)) < ComboBox2.Items(CInt(minIndex)) Then
+                If itemList.Items(CInt(q)) < itemList.Items(CInt(minIndex)) Then
                     minIndex = q
                 End If
             Next
@@ -328,24 +327,24 @@ Partial Public Class melrolix
     End Sub
 
     Private Sub SwapPinItems(ByVal a As Long, ByVal b As Long)
-        Dim t As String = ComboBox2.Items(CInt(a))
-        ComboBox2.Items(CInt(a)) = ComboBox2.Items(CInt(b))
-        ComboBox2.Items(CInt(b)) = t
+        Dim t As String = itemList.Items(CInt(a))
+        itemList.Items(CInt(a)) = itemList.Items(CInt(b))
+        itemList.Items(CInt(b)) = t
     End Sub
 
     ''' <summary>
-    ''' The box and Button13 are always shown or hidden together, and the menu label names the
+    ''' The box and searchButton are always shown or hidden together, and the menu label names the
     ''' action the next click will do.
     ''' </summary>
-    Private Sub TogglePinSearch(ByVal sender As Object, ByVal e As System.EventArgs)
-        If TextBox1.Visible Then
-            TextBox1.Visible = False
-            Button13.Visible = False
-            MenuItem10.Text = "เปิดการค้นหาหมุด"
+    Private Sub TogglePinSearch(ByVal sender As Object, ByVal e As System.EventArgs) Handles pinSearchMenu.Click
+        If pinSearchTextBox.Visible Then
+            pinSearchTextBox.Visible = False
+            searchButton.Visible = False
+            pinSearchMenu.Text = "เปิดการค้นหาหมุด"
         Else
-            TextBox1.Visible = True
-            Button13.Visible = True
-            MenuItem10.Text = "ปิดการค้นหาหมุด"
+            pinSearchTextBox.Visible = True
+            searchButton.Visible = True
+            pinSearchMenu.Text = "ปิดการค้นหาหมุด"
         End If
     End Sub
 End Class

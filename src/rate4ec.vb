@@ -1,11 +1,11 @@
-Partial Class Ӗ
+Partial Public Class Ӗ
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Every marker offset and size below is multiplied by this. At 0 each box collapses to a
-    ''' single point, and the strict comparisons then never register a hit.
+    ''' Every marker offset and size below is multiplied by this. It starts at 1, the plain pixel
+    ''' size of the markers.
     ''' </summary>
-    Public ډ As Double
+    Public ډ As Single = 1
 
     ''' <summary>
     ''' Tests one tap position (x, y) against every plotted marker and stops at the first hit. It
@@ -31,10 +31,10 @@ Partial Class Ӗ
                     ' control size by ދ/ࡉ, plus a per-point nudge lq/lr scaled by ډ. The same
                     ' formula is repeated for every group, so a change here must be copied to all
                     ' of them.
-                    boxLeft = SurveyCalculator.ދ * (Ӻ.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(k, i) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(k, i)
-                    ' The vertical term is taken from Ӻ.Height, so a larger MatrixK value gives a
+                    boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(k, i) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(k, i)
+                    ' The vertical term is taken from CanvasPicture.Height, so a larger MatrixK value gives a
                     ' smaller top, higher up the control.
-                    boxTop = SurveyCalculator.ދ * (Ӻ.Height - Ӻ.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(k, i) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(k, i)
+                    boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(k, i) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(k, i)
                     ' Shifting back by 6 and spanning 20 gives a tap area wider than the marker.
                     ' For example, with ډ = 1 and a point at (100, 50), the box runs from (94, 44)
                     ' to (114, 64).
@@ -50,8 +50,8 @@ Partial Class Ӗ
                     ' outside the Int32 range. The second draw subtracts the lq/lr nudge again, so
                     ' it sits at the un-nudged position plus ډ.
                     If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                        ۈ(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                        ۉ(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(k, i)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(k, i)), CInt(ډ * 9), CInt(ډ * 9))
+                        bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                        bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(k, i)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(k, i)), CInt(ډ * 9), CInt(ډ * 9))
                         found = True
                         itemIndex = k
                         groupIndex = i
@@ -66,17 +66,17 @@ Partial Class Ӗ
 
         ' Groups 51 to 59 test items 1 through count − 1 only. A count of 0 or 1 tests nothing,
         ' and item 0 is never tested.
-        If SurveyCalculator.ࣁ > 1 Then
-            For i = 1 To SurveyCalculator.ࣁ - 1
-                boxLeft = SurveyCalculator.ދ * (Ӻ.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 59) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 59)
-                boxTop = SurveyCalculator.ދ * (Ӻ.Height - Ӻ.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 59) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 59)
+        If SurveyCalculator.Column59Count > 1 Then
+            For i = 1 To SurveyCalculator.Column59Count - 1
+                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 59) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 59)
+                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 59) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 59)
                 boxLeft -= ډ * 6
                 boxTop -= ډ * 6
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    ۈ(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    ۉ(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 59)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 59)), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 59)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 59)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 59
@@ -86,17 +86,17 @@ Partial Class Ӗ
             Next
         End If
 
-        If SurveyCalculator.ࣃ > 1 Then
-            For i = 1 To SurveyCalculator.ࣃ - 1
-                boxLeft = SurveyCalculator.ދ * (Ӻ.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 58) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 58)
-                boxTop = SurveyCalculator.ދ * (Ӻ.Height - Ӻ.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 58) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 58)
+        If SurveyCalculator.Column58Count > 1 Then
+            For i = 1 To SurveyCalculator.Column58Count - 1
+                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 58) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 58)
+                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 58) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 58)
                 boxLeft -= ډ * 6
                 boxTop -= ډ * 6
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    ۈ(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    ۉ(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 58)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 58)), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 58)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 58)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 58
@@ -106,17 +106,17 @@ Partial Class Ӗ
             Next
         End If
 
-        If SurveyCalculator.jf > 1 Then
-            For i = 1 To SurveyCalculator.jf - 1
-                boxLeft = SurveyCalculator.ދ * (Ӻ.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 57) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 57)
-                boxTop = SurveyCalculator.ދ * (Ӻ.Height - Ӻ.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 57) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 57)
+        If SurveyCalculator.Column57Count > 1 Then
+            For i = 1 To SurveyCalculator.Column57Count - 1
+                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 57) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 57)
+                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 57) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 57)
                 boxLeft -= ډ * 6
                 boxTop -= ډ * 6
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    ۈ(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    ۉ(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 57)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 57)), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 57)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 57)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 57
@@ -126,17 +126,17 @@ Partial Class Ӗ
             Next
         End If
 
-        If SurveyCalculator.jj > 1 Then
-            For i = 1 To SurveyCalculator.jj - 1
-                boxLeft = SurveyCalculator.ދ * (Ӻ.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 56) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 56)
-                boxTop = SurveyCalculator.ދ * (Ӻ.Height - Ӻ.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 56) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 56)
+        If SurveyCalculator.Column56Count > 1 Then
+            For i = 1 To SurveyCalculator.Column56Count - 1
+                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 56) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 56)
+                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 56) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 56)
                 boxLeft -= ډ * 6
                 boxTop -= ډ * 6
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    ۈ(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    ۉ(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 56)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 56)), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 56)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 56)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 56
@@ -146,17 +146,17 @@ Partial Class Ӗ
             Next
         End If
 
-        If SurveyCalculator.jz > 1 Then
-            For i = 1 To SurveyCalculator.jz - 1
-                boxLeft = SurveyCalculator.ދ * (Ӻ.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 55) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 55)
-                boxTop = SurveyCalculator.ދ * (Ӻ.Height - Ӻ.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 55) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 55)
+        If SurveyCalculator.Column55Count > 1 Then
+            For i = 1 To SurveyCalculator.Column55Count - 1
+                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 55) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 55)
+                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 55) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 55)
                 boxLeft -= ډ * 6
                 boxTop -= ډ * 6
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    ۈ(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    ۉ(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 55)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 55)), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 55)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 55)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 55
@@ -166,17 +166,17 @@ Partial Class Ӗ
             Next
         End If
 
-        If SurveyCalculator.ई > 1 Then
-            For i = 1 To SurveyCalculator.ई - 1
-                boxLeft = SurveyCalculator.ދ * (Ӻ.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 54) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 54)
-                boxTop = SurveyCalculator.ދ * (Ӻ.Height - Ӻ.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 54) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 54)
+        If SurveyCalculator.Column54Count > 1 Then
+            For i = 1 To SurveyCalculator.Column54Count - 1
+                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 54) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 54)
+                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 54) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 54)
                 boxLeft -= ډ * 6
                 boxTop -= ډ * 6
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    ۈ(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    ۉ(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 54)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 54)), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 54)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 54)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 54
@@ -186,17 +186,17 @@ Partial Class Ӗ
             Next
         End If
 
-        If SurveyCalculator.च > 1 Then
-            For i = 1 To SurveyCalculator.च - 1
-                boxLeft = SurveyCalculator.ދ * (Ӻ.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 53) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 53)
-                boxTop = SurveyCalculator.ދ * (Ӻ.Height - Ӻ.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 53) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 53)
+        If SurveyCalculator.Column53Count > 1 Then
+            For i = 1 To SurveyCalculator.Column53Count - 1
+                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 53) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 53)
+                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 53) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 53)
                 boxLeft -= ډ * 6
                 boxTop -= ډ * 6
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    ۈ(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    ۉ(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 53)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 53)), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 53)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 53)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 53
@@ -206,17 +206,17 @@ Partial Class Ӗ
             Next
         End If
 
-        If SurveyCalculator.झ > 1 Then
-            For i = 1 To SurveyCalculator.झ - 1
-                boxLeft = SurveyCalculator.ދ * (Ӻ.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 52) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 52)
-                boxTop = SurveyCalculator.ދ * (Ӻ.Height - Ӻ.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 52) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 52)
+        If SurveyCalculator.Column52Count > 1 Then
+            For i = 1 To SurveyCalculator.Column52Count - 1
+                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 52) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 52)
+                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 52) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 52)
                 boxLeft -= ډ * 6
                 boxTop -= ډ * 6
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    ۈ(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    ۉ(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 52)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 52)), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 52)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 52)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 52
@@ -226,17 +226,17 @@ Partial Class Ӗ
             Next
         End If
 
-        If SurveyCalculator.ढ > 1 Then
-            For i = 1 To SurveyCalculator.ढ - 1
-                boxLeft = SurveyCalculator.ދ * (Ӻ.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 51) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 51)
-                boxTop = SurveyCalculator.ދ * (Ӻ.Height - Ӻ.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 51) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 51)
+        If SurveyCalculator.Column51Count > 1 Then
+            For i = 1 To SurveyCalculator.Column51Count - 1
+                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 51) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 51)
+                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 51) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 51)
                 boxLeft -= ډ * 6
                 boxTop -= ډ * 6
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    ۈ(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    ۉ(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 51)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 51)), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 51)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 51)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 51
@@ -246,19 +246,19 @@ Partial Class Ӗ
             Next
         End If
 
-        ' Group 50 differs from the others: it tests items 1 through ऱ inclusive, so a count of 1
+        ' Group 50 differs from the others: it tests items 1 through Column50Count inclusive, so a count of 1
         ' already tests one item.
-        If SurveyCalculator.ऱ > 0 Then
-            For i = 1 To SurveyCalculator.ऱ
-                boxLeft = SurveyCalculator.ދ * (Ӻ.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 50) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 50)
-                boxTop = SurveyCalculator.ދ * (Ӻ.Height - Ӻ.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 50) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 50)
+        If SurveyCalculator.Column50Count > 0 Then
+            For i = 1 To SurveyCalculator.Column50Count
+                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 50) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 50)
+                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 50) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 50)
                 boxLeft -= ډ * 6
                 boxTop -= ډ * 6
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    ۈ(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    ۉ(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 50)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 50)), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 50)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 50)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 50

@@ -1,4 +1,4 @@
-Public Class sincos
+Partial Public Class sincos
 
     Public Sub New()
         MyBase.New()

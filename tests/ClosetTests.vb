@@ -1,0 +1,75 @@
+Imports System.Reflection
+Imports lanrenix
+
+' The closed traverse form (วงรอบปิด): a loop computed through the form, and its accuracy rule.
+Public Class ClosetTests
+    ' A 100 m square run anticlockwise from A (N 1000, E 1000): first leg due north, each interior angle read 1" too
+    ' large, legs north/west/south/east measured 100.03, 99.995, 100.00, 100.035 (misclosure N +0.03, E +0.04).
+    Private Shared ReadOnly Pins() As String = {"B", "C", "D", "A"}
+    Private Shared ReadOnly Distances() As Double = {100.03, 99.995, 100.0, 100.035}
+
+    Private Shared Function Compute(ByVal angle As String) As List(Of String)
+        Dim form As New closet()
+        form.Show()
+        Application.DoEvents()
+        form.NameBox.Text = "A"
+        form.NorthingBox.Text = "1000"
+        form.EastingBox.Text = "1000"
+        form.QuadrantBox.Text = "0"
+        form.KBox.Text = "1"
+        form.HeightBox.Text = "0"
+        For i = 0 To 3
+            JobFormRows.Row(Of TextBox)(form, "Txtsta", i).Text = Pins(i)
+            JobFormRows.Row(Of TextBox)(form, "txtangle", i).Text = angle
+            JobFormRows.Row(Of TextBox)(form, "txtDist", i).Text = CStr(Distances(i))
+        Next
+        Try
+            Return FormDriver.Answering(Sub() form.ComputeButton.PerformClick())
+        Finally
+            form.Dispose()
+        End Try
+    End Function
+
+    <Fact>
+    Public Sub ClosedLoopIsAdjustedByTheCompassRuleOntoItsStartAndMarkedOnTheMap()
+        lanrenix.My.AppContext.Forms.MainForm.TraverseMenuItem.Checked = False
+        Dim texts = Compute("90.0001")
+
+        Assert.Equal(1, texts.Count)
+        Assert.StartsWith("ACCURACY = 1: 8001" & vbCrLf, texts(0))
+        Assert.DoesNotContain("เกินเกณฑ์", texts(0))
+        ' Angles corrected to 90 degrees: azimuths 0, 270, 180, 90; the misclosure goes back in proportion to length.
+        Dim dN() As Double = {100.03, 0, -100.0, 0}
+        Dim dE() As Double = {0, -99.995, 0, 100.035}
+        Dim n As Double = 1000, e As Double = 1000
+        For i = 0 To 3
+            n += dN(i) - 0.03 * Distances(i) / 400.06
+            e += dE(i) - 0.04 * Distances(i) / 400.06
+            Assert.Equal(Pins(i), RoundingModule.LabelArray(i))
+            Assert.Equal(n, RoundingModule.SeriesK(i), 6)
+            Assert.Equal(e, RoundingModule.SeriesL(i), 6)
+        Next
+        Assert.Equal(1000.0, RoundingModule.SeriesK(3), 6)
+        Assert.Equal(1000.0, RoundingModule.SeriesL(3), 6)
+        Assert.Equal(1, RoundingModule.IntSlotP)
+        Assert.True(lanrenix.My.AppContext.Forms.MainForm.TraverseMenuItem.Checked)
+    End Sub
+
+    <Fact>
+    Public Sub AngularMisclosureBeyondFortyFiveSecondsTimesRootNFails()
+        ' 4 x 30" = 2' against 45" x sqrt(4) = 1'30": 30" over.
+        Dim texts = Compute("90.0030")
+
+        Assert.Equal(1, texts.Count)
+        Assert.Contains("ค่าที่ยอมรับได้" & vbCrLf & lanrenix.SurveyCalculator.FormatDmsString(90 / 3600.0), texts(0))
+        Assert.Contains("เกินเกณฑ์" & vbCrLf & lanrenix.SurveyCalculator.FormatDmsString(30 / 3600.0), texts(0))
+    End Sub
+End Class
+
+' The job forms' row boxes are private arrays built at run time: read them by field name.
+Friend Module JobFormRows
+    Public Function Row(Of T)(ByVal form As Form, ByVal field As String, ByVal index As Integer) As T
+        Dim rows = CType(form.GetType().GetField(field, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form), Array)
+        Return CType(rows.GetValue(index), T)
+    End Function
+End Module

@@ -1,0 +1,44 @@
+Imports lanrenix
+
+' The ties form (โยงยึดหลักเขต): marks tied by angle and distance from a setup land in the map's tables.
+Public Class DetailTests
+    <Fact>
+    Public Sub TiesFromASetupLandInTheMapTablesWithTheirCoordinates()
+        Dim form As New detail()
+        form.Show()
+        Application.DoEvents()
+        RoundingModule.UnitValue = 1
+        JobFormRows.Row(Of ComboBox)(form, "stationCombo", 0).Text = "A"
+        JobFormRows.Row(Of ComboBox)(form, "backsightCombo", 0).Text = "B"
+        ' azimuth B -> A 45 degrees; A at N 2000, E 3000
+        JobFormRows.Row(Of TextBox)(form, "azimuthText", 0).Text = "45.0000"
+        JobFormRows.Row(Of TextBox)(form, "northText", 0).Text = "2000"
+        JobFormRows.Row(Of TextBox)(form, "eastText", 0).Text = "3000"
+        Dim names() As String = {"T1", "T2", "T3"}
+        Dim angles() As String = {"135.0000", "225.0000", "90.3000"}
+        Dim distances() As String = {"50", "40", "20"}
+        For i = 0 To 2
+            JobFormRows.Row(Of TextBox)(form, "pointText", i).Text = names(i)
+            JobFormRows.Row(Of TextBox)(form, "angleText", i).Text = angles(i)
+            JobFormRows.Row(Of TextBox)(form, "distText", i).Text = distances(i)
+        Next
+        lanrenix.My.AppContext.Forms.MainForm.DetailMenuItem.Checked = False
+
+        Dim texts = FormDriver.Answering(Sub() form.ComputeButton.PerformClick())
+        form.Dispose()
+
+        Assert.Empty(texts)
+        ' forward azimuth = 45 + angle + 180: 0, 90 and 315.5 degrees
+        Dim north() As Double = {2050, 2000, 2000 + 20 * Math.Cos(315.5 * Math.PI / 180)}
+        Dim east() As Double = {3000, 3040, 3000 + 20 * Math.Sin(315.5 * Math.PI / 180)}
+        Assert.Equal(3, RoundingModule.IndexVector(1))
+        For i = 0 To 2
+            Assert.Equal(names(i), RoundingModule.LabelGridB(i, 1))
+            Assert.Equal(north(i), RoundingModule.MatrixK(i, 1), 6)
+            Assert.Equal(east(i), RoundingModule.MatrixJ(i, 1), 6)
+        Next
+        Assert.Equal("A", RoundingModule.LabelsC(1))
+        Assert.True(RoundingModule.IntSlotL >= 1)
+        Assert.True(lanrenix.My.AppContext.Forms.MainForm.DetailMenuItem.Checked)
+    End Sub
+End Class

@@ -1,0 +1,45 @@
+Imports lanrenix
+
+' The side-shot form (หมุดโด่): points radiated from a traverse station land in the map's tables.
+Public Class DoaTests
+    <Fact>
+    Public Sub SideShotsFromAStationLandInTheMapTablesWithTheirCoordinates()
+        Dim form As New doa()
+        form.Show()
+        Application.DoEvents()
+        JobFormRows.Row(Of ComboBox)(form, "cmbpointty", 0).Text = "A"
+        JobFormRows.Row(Of ComboBox)(form, "cmbcode1", 0).Text = "B"
+        ' azimuth B -> A 45 degrees; A at N 2000, E 3000; grid scale K 0.9996 at height 0
+        JobFormRows.Row(Of TextBox)(form, "txtcode2", 0).Text = "45.0000"
+        JobFormRows.Row(Of TextBox)(form, "txtchang", 0).Text = "2000"
+        JobFormRows.Row(Of TextBox)(form, "txtndfb", 0).Text = "3000"
+        form.DataK.Text = "0.9996"
+        form.DataHAv.Text = "0"
+        Dim names() As String = {"S1", "S2"}
+        Dim angles() As String = {"225.0000", "90.3000"}
+        Dim distances() As String = {"40", "20"}
+        For i = 0 To 1
+            JobFormRows.Row(Of TextBox)(form, "txtstence", i).Text = names(i)
+            JobFormRows.Row(Of TextBox)(form, "txtangle", i).Text = angles(i)
+            JobFormRows.Row(Of TextBox)(form, "txtdist", i).Text = distances(i)
+        Next
+        lanrenix.My.AppContext.Forms.Form1.chkStep3.Checked = False
+
+        Dim texts = FormDriver.Answering(Sub() form.btncompute.PerformClick())
+        form.Dispose()
+
+        Assert.Empty(texts)
+        ' forward azimuth = 45 + angle + 180: 90 and 315.5 degrees; grid distance = 0.9996 x measured
+        Dim north() As Double = {2000, 2000 + 20 * 0.9996 * Math.Cos(315.5 * Math.PI / 180)}
+        Dim east() As Double = {3000 + 40 * 0.9996, 3000 + 20 * 0.9996 * Math.Sin(315.5 * Math.PI / 180)}
+        Assert.Equal(2, RoundingModule.IndexTable(1))
+        For i = 0 To 1
+            Assert.Equal(names(i), RoundingModule.LabelGridA(i, 1))
+            Assert.Equal(north(i), RoundingModule.MatrixB(i, 1), 6)
+            Assert.Equal(east(i), RoundingModule.MatrixD(i, 1), 6)
+        Next
+        Assert.Equal("A", RoundingModule.LabelRowsB(1))
+        Assert.Equal(3, RoundingModule.IntSlotO)
+        Assert.True(lanrenix.My.AppContext.Forms.Form1.chkStep3.Checked)
+    End Sub
+End Class

@@ -1,0 +1,97 @@
+Imports System.IO
+Imports System.Reflection
+
+' ค่าพิกัดฉาก (known coordinates "พิกัดฉากสมบูรณ์"): name,N,E rows, typed or read from a file, become the map's column-50 points.
+Public Class KnownCoordinatesTests
+    Private Shared Function Box(ByVal form As Form, ByVal name As String) As TextBox
+        Return CType(form.Controls.Find(name, True)(0), TextBox)
+    End Function
+
+    Private Shared Sub Confirm(ByVal form As lanrenix.ค่าพิกัดฉาก)
+        Dim shown = FormDriver.Answering(Sub() form.ConfirmButton.PerformClick())
+        Assert.Empty(shown)
+    End Sub
+
+    Private Shared Sub AssertColumn50(ByVal names As String(), ByVal norths As Double(), ByVal easts As Double())
+        Assert.Equal(names.Length, lanrenix.SurveyCalculator.Column50Count)
+        For i = 1 To names.Length
+            Assert.Equal(names(i - 1), lanrenix.RoundingModule.LabelGridB(i, 50))
+            Assert.Equal(norths(i - 1), lanrenix.RoundingModule.MatrixK(i, 50), 6)
+            Assert.Equal(easts(i - 1), lanrenix.RoundingModule.MatrixJ(i, 50), 6)
+        Next
+        Assert.True(lanrenix.My.AppContext.GetForms().MainForm.CompleteMenuItem.Checked)
+    End Sub
+
+    <Fact>
+    Public Sub TypedRowsBecomeColumn50Points()
+        lanrenix.SurveyCalculator.Column50Count = 0 ' a new job: no known points yet
+        Dim form As New lanrenix.ค่าพิกัดฉาก()
+        Try
+            form.Show()
+            Application.DoEvents()
+            Dim rows = {"A1,1523456.123,654321.987", "A2,1523500.5,654400.25", "A3,1523410,654390"}
+            For i = 0 To rows.Length - 1
+                Dim parts = rows(i).Split(","c)
+                Box(form, "txtsta" & i).Text = parts(0)
+                Box(form, "txtangle" & i).Text = parts(1)
+                Box(form, "txtdist" & i).Text = parts(2)
+            Next
+            Confirm(form)
+            AssertColumn50({"A1", "A2", "A3"}, {1523456.123, 1523500.5, 1523410}, {654321.987, 654400.25, 654390})
+        Finally
+            form.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ReadButtonLoadsANameNEFile()
+        Dim path = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "lanrenix-known-" & Guid.NewGuid().ToString("N") & ".txt")
+        File.WriteAllLines(path, {"หมุด1,1000.5,2000.25", "หมุด2,1010,2020.75"})
+        lanrenix.SurveyCalculator.Column50Count = 0 ' a new job: no known points yet
+        Dim form As New lanrenix.ค่าพิกัดฉาก()
+        Try
+            form.Show()
+            Application.DoEvents()
+            Dim shown = ChoosingFile(path, Sub() form.ReadFileButton.PerformClick())
+            Assert.Empty(shown)
+            Assert.Equal(path, form.Label1.Text)
+            Confirm(form)
+            AssertColumn50({"หมุด1", "หมุด2"}, {1000.5, 1010}, {2000.25, 2020.75})
+        Finally
+            form.Dispose()
+            File.Delete(path)
+        End Try
+    End Sub
+
+    ' Answers the open-file dialog the action shows with the given file (Mono's dialog is modal), then any message boxes.
+    Private Shared Function ChoosingFile(ByVal path As String, ByVal action As Action) As List(Of String)
+        Dim swf = GetType(Form).Assembly
+        Dim dialogFormType = swf.GetType("System.Windows.Forms.CommonDialog+DialogForm")
+        Dim ownerField = dialogFormType.GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim nameField = GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim openField = GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim timer As New Timer With {.Interval = 50}
+        Dim answered = False
+        AddHandler timer.Tick,
+            Sub()
+                If answered Then Exit Sub
+                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If f.GetType() Is dialogFormType AndAlso f.Visible Then
+                        Dim dialog = ownerField.GetValue(f)
+                        If TypeOf dialog Is OpenFileDialog Then
+                            answered = True
+                            CType(nameField.GetValue(dialog), ComboBox).Text = path
+                            CType(openField.GetValue(dialog), Button).PerformClick()
+                        End If
+                    End If
+                Next
+            End Sub
+        timer.Start()
+        Try
+            Return FormDriver.Answering(action)
+        Finally
+            timer.Stop()
+            timer.Dispose()
+        End Try
+    End Function
+End Class

@@ -1,0 +1,45 @@
+' Ӛ (online walk "Online ระยะเดิน"): marks by running distance on the line between the two points picked on the map.
+Public Class WalkTests
+    <Fact>
+    Public Sub RunningDistancesPlaceMarksOnThePickedLine()
+        ' The map's pick (Form1.vb online step): A at 1000/2000, B at 1060/2080, 100 m apart; column 51 starts at row 1.
+        lanrenix.SurveyCalculator.OnlineName1 = "A"
+        lanrenix.SurveyCalculator.OnlineN1 = 1000
+        lanrenix.SurveyCalculator.OnlineE1 = 2000
+        lanrenix.SurveyCalculator.OnlineName2 = "B"
+        lanrenix.SurveyCalculator.OnlineN2 = 1060
+        lanrenix.SurveyCalculator.OnlineE2 = 2080
+        lanrenix.SurveyCalculator.OnlineDistance = 100
+        lanrenix.SurveyCalculator.Column51Count = 1
+        Dim form As New lanrenix.Ӛ()
+        Try
+            form.Show()
+            Application.DoEvents()
+            Assert.Equal("A", form.StartPinLabel.Text)
+            Assert.Equal("B", form.EndPinLabel.Text)
+            Dim find = Function(name As String) CType(form.Controls.Find(name, True)(0), TextBox)
+            find("txtsta0").Text = "w1"
+            find("txtangle0").Text = "25"
+            find("txtsta1").Text = "w2"
+            find("txtangle1").Text = "60"
+            Assert.Equal("35", find("txtdist1").Text)
+            Dim shown = FormDriver.Answering(Sub() form.ComputeButton.PerformClick())
+            Assert.Empty(shown)
+
+            Assert.Equal(3, lanrenix.SurveyCalculator.Column51Count)
+            Assert.Equal("w1", lanrenix.RoundingModule.LabelGridB(1, 51))
+            Assert.Equal(1015, lanrenix.RoundingModule.MatrixK(1, 51), 6)
+            Assert.Equal(2020, lanrenix.RoundingModule.MatrixJ(1, 51), 6)
+            Assert.Equal("w2", lanrenix.RoundingModule.LabelGridB(2, 51))
+            Assert.Equal(1036, lanrenix.RoundingModule.MatrixK(2, 51), 6)
+            Assert.Equal(2048, lanrenix.RoundingModule.MatrixJ(2, 51), 6)
+            Dim map = lanrenix.My.AppContext.ex().Ӗ
+            Assert.True(map.Ԍ.Checked)
+            Assert.True(map.Visible)
+            Assert.False(form.Visible)
+        Finally
+            form.Dispose()
+            lanrenix.My.AppContext.ex().Ӗ.Visible = False
+        End Try
+    End Sub
+End Class
