@@ -2664,7 +2664,7 @@ Partial Public Class Ӗ
     Friend WithEvents searchButton As System.Windows.Forms.Button
     Friend WithEvents pinList As System.Windows.Forms.ListBox
     Friend WithEvents pinSearchMenu As System.Windows.Forms.MenuItem
-    ' G1 (mouse down/up chain, hit tests): controls no first-commit declaration gives. Names per /work/wt/coord/CANON.md.
+    ' Controls of the pen down/up chain: total parcel, find station, perpendicular pick.
     Friend WithEvents pnlTotal As System.Windows.Forms.Panel
     Friend WithEvents lblTotal As System.Windows.Forms.Label
     Friend WithEvents visidetailly As System.Windows.Forms.Panel
@@ -2673,7 +2673,7 @@ Partial Public Class Ӗ
     Friend WithEvents lblScaleFind2 As System.Windows.Forms.Label
     Friend WithEvents r1 As System.Windows.Forms.Label
     Friend WithEvents r2 As System.Windows.Forms.Label
-    ' G2 (input panel OK, command starts, options): controls no first-commit declaration gives. Names per /work/wt/coord/CANON.md.
+    ' Controls of the input panel, the command starts and the options.
     Friend WithEvents pnlInput As System.Windows.Forms.Panel
     Friend WithEvents PanelPenColor As System.Windows.Forms.Panel
     Friend WithEvents PanelABD As System.Windows.Forms.Panel
@@ -2748,14 +2748,14 @@ Partial Public Class Ӗ
     Friend WithEvents mnBuatPlangSeparate As System.Windows.Forms.MenuItem
     Friend WithEvents mnBuatPlangRamim As System.Windows.Forms.MenuItem
     Friend WithEvents mnPen As System.Windows.Forms.MenuItem
-    ' G3: controls/fields the paint, JPEG export, pin search and unit box need that no first-commit declaration gives.
+    ' Controls the paint, the JPEG export, the pin search and the unit box use.
     Friend WithEvents picAskStep1 As System.Windows.Forms.PictureBox
     Friend WithEvents picAskStep2 As System.Windows.Forms.PictureBox
     Friend WithEvents picAskStep3 As System.Windows.Forms.PictureBox
     Friend WithEvents picStepMarker As System.Windows.Forms.PictureBox
     Friend WithEvents UnitComboBox As System.Windows.Forms.ComboBox
     Friend WithEvents Timer1 As System.Windows.Forms.Timer
-    ' G4 (files, toolbar, licence, Form7 file panel): controls no first-commit declaration gives. Names per /work/wt/coord/CANON.md.
+    ' Controls of the files, the toolbar, the licence screen and the file panel.
     Friend WithEvents askangle As System.Windows.Forms.PictureBox
     Friend WithEvents askdist As System.Windows.Forms.PictureBox
     Friend WithEvents btnlabel As System.Windows.Forms.PictureBox
