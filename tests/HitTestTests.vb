@@ -1,0 +1,72 @@
+Imports lanrenix
+
+' Issue 3: a tap on the map finds the point drawn under it and nothing beside it; the survey-file reader's line splitters.
+Public Class HitTestTests
+    ' One point of each kind the map draws: a traverse point (HitTestBenchmark), a tie point (HitTestCell, picked at
+    ' its name, which the map draws lq/lr from the point) and a side shot (HitTestStation).
+    <Theory>
+    <InlineData("A", 1000.0, 1000.0, False)>
+    <InlineData("T1", 1100.0, 1000.0, True)>
+    <InlineData("S1", 1050.0, 1050.0, False)>
+    Public Sub ATapFindsThePointWhereItIsDrawnAndMissesBesideIt(ByVal name As String, ByVal east As Double, ByVal north As Double, ByVal atName As Boolean)
+        Dim saved() As Integer = {RoundingModule.IntSlotG, RoundingModule.IntSlotL, RoundingModule.IndexVector(1), RoundingModule.IntSlotI, RoundingModule.IndexTable(1)}
+        Dim savedSeries() As Object = {RoundingModule.SeriesL, RoundingModule.SeriesK, RoundingModule.LabelArray}
+        ' traverse points A, B; tie T1 in row 1 (its name 11 right and 9 down, as a new job sets it); side shot S1 from A
+        ReDim RoundingModule.SeriesL(1), RoundingModule.SeriesK(1), RoundingModule.LabelArray(1)
+        RoundingModule.LabelArray(0) = "A" : RoundingModule.SeriesL(0) = 1000 : RoundingModule.SeriesK(0) = 1000
+        RoundingModule.LabelArray(1) = "B" : RoundingModule.SeriesL(1) = 1100 : RoundingModule.SeriesK(1) = 1100
+        RoundingModule.IntSlotG = 2
+        RoundingModule.LabelGridB(0, 1) = "T1" : RoundingModule.MatrixJ(0, 1) = 1100 : RoundingModule.MatrixK(0, 1) = 1000
+        SurveyCalculator.lq(0, 1) = 11 : SurveyCalculator.lr(0, 1) = 9
+        RoundingModule.IntSlotL = 1 : RoundingModule.IndexVector(1) = 1
+        RoundingModule.LabelGridA(0, 1) = "S1" : RoundingModule.MatrixD(0, 1) = 1050 : RoundingModule.MatrixB(0, 1) = 1050
+        RoundingModule.VectorA(1) = 1000 : RoundingModule.VectorD(1) = 1000
+        RoundingModule.IntSlotI = 1 : RoundingModule.IndexTable(1) = 1
+        ' no marks of other jobs (columns 50-59) on the map meanwhile
+        Dim columns = Enumerable.Range(50, 10).Select(Function(c) GetType(SurveyCalculator).GetField("Column" & c & "Count")).ToList()
+        Dim savedColumns = columns.Select(Function(f) f.GetValue(Nothing)).ToList()
+        columns.ForEach(Sub(f) f.SetValue(Nothing, 0))
+        SurveyCalculator.CurrentCommand = ""
+        Try
+            Dim map As Ӗ = MapDriver.Map()
+            map.Refresh()
+            Application.DoEvents()
+            Dim p As System.Drawing.Point = MapDriver.ScreenOf(map, east, north)
+            If atName Then p.Offset(CInt(map.ډ * 11), CInt(map.ډ * 9))
+
+            map.label1.Text = ""
+            MapDriver.TapAt(map, New System.Drawing.Point(p.X + 2, p.Y + 2))
+            Assert.Equal("หมุด " & name, map.label1.Text)
+
+            map.label1.Text = ""
+            MapDriver.TapAt(map, New System.Drawing.Point(p.X + 16, p.Y + 2))
+            MapDriver.TapAt(map, New System.Drawing.Point(p.X + 2, p.Y - 8))
+            Assert.Equal("", map.label1.Text)
+        Finally
+            RoundingModule.IntSlotG = saved(0) : RoundingModule.IntSlotL = saved(1) : RoundingModule.IndexVector(1) = saved(2)
+            RoundingModule.IntSlotI = saved(3) : RoundingModule.IndexTable(1) = saved(4)
+            RoundingModule.SeriesL = savedSeries(0) : RoundingModule.SeriesK = savedSeries(1) : RoundingModule.LabelArray = savedSeries(2)
+            For c = 0 To 9
+                columns(c).SetValue(Nothing, savedColumns(c))
+            Next
+        End Try
+    End Sub
+
+    ' The reader's lines: "view,scale", "K,height,unit" (the height may be empty), "name,N,E".
+    <Theory>
+    <InlineData("1.1,239.5", "1.1", "239.5", Nothing)>
+    <InlineData("-12.25,7", "-12.25", "7", Nothing)>
+    <InlineData("0.9996,,1", "0.9996", "", "1")>
+    <InlineData("หมุด 1,1523.456,2011.5", "หมุด 1", "1523.456", "2011.5")>
+    <InlineData("2,3,0", "2", "3", "0")>
+    Public Sub ALineSplitsAtItsCommas(ByVal line As String, ByVal first As String, ByVal second As String, ByVal third As String)
+        Dim map As Ӗ = lanrenix.My.MyProject.Forms.Ӗ
+        Dim a As String = Nothing, b As String = Nothing, c As String = Nothing
+        If third Is Nothing Then
+            map.SplitPair(line, a, b)
+        Else
+            map.SplitTriple(line, a, b, c)
+        End If
+        Assert.Equal({first, second, third}, {a, b, c})
+    End Sub
+End Class

@@ -1,0 +1,109 @@
+Imports lanrenix
+
+' The map's way to the other forms and panels and back (J44, J46-J54), and the unit-conversion number box (J55).
+Public Class NavigationTests
+    ' items: the map's items a user taps in turn; target: the name the program opens (My.Forms.<target>);
+    ' closer: the control that closes it (the target's own, or the map's for a panel); hidesMap: whether the map hides
+    ' while the target shows.
+    <Theory>
+    <InlineData("TraverseMenuItem", "closet", "CloseButton", True)>
+    <InlineData("ResultOption", "ӓ", "Button1", True)>
+    <InlineData("chkStep3", "doa", "Button1", True)>
+    <InlineData("DetailMenuItem", "detail", "CloseButton", True)>
+    <InlineData("CompleteMenuItem", "ค่าพิกัดฉาก", "CloseButton", True)>
+    <InlineData("Ԍ", "Ӛ", "CloseButton", True)>
+    <InlineData("btncacculator", "Calculator", "CloseButton", False)>
+    <InlineData("HelpMenuItem", "HelpForm", "CloseButton", False)>
+    <InlineData("infoMenuItem", "InfoForm", "CloseButton", True)>
+    <InlineData("mainMenuItem", "MainMenuForm", "CloseButton", True)>
+    <InlineData("computeMenuItem", "ComputeForm", "CloseButton", True)>
+    <InlineData("dataMenuItem", "DataForm", "CloseButton", True)>
+    <InlineData("escButton", "frmSetData", "CloseButton", True)>
+    <InlineData("backMenuItem", "Form_setup", "CloseButton", True)>
+    <InlineData("show_panel_button settings", "myset", "MenuItem60", False)>
+    Public Sub AMapItemOpensItsFormAndItsCloseReturnsToTheMap(ByVal items As String, ByVal target As String, ByVal closer As String, ByVal hidesMap As Boolean)
+        Dim map As Ӗ = MapDriver.Map()
+        Dim forms = lanrenix.My.MyProject.Forms
+        Dim opened As Control = Nothing
+        Dim saved = Globals()
+        Try
+            Dim shown = FormDriver.Answering(
+                Sub()
+                    For Each item In items.Split(" "c)
+                        Dim control As Object = Member(map, item)
+                        If TypeOf control Is MenuItem Then CType(control, MenuItem).PerformClick() Else MapDriver.ClickOn(CType(control, Control))
+                    Next
+                    Application.DoEvents()
+                End Sub)
+            Assert.Empty(shown)
+            opened = CType(Member(forms, target), Control)
+            Assert.True(opened.Visible)
+            Assert.NotEqual(hidesMap, map.Visible)
+
+            FormDriver.Answering(Sub() MapDriver.ClickOn(CType(Member(If(TypeOf opened Is Form, opened, map), closer), Control)))
+            Assert.False(opened.Visible)
+            Assert.True(map.Visible)
+        Finally
+            If opened IsNot Nothing Then opened.Visible = False
+            map.Panel2.Visible = False
+            map.Visible = True
+            saved.ForEach(Sub(g) g.Key.SetValue(Nothing, g.Value)) ' the closes set flags for the next opening
+        End Try
+    End Sub
+
+    Private Shared Function Globals() As List(Of KeyValuePair(Of Reflection.FieldInfo, Object))
+        Return {GetType(SurveyCalculator), GetType(RoundingModule)}.SelectMany(Function(t) t.GetFields()) _
+            .Where(Function(f) f.IsStatic AndAlso Not f.IsLiteral AndAlso Not f.IsInitOnly AndAlso Not f.FieldType.IsArray) _
+            .Select(Function(f) New KeyValuePair(Of Reflection.FieldInfo, Object)(f, f.GetValue(Nothing))).ToList()
+    End Function
+
+    ' A control, menu item or form the program names (the map's WithEvents members, My.Forms' properties).
+    Private Shared Function Member(ByVal owner As Object, ByVal name As String) As Object
+        Return owner.GetType().GetProperty(name, Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(owner)
+    End Function
+
+    <Fact>
+    Public Sub BackToTraverseEntryIsRefusedOnceTheTraverseIsComputed()
+        Dim map As Ӗ = MapDriver.Map()
+        SurveyCalculator.no1data = 0
+        Try
+            Dim shown = FormDriver.Answering(Sub() map.backMenuItem.PerformClick())
+            Assert.Equal({"คำนวณวงรอบแล้ว ไม่สามารถป้อนวงรอบเก่าได้"}, shown)
+            Assert.True(map.Visible)
+        Finally
+            SurveyCalculator.no1data = 1
+        End Try
+    End Sub
+
+    ' J55: the number box lights up on focus; Enter and leaving it refuse what is not a number.
+    <Theory>
+    <InlineData("abc", False)>
+    <InlineData("12.5", True)>
+    Public Sub TheUnitBoxTakesOnlyNumbers(ByVal typed As String, ByVal accepted As Boolean)
+        Dim map As Ӗ = MapDriver.Map()
+        Dim box As ComboBox = map.UnitComboBox
+        MapDriver.Raise(box, "OnGotFocus", EventArgs.Empty)
+        Assert.Equal(System.Drawing.Color.FromArgb(255, 255, 192), box.BackColor)
+        For Each leaving In {False, True}
+            box.Text = typed
+            Dim shown = FormDriver.Answering(
+                Sub()
+                    If leaving Then
+                        MapDriver.Raise(box, "OnLeave", EventArgs.Empty)
+                    Else
+                        MapDriver.Raise(box, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
+                    End If
+                End Sub)
+            If accepted Then
+                Assert.Empty(shown)
+                Assert.Equal(typed, box.Text)
+            Else
+                Assert.Equal({"กรุณาป้อนตัวเลขเท่านั้น"}, shown)
+                Assert.Equal("", box.Text)
+            End If
+        Next
+        MapDriver.Raise(box, "OnLostFocus", EventArgs.Empty)
+        Assert.Equal(System.Drawing.Color.White, box.BackColor)
+        box.Text = ""
+    End Sub
+End Class
