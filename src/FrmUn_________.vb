@@ -275,7 +275,7 @@ Partial Public Class Ӗ
 						gr.DrawRectangle(SurveyCalculator.BluePen, SurveyCalculator.ScreenX1 - ډ * 1, SurveyCalculator.ScreenY1 - ډ * 1, ډ * 1, ډ * 1)
 						gr.DrawRectangle(SurveyCalculator.BluePen, SurveyCalculator.ScreenX2 - ډ * 1, SurveyCalculator.ScreenY2 - ډ * 1, ډ * 1, ډ * 1)
 					End If
-					If SurveyCalculator.check_detail_second_tenthsecond = 1 Then
+					If SurveyCalculator.check2 = 1 Then
 						gr.DrawString(RoundingModule.LabelArray(RoundingModule.IntSlotF), SurveyCalculator.TahomaRegularFont, SurveyCalculator.BlueBrush, SurveyCalculator.ScreenX1 + ډ * SurveyCalculator.lu(RoundingModule.IntSlotF), SurveyCalculator.ScreenY1 + ډ * SurveyCalculator.lv(RoundingModule.IntSlotF), SurveyCalculator.CenterStringFormat)
 					End If
 				Next
@@ -285,7 +285,7 @@ Partial Public Class Ӗ
 				SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.SeriesK(0) - SurveyCalculator.ސ))
 				SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.SeriesL(RoundingModule.IntSlotG - 1) - SurveyCalculator.ޏ))
 				SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.SeriesK(RoundingModule.IntSlotG - 1) - SurveyCalculator.ސ))
-				If SurveyCalculator.check_detail_second_tenthsecond = 1 Then
+				If SurveyCalculator.check2 = 1 Then
 					' After the loop above, IntSlotF has run past its last value and equals
 					' IntSlotG - 1. This label is therefore the last point's label, even when
 					' IntSlotG is 1 and the loop body never ran.
@@ -320,7 +320,7 @@ Partial Public Class Ӗ
 						gr.DrawRectangle(SurveyCalculator.BluePen, SurveyCalculator.ScreenX1 - ډ * 1, SurveyCalculator.ScreenY1 - ډ * 1, ډ * 1, ډ * 1)
 						gr.DrawRectangle(SurveyCalculator.BluePen, SurveyCalculator.ScreenX2 - ډ * 1, SurveyCalculator.ScreenY2 - ډ * 1, ډ * 1, ډ * 1)
 					End If
-					If SurveyCalculator.check_detail_second_tenthsecond = 1 Then
+					If SurveyCalculator.check2 = 1 Then
 						gr.DrawString(RoundingModule.LabelArray(RoundingModule.IntSlotF), SurveyCalculator.TahomaRegularFont, SurveyCalculator.BlueBrush, SurveyCalculator.ScreenX1 + ډ * SurveyCalculator.lu(RoundingModule.IntSlotF), SurveyCalculator.ScreenY1 + ډ * SurveyCalculator.lv(RoundingModule.IntSlotF), SurveyCalculator.CenterStringFormat)
 					End If
 				Next
@@ -328,7 +328,7 @@ Partial Public Class Ӗ
 				' symbol, so only its label remains.
 				SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.SeriesL(RoundingModule.IntSlotG - 1) - SurveyCalculator.ޏ))
 				SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.SeriesK(RoundingModule.IntSlotG - 1) - SurveyCalculator.ސ))
-				If SurveyCalculator.check_detail_second_tenthsecond = 1 Then
+				If SurveyCalculator.check2 = 1 Then
 					' As in the closed traverse, IntSlotF equals IntSlotG - 1 here, so this draws
 					' the last point's label next to the last point.
 					gr.DrawString(RoundingModule.LabelArray(RoundingModule.IntSlotF), SurveyCalculator.TahomaRegularFont, SurveyCalculator.BlueBrush, SurveyCalculator.ScreenX2 + ډ * SurveyCalculator.lu(RoundingModule.IntSlotG - 1), SurveyCalculator.ScreenY2 + ډ * SurveyCalculator.lv(RoundingModule.IntSlotG - 1), SurveyCalculator.CenterStringFormat)
@@ -362,11 +362,11 @@ Partial Public Class Ӗ
 							gr.FillEllipse(SurveyCalculator.WhiteBrush, SurveyCalculator.ScreenX1 - ډ * 5, SurveyCalculator.ScreenY1 - ډ * 5, ډ * 8, ډ * 8)
 							gr.DrawRectangle(SurveyCalculator.BluePen, SurveyCalculator.ScreenX1 - ډ * 1, SurveyCalculator.ScreenY1 - ډ * 1, ډ * 1, ډ * 1)
 						End If
-						If SurveyCalculator.check_detail_second_tenthsecond = 1 Then
+						If SurveyCalculator.check2 = 1 Then
 							gr.DrawString(RoundingModule.LabelRowsB(RoundingModule.IntSlotE), SurveyCalculator.TahomaRegularFont, SurveyCalculator.BlueBrush, SurveyCalculator.ScreenX1 + ډ * 10, SurveyCalculator.ScreenY1 + ډ * 10, SurveyCalculator.CenterStringFormat)
 						End If
 					End If
-					If SurveyCalculator.check_detail_second_tenthsecond = 1 Then
+					If SurveyCalculator.check2 = 1 Then
 						gr.DrawString(RoundingModule.LabelGridA(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.TahomaRegularFont, SurveyCalculator.BlueBrush, SurveyCalculator.ScreenX2 + ډ * SurveyCalculator.ls(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ScreenY2 + ډ * SurveyCalculator.lt(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.CenterStringFormat)
 					End If
 				Next
@@ -382,10 +382,10 @@ Partial Public Class Ӗ
 				For RoundingModule.IntSlotF = 0 To RoundingModule.IndexVector(RoundingModule.IntSlotE) - 1
 					SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - SurveyCalculator.ޏ))
 					SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - SurveyCalculator.ސ))
-					If SurveyCalculator.check3 = 1 Then
+					If SurveyCalculator.check_detail_minute_tenthsecond = 1 Then
 						gr.DrawEllipse(SurveyCalculator.BlackPenThick, SurveyCalculator.ScreenX1 - ډ * 3, SurveyCalculator.ScreenY1 - ډ * 3, ډ * 7, ډ * 7)
 					End If
-					If SurveyCalculator.check_detail_minute_tenthsecond = 1 Then
+					If SurveyCalculator.check_detail_second_tenthsecond = 1 Then
 						currentChar = ""
 						charIndex = 1
 						firstPart = ""
@@ -419,7 +419,7 @@ Partial Public Class Ӗ
 					' VectorE and VectorF.
 					SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.VectorE(RoundingModule.IntSlotE) - SurveyCalculator.ޏ))
 					SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.VectorF(RoundingModule.IntSlotE) - SurveyCalculator.ސ))
-					If SurveyCalculator.check2 = 1 Then
+					If SurveyCalculator.check3 = 1 Then
 						gr.DrawLine(SurveyCalculator.BluePenThin, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.ScreenX2, SurveyCalculator.ScreenY2)
 						gr.DrawEllipse(SurveyCalculator.BluePen, SurveyCalculator.ScreenX2 - ډ * 6, SurveyCalculator.ScreenY2 - ډ * 6, ډ * 10, ډ * 10)
 						gr.FillEllipse(SurveyCalculator.WhiteBrush, SurveyCalculator.ScreenX2 - ډ * 5, SurveyCalculator.ScreenY2 - ډ * 5, ډ * 8, ډ * 8)

@@ -88,7 +88,7 @@ Partial Public Class Ӗ
         Dim k As Integer
         Dim i As Integer
 
-        If SurveyCalculator.check3 = 1 Then
+        If SurveyCalculator.check_detail_minute_tenthsecond = 1 Then
             If RoundingModule.IntSlotL > 0 Then
                 For k = 1 To RoundingModule.IntSlotL
                     For i = 0 To RoundingModule.IndexVector(k) - 1
