@@ -92,7 +92,7 @@ ends:
         btnCal.Visible = True
     End Sub
 
-    Private Sub OnPrimaryCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem47.CheckStateChanged
+    Private Sub OnPrimaryCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem47.CheckedChanged
         If MenuItem47.Checked Then
             SurveyCalculator.check = 1
             MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -102,7 +102,7 @@ ends:
             MenuItem62.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
         End If
     End Sub
-    Private Sub OnSecondaryCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem48.CheckStateChanged
+    Private Sub OnSecondaryCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem48.CheckedChanged
         If MenuItem48.Checked Then
             SurveyCalculator.check2 = 1
             MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -112,7 +112,7 @@ ends:
             MenuItem62.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
         End If
     End Sub
-    Private Sub OnTertiaryCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem49.CheckStateChanged
+    Private Sub OnTertiaryCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem49.CheckedChanged
         If MenuItem49.Checked Then
             SurveyCalculator.check3 = 1
             MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -122,7 +122,7 @@ ends:
             MenuItem62.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
         End If
     End Sub
-    Private Sub OnQuaternaryCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem50.CheckStateChanged
+    Private Sub OnQuaternaryCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem50.CheckedChanged
         If MenuItem50.Checked Then
             SurveyCalculator.check_detail_minute_tenthsecond = 1
             MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -132,7 +132,7 @@ ends:
             MenuItem61.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
         End If
     End Sub
-    Private Sub OnQuinaryCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem53.CheckStateChanged
+    Private Sub OnQuinaryCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem53.CheckedChanged
         If MenuItem53.Checked Then
             SurveyCalculator.check_tenthsecond = 1
             MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -142,7 +142,7 @@ ends:
             MenuItem61.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
         End If
     End Sub
-    Private Sub OnSenaryCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem52.CheckStateChanged
+    Private Sub OnSenaryCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem52.CheckedChanged
         If MenuItem52.Checked Then
             SurveyCalculator.check_detail_second_tenthsecond = 1
             MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
