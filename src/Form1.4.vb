@@ -238,7 +238,7 @@ Partial Public Class Ӗ
 
     End Sub
 
-    Private Sub ZoomOut(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomOutBT.Click, zoomOutMenuItem.Click
+    Private Sub ZoomOut(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomOutBT.Click, zoomOutMenuItem.Click, btnout.Click
         If Not ZoomDone Then
             If ދ >= 0.4 Then
                 ދ = ދ - 0.2
@@ -253,7 +253,7 @@ Partial Public Class Ӗ
         zoomdir = 0
     End Sub
 
-    Private Sub ZoomIn(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomInBT.Click, zoomInMenuItem.Click
+    Private Sub ZoomIn(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomInBT.Click, zoomInMenuItem.Click, btnin.Click
         ZoomDone = False
 
         ދ = ދ + 0.2
