@@ -76,26 +76,31 @@ Partial Public Class Ӗ
     Private Sub TraverseMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TraverseMenuItem.Click
         My.Forms.closet.Visible = True
         Me.Visible = False
+        SurveyCalculator.ࡘ = 0
     End Sub
 
     Private Sub ResultOption_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResultOption.Click
         My.Forms.ӓ.Visible = True
         Me.Visible = False
+        SurveyCalculator.ࡘ = 0
     End Sub
 
     Private Sub chkStep3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkStep3.Click
         My.Forms.doa.Visible = True
         Me.Visible = False
+        SurveyCalculator.ࡘ = 0
     End Sub
 
     Private Sub DetailMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DetailMenuItem.Click
         My.Forms.detail.Visible = True
         Me.Visible = False
+        SurveyCalculator.ࡘ = 0
     End Sub
 
     Private Sub CompleteMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CompleteMenuItem.Click
         My.Forms.ค่าพิกัดฉาก.Visible = True
         Me.Visible = False
+        SurveyCalculator.ࡘ = 0
     End Sub
 
     Private Sub Ԍ_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Ԍ.Click
