@@ -35,4 +35,42 @@ Friend Module FormDriver
     Public Function Answering(ByVal action As Action) As List(Of String)
         Return Answering(DialogResult.OK, action)
     End Function
+
+    ''' <summary>
+    ''' Runs an action that shows open or save file dialogs (modal under Mono too) and answers each with the given
+    ''' file, or cancels it when path is Nothing; message boxes shown meanwhile are answered with boxAnswer and their
+    ''' texts returned.
+    ''' </summary>
+    Public Function ChoosingFile(ByVal path As String, ByVal action As Action, Optional ByVal boxAnswer As DialogResult = DialogResult.OK) As List(Of String)
+        Dim dialogFormType = GetType(Form).Assembly.GetType("System.Windows.Forms.CommonDialog+DialogForm")
+        Dim ownerField = dialogFormType.GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim nameField = GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim openField = GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim cancelField = GetType(FileDialog).GetField("cancelButton", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim answered As New HashSet(Of Form)
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If f.GetType() Is dialogFormType AndAlso f.Visible AndAlso answered.Add(f) Then
+                        Dim dialog = ownerField.GetValue(f)
+                        If TypeOf dialog Is FileDialog Then
+                            If path Is Nothing Then
+                                CType(cancelField.GetValue(dialog), Button).PerformClick()
+                            Else
+                                CType(nameField.GetValue(dialog), ComboBox).Text = path
+                                CType(openField.GetValue(dialog), Button).PerformClick()
+                            End If
+                        End If
+                    End If
+                Next
+            End Sub
+        timer.Start()
+        Try
+            Return Answering(boxAnswer, action)
+        Finally
+            timer.Stop()
+            timer.Dispose()
+        End Try
+    End Function
 End Module

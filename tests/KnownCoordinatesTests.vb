@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 
 ' ค่าพิกัดฉาก (known coordinates "พิกัดฉากสมบูรณ์"): name,N,E rows, typed or read from a file, become the map's column-50 points.
 Public Class KnownCoordinatesTests
@@ -52,7 +51,7 @@ Public Class KnownCoordinatesTests
         Try
             form.Show()
             Application.DoEvents()
-            Dim shown = ChoosingFile(path, Sub() form.ReadFileButton.PerformClick())
+            Dim shown = FormDriver.ChoosingFile(path, Sub() form.ReadFileButton.PerformClick())
             Assert.Empty(shown)
             Assert.Equal(path, form.Label1.Text)
             Confirm(form)
@@ -62,36 +61,4 @@ Public Class KnownCoordinatesTests
             File.Delete(path)
         End Try
     End Sub
-
-    ' Answers the open-file dialog the action shows with the given file (Mono's dialog is modal), then any message boxes.
-    Private Shared Function ChoosingFile(ByVal path As String, ByVal action As Action) As List(Of String)
-        Dim swf = GetType(Form).Assembly
-        Dim dialogFormType = swf.GetType("System.Windows.Forms.CommonDialog+DialogForm")
-        Dim ownerField = dialogFormType.GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance)
-        Dim nameField = GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance)
-        Dim openField = GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance)
-        Dim timer As New Timer With {.Interval = 50}
-        Dim answered = False
-        AddHandler timer.Tick,
-            Sub()
-                If answered Then Exit Sub
-                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    If f.GetType() Is dialogFormType AndAlso f.Visible Then
-                        Dim dialog = ownerField.GetValue(f)
-                        If TypeOf dialog Is OpenFileDialog Then
-                            answered = True
-                            CType(nameField.GetValue(dialog), ComboBox).Text = path
-                            CType(openField.GetValue(dialog), Button).PerformClick()
-                        End If
-                    End If
-                Next
-            End Sub
-        timer.Start()
-        Try
-            Return FormDriver.Answering(action)
-        Finally
-            timer.Stop()
-            timer.Dispose()
-        End Try
-    End Function
 End Class
