@@ -77,9 +77,9 @@ Partial Public Class Ӗ
                 InputTextBox.Focus()
             Else
                 If SurveyCalculator.mr = "" Then
-                    SurveyCalculator.placename = "\My Documents\" & InputTextBox.Text & ""
+                    SurveyCalculator.placename = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\" & InputTextBox.Text & ""
                 Else
-                    SurveyCalculator.placename = "\My Documents\" & InputTextBox.Text & ""
+                    SurveyCalculator.placename = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\" & InputTextBox.Text & ""
                 End If
                 menuTotal.Checked = False
                 mnBuatPlangSeparate.Checked = False

@@ -97,4 +97,15 @@ Partial Public Class Ӗ
         fileNameTextBox.Focus()
     End Sub
 
+    ' The new-file panel's buttons: create hands the typed name to the input panel's OK (Form1.3 new-job branch).
+    Private Sub CreateButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles createButton.Click
+        filePanel.Visible = False
+        InputTextBox.Text = fileNameTextBox.Text
+        HandleActionClick(sender, e)
+    End Sub
+
+    Private Sub CancelButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cancelButton.Click
+        filePanel.Visible = False
+    End Sub
+
 End Class

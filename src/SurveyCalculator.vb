@@ -26,7 +26,7 @@ Friend Module SurveyCalculator
     Public CenterStringFormat As New StringFormat
     Public LeftStringFormat As New StringFormat
     Public StatusText As String
-    Public DisplayText As String
+    Public DisplayText As String = "0.000"
     Public DefaultPenState As Short = 1
     Public AreaDashText As String
 

@@ -258,7 +258,7 @@ Partial Public Class Ӗ
         ContainsNameInGrid = condition
     End Function
 
-    Private Sub SaveDocument(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub SaveDocument(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click, SaveMenuItem.Click
         If SaveMenuItem.Enabled Then
             Button1.Text = "บันทึก"
             WriteSurveyFile()

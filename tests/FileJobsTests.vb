@@ -1,0 +1,287 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Drawing
+Imports lanrenix
+
+' J2-J9: the map's file jobs (new job, open, save / save as, export name,N,E, delete a file, JPEG at a scale,
+' metre <-> เส้น, exit), driven through the map's own menu items, buttons and dialogs.
+Public Class FileJobsTests
+    Private Shared Function TempFile(ByVal extension As String) As String
+        Return Path.Combine(Path.GetTempPath(), "lanrenix-file-" & Guid.NewGuid().ToString("N") & extension)
+    End Function
+
+    ' A job as a user makes it: a closed traverse computed by closet (A-B-C-D square from N 1000, E 1000) and two
+    ' intersection points (column 59), one of them deleted (the -9999.99999 mark the delete command leaves).
+    Private Shared Sub MakeJob(ByVal map As Ӗ)
+        map.ResetGrid()
+        Dim form As New closet()
+        form.Show()
+        Application.DoEvents()
+        form.NameBox.Text = "A"
+        form.NorthingBox.Text = "1000"
+        form.EastingBox.Text = "1000"
+        form.QuadrantBox.Text = "0"
+        form.KBox.Text = "1"
+        form.HeightBox.Text = "0"
+        Dim pins = {"B", "C", "D", "A"}
+        For i = 0 To 3
+            JobFormRows.Row(Of TextBox)(form, "Txtsta", i).Text = pins(i)
+            JobFormRows.Row(Of TextBox)(form, "txtangle", i).Text = "90"
+            JobFormRows.Row(Of TextBox)(form, "txtDist", i).Text = "100"
+        Next
+        Try
+            FormDriver.Answering(Sub() form.ComputeButton.PerformClick())
+        Finally
+            form.Dispose()
+        End Try
+        RoundingModule.LabelGridB(1, 59) = "X1" : RoundingModule.MatrixK(1, 59) = 1050.25 : RoundingModule.MatrixJ(1, 59) = 950.5
+        RoundingModule.LabelGridB(2, 59) = "X2" : RoundingModule.MatrixK(2, 59) = -9999.99999 : RoundingModule.MatrixJ(2, 59) = -9999.99999
+        RoundingModule.LabelGridB(3, 59) = "X3" : RoundingModule.MatrixK(3, 59) = 1020.125 : RoundingModule.MatrixJ(3, 59) = 1080.0626
+        SurveyCalculator.Column59Count = 4
+        SurveyCalculator.ࡘ = 0
+        map.Refresh()
+    End Sub
+
+    ' Everything the survey file (F1) holds for this job, field by field.
+    Private Shared Function JobFields() As List(Of Object)
+        Dim f As New List(Of Object) From {
+            SurveyCalculator.ࡉ, SurveyCalculator.ދ, SurveyCalculator.ޏ, SurveyCalculator.ސ, SurveyCalculator.ࡃ, SurveyCalculator.ࡄ,
+            RoundingModule.TextKeyB, RoundingModule.TextKeyA, RoundingModule.UnitValue,
+            RoundingModule.IntSlotP, RoundingModule.IntSlotO, SurveyCalculator.क़, RoundingModule.LabelText, RoundingModule.ScalarB,
+            RoundingModule.ScalarH, RoundingModule.ScalarF, RoundingModule.IntSlotG, RoundingModule.IntSlotI, RoundingModule.IntSlotL,
+            SurveyCalculator.Column59Count, SurveyCalculator.Column50Count, SurveyCalculator.ࡰ, SurveyCalculator.ࡿ, SurveyCalculator.ib}
+        For i = 0 To RoundingModule.IntSlotG - 1
+            f.AddRange({RoundingModule.LabelArray(i), RoundingModule.SeriesN(i), RoundingModule.SeriesE(i), RoundingModule.SeriesK(i),
+                        RoundingModule.SeriesL(i), RoundingModule.SeriesB(i), SurveyCalculator.lu(i), SurveyCalculator.lv(i)})
+        Next
+        For i = 1 To SurveyCalculator.Column59Count - 1
+            f.AddRange({RoundingModule.LabelGridB(i, 59), RoundingModule.MatrixK(i, 59), RoundingModule.MatrixJ(i, 59),
+                        SurveyCalculator.lq(i, 59), SurveyCalculator.lr(i, 59)})
+        Next
+        Return f
+    End Function
+
+    Private Shared Function Drawing(ByVal map As Ӗ) As Bitmap
+        map.Refresh()
+        Return New Bitmap(CType(GetType(Ӗ).GetField("ڍ", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(map), Bitmap))
+    End Function
+
+    Private Shared Function SameImage(ByVal a As Bitmap, ByVal b As Bitmap) As Boolean
+        If a.Size <> b.Size Then Return False
+        For x = 0 To a.Width - 1
+            For y = 0 To a.Height - 1
+                If a.GetPixel(x, y) <> b.GetPixel(x, y) Then Return False
+            Next
+        Next
+        Return True
+    End Function
+
+    <Fact>
+    Public Sub NewJobFromTheFilePanelStartsAnEmptyJobSavedUnderMyDocuments()
+        Dim map = MapDriver.Map()
+        Dim file As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "งานใหม่" & Guid.NewGuid().ToString("N"))
+        Dim registrationShown = map.pnlInput.Visible ' the input panel is also the registration panel here
+        Try
+            MakeJob(map)
+            SurveyCalculator.DefaultPenState = 1
+            map.newFileMenuItem.PerformClick()
+            Assert.True(map.filePanel.Visible)
+            map.fileNameTextBox.Text = Path.GetFileName(file)
+            FormDriver.Answering(Sub() MapDriver.ClickOn(map.createButton))
+
+            Assert.False(map.filePanel.Visible)
+            Assert.Equal(0, RoundingModule.IntSlotG)
+            Assert.Equal(0, RoundingModule.IntSlotP)
+            Assert.Equal(1, SurveyCalculator.Column59Count)
+            Assert.True(map.SaveMenuItem.Enabled)
+            Assert.Equal(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\" & Path.GetFileName(file), SurveyCalculator.placename)
+            ' The Windows CE "\My Documents\" is the user's documents folder; the save menu writes the job there.
+            map.SaveMenuItem.PerformClick()
+            Assert.True(System.IO.File.Exists(file))
+            Assert.Equal("", System.IO.File.ReadAllLines(file)(0))
+        Finally
+            System.IO.File.Delete(file)
+            SurveyCalculator.DefaultPenState = 1
+            map.SaveMenuItem.Enabled = False
+            map.pnlInput.Visible = registrationShown
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SavedJobOpensAgainWithTheSameFieldsAndDrawing()
+        Dim map = MapDriver.Map()
+        Dim file = TempFile(".txt")
+        Try
+            MakeJob(map)
+            Dim saved = JobFields()
+            Dim before = Drawing(map)
+            map.SaveMenuItem.Enabled = False
+            ' Not named yet: the save button asks for a name first (save as).
+            Dim shown = FormDriver.ChoosingFile(file, Sub() MapDriver.ClickOn(map.button1))
+            Assert.Equal({"กรุณาตั้งชื่อไฟล์ก่อน"}, shown)
+            Assert.True(map.SaveMenuItem.Enabled)
+            Assert.Equal(file, map.label2.Text)
+
+            ' The program again, with its tables empty.
+            map.ResetGrid()
+            map.TraverseMenuItem.Checked = False
+            Assert.NotEqual(saved, JobFields())
+            shown = FormDriver.ChoosingFile(file, Sub() map.openMenu.PerformClick())
+            Assert.Empty(shown)
+            Assert.Equal(saved.Count, JobFields().Count)
+            For i = 0 To saved.Count - 1
+                If TypeOf saved(i) Is Double Then
+                    Assert.Equal(CDbl(saved(i)), CDbl(JobFields()(i)), 6)
+                Else
+                    Assert.Equal(CStr(saved(i)), CStr(JobFields()(i)))
+                End If
+            Next
+            Assert.True(map.TraverseMenuItem.Checked)
+            Assert.Equal(file, SurveyCalculator.placename)
+            Assert.True(SameImage(before, Drawing(map)))
+        Finally
+            map.ResetGrid()
+            map.SaveMenuItem.Enabled = False
+            System.IO.File.Delete(file)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub OpenRefusesAFileOfAnotherVersionAndCancelKeepsTheJob()
+        Dim map = MapDriver.Map()
+        Dim file = TempFile(".txt")
+        Try
+            MakeJob(map)
+            Dim kept = JobFields()
+            System.IO.File.WriteAllLines(file, {"VPS 2.0", "100,1", "0,0", "100,100"})
+            Dim shown = FormDriver.ChoosingFile(Nothing, Sub() map.openMenu.PerformClick())
+            Assert.Equal({"มันไม่ได้เป็นไฟล์ VPS เวอร์ชันปัจจุบัน"}, shown)
+            Assert.Equal(kept, JobFields())
+
+            SurveyCalculator.placename = "job"
+            shown = FormDriver.ChoosingFile(file, Sub() map.openMenu.PerformClick())
+            Assert.Equal({"กรุณาเลือกไฟล์ใหม่ ข้อมูลไม่ถูกเวอร์ชั่น"}, shown)
+            Assert.Equal("job", SurveyCalculator.placename)
+        Finally
+            map.ResetGrid()
+            GC.Collect() : GC.WaitForPendingFinalizers() ' the refusing reader is left open
+            System.IO.File.Delete(file)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SaveAsCancelledWritesNothing()
+        Dim map = MapDriver.Map()
+        Dim file = TempFile(".txt")
+        Try
+            map.SaveMenuItem.Enabled = False
+            Dim shown = FormDriver.ChoosingFile(Nothing, Sub() map.menuItem11.PerformClick())
+            Assert.Equal({"ยังไม่ได้บันทึก"}, shown)
+            Assert.False(map.SaveMenuItem.Enabled)
+        Finally
+            map.SaveMenuItem.Enabled = False
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ExportWritesOneNameNELinePerLivePoint()
+        Dim map = MapDriver.Map()
+        Dim file = TempFile(".txt")
+        Try
+            MakeJob(map)
+            Dim shown = FormDriver.ChoosingFile(file, Sub() map.ExportMenuItem.PerformClick())
+            Assert.Empty(shown)
+            ' Detail groups and traverse rows are not exported; the deleted X2 is left out.
+            Assert.Equal({"X1,1050.250,950.500", "X3,1020.125,1080.063"}, System.IO.File.ReadAllLines(file, System.Text.Encoding.Default))
+            Assert.Equal(file, map.label2.Text)
+        Finally
+            map.ResetGrid()
+            System.IO.File.Delete(file)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DeleteRemovesTheChosenFileOnlyAfterYes()
+        Dim map = MapDriver.Map()
+        Dim file = TempFile(".txt")
+        Try
+            System.IO.File.WriteAllText(file, "x")
+            Dim shown = FormDriver.ChoosingFile(file, Sub() map.DeleteMenuItem.PerformClick(), DialogResult.No)
+            Assert.Equal({"ลบไฟล์" & file}, shown)
+            Assert.True(System.IO.File.Exists(file))
+            shown = FormDriver.ChoosingFile(file, Sub() map.DeleteMenuItem.PerformClick(), DialogResult.Yes)
+            Assert.Equal({"ลบไฟล์" & file}, shown)
+            Assert.False(System.IO.File.Exists(file))
+            Assert.Equal(file, map.label2.Text)
+        Finally
+            System.IO.File.Delete(file)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DrawingIsSavedAsAJpegAtOneToAThousand()
+        Dim map = MapDriver.Map()
+        Dim file = TempFile(".jpg")
+        Try
+            MakeJob(map)
+            Dim shown = FormDriver.ChoosingFile(Nothing, Sub() map.scale1000Menu.PerformClick())
+            Assert.Equal({"ยังไม่ได้บันทึก"}, shown)
+            Assert.False(System.IO.File.Exists(file))
+
+            shown = FormDriver.ChoosingFile(file, Sub() map.scale1000Menu.PerformClick())
+            Assert.Equal({"บันทึกไฟล์ภาพ" & vbCrLf & "มาตราส่วน 1:1000" & vbCrLf & "เรียบร้อยแล้ว"}, shown)
+            Using image As New Bitmap(file)
+                Assert.Equal(Imaging.ImageFormat.Jpeg.Guid, image.RawFormat.Guid)
+                Assert.Equal(New Size(map.GridWidth, map.GridHeight), image.Size)
+                Dim dark = 0
+                For x = 0 To image.Width - 1 Step 3
+                    For y = 0 To image.Height - 1 Step 3
+                        If image.GetPixel(x, y).GetBrightness() < 0.5 Then dark += 1
+                    Next
+                Next
+                Assert.True(dark > 50, "only " & dark & " dark pixels")
+            End Using
+        Finally
+            map.ResetGrid()
+            System.IO.File.Delete(file)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SwitchingToSenAsksFirstThenFlipsTheUnit()
+        Dim map = MapDriver.Map()
+        Try
+            SurveyCalculator.ptype = ""
+            Dim shown = FormDriver.Answering(DialogResult.No, Sub() map.menuItem25.PerformClick())
+            Assert.Equal({"เปลี่ยนเป็นงานเส้น", "ทำงานเมตรเหมือนเดิม"}, shown)
+            Assert.Equal("", SurveyCalculator.ptype)
+
+            ' Yes: the job is offered for saving first (cancelled here), then the work is in เส้น.
+            shown = FormDriver.ChoosingFile(Nothing, Sub() map.menuItem25.PerformClick(), DialogResult.Yes)
+            Assert.Equal({"เปลี่ยนเป็นงานเส้น", "ยังไม่ได้บันทึก"}, shown)
+            Assert.Equal("m", SurveyCalculator.ptype)
+            Assert.Equal("0.0000", SurveyCalculator.DisplayText)
+            Assert.Equal("เส้น", map.button1.Text)
+            Assert.True(map.button1.Visible)
+            Assert.Equal("เปลี่ยนเป็นงานเมตร", map.menuItem25.Text)
+        Finally
+            SurveyCalculator.ptype = ""
+            SurveyCalculator.DisplayText = "0.000"
+            map.menuItem25.Text = "เปลี่ยนเป็นงานเส้น"
+            map.button1.Text = "เมตร"
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ExitAsksToSaveThenCloses()
+        Dim map As New Ӗ()
+        Try
+            FormDriver.Answering(Sub() map.Show())
+            Dim shown = FormDriver.Answering(DialogResult.No, Sub() map.menuItem24.PerformClick())
+            Assert.Equal({"จัดเก็บข้อมูลก่อนเลิกทำงาน"}, shown)
+            Assert.True(map.IsDisposed)
+        Finally
+            map.Dispose()
+        End Try
+    End Sub
+End Class
