@@ -12,7 +12,7 @@ Public Class FileJobsTests
 
     ' A job as a user makes it: a closed traverse computed by closet (A-B-C-D square from N 1000, E 1000) and two
     ' intersection points (column 59), one of them deleted (the -9999.99999 mark the delete command leaves).
-    Private Shared Sub MakeJob(ByVal map As Ӗ)
+    Friend Shared Sub MakeJob(ByVal map As Ӗ)
         map.ResetGrid()
         Dim form As New closet()
         form.Show()
@@ -224,6 +224,10 @@ Public Class FileJobsTests
         Dim file = TempFile(".jpg")
         Try
             MakeJob(map)
+            ' Two points 3 units apart east, 2 north: at 1:1000 a unit is 40 x 1 mm on paper (x40 unless the work is
+            ' in "ซม."), at the image's ClickTolerance dpi.
+            RoundingModule.MatrixK(1, 59) = 1000 : RoundingModule.MatrixJ(1, 59) = 1000
+            RoundingModule.MatrixK(3, 59) = 1002 : RoundingModule.MatrixJ(3, 59) = 1003
             Dim shown = FormDriver.ChoosingFile(Nothing, Sub() map.scale1000Menu.PerformClick())
             Assert.Equal({"ยังไม่ได้บันทึก"}, shown)
             Assert.False(System.IO.File.Exists(file))
@@ -233,13 +237,14 @@ Public Class FileJobsTests
             Using image As New Bitmap(file)
                 Assert.Equal(Imaging.ImageFormat.Jpeg.Guid, image.RawFormat.Guid)
                 Assert.Equal(New Size(map.GridWidth, map.GridHeight), image.Size)
-                Dim dark = 0
-                For x = 0 To image.Width - 1 Step 3
-                    For y = 0 To image.Height - 1 Step 3
-                        If image.GetPixel(x, y).GetBrightness() < 0.5 Then dark += 1
-                    Next
+                Dim perUnit = 0.03937007874015748 * map.ClickTolerance * 40
+                Dim originE = 1000 - (map.GridWidth / perUnit - 3) / 2, originN = 1000 - (map.GridHeight / perUnit - 2) / 2
+                For Each p In {New PointF(1000, 1000), New PointF(1003, 1002), New PointF(1001.5, 1001)}
+                    Dim x = CInt(perUnit * (p.X - originE)), y = CInt(map.GridHeight - perUnit * (p.Y - originN))
+                    Dim dark = Enumerable.Range(-6, 13).Any(Function(d) image.GetPixel(x + d, y).GetBrightness() < 0.5 OrElse image.GetPixel(x, y + d).GetBrightness() < 0.5)
+                    ' the two points are drawn where the scale puts them, nothing between them
+                    Assert.Equal(p.X <> 1001.5, dark)
                 Next
-                Assert.True(dark > 50, "only " & dark & " dark pixels")
             End Using
         Finally
             map.ResetGrid()
