@@ -12,7 +12,7 @@ Public Class FileJobsTests
 
     ' A job as a user makes it: a closed traverse computed by closet (A-B-C-D square from N 1000, E 1000) and two
     ' intersection points (column 59), one of them deleted (the -9999.99999 mark the delete command leaves).
-    Friend Shared Sub MakeJob(ByVal map As Ӗ)
+    Private Shared Sub MakeJob(ByVal map As Ӗ)
         map.ResetGrid()
         Dim form As New closet()
         form.Show()
