@@ -172,7 +172,6 @@ Public Class FileJobsTests
     <Fact>
     Public Sub SaveAsCancelledWritesNothing()
         Dim map = MapDriver.Map()
-        Dim file = TempFile(".txt")
         Try
             map.SaveMenuItem.Enabled = False
             Dim shown = FormDriver.ChoosingFile(Nothing, Sub() map.menuItem11.PerformClick())
