@@ -537,7 +537,9 @@ Friend Module SurveyCalculator
     ' edit tie angle/distance
     Public EditAzimuths(60, 100) As Double
     ' Form1.3 states with no counterpart found
-    Public FileCommand As String = "", DrawMode As Integer, IsModified As Integer, IsDrawing As Boolean, GridVisible As Boolean
+    ' Not "": the new-job block of the input panel's OK (Form1.3.vb:72) tests the blanked "" (its literal is lost), so a
+    ' start value of "" made every OK of every map command start a new job and drop the command.
+    Public FileCommand As String = "none", DrawMode As Integer, IsModified As Integer, IsDrawing As Boolean, GridVisible As Boolean
     Public LabelRenamed As Integer, ParcelRenamed As Integer, ParcelNumberChanged As Integer, SeparateClosed As Integer
     Public SeparateFlags(60) As Integer, SeparateStart As Integer, PolygonIndex As Integer, MarkerCount As Integer
     ' Form1.4 / Form1.5 / frmMap / Form1.6 states with no counterpart found

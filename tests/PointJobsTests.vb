@@ -1,0 +1,471 @@
+Imports lanrenix
+
+' J20-J32: the map's queries and point computations, each run from its menu item or button, with taps where the
+' points are drawn and typed values in the input panel.
+Public Class PointJobsTests
+    ''' <summary>A job holding only the known points (name, N, E): column 50, as the known-coordinates form leaves them.</summary>
+    Private Shared restore As Action
+
+    Private Shared Function MapWith(ByVal ParamArray points() As Object) As Ӗ
+        restore = Snapshot(MapDriver.Map())
+        For column As Integer = 50 To 59
+            For row As Integer = 0 To 60
+                RoundingModule.MatrixJ(row, column) = 0
+                RoundingModule.MatrixK(row, column) = 0
+                RoundingModule.LabelGridB(row, column) = ""
+                SurveyCalculator.lq(row, column) = 0
+                SurveyCalculator.lr(row, column) = 0
+            Next
+        Next
+        SurveyCalculator.Column58Count = 1 : SurveyCalculator.Column57Count = 1 : SurveyCalculator.Column56Count = 1
+        SurveyCalculator.Column55Count = 1 : SurveyCalculator.Column54Count = 1 : SurveyCalculator.Column53Count = 1
+        SurveyCalculator.Column52Count = 1 : SurveyCalculator.Column51Count = 1 : SurveyCalculator.Column59Count = 1
+        RoundingModule.IntSlotG = 0 : RoundingModule.IntSlotI = 0 : RoundingModule.IntSlotL = 0
+        RoundingModule.IntSlotP = 0 : RoundingModule.IntSlotO = 0
+        SurveyCalculator.MinEast = 0 : SurveyCalculator.MinNorth = 0 : SurveyCalculator.MaxEast = 0 : SurveyCalculator.MaxNorth = 0 ' as at start: the paint seeds its bounds from column 50 only when they are 0
+        SurveyCalculator.Column50Count = 0
+        For i As Integer = 0 To points.Length - 1 Step 3
+            SurveyCalculator.Column50Count += 1
+            RoundingModule.LabelGridB(SurveyCalculator.Column50Count, 50) = CStr(points(i))
+            RoundingModule.MatrixK(SurveyCalculator.Column50Count, 50) = CDbl(points(i + 1))
+            RoundingModule.MatrixJ(SurveyCalculator.Column50Count, 50) = CDbl(points(i + 2))
+        Next
+        RoundingModule.UnitValue = 1
+        SurveyCalculator.CurrentCommand = ""
+        SurveyCalculator.AllowDuplicateNames = 0
+        Dim form As Ӗ = MapDriver.Map()
+        form.pnlInput.Visible = False
+        form.Refresh()
+        Return form
+    End Function
+
+    Private Shared Sub Finish(ByVal form As Ӗ)
+        SurveyCalculator.CurrentCommand = ""
+        restore()
+        form.Refresh()
+    End Sub
+
+    ''' <summary>What the tests change on the map (its controls and menus, the point columns, the counts):
+    ''' the action puts it back, so the next test finds the map as this one did (behind the licence screen).</summary>
+    Private Shared Function Snapshot(ByVal form As Ӗ) As Action
+        Dim flags = GetType(Control).GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Where(Function(f) f.Name = "is_visible" Or f.Name = "is_enabled").ToList()
+        Dim controls As New List(Of Control)
+        Dim collect As Action(Of Control) = Sub(c)
+                                                controls.Add(c)
+                                                For Each child As Control In c.Controls : collect(child) : Next
+                                            End Sub
+        collect(form)
+        Dim saved = controls.Select(Function(c) New Object() {c, c.Text, flags.Select(Function(f) f.GetValue(c)).ToList()}).ToList()
+        Dim items As New List(Of MenuItem)
+        Dim collectItems As Action(Of Menu) = Sub(m)
+                                                  For Each item As MenuItem In m.MenuItems : items.Add(item) : collectItems(item) : Next
+                                              End Sub
+        If form.Menu IsNot Nothing Then collectItems(form.Menu)
+        Dim savedItems = items.Select(Function(m) New Object() {m, m.Enabled, m.Checked}).ToList()
+        Dim arrays As Array() = {RoundingModule.MatrixJ, RoundingModule.MatrixK, RoundingModule.LabelGridB, SurveyCalculator.lq, SurveyCalculator.lr}
+        Dim copies = arrays.Select(Function(a) CType(a.Clone(), Array)).ToList()
+        Dim counts As Integer() = {SurveyCalculator.Column59Count, SurveyCalculator.Column58Count, SurveyCalculator.Column57Count, SurveyCalculator.Column56Count,
+            SurveyCalculator.Column55Count, SurveyCalculator.Column54Count, SurveyCalculator.Column53Count, SurveyCalculator.Column52Count,
+            SurveyCalculator.Column51Count, SurveyCalculator.Column50Count}
+        Dim unit As Double = RoundingModule.UnitValue
+        Dim slots As Integer() = {RoundingModule.IntSlotG, RoundingModule.IntSlotI, RoundingModule.IntSlotL, RoundingModule.IntSlotP, RoundingModule.IntSlotO}
+        Dim bounds As Double() = {SurveyCalculator.MinEast, SurveyCalculator.MinNorth, SurveyCalculator.MaxEast, SurveyCalculator.MaxNorth}
+        Return Sub()
+                   For Each entry In saved
+                       Dim c As Control = CType(entry(0), Control)
+                       If c.Text <> CStr(entry(1)) Then c.Text = CStr(entry(1))
+                       Dim values = CType(entry(2), List(Of Object))
+                       For k As Integer = 0 To flags.Count - 1
+                           If flags(k).Name = "is_visible" Then c.Visible = CBool(values(k)) Else c.Enabled = CBool(values(k))
+                       Next
+                   Next
+                   For Each entry In savedItems
+                       CType(entry(0), MenuItem).Enabled = CBool(entry(1))
+                       CType(entry(0), MenuItem).Checked = CBool(entry(2))
+                   Next
+                   For k As Integer = 0 To arrays.Length - 1
+                       Array.Copy(copies(k), arrays(k), arrays(k).Length)
+                   Next
+                   SurveyCalculator.Column59Count = counts(0) : SurveyCalculator.Column58Count = counts(1) : SurveyCalculator.Column57Count = counts(2)
+                   SurveyCalculator.Column56Count = counts(3) : SurveyCalculator.Column55Count = counts(4) : SurveyCalculator.Column54Count = counts(5)
+                   SurveyCalculator.Column53Count = counts(6) : SurveyCalculator.Column52Count = counts(7) : SurveyCalculator.Column51Count = counts(8)
+                   SurveyCalculator.Column50Count = counts(9)
+                   RoundingModule.UnitValue = unit
+                   RoundingModule.IntSlotG = slots(0) : RoundingModule.IntSlotI = slots(1) : RoundingModule.IntSlotL = slots(2)
+                   RoundingModule.IntSlotP = slots(3) : RoundingModule.IntSlotO = slots(4)
+                   SurveyCalculator.MinEast = bounds(0) : SurveyCalculator.MinNorth = bounds(1) : SurveyCalculator.MaxEast = bounds(2) : SurveyCalculator.MaxNorth = bounds(3)
+               End Sub
+    End Function
+
+    ''' <summary>Types a value into the input panel's fields and presses its OK; returns the messages shown.</summary>
+    Private Shared Function Ok(ByVal form As Ӗ, ByVal button As Control, ByVal field1 As String, Optional ByVal field2 As String = Nothing, Optional ByVal field3 As String = Nothing) As List(Of String)
+        form.InputTextBox.Text = field1
+        If field2 IsNot Nothing Then form.txtField2.Text = field2
+        If field3 IsNot Nothing Then form.SecondInputTextBox.Text = field3
+        Return FormDriver.Answering(Sub() MapDriver.ClickOn(button))
+    End Function
+
+    ' J20: distance and azimuth from the first tapped point to the second, and on to the next one (chained).
+    <Fact>
+    Public Sub DistanceAndAzimuthBetweenTappedPointsChainToTheNextPoint()
+        Dim form As Ӗ = MapWith("A", 1000, 1000, "B", 1000, 1100, "C", 1100, 1100)
+        Try
+            form.askDistanceMenu.PerformClick()
+            MapDriver.Tap(form, 1000, 1000)
+            MapDriver.Tap(form, 1100, 1000)
+            Assert.Equal("หมุด A  ->  B", form.label1.Text)
+            Assert.Equal(100, SurveyCalculator.AskDistance, 6)
+            Assert.Equal(90, SurveyCalculator.AskDistAzAzimuth * 180 / Math.PI, 6)
+            Assert.StartsWith("ระยะ 100", form.label2.Text)
+            MapDriver.Tap(form, 1100, 1100)
+            Assert.Equal("หมุด B  ->  C", form.label1.Text)
+            Assert.Equal(100, SurveyCalculator.AskDistance, 6)
+            Assert.Equal(0, SurveyCalculator.AskDistAzAzimuth, 6)
+        Finally
+            Finish(form)
+        End Try
+    End Sub
+
+    ' J21: the angle at the station from the backsight to each foresight, and the distance to the foresight.
+    <Fact>
+    Public Sub AngleAndDistanceAtAStationForEachForesight()
+        Dim form As Ӗ = MapWith("S", 1000, 1000, "B", 1100, 1000, "F1", 1000, 1100, "F2", 900, 1000)
+        Try
+            form.askMenuItem.PerformClick()
+            MapDriver.Tap(form, 1000, 1000)
+            MapDriver.Tap(form, 1000, 1100)
+            MapDriver.Tap(form, 1100, 1000)
+            Assert.Equal("หมุด S-B-F1", form.label1.Text)
+            Assert.Equal(90, SurveyCalculator.AngleValue * 180 / Math.PI, 6)
+            Assert.Equal(100, SurveyCalculator.AngleDistance, 6)
+            MapDriver.Tap(form, 1000, 900)
+            Assert.Equal("หมุด S-B-F2", form.label1.Text)
+            Assert.Equal(180, SurveyCalculator.AngleValue * 180 / Math.PI, 6)
+        Finally
+            Finish(form)
+        End Try
+    End Sub
+
+    ' J22: a tap places a point where it is drawn; its name must be given and unique.
+    <Fact>
+    Public Sub PenPlacesANamedPointAtTheTap()
+        Dim form As Ӗ = MapWith("A", 1000, 1000, "B", 1100, 1100)
+        Try
+            form.mnPen.PerformClick()
+            Dim spot As System.Drawing.Point = MapDriver.ScreenOf(form, 1050, 1040)
+            MapDriver.TapAt(form, spot)
+            Assert.True(form.pnlInput.Visible)
+            Assert.Equal({"กรุณาป้อนชื่อหมุด"}, Ok(form, form.AddPointButton, ""))
+            Assert.Equal({"ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่"}, Ok(form, form.AddPointButton, "A"))
+            Assert.Empty(Ok(form, form.AddPointButton, "P"))
+            Assert.Equal(2, SurveyCalculator.Column59Count)
+            Assert.Equal("P", RoundingModule.LabelGridB(1, 59))
+            Assert.Equal(spot, MapDriver.ScreenOf(form, RoundingModule.MatrixJ(1, 59), RoundingModule.MatrixK(1, 59)))
+            Assert.Equal(1040, RoundingModule.MatrixK(1, 59), 1.0)
+            Assert.Equal(1050, RoundingModule.MatrixJ(1, 59), 1.0)
+        Finally
+            Finish(form)
+        End Try
+    End Sub
+
+    ' J22 (k and H): the scale the pen's input panel sets from k and the mean height H.
+    <Fact>
+    Public Sub PenScaleFromKAndHeight()
+        Dim form As Ӗ = MapWith("A", 1000, 1000, "B", 1100, 1100)
+        Try
+            form.mnPen.PerformClick()
+            Assert.Equal({"กรุณาป้อนค่าความสูงเฉลี่ย เป็นตัวเลขเท่านั้น"}, Ok(form, form.ActionButton, "0.9996", ""))
+            Assert.Empty(Ok(form, form.ActionButton, "0.9996", "100"))
+            Assert.Equal(0.9996 * 6358211.105 / (6358211.105 + 100), RoundingModule.UnitValue, 12)
+        Finally
+            Finish(form)
+        End Try
+    End Sub
+
+    ' J23: the point where two lines, each given by two tapped points, cross (column 59).
+    <Fact>
+    Public Sub IntersectionOfTwoCrossingLines()
+        Dim form As Ӗ = MapWith("A", 1000, 1000, "B", 1100, 1100, "C", 1000, 1100, "D", 1100, 1000)
+        Try
+            form.intersectionMenuItem.PerformClick()
+            MapDriver.Tap(form, 1000, 1000)
+            MapDriver.Tap(form, 1100, 1100)
+            MapDriver.Tap(form, 1100, 1000)
+            MapDriver.Tap(form, 1000, 1100)
+            Assert.True(form.pnlInput.Visible)
+            Assert.Equal({"ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่"}, Ok(form, form.ActionButton, "C"))
+            Ok(form, form.ActionButton, "X") ' the perpendicular block's blanked "" (Form1.3.vb:400) then also asks for a name
+            Assert.Equal(2, SurveyCalculator.Column59Count)
+            Assert.Equal("X", RoundingModule.LabelGridB(1, 59))
+            Assert.Equal(1050, RoundingModule.MatrixK(1, 59), 6)
+            Assert.Equal(1050, RoundingModule.MatrixJ(1, 59), 6)
+            Assert.Equal("", SurveyCalculator.CurrentCommand)
+        Finally
+            Finish(form)
+        End Try
+    End Sub
+
+    ' J25: the foot of the perpendicular from the tapped station to the tapped line (column 58).
+    <Fact>
+    Public Sub RightAngleOffsetFromAStationToALine()
+        Dim form As Ӗ = MapWith("P", 1100, 1000, "A", 1000, 1000, "B", 1100, 1200)
+        Try
+            form.rotate90MenuItem.PerformClick()
+            MapDriver.Tap(form, 1000, 1100)
+            MapDriver.Tap(form, 1000, 1000)
+            MapDriver.Tap(form, 1200, 1100)
+            Assert.Equal({"กรุณาป้อนชื่อหมุด"}, Ok(form, form.ActionButton, ""))
+            Assert.Empty(Ok(form, form.ActionButton, "F"))
+            Assert.Equal(2, SurveyCalculator.Column58Count)
+            Assert.Equal("F", RoundingModule.LabelGridB(1, 58))
+            Assert.Equal(1020, RoundingModule.MatrixK(1, 58), 6)
+            Assert.Equal(1040, RoundingModule.MatrixJ(1, 58), 6)
+        Finally
+            Finish(form)
+        End Try
+    End Sub
+
+    ' J26: the angle is turned clockwise from the backsight at the station (column 57).
+    <Fact>
+    Public Sub AngleAndDistancePointFromStationAndBacksight()
+        Dim form As Ӗ = MapWith("S", 1000, 1000, "B", 1100, 1000)
+        Try
+            MapDriver.ClickOn(form.btnAngDlg)
+            MapDriver.Tap(form, 1000, 1000)
+            MapDriver.Tap(form, 1000, 1100)
+            Assert.True(form.pnlInput.Visible)
+            Assert.Equal({"กรุณาป้อนมุมราบ เป็นตัวเลขเท่านั้น"}, Ok(form, form.ActionButton, "a", "50", "Q"))
+            Assert.Empty(Ok(form, form.ActionButton, "90.3000", "50", "Q"))
+            Assert.Equal(2, SurveyCalculator.Column57Count)
+            Assert.Equal("Q", RoundingModule.LabelGridB(1, 57))
+            Assert.Equal(1000 + 50 * Math.Cos(90.5 * Math.PI / 180), RoundingModule.MatrixK(1, 57), 6)
+            Assert.Equal(1000 + 50 * Math.Sin(90.5 * Math.PI / 180), RoundingModule.MatrixJ(1, 57), 6)
+        Finally
+            Finish(form)
+        End Try
+    End Sub
+
+    ' J27: azimuth 45°00'00" and 100 m from (1000, 1000) give N 1070.711, E 1070.711 (column 56).
+    <Fact>
+    Public Sub AzimuthAndDistancePlacesThePointInColumn56()
+        Dim form As Ӗ = MapWith("A", 1000, 1000, "B", 1200, 1200)
+        Try
+            form.azimuthDistanceMenuItem.PerformClick()
+            MapDriver.Tap(form, 1000, 1000)
+            Assert.True(form.pnlInput.Visible)
+            Assert.Equal({"กรุณาป้อนชื่อหมุด"}, Ok(form, form.ActionButton, "45.0000", "100", ""))
+            Assert.Empty(Ok(form, form.ActionButton, "45.0000", "100", "P1"))
+            Assert.Equal(2, SurveyCalculator.Column56Count)
+            Assert.Equal("P1", RoundingModule.LabelGridB(1, 56))
+            Assert.Equal(1070.711, RoundingModule.MatrixK(1, 56), 3)
+            Assert.Equal(1070.711, RoundingModule.MatrixJ(1, 56), 3)
+        Finally
+            Finish(form)
+        End Try
+    End Sub
+
+    ' J28: the point 60 m from the left and 80 m from the right point, 100 m apart (law of cosines; column 55).
+    <Fact>
+    Public Sub PointFromTwoDistances()
+        Dim form As Ӗ = MapWith("L", 1000, 1000, "R", 1000, 1100)
+        Try
+            form.triangleDistancesMenuItem.PerformClick()
+            MapDriver.Tap(form, 1000, 1000)
+            Assert.Empty(Ok(form, form.ActionButton, "60"))
+            MapDriver.Tap(form, 1100, 1000)
+            Assert.Empty(Ok(form, form.ActionButton, "80"))
+            Assert.Empty(Ok(form, form.AddPointButton, "T"))
+            Assert.Equal(2, SurveyCalculator.Column55Count)
+            Assert.Equal("T", RoundingModule.LabelGridB(1, 55))
+            Assert.Equal(952, RoundingModule.MatrixK(1, 55), 6)
+            Assert.Equal(1036, RoundingModule.MatrixJ(1, 55), 6)
+        Finally
+            Finish(form)
+        End Try
+    End Sub
+
+    ' J28: sides that make no triangle with the base (10 + 10 < 100) are refused and the command ends.
+    <Fact>
+    Public Sub TwoDistancesThatMakeNoTriangleAreRefused()
+        Dim form As Ӗ = MapWith("L", 1000, 1000, "R", 1000, 1100)
+        Try
+            form.triangleDistancesMenuItem.PerformClick()
+            MapDriver.Tap(form, 1000, 1000)
+            Assert.Equal({"กรุณาป้อนระยะทาง เป็นตัวเลขเท่านั้น"}, Ok(form, form.ActionButton, ""))
+            Assert.Empty(Ok(form, form.ActionButton, "10"))
+            MapDriver.Tap(form, 1100, 1000)
+            Assert.Equal({" ความยาวด้านไม่ถูกต้อง"}, Ok(form, form.ActionButton, "10"))
+            Assert.Equal(1, SurveyCalculator.Column55Count)
+            Assert.Equal("", SurveyCalculator.CurrentCommand)
+            Assert.False(form.pnlInput.Visible)
+        Finally
+            Finish(form)
+        End Try
+    End Sub
+
+    ' J29: a 40 x 40 m square split into two 800 m² parts by one line from the south side's midpoint (column 54).
+    <Fact>
+    Public Sub SplitASquareInHalfWithOneLine()
+        Dim form As Ӗ = MapWith("SW", 1000, 1000, "M", 1000, 1020, "SE", 1000, 1040, "NE", 1040, 1040, "NW", 1040, 1000)
+        Try
+            form.oneDotLimitMenuItem.PerformClick()
+            MapDriver.Tap(form, 1020, 1000)
+            MapDriver.Tap(form, 1040, 1000)
+            MapDriver.Tap(form, 1040, 1040)
+            Assert.Empty(FormDriver.Answering(Sub() MapDriver.ClickOn(form.compute_button)))
+            MapDriver.Tap(form, 1040, 1040)
+            MapDriver.Tap(form, 1000, 1040)
+            Assert.True(form.pnlInput.Visible)
+            Assert.Equal({"กรุณาป้อนเนื้อที่ เป็นตัวเลขเท่านั้น"}, Ok(form, form.ActionButton, "x"))
+            Assert.Empty(Ok(form, form.ActionButton, "0.200"))
+            Assert.Empty(Ok(form, form.AddPointButton, "N1"))
+            Assert.Equal(2, SurveyCalculator.Column54Count)
+            Assert.Equal("N1", RoundingModule.LabelGridB(1, 54))
+            Assert.Equal(1040, RoundingModule.MatrixK(1, 54), 3)
+            Assert.Equal(1020, RoundingModule.MatrixJ(1, 54), 3)
+        Finally
+            Finish(form)
+        End Try
+    End Sub
+
+    ' J29: an area the line cannot cut off (more than the whole 1600 m² square) is refused.
+    <Fact>
+    Public Sub SplitAreaBeyondTheOnlineLineIsRefused()
+        Dim form As Ӗ = MapWith("SW", 1000, 1000, "M", 1000, 1020, "SE", 1000, 1040, "NE", 1040, 1040, "NW", 1040, 1000)
+        Try
+            form.oneDotLimitMenuItem.PerformClick()
+            MapDriver.Tap(form, 1020, 1000)
+            MapDriver.Tap(form, 1040, 1000)
+            MapDriver.Tap(form, 1040, 1040)
+            FormDriver.Answering(Sub() MapDriver.ClickOn(form.compute_button))
+            MapDriver.Tap(form, 1040, 1040)
+            MapDriver.Tap(form, 1000, 1040)
+            Assert.Equal({"ค่าที่คำนวณได้ ไม่อยู่ในเส้นonline ที่กำหนด "}, Ok(form, form.ActionButton, "1.000"))
+            Assert.Equal(1, SurveyCalculator.Column54Count)
+        Finally
+            Finish(form)
+        End Try
+    End Sub
+
+    ' J30: a trapezoid (bottom 60 m, top 40 m, 40 m high, east side slanted) split by an east-west line into a
+    ' 1000 m² part: h = (60 - √2600) / 0.5 on both sides (column 53).
+    <Fact>
+    Public Sub SplitAnAreaWithTwoLines()
+        Dim form As Ӗ = MapWith("SW", 1000, 1000, "SE", 1000, 1060, "NE", 1040, 1040, "NW", 1040, 1000)
+        Try
+            form.twoPointMenuItem.PerformClick()
+            MapDriver.Tap(form, 1000, 1000)
+            MapDriver.Tap(form, 1060, 1000)
+            Assert.Empty(FormDriver.Answering(Sub() MapDriver.ClickOn(form.compute_button)))
+            MapDriver.Tap(form, 1060, 1000)
+            MapDriver.Tap(form, 1040, 1040)
+            MapDriver.Tap(form, 1000, 1040)
+            MapDriver.Tap(form, 1000, 1000)
+            Assert.True(form.pnlInput.Visible)
+            Assert.Equal("ภาคทิศ(ขนาน)", form.lblField1.Text)
+            Assert.Empty(Ok(form, form.ActionButton, form.InputTextBox.Text, "0.250"))
+            Assert.Empty(Ok(form, form.AddPointButton, "X1"))
+            Assert.Empty(Ok(form, form.btnNext, "X2"))
+            Dim h As Double = (60 - Math.Sqrt(2600)) / 0.5
+            Assert.Equal(3, SurveyCalculator.Column53Count)
+            Assert.Equal(1000 + h, RoundingModule.MatrixK(1, 53), 3)
+            Assert.Equal(1000, RoundingModule.MatrixJ(1, 53), 3)
+            Assert.Equal(1000 + h, RoundingModule.MatrixK(2, 53), 3)
+            Assert.Equal(1060 - 0.5 * h, RoundingModule.MatrixJ(2, 53), 3)
+            Assert.Equal({"X1", "X2"}, {RoundingModule.LabelGridB(1, 53), RoundingModule.LabelGridB(2, 53)}.OrderBy(Function(n) n))
+        Finally
+            Finish(form)
+        End Try
+    End Sub
+
+    ' J31: the online walk takes the tapped line to the walk form Ӛ, whose marks land in column 51.
+    <Fact>
+    Public Sub OnlineWalkContinuesInTheWalkForm()
+        Dim form As Ӗ = MapWith("A", 1000, 1000, "B", 1060, 1080)
+        Dim walk As Ӛ = lanrenix.My.AppContext.ex().Ӛ
+        Try
+            form.onlineWalkMenuItem.PerformClick()
+            MapDriver.Tap(form, 1000, 1000)
+            MapDriver.Tap(form, 1080, 1060)
+            Application.DoEvents()
+            Assert.True(walk.Visible)
+            Assert.False(form.Visible)
+            Assert.Equal(100, SurveyCalculator.OnlineDistance, 6)
+            Dim find = Function(name As String) CType(walk.Controls.Find(name, True)(0), TextBox)
+            find("txtsta0").Text = "w1"
+            find("txtangle0").Text = "50"
+            Assert.Empty(FormDriver.Answering(Sub() walk.ComputeButton.PerformClick()))
+            Assert.Equal("w1", RoundingModule.LabelGridB(1, 51))
+            Assert.Equal(1030, RoundingModule.MatrixK(1, 51), 6)
+            Assert.Equal(1040, RoundingModule.MatrixJ(1, 51), 6)
+        Finally
+            walk.Visible = False
+            Finish(form)
+        End Try
+    End Sub
+
+    ' J31: the online interval hands the tapped line to the same form (pnlInterval is Ӛ).
+    <Fact>
+    Public Sub OnlineIntervalOpensTheFormOfTheLine()
+        Dim form As Ӗ = MapWith("A", 1000, 1000, "B", 1060, 1080)
+        Dim walk As Ӛ = lanrenix.My.AppContext.ex().Ӛ
+        Try
+            form.onlineIntervalMenuItem.PerformClick()
+            MapDriver.Tap(form, 1000, 1000)
+            MapDriver.Tap(form, 1080, 1060)
+            Application.DoEvents()
+            Assert.True(walk.Visible)
+            Assert.Equal("interval", SurveyCalculator.OnlineMode)
+            Assert.Equal("A", SurveyCalculator.OnlineName1)
+            Assert.Equal("B", SurveyCalculator.OnlineName2)
+        Finally
+            walk.Visible = False
+            Finish(form)
+        End Try
+    End Sub
+
+    ' J32: the station 60 m from the backsight and 80 m from the foresight, 90° between them, 100 m apart.
+    <Fact>
+    Public Sub FindTheInstrumentStation()
+        Dim form As Ӗ = MapWith("L", 1000, 1000, "R", 1000, 1100)
+        Try
+            MapDriver.ClickOn(form.btnfindstart)
+            MapDriver.Tap(form, 1000, 1000)
+            MapDriver.Tap(form, 1100, 1000)
+            Assert.True(form.visidetailly.Visible)
+            form.wideinst.Text = "60"
+            form.idthry.Text = "80"
+            form.height1.Text = "90.0000"
+            Assert.Empty(FormDriver.Answering(Sub() MapDriver.ClickOn(form.btnfindstation)))
+            Assert.Equal(952, RoundingModule.MatrixK(1, 59), 6)
+            Assert.Equal(1036, RoundingModule.MatrixJ(1, 59), 6)
+            Assert.Empty(Ok(form, form.AddPointButton, "S"))
+            Assert.Equal(2, SurveyCalculator.Column59Count)
+            Assert.Equal("S", RoundingModule.LabelGridB(1, 59))
+        Finally
+            Finish(form)
+        End Try
+    End Sub
+
+    ' J32: worked from the foresight's end (EXS), the solution is the same station; a non-number is refused on Enter.
+    <Fact>
+    Public Sub FindStationFromTheForesightEndGivesTheSameStation()
+        Dim form As Ӗ = MapWith("L", 1000, 1000, "R", 1000, 1100)
+        Try
+            MapDriver.ClickOn(form.btnfindstart)
+            MapDriver.Tap(form, 1000, 1000)
+            MapDriver.Tap(form, 1100, 1000)
+            form.wideinst.Text = "x"
+            Assert.Equal({"กรุณาป้อนตัวเลขเท่านั้น"}, FormDriver.Answering(Sub() MapDriver.Raise(form.wideinst, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))))
+            form.wideinst.Text = "60"
+            form.idthry.Text = "80"
+            form.height1.Text = "90.0000"
+            MapDriver.ClickOn(form.EXS)
+            Assert.Empty(FormDriver.Answering(Sub() MapDriver.ClickOn(form.btnfindstation)))
+            Assert.Equal(952, RoundingModule.MatrixK(1, 59), 6)
+            Assert.Equal(1036, RoundingModule.MatrixJ(1, 59), 6)
+        Finally
+            Finish(form)
+        End Try
+    End Sub
+End Class
