@@ -3,9 +3,9 @@ Imports lanrenix
 ' J20-J32: the map's queries and point computations, each run from its menu item or button, with taps where the
 ' points are drawn and typed values in the input panel.
 Public Class PointJobsTests
-    ''' <summary>A job holding only the known points (name, N, E): column 50, as the known-coordinates form leaves them.</summary>
     Private Shared restore As Action
 
+    ''' <summary>A job holding only the known points (name, N, E): column 50, as the known-coordinates form leaves them.</summary>
     Private Shared Function MapWith(ByVal ParamArray points() As Object) As Ӗ
         restore = Snapshot(MapDriver.Map())
         For column As Integer = 50 To 59
@@ -168,7 +168,8 @@ Public Class PointJobsTests
         End Try
     End Sub
 
-    ' J22 (k and H): the scale the pen's input panel sets from k and the mean height H.
+    ' J22 (k and H): the scale the OK of the pen's panel sets from k and the mean height H. btnPen_Click fills the k/H
+    ' fields only when minus_type = "10000" (frmMap.vb:247), which nothing sets, so here the values are typed directly.
     <Fact>
     Public Sub PenScaleFromKAndHeight()
         Dim form As Ӗ = MapWith("A", 1000, 1000, "B", 1100, 1100)
