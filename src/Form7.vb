@@ -97,11 +97,13 @@ Partial Public Class Ӗ
         fileNameTextBox.Focus()
     End Sub
 
-    ' The new-file panel's buttons: create hands the typed name to the input panel's OK (Form1.3 new-job branch).
+    ' The new-file panel's buttons: create runs the input panel's new-job branch (Form1.3) with the typed name.
     Private Sub CreateButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles createButton.Click
         filePanel.Visible = False
         InputTextBox.Text = fileNameTextBox.Text
+        SurveyCalculator.FileCommand = ""
         HandleActionClick(sender, e)
+        SurveyCalculator.FileCommand = "none"
     End Sub
 
     Private Sub CancelButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cancelButton.Click

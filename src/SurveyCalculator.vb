@@ -537,8 +537,8 @@ Friend Module SurveyCalculator
     ' edit tie angle/distance
     Public EditAzimuths(60, 100) As Double
     ' Form1.3 states with no counterpart found
-    ' Not "": the new-job block of the input panel's OK (Form1.3.vb:72) tests the blanked "" (its literal is lost), so a
-    ' start value of "" made every OK of every map command start a new job and drop the command.
+    ' The new-job block of the input panel's OK (Form1.3.vb:72) tests the blanked "" (its literal is lost): FileCommand
+    ' holds "none" but while the new-file panel's create button runs it, else every OK of every command starts a new job.
     Public FileCommand As String = "none", DrawMode As Integer, IsModified As Integer, IsDrawing As Boolean, GridVisible As Boolean
     Public LabelRenamed As Integer, ParcelRenamed As Integer, ParcelNumberChanged As Integer, SeparateClosed As Integer
     Public SeparateFlags(60) As Integer, SeparateStart As Integer, PolygonIndex As Integer, MarkerCount As Integer
