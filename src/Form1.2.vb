@@ -576,6 +576,7 @@ Partial Public Class Ӗ
                     ActionButton.Visible = True
                     AddPointButton.Visible = False
                     InputTextBox.Focus()
+                    SurveyCalculator.EditStep = 2 ' as rename: the next tap (MouseDown Case 2) picks the next tie
             End Select
         End If
 
@@ -878,6 +879,7 @@ Partial Public Class Ӗ
                         InputTextBox.Focus()
                         SurveyCalculator.RenameTarget = 4
                     End If
+                    SurveyCalculator.RenameStep = 1 ' as changenoplang: the next tap (MouseDown Case 1) picks the next point
             End Select
         End If
 

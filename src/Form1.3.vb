@@ -225,7 +225,7 @@ Partial Public Class Ӗ
                         " หน้าสำรวจ  " & SurveyCalculator.ࢎ(SurveyCalculator.ࡿ)
                 End If
                 label2.Text = "เนื้อที่ = " & SurveyCalculator.FormatLandArea(SurveyCalculator.ࢋ(SurveyCalculator.ࡿ))
-                SurveyCalculator.SeparateClosed = 1
+                SurveyCalculator.ParcelStep = 1
                 SurveyCalculator.ࢄ(SurveyCalculator.ࡿ + 1) = SurveyCalculator.ࢄ(SurveyCalculator.ࡿ) + 1
                 SurveyCalculator.ࡿ = SurveyCalculator.ࡿ + 1
                 SurveyCalculator.ࢀ(SurveyCalculator.ࡿ) = 1
@@ -313,7 +313,7 @@ Partial Public Class Ӗ
                 label2.Text = "เนื้อที่=" & SurveyCalculator.FormatLandArea(SurveyCalculator.im(SurveyCalculator.ib))
                 SurveyCalculator.CurrentCommand = ""
                 SurveyCalculator.ib = SurveyCalculator.ib + 1
-                SurveyCalculator.SeparateClosed = 0
+                SurveyCalculator.ParcelStep = 0
                 SurveyCalculator.IsDrawing = False
                 SurveyCalculator.IsModified = 1
                 btnCal.Visible = False

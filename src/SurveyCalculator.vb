@@ -504,8 +504,8 @@ Friend Module SurveyCalculator
     Public TotalSumE As Double, TotalSumN As Double, TotalDoubleArea As Double, TotalNames(60, 60) As String
     Public SeparateSumE As Double, SeparateSumN As Double, SeparateDoubleArea As Double, SeparateNames(60, 60) As String
     Public RemainSumE As Double, RemainSumN As Double, RemainDoubleArea As Double, RemainNames(60, 60) As String
-    ' deleted points (undo stack)
-    Public DeletedCount As Integer, DeletedJ(100) As Double, DeletedK(100) As Double, DeletedRows(100) As Integer, DeletedColumns(100) As Integer
+    ' deleted points (undo stack; its base is 1: Form1.5's undo refuses below 2, the start no file sets)
+    Public DeletedCount As Integer = 1, DeletedJ(100) As Double, DeletedK(100) As Double, DeletedRows(100) As Integer, DeletedColumns(100) As Integer
     Public RenameTarget As Integer
     ' Graphics of the hit-test highlight (Form2 bitmaps/bitmaps2/drawline1/2 create it; pen-up disposes it)
     Public SelectionGraphics As System.Drawing.Graphics
@@ -537,8 +537,10 @@ Friend Module SurveyCalculator
     ' edit tie angle/distance
     Public EditAzimuths(60, 100) As Double
     ' Form1.3 states with no counterpart found
-    Public FileCommand As String = "", DrawMode As Integer, IsModified As Integer, IsDrawing As Boolean, GridVisible As Boolean
-    Public LabelRenamed As Integer, ParcelRenamed As Integer, ParcelNumberChanged As Integer, SeparateClosed As Integer
+    ' FileCommand: the new-job command Form1.3:72 waits for (its literal is blank there, no start sets it): it starts
+    ' apart from "", or every OK of the input panel would start a new job (ResetGrid) before the running command's block
+    Public FileCommand As String = "-", DrawMode As Integer, IsModified As Integer, IsDrawing As Boolean, GridVisible As Boolean
+    Public LabelRenamed As Integer, ParcelRenamed As Integer, ParcelNumberChanged As Integer
     Public SeparateFlags(60) As Integer, SeparateStart As Integer, PolygonIndex As Integer, MarkerCount As Integer
     ' Form1.4 / Form1.5 / frmMap / Form1.6 states with no counterpart found
     Public lastmod As String = "", lastmodData As String = "", invbri As Integer, disable_down_bri As Boolean, disable_up_bri As Boolean

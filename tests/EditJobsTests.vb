@@ -1,0 +1,295 @@
+Imports lanrenix
+
+' The map's edit jobs (J33-J43) run from their menu items and buttons and driven by taps: points renamed, labels
+' moved, computed points deleted and restored, ties edited, parcels built (total, separate, remaining), deleted,
+' renumbered and given land numbers, and a running command cancelled or restarted.
+Public Class EditJobsTests
+    Implements IDisposable
+
+    ' A square 1 เส้น (40 m) a side, anticlockwise from A, and E at its centre, in column 50 (known coordinates, as
+    ' ค่าพิกัดฉาก stores them); T is a tie (detail group 1) shot from station S at N 1000.5 E 999.8. The program reads
+    ' every area as เส้น² (mr is "" and set by no file), so the square is 1 ไร่.
+    Private Shared ReadOnly Names() As String = {"A", "B", "C", "D", "E"}
+    Private Shared ReadOnly North() As Double = {1000, 1000, 1001, 1001, 1000.5}
+    Private Shared ReadOnly East() As Double = {1000, 1001, 1001, 1000, 1000.5}
+    Private Const A = 0, B = 1, C = 2, D = 3, E = 4
+    Private ReadOnly form As Ӗ
+    Private ReadOnly kept() As Integer ' the other tables' counts (other tests' data), set aside while this test runs
+    Private ReadOnly panelShown As Boolean ' the input panel, which shows the registration on this machine
+
+    Public Sub New()
+        kept = {RoundingModule.IntSlotG, RoundingModule.IntSlotI, SurveyCalculator.Column51Count, SurveyCalculator.Column52Count,
+                SurveyCalculator.Column53Count, SurveyCalculator.Column54Count, SurveyCalculator.Column55Count,
+                SurveyCalculator.Column56Count, SurveyCalculator.Column57Count, SurveyCalculator.Column58Count, SurveyCalculator.Column59Count}
+        Counts(0, 0, 1)
+        SurveyCalculator.MinEast = 0 : SurveyCalculator.MinNorth = 0 : SurveyCalculator.MaxEast = 0 : SurveyCalculator.MaxNorth = 0
+        For i = 0 To 4
+            RoundingModule.LabelGridB(i + 1, 50) = Names(i)
+            RoundingModule.MatrixK(i + 1, 50) = North(i)
+            RoundingModule.MatrixJ(i + 1, 50) = East(i)
+            SurveyCalculator.lq(i + 1, 50) = 0
+            SurveyCalculator.lr(i + 1, 50) = 0
+        Next
+        SurveyCalculator.Column50Count = 5
+        RoundingModule.IntSlotL = 1
+        RoundingModule.IndexVector(1) = 1
+        RoundingModule.LabelGridB(0, 1) = "T"
+        RoundingModule.VectorF(1) = 1000.5
+        RoundingModule.VectorE(1) = 999.8
+        RoundingModule.VectorG(1) = 180
+        RoundingModule.MatrixO(0, 1) = 90
+        RoundingModule.MatrixP(0, 1) = 0.1
+        RoundingModule.MatrixK(0, 1) = 1000.5
+        RoundingModule.MatrixJ(0, 1) = 999.9
+        SurveyCalculator.lq(0, 1) = 0
+        SurveyCalculator.lr(0, 1) = 0
+        RoundingModule.UnitValue = 1
+        For slot = 1 To 3 ' the parcels' active flags, as Form3_Load sets them once the licence passes
+            SurveyCalculator.iu(slot) = 1 : SurveyCalculator.it(slot) = 1 : SurveyCalculator.ࢠ(slot) = 1
+        Next
+        SurveyCalculator.ࡰ = 1 : SurveyCalculator.ࡿ = 1 : SurveyCalculator.ib = 1
+        SurveyCalculator.DisplayText = "0.000"
+        form = MapDriver.Map()
+        panelShown = form.pnlInput.Visible
+        form.pnlInput.Visible = False
+        form.Refresh()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If SurveyCalculator.CurrentCommand <> "" Then MapDriver.ClickOn(form.btnCal)
+        form.pnlInput.Visible = panelShown
+        SurveyCalculator.Column50Count = 0
+        RoundingModule.IntSlotL = 0
+        SurveyCalculator.ࡰ = 1 : SurveyCalculator.ࡿ = 1 : SurveyCalculator.ib = 1
+        SurveyCalculator.TotalSumE = 0 : SurveyCalculator.TotalSumN = 0 : SurveyCalculator.TotalDoubleArea = 0
+        SurveyCalculator.selectlang(1) = 1
+        SurveyCalculator.ParcelStep = 0
+        SurveyCalculator.DeletedCount = 1
+        form.menuTotal.Checked = False : form.mnBuatPlangSeparate.Checked = False : form.mnBuatPlangRamim.Checked = False
+        form.Visible = False
+        Counts(kept(0), kept(1), kept.Skip(2).ToArray())
+    End Sub
+
+    Private Shared Sub Counts(ByVal traverse As Integer, ByVal stations As Integer, ByVal ParamArray columns51to59() As Integer)
+        RoundingModule.IntSlotG = traverse : RoundingModule.IntSlotI = stations
+        Dim c = Function(i As Integer) columns51to59(Math.Min(i, columns51to59.Length - 1))
+        SurveyCalculator.Column51Count = c(0) : SurveyCalculator.Column52Count = c(1) : SurveyCalculator.Column53Count = c(2)
+        SurveyCalculator.Column54Count = c(3) : SurveyCalculator.Column55Count = c(4) : SurveyCalculator.Column56Count = c(5)
+        SurveyCalculator.Column57Count = c(6) : SurveyCalculator.Column58Count = c(7) : SurveyCalculator.Column59Count = c(8)
+    End Sub
+
+    Private Sub Tap(ByVal ParamArray points() As Integer)
+        For Each point In points
+            MapDriver.Tap(form, East(point), North(point))
+        Next
+    End Sub
+
+    Private Function Ok(ByVal first As String, Optional ByVal second As String = "") As List(Of String)
+        form.InputTextBox.Text = first
+        form.txtField2.Text = second
+        Return FormDriver.Answering(Sub() MapDriver.ClickOn(form.ActionButton))
+    End Function
+
+    ''' <summary>The tap info (status lines) of a tap on the world point (E, N) with no command running.</summary>
+    Private Function Info(ByVal east As Double, ByVal north As Double) As String
+        form.label1.Text = "" : form.label2.Text = ""
+        MapDriver.Tap(form, east, north)
+        Return form.label1.Text & " | " & form.label2.Text
+    End Function
+
+    ' total (A-B-C-D-A), separate parcel 1 (A-B-E), separate parcel 2 (B-C-E), remaining parcel (C-D-A-E)
+    Private Sub BuildParcels()
+        Assert.Equal({"ได้รูปครบแล้ว"}, FormDriver.Answering(Sub()
+                                                              form.menuTotal.PerformClick()
+                                                              Tap(A, B, C, D, A)
+                                                          End Sub))
+        form.mnBuatPlangSeparate.PerformClick()
+        Tap(A, B, E, A)
+        Assert.Equal("1", form.SecondInputTextBox.Text)
+        Assert.Empty(Ok(""))
+        Tap(B, C, E, B)
+        Assert.Equal("2", form.SecondInputTextBox.Text)
+        Assert.Empty(Ok(""))
+        form.mnBuatPlangRamim.PerformClick()
+        Tap(C, D, A, E, C)
+        ' OK ends the command (CurrentCommand = ""), so Form1.3:400's block, whose command literal the first commit
+        ' blanked to "", runs too: it warns "กรุณาป้อนชื่อหมุด" and clears the status lines (not this job's: not asserted)
+        Ok("", "")
+    End Sub
+
+    <Fact>
+    Public Sub RenamedPointKeepsItsCoordinatesAndADuplicateNameIsRefused()
+        form.renameMenuItem.PerformClick()
+        Tap(B)
+        Assert.Equal("(เดิม  B)", form.lblField2.Text)
+        Assert.Empty(Ok("B1"))
+        Assert.Equal("B1", RoundingModule.LabelGridB(2, 50))
+        Assert.Equal(1000, RoundingModule.MatrixK(2, 50))
+        Assert.Equal(1001, RoundingModule.MatrixJ(2, 50))
+        Tap(C) ' the command goes on with the next point
+        Assert.Equal("(เดิม  C)", form.lblField2.Text)
+        Assert.Equal({"ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่"}, Ok("T")) ' the tie's name: checked against every table of points
+        Assert.Equal({"กรุณาป้อนชื่อหมุดหลักเขต"}, Ok(""))
+        Assert.Equal("C", RoundingModule.LabelGridB(3, 50))
+        Assert.True(form.pnlInput.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub MovedLabelIsDrawnAtItsNewPlaceAndSavedWithTheSurvey()
+        form.moveModeMenuItem.PerformClick()
+        Tap(B)
+        Assert.Equal("เลือกตำแหน่งใหม่ของหมุด  B", form.label1.Text)
+        Dim at = MapDriver.ScreenOf(form, East(B), North(B))
+        MapDriver.TapAt(form, New System.Drawing.Point(at.X - 40, at.Y + 30))
+        Assert.InRange(SurveyCalculator.lq(2, 50), -41, -39)
+        Assert.InRange(SurveyCalculator.lr(2, 50), 29, 31)
+        MapDriver.ClickOn(form.btnCal)
+        ' a tap where the label now stands finds B; its old place finds nothing
+        Assert.StartsWith("หมุด B |", Info(East(B) - 40 * SurveyCalculator.ࡉ / form.CanvasPicture.Width / SurveyCalculator.ދ, North(B) - 30 * SurveyCalculator.ࡉ / form.CanvasPicture.Height / SurveyCalculator.ދ))
+        Assert.Equal(" | ", Info(East(B), North(B)))
+        Dim file = System.IO.Path.GetTempFileName()
+        Try
+            SurveyCalculator.placename = file
+            form.WriteSurveyFile()
+            Dim lines = System.IO.File.ReadAllLines(file)
+            Dim last = Array.IndexOf(lines, "E,1000.5,1000.5") ' column 50: names, then one "dy,dx" line a point
+            Assert.Equal(SurveyCalculator.lr(2, 50) & "," & SurveyCalculator.lq(2, 50), lines(last + 2))
+        Finally
+            System.IO.File.Delete(file)
+            SurveyCalculator.placename = ""
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DeletedPointDisappearsAndUndoBringsItBackButATieIsDeletedOnlyInItsForm()
+        form.deleteModeMenuItem.PerformClick()
+        Tap(E)
+        Assert.Equal(-9999.99999, RoundingModule.MatrixK(5, 50))
+        Assert.Equal(-9999.99999, RoundingModule.MatrixJ(5, 50))
+        Assert.Equal({"หมุดโยงยึด ลบในฟอร์มโยงยึดหลักเขต "}, FormDriver.Answering(Sub() MapDriver.Tap(form, 999.9, 1000.5)))
+        Assert.Equal(1000.5, RoundingModule.MatrixK(0, 1))
+        MapDriver.ClickOn(form.btnCal)
+        Assert.Equal(" | ", Info(East(E), North(E)))
+        MapDriver.ClickOn(form.undo_delete_button)
+        Assert.Equal("ยกเลิกการลบหมุด  E", form.label1.Text)
+        Assert.Equal(1000.5, RoundingModule.MatrixK(5, 50))
+        Assert.Equal(1000.5, RoundingModule.MatrixJ(5, 50))
+        Assert.StartsWith("หมุด E |", Info(East(E), North(E)))
+    End Sub
+
+    <Fact>
+    Public Sub EditedTieIsRecomputedFromItsStation()
+        form.editModeMenuItem.PerformClick()
+        MapDriver.Tap(form, 999.9, 1000.5)
+        Assert.Equal("มุม(เดิม90)", form.lblField1.Text)
+        Assert.Equal("ระยะ(เดิม0.1)", form.lblField2.Text)
+        Assert.Empty(Ok("270", "0.3")) ' azimuth 180 + 270 - 540 = -90: 0.3 west of the station
+        Assert.Equal(270, RoundingModule.MatrixO(0, 1))
+        Assert.Equal(0.3, RoundingModule.MatrixP(0, 1))
+        Assert.Equal(1000.5, RoundingModule.MatrixK(0, 1), 9)
+        Assert.Equal(999.5, RoundingModule.MatrixJ(0, 1), 9)
+        ' the command goes on: a computed point is refused, the tie is edited again
+        Assert.Equal({"หมุดหลักเขตที่ไม่ได้คำนวณ   โยงยึดแก้ไขไม่ได้"}, FormDriver.Answering(Sub() Tap(A)))
+        Assert.Equal({"กรุณาป้อนค่าระยะราบ"}, FormDriver.Answering(Sub()
+                                                                  MapDriver.Tap(form, 999.5, 1000.5)
+                                                                  Ok("90", "x")
+                                                              End Sub))
+    End Sub
+
+    <Fact>
+    Public Sub SeparateAndRemainingParcelsAddUpToTheTotalParcel()
+        Assert.Equal({"ต้องขึ้นรูปแปลงรวมก่อน"}, FormDriver.Answering(Sub() form.mnBuatPlangSeparate.PerformClick()))
+        BuildParcels()
+        Assert.Equal(1600, SurveyCalculator.ࡾ(1), 6)
+        Assert.Equal("1 ไร่  ", SurveyCalculator.FormatLandArea(SurveyCalculator.ࡾ(1)))
+        Assert.Equal("1-0-00", SurveyCalculator.AreaDashText)
+        Assert.Equal(400, SurveyCalculator.ࢋ(1), 6)
+        Assert.Equal(400, SurveyCalculator.ࢋ(2), 6)
+        Assert.Equal(800, SurveyCalculator.im(1), 6)
+        Assert.Equal("แปลงคง | เนื้อที่=2 งาน  ", Info(SurveyCalculator.ik(1), SurveyCalculator.ij(1)))
+        Assert.Equal("", SurveyCalculator.CurrentCommand)
+        Assert.True(form.mnBuatPlangRamim.Checked)
+        Assert.Equal("แปลงที่ 2 | เนื้อที่=1 งาน  ", Info(SurveyCalculator.ࢉ(2), SurveyCalculator.ia(2)))
+    End Sub
+
+    <Fact>
+    Public Sub ParcelOfAreaZeroIsRefusedAndBuiltAgain()
+        Dim shown = FormDriver.Answering(Sub()
+                                             form.menuTotal.PerformClick()
+                                             Tap(A, B, A)
+                                         End Sub)
+        Assert.Equal({"เนื้อที่เป็น 0 ขึ้นรูปใหม่อีกครั้ง"}, shown)
+        Assert.Equal(1, SurveyCalculator.ParcelStep)
+        Assert.Equal(1, SurveyCalculator.ࡰ)
+        Assert.Equal({"ได้รูปครบแล้ว"}, FormDriver.Answering(Sub() Tap(A, B, C, A)))
+        Assert.Equal(800, SurveyCalculator.ࡾ(1), 6)
+    End Sub
+
+    <Fact>
+    Public Sub ParcelIsRenumberedGivenItsLandNumberAndDeleted()
+        BuildParcels()
+        Dim labelE = SurveyCalculator.ࢉ(1), labelN = SurveyCalculator.ia(1)
+        form.menuItem27.PerformClick()
+        MapDriver.Tap(form, labelE, labelN)
+        Assert.Equal("(เดิม  1)", form.lblField2.Text)
+        Assert.Empty(Ok("7"))
+        form.renamePlotMenu.PerformClick()
+        MapDriver.Tap(form, labelE, labelN)
+        Assert.Equal("หน้าสำรวจ", form.lblField2.Text)
+        Assert.Equal({"กรุณาป้อนหน้าสำรวจ เป็นตัวเลขเท่านั้น"}, Ok("12", "x"))
+        Assert.Empty(Ok("12", "34"))
+        MapDriver.ClickOn(form.btnCal)
+        Assert.Equal("แปลงที่ 7 เลขที่ดิน 12 หน้าสำรวจ 34 | เนื้อที่=1 งาน  ", Info(labelE, labelN))
+        form.menuItem28.PerformClick()
+        Assert.Equal({"ลบแปลงแยกที่ 7"}, FormDriver.Answering(DialogResult.No, Sub() MapDriver.Tap(form, labelE, labelN)))
+        Assert.Equal(1, SurveyCalculator.it(1))
+        Assert.Equal({"ลบแปลงแยกที่ 7"}, FormDriver.Answering(DialogResult.Yes, Sub() MapDriver.Tap(form, labelE, labelN)))
+        Assert.Equal(0, SurveyCalculator.it(1))
+        MapDriver.ClickOn(form.btnCal)
+        Assert.Equal(" | ", Info(labelE, labelN))
+    End Sub
+
+    <Fact>
+    Public Sub CancelEndsTheCommandAndRestartBeginsTheParcelAgain()
+        form.menuTotal.PerformClick()
+        Assert.False(form.renamePlotMenu.Enabled)
+        Assert.False(form.askDistanceMenu.Enabled)
+        Tap(A, B)
+        Assert.Equal(3, SurveyCalculator.ࡱ(1))
+        MapDriver.ClickOn(form.btnYesPlang)
+        Assert.Equal(1, SurveyCalculator.ࡱ(1))
+        Assert.Equal(1, SurveyCalculator.ParcelStep)
+        Assert.Equal("ขึ้นรูปแปลงรวม เลือกหมุดแรก ", form.label1.Text)
+        Tap(C, D)
+        MapDriver.ClickOn(form.btnCal)
+        Assert.Equal("", SurveyCalculator.CurrentCommand)
+        Assert.Equal(1, SurveyCalculator.ࡱ(1))
+        Assert.Equal(0.0, SurveyCalculator.TotalDoubleArea)
+        Assert.False(form.btnCal.Visible)
+        Assert.True(form.renamePlotMenu.Enabled)
+        form.renameMenuItem.PerformClick()
+        Tap(B)
+        SurveyCalculator.RenameStep = 2
+        MapDriver.ClickOn(form.modeButton) ' restarts the running command at its first step
+        Assert.Equal(1, SurveyCalculator.RenameStep)
+        Assert.Equal("rename", SurveyCalculator.CurrentCommand)
+    End Sub
+
+    <Fact>
+    Public Sub ParcelHitTestFindsTheActiveParcelWhoseLabelIsTapped()
+        BuildParcels()
+        Dim index As Integer = -1, kind As Integer = -1
+        Dim hit = Function(east As Double, north As Double)
+                      Dim p = MapDriver.ScreenOf(form, east, north)
+                      Return form.HitTestParcel(p.X + 2, p.Y + 2, index, kind, True)
+                  End Function
+        Assert.True(hit(SurveyCalculator.ik(1), SurveyCalculator.ij(1)))
+        Assert.Equal({1, 3}, {index, kind})
+        Assert.True(hit(SurveyCalculator.ࢉ(2), SurveyCalculator.ia(2)))
+        Assert.Equal({2, 2}, {index, kind})
+        SurveyCalculator.it(2) = 0 ' a deleted parcel is no longer found, and the outputs stay
+        Assert.False(hit(SurveyCalculator.ࢉ(2), SurveyCalculator.ia(2)))
+        Assert.Equal({2, 2}, {index, kind})
+        Assert.False(hit(East(E) + 0.3, North(E) + 0.3))
+    End Sub
+End Class
