@@ -267,12 +267,13 @@ Public Class EditJobsTests
         Assert.Equal(0.0, SurveyCalculator.TotalDoubleArea)
         Assert.False(form.btnCal.Visible)
         Assert.True(form.renamePlotMenu.Enabled)
-        form.renameMenuItem.PerformClick()
-        Tap(B)
-        SurveyCalculator.RenameStep = 2
+        form.mnBuatPlangSeparate.PerformClick() ' menuTotal stays checked once the total was begun
+        Tap(A, B)
+        Assert.Equal(3, SurveyCalculator.ࢀ(1))
         MapDriver.ClickOn(form.modeButton) ' restarts the running command at its first step
-        Assert.Equal(1, SurveyCalculator.RenameStep)
-        Assert.Equal("rename", SurveyCalculator.CurrentCommand)
+        Assert.Equal(1, SurveyCalculator.ࢀ(1))
+        Assert.Equal(1, SurveyCalculator.ParcelStep)
+        Assert.Equal("seperate", SurveyCalculator.CurrentCommand)
     End Sub
 
     <Fact>
