@@ -504,8 +504,8 @@ Friend Module SurveyCalculator
     Public TotalSumE As Double, TotalSumN As Double, TotalDoubleArea As Double, TotalNames(60, 60) As String
     Public SeparateSumE As Double, SeparateSumN As Double, SeparateDoubleArea As Double, SeparateNames(60, 60) As String
     Public RemainSumE As Double, RemainSumN As Double, RemainDoubleArea As Double, RemainNames(60, 60) As String
-    ' deleted points (undo stack)
-    Public DeletedCount As Integer, DeletedJ(100) As Double, DeletedK(100) As Double, DeletedRows(100) As Integer, DeletedColumns(100) As Integer
+    ' deleted points (undo stack; its base is 1: Form1.5's undo refuses below 2, the start no file sets)
+    Public DeletedCount As Integer = 1, DeletedJ(100) As Double, DeletedK(100) As Double, DeletedRows(100) As Integer, DeletedColumns(100) As Integer
     Public RenameTarget As Integer
     ' Graphics of the hit-test highlight (Form2 bitmaps/bitmaps2/drawline1/2 create it; pen-up disposes it)
     Public SelectionGraphics As System.Drawing.Graphics
@@ -540,7 +540,7 @@ Friend Module SurveyCalculator
     ' The new-job block of the input panel's OK (Form1.3.vb:72) tests the blanked "" (its literal is lost): FileCommand
     ' holds "none" but while the new-file panel's create button runs it, else every OK of every command starts a new job.
     Public FileCommand As String = "none", DrawMode As Integer, IsModified As Integer, IsDrawing As Boolean, GridVisible As Boolean
-    Public LabelRenamed As Integer, ParcelRenamed As Integer, ParcelNumberChanged As Integer, SeparateClosed As Integer
+    Public LabelRenamed As Integer, ParcelRenamed As Integer, ParcelNumberChanged As Integer
     Public SeparateFlags(60) As Integer, SeparateStart As Integer, PolygonIndex As Integer, MarkerCount As Integer
     ' Form1.4 / Form1.5 / frmMap / Form1.6 states with no counterpart found
     Public lastmod As String = "", lastmodData As String = "", invbri As Integer, disable_down_bri As Boolean, disable_up_bri As Boolean
