@@ -5,8 +5,7 @@ Public Class CalculatorTests
         Dim forms = lanrenix.My.AppContext.Forms
         Dim triangle = forms.TriangleForm
         Try
-            triangle.Show()
-            Application.DoEvents()
+            FormDriver.Showing(triangle)
             triangle.CalculatorMenuItem.PerformClick()
             Dim calculator = forms.Calculator
             Assert.True(calculator.Visible)

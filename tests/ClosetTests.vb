@@ -8,10 +8,9 @@ Public Class ClosetTests
     Private Shared ReadOnly Pins() As String = {"B", "C", "D", "A"}
     Private Shared ReadOnly Distances() As Double = {100.03, 99.995, 100.0, 100.035}
 
-    Private Shared Function Compute(ByVal angle As String) As List(Of String)
+    Friend Shared Function Compute(ByVal angle As String) As List(Of String)
         Dim form As New closet()
-        form.Show()
-        Application.DoEvents()
+        FormDriver.Showing(form)
         form.NameBox.Text = "A"
         form.NorthingBox.Text = "1000"
         form.EastingBox.Text = "1000"

@@ -5,8 +5,7 @@ Public Class DetailTests
     <Fact>
     Public Sub TiesFromASetupLandInTheMapTablesWithTheirCoordinates()
         Dim form As New detail()
-        form.Show()
-        Application.DoEvents()
+        FormDriver.Showing(form)
         RoundingModule.UnitValue = 1
         JobFormRows.Row(Of ComboBox)(form, "stationCombo", 0).Text = "A"
         JobFormRows.Row(Of ComboBox)(form, "backsightCombo", 0).Text = "B"

@@ -5,8 +5,7 @@ Public Class DoaTests
     <Fact>
     Public Sub SideShotsFromAStationLandInTheMapTablesWithTheirCoordinates()
         Dim form As New doa()
-        form.Show()
-        Application.DoEvents()
+        FormDriver.Showing(form)
         JobFormRows.Row(Of ComboBox)(form, "cmbpointty", 0).Text = "A"
         JobFormRows.Row(Of ComboBox)(form, "cmbcode1", 0).Text = "B"
         ' azimuth B -> A 45 degrees; A at N 2000, E 3000; grid scale K 0.9996 at height 0

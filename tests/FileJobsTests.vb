@@ -14,26 +14,7 @@ Public Class FileJobsTests
     ' intersection points (column 59), one of them deleted (the -9999.99999 mark the delete command leaves).
     Private Shared Sub MakeJob(ByVal map As Ӗ)
         map.ResetGrid()
-        Dim form As New closet()
-        form.Show()
-        Application.DoEvents()
-        form.NameBox.Text = "A"
-        form.NorthingBox.Text = "1000"
-        form.EastingBox.Text = "1000"
-        form.QuadrantBox.Text = "0"
-        form.KBox.Text = "1"
-        form.HeightBox.Text = "0"
-        Dim pins = {"B", "C", "D", "A"}
-        For i = 0 To 3
-            JobFormRows.Row(Of TextBox)(form, "Txtsta", i).Text = pins(i)
-            JobFormRows.Row(Of TextBox)(form, "txtangle", i).Text = "90"
-            JobFormRows.Row(Of TextBox)(form, "txtDist", i).Text = "100"
-        Next
-        Try
-            FormDriver.Answering(Sub() form.ComputeButton.PerformClick())
-        Finally
-            form.Dispose()
-        End Try
+        ClosetTests.Compute("90.0001")
         RoundingModule.LabelGridB(1, 59) = "X1" : RoundingModule.MatrixK(1, 59) = 1050.25 : RoundingModule.MatrixJ(1, 59) = 950.5
         RoundingModule.LabelGridB(2, 59) = "X2" : RoundingModule.MatrixK(2, 59) = -9999.99999 : RoundingModule.MatrixJ(2, 59) = -9999.99999
         RoundingModule.LabelGridB(3, 59) = "X3" : RoundingModule.MatrixK(3, 59) = 1020.125 : RoundingModule.MatrixJ(3, 59) = 1080.0626

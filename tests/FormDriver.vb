@@ -8,6 +8,12 @@ Imports System.Windows.Forms
 ''' Mono too), keeping the texts shown.
 ''' </summary>
 Friend Module FormDriver
+    ' An exception in an event handler would otherwise end the message loop and close every form (Mono's
+    ' Application.Exit); it is written out and the test goes on to fail on what it checks.
+    Sub New()
+        AddHandler Application.ThreadException, Sub(sender, e) Console.WriteLine(e.Exception)
+    End Sub
+
     Public Function Answering(ByVal answer As DialogResult, ByVal action As Action) As List(Of String)
         Dim texts As New List(Of String)
         Dim textField As FieldInfo = GetType(MessageBox).Assembly.GetType("System.Windows.Forms.MessageBox+MessageBoxForm").GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
@@ -31,6 +37,15 @@ Friend Module FormDriver
         End Try
         Return texts.Where(Function(t) Not t.EndsWith(":")).ToList()
     End Function
+
+    ''' <summary>Shows a form and lets it finish what its timers build after Load (the job forms' row grids).</summary>
+    Public Sub Showing(ByVal form As Form)
+        form.Show()
+        For i As Integer = 1 To 20
+            Application.DoEvents()
+            System.Threading.Thread.Sleep(10)
+        Next
+    End Sub
 
     Public Function Answering(ByVal action As Action) As List(Of String)
         Return Answering(DialogResult.OK, action)

@@ -26,8 +26,7 @@ Public Class KnownCoordinatesTests
         lanrenix.SurveyCalculator.Column50Count = 0 ' a new job: no known points yet
         Dim form As New lanrenix.ค่าพิกัดฉาก()
         Try
-            form.Show()
-            Application.DoEvents()
+            FormDriver.Showing(form)
             Dim rows = {"A1,1523456.123,654321.987", "A2,1523500.5,654400.25", "A3,1523410,654390"}
             For i = 0 To rows.Length - 1
                 Dim parts = rows(i).Split(","c)
@@ -49,8 +48,7 @@ Public Class KnownCoordinatesTests
         lanrenix.SurveyCalculator.Column50Count = 0 ' a new job: no known points yet
         Dim form As New lanrenix.ค่าพิกัดฉาก()
         Try
-            form.Show()
-            Application.DoEvents()
+            FormDriver.Showing(form)
             Dim shown = FormDriver.ChoosingFile(path, Sub() form.ReadFileButton.PerformClick())
             Assert.Empty(shown)
             Assert.Equal(path, form.Label1.Text)

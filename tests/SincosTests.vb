@@ -2,8 +2,7 @@
 Public Class SincosTests
     Private Shared Function Solved(ByVal fill As Action(Of lanrenix.sincos), ByRef shown As List(Of String)) As lanrenix.sincos
         Dim form As New lanrenix.sincos()
-        form.Show()
-        Application.DoEvents()
+        FormDriver.Showing(form)
         fill(form)
         shown = FormDriver.Answering(Sub() form.CalculateButton.PerformClick())
         Return form

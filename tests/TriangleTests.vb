@@ -11,8 +11,7 @@ Public Class TriangleTests
     Public Sub SidesOf1600SquareMetresShowOneRai()
         Dim form As New lanrenix.TriangleForm()
         Try
-            form.Show()
-            Application.DoEvents()
+            FormDriver.Showing(form)
             Calculate(form, "60.788", "60.788", "60.788")
             Assert.Equal("1-0-00.0", form.AreaValueLabel.Text)
             Assert.Equal("ไร่", form.AreaUnitLabel.Text)
@@ -25,8 +24,7 @@ Public Class TriangleTests
     Public Sub AddDeleteAndClearKeepTheRunningTotal()
         Dim form As New lanrenix.TriangleForm()
         Try
-            form.Show()
-            Application.DoEvents()
+            FormDriver.Showing(form)
             Calculate(form, "60.788", "60.788", "60.788")
             form.AddButton.PerformClick()
             Calculate(form, "30", "40", "50")
