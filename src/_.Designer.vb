@@ -396,7 +396,7 @@ Partial Public Class Ӗ
         Me.ToolsMenuItem.MenuItems.Add(Me.MenuItem33)
         Me.ToolsMenuItem.MenuItems.Add(Me.menuItem7)
         Me.ToolsMenuItem.MenuItems.Add(Me.HelpMenuItem)
-        Me.ToolsMenuItem.Text = "เครื่องมือ"
+        Me.ToolsMenuItem.Text = "คำสั่ง"
         '
         'calculateMenu
         '
@@ -419,7 +419,7 @@ Partial Public Class Ӗ
         Me.PrintMenuItem.MenuItems.Add(Me.scale1000Menu)
         Me.PrintMenuItem.MenuItems.Add(Me.scale2000Menu)
         Me.PrintMenuItem.MenuItems.Add(Me.scale4000Menu)
-        Me.PrintMenuItem.Text = "ภาพ JPEG"
+        Me.PrintMenuItem.Text = "JPEG"
         '
         'newFileMenuItem
         '
@@ -754,7 +754,7 @@ Partial Public Class Ӗ
         '
         Me.label1.Location = New System.Drawing.Point(0, 0)
         Me.label1.Name = "label1"
-        Me.label1.Size = New System.Drawing.Size(232, 16)
+        Me.label1.Size = New System.Drawing.Size(232, 18)
         Me.label1.Text = ""
         '
         'PanelPenColor
@@ -768,7 +768,7 @@ Partial Public Class Ӗ
         '
         Me.label2.Location = New System.Drawing.Point(0, 16)
         Me.label2.Name = "label2"
-        Me.label2.Size = New System.Drawing.Size(200, 16)
+        Me.label2.Size = New System.Drawing.Size(200, 18)
         Me.label2.Text = ""
         '
         'lblScale
@@ -776,14 +776,14 @@ Partial Public Class Ӗ
         Me.lblScale.ForeColor = System.Drawing.Color.Blue
         Me.lblScale.Location = New System.Drawing.Point(200, 16)
         Me.lblScale.Name = "lblScale"
-        Me.lblScale.Size = New System.Drawing.Size(40, 16)
+        Me.lblScale.Size = New System.Drawing.Size(40, 18)
         Me.lblScale.Text = "x 1"
         '
         'lblpochange
         '
         Me.lblpochange.Location = New System.Drawing.Point(160, 16)
         Me.lblpochange.Name = "lblpochange"
-        Me.lblpochange.Size = New System.Drawing.Size(40, 16)
+        Me.lblpochange.Size = New System.Drawing.Size(40, 18)
         Me.lblpochange.Text = ""
         Me.lblpochange.Visible = False
         '
@@ -928,7 +928,7 @@ Partial Public Class Ӗ
         '
         Me.HintLabel.Location = New System.Drawing.Point(0, 250)
         Me.HintLabel.Name = "HintLabel"
-        Me.HintLabel.Size = New System.Drawing.Size(240, 16)
+        Me.HintLabel.Size = New System.Drawing.Size(240, 18)
         Me.HintLabel.Text = ""
         Me.HintLabel.Visible = False
         '
@@ -936,7 +936,7 @@ Partial Public Class Ӗ
         '
         Me.ZoomLabel.Location = New System.Drawing.Point(0, 250)
         Me.ZoomLabel.Name = "ZoomLabel"
-        Me.ZoomLabel.Size = New System.Drawing.Size(240, 16)
+        Me.ZoomLabel.Size = New System.Drawing.Size(240, 18)
         Me.ZoomLabel.Text = ""
         Me.ZoomLabel.Visible = False
         '
@@ -944,7 +944,7 @@ Partial Public Class Ӗ
         '
         Me.InfoLabel.Location = New System.Drawing.Point(0, 234)
         Me.InfoLabel.Name = "InfoLabel"
-        Me.InfoLabel.Size = New System.Drawing.Size(240, 16)
+        Me.InfoLabel.Size = New System.Drawing.Size(240, 18)
         Me.InfoLabel.Text = ""
         Me.InfoLabel.Visible = False
         '
@@ -953,7 +953,7 @@ Partial Public Class Ӗ
         Me.r1.BackColor = System.Drawing.Color.LightGray
         Me.r1.Location = New System.Drawing.Point(60, 78)
         Me.r1.Name = "r1"
-        Me.r1.Size = New System.Drawing.Size(56, 16)
+        Me.r1.Size = New System.Drawing.Size(56, 18)
         Me.r1.Text = "จุดที่ 1"
         Me.r1.Visible = False
         '
@@ -962,7 +962,7 @@ Partial Public Class Ӗ
         Me.r2.BackColor = System.Drawing.Color.LightGray
         Me.r2.Location = New System.Drawing.Point(124, 78)
         Me.r2.Name = "r2"
-        Me.r2.Size = New System.Drawing.Size(56, 16)
+        Me.r2.Size = New System.Drawing.Size(56, 18)
         Me.r2.Text = "จุดที่ 2"
         Me.r2.Visible = False
         '
@@ -1014,7 +1014,7 @@ Partial Public Class Ӗ
         '
         Me.lblTotal.Location = New System.Drawing.Point(2, 2)
         Me.lblTotal.Name = "lblTotal"
-        Me.lblTotal.Size = New System.Drawing.Size(236, 16)
+        Me.lblTotal.Size = New System.Drawing.Size(236, 18)
         Me.lblTotal.Text = ""
         Me.lblTotal.Visible = False
         '
@@ -1022,7 +1022,7 @@ Partial Public Class Ӗ
         '
         Me.label3.Location = New System.Drawing.Point(0, 234)
         Me.label3.Name = "label3"
-        Me.label3.Size = New System.Drawing.Size(80, 16)
+        Me.label3.Size = New System.Drawing.Size(80, 18)
         Me.label3.Text = ""
         Me.label3.Visible = False
         '
@@ -1030,7 +1030,7 @@ Partial Public Class Ӗ
         '
         Me.label4.Location = New System.Drawing.Point(80, 234)
         Me.label4.Name = "label4"
-        Me.label4.Size = New System.Drawing.Size(80, 16)
+        Me.label4.Size = New System.Drawing.Size(80, 18)
         Me.label4.Text = ""
         Me.label4.Visible = False
         '
@@ -1038,7 +1038,7 @@ Partial Public Class Ӗ
         '
         Me.label5.Location = New System.Drawing.Point(160, 234)
         Me.label5.Name = "label5"
-        Me.label5.Size = New System.Drawing.Size(80, 16)
+        Me.label5.Size = New System.Drawing.Size(80, 18)
         Me.label5.Text = ""
         Me.label5.Visible = False
         '
@@ -1299,14 +1299,14 @@ Partial Public Class Ӗ
         '
         Me.TitleLabel.Location = New System.Drawing.Point(2, 2)
         Me.TitleLabel.Name = "TitleLabel"
-        Me.TitleLabel.Size = New System.Drawing.Size(160, 16)
+        Me.TitleLabel.Size = New System.Drawing.Size(160, 18)
         Me.TitleLabel.Text = "กรุณาป้อนข้อมูล"
         '
         'Label6
         '
         Me.Label6.Location = New System.Drawing.Point(2, 2)
         Me.Label6.Name = "Label6"
-        Me.Label6.Size = New System.Drawing.Size(160, 16)
+        Me.Label6.Size = New System.Drawing.Size(160, 18)
         Me.Label6.Text = ""
         Me.Label6.Visible = False
         '
@@ -1488,7 +1488,7 @@ Partial Public Class Ӗ
         '
         Me.lbl_X.Location = New System.Drawing.Point(2, 22)
         Me.lbl_X.Name = "lbl_X"
-        Me.lbl_X.Size = New System.Drawing.Size(60, 16)
+        Me.lbl_X.Size = New System.Drawing.Size(60, 18)
         Me.lbl_X.Text = ""
         Me.lbl_X.Visible = False
         '
@@ -1496,7 +1496,7 @@ Partial Public Class Ӗ
         '
         Me.lbl_Y.Location = New System.Drawing.Point(2, 44)
         Me.lbl_Y.Name = "lbl_Y"
-        Me.lbl_Y.Size = New System.Drawing.Size(60, 16)
+        Me.lbl_Y.Size = New System.Drawing.Size(60, 18)
         Me.lbl_Y.Text = ""
         Me.lbl_Y.Visible = False
         '
@@ -1504,7 +1504,7 @@ Partial Public Class Ӗ
         '
         Me.lblAutoNumber.Location = New System.Drawing.Point(176, 66)
         Me.lblAutoNumber.Name = "lblAutoNumber"
-        Me.lblAutoNumber.Size = New System.Drawing.Size(60, 16)
+        Me.lblAutoNumber.Size = New System.Drawing.Size(60, 18)
         Me.lblAutoNumber.Text = ""
         Me.lblAutoNumber.Visible = False
         '
@@ -1512,7 +1512,7 @@ Partial Public Class Ӗ
         '
         Me.NG.Location = New System.Drawing.Point(176, 22)
         Me.NG.Name = "NG"
-        Me.NG.Size = New System.Drawing.Size(60, 16)
+        Me.NG.Size = New System.Drawing.Size(60, 18)
         Me.NG.Text = ""
         Me.NG.Visible = False
         '
@@ -1520,7 +1520,7 @@ Partial Public Class Ӗ
         '
         Me.BTAng.Location = New System.Drawing.Point(176, 44)
         Me.BTAng.Name = "BTAng"
-        Me.BTAng.Size = New System.Drawing.Size(60, 16)
+        Me.BTAng.Size = New System.Drawing.Size(60, 18)
         Me.BTAng.Text = ""
         Me.BTAng.Visible = False
         '
@@ -1528,7 +1528,7 @@ Partial Public Class Ӗ
         '
         Me.LabelInfoB.Location = New System.Drawing.Point(2, 112)
         Me.LabelInfoB.Name = "LabelInfoB"
-        Me.LabelInfoB.Size = New System.Drawing.Size(60, 16)
+        Me.LabelInfoB.Size = New System.Drawing.Size(60, 18)
         Me.LabelInfoB.Text = ""
         Me.LabelInfoB.Visible = False
         '
@@ -1545,7 +1545,7 @@ Partial Public Class Ӗ
         '
         Me.Label21.Location = New System.Drawing.Point(2, 114)
         Me.Label21.Name = "Label21"
-        Me.Label21.Size = New System.Drawing.Size(236, 16)
+        Me.Label21.Size = New System.Drawing.Size(236, 18)
         Me.Label21.Text = ""
         Me.Label21.Visible = False
         '
@@ -1553,7 +1553,7 @@ Partial Public Class Ӗ
         '
         Me.Label20.Location = New System.Drawing.Point(2, 130)
         Me.Label20.Name = "Label20"
-        Me.Label20.Size = New System.Drawing.Size(236, 16)
+        Me.Label20.Size = New System.Drawing.Size(236, 18)
         Me.Label20.Text = ""
         Me.Label20.Visible = False
         '
@@ -1561,7 +1561,7 @@ Partial Public Class Ӗ
         '
         Me.LabelPassword.Location = New System.Drawing.Point(2, 150)
         Me.LabelPassword.Name = "LabelPassword"
-        Me.LabelPassword.Size = New System.Drawing.Size(70, 16)
+        Me.LabelPassword.Size = New System.Drawing.Size(70, 18)
         Me.LabelPassword.Text = "รหัสผ่าน"
         '
         'TextBoxPassword
@@ -1585,7 +1585,7 @@ Partial Public Class Ӗ
         '
         Me.LabelPasswordHint.Location = New System.Drawing.Point(2, 172)
         Me.LabelPasswordHint.Name = "LabelPasswordHint"
-        Me.LabelPasswordHint.Size = New System.Drawing.Size(70, 16)
+        Me.LabelPasswordHint.Size = New System.Drawing.Size(70, 18)
         Me.LabelPasswordHint.Text = ""
         '
         'TextBox3
@@ -1627,7 +1627,7 @@ Partial Public Class Ӗ
         '
         Me.askydetail.Location = New System.Drawing.Point(2, 2)
         Me.askydetail.Name = "askydetail"
-        Me.askydetail.Size = New System.Drawing.Size(236, 16)
+        Me.askydetail.Size = New System.Drawing.Size(236, 18)
         Me.askydetail.Text = "หาพิกัดจุดตั้งกล้อง"
         '
         'wideinst
@@ -1902,21 +1902,21 @@ Partial Public Class Ӗ
         '
         Me.optionLabel1.Location = New System.Drawing.Point(2, 144)
         Me.optionLabel1.Name = "optionLabel1"
-        Me.optionLabel1.Size = New System.Drawing.Size(116, 16)
+        Me.optionLabel1.Size = New System.Drawing.Size(116, 18)
         Me.optionLabel1.Text = ""
         '
         'optionLabel2
         '
         Me.optionLabel2.Location = New System.Drawing.Point(2, 160)
         Me.optionLabel2.Name = "optionLabel2"
-        Me.optionLabel2.Size = New System.Drawing.Size(116, 16)
+        Me.optionLabel2.Size = New System.Drawing.Size(116, 18)
         Me.optionLabel2.Text = ""
         '
         'optionLabel3
         '
         Me.optionLabel3.Location = New System.Drawing.Point(2, 176)
         Me.optionLabel3.Name = "optionLabel3"
-        Me.optionLabel3.Size = New System.Drawing.Size(116, 16)
+        Me.optionLabel3.Size = New System.Drawing.Size(116, 18)
         Me.optionLabel3.Text = ""
         '
         'UnitComboBox
@@ -2433,7 +2433,7 @@ Partial Public Class Ӗ
         '
         Me.fileTitleLabel.Location = New System.Drawing.Point(2, 2)
         Me.fileTitleLabel.Name = "fileTitleLabel"
-        Me.fileTitleLabel.Size = New System.Drawing.Size(236, 16)
+        Me.fileTitleLabel.Size = New System.Drawing.Size(236, 18)
         Me.fileTitleLabel.Text = "สร้างไฟล์ใหม่"
         '
         'fileListBox
@@ -2469,7 +2469,7 @@ Partial Public Class Ӗ
         '
         Me.fileMessageLabel.Location = New System.Drawing.Point(2, 166)
         Me.fileMessageLabel.Name = "fileMessageLabel"
-        Me.fileMessageLabel.Size = New System.Drawing.Size(236, 16)
+        Me.fileMessageLabel.Size = New System.Drawing.Size(236, 18)
         Me.fileMessageLabel.Text = ""
         Me.fileMessageLabel.Visible = False
         '
