@@ -14,16 +14,18 @@ Friend Module FormDriver
         AddHandler Application.ThreadException, Sub(sender, e) Console.WriteLine(e.Exception)
     End Sub
 
-    Public Function Answering(ByVal answer As DialogResult, ByVal action As Action) As List(Of String)
+    ''' <summary>Answers each message box with answer; returns their texts ("caption|text" with captions).</summary>
+    Public Function Answering(ByVal answer As DialogResult, ByVal action As Action, Optional ByVal captions As Boolean = False) As List(Of String)
         Dim texts As New List(Of String)
+        Dim seen As New List(Of Form)
         Dim textField As FieldInfo = GetType(MessageBox).Assembly.GetType("System.Windows.Forms.MessageBox+MessageBoxForm").GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
         Dim timer As New Timer With {.Interval = 30}
         AddHandler timer.Tick,
             Sub()
                 For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().DeclaringType Is GetType(MessageBox)).ToList()
-                    If box.Visible AndAlso Not texts.Contains(box.GetHashCode() & ":") Then
-                        texts.Add(box.GetHashCode() & ":")
-                        texts.Add(CStr(textField.GetValue(box)))
+                    If box.Visible AndAlso Not seen.Contains(box) Then
+                        seen.Add(box)
+                        texts.Add(If(captions, box.Text & "|", "") & CStr(textField.GetValue(box)))
                         box.DialogResult = answer
                     End If
                 Next
@@ -35,7 +37,7 @@ Friend Module FormDriver
             timer.Stop()
             timer.Dispose()
         End Try
-        Return texts.Where(Function(t) Not t.EndsWith(":")).ToList()
+        Return texts
     End Function
 
     ''' <summary>Shows a form and lets it finish what its timers build after Load (the job forms' row grids).</summary>

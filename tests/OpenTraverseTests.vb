@@ -27,28 +27,7 @@ Public Class OpenTraverseTests
 
     ' Runs action and answers each message box it shows; returns "caption|text" of each.
     Private Shared Function Messages(ByVal action As Action) As List(Of String)
-        Dim shown As New List(Of String)
-        Dim seen As New List(Of Form)
-        Dim textField As FieldInfo = GetType(MessageBox).Assembly.GetType("System.Windows.Forms.MessageBox+MessageBoxForm").GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-        Dim timer As New Timer With {.Interval = 30}
-        AddHandler timer.Tick,
-            Sub()
-                For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().DeclaringType Is GetType(MessageBox)).ToList()
-                    If box.Visible AndAlso Not seen.Contains(box) Then
-                        seen.Add(box)
-                        shown.Add(box.Text & "|" & CStr(textField.GetValue(box)))
-                        box.DialogResult = DialogResult.OK
-                    End If
-                Next
-            End Sub
-        timer.Start()
-        Try
-            action()
-        Finally
-            timer.Stop()
-            timer.Dispose()
-        End Try
-        Return shown
+        Return FormDriver.Answering(DialogResult.OK, action, True)
     End Function
 
     ' Backsight B -> A(1000, 1000) -> P1 -> C(1000, 1200) -> foresight, start azimuth 180, closing azimuth 45.
