@@ -40,9 +40,9 @@ Partial Public Class Ӗ
                 pos = pos + 1
             End If
         End While
-        If first = "" And second = "" And third = "" Then Exit Sub
         second = rest.Substring(0, commaPos - 1)
         third = Mid(rest, commaPos + 1, Len(rest) - commaPos)
+        If first = "" And second = "" And third = "" Then Exit Sub
     End Sub
 
     ' Zerlegt den Text in zwei durch ein Komma getrennte Teile

@@ -127,6 +127,28 @@ Public Class FileJobsTests
         End Try
     End Sub
 
+    ' K left empty (ค่าพิกัดฉาก asks for it only in its traverse topic): the K, H, unit line starts with a comma.
+    <Fact>
+    Public Sub SavedJobWithAnEmptyKOpensAgain()
+        Dim map = MapDriver.Map()
+        Dim file = TempFile(".txt")
+        Try
+            MakeJob(map)
+            RoundingModule.TextKeyB = ""
+            Dim saved = JobFields()
+            SurveyCalculator.placename = file
+            map.SaveMenuItem.Enabled = True
+            map.SaveMenuItem.PerformClick()
+            map.ResetGrid()
+            Assert.Empty(FormDriver.ChoosingFile(file, Sub() map.openMenu.PerformClick()))
+            Assert.Equal(saved.Select(Function(f) CStr(f)), JobFields().Select(Function(f) CStr(f)))
+        Finally
+            map.ResetGrid()
+            map.SaveMenuItem.Enabled = False
+            System.IO.File.Delete(file)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub OpenRefusesAFileOfAnotherVersionAndCancelKeepsTheJob()
         Dim map = MapDriver.Map()

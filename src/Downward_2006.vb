@@ -1,3 +1,0 @@
-Partial Public Class ӓ
-    Inherits System.Windows.Forms.Form
-End Class
