@@ -42,6 +42,18 @@ Public Class FileJobsTests
         Return f
     End Function
 
+    Private Shared Sub AssertJobFields(ByVal saved As List(Of Object))
+        Dim loaded = JobFields()
+        Assert.Equal(saved.Count, loaded.Count)
+        For i = 0 To saved.Count - 1
+            If TypeOf saved(i) Is Double Then
+                Assert.Equal(CDbl(saved(i)), CDbl(loaded(i)), 6)
+            Else
+                Assert.Equal(CStr(saved(i)), CStr(loaded(i)))
+            End If
+        Next
+    End Sub
+
     Private Shared Function Drawing(ByVal map As Ӗ) As Bitmap
         map.Refresh()
         Return New Bitmap(CType(GetType(Ӗ).GetField("ڍ", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(map), Bitmap))
@@ -109,39 +121,18 @@ Public Class FileJobsTests
             Assert.NotEqual(saved, JobFields())
             shown = FormDriver.ChoosingFile(file, Sub() map.openMenu.PerformClick())
             Assert.Empty(shown)
-            Assert.Equal(saved.Count, JobFields().Count)
-            For i = 0 To saved.Count - 1
-                If TypeOf saved(i) Is Double Then
-                    Assert.Equal(CDbl(saved(i)), CDbl(JobFields()(i)), 6)
-                Else
-                    Assert.Equal(CStr(saved(i)), CStr(JobFields()(i)))
-                End If
-            Next
+            AssertJobFields(saved)
             Assert.True(map.TraverseMenuItem.Checked)
             Assert.Equal(file, SurveyCalculator.placename)
             Assert.True(SameImage(before, Drawing(map)))
-        Finally
-            map.ResetGrid()
-            map.SaveMenuItem.Enabled = False
-            System.IO.File.Delete(file)
-        End Try
-    End Sub
 
-    ' K left empty (ค่าพิกัดฉาก asks for it only in its traverse topic): the K, H, unit line starts with a comma.
-    <Fact>
-    Public Sub SavedJobWithAnEmptyKOpensAgain()
-        Dim map = MapDriver.Map()
-        Dim file = TempFile(".txt")
-        Try
-            MakeJob(map)
+            ' K left empty (ค่าพิกัดฉาก asks for it only in its traverse topic): the K, H, unit line starts with a comma.
             RoundingModule.TextKeyB = ""
-            Dim saved = JobFields()
-            SurveyCalculator.placename = file
-            map.SaveMenuItem.Enabled = True
+            saved = JobFields()
             map.SaveMenuItem.PerformClick()
             map.ResetGrid()
             Assert.Empty(FormDriver.ChoosingFile(file, Sub() map.openMenu.PerformClick()))
-            Assert.Equal(saved.Select(Function(f) CStr(f)), JobFields().Select(Function(f) CStr(f)))
+            AssertJobFields(saved)
         Finally
             map.ResetGrid()
             map.SaveMenuItem.Enabled = False
