@@ -266,6 +266,10 @@ Partial Public Class Ӗ
     Private Sub getstationEK(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnfindstation.Click
         Dim su2, b As Double
         Dim angleDeg, se As Double
+        If Not IsNumeric(Me.wideinst.Text) Or Not IsNumeric(Me.idthry.Text) Or Not IsNumeric(Me.height1.Text) Then
+            MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            Exit Sub
+        End If
         Dim dis1stadAK As Double = CDbl(Me.wideinst.Text)
         Dim dis2stadAK As Double = CDbl(Me.idthry.Text)
         angleDeg = SurveyCalculator.DegreesMinutesToDecimal(CDbl(Me.height1.Text))
@@ -288,6 +292,7 @@ Partial Public Class Ӗ
             Me.EXS.BackColor = Color.White
             SurveyCalculator.FindStep = 1
             SurveyCalculator.CurrentCommand = ""
+            Exit Sub
         ElseIf se > 0 Then
             su2 = Math.Atan(Math.Sqrt(1 - (se ^ 2)) / se)
         ElseIf se <> 0 Then

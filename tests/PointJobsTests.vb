@@ -448,6 +448,32 @@ Public Class PointJobsTests
         End Try
     End Sub
 
+    ' J32: compute clicked with a field left empty is refused; sides in line with the pins (angle 0) that round to a
+    ' cosine past -1 end the command with nothing stored and no name asked for.
+    <Fact>
+    Public Sub FindStationRefusesAnEmptyFieldAndSidesThatMakeNoTriangle()
+        Dim form As Ӗ = MapWith("L", 1000, 1000, "R", 1000, 1100)
+        Try
+            MapDriver.ClickOn(form.btnfindstart)
+            MapDriver.Tap(form, 1000, 1000)
+            MapDriver.Tap(form, 1100, 1000)
+            form.wideinst.Text = "60"
+            form.idthry.Text = ""
+            form.height1.Text = "90.0000"
+            Assert.Equal({"กรุณาป้อนตัวเลขเท่านั้น"}, FormDriver.Answering(Sub() MapDriver.ClickOn(form.btnfindstation)))
+            Assert.True(form.visidetailly.Visible)
+            form.wideinst.Text = "10.2"
+            form.idthry.Text = "50"
+            form.height1.Text = "0.0000"
+            Assert.Equal({" ความยาวด้านไม่ถูกต้อง"}, FormDriver.Answering(Sub() MapDriver.ClickOn(form.btnfindstation)))
+            Assert.Equal(0.0, RoundingModule.MatrixK(1, 59))
+            Assert.False(form.pnlInput.Visible)
+            Assert.Equal("", SurveyCalculator.CurrentCommand)
+        Finally
+            Finish(form)
+        End Try
+    End Sub
+
     ' J32: worked from the foresight's end (EXS), the solution is the same station; a non-number is refused on Enter.
     <Fact>
     Public Sub FindStationFromTheForesightEndGivesTheSameStation()
