@@ -46,7 +46,7 @@ Partial Public Class Ӗ
             If (InputTextBox.Text = "") Then
                 MessageBox.Show("กรุณาป้อนชื่อหมุด", "lanrenix", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 InputTextBox.Focus()
-            ElseIf (Not ExistsLabelInGrid(53, Column55Count, InputTextBox.Text) Or AllowDuplicateNames = 1) Then
+            ElseIf (Not ExistsLabelInGrid(55, Column55Count, InputTextBox.Text) Or AllowDuplicateNames = 1) Then
                 PictureBox1.Enabled = False
                 LabelGridB(Column55Count, 55) = InputTextBox.Text
                 Column55Count = Column55Count + 1

@@ -356,7 +356,7 @@ Friend Module SurveyCalculator
             Next
         End If
         If Column55Count > 1 Then
-            For j = 1 To Column56Count - 1
+            For j = 1 To Column55Count - 1
                 If RoundingModule.MatrixK(j, 55) <> -9999.99999 And RoundingModule.MatrixJ(j, 55) <> -9999.99999 Then
                     If label = RoundingModule.LabelGridB(j, 55) Then Return True
                 End If

@@ -280,6 +280,14 @@ Public Class PointJobsTests
             Assert.Equal("T", RoundingModule.LabelGridB(1, 55))
             Assert.Equal(952, RoundingModule.MatrixK(1, 55), 6)
             Assert.Equal(1036, RoundingModule.MatrixJ(1, 55), 6)
+            ' the next point from two distances may not take T's name
+            form.triangleDistancesMenuItem.PerformClick()
+            MapDriver.Tap(form, 1000, 1000)
+            Ok(form, form.ActionButton, "60")
+            MapDriver.Tap(form, 1100, 1000)
+            Ok(form, form.ActionButton, "80")
+            Assert.Equal({"ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่"}, Ok(form, form.AddPointButton, "T"))
+            Assert.Equal(2, SurveyCalculator.Column55Count)
         Finally
             Finish(form)
         End Try
