@@ -473,8 +473,16 @@ Partial Public Class Ӗ
                         InterStep = 8
                         SlopeA = (LineE1 - LineE2) / (LineN1 - LineN2)
                         SlopeB = (LineE3 - LineE4) / (LineN3 - LineN4)
-                        MatrixK(Column59Count, 59) = (SlopeA * LineN1 - SlopeB * LineN3 + LineE3 - LineE1) / (SlopeA - SlopeB)
-                        MatrixJ(Column59Count, 59) = SlopeA * MatrixK(Column59Count, 59) - SlopeA * LineN1 + LineE1
+                        If LineN1 = LineN2 Then
+                            MatrixK(Column59Count, 59) = LineN1
+                            MatrixJ(Column59Count, 59) = SlopeB * LineN1 - SlopeB * LineN3 + LineE3
+                        ElseIf LineN3 = LineN4 Then
+                            MatrixK(Column59Count, 59) = LineN3
+                            MatrixJ(Column59Count, 59) = SlopeA * LineN3 - SlopeA * LineN1 + LineE1
+                        Else
+                            MatrixK(Column59Count, 59) = (SlopeA * LineN1 - SlopeB * LineN3 + LineE3 - LineE1) / (SlopeA - SlopeB)
+                            MatrixJ(Column59Count, 59) = SlopeA * MatrixK(Column59Count, 59) - SlopeA * LineN1 + LineE1
+                        End If
                     End If
             End Select
         End If

@@ -201,6 +201,16 @@ Public Class PointJobsTests
             Assert.Equal(1050, RoundingModule.MatrixK(1, 59), 6)
             Assert.Equal(1050, RoundingModule.MatrixJ(1, 59), 6)
             Assert.Equal("", SurveyCalculator.CurrentCommand)
+            ' a line along one north (A to C) crosses the line from D through X at C's place
+            form.intersectionMenuItem.PerformClick()
+            MapDriver.Tap(form, 1000, 1000)
+            MapDriver.Tap(form, 1100, 1000)
+            MapDriver.Tap(form, 1000, 1100)
+            MapDriver.Tap(form, 1050, 1050)
+            Ok(form, form.ActionButton, "Y")
+            Assert.Equal("Y", RoundingModule.LabelGridB(2, 59))
+            Assert.Equal(1000, RoundingModule.MatrixK(2, 59), 6)
+            Assert.Equal(1100, RoundingModule.MatrixJ(2, 59), 6)
         Finally
             Finish(form)
         End Try
