@@ -615,11 +615,11 @@ Partial Public Class Ӗ
                     SurveyCalculator.DegreesMinutesToDecimal(RoundingModule.VectorG(SurveyCalculator.EditColumn)) + _
                     SurveyCalculator.DegreesMinutesToDecimal(RoundingModule.MatrixO(SurveyCalculator.EditRow, SurveyCalculator.EditColumn))
                 If SurveyCalculator.EditAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) >= 180 Then
-                    If SurveyCalculator.EditAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) > 180 And _
+                    If SurveyCalculator.EditAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) >= 180 And _
                         SurveyCalculator.EditAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) < 540 Then
                         SurveyCalculator.EditAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) = _
                             SurveyCalculator.EditAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) - 180
-                    ElseIf SurveyCalculator.EditAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) > 540 Then
+                    ElseIf SurveyCalculator.EditAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) >= 540 Then
                         SurveyCalculator.EditAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) = _
                             SurveyCalculator.EditAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) - 540
                     End If

@@ -194,6 +194,9 @@ Public Class EditJobsTests
                                                                   MapDriver.Tap(form, 999.5, 1000.5)
                                                                   Ok("90", "x")
                                                               End Sub))
+        Assert.Empty(Ok("0", "0.1")) ' azimuth 180 + 0 = 180 turns back to 0: 0.1 north of the station
+        Assert.Equal(1000.6, RoundingModule.MatrixK(0, 1), 9)
+        Assert.Equal(999.8, RoundingModule.MatrixJ(0, 1), 9)
     End Sub
 
     <Fact>
