@@ -150,7 +150,7 @@ Partial Public Class Ӗ
                 SurveyCalculator.CenterStringFormat.LineAlignment = StringAlignment.Center
                 SurveyCalculator.CenterStringFormat.FormatFlags = StringFormatFlags.NoClip
                 SurveyCalculator.LeftStringFormat.LineAlignment = StringAlignment.Center
-                SurveyCalculator.LeftStringFormat.Alignment = StringAlignment.Center
+                SurveyCalculator.LeftStringFormat.Alignment = StringAlignment.Near
                 SurveyCalculator.LeftStringFormat.FormatFlags = StringFormatFlags.NoClip
                 ButtonBack.Enabled = False
                 GridMenuItem.Checked = False
@@ -875,13 +875,13 @@ Partial Public Class Ӗ
                     MessageBox.Show("กรุณาป้อนเนื้อที่ เป็นตัวเลขเท่านั้น", "ERR", _
                         MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                         MessageBoxDefaultButton.Button1)
-                    InputTextBox.Focus()
+                    txtField2.Focus()
                 End If
                 If Not IsNumeric(InputTextBox.Text) Then
                     MessageBox.Show("กรุณาป้อนภาคทิศ เป็นตัวเลขเท่านั้น", "ERR", _
                         MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                         MessageBoxDefaultButton.Button1)
-                    txtField2.Focus()
+                    InputTextBox.Focus()
                 End If
             End If
         End If

@@ -241,7 +241,7 @@ Partial Public Class Ӗ
                 Next i
                 SplitAreaOffset = LimitedArea / 2
                 LimitedArea = 0
-                OnePointArea = 0
+                TwoPointArea = 0
                 compute_button.Visible = False
             Else
                 MessageBox.Show(" ต้องเลือกหมุดมากกว่า 1 จุด", "lanrenix", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)

@@ -156,7 +156,7 @@ ends:
     Private Sub ApplyNumericInput(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem60.Click
         Panel_alpha.Visible = False
         Panel_alpha.SendToBack()
-        If IsNumeric(TextBox_alpha.Text) Then
+        If IsNumeric(TextBox_alpha.Text) AndAlso System.Math.Abs(CDbl(TextBox_alpha.Text)) < Integer.MaxValue Then
             SurveyCalculator.alphavalue = System.Math.Abs(CInt(TextBox_alpha.Text))
         Else
             SurveyCalculator.alphavalue = 2

@@ -48,7 +48,7 @@ Partial Public Class Ӗ
             Next
         Next
         ' Entries 1..IntSlotG map to zero-based indexes 0..IntSlotG-1.
-        If (IntSlotG > 1) Then
+        If (IntSlotG > 0) Then
             For IntSlotF = 1 To IntSlotG
                 LabelArray(IntSlotF - 1) = ""
                 SeriesN(IntSlotF - 1) = 0
