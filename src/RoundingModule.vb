@@ -37,9 +37,9 @@ Module RoundingModule
         ' Rounds to seven decimals and converts back to Double, which drops trailing zeros before
         ' the digits are read by position from CStr below.
         in1 = Format(in1, "0.0000000")
-        ' Only a "." is searched for; when none is found the value is returned unchanged at the
-        ' end.
-        pointPos = InStr(1, CStr(in1), ".", CompareMethod.Text)
+        ' The culture's decimal separator is searched for; when none is found the value is
+        ' returned unchanged at the end.
+        pointPos = InStr(1, CStr(in1), System.Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator, CompareMethod.Text)
         If pointPos >= 1 Then
             ' With no fourth decimal digit the value already has at most three decimals and is
             ' returned as is.

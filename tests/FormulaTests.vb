@@ -56,6 +56,13 @@ Public Class FormulaTests
     <InlineData(7.0, 7.0)>
     Public Sub RoundingIsHalfUpToTheThousandth(value As Double, expected As Double)
         Assert.Equal(expected, lanrenix.RoundingModule.RoundHalfUpToThousandth(value), 9)
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE") ' a decimal comma
+            Assert.Equal(expected, lanrenix.RoundingModule.RoundHalfUpToThousandth(value), 9)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
     End Sub
 
     <Theory>
