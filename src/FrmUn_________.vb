@@ -31,6 +31,11 @@ Partial Public Class Ӗ
 
 		' drawing bounds
 		If SurveyCalculator.ࡘ = 0 Then
+			' Each fit starts from bounds not yet set, not from a previous paint's.
+			SurveyCalculator.MinEast = 0
+			SurveyCalculator.MinNorth = 0
+			SurveyCalculator.MaxEast = 0
+			SurveyCalculator.MaxNorth = 0
 			If RoundingModule.IntSlotG >= 2 Then
 				SurveyCalculator.MinEast = RoundingModule.SeriesL(0)
 				SurveyCalculator.MinNorth = RoundingModule.SeriesK(0)
@@ -68,8 +73,15 @@ Partial Public Class Ӗ
 				Next
 			End If
 
-			' Detail points only widen bounds already set above and do not reseed them.
+			' Detail points widen the bounds set above; with no traverse and no station they seed
+			' them from the first detail point.
 			If RoundingModule.IntSlotL > 0 Then
+				If RoundingModule.IntSlotG < 2 And RoundingModule.IntSlotI = 0 Then
+					SurveyCalculator.MinEast = RoundingModule.MatrixJ(0, 1)
+					SurveyCalculator.MinNorth = RoundingModule.MatrixK(0, 1)
+					SurveyCalculator.MaxEast = RoundingModule.MatrixJ(0, 1)
+					SurveyCalculator.MaxNorth = RoundingModule.MatrixK(0, 1)
+				End If
 				For RoundingModule.IntSlotE = 1 To RoundingModule.IntSlotL
 					For RoundingModule.IntSlotF = 0 To RoundingModule.IndexVector(RoundingModule.IntSlotE) - 1
 						If RoundingModule.MatrixJ(RoundingModule.IntSlotF, RoundingModule.IntSlotE) >= SurveyCalculator.MaxEast Then SurveyCalculator.MaxEast = RoundingModule.MatrixJ(RoundingModule.IntSlotF, RoundingModule.IntSlotE)

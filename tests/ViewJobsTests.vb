@@ -86,6 +86,18 @@ Public Class ViewJobsTests
     End Sub
 
     <Fact>
+    Public Sub J10_DetailPointsAloneAreFittedToTheirOwnExtent()
+        form.ResetGrid() ' a job of side shots only, away from the square drawn before
+        SurveyCalculator.Column50Count = 0
+        RoundingModule.IntSlotL = 1 : RoundingModule.IndexVector(1) = 2
+        RoundingModule.LabelGridB(0, 1) = "D1" : RoundingModule.MatrixJ(0, 1) = 5000 : RoundingModule.MatrixK(0, 1) = 3000
+        RoundingModule.LabelGridB(1, 1) = "D2" : RoundingModule.MatrixJ(1, 1) = 5100 : RoundingModule.MatrixK(1, 1) = 3100
+        form.Refresh()
+        Assert.Equal(100 * 5 / 3, SurveyCalculator.ࡉ, 6) ' the data's 100 m padded by a third on each side
+        AssertNear(Centre(), MapDriver.ScreenOf(form, 5050, 3050))
+    End Sub
+
+    <Fact>
     Public Sub J10_DisplayOptionsAndPresetsSwitchTheLayersTheyName()
         MapDriver.ClickOn(form.MenuItem61) ' "แปลงรวม": traverse lines and names and tie lines off; circles, mark names, parcels on
         Assert.Equal({0, 0, 0, 1, 1, 1}, {SurveyCalculator.check, SurveyCalculator.check2, SurveyCalculator.check3, SurveyCalculator.check_detail_minute_tenthsecond, SurveyCalculator.check_detail_second_tenthsecond, SurveyCalculator.check_tenthsecond})
