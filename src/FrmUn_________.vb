@@ -101,21 +101,25 @@ Partial Public Class Ӗ
 						SurveyCalculator.MinEast = RoundingModule.MatrixJ(1, 50)
 						SurveyCalculator.MinNorth = RoundingModule.MatrixK(1, 50)
 						' With a single stored point and nothing else to fit, the window runs from
-						' the point to the point plus a fifth of its own coordinates. For example,
-						' (1000, 2000) gives x 1000..1200 and y 2000..2400. This replaces any
-						' bounds taken from detail points above.
-						SurveyCalculator.MaxEast = RoundingModule.MatrixJ(1, 50) + RoundingModule.MatrixJ(1, 50) / 5
-						SurveyCalculator.MaxNorth = RoundingModule.MatrixK(1, 50) + RoundingModule.MatrixK(1, 50) / 5
+						' the point to the point plus a fifth of its own coordinates' size. For example,
+						' (1000, 2000) gives x 1000..1200 and y 2000..2400, (-1000, 2000) x -1000..-800.
+						' This replaces any bounds taken from detail points above.
+						SurveyCalculator.MaxEast = RoundingModule.MatrixJ(1, 50) + Math.Abs(RoundingModule.MatrixJ(1, 50)) / 5
+						SurveyCalculator.MaxNorth = RoundingModule.MatrixK(1, 50) + Math.Abs(RoundingModule.MatrixK(1, 50)) / 5
 					End If
 				Else
-					If RoundingModule.MatrixJ(1, 50) <> -9999.99999 Then
+					Dim firstRow As Integer = 1
+					Do While firstRow < SurveyCalculator.Column50Count And RoundingModule.MatrixJ(firstRow, 50) = -9999.99999
+						firstRow += 1
+					Loop
+					If RoundingModule.MatrixJ(firstRow, 50) <> -9999.99999 Then
 						' A bound of exactly 0 is treated as not yet set and is seeded from the
-						' first stored point. Real coordinates of 0 are therefore overwritten
-						' here.
-						If SurveyCalculator.MinEast = 0 Then SurveyCalculator.MinEast = RoundingModule.MatrixJ(1, 50)
-						If SurveyCalculator.MinNorth = 0 Then SurveyCalculator.MinNorth = RoundingModule.MatrixK(1, 50)
-						If SurveyCalculator.MaxEast = 0 Then SurveyCalculator.MaxEast = RoundingModule.MatrixJ(1, 50)
-						If SurveyCalculator.MaxNorth = 0 Then SurveyCalculator.MaxNorth = RoundingModule.MatrixK(1, 50)
+						' first stored point not deleted. Real coordinates of 0 are therefore
+						' overwritten here.
+						If SurveyCalculator.MinEast = 0 Then SurveyCalculator.MinEast = RoundingModule.MatrixJ(firstRow, 50)
+						If SurveyCalculator.MinNorth = 0 Then SurveyCalculator.MinNorth = RoundingModule.MatrixK(firstRow, 50)
+						If SurveyCalculator.MaxEast = 0 Then SurveyCalculator.MaxEast = RoundingModule.MatrixJ(firstRow, 50)
+						If SurveyCalculator.MaxNorth = 0 Then SurveyCalculator.MaxNorth = RoundingModule.MatrixK(firstRow, 50)
 					End If
 					For RoundingModule.IntSlotF = 1 To SurveyCalculator.Column50Count
 						If RoundingModule.MatrixJ(RoundingModule.IntSlotF, 50) <> -9999.99999 Then

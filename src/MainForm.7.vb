@@ -3,19 +3,24 @@ Partial Public Class Ӗ
 
 
     Public Sub ComputeExtremes(ByVal intx As Integer, ByVal inting As Integer)
+        Dim firstRow As Integer = 1
 
-        If RoundingModule.MatrixJ(1, inting) <> -9999.99999 Then
+        ' Unset bounds (0) are seeded from the first point of the column not deleted.
+        Do While firstRow < intx And RoundingModule.MatrixJ(firstRow, inting) = -9999.99999
+            firstRow += 1
+        Loop
+        If RoundingModule.MatrixJ(firstRow, inting) <> -9999.99999 Then
             If SurveyCalculator.MinEast = 0 Then
-                SurveyCalculator.MinEast = RoundingModule.MatrixJ(1, inting)
+                SurveyCalculator.MinEast = RoundingModule.MatrixJ(firstRow, inting)
             End If
             If SurveyCalculator.MinNorth = 0 Then
-                SurveyCalculator.MinNorth = RoundingModule.MatrixK(1, inting)
+                SurveyCalculator.MinNorth = RoundingModule.MatrixK(firstRow, inting)
             End If
             If SurveyCalculator.MaxEast = 0 Then
-                SurveyCalculator.MaxEast = RoundingModule.MatrixJ(1, inting)
+                SurveyCalculator.MaxEast = RoundingModule.MatrixJ(firstRow, inting)
             End If
             If SurveyCalculator.MaxNorth = 0 Then
-                SurveyCalculator.MaxNorth = RoundingModule.MatrixK(1, inting)
+                SurveyCalculator.MaxNorth = RoundingModule.MatrixK(firstRow, inting)
             End If
         End If
         For RoundingModule.IntSlotE = 1 To intx
