@@ -73,22 +73,26 @@ Partial Public Class Ӗ
 
 
         ' Drawing goes to a fresh Graphics for the form surface and is not kept, so the next
-        ' repaint of that area erases it.
+        ' repaint of that area erases it. The previous one is released first.
+        If SurveyCalculator.SelectionGraphics IsNot Nothing Then SurveyCalculator.SelectionGraphics.Dispose()
         SurveyCalculator.SelectionGraphics = Me.CreateGraphics
         SurveyCalculator.SelectionGraphics.DrawLine(SurveyCalculator.IndianRedPen, x1, y1, x2, y2)
 
     End Sub
     Public Sub drawline2(ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer)
+        If SurveyCalculator.SelectionGraphics IsNot Nothing Then SurveyCalculator.SelectionGraphics.Dispose()
         SurveyCalculator.SelectionGraphics = Me.CreateGraphics
         SurveyCalculator.SelectionGraphics.DrawLine(SurveyCalculator.MagentaPen, x1, y1, x2, y2)
     End Sub
     Public Sub bitmaps(ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer)
 
+        If SurveyCalculator.SelectionGraphics IsNot Nothing Then SurveyCalculator.SelectionGraphics.Dispose()
         SurveyCalculator.SelectionGraphics = Me.CreateGraphics
         SurveyCalculator.SelectionGraphics.DrawEllipse(SurveyCalculator.MagentaPen, x1, y1, x2, y2)
 
     End Sub
     Public Sub bitmaps2(ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer)
+        If SurveyCalculator.SelectionGraphics IsNot Nothing Then SurveyCalculator.SelectionGraphics.Dispose()
         SurveyCalculator.SelectionGraphics = Me.CreateGraphics
         SurveyCalculator.SelectionGraphics.DrawEllipse(SurveyCalculator.MagentaPenWide, x1, y1, x2, y2)
     End Sub

@@ -8,7 +8,7 @@ Partial Public Class Ӗ
 
     Private Sub MainForm_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
 
-        Dim g As Graphics = CreateGraphics()
+        Dim g As Graphics
 
         ' Runs at most once, since every path exits the sub, so the selection code below is
         ' reached only in zoom mode.
@@ -41,6 +41,7 @@ Partial Public Class Ӗ
         ' Repaint first so the outline drawn next is not erased.
         Me.Refresh()
 
+        g = CreateGraphics()
         g.DrawRectangle(SurveyCalculator.MagentaPen, CInt(SurveyCalculator.ZoomStartX), CInt(SurveyCalculator.ZoomStartY), CInt(Math.Abs(SurveyCalculator.ZoomEndX - SurveyCalculator.ZoomStartX)), CInt(Math.Abs(SurveyCalculator.ZoomEndY - SurveyCalculator.ZoomStartY)))
 
         g.Dispose()

@@ -86,6 +86,8 @@ Partial Public Class Ӗ
                 End If
             End If
         Next
+        labelFont.Dispose()
+        dotPen.Dispose()
     End Sub
 
     Public Function ToThaiDigits(ByVal aa As String) As Object
