@@ -368,6 +368,7 @@ Public Class closet
             RoundingModule.IntSlotF = 0
             Do
                 RoundingModule.IntSlotF = RoundingModule.IntSlotF + 1
+                If _selectedIndex + RoundingModule.IntSlotF > 49 Then Exit Do
                 If txtangle(_selectedIndex + RoundingModule.IntSlotF).Text = "" Then
                     Txtsta(_selectedIndex + RoundingModule.IntSlotF).Text = Txtsta(_selectedIndex + RoundingModule.IntSlotF - 1).Text
                     txtangle(_selectedIndex + RoundingModule.IntSlotF).Text = txtangle(_selectedIndex + RoundingModule.IntSlotF - 1).Text
@@ -391,6 +392,12 @@ Public Class closet
             o = 0
             Do
                 o = o + 1
+                If _selectedIndex + o > 49 Then
+                    Txtsta(49).Text = ""
+                    txtangle(49).Text = ""
+                    txtDist(49).Text = ""
+                    Exit Do
+                End If
                 Txtsta(_selectedIndex + o - 1).Text = Txtsta(_selectedIndex + o).Text
                 txtangle(_selectedIndex + o - 1).Text = txtangle(_selectedIndex + o).Text
                 txtDist(_selectedIndex + o - 1).Text = txtDist(_selectedIndex + o).Text

@@ -63,6 +63,40 @@ Public Class ClosetTests
         Assert.Contains("ค่าที่ยอมรับได้" & vbCrLf & lanrenix.SurveyCalculator.FormatDmsString(90 / 3600.0), texts(0))
         Assert.Contains("เกินเกณฑ์" & vbCrLf & lanrenix.SurveyCalculator.FormatDmsString(30 / 3600.0), texts(0))
     End Sub
+
+    <Fact>
+    Public Sub InsertAndDeleteWithEveryRowBelowFilledStayWithinTheFiftyRows()
+        Dim form As New closet()
+        FormDriver.Showing(form)
+        Try
+            For i = 0 To 49
+                JobFormRows.Row(Of TextBox)(form, "Txtsta", i).Text = "P" & CStr(i + 1)
+                JobFormRows.Row(Of TextBox)(form, "txtangle", i).Text = "90"
+                JobFormRows.Row(Of TextBox)(form, "txtDist", i).Text = "10"
+            Next
+            ' No empty row to push the rows into: nothing moves.
+            form._selectedIndex = 10
+            form.InsertButton.PerformClick()
+            Assert.Equal("P11", JobFormRows.Row(Of TextBox)(form, "Txtsta", 10).Text)
+            Assert.Equal("P50", JobFormRows.Row(Of TextBox)(form, "Txtsta", 49).Text)
+            ' The rows below move up and the last one empties.
+            form._selectedIndex = 10
+            form.DeleteButton.PerformClick()
+            Assert.Equal("P12", JobFormRows.Row(Of TextBox)(form, "Txtsta", 10).Text)
+            Assert.Equal("P50", JobFormRows.Row(Of TextBox)(form, "Txtsta", 48).Text)
+            Assert.Equal("", JobFormRows.Row(Of TextBox)(form, "Txtsta", 49).Text)
+            Assert.Equal("", JobFormRows.Row(Of TextBox)(form, "txtangle", 49).Text)
+            ' The last row itself.
+            JobFormRows.Row(Of TextBox)(form, "Txtsta", 49).Text = "P51"
+            JobFormRows.Row(Of TextBox)(form, "txtangle", 49).Text = "90"
+            form._selectedIndex = 49
+            form.DeleteButton.PerformClick()
+            Assert.Equal("", JobFormRows.Row(Of TextBox)(form, "Txtsta", 49).Text)
+            Assert.Equal("P50", JobFormRows.Row(Of TextBox)(form, "Txtsta", 48).Text)
+        Finally
+            form.Dispose()
+        End Try
+    End Sub
 End Class
 
 ' The job forms' row boxes are private arrays built at run time: read them by field name.
