@@ -407,6 +407,7 @@ Public Class closet
     End Sub
 
     Private Sub ComputeButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComputeButton.Click
+        Dim count As Integer
         Beep()
         _staCount = 0
         _angleCount = 0
@@ -425,19 +426,19 @@ Public Class closet
         Loop While txtDist(_distCount - 1).Text <> ""
         If _staCount < _angleCount Then
             If _angleCount < _distCount Then
-                RoundingModule.IntSlotG = _distCount - 1
+                count = _distCount - 1
             Else
-                RoundingModule.IntSlotG = _angleCount - 1
+                count = _angleCount - 1
             End If
         Else
             If _staCount < _distCount Then
-                RoundingModule.IntSlotG = _distCount - 1
+                count = _distCount - 1
             Else
-                RoundingModule.IntSlotG = _staCount - 1
+                count = _staCount - 1
             End If
         End If
 
-        If RoundingModule.IntSlotG <= 2 Then
+        If count <= 2 Then
             MessageBox.Show("กรุณาป้อนหมุดตั้งแต่ 3 หมุดขึ้นไป", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             Exit Sub
         End If
@@ -445,33 +446,6 @@ Public Class closet
         _duplicateFlag = 0
         _rowError = 0
         _headerError = 0
-        If SurveyCalculator.Method = "" Then
-            RoundingModule.TextKeyB = KBox.Text
-            RoundingModule.TextKeyA = HeightBox.Text
-        End If
-        RoundingModule.LabelText = NameBox.Text
-        RoundingModule.ScalarH = Val(NorthingBox.Text)
-        RoundingModule.ScalarF = Val(EastingBox.Text)
-        RoundingModule.ScalarE = Val(KBox.Text)
-        RoundingModule.ScalarI = Val(HeightBox.Text)
-        RoundingModule.ScalarB = Val(QuadrantBox.Text)
-        ReDim RoundingModule.LabelArray(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesN(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesE(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesO(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesC(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesA(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesB(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesD(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesF(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesG(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesM(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesJ(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesH(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesI(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesK(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesL(RoundingModule.IntSlotG)
-
         If SurveyCalculator.Method = "" Then
             If KBox.Text = "" Then
                 _headerError = 1
@@ -526,7 +500,7 @@ Public Class closet
         End If
         If _headerError = 1 Then Exit Sub
 
-        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
+        For RoundingModule.IntSlotF = 1 To count
             If Txtsta(RoundingModule.IntSlotF - 1).Text = "" Then
                 _rowError = 1
                 MessageBox.Show("กรุณาป้อนชื่อหมุด ลำดับที่ " & CStr(RoundingModule.IntSlotF), "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
@@ -573,14 +547,9 @@ Public Class closet
         Next
         If _rowError = 1 Then Exit Sub
 
-        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
-            RoundingModule.LabelArray(RoundingModule.IntSlotF - 1) = Txtsta(RoundingModule.IntSlotF - 1).Text
-            RoundingModule.SeriesN(RoundingModule.IntSlotF - 1) = CDbl(txtangle(RoundingModule.IntSlotF - 1).Text)
-            RoundingModule.SeriesE(RoundingModule.IntSlotF - 1) = CDbl(txtDist(RoundingModule.IntSlotF - 1).Text)
-        Next
-        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG - 1
-            For RoundingModule.IntSlotE = RoundingModule.IntSlotF To RoundingModule.IntSlotG - 1
-                If RoundingModule.LabelArray(RoundingModule.IntSlotF - 1) = RoundingModule.LabelArray(RoundingModule.IntSlotE) Then
+        For RoundingModule.IntSlotF = 1 To count - 1
+            For RoundingModule.IntSlotE = RoundingModule.IntSlotF To count - 1
+                If Txtsta(RoundingModule.IntSlotF - 1).Text = Txtsta(RoundingModule.IntSlotE).Text Then
                     MessageBox.Show("ชื่อหมุดซ้ำ กรุณาเปลี่ยนชื่อใหม่", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                     PinScrollBar.Value = CInt(Fix(RoundingModule.IntSlotE / 5))
                     Txtsta(RoundingModule.IntSlotE).Focus()
@@ -592,6 +561,39 @@ Public Class closet
             Next
         Next
         If _duplicateFlag = 1 Then Exit Sub
+
+        RoundingModule.IntSlotG = count
+        If SurveyCalculator.Method = "" Then
+            RoundingModule.TextKeyB = KBox.Text
+            RoundingModule.TextKeyA = HeightBox.Text
+        End If
+        RoundingModule.LabelText = NameBox.Text
+        RoundingModule.ScalarH = Val(NorthingBox.Text)
+        RoundingModule.ScalarF = Val(EastingBox.Text)
+        RoundingModule.ScalarE = Val(KBox.Text)
+        RoundingModule.ScalarI = Val(HeightBox.Text)
+        RoundingModule.ScalarB = Val(QuadrantBox.Text)
+        ReDim RoundingModule.LabelArray(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesN(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesE(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesO(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesC(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesA(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesB(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesD(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesF(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesG(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesM(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesJ(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesH(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesI(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesK(RoundingModule.IntSlotG)
+        ReDim RoundingModule.SeriesL(RoundingModule.IntSlotG)
+        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
+            RoundingModule.LabelArray(RoundingModule.IntSlotF - 1) = Txtsta(RoundingModule.IntSlotF - 1).Text
+            RoundingModule.SeriesN(RoundingModule.IntSlotF - 1) = CDbl(txtangle(RoundingModule.IntSlotF - 1).Text)
+            RoundingModule.SeriesE(RoundingModule.IntSlotF - 1) = CDbl(txtDist(RoundingModule.IntSlotF - 1).Text)
+        Next
 
         RoundingModule.ScalarC = SurveyCalculator.DegreesMinutesToDecimal(RoundingModule.ScalarB)
         For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG

@@ -9,6 +9,15 @@ Public Class ClosetTests
     Private Shared ReadOnly Distances() As Double = {100.03, 99.995, 100.0, 100.035}
 
     Friend Shared Function Compute(ByVal angle As String) As List(Of String)
+        Dim form = Filled(angle)
+        Try
+            Return FormDriver.Answering(Sub() form.ComputeButton.PerformClick())
+        Finally
+            form.Dispose()
+        End Try
+    End Function
+
+    Private Shared Function Filled(ByVal angle As String) As closet
         Dim form As New closet()
         FormDriver.Showing(form)
         form.NameBox.Text = "A"
@@ -22,11 +31,7 @@ Public Class ClosetTests
             JobFormRows.Row(Of TextBox)(form, "txtangle", i).Text = angle
             JobFormRows.Row(Of TextBox)(form, "txtDist", i).Text = CStr(Distances(i))
         Next
-        Try
-            Return FormDriver.Answering(Sub() form.ComputeButton.PerformClick())
-        Finally
-            form.Dispose()
-        End Try
+        Return form
     End Function
 
     <Fact>
@@ -62,6 +67,27 @@ Public Class ClosetTests
         Assert.Equal(1, texts.Count)
         Assert.Contains("ค่าที่ยอมรับได้" & vbCrLf & lanrenix.SurveyCalculator.FormatDmsString(90 / 3600.0), texts(0))
         Assert.Contains("เกินเกณฑ์" & vbCrLf & lanrenix.SurveyCalculator.FormatDmsString(30 / 3600.0), texts(0))
+    End Sub
+
+    <Fact>
+    Public Sub ComputeRefusedForAMissingDistanceKeepsTheEarlierLoop()
+        Dim form = Filled("90.0001")
+        Try
+            FormDriver.Answering(Sub() form.ComputeButton.PerformClick())
+            ' A fifth row typed without its distance: the compute is refused, the loop computed before stays.
+            JobFormRows.Row(Of TextBox)(form, "Txtsta", 4).Text = "E"
+            JobFormRows.Row(Of TextBox)(form, "txtangle", 4).Text = "90"
+            Dim texts = FormDriver.Answering(Sub() form.ComputeButton.PerformClick())
+
+            Assert.Equal({"กรุณาป้อนระยะทาง ลำดับที่ 5"}, texts)
+            Assert.Equal(4, RoundingModule.IntSlotG)
+            Assert.Equal("A", RoundingModule.LabelArray(3))
+            Assert.Equal(100.035, RoundingModule.SeriesE(3))
+            Assert.Equal(1000.0, RoundingModule.SeriesK(3), 6)
+            Assert.Equal(1000.0, RoundingModule.SeriesL(3), 6)
+        Finally
+            form.Dispose()
+        End Try
     End Sub
 
     <Fact>
