@@ -24,7 +24,7 @@ Public Class closet
     End Sub
 
     Private Sub closet_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
-        Dim ec, count As Integer
+        Dim ec As Integer
         ComputeButton.Focus()
         If SurveyCalculator.choice = 1 Then
             ScaleButton.Text = "x1"
@@ -79,12 +79,7 @@ Public Class closet
                     NameBox.Text = ""
                 End If
                 If RoundingModule.IntSlotG > 0 Then
-                    If RoundingModule.IntSlotG <= 5 Then
-                        count = RoundingModule.IntSlotG
-                    Else
-                        count = 5
-                    End If
-                    For ec = 1 To count
+                    For ec = 1 To RoundingModule.IntSlotG
                         Txtsta(ec - 1).Text = RoundingModule.LabelArray(ec - 1)
                         txtangle(ec - 1).Text = Format(RoundingModule.SeriesN(ec - 1), "0.0000")
                         txtDist(ec - 1).Text = Format(RoundingModule.SeriesE(ec - 1), SurveyCalculator.DisplayText)
