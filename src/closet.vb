@@ -924,10 +924,13 @@ Public Class closet
                 TxtOne.Text = ""
                 TxtOne.Focus()
             Else
-                If SurveyCalculator.Method = "" Then
-                    TxtOne.Text = CStr(SurveyCalculator.fac * CDbl(TxtOne.Text))
-                Else
-                    TxtOne.Text = CStr(CDbl(TxtOne.Text) / SurveyCalculator.fac)
+                If TxtOne.Modified Then
+                    If SurveyCalculator.Method = "" Then
+                        TxtOne.Text = CStr(SurveyCalculator.fac * CDbl(TxtOne.Text))
+                    Else
+                        TxtOne.Text = CStr(CDbl(TxtOne.Text) / SurveyCalculator.fac)
+                    End If
+                    TxtOne.Modified = False
                 End If
                 If _selectedIndex <> 49 Then
                     If (_selectedIndex + 1) Mod 5 = 0 Then
