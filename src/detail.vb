@@ -955,6 +955,7 @@ Public Class detail
             n = 0
             Do
                 n = n + 1
+                If _activeRow + n = 20 Then Exit Do
                 If angleText(_activeRow + n).Text = "" Then
                     pointText(_activeRow + n).Text = pointText(_activeRow + n - 1).Text
                     angleText(_activeRow + n).Text = angleText(_activeRow + n - 1).Text
@@ -982,6 +983,12 @@ Public Class detail
             n = 0
             Do
                 n = n + 1
+                If _activeRow + n = 20 Then
+                    pointText(19).Text = ""
+                    angleText(19).Text = ""
+                    distText(19).Text = ""
+                    Exit Do
+                End If
                 pointText(_activeRow + n - 1).Text = pointText(_activeRow + n).Text
                 angleText(_activeRow + n - 1).Text = angleText(_activeRow + n).Text
                 distText(_activeRow + n - 1).Text = distText(_activeRow + n).Text

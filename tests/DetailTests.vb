@@ -40,4 +40,30 @@ Public Class DetailTests
         Assert.True(RoundingModule.IntSlotL >= 1)
         Assert.True(lanrenix.My.AppContext.Forms.MainForm.DetailMenuItem.Checked)
     End Sub
+
+    <Fact>
+    Public Sub InsertAndDeleteKeepTheRowsUpToTheLast()
+        Dim form As New detail()
+        FormDriver.Showing(form)
+        For i = 0 To 19
+            JobFormRows.Row(Of TextBox)(form, "pointText", i).Text = "P" & (i + 1)
+            JobFormRows.Row(Of TextBox)(form, "angleText", i).Text = "90.0000"
+            JobFormRows.Row(Of TextBox)(form, "distText", i).Text = "10"
+        Next
+        Dim name = Function(i As Integer) JobFormRows.Row(Of TextBox)(form, "pointText", i).Text
+        Try
+            ' each step on the row the user last tapped; no room to insert while the rows below are full
+            form._activeRow = 3 : form.InsertButton.PerformClick()
+            Assert.Equal({"P4", "P20"}, {name(3), name(19)})
+            form._activeRow = 19 : form.DeleteButton.PerformClick()
+            Assert.Equal("", name(19))
+            form._activeRow = 19 : form.InsertButton.PerformClick()
+            form._activeRow = 3 : form.InsertButton.PerformClick()
+            Assert.Equal({"", "P4", "P19"}, {name(3), name(4), name(19)})
+            form._activeRow = 3 : form.DeleteButton.PerformClick()
+            Assert.Equal({"P4", "P19", ""}, {name(3), name(18), name(19)})
+        Finally
+            form.Dispose()
+        End Try
+    End Sub
 End Class
