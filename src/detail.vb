@@ -418,6 +418,7 @@ Public Class detail
                 Next
                 backsightCombo(0).Items.Clear()
                 If IntSlotJ = -1 Then
+                    foundColumn = 0
                     For j = 1 To rowCount - 1
                         For i = 1 To IndexTable(j)
                             If stationCombo(0).Text = LabelGridA(i - 1, j) Then
@@ -426,11 +427,13 @@ Public Class detail
                             End If
                         Next
                     Next
-                    backsightCombo(0).Items.Add(LabelRowsB(foundColumn))
-                    backsightCombo(0).Text = LabelRowsB(foundColumn)
-                    azimuthText(0).Text = Fix(MatrixI(foundRow, foundColumn)) & "." & Format(Fix((MatrixI(foundRow, foundColumn) - Fix(MatrixI(foundRow, foundColumn))) * 60), "00") & Format(RoundToNearestWhole(((MatrixI(foundRow, foundColumn) - Fix(MatrixI(foundRow, foundColumn))) * 60 - Fix((MatrixI(foundRow, foundColumn) - Fix(MatrixI(foundRow, foundColumn))) * 60)) * 60), "00")
-                    northText(0).Text = Format(MatrixB(foundRow, foundColumn), SurveyCalculator.DisplayText)
-                    eastText(0).Text = Format(MatrixD(foundRow, foundColumn), SurveyCalculator.DisplayText)
+                    If foundColumn <> 0 Then
+                        backsightCombo(0).Items.Add(LabelRowsB(foundColumn))
+                        backsightCombo(0).Text = LabelRowsB(foundColumn)
+                        azimuthText(0).Text = Fix(MatrixI(foundRow, foundColumn)) & "." & Format(Fix((MatrixI(foundRow, foundColumn) - Fix(MatrixI(foundRow, foundColumn))) * 60), "00") & Format(RoundToNearestWhole(((MatrixI(foundRow, foundColumn) - Fix(MatrixI(foundRow, foundColumn))) * 60 - Fix((MatrixI(foundRow, foundColumn) - Fix(MatrixI(foundRow, foundColumn))) * 60)) * 60), "00")
+                        northText(0).Text = Format(MatrixB(foundRow, foundColumn), SurveyCalculator.DisplayText)
+                        eastText(0).Text = Format(MatrixD(foundRow, foundColumn), SurveyCalculator.DisplayText)
+                    End If
                 ElseIf IntSlotP = 1 Then
                     If IntSlotJ = 0 Then
                         backsightCombo(0).Items.Add(LabelArray(IntSlotG - 1))

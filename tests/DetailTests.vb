@@ -66,4 +66,33 @@ Public Class DetailTests
             form.Dispose()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub AStationNameFoundInNoListFillsInNoOtherPoint()
+        Dim form As New detail()
+        FormDriver.Showing(form)
+        Dim station = JobFormRows.Row(Of ComboBox)(form, "stationCombo", 0)
+        Dim saved() As Object = {RoundingModule.IntSlotO, RoundingModule.IntSlotG, RoundingModule.LabelGridA(0, 1), RoundingModule.IndexTable(1), RoundingModule.LabelRowsB(1), RoundingModule.MatrixB(0, 1)}
+        ' a side shot S1 from station A, offered as a station
+        RoundingModule.IntSlotO = 3 : RoundingModule.IntSlotG = 0
+        RoundingModule.LabelGridA(0, 1) = "S1" : RoundingModule.IndexTable(1) = 1
+        RoundingModule.LabelRowsB(1) = "A" : RoundingModule.MatrixB(0, 1) = 2000
+        Try
+            MapDriver.Raise(station, "OnGotFocus", EventArgs.Empty)
+            station.Text = "S1"
+            MapDriver.Raise(station, "OnLostFocus", EventArgs.Empty)
+            Assert.Equal("A", JobFormRows.Row(Of ComboBox)(form, "backsightCombo", 0).Text)
+            ' a new name: its boxes are left for the user
+            MapDriver.Raise(station, "OnGotFocus", EventArgs.Empty)
+            station.Text = "Z"
+            MapDriver.Raise(station, "OnLostFocus", EventArgs.Empty)
+            Assert.NotEqual("A", JobFormRows.Row(Of ComboBox)(form, "backsightCombo", 0).Text)
+            Assert.Equal("", JobFormRows.Row(Of TextBox)(form, "northText", 0).Text)
+            Assert.Equal("", JobFormRows.Row(Of TextBox)(form, "azimuthText", 0).Text)
+        Finally
+            form.Dispose()
+            RoundingModule.IntSlotO = saved(0) : RoundingModule.IntSlotG = saved(1) : RoundingModule.LabelGridA(0, 1) = saved(2)
+            RoundingModule.IndexTable(1) = saved(3) : RoundingModule.LabelRowsB(1) = saved(4) : RoundingModule.MatrixB(0, 1) = saved(5)
+        End Try
+    End Sub
 End Class
