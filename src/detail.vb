@@ -645,7 +645,6 @@ Public Class detail
         If SurveyCalculator.EnteredCode <> SurveyCalculator.RegisteredCode Then
             Me.Visible = False
         End If
-        IndexVector(CInt(PointNumberLabel.Text)) = IntSlotM
         If IntSlotM = 0 Then
             inputError = 1
             MessageBox.Show("กรุณาป้อนชื่อหมุด", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
@@ -751,6 +750,7 @@ Public Class detail
             End If
         Next
         If inputError <> 1 Then
+            IndexVector(CInt(PointNumberLabel.Text)) = IntSlotM
             For i = 1 To IntSlotM
                 For sta = st To st
                     LabelGridB(i - 1, sta) = pointText(i - 1).Text

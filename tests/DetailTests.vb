@@ -24,9 +24,13 @@ Public Class DetailTests
         lanrenix.My.AppContext.Forms.MainForm.DetailMenuItem.Checked = False
 
         Dim texts = FormDriver.Answering(Sub() form.ComputeButton.PerformClick())
+        ' a fourth tie named but not yet measured: asked for, and the station keeps its three ties
+        JobFormRows.Row(Of TextBox)(form, "pointText", 3).Text = "T4"
+        Dim unmeasured = FormDriver.Answering(Sub() form.ComputeButton.PerformClick())
         form.Dispose()
 
         Assert.Empty(texts)
+        Assert.Equal(2, unmeasured.Count)
         ' forward azimuth = 45 + angle + 180: 0, 90 and 315.5 degrees
         Dim north() As Double = {2050, 2000, 2000 + 20 * Math.Cos(315.5 * Math.PI / 180)}
         Dim east() As Double = {3000, 3040, 3000 + 20 * Math.Sin(315.5 * Math.PI / 180)}
