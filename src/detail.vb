@@ -672,7 +672,7 @@ Public Class detail
         If northText(0).Text = "" Then
             inputError = 1
             MessageBox.Show("กรุณาป้อนค่าพิกัดเหนือ", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            pointText(0).Focus()
+            northText(0).Focus()
         ElseIf Not IsNumeric(northText(0).Text) Then
             inputError = 1
             MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
@@ -709,7 +709,7 @@ Public Class detail
                 inputError = 1
                 MessageBox.Show("กรุณาป้อนชื่อหมุด  ลำดับที่" & i, "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 PointScrollBar.Value = CInt(Fix((i - 1) / 5))
-                angleText(i - 1).Focus()
+                pointText(i - 1).Focus()
                 If Not InputPanel1.Enabled Then
                     InputPanel1.Enabled = True
                 End If
