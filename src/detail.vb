@@ -504,6 +504,11 @@ Public Class detail
         If SurveyCalculator.LookupMode = 1 Then
             If SurveyCalculator.LookupEntry(backsightCombo(0).Text, SurveyCalculator.LookupIndex, SurveyCalculator.LookupNorth, SurveyCalculator.LookupEast) Then
                 bearing = SurveyCalculator.CalculateBearing(SurveyCalculator.LookupEast, SurveyCalculator.LookupNorth, CDbl(eastText(0).Text), CDbl(northText(0).Text))
+            Else
+                azimuthText(0).Text = ""
+                MessageBox.Show("กรุณาป้อนค่าภาคทิศ", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                azimuthText(0).Focus()
+                Exit Sub
             End If
             azimuthText(0).Text = SurveyCalculator.FormatDegreesMinutes(bearing * 180 / 3.14159265358979)
             Exit Sub
