@@ -418,6 +418,7 @@ Public Class detail
                 Next
                 backsightCombo(0).Items.Clear()
                 If IntSlotJ = -1 Then
+                    foundColumn = 0
                     For j = 1 To rowCount - 1
                         For i = 1 To IndexTable(j)
                             If stationCombo(0).Text = LabelGridA(i - 1, j) Then
@@ -426,11 +427,13 @@ Public Class detail
                             End If
                         Next
                     Next
-                    backsightCombo(0).Items.Add(LabelRowsB(foundColumn))
-                    backsightCombo(0).Text = LabelRowsB(foundColumn)
-                    azimuthText(0).Text = Fix(MatrixI(foundRow, foundColumn)) & "." & Format(Fix((MatrixI(foundRow, foundColumn) - Fix(MatrixI(foundRow, foundColumn))) * 60), "00") & Format(RoundToNearestWhole(((MatrixI(foundRow, foundColumn) - Fix(MatrixI(foundRow, foundColumn))) * 60 - Fix((MatrixI(foundRow, foundColumn) - Fix(MatrixI(foundRow, foundColumn))) * 60)) * 60), "00")
-                    northText(0).Text = Format(MatrixB(foundRow, foundColumn), SurveyCalculator.DisplayText)
-                    eastText(0).Text = Format(MatrixD(foundRow, foundColumn), SurveyCalculator.DisplayText)
+                    If foundColumn <> 0 Then
+                        backsightCombo(0).Items.Add(LabelRowsB(foundColumn))
+                        backsightCombo(0).Text = LabelRowsB(foundColumn)
+                        azimuthText(0).Text = Fix(MatrixI(foundRow, foundColumn)) & "." & Format(Fix((MatrixI(foundRow, foundColumn) - Fix(MatrixI(foundRow, foundColumn))) * 60), "00") & Format(RoundToNearestWhole(((MatrixI(foundRow, foundColumn) - Fix(MatrixI(foundRow, foundColumn))) * 60 - Fix((MatrixI(foundRow, foundColumn) - Fix(MatrixI(foundRow, foundColumn))) * 60)) * 60), "00")
+                        northText(0).Text = Format(MatrixB(foundRow, foundColumn), SurveyCalculator.DisplayText)
+                        eastText(0).Text = Format(MatrixD(foundRow, foundColumn), SurveyCalculator.DisplayText)
+                    End If
                 ElseIf IntSlotP = 1 Then
                     If IntSlotJ = 0 Then
                         backsightCombo(0).Items.Add(LabelArray(IntSlotG - 1))
@@ -501,6 +504,11 @@ Public Class detail
         If SurveyCalculator.LookupMode = 1 Then
             If SurveyCalculator.LookupEntry(backsightCombo(0).Text, SurveyCalculator.LookupIndex, SurveyCalculator.LookupNorth, SurveyCalculator.LookupEast) Then
                 bearing = SurveyCalculator.CalculateBearing(SurveyCalculator.LookupEast, SurveyCalculator.LookupNorth, CDbl(eastText(0).Text), CDbl(northText(0).Text))
+            Else
+                azimuthText(0).Text = ""
+                MessageBox.Show("กรุณาป้อนค่าภาคทิศ", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                azimuthText(0).Focus()
+                Exit Sub
             End If
             azimuthText(0).Text = SurveyCalculator.FormatDegreesMinutes(bearing * 180 / 3.14159265358979)
             Exit Sub
@@ -642,7 +650,6 @@ Public Class detail
         If SurveyCalculator.EnteredCode <> SurveyCalculator.RegisteredCode Then
             Me.Visible = False
         End If
-        IndexVector(CInt(PointNumberLabel.Text)) = IntSlotM
         If IntSlotM = 0 Then
             inputError = 1
             MessageBox.Show("กรุณาป้อนชื่อหมุด", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
@@ -670,7 +677,7 @@ Public Class detail
         If northText(0).Text = "" Then
             inputError = 1
             MessageBox.Show("กรุณาป้อนค่าพิกัดเหนือ", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            pointText(0).Focus()
+            northText(0).Focus()
         ElseIf Not IsNumeric(northText(0).Text) Then
             inputError = 1
             MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
@@ -707,7 +714,7 @@ Public Class detail
                 inputError = 1
                 MessageBox.Show("กรุณาป้อนชื่อหมุด  ลำดับที่" & i, "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 PointScrollBar.Value = CInt(Fix((i - 1) / 5))
-                angleText(i - 1).Focus()
+                pointText(i - 1).Focus()
                 If Not InputPanel1.Enabled Then
                     InputPanel1.Enabled = True
                 End If
@@ -748,6 +755,7 @@ Public Class detail
             End If
         Next
         If inputError <> 1 Then
+            IndexVector(CInt(PointNumberLabel.Text)) = IntSlotM
             For i = 1 To IntSlotM
                 For sta = st To st
                     LabelGridB(i - 1, sta) = pointText(i - 1).Text
@@ -955,6 +963,7 @@ Public Class detail
             n = 0
             Do
                 n = n + 1
+                If _activeRow + n = 20 Then Exit Do
                 If angleText(_activeRow + n).Text = "" Then
                     pointText(_activeRow + n).Text = pointText(_activeRow + n - 1).Text
                     angleText(_activeRow + n).Text = angleText(_activeRow + n - 1).Text
@@ -982,6 +991,12 @@ Public Class detail
             n = 0
             Do
                 n = n + 1
+                If _activeRow + n = 20 Then
+                    pointText(19).Text = ""
+                    angleText(19).Text = ""
+                    distText(19).Text = ""
+                    Exit Do
+                End If
                 pointText(_activeRow + n - 1).Text = pointText(_activeRow + n).Text
                 angleText(_activeRow + n - 1).Text = angleText(_activeRow + n).Text
                 distText(_activeRow + n - 1).Text = distText(_activeRow + n).Text

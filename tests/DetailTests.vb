@@ -24,9 +24,13 @@ Public Class DetailTests
         lanrenix.My.AppContext.Forms.MainForm.DetailMenuItem.Checked = False
 
         Dim texts = FormDriver.Answering(Sub() form.ComputeButton.PerformClick())
+        ' a fourth tie named but not yet measured: asked for, and the station keeps its three ties
+        JobFormRows.Row(Of TextBox)(form, "pointText", 3).Text = "T4"
+        Dim unmeasured = FormDriver.Answering(Sub() form.ComputeButton.PerformClick())
         form.Dispose()
 
         Assert.Empty(texts)
+        Assert.Equal(2, unmeasured.Count)
         ' forward azimuth = 45 + angle + 180: 0, 90 and 315.5 degrees
         Dim north() As Double = {2050, 2000, 2000 + 20 * Math.Cos(315.5 * Math.PI / 180)}
         Dim east() As Double = {3000, 3040, 3000 + 20 * Math.Sin(315.5 * Math.PI / 180)}
@@ -39,5 +43,60 @@ Public Class DetailTests
         Assert.Equal("A", RoundingModule.LabelsC(1))
         Assert.True(RoundingModule.IntSlotL >= 1)
         Assert.True(lanrenix.My.AppContext.Forms.MainForm.DetailMenuItem.Checked)
+    End Sub
+
+    <Fact>
+    Public Sub InsertAndDeleteKeepTheRowsUpToTheLast()
+        Dim form As New detail()
+        FormDriver.Showing(form)
+        For i = 0 To 19
+            JobFormRows.Row(Of TextBox)(form, "pointText", i).Text = "P" & (i + 1)
+            JobFormRows.Row(Of TextBox)(form, "angleText", i).Text = "90.0000"
+            JobFormRows.Row(Of TextBox)(form, "distText", i).Text = "10"
+        Next
+        Dim name = Function(i As Integer) JobFormRows.Row(Of TextBox)(form, "pointText", i).Text
+        Try
+            ' each step on the row the user last tapped; no room to insert while the rows below are full
+            form._activeRow = 3 : form.InsertButton.PerformClick()
+            Assert.Equal({"P4", "P20"}, {name(3), name(19)})
+            form._activeRow = 19 : form.DeleteButton.PerformClick()
+            Assert.Equal("", name(19))
+            form._activeRow = 19 : form.InsertButton.PerformClick()
+            form._activeRow = 3 : form.InsertButton.PerformClick()
+            Assert.Equal({"", "P4", "P19"}, {name(3), name(4), name(19)})
+            form._activeRow = 3 : form.DeleteButton.PerformClick()
+            Assert.Equal({"P4", "P19", ""}, {name(3), name(18), name(19)})
+        Finally
+            form.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AStationNameFoundInNoListFillsInNoOtherPoint()
+        Dim form As New detail()
+        FormDriver.Showing(form)
+        Dim station = JobFormRows.Row(Of ComboBox)(form, "stationCombo", 0)
+        Dim saved() As Object = {RoundingModule.IntSlotO, RoundingModule.IntSlotG, RoundingModule.LabelGridA(0, 1), RoundingModule.IndexTable(1), RoundingModule.LabelRowsB(1), RoundingModule.MatrixB(0, 1)}
+        ' a side shot S1 from station A, offered as a station
+        RoundingModule.IntSlotO = 3 : RoundingModule.IntSlotG = 0
+        RoundingModule.LabelGridA(0, 1) = "S1" : RoundingModule.IndexTable(1) = 1
+        RoundingModule.LabelRowsB(1) = "A" : RoundingModule.MatrixB(0, 1) = 2000
+        Try
+            MapDriver.Raise(station, "OnGotFocus", EventArgs.Empty)
+            station.Text = "S1"
+            MapDriver.Raise(station, "OnLostFocus", EventArgs.Empty)
+            Assert.Equal("A", JobFormRows.Row(Of ComboBox)(form, "backsightCombo", 0).Text)
+            ' a new name: its boxes are left for the user
+            MapDriver.Raise(station, "OnGotFocus", EventArgs.Empty)
+            station.Text = "Z"
+            MapDriver.Raise(station, "OnLostFocus", EventArgs.Empty)
+            Assert.NotEqual("A", JobFormRows.Row(Of ComboBox)(form, "backsightCombo", 0).Text)
+            Assert.Equal("", JobFormRows.Row(Of TextBox)(form, "northText", 0).Text)
+            Assert.Equal("", JobFormRows.Row(Of TextBox)(form, "azimuthText", 0).Text)
+        Finally
+            form.Dispose()
+            RoundingModule.IntSlotO = saved(0) : RoundingModule.IntSlotG = saved(1) : RoundingModule.LabelGridA(0, 1) = saved(2)
+            RoundingModule.IndexTable(1) = saved(3) : RoundingModule.LabelRowsB(1) = saved(4) : RoundingModule.MatrixB(0, 1) = saved(5)
+        End Try
     End Sub
 End Class
