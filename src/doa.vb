@@ -697,11 +697,11 @@ Public Class doa
         Loop While txtstence(chk_sta - 1).Text <> ""
         Do
             chk_angle = chk_angle + 1
-            If chk_sta = 21 And Not (txtstence(19).Text = "") Then Exit Do
+            If chk_angle = 21 And Not (txtangle(19).Text = "") Then Exit Do
         Loop While txtangle(chk_angle - 1).Text <> ""
         Do
             chk_dist = chk_dist + 1
-            If chk_sta = 21 And Not (txtstence(19).Text = "") Then Exit Do
+            If chk_dist = 21 And Not (txtdist(19).Text = "") Then Exit Do
         Loop While txtdist(chk_dist - 1).Text <> ""
         If chk_sta < chk_angle Then
             If chk_angle < chk_dist Then
@@ -1058,6 +1058,7 @@ Public Class doa
             k = 0
             Do
                 k = k + 1
+                If act_row + k > 19 Then Exit Do
                 If txtangle(act_row + k).Text = "" Then
                     txtstence(act_row + k).Text = txtstence(act_row + k - 1).Text
                     txtangle(act_row + k).Text = txtangle(act_row + k - 1).Text
@@ -1081,6 +1082,12 @@ Public Class doa
             k = 0
             Do
                 k = k + 1
+                If act_row + k > 19 Then
+                    txtstence(19).Text = ""
+                    txtangle(19).Text = ""
+                    txtdist(19).Text = ""
+                    Exit Do
+                End If
                 txtstence(act_row + k - 1).Text = txtstence(act_row + k).Text
                 txtangle(act_row + k - 1).Text = txtangle(act_row + k).Text
                 txtdist(act_row + k - 1).Text = txtdist(act_row + k).Text
@@ -1199,10 +1206,14 @@ Public Class doa
         txtdist_keypress = CType(sender, TextBox)
         If e.KeyChar = Chr(13) Then
             If IsNumeric(txtdist_keypress.Text) Then
-                If SurveyCalculator.form_no = "" Then
-                    txtdist_keypress.Text = CStr(SurveyCalculator.add_scale * CDbl(txtdist_keypress.Text))
-                Else
-                    txtdist_keypress.Text = CStr(CDbl(txtdist_keypress.Text) / SurveyCalculator.add_scale)
+                ' only a distance typed since the last Enter is scaled, not one already scaled
+                If txtdist_keypress.Modified Then
+                    If SurveyCalculator.form_no = "" Then
+                        txtdist_keypress.Text = CStr(SurveyCalculator.add_scale * CDbl(txtdist_keypress.Text))
+                    Else
+                        txtdist_keypress.Text = CStr(CDbl(txtdist_keypress.Text) / SurveyCalculator.add_scale)
+                    End If
+                    txtdist_keypress.Modified = False
                 End If
                 If act_row <> 19 Then
                     If (act_row + 1) Mod 4 = 0 Then

@@ -41,4 +41,49 @@ Public Class DoaTests
         Assert.Equal(3, RoundingModule.IntSlotO)
         Assert.True(lanrenix.My.AppContext.Forms.Form1.chkStep3.Checked)
     End Sub
+
+    <Fact>
+    Public Sub TheTwentiethRowTakesADistanceOnceAndRowEditsStopThere()
+        Dim form As New doa()
+        FormDriver.Showing(form)
+        Dim table = RoundingModule.IndexTable(1), stations = RoundingModule.IntSlotI
+        Try
+            For i = 0 To 19
+                JobFormRows.Row(Of TextBox)(form, "txtstence", i).Text = If(i = 2, "", "S" & (i + 1))
+                JobFormRows.Row(Of TextBox)(form, "txtangle", i).Text = "90.0000"
+                JobFormRows.Row(Of TextBox)(form, "txtdist", i).Text = "10"
+            Next
+            ' 2 typed at x40 in the last row, where Enter leaves the focus: 80 however often Enter is pressed
+            form.btn1.PerformClick()
+            Dim last = JobFormRows.Row(Of TextBox)(form, "txtdist", 19)
+            last.Text = "2"
+            last.Modified = True
+            form.act_row = 19
+            For n = 1 To 2
+                form.txtdist_KeyPress(last, New KeyPressEventArgs(ChrW(13)))
+            Next
+            form.btn1.PerformClick()
+            Assert.Equal("80", last.Text)
+
+            ' every angle and distance filled, the third name missing: asked for, not a crash
+            Dim texts = FormDriver.Answering(Sub() form.btncompute.PerformClick())
+            Assert.Contains("กรุณาป้อนชื่อหมุด ลำดับที่3", texts)
+
+            ' insert with no free row below: nothing moves; delete: the rows below move up, the last is emptied
+            JobFormRows.Row(Of TextBox)(form, "txtstence", 2).Text = "S3"
+            form.act_row = 5
+            form.btninsert.PerformClick()
+            Assert.Equal("S6", JobFormRows.Row(Of TextBox)(form, "txtstence", 5).Text)
+            Assert.Equal("S20", JobFormRows.Row(Of TextBox)(form, "txtstence", 19).Text)
+            form.act_row = 5
+            form.btndel.PerformClick()
+            Assert.Equal("S7", JobFormRows.Row(Of TextBox)(form, "txtstence", 5).Text)
+            Assert.Equal("S20", JobFormRows.Row(Of TextBox)(form, "txtstence", 18).Text)
+            Assert.Equal("", JobFormRows.Row(Of TextBox)(form, "txtangle", 19).Text)
+        Finally
+            form.Dispose()
+            RoundingModule.IndexTable(1) = table
+            RoundingModule.IntSlotI = stations
+        End Try
+    End Sub
 End Class
