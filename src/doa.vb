@@ -574,6 +574,12 @@ Public Class doa
         If SurveyCalculator.LookupMode = 1 Then
             If SurveyCalculator.LookupEntry(cmbcode1(0).Text, SurveyCalculator.LookupIndex, SurveyCalculator.LookupNorth, SurveyCalculator.LookupEast) Then
                 az = SurveyCalculator.CalculateBearing(CDbl(txtndfb(0).Text), CDbl(txtchang(0).Text), SurveyCalculator.LookupEast, SurveyCalculator.LookupNorth)
+            Else
+                MessageBox.Show("กรุณาป้อนชื่อหมุดธงหลัง", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
+                    MessageBoxDefaultButton.Button1)
+                txtcode2(0).Text = ""
+                cmbcode1(0).Focus()
+                Exit Sub
             End If
             txtcode2(0).Text = SurveyCalculator.FormatDegreesMinutes(az * 180 / 3.14159265358979)
         Else

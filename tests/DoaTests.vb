@@ -86,4 +86,26 @@ Public Class DoaTests
             RoundingModule.IntSlotI = stations
         End Try
     End Sub
+
+    <Fact>
+    Public Sub ABacksightTheLookupDoesNotFindIsAskedForAgain()
+        Dim form As New doa()
+        FormDriver.Showing(form)
+        SurveyCalculator.LookupMode = 1
+        Try
+            JobFormRows.Row(Of ComboBox)(form, "cmbpointty", 0).Text = "A"
+            JobFormRows.Row(Of TextBox)(form, "txtchang", 0).Text = "2000"
+            JobFormRows.Row(Of TextBox)(form, "txtndfb", 0).Text = "3000"
+            Dim backsight = JobFormRows.Row(Of ComboBox)(form, "cmbcode1", 0)
+            backsight.Items.Add("B")
+
+            Dim texts = FormDriver.Answering(Sub() backsight.SelectedIndex = 0)
+
+            Assert.Equal({"กรุณาป้อนชื่อหมุดธงหลัง"}, texts)
+            Assert.Equal("", JobFormRows.Row(Of TextBox)(form, "txtcode2", 0).Text)
+        Finally
+            SurveyCalculator.LookupMode = 0
+            form.Dispose()
+        End Try
+    End Sub
 End Class
