@@ -309,6 +309,7 @@ Partial Public Class Ӛ
                 sz = 1
                 sts = 1
                 MessageBox.Show("กรุณาป้อนระยะเดินลำดับที่ " & RoundingModule.IntSlotF, "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotF - 1) / 4))
                 szAngle(RoundingModule.IntSlotF - 1).Focus()
                 If Not InputPanel1.Enabled Then
                     InputPanel1.Enabled = True
@@ -325,6 +326,13 @@ Partial Public Class Ӛ
                 End If
             End If
         Next
+        If Not IsNumeric(txtanglefinal.Text) Then
+            z1 = 1
+            sz = 1
+            sts = 1
+            MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            txtanglefinal.Focus()
+        End If
 
         If z1 <> 1 Then
             For RoundingModule.IntSlotF = 1 To max
@@ -333,7 +341,7 @@ Partial Public Class Ӛ
             Next
 
             For RoundingModule.IntSlotF = 1 To max
-                For RoundingModule.IntSlotE = RoundingModule.IntSlotF To max
+                For RoundingModule.IntSlotE = RoundingModule.IntSlotF To max - 1
                     If szstart(RoundingModule.IntSlotF - 1).Text = szstart(RoundingModule.IntSlotE).Text Then
                         MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                         PinScrollBar.Value = CInt(Fix(RoundingModule.IntSlotE / 4))
@@ -394,7 +402,7 @@ Partial Public Class Ӛ
         If Val(txtanglefinal.Text) <> SurveyCalculator.OnlineDistance Then
             SurveyCalculator.ब(0) = 0
             For RoundingModule.IntSlotF = 1 To max
-                SurveyCalculator.ब(RoundingModule.IntSlotF) = SurveyCalculator.OnlineDistance / CDbl(txtanglefinal.Text) * CDbl(szDist(RoundingModule.IntSlotF - 1).Text) + SurveyCalculator.ब(RoundingModule.IntSlotF - 1)
+                SurveyCalculator.ब(RoundingModule.IntSlotF) = SurveyCalculator.OnlineDistance / CDbl(txtanglefinal.Text) * Val(szDist(RoundingModule.IntSlotF - 1).Text) + SurveyCalculator.ब(RoundingModule.IntSlotF - 1)
             Next
         End If
 
@@ -449,10 +457,11 @@ Partial Public Class Ӛ
         Dim i As Integer
         Dim txt As System.Windows.Forms.TextBox
         txt = CType(sender, System.Windows.Forms.TextBox)
+        dists = True
         szDist(0).Text = szAngle(0).Text
         SurveyCalculator.ब(0) = Val(szAngle(0).Text)
         i = 1
-        Do While szstart(i).Text <> ""
+        Do While i < 60 AndAlso szstart(i).Text <> ""
             SurveyCalculator.ब(i) = Val(szAngle(i).Text) - Val(szAngle(i - 1).Text)
             If SurveyCalculator.ब(i) = 0 Then
                 szDist(i).Text = ""
@@ -461,6 +470,7 @@ Partial Public Class Ӛ
             End If
             i = i + 1
         Loop
+        dists = False
         FinalDistanceTextBox.Text = Format(SurveyCalculator.OnlineDistance - Val(szAngle(i - 1).Text), SurveyCalculator.DisplayText)
     End Sub
 
@@ -468,10 +478,11 @@ Partial Public Class Ӛ
         Dim k As Integer
         Dim txt As System.Windows.Forms.TextBox
         txt = CType(sender, System.Windows.Forms.TextBox)
+        If dists Then Exit Sub
         szDist(0).Text = szAngle(0).Text
         SurveyCalculator.ब(0) = Val(szAngle(0).Text)
         k = 1
-        Do While szstart(k).Text <> ""
+        Do While k < 60 AndAlso szstart(k).Text <> ""
             SurveyCalculator.ब(k) = Val(szDist(k).Text)
             If SurveyCalculator.ब(k) = 0 Then
                 szAngle(k).Text = ""
@@ -521,6 +532,7 @@ Partial Public Class Ӛ
             RoundingModule.IntSlotF = 0
             Do
                 RoundingModule.IntSlotF = RoundingModule.IntSlotF + 1
+                If _selectedRow + RoundingModule.IntSlotF > 59 Then Exit Do ' no empty row below: nothing moves
                 If szAngle(_selectedRow + RoundingModule.IntSlotF).Text = "" Then
                     szstart(_selectedRow + RoundingModule.IntSlotF).Text = szstart(_selectedRow + RoundingModule.IntSlotF - 1).Text
                     szAngle(_selectedRow + RoundingModule.IntSlotF).Text = szAngle(_selectedRow + RoundingModule.IntSlotF - 1).Text
@@ -544,10 +556,10 @@ Partial Public Class Ӛ
             i = 0
             Do
                 i = i + 1
-                szstart(_selectedRow + i - 1).Text = szstart(_selectedRow + i).Text
-                szAngle(_selectedRow + i - 1).Text = szAngle(_selectedRow + i).Text
-                szDist(_selectedRow + i - 1).Text = szDist(_selectedRow + i).Text
-            Loop While szAngle(_selectedRow + i).Text <> ""
+                szstart(_selectedRow + i - 1).Text = If(_selectedRow + i < 60, szstart(_selectedRow + i).Text, "")
+                szAngle(_selectedRow + i - 1).Text = If(_selectedRow + i < 60, szAngle(_selectedRow + i).Text, "")
+                szDist(_selectedRow + i - 1).Text = If(_selectedRow + i < 60, szDist(_selectedRow + i).Text, "")
+            Loop While _selectedRow + i < 60 AndAlso szAngle(_selectedRow + i).Text <> ""
         End If
         _selectedRow = -1
     End Sub
@@ -681,7 +693,7 @@ Partial Public Class Ӛ
                 txt.Focus()
             Else
                 i = 1
-                Do While szstart(i).Text <> ""
+                Do While i < 60 AndAlso szstart(i).Text <> ""
                     i = i + 1
                 Loop
                 txtanglefinal.Text = Format(Val(FinalDistanceTextBox.Text) + Val(szAngle(i - 1).Text), SurveyCalculator.DisplayText)
@@ -705,7 +717,7 @@ Partial Public Class Ӛ
                 txt.Focus()
             Else
                 i = 1
-                Do While szstart(i).Text <> ""
+                Do While i < 60 AndAlso szstart(i).Text <> ""
                     i = i + 1
                 Loop
                 FinalDistanceTextBox.Text = Format(Val(txtanglefinal.Text) - Val(szAngle(i - 1).Text), SurveyCalculator.DisplayText)
