@@ -427,8 +427,8 @@ Partial Public Class ค่าพิกัดฉาก
                             If RoundingModule.LabelGridB(RoundingModule.IntSlotF - 1, RoundingModule.IntSlotE) = SurveyCalculator.PointNames(RoundingModule.IntSlotC - 1) Then
                                 MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                                 DuplicateNameFlag = 1
-                                PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotF - 1) / 6))
-                                StationBoxes(RoundingModule.IntSlotF - 1).Focus()
+                                PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotC - 1) / 6))
+                                StationBoxes(RoundingModule.IntSlotC - 1).Focus()
                                 If Not InputPanel1.Enabled Then
                                     InputPanel1.Enabled = True
                                 End If
@@ -464,6 +464,7 @@ Partial Public Class ค่าพิกัดฉาก
             RoundingModule.IntSlotF = 0
             Do
                 RoundingModule.IntSlotF = RoundingModule.IntSlotF + 1
+                If SelectedRow + RoundingModule.IntSlotF > 59 Then Exit Do ' no empty row below: nothing moves
                 If AngleBoxes(SelectedRow + RoundingModule.IntSlotF).Text = "" Then
                     StationBoxes(SelectedRow + RoundingModule.IntSlotF).Text = StationBoxes(SelectedRow + RoundingModule.IntSlotF - 1).Text
                     AngleBoxes(SelectedRow + RoundingModule.IntSlotF).Text = AngleBoxes(SelectedRow + RoundingModule.IntSlotF - 1).Text
@@ -487,10 +488,10 @@ Partial Public Class ค่าพิกัดฉาก
             k = 0
             Do
                 k = k + 1
-                StationBoxes(SelectedRow + k - 1).Text = StationBoxes(SelectedRow + k).Text
-                AngleBoxes(SelectedRow + k - 1).Text = AngleBoxes(SelectedRow + k).Text
-                DistanceBoxes(SelectedRow + k - 1).Text = DistanceBoxes(SelectedRow + k).Text
-            Loop While AngleBoxes(SelectedRow + k).Text <> ""
+                StationBoxes(SelectedRow + k - 1).Text = If(SelectedRow + k < 60, StationBoxes(SelectedRow + k).Text, "")
+                AngleBoxes(SelectedRow + k - 1).Text = If(SelectedRow + k < 60, AngleBoxes(SelectedRow + k).Text, "")
+                DistanceBoxes(SelectedRow + k - 1).Text = If(SelectedRow + k < 60, DistanceBoxes(SelectedRow + k).Text, "")
+            Loop While SelectedRow + k < 60 AndAlso AngleBoxes(SelectedRow + k).Text <> ""
         End If
         SelectedRow = -1
     End Sub
@@ -605,8 +606,13 @@ Partial Public Class ค่าพิกัดฉาก
                 MessageBox.Show("ไม่มีไฟล์นี้ในระบบ", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             Case DialogResult.OK
                 fire = New System.IO.StreamReader(MsgOF.FileName, System.Text.Encoding.Default)
+                For RoundingModule.IntSlotF = 1 To 60
+                    StationBoxes(RoundingModule.IntSlotF - 1).Text = ""
+                    AngleBoxes(RoundingModule.IntSlotF - 1).Text = ""
+                    DistanceBoxes(RoundingModule.IntSlotF - 1).Text = ""
+                Next
                 RoundingModule.IntSlotE = 0
-                While fire.EndOfStream = False
+                While fire.EndOfStream = False And RoundingModule.IntSlotE < 60
                     str = fire.ReadLine
                     position = 1
                     ch = ""
@@ -626,6 +632,7 @@ Partial Public Class ค่าพิกัดฉาก
                     Loop
                     If formatError = 1 Then
                         MessageBox.Show("รูปแบบข้อมูลในไฟล์" & MsgOF.FileName & " ไม่ถูกต้อง", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                        fire.Close()
                         Exit Sub
                     End If
                     stationName = str.Substring(0, CInt(commaPosition - 1))
@@ -646,9 +653,11 @@ Partial Public Class ค่าพิกัดฉาก
                     Loop
                     If formatError = 1 Then
                         MessageBox.Show("รูปแบบข้อมูลในไฟล์" & MsgOF.FileName & " ไม่ถูกต้อง", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                        fire.Close()
                         Exit Sub
                     End If
                     If stationName = "" And northText = "" And eastText = "" Then
+                        fire.Close()
                         Exit Sub
                     End If
                     northText = rest.Substring(0, CInt(commaPosition - 1))

@@ -44,7 +44,8 @@ Public Class KnownCoordinatesTests
     <Fact>
     Public Sub ReadButtonLoadsANameNEFile()
         Dim path = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "lanrenix-known-" & Guid.NewGuid().ToString("N") & ".txt")
-        File.WriteAllLines(path, {"หมุด1,1000.5,2000.25", "หมุด2,1010,2020.75"})
+        Dim numbers = Enumerable.Range(1, 61).ToArray() ' one line more than the form's sixty rows
+        File.WriteAllLines(path, numbers.Select(Function(i) "หมุด" & i & "," & (1000.5 + i) & "," & (2000.25 + i)))
         lanrenix.SurveyCalculator.Column50Count = 0 ' a new job: no known points yet
         Dim form As New lanrenix.ค่าพิกัดฉาก()
         Try
@@ -52,6 +53,16 @@ Public Class KnownCoordinatesTests
             Dim shown = FormDriver.ChoosingFile(path, Sub() form.ReadFileButton.PerformClick())
             Assert.Empty(shown)
             Assert.Equal(path, form.Label1.Text)
+            Assert.Equal("หมุด60", Box(form, "txtsta59").Text)
+            form.SelectedRow = 59 ' the last row deleted
+            form.DeleteButton.PerformClick()
+            Assert.Equal("", Box(form, "txtsta59").Text)
+            Confirm(form)
+            Dim kept = numbers.Take(59)
+            AssertColumn50(kept.Select(Function(i) "หมุด" & i).ToArray(), kept.Select(Function(i) 1000.5 + i).ToArray(), kept.Select(Function(i) 2000.25 + i).ToArray())
+
+            File.WriteAllLines(path, {"หมุด1,1000.5,2000.25", "หมุด2,1010,2020.75"}) ' a shorter file read next replaces the rows
+            Assert.Empty(FormDriver.ChoosingFile(path, Sub() form.ReadFileButton.PerformClick()))
             Confirm(form)
             AssertColumn50({"หมุด1", "หมุด2"}, {1000.5, 1010}, {2000.25, 2020.75})
         Finally
