@@ -259,7 +259,7 @@ Partial Public Class Ӗ
 
     Public Sub getstatus()
         key = Microsoft.Win32.Registry.CurrentUser
-        addKey = key.CreateSubKey("Software\Minnesota\first IDstatus 121")
+        addKey = key.CreateSubKey("Software\Minnesota\first IDst121")
         SurveyCalculator.levelOrder = CInt(addKey.GetValue("statur121"))
 
     End Sub
@@ -274,7 +274,7 @@ Partial Public Class Ӗ
 
     Public Sub getAdmin()
         key = Microsoft.Win32.Registry.CurrentUser
-        addKey = key.CreateSubKey("Software\Minnesota\first IDstatus Admin111")
+        addKey = key.CreateSubKey("Software\Minnesota\first IDadmin111")
         SurveyCalculator.administratorOnly = CShort(addKey.GetValue("administrator111"))
 
     End Sub

@@ -108,6 +108,7 @@ Public Class FileJobsTests
             MakeJob(map)
             Dim saved = JobFields()
             Dim before = Drawing(map)
+            SurveyCalculator.levelOrder = 3 : SurveyCalculator.administratorOnly = 1
             map.SaveMenuItem.Enabled = False
             ' Not named yet: the save button asks for a name first (save as).
             Dim shown = FormDriver.ChoosingFile(file, Sub() MapDriver.ClickOn(map.button1))
@@ -115,8 +116,13 @@ Public Class FileJobsTests
             Assert.True(map.SaveMenuItem.Enabled)
             Assert.Equal(file, map.label2.Text)
 
-            ' The program again, with its tables empty.
+            ' The program again, with its tables empty; its start reads back the settings the save kept.
             map.ResetGrid()
+            SurveyCalculator.levelOrder = 0 : SurveyCalculator.administratorOnly = 0
+            map.getstatus()
+            map.getAdmin()
+            Assert.Equal(3, SurveyCalculator.levelOrder)
+            Assert.Equal(1S, SurveyCalculator.administratorOnly)
             map.TraverseMenuItem.Checked = False
             Assert.NotEqual(saved, JobFields())
             shown = FormDriver.ChoosingFile(file, Sub() map.openMenu.PerformClick())
@@ -136,6 +142,7 @@ Public Class FileJobsTests
         Finally
             map.ResetGrid()
             map.SaveMenuItem.Enabled = False
+            SurveyCalculator.levelOrder = 0 : SurveyCalculator.administratorOnly = 0
             System.IO.File.Delete(file)
         End Try
     End Sub
