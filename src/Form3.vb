@@ -261,6 +261,7 @@ Partial Public Class Ӗ
         key = Microsoft.Win32.Registry.CurrentUser
         addKey = key.CreateSubKey("Software\Minnesota\first IDst121")
         SurveyCalculator.levelOrder = CInt(addKey.GetValue("statur121"))
+        addKey.Close()
 
     End Sub
 
@@ -269,6 +270,7 @@ Partial Public Class Ӗ
         key = Microsoft.Win32.Registry.CurrentUser
         addKey = key.CreateSubKey("Software\Minnesota\first IDst121")
         addKey.SetValue("statur121", SurveyCalculator.levelOrder)
+        addKey.Close()
 
     End Sub
 
@@ -276,6 +278,7 @@ Partial Public Class Ӗ
         key = Microsoft.Win32.Registry.CurrentUser
         addKey = key.CreateSubKey("Software\Minnesota\first IDadmin111")
         SurveyCalculator.administratorOnly = CShort(addKey.GetValue("administrator111"))
+        addKey.Close()
 
     End Sub
 
@@ -284,6 +287,7 @@ Partial Public Class Ӗ
         key = Microsoft.Win32.Registry.CurrentUser
         addKey = key.CreateSubKey("Software\Minnesota\first IDadmin111")
         addKey.SetValue("administrator111", SurveyCalculator.administratorOnly)
+        addKey.Close()
 
     End Sub
 
@@ -292,6 +296,7 @@ Partial Public Class Ӗ
         addKey = key.CreateSubKey("Software\Minnesota\EZ converted video3")
         RoundingModule.TextKeyB = CStr(addKey.GetValue("C1"))
         RoundingModule.TextKeyA = CStr(addKey.GetValue("C2"))
+        addKey.Close()
     End Sub
 
     Public Sub saveeZ()
@@ -299,6 +304,7 @@ Partial Public Class Ӗ
         addKey = key.CreateSubKey("")
         addKey.SetValue("", RoundingModule.TextKeyB)
         addKey.SetValue("", RoundingModule.TextKeyA)
+        addKey.Close()
     End Sub
 
     Public Sub getSerial()
