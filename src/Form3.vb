@@ -181,7 +181,7 @@ Partial Public Class Ӗ
             SurveyCalculator.CenterStringFormat.LineAlignment = StringAlignment.Center
             SurveyCalculator.CenterStringFormat.FormatFlags = StringFormatFlags.NoClip
             SurveyCalculator.LeftStringFormat.LineAlignment = StringAlignment.Center
-            SurveyCalculator.LeftStringFormat.Alignment = StringAlignment.Center
+            SurveyCalculator.LeftStringFormat.Alignment = StringAlignment.Near
             SurveyCalculator.LeftStringFormat.FormatFlags = StringFormatFlags.NoClip
 
             ButtonBack.Enabled = False
