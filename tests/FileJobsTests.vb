@@ -148,9 +148,9 @@ Public Class FileJobsTests
     End Sub
 
     <Fact>
-    Public Sub OpenRefusesAFileOfAnotherVersionAndCancelKeepsTheJob()
+    Public Sub OpenRefusesAFileOfAnotherVersionOrWithABadNumberAndCancelKeepsTheJob()
         Dim map = MapDriver.Map()
-        Dim file = TempFile(".txt")
+        Dim file = TempFile(".txt"), broken = TempFile(".txt")
         Try
             MakeJob(map)
             Dim kept = JobFields()
@@ -163,10 +163,18 @@ Public Class FileJobsTests
             shown = FormDriver.ChoosingFile(file, Sub() map.openMenu.PerformClick())
             Assert.Equal({"กรุณาเลือกไฟล์ใหม่ ข้อมูลไม่ถูกเวอร์ชั่น"}, shown)
             Assert.Equal("job", SurveyCalculator.placename)
+
+            ' This version, but a scale that is no number: refused the same way, and the file is let go (it can be
+            ' written again).
+            System.IO.File.WriteAllLines(broken, {"", "100,x", "0,0", "100,100"})
+            shown = FormDriver.ChoosingFile(broken, Sub() map.openMenu.PerformClick())
+            Assert.Equal({"กรุณาเลือกไฟล์ใหม่ ข้อมูลไม่ถูกเวอร์ชั่น"}, shown)
+            Assert.Equal("job", SurveyCalculator.placename)
+            System.IO.File.WriteAllText(broken, "")
         Finally
             map.ResetGrid()
-            GC.Collect() : GC.WaitForPendingFinalizers() ' the refusing reader is left open
             System.IO.File.Delete(file)
+            System.IO.File.Delete(broken)
         End Try
     End Sub
 
