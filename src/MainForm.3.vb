@@ -28,6 +28,8 @@ Partial Public Class Ӗ
                 TraverseMenuItem.Checked = False
                 chkStep3.Checked = False
                 DetailMenuItem.Checked = False
+                table52Check.Checked = False
+                Ԍ.Checked = False
 
                 ' อ่าน
                 reader = New System.IO.StreamReader(openDialog.FileName)

@@ -104,6 +104,8 @@ Partial Public Class Ӗ
                     TraverseMenuItem.Checked = False
                     chkStep3.Checked = False
                     DetailMenuItem.Checked = False
+                    table52Check.Checked = False
+                    Ԍ.Checked = False
                     Call PromptForSaveFile()
                     SurveyCalculator.ptype = "m"
                     Button1.Visible = True
@@ -133,6 +135,8 @@ Partial Public Class Ӗ
                     TraverseMenuItem.Checked = False
                     chkStep3.Checked = False
                     DetailMenuItem.Checked = False
+                    table52Check.Checked = False
+                    Ԍ.Checked = False
                     Call PromptForSaveFile()
                     SurveyCalculator.ptype = ""
                     MenuItem25.Text = "เปลี่ยนเป็นงานเส้น"
