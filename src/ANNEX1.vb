@@ -94,7 +94,6 @@ Case DialogResult.Cancel
 MessageBox.Show("กรุณาเลือกไฟล์ที่ต้องการลบ", "คำเตือน", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
 Case DialogResult.OK
 filename = dlgOpen.FileName
-dlgOpen.Dispose()
 Dim confirm As DialogResult = MessageBox.Show("ลบไฟล์" & filename, "ยืนยันการลบไฟล์", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button2)
 
 If confirm = DialogResult.Yes Then
@@ -103,6 +102,7 @@ label1.Text = "ลบไฟล์  "
 label2.Text = filename
 End If
 End Select
+dlgOpen.Dispose()
 End Sub
 
 Private Sub OnToggleAskButtonsClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuToggleAskButtons.Click
@@ -139,9 +139,9 @@ MessageBox.Show("ยังไม่ได้บันทึก", "คำเต�
 Case DialogResult.OK
 fpoint = fdia.FileName
 SavePoints()
-fdia.Dispose()
 
 End Select
+fdia.Dispose()
 End Sub
 
 Public Sub SavePoints()

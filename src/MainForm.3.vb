@@ -564,7 +564,6 @@ Partial Public Class Ӗ
                 End Try
 
                 SurveyCalculator.placename = openDialog.FileName
-                openDialog.Dispose()
                 SurveyCalculator.ࡘ = 1
                 Me.Refresh()
 
@@ -575,6 +574,7 @@ Partial Public Class Ӗ
             Case DialogResult.Cancel
                 MessageBox.Show("มันไม่ได้เป็นไฟล์ VPS เวอร์ชันปัจจุบัน", "VPS: รุ่นเก่า", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
         End Select
+        openDialog.Dispose()
 
     End Sub
 End Class

@@ -169,8 +169,10 @@ Partial Public Class Ӗ
             Case Windows.Forms.DialogResult.Cancel
                 Call ResetGrid()
                 MessageBox.Show("ยังไม่ได้บันทึก", "คำร้อง", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
+                myDialog.Dispose()
                 Exit Sub
             Case Else
+                myDialog.Dispose()
                 Exit Sub
         End Select
         myDialog.Dispose()
@@ -290,11 +292,11 @@ Partial Public Class Ӗ
             Case Windows.Forms.DialogResult.OK
                 SurveyCalculator.placename = myDialog.FileName
                 WriteSurveyFile()
-                myDialog.Dispose()
                 SaveMenuItem.Enabled = True
             Case Windows.Forms.DialogResult.Cancel
                 MessageBox.Show("ยังไม่ได้บันทึก", "คำร้อง", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
         End Select
+        myDialog.Dispose()
     End Sub
 
     Private Sub HandleArrowKey(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown

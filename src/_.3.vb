@@ -363,7 +363,6 @@ Partial Public Class Ӗ
                     MessageBox.Show("ยังไม่ได้บันทึก", "", MessageBoxButtons.OK, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button1)
                 Case DialogResult.OK
                     bmp.Save(SurveyCalculator.SaveFileName, ImageFormat.Jpeg)
-                    saveDialog.Dispose()
                     MessageBox.Show("บันทึกไฟล์ภาพ" & vbCrLf & "มาตราส่วน " & scaleText & vbCrLf & "เรียบร้อยแล้ว", "บันทึกไฟล์ภาพ", MessageBoxButtons.OK, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button1)
             End Select
         Catch ex As Exception When Err.Number = 7
@@ -371,6 +370,11 @@ Partial Public Class Ӗ
         Finally
             bmp.Dispose()
             g.Dispose()
+            saveDialog.Dispose()
+            redPen.Dispose()
+            blackPen.Dispose()
+            smallFont.Dispose()
+            largeFont.Dispose()
         End Try
     End Sub
 End Class
