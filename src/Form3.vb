@@ -181,7 +181,7 @@ Partial Public Class Ӗ
             SurveyCalculator.CenterStringFormat.LineAlignment = StringAlignment.Center
             SurveyCalculator.CenterStringFormat.FormatFlags = StringFormatFlags.NoClip
             SurveyCalculator.LeftStringFormat.LineAlignment = StringAlignment.Center
-            SurveyCalculator.LeftStringFormat.Alignment = StringAlignment.Center
+            SurveyCalculator.LeftStringFormat.Alignment = StringAlignment.Near
             SurveyCalculator.LeftStringFormat.FormatFlags = StringFormatFlags.NoClip
 
             ButtonBack.Enabled = False
@@ -259,8 +259,9 @@ Partial Public Class Ӗ
 
     Public Sub getstatus()
         key = Microsoft.Win32.Registry.CurrentUser
-        addKey = key.CreateSubKey("Software\Minnesota\first IDstatus 121")
+        addKey = key.CreateSubKey("Software\Minnesota\first IDst121")
         SurveyCalculator.levelOrder = CInt(addKey.GetValue("statur121"))
+        addKey.Close()
 
     End Sub
 
@@ -269,13 +270,15 @@ Partial Public Class Ӗ
         key = Microsoft.Win32.Registry.CurrentUser
         addKey = key.CreateSubKey("Software\Minnesota\first IDst121")
         addKey.SetValue("statur121", SurveyCalculator.levelOrder)
+        addKey.Close()
 
     End Sub
 
     Public Sub getAdmin()
         key = Microsoft.Win32.Registry.CurrentUser
-        addKey = key.CreateSubKey("Software\Minnesota\first IDstatus Admin111")
+        addKey = key.CreateSubKey("Software\Minnesota\first IDadmin111")
         SurveyCalculator.administratorOnly = CShort(addKey.GetValue("administrator111"))
+        addKey.Close()
 
     End Sub
 
@@ -284,6 +287,7 @@ Partial Public Class Ӗ
         key = Microsoft.Win32.Registry.CurrentUser
         addKey = key.CreateSubKey("Software\Minnesota\first IDadmin111")
         addKey.SetValue("administrator111", SurveyCalculator.administratorOnly)
+        addKey.Close()
 
     End Sub
 
@@ -292,6 +296,7 @@ Partial Public Class Ӗ
         addKey = key.CreateSubKey("Software\Minnesota\EZ converted video3")
         RoundingModule.TextKeyB = CStr(addKey.GetValue("C1"))
         RoundingModule.TextKeyA = CStr(addKey.GetValue("C2"))
+        addKey.Close()
     End Sub
 
     Public Sub saveeZ()
@@ -299,6 +304,7 @@ Partial Public Class Ӗ
         addKey = key.CreateSubKey("")
         addKey.SetValue("", RoundingModule.TextKeyB)
         addKey.SetValue("", RoundingModule.TextKeyA)
+        addKey.Close()
     End Sub
 
     Public Sub getSerial()

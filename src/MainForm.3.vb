@@ -28,9 +28,12 @@ Partial Public Class Ӗ
                 TraverseMenuItem.Checked = False
                 chkStep3.Checked = False
                 DetailMenuItem.Checked = False
+                table52Check.Checked = False
+                Ԍ.Checked = False
 
                 ' อ่าน
                 reader = New System.IO.StreamReader(openDialog.FileName)
+                Try
                 part1 = ""
                 part2 = ""
                 part3 = ""
@@ -553,11 +556,14 @@ Partial Public Class Ӗ
                         SurveyCalculator.ࢠ(i) = CInt(line)
                     Next
                 End If
-
-                reader.Close()
+                Catch ex As InvalidCastException
+                    MessageBox.Show("กรุณาเลือกไฟล์ใหม่ ข้อมูลไม่ถูกเวอร์ชั่น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                    Return
+                Finally
+                    reader.Close()
+                End Try
 
                 SurveyCalculator.placename = openDialog.FileName
-                openDialog.Dispose()
                 SurveyCalculator.ࡘ = 1
                 Me.Refresh()
 
@@ -568,6 +574,7 @@ Partial Public Class Ӗ
             Case DialogResult.Cancel
                 MessageBox.Show("มันไม่ได้เป็นไฟล์ VPS เวอร์ชันปัจจุบัน", "VPS: รุ่นเก่า", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
         End Select
+        openDialog.Dispose()
 
     End Sub
 End Class

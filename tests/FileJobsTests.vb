@@ -108,6 +108,7 @@ Public Class FileJobsTests
             MakeJob(map)
             Dim saved = JobFields()
             Dim before = Drawing(map)
+            SurveyCalculator.levelOrder = 3 : SurveyCalculator.administratorOnly = 1
             map.SaveMenuItem.Enabled = False
             ' Not named yet: the save button asks for a name first (save as).
             Dim shown = FormDriver.ChoosingFile(file, Sub() MapDriver.ClickOn(map.button1))
@@ -115,8 +116,13 @@ Public Class FileJobsTests
             Assert.True(map.SaveMenuItem.Enabled)
             Assert.Equal(file, map.label2.Text)
 
-            ' The program again, with its tables empty.
+            ' The program again, with its tables empty; its start reads back the settings the save kept.
             map.ResetGrid()
+            SurveyCalculator.levelOrder = 0 : SurveyCalculator.administratorOnly = 0
+            map.getstatus()
+            map.getAdmin()
+            Assert.Equal(3, SurveyCalculator.levelOrder)
+            Assert.Equal(1S, SurveyCalculator.administratorOnly)
             map.TraverseMenuItem.Checked = False
             Assert.NotEqual(saved, JobFields())
             shown = FormDriver.ChoosingFile(file, Sub() map.openMenu.PerformClick())
@@ -136,14 +142,15 @@ Public Class FileJobsTests
         Finally
             map.ResetGrid()
             map.SaveMenuItem.Enabled = False
+            SurveyCalculator.levelOrder = 0 : SurveyCalculator.administratorOnly = 0
             System.IO.File.Delete(file)
         End Try
     End Sub
 
     <Fact>
-    Public Sub OpenRefusesAFileOfAnotherVersionAndCancelKeepsTheJob()
+    Public Sub OpenRefusesAFileOfAnotherVersionOrWithABadNumberAndCancelKeepsTheJob()
         Dim map = MapDriver.Map()
-        Dim file = TempFile(".txt")
+        Dim file = TempFile(".txt"), broken = TempFile(".txt")
         Try
             MakeJob(map)
             Dim kept = JobFields()
@@ -156,10 +163,18 @@ Public Class FileJobsTests
             shown = FormDriver.ChoosingFile(file, Sub() map.openMenu.PerformClick())
             Assert.Equal({"กรุณาเลือกไฟล์ใหม่ ข้อมูลไม่ถูกเวอร์ชั่น"}, shown)
             Assert.Equal("job", SurveyCalculator.placename)
+
+            ' This version, but a scale that is no number: refused the same way, and the file is let go (it can be
+            ' written again).
+            System.IO.File.WriteAllLines(broken, {"", "100,x", "0,0", "100,100"})
+            shown = FormDriver.ChoosingFile(broken, Sub() map.openMenu.PerformClick())
+            Assert.Equal({"กรุณาเลือกไฟล์ใหม่ ข้อมูลไม่ถูกเวอร์ชั่น"}, shown)
+            Assert.Equal("job", SurveyCalculator.placename)
+            System.IO.File.WriteAllText(broken, "")
         Finally
             map.ResetGrid()
-            GC.Collect() : GC.WaitForPendingFinalizers() ' the refusing reader is left open
             System.IO.File.Delete(file)
+            System.IO.File.Delete(broken)
         End Try
     End Sub
 
