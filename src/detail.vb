@@ -1096,10 +1096,14 @@ Public Class detail
         Dim box As TextBox = CType(sender, TextBox)
         If e.KeyChar = ChrW(13) Then
             If IsNumeric(box.Text) Then
-                If SurveyCalculator.ScaleMode <> "" Then
-                    box.Text = CStr(CDbl(box.Text) / SurveyCalculator.ScaleFactor)
-                Else
-                    box.Text = CStr(SurveyCalculator.ScaleFactor * CDbl(box.Text))
+                ' only a distance typed since the last Enter is scaled, not one already scaled
+                If box.Modified Then
+                    If SurveyCalculator.ScaleMode <> "" Then
+                        box.Text = CStr(CDbl(box.Text) / SurveyCalculator.ScaleFactor)
+                    Else
+                        box.Text = CStr(SurveyCalculator.ScaleFactor * CDbl(box.Text))
+                    End If
+                    box.Modified = False
                 End If
                 If _activeRow <> 19 Then
                     If (_activeRow + 1) Mod 5 <> 0 Then

@@ -56,6 +56,15 @@ Public Class DetailTests
         Next
         Dim name = Function(i As Integer) JobFormRows.Row(Of TextBox)(form, "pointText", i).Text
         Try
+            ' 2 typed at x40 in the last row: 80 however often Enter is pressed
+            Dim last = JobFormRows.Row(Of TextBox)(form, "distText", 19)
+            last.Text = "2" : last.Modified = True
+            form._activeRow = 19 : form.ScaleButton.PerformClick()
+            For n = 1 To 2
+                form.OnDistanceKeyPress(last, New KeyPressEventArgs(ChrW(13)))
+            Next
+            form.ScaleButton.PerformClick()
+            Assert.Equal("80", last.Text)
             ' each step on the row the user last tapped; no room to insert while the rows below are full
             form._activeRow = 3 : form.InsertButton.PerformClick()
             Assert.Equal({"P4", "P20"}, {name(3), name(19)})
