@@ -556,7 +556,7 @@ Partial Public Class Ӗ
                         SurveyCalculator.ࢠ(i) = CInt(line)
                     Next
                 End If
-                Catch ex As InvalidCastException
+                Catch ex As Exception
                     MessageBox.Show("กรุณาเลือกไฟล์ใหม่ ข้อมูลไม่ถูกเวอร์ชั่น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                     Return
                 Finally

@@ -5,8 +5,8 @@ Partial Public Class Ӗ
 
     ' Zerlegt den Text in drei durch Kommas getrennte Teile
     Public Sub SplitTriple(ByVal input As String, ByRef first As String, ByRef second As String, ByRef third As String)
-        ' The input must contain at least two commas, because each search loop below ends only
-        ' when it finds a comma.
+        ' Each search loop below ends at a comma or at the end of the text; a text with fewer than
+        ' two commas throws at the Substring, as the file reader expects of a line it cannot read.
         Dim commaPos As Long
         Dim rest As String
         Dim pos As Long = 1
@@ -16,7 +16,7 @@ Partial Public Class Ӗ
         second = ""
         third = ""
         ' Ermitteln der Position des ersten Kommas
-        While ch <> ","
+        While ch <> "," And pos <= Len(input)
             ch = Mid(input, pos, 1)
             If ch = "," Then
                 commaPos = pos
@@ -32,7 +32,7 @@ Partial Public Class Ӗ
         pos = 1
         ch = ""
         ' Ermitteln der Position des zweiten Kommas
-        While ch <> ","
+        While ch <> "," And pos <= Len(rest)
             ch = Mid(rest, pos, 1)
             If ch = "," Then
                 commaPos = pos
@@ -47,7 +47,8 @@ Partial Public Class Ӗ
 
     ' Zerlegt den Text in zwei durch ein Komma getrennte Teile
     Public Sub SplitPair(ByVal input As String, ByRef first As String, ByRef second As String)
-        ' The input must contain a comma, because the search loop ends only when it finds one.
+        ' The search loop ends at a comma or at the end of the text; a text with no comma throws
+        ' at the Substring, as the file reader expects of a line it cannot read.
         Dim commaPos As Long
         Dim pos As Long = 1
         Dim ch As String
@@ -55,7 +56,7 @@ Partial Public Class Ӗ
         first = ""
         second = ""
         ' Ermitteln der Position des Kommas
-        While ch <> ","
+        While ch <> "," And pos <= Len(input)
             ch = Mid(input, pos, 1)
             If ch = "," Then
                 commaPos = pos

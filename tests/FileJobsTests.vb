@@ -171,6 +171,10 @@ Public Class FileJobsTests
             Assert.Equal({"กรุณาเลือกไฟล์ใหม่ ข้อมูลไม่ถูกเวอร์ชั่น"}, shown)
             Assert.Equal("job", SurveyCalculator.placename)
             System.IO.File.WriteAllText(broken, "")
+            ' a scale line that lost its comma: refused the same way, not searched for a comma forever
+            System.IO.File.WriteAllLines(broken, {"", "100"})
+            shown = FormDriver.ChoosingFile(broken, Sub() map.openMenu.PerformClick())
+            Assert.Equal({"กรุณาเลือกไฟล์ใหม่ ข้อมูลไม่ถูกเวอร์ชั่น"}, shown)
         Finally
             map.ResetGrid()
             System.IO.File.Delete(file)
