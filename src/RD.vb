@@ -215,10 +215,13 @@ Partial Public Class ӓ
                 Exit Sub
             End If
 
-            If SurveyCalculator.ScaleUnit = xb9d8bb5e6df032aa.StringTable.GetString("", 1383041906) Then
-                box.Text = CStr(SurveyCalculator.UnitFactor * CDbl(box.Text))
-            Else
-                box.Text = CStr(CDbl(box.Text) / SurveyCalculator.UnitFactor)
+            If box.Modified Then ' typed since its last conversion
+                If SurveyCalculator.ScaleUnit = xb9d8bb5e6df032aa.StringTable.GetString("", 1383041906) Then
+                    box.Text = CStr(SurveyCalculator.UnitFactor * CDbl(box.Text))
+                Else
+                    box.Text = CStr(CDbl(box.Text) / SurveyCalculator.UnitFactor)
+                End If
+                box.Modified = False
             End If
 
             ' Checking the last row in the array

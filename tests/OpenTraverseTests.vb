@@ -137,6 +137,21 @@ Public Class OpenTraverseTests
     End Sub
 
     <Fact>
+    Public Sub EnterScalesATypedDistanceOnlyOnce()
+        form.btn1.PerformClick()
+        form.CurrentIndex = 1
+        Dim distance = Box("DistanceTextBoxes", 1)
+        distance.Text = "2.5"
+        distance.Modified = True ' as typed
+
+        For i = 1 To 2
+            GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(distance, {New KeyPressEventArgs(ChrW(13))})
+        Next
+
+        Assert.Equal("100", distance.Text)
+    End Sub
+
+    <Fact>
     Public Sub InsertShiftsTheRowsDownAndDeleteShiftsThemBack()
         Row(0, "A", "90.0000", "0")
         Row(1, "P1", "180.0000", "100")
