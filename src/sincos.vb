@@ -31,6 +31,15 @@ Partial Public Class sincos
         solutionValid = 1
         Beep()
 
+        For Each box As TextBox In New TextBox() {txtanga, txtangb, txtangc, txtdista, DistanceB, DistanceC}
+            If Not IsNumeric(box.Text) And box.Text <> "" Then
+                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "SINE LAW , COS LAW", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                box.Text = ""
+                box.Focus()
+                Exit Sub
+            End If
+        Next
+
         If txtanga.Text = "" Then
             hasAngleA = 0
         Else

@@ -64,4 +64,20 @@ Public Class SincosTests
             form.Dispose()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub ATextThatIsNoNumberIsRefused()
+        Dim shown As List(Of String) = Nothing
+        Dim form = Solved(Sub(f)
+                              f.txtdista.Text = "3"
+                              f.DistanceB.Text = "4"
+                              f.DistanceC.Text = "5x"
+                          End Sub, shown)
+        Try
+            Assert.Equal({"กรุณาป้อนตัวเลขเท่านั้น"}, shown)
+            Assert.Equal("", form.txtanga.Text)
+        Finally
+            form.Dispose()
+        End Try
+    End Sub
 End Class
