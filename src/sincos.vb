@@ -99,6 +99,11 @@ Partial Public Class sincos
         If hasSideB = 0 Then DistanceB.ForeColor = Color.FromArgb(192, 0, 0)
         If hasSideC = 0 Then DistanceC.ForeColor = Color.FromArgb(192, 0, 0)
 
+        If hasAngleA * angleA + hasAngleB * angleB + hasAngleC * angleC >= 180 Then
+            MessageBox.Show("ข้อมูลที่ป้อน ไม่สามารถคำนวณได้", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            Exit Sub
+        End If
+
         If hasAngleA = 1 And hasAngleB = 1 And hasAngleC = 1 Then
             MessageBox.Show("ข้อมูลที่ป้อน ไม่สามารถคำนวณได้", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
 
@@ -501,6 +506,10 @@ Partial Public Class sincos
                 MessageBox.Show(" ความยาวด้านไม่ถูกต้อง", "SINE LAW , COS LAW", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 valid = 0
         End Select
+        If valid <> 0 And knownAngle + angle1 >= 180 Then
+            MessageBox.Show(" ความยาวด้านไม่ถูกต้อง", "SINE LAW , COS LAW", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            valid = 0
+        End If
     End Sub
 
     Private Sub CloseButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseButton.Click
@@ -562,6 +571,7 @@ Partial Public Class sincos
             , CInt(scaleFactor * 63), CInt(scaleFactor * 153))
         SurveyCalculator.dcfs.DrawLine(SurveyCalculator.IndianRedPen, CInt(scaleFactor * 125), CInt(scaleFactor * 72) _
             , CInt(scaleFactor * 177), CInt(scaleFactor * 153))
+        SurveyCalculator.dcfs.Dispose()
     End Sub
 
     Private Sub txtanga_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtanga.GotFocus
