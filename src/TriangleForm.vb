@@ -63,6 +63,14 @@ Partial Public Class TriangleForm
             side2 = CDbl(Me.SideTwoTextBox.Text)
             side3 = CDbl(Me.SideThreeTextBox.Text)
             sm = (side1 + side2 + side3) / 2
+            If Me.AreaValueLabel.Text <> "" Then ' this entry is listed already: the new one takes the next slot
+                itemIndex = itemIndex + 1
+                itemCount = itemIndex
+            End If
+            If itemIndex > UBound(_areas) Then
+                ReDim Preserve _areas(itemIndex)
+                ReDim Preserve _entryKeys(itemIndex)
+            End If
 
             Me._areas(itemIndex) = Sqrt(Abs(sm * (sm - side1) * (sm - side2) * (sm - side3)))
             Me.AreaValueLabel.Text = Me.FormatArea(Me._areas(itemIndex))

@@ -47,4 +47,26 @@ Public Class TriangleTests
             form.Dispose()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub EveryListedTriangleCountsInTheTotal()
+        Dim form As New lanrenix.TriangleForm()
+        Try
+            FormDriver.Showing(form)
+            Calculate(form, "60.788", "60.788", "60.788")
+            Calculate(form, "30", "40", "50") ' a side changed, no Add
+            form.AddButton.PerformClick()
+            For i = 1 To 40
+                Calculate(form, "30", "40", "50")
+                form.AddButton.PerformClick()
+            Next
+
+            form.ResultListBox.SelectedIndex = 0
+
+            Assert.Equal(42, form.ResultListBox.Items.Count)
+            Assert.Equal(form.FormatArea(1600.0602845 + 41 * 600), form.AreaSumLabel.Text)
+        Finally
+            form.Dispose()
+        End Try
+    End Sub
 End Class
