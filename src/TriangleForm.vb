@@ -63,6 +63,11 @@ Partial Public Class TriangleForm
             side2 = CDbl(Me.SideTwoTextBox.Text)
             side3 = CDbl(Me.SideThreeTextBox.Text)
             sm = (side1 + side2 + side3) / 2
+            If side1 < 0 Or side2 < 0 Or side3 < 0 Or sm * (sm - side1) * (sm - side2) * (sm - side3) < 0 Then
+                MessageBox.Show("ความยาวด้านไม่ถูกต้อง", "Strings.Left", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Warning, System.Windows.Forms.MessageBoxDefaultButton.Button1)
+                Me.SideOneTextBox.Focus()
+                Exit Sub
+            End If
             If Me.AreaValueLabel.Text <> "" Then ' this entry is listed already: the new one takes the next slot
                 itemIndex = itemIndex + 1
                 itemCount = itemIndex
