@@ -31,6 +31,15 @@ Partial Public Class sincos
         solutionValid = 1
         Beep()
 
+        For Each box As TextBox In New TextBox() {txtanga, txtangb, txtangc, txtdista, DistanceB, DistanceC}
+            If Not IsNumeric(box.Text) And box.Text <> "" Then
+                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "SINE LAW , COS LAW", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                box.Text = ""
+                box.Focus()
+                Exit Sub
+            End If
+        Next
+
         If txtanga.Text = "" Then
             hasAngleA = 0
         Else
@@ -89,6 +98,11 @@ Partial Public Class sincos
         If hasSideA = 0 Then txtdista.ForeColor = Color.FromArgb(192, 0, 0)
         If hasSideB = 0 Then DistanceB.ForeColor = Color.FromArgb(192, 0, 0)
         If hasSideC = 0 Then DistanceC.ForeColor = Color.FromArgb(192, 0, 0)
+
+        If hasAngleA * angleA + hasAngleB * angleB + hasAngleC * angleC >= 180 Then
+            MessageBox.Show("ข้อมูลที่ป้อน ไม่สามารถคำนวณได้", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            Exit Sub
+        End If
 
         If hasAngleA = 1 And hasAngleB = 1 And hasAngleC = 1 Then
             MessageBox.Show("ข้อมูลที่ป้อน ไม่สามารถคำนวณได้", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
@@ -492,6 +506,10 @@ Partial Public Class sincos
                 MessageBox.Show(" ความยาวด้านไม่ถูกต้อง", "SINE LAW , COS LAW", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 valid = 0
         End Select
+        If valid <> 0 And knownAngle + angle1 >= 180 Then
+            MessageBox.Show(" ความยาวด้านไม่ถูกต้อง", "SINE LAW , COS LAW", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            valid = 0
+        End If
     End Sub
 
     Private Sub CloseButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseButton.Click
@@ -553,6 +571,7 @@ Partial Public Class sincos
             , CInt(scaleFactor * 63), CInt(scaleFactor * 153))
         SurveyCalculator.dcfs.DrawLine(SurveyCalculator.IndianRedPen, CInt(scaleFactor * 125), CInt(scaleFactor * 72) _
             , CInt(scaleFactor * 177), CInt(scaleFactor * 153))
+        SurveyCalculator.dcfs.Dispose()
     End Sub
 
     Private Sub txtanga_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtanga.GotFocus
