@@ -62,22 +62,26 @@ Partial Public Class Ӗ
                 If RoundingModule.MatrixJ(1, 50) <> -9999.99999 Then
                     SurveyCalculator.MinEast = RoundingModule.MatrixJ(1, 50)
                     SurveyCalculator.MinNorth = RoundingModule.MatrixK(1, 50)
-                    SurveyCalculator.MaxEast = RoundingModule.MatrixJ(1, 50) + RoundingModule.MatrixJ(1, 50) / 5
-                    SurveyCalculator.MaxNorth = RoundingModule.MatrixK(1, 50) + RoundingModule.MatrixK(1, 50) / 5
+                    SurveyCalculator.MaxEast = RoundingModule.MatrixJ(1, 50) + Math.Abs(RoundingModule.MatrixJ(1, 50)) / 5
+                    SurveyCalculator.MaxNorth = RoundingModule.MatrixK(1, 50) + Math.Abs(RoundingModule.MatrixK(1, 50)) / 5
                 End If
             Else
-                If RoundingModule.MatrixJ(1, 50) <> -9999.99999 Then
+                Dim firstRow As Integer = 1
+                Do While firstRow < SurveyCalculator.Column50Count And RoundingModule.MatrixJ(firstRow, 50) = -9999.99999
+                    firstRow += 1
+                Loop
+                If RoundingModule.MatrixJ(firstRow, 50) <> -9999.99999 Then
                     If SurveyCalculator.MinEast = 0 Then
-                        SurveyCalculator.MinEast = RoundingModule.MatrixJ(1, 50)
+                        SurveyCalculator.MinEast = RoundingModule.MatrixJ(firstRow, 50)
                     End If
                     If SurveyCalculator.MinNorth = 0 Then
-                        SurveyCalculator.MinNorth = RoundingModule.MatrixK(1, 50)
+                        SurveyCalculator.MinNorth = RoundingModule.MatrixK(firstRow, 50)
                     End If
                     If SurveyCalculator.MaxEast = 0 Then
-                        SurveyCalculator.MaxEast = RoundingModule.MatrixJ(1, 50)
+                        SurveyCalculator.MaxEast = RoundingModule.MatrixJ(firstRow, 50)
                     End If
                     If SurveyCalculator.MaxNorth = 0 Then
-                        SurveyCalculator.MaxNorth = RoundingModule.MatrixK(1, 50)
+                        SurveyCalculator.MaxNorth = RoundingModule.MatrixK(firstRow, 50)
                     End If
                     For RoundingModule.IntSlotF = 1 To SurveyCalculator.Column50Count
                         If RoundingModule.MatrixJ(RoundingModule.IntSlotF, 50) >= SurveyCalculator.MaxEast Then
