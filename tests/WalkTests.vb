@@ -1,8 +1,7 @@
 ' Ӛ (online walk "Online ระยะเดิน"): marks by running distance on the line between the two points picked on the map.
 Public Class WalkTests
-    <Fact>
-    Public Sub RunningDistancesPlaceMarksOnThePickedLine()
-        ' The map's pick (Form1.vb online step): A at 1000/2000, B at 1060/2080, 100 m apart; column 51 starts at row 1.
+    ' The map's pick (Form1.vb online step): A at 1000/2000, B at 1060/2080, 100 m apart; column 51 starts at row 1.
+    Private Shared Sub PickLineAB()
         lanrenix.SurveyCalculator.OnlineName1 = "A"
         lanrenix.SurveyCalculator.OnlineN1 = 1000
         lanrenix.SurveyCalculator.OnlineE1 = 2000
@@ -11,6 +10,11 @@ Public Class WalkTests
         lanrenix.SurveyCalculator.OnlineE2 = 2080
         lanrenix.SurveyCalculator.OnlineDistance = 100
         lanrenix.SurveyCalculator.Column51Count = 1
+    End Sub
+
+    <Fact>
+    Public Sub RunningDistancesPlaceMarksOnThePickedLine()
+        PickLineAB()
         Dim form As New lanrenix.Ӛ()
         Try
             form.Show()
@@ -52,14 +56,7 @@ Public Class WalkTests
 
     <Fact>
     Public Sub SixtyMarksScaleToTheMeasuredTotal()
-        lanrenix.SurveyCalculator.OnlineName1 = "A"
-        lanrenix.SurveyCalculator.OnlineN1 = 1000
-        lanrenix.SurveyCalculator.OnlineE1 = 2000
-        lanrenix.SurveyCalculator.OnlineName2 = "B"
-        lanrenix.SurveyCalculator.OnlineN2 = 1060
-        lanrenix.SurveyCalculator.OnlineE2 = 2080
-        lanrenix.SurveyCalculator.OnlineDistance = 100
-        lanrenix.SurveyCalculator.Column51Count = 1
+        PickLineAB()
         Dim form As New lanrenix.Ӛ()
         Try
             FormDriver.Showing(form)
