@@ -5,7 +5,7 @@ Imports System.IO
 Imports System.Text
 Imports Microsoft.WindowsCE.Forms
 Imports System.Drawing.Color
-Partial Public Class Ӗ
+Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
 	Public fpoint As String

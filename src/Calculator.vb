@@ -1,4 +1,4 @@
-' The calculator menu "เครื่องคิดเลข" the job forms open (Calculator, CalculatorForm, frmCalc, menu, ӝ, MenuItem1, ...):
+' The calculator menu "เครื่องคิดเลข" the job forms open:
 ' its buttons open the triangle solver and the triangle area form; its close returns to the form that opened it.
 Partial Public Class Calculator
 

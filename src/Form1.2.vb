@@ -1,6 +1,6 @@
 Option Explicit On
 
-Partial Public Class Ӗ
+Partial Public Class MainForm
     Inherits Form
 
     ''' <summary>
@@ -752,9 +752,9 @@ Partial Public Class Ӗ
                 Case 4
                     SurveyCalculator.ShowMarkers = 1
                     If SurveyCalculator.OnlineMode = "interval" Then
-                        My.AppContext.GetMainForm().pnlInterval.Visible = True
+                        My.Forms.WalkForm.Visible = True
                     Else
-                        My.AppContext.GetMainForm().pnlTraverse.Visible = True
+                        My.Forms.WalkForm.Visible = True
                     End If
                     EnableEditControls()
                     Me.Visible = False

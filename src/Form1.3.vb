@@ -1,4 +1,4 @@
-Partial Public Class Ӗ
+Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
     Private Sub HandleActionClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ActionButton.Click

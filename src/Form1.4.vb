@@ -3,7 +3,7 @@ Imports System.io
 Imports System.Runtime.InteropServices
 Imports System.Math
 Imports Microsoft.VisualBasic
-Partial Public Class Ӗ
+Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
     Private Sub HandleModeOrImport(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles modeButton.Click

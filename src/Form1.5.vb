@@ -1,4 +1,4 @@
-Partial Public Class Ӗ
+Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
     Private Sub OnAddPointClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles AddPointButton.Click

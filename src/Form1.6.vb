@@ -3,7 +3,7 @@ Imports System.Drawing.Drawing2D
 Imports System.Drawing.Text
 Imports System.Math
 
-Partial Public Class Ӗ
+Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
 
@@ -204,7 +204,7 @@ ends:
     Private Sub NavigateBack(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles backMenuItem.Click
 
         If SurveyCalculator.no1data = 1 Then
-            My.Forms.Form_setup.Visible = True
+            My.Forms.closet.Visible = True
             Me.Visible = False
             SurveyCalculator.ࡘ = 0
         Else
@@ -214,11 +214,11 @@ ends:
     End Sub
 
     Private Sub ShowCycleListPanel(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        My.Forms.Form_ResultPath.Visible = True
+        My.Forms.closet.Visible = True
     End Sub
 
     Private Sub ShowResultPanel(ByVal sender As Object, ByVal e As System.EventArgs)
-        My.Forms.Form_bearing.Visible = True
+        My.Forms.OpenTraverseForm.Visible = True
 
     End Sub
 

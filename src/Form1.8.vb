@@ -1,5 +1,5 @@
 Imports System.Reflection
-Partial Public Class Ӗ
+Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
     Private Sub ToggleButtons(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btngro.Click
@@ -406,11 +406,11 @@ Partial Public Class Ӗ
     End Sub
 
     Private Sub opensettings(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles settings.Click
-        My.AppContext.Forms.myset.Visible = True
+        Panel_alpha.Visible = True
     End Sub
 
     Private Sub opencenter(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        My.AppContext.Forms.screencenter.Visible = True
+        pinSearchTextBox.Visible = True
     End Sub
 
 End Class

@@ -1,5 +1,5 @@
 Imports Microsoft.VisualBasic
-Partial Public Class ӓ
+Partial Public Class OpenTraverseForm
     Inherits System.Windows.Forms.Form
 
     Private Sub OnCalculateClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btncompute.Click
@@ -437,7 +437,7 @@ Partial Public Class ӓ
                         End If
                         IntSlotP = 2
                         SurveyCalculator.ClearFlag = 0
-                        My.AppContext.Forms.MainForm.ResultOption.Checked = True
+                        My.Forms.MainForm.ResultOption.Checked = True
                     Else
                         MessageBox.Show("กรุณาป้อนชื่อหมุดเข้าบรรจบใหม่", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1517816811), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                         TB11(IntSlotG - 1).Focus()

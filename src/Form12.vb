@@ -1,4 +1,4 @@
-Partial Public Class ӓ
+Partial Public Class OpenTraverseForm
     Inherits Form
 
     Private Sub ShowDataFields(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Activated

@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 Imports VB = Microsoft.VisualBasic
-Partial Public Class Ӗ
+Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
     ''' <summary>
     ''' Hit test for points in the RoundingModule tables. It only scans when holelast, holeselect1

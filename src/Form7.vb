@@ -2,7 +2,7 @@ Imports System.Runtime.InteropServices
 Imports System.ComponentModel
 Imports System.Text
 
-Partial Public Class Ӗ
+Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
 
@@ -59,22 +59,22 @@ Partial Public Class Ӗ
     End Function
 
     Private Sub MainMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mainMenuItem.Click
-        My.AppContext.Forms.MainMenuForm.Visible = True
+        My.Forms.Calculator.Visible = True
         Me.Visible = False
     End Sub
 
     Private Sub DataMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles dataMenuItem.Click
-        My.AppContext.Forms.DataForm.Visible = True
+        My.Forms.closet.Visible = True
         Me.Visible = False
     End Sub
 
     Private Sub ComputeMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles computeMenuItem.Click
-        My.AppContext.Forms.ComputeForm.Visible = True
+        My.Forms.Calculator.Visible = True
         Me.Visible = False
     End Sub
 
     Private Sub InfoMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles infoMenuItem.Click
-        My.AppContext.Forms.InfoForm.Visible = True
+        My.Forms.HelpForm.Visible = True
         Me.Visible = False
     End Sub
 

@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 Imports System.Drawing.Drawing2D
-Partial Public Class Ӗ
+Partial Public Class MainForm
 	Inherits System.Windows.Forms.Form
 	Private ڍ As System.Drawing.Bitmap
 	''' <summary>

@@ -1,4 +1,4 @@
-' The help "วิธีใช้" the map's help item opens (HelpForm; the map's program-information item calls it InfoForm):
+' The help "วิธีใช้" the map's help item opens and its program-information item:
 ' the program's jobs and how a command runs; its close shows the map again.
 Partial Public Class HelpForm
 

@@ -1,6 +1,6 @@
 Imports System.Runtime.InteropServices
 
-Partial Public Class Ӗ
+Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
 #Region " Windows Form Designer generated code "

@@ -1,4 +1,4 @@
-Partial Public Class Ӗ
+Partial Public Class MainForm
 
     Inherits System.Windows.Forms.Form
 
@@ -81,7 +81,7 @@ Partial Public Class Ӗ
     End Sub
 
     Private Sub ResultOption_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResultOption.Click
-        My.Forms.ӓ.Visible = True
+        My.Forms.OpenTraverseForm.Visible = True
         Me.Visible = False
         SurveyCalculator.ࡘ = 0
     End Sub
@@ -105,7 +105,7 @@ Partial Public Class Ӗ
     End Sub
 
     Private Sub Ԍ_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Ԍ.Click
-        My.Forms.Ӛ.Visible = True
+        My.Forms.WalkForm.Visible = True
         Me.Visible = False
     End Sub
 

@@ -3,7 +3,7 @@ Imports System
 Imports System.Windows.Forms
 Imports System.Drawing
 Imports Microsoft.VisualBasic
-Partial Public Class Ӗ
+Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
     Private Sub MainForm_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove

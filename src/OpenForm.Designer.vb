@@ -1,4 +1,4 @@
-Partial Public Class ӓ
+Partial Public Class OpenTraverseForm
     Inherits System.Windows.Forms.Form
 
     <System.Diagnostics.DebuggerStepThrough()> _

@@ -1,4 +1,4 @@
-Partial Public Class ӓ
+Partial Public Class OpenTraverseForm
     Inherits Form
 
     Public Sub OnBoxEntered(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -110,14 +110,14 @@ Partial Public Class ӓ
     End Sub
 
     Private Sub ReturnToMenu(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
-        My.AppContext.GetForms().MainMenu.Visible = True
+        My.Forms.MainForm.Visible = True
         SurveyCalculator.RefreshFlag = 1
         InputPanel1.Enabled = False
         Me.Visible = False
     End Sub
 
     Private Sub ShowInstructions(ByVal sender As Object, ByVal e As System.EventArgs) Handles CalculatorMenuItem.Click
-        My.AppContext.GetForms().Instructions.Visible = True
+        My.Forms.Calculator.Visible = True
     End Sub
 
     Private Sub ResetEntries(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick

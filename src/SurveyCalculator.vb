@@ -599,15 +599,15 @@ Friend Module SurveyCalculator
     ' "2p" perpendicular start: which online line the typed azimuth belongs to (1 / 2; r1 / r2, Form1.8)
     Public subset2p As Integer
 
-    ' ӓ's refill flag (ActivePage in RD.vb): its close sets 1, its Activated refills the boxes and sets 0.
+    ' OpenTraverseForm's refill flag (ActivePage in RD.vb): its close sets 1, its Activated refills the boxes and sets 0.
     Public RefreshFlag As Integer
-    ' ӓ's distance multiplier, 1 or 40 (ZoomLevel in Form12.vb), switched by its x1/x40 button.
+    ' OpenTraverseForm's distance multiplier, 1 or 40 (ZoomLevel in Form12.vb), switched by its x1/x40 button.
     Public UnitFactor As Integer
-    ' 1: ӓ opens with empty boxes (ResultFlag in Form10.vb); its compute sets 0.
+    ' 1: OpenTraverseForm opens with empty boxes (ResultFlag in Form10.vb); its compute sets 0.
     Public ClearFlag As Integer
-    ' "ModeA" hides K and H on ӓ, "ModeB" shows them.
+    ' "ModeA" hides K and H on OpenTraverseForm, "ModeB" shows them.
     Public DisplayMode As String
-    ' Compared by ӓ's compute: scale the distances by K and R/(R+H); compass or transit rule.
+    ' Compared by OpenTraverseForm's compute: scale the distances by K and R/(R+H); compass or transit rule.
     Public AdjustmentMode As String
     ' Licence pairs: declared, set nowhere.
     Public CurrentSystem, LastSystem As String
@@ -645,7 +645,7 @@ Friend Module SurveyCalculator
     Public ProcessDone, ResultShown As Boolean
     Public PointNames() As String, PointNorths() As Double, PointEasts() As Double
 
-    ' Ӛ: refill flag, licence pair (set nowhere), rows it checks and marks, running distances
+    ' WalkForm: refill flag, licence pair (set nowhere), rows it checks and marks, running distances
     Public ॠ As Integer
     Public mp, mo As String
     Public य(60) As String, र(60) As Double, ब(60) As Double, भ As Double

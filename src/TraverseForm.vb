@@ -1,5 +1,5 @@
 <Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Public Class ӓ
+Partial Public Class OpenTraverseForm
     Inherits System.Windows.Forms.Form
     Private _components As System.ComponentModel.IContainer
 

@@ -268,7 +268,7 @@ Partial Public Class TriangleForm
     End Sub
 
     Private Sub CalculatorMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CalculatorMenuItem.Click
-        My.Forms.menu.Visible = True
+        My.Forms.Calculator.Visible = True
         Me.InputPanel1.Enabled = False
 
     End Sub

@@ -1,6 +1,6 @@
 Imports System.Drawing.Imaging
 
-Partial Public Class Ӗ
+Partial Public Class MainForm
     Inherits Form
 
     Public Sub SaveImage(ByVal pixelsPerUnit As Double, ByVal scaleText As String)

@@ -1,4 +1,4 @@
-Partial Public Class Ӗ
+Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
     'Form overrides dispose to clean up the component list.
@@ -2519,7 +2519,7 @@ Partial Public Class Ӗ
         '
         Me.Timer1.Enabled = False
         '
-        'Ӗ
+        'MainForm
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
@@ -2617,7 +2617,7 @@ Partial Public Class Ӗ
         Me.Controls.Add(Me.PanelPenColor)
         Me.Controls.Add(Me.label1)
         Me.Menu = Me.MainMenu1
-        Me.Name = "Ӗ"
+        Me.Name = "MainForm"
         Me.Text = ""
         Me.pnlTotal.ResumeLayout(False)
         Me.pnlInput.ResumeLayout(False)

@@ -454,7 +454,7 @@ Partial Public Class ค่าพิกัดฉาก
                     RoundingModule.MatrixK(RoundingModule.IntSlotF, 50) = Val(AngleBoxes(RoundingModule.IntSlotF - 1).Text)
                     RoundingModule.MatrixJ(RoundingModule.IntSlotF, 50) = Val(DistanceBoxes(RoundingModule.IntSlotF - 1).Text)
                 Next
-                My.AppContext.GetForms().MainForm.CompleteMenuItem.Checked = True
+                My.Forms.MainForm.CompleteMenuItem.Checked = True
             End If
         End If
     End Sub
@@ -586,7 +586,7 @@ Partial Public Class ค่าพิกัดฉาก
     End Sub
 
     Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
-        My.AppContext.GetForms().Calculator.Visible = True
+        My.Forms.Calculator.Visible = True
     End Sub
 
     Private Sub ReadFileButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReadFileButton.Click
@@ -769,7 +769,7 @@ Partial Public Class ค่าพิกัดฉาก
 
     Private Sub CloseButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseButton.Click
         SurveyCalculator.EntryMode = 1
-        My.AppContext.GetForms().MainForm.Visible = True
+        My.Forms.MainForm.Visible = True
         SurveyCalculator.ProcessStep = 0
         SurveyCalculator.ProcessDone = False
         SurveyCalculator.ResultShown = False

@@ -1,4 +1,4 @@
-Partial Public Class Ӛ
+Partial Public Class WalkForm
     Inherits System.Windows.Forms.Form
 
     Private szlb(15) As System.Windows.Forms.Panel
@@ -432,12 +432,12 @@ Partial Public Class Ӛ
             Next
         End If
 
-        My.AppContext.ex().Ӗ.Ԍ.Checked = True
+        My.Forms.MainForm.Ԍ.Checked = True
         SurveyCalculator.CurrentCommand = ""
-        My.AppContext.ex().Ӗ.btnCal.Visible = False
+        My.Forms.MainForm.btnCal.Visible = False
         SurveyCalculator.ࡘ = 1
         SurveyCalculator.ॠ = 1
-        My.AppContext.ex().Ӗ.Visible = True
+        My.Forms.MainForm.Visible = True
         Me.Visible = False
         InputPanel1.Enabled = False
     End Sub
@@ -446,10 +446,10 @@ Partial Public Class Ӛ
 
     Private Sub btncancel_click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CloseButton.Click
         SurveyCalculator.CurrentCommand = ""
-        My.AppContext.ex().Ӗ.btnCal.Visible = False
+        My.Forms.MainForm.btnCal.Visible = False
         SurveyCalculator.ॠ = 1
         InputPanel1.Enabled = False
-        My.AppContext.ex().Ӗ.Visible = True
+        My.Forms.MainForm.Visible = True
         Me.Visible = False
     End Sub
 
@@ -584,7 +584,7 @@ Partial Public Class Ӛ
 #End Region
 
     Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
-        My.AppContext.ex().ӝ.Visible = True
+        My.Forms.Calculator.Visible = True
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick

@@ -832,7 +832,7 @@ Public Class detail
                 AddStationButton.Visible = True
                 inputError = 0
                 duplicateFound = 0
-                My.AppContext.Forms.MainForm.DetailMenuItem.Checked = True
+                My.Forms.MainForm.DetailMenuItem.Checked = True
             End If
         End If
     End Sub
@@ -1021,7 +1021,7 @@ Public Class detail
 
     Private Sub CloseButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseButton.Click
         SurveyCalculator.DetailResetFlag = 1
-        My.AppContext.Forms.MainForm.Visible = True
+        My.Forms.MainForm.Visible = True
         SurveyCalculator.DetailActive = 0
         InputPanel1.Enabled = False
         Me.Visible = False
@@ -1059,11 +1059,11 @@ Public Class detail
     End Sub
 
     Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
-        My.AppContext.Forms.CalculatorForm.Visible = True
+        My.Forms.Calculator.Visible = True
     End Sub
 
     Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
-        My.AppContext.Forms.TieForm.Visible = True
+        My.Forms.detail.Visible = True
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick

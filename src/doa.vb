@@ -924,7 +924,7 @@ Public Class doa
                     Next
                     btnaddsta.Visible = True
                     RoundingModule.IntSlotO = 3
-                    My.AppContext.Forms.Form1.chkStep3.Checked = True
+                    My.Forms.MainForm.chkStep3.Checked = True
                 End If
             End If
         End If
@@ -1053,7 +1053,7 @@ Public Class doa
 
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
         SurveyCalculator.vary_scale = 1
-        My.AppContext.Forms.Form1.Visible = True
+        My.Forms.MainForm.Visible = True
         InputPanel1.Enabled = False
         Me.Visible = False
     End Sub
@@ -1175,7 +1175,7 @@ Public Class doa
     End Sub
 
     Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
-        My.AppContext.Forms.frmCalc.Visible = True
+        My.Forms.Calculator.Visible = True
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick

@@ -1,4 +1,4 @@
-Partial Public Class Ӗ
+Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
 
@@ -233,7 +233,7 @@ Partial Public Class Ӗ
     End Sub
 
     Private Sub btnesc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles escButton.Click
-        My.Forms.frmSetData.Visible = True
+        My.Forms.closet.Visible = True
         Me.Visible = False
     End Sub
 

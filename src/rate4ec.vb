@@ -1,4 +1,4 @@
-Partial Public Class Ӗ
+Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
     ''' <summary>

@@ -514,7 +514,7 @@ Partial Public Class sincos
 
     Private Sub CloseButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseButton.Click
         Me.Visible = False
-        My.AppContext.ex().MenuItem2.Visible = True
+        My.Forms.Calculator.Visible = True
         InputPanel1.Enabled = False
     End Sub
 
@@ -671,7 +671,7 @@ Partial Public Class sincos
     End Sub
 
     Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
-        My.AppContext.ex().MenuItem1.Visible = True
+        My.Forms.Calculator.Visible = True
         InputPanel1.Enabled = False
     End Sub
 

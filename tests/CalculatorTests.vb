@@ -2,7 +2,7 @@
 Public Class CalculatorTests
     <Fact>
     Public Sub TheCalculatorOpensSincosAndTriangleForm()
-        Dim forms = lanrenix.My.AppContext.Forms
+        Dim forms = lanrenix.My.Forms
         Dim triangle = forms.TriangleForm
         Try
             FormDriver.Showing(triangle)

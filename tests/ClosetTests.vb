@@ -36,7 +36,7 @@ Public Class ClosetTests
 
     <Fact>
     Public Sub ClosedLoopIsAdjustedByTheCompassRuleOntoItsStartAndMarkedOnTheMap()
-        lanrenix.My.AppContext.Forms.MainForm.TraverseMenuItem.Checked = False
+        lanrenix.My.Forms.MainForm.TraverseMenuItem.Checked = False
         Dim texts = Compute("90.0001")
 
         Assert.Equal(1, texts.Count)
@@ -56,7 +56,7 @@ Public Class ClosetTests
         Assert.Equal(1000.0, RoundingModule.SeriesK(3), 6)
         Assert.Equal(1000.0, RoundingModule.SeriesL(3), 6)
         Assert.Equal(1, RoundingModule.IntSlotP)
-        Assert.True(lanrenix.My.AppContext.Forms.MainForm.TraverseMenuItem.Checked)
+        Assert.True(lanrenix.My.Forms.MainForm.TraverseMenuItem.Checked)
     End Sub
 
     <Fact>

@@ -21,7 +21,7 @@ Public Class DetailTests
             JobFormRows.Row(Of TextBox)(form, "angleText", i).Text = angles(i)
             JobFormRows.Row(Of TextBox)(form, "distText", i).Text = distances(i)
         Next
-        lanrenix.My.AppContext.Forms.MainForm.DetailMenuItem.Checked = False
+        lanrenix.My.Forms.MainForm.DetailMenuItem.Checked = False
 
         Dim texts = FormDriver.Answering(Sub() form.ComputeButton.PerformClick())
         ' a fourth tie named but not yet measured: asked for, and the station keeps its three ties
@@ -42,7 +42,7 @@ Public Class DetailTests
         Next
         Assert.Equal("A", RoundingModule.LabelsC(1))
         Assert.True(RoundingModule.IntSlotL >= 1)
-        Assert.True(lanrenix.My.AppContext.Forms.MainForm.DetailMenuItem.Checked)
+        Assert.True(lanrenix.My.Forms.MainForm.DetailMenuItem.Checked)
     End Sub
 
     <Fact>

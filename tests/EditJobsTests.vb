@@ -13,7 +13,7 @@ Public Class EditJobsTests
     Private Shared ReadOnly North() As Double = {1000, 1000, 1001, 1001, 1000.5}
     Private Shared ReadOnly East() As Double = {1000, 1001, 1001, 1000, 1000.5}
     Private Const A = 0, B = 1, C = 2, D = 3, E = 4
-    Private ReadOnly form As Ӗ
+    Private ReadOnly form As MainForm
     Private ReadOnly kept() As Integer ' the other tables' counts (other tests' data), set aside while this test runs
     Private ReadOnly panelShown As Boolean ' the input panel, which shows the registration on this machine
 

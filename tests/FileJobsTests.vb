@@ -12,7 +12,7 @@ Public Class FileJobsTests
 
     ' A job as a user makes it: a closed traverse computed by closet (A-B-C-D square from N 1000, E 1000) and two
     ' intersection points (column 59), one of them deleted (the -9999.99999 mark the delete command leaves).
-    Private Shared Sub MakeJob(ByVal map As Ӗ)
+    Private Shared Sub MakeJob(ByVal map As MainForm)
         map.ResetGrid()
         ClosetTests.Compute("90.0001")
         RoundingModule.LabelGridB(1, 59) = "X1" : RoundingModule.MatrixK(1, 59) = 1050.25 : RoundingModule.MatrixJ(1, 59) = 950.5
@@ -54,9 +54,9 @@ Public Class FileJobsTests
         Next
     End Sub
 
-    Private Shared Function Drawing(ByVal map As Ӗ) As Bitmap
+    Private Shared Function Drawing(ByVal map As MainForm) As Bitmap
         map.Refresh()
-        Return New Bitmap(CType(GetType(Ӗ).GetField("ڍ", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(map), Bitmap))
+        Return New Bitmap(CType(GetType(MainForm).GetField("ڍ", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(map), Bitmap))
     End Function
 
     Private Shared Function SameImage(ByVal a As Bitmap, ByVal b As Bitmap) As Boolean
@@ -291,7 +291,7 @@ Public Class FileJobsTests
 
     <Fact>
     Public Sub ExitAsksToSaveThenCloses()
-        Dim map As New Ӗ()
+        Dim map As New MainForm()
         Try
             FormDriver.Answering(Sub() map.Show())
             Dim shown = FormDriver.Answering(DialogResult.No, Sub() map.menuItem24.PerformClick())

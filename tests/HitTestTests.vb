@@ -28,7 +28,7 @@ Public Class HitTestTests
         columns.ForEach(Sub(f) f.SetValue(Nothing, 0))
         SurveyCalculator.CurrentCommand = ""
         Try
-            Dim map As Ӗ = MapDriver.Map()
+            Dim map As MainForm = MapDriver.Map()
             map.Refresh()
             Application.DoEvents()
             Dim p As System.Drawing.Point = MapDriver.ScreenOf(map, east, north)
@@ -60,7 +60,7 @@ Public Class HitTestTests
     <InlineData("หมุด 1,1523.456,2011.5", "หมุด 1", "1523.456", "2011.5")>
     <InlineData("2,3,0", "2", "3", "0")>
     Public Sub ALineSplitsAtItsCommas(ByVal line As String, ByVal first As String, ByVal second As String, ByVal third As String)
-        Dim map As Ӗ = lanrenix.My.MyProject.Forms.Ӗ
+        Dim map As MainForm = lanrenix.My.MyProject.Forms.MainForm
         Dim a As String = Nothing, b As String = Nothing, c As String = Nothing
         If third Is Nothing Then
             map.SplitPair(line, a, b)

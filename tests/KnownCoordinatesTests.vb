@@ -18,7 +18,7 @@ Public Class KnownCoordinatesTests
             Assert.Equal(norths(i - 1), lanrenix.RoundingModule.MatrixK(i, 50), 6)
             Assert.Equal(easts(i - 1), lanrenix.RoundingModule.MatrixJ(i, 50), 6)
         Next
-        Assert.True(lanrenix.My.AppContext.GetForms().MainForm.CompleteMenuItem.Checked)
+        Assert.True(lanrenix.My.Forms.MainForm.CompleteMenuItem.Checked)
     End Sub
 
     <Fact>

@@ -4,7 +4,7 @@ Imports lanrenix
 Public Class LicenceTests
     <Fact>
     Public Sub UnregisteredStartShowsTheRegistrationPanelWithTheMenusLocked()
-        Dim form As Ӗ = MapDriver.Map()
+        Dim form As MainForm = MapDriver.Map()
         Assert.True(form.pnlInput.Visible)
         Assert.True(form.TextBoxPassword.Visible)
         Assert.Equal(SurveyCalculator.ComputeStringCode(form.GetDeviceId()), form.Label21.Text)
@@ -16,7 +16,7 @@ Public Class LicenceTests
     <InlineData("")>
     <InlineData("12345")>
     Public Sub EmptyOrWrongCodeDoesNotUnlock(ByVal code As String)
-        Dim form As Ӗ = MapDriver.Map()
+        Dim form As MainForm = MapDriver.Map()
         SurveyCalculator.CurrentCommand = ""
         SurveyCalculator.DefaultPenState = 1
         form.TextBoxPassword.Text = code

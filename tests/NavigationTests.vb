@@ -7,22 +7,22 @@ Public Class NavigationTests
     ' while the target shows.
     <Theory>
     <InlineData("TraverseMenuItem", "closet", "CloseButton", True)>
-    <InlineData("ResultOption", "ӓ", "Button1", True)>
+    <InlineData("ResultOption", "OpenTraverseForm", "Button1", True)>
     <InlineData("chkStep3", "doa", "Button1", True)>
     <InlineData("DetailMenuItem", "detail", "CloseButton", True)>
     <InlineData("CompleteMenuItem", "ค่าพิกัดฉาก", "CloseButton", True)>
-    <InlineData("Ԍ", "Ӛ", "CloseButton", True)>
+    <InlineData("Ԍ", "WalkForm", "CloseButton", True)>
     <InlineData("btncacculator", "Calculator", "CloseButton", False)>
     <InlineData("HelpMenuItem", "HelpForm", "CloseButton", False)>
-    <InlineData("infoMenuItem", "InfoForm", "CloseButton", True)>
-    <InlineData("mainMenuItem", "MainMenuForm", "CloseButton", True)>
-    <InlineData("computeMenuItem", "ComputeForm", "CloseButton", True)>
-    <InlineData("dataMenuItem", "DataForm", "CloseButton", True)>
-    <InlineData("escButton", "frmSetData", "CloseButton", True)>
-    <InlineData("backMenuItem", "Form_setup", "CloseButton", True)>
-    <InlineData("show_panel_button settings", "myset", "MenuItem60", False)>
+    <InlineData("infoMenuItem", "HelpForm", "CloseButton", True)>
+    <InlineData("mainMenuItem", "Calculator", "CloseButton", True)>
+    <InlineData("computeMenuItem", "Calculator", "CloseButton", True)>
+    <InlineData("dataMenuItem", "closet", "CloseButton", True)>
+    <InlineData("escButton", "closet", "CloseButton", True)>
+    <InlineData("backMenuItem", "closet", "CloseButton", True)>
+    <InlineData("show_panel_button settings", "Panel_alpha", "MenuItem60", False)>
     Public Sub AMapItemOpensItsFormAndItsCloseReturnsToTheMap(ByVal items As String, ByVal target As String, ByVal closer As String, ByVal hidesMap As Boolean)
-        Dim map As Ӗ = MapDriver.Map()
+        Dim map As MainForm = MapDriver.Map()
         Dim forms = lanrenix.My.MyProject.Forms
         Dim opened As Control = Nothing
         Dim saved = Globals()
@@ -36,7 +36,7 @@ Public Class NavigationTests
                     Application.DoEvents()
                 End Sub)
             Assert.Empty(shown)
-            opened = CType(Member(forms, target), Control)
+            opened = CType(If(Member(forms, target), Member(map, target)), Control)
             Assert.True(opened.Visible)
             Assert.NotEqual(hidesMap, map.Visible)
 
@@ -57,14 +57,14 @@ Public Class NavigationTests
             .Select(Function(f) New KeyValuePair(Of Reflection.FieldInfo, Object)(f, f.GetValue(Nothing))).ToList()
     End Function
 
-    ' A control, menu item or form the program names (the map's WithEvents members, My.Forms' properties).
+    ' A control, menu item or form the program names (the map's WithEvents members, My.Forms' properties), or Nothing.
     Private Shared Function Member(ByVal owner As Object, ByVal name As String) As Object
-        Return owner.GetType().GetProperty(name, Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(owner)
+        Return owner.GetType().GetProperty(name, Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(owner)
     End Function
 
     <Fact>
     Public Sub BackToTraverseEntryIsRefusedOnceTheTraverseIsComputed()
-        Dim map As Ӗ = MapDriver.Map()
+        Dim map As MainForm = MapDriver.Map()
         SurveyCalculator.no1data = 0
         Try
             Dim shown = FormDriver.Answering(Sub() map.backMenuItem.PerformClick())
@@ -80,7 +80,7 @@ Public Class NavigationTests
     <InlineData("abc", False)>
     <InlineData("12.5", True)>
     Public Sub TheUnitBoxTakesOnlyNumbers(ByVal typed As String, ByVal accepted As Boolean)
-        Dim map As Ӗ = MapDriver.Map()
+        Dim map As MainForm = MapDriver.Map()
         Dim box As ComboBox = map.UnitComboBox
         MapDriver.Raise(box, "OnGotFocus", EventArgs.Empty)
         Assert.Equal(System.Drawing.Color.FromArgb(255, 255, 192), box.BackColor)

@@ -1,18 +1,18 @@
 Imports System.Reflection
 Imports lanrenix
 
-' The open (link) traverse form ӓ "วงรอบเปิด": its compute, the rules it rests on, and its row editing.
+' The open (link) traverse form OpenTraverseForm "วงรอบเปิด": its compute, the rules it rests on, and its row editing.
 Public Class OpenTraverseTests
     Implements IDisposable
 
-    Private ReadOnly form As ӓ
+    Private ReadOnly form As OpenTraverseForm
 
     Public Sub New()
         RoundingModule.IntSlotP = 0
         RoundingModule.IntSlotG = 0
         SurveyCalculator.ClearFlag = 0
         SurveyCalculator.RefreshFlag = 0
-        form = New ӓ()
+        form = New OpenTraverseForm()
         form.Show()
         ' Timer1 builds pages 1-14 after the form shows, then hides the progress bar.
         Dim until As Date = Now.AddSeconds(5)
@@ -56,7 +56,7 @@ Public Class OpenTraverseTests
     End Sub
 
     Private Function Box(ByVal array As String, ByVal index As Integer) As TextBox
-        Dim boxes = CType(GetType(ӓ).GetField(array, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form), TextBox())
+        Dim boxes = CType(GetType(OpenTraverseForm).GetField(array, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form), TextBox())
         Return boxes(index)
     End Function
 
@@ -66,7 +66,7 @@ Public Class OpenTraverseTests
 
     <Fact>
     Public Sub ComputeAdjustsTheTraverseOntoTheClosingStationAndMarksItOnTheMap()
-        lanrenix.My.AppContext.Forms.MainForm.ResultOption.Checked = False
+        lanrenix.My.Forms.MainForm.ResultOption.Checked = False
         SurveyCalculator.ClearFlag = 1
         EnterLinkTraverse("180.0010", "100.01")
 
@@ -82,7 +82,7 @@ Public Class OpenTraverseTests
         Assert.Equal(1000.0, RoundingModule.SeriesK(2), 6)
         Assert.Equal(1200.0, RoundingModule.SeriesL(2), 6)
         Assert.Equal(1100.0, RoundingModule.SeriesL(1), 2)
-        Assert.True(lanrenix.My.AppContext.Forms.MainForm.ResultOption.Checked)
+        Assert.True(lanrenix.My.Forms.MainForm.ResultOption.Checked)
         Assert.Equal(0, SurveyCalculator.ClearFlag)
     End Sub
 

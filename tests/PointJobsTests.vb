@@ -6,7 +6,7 @@ Public Class PointJobsTests
     Private Shared restore As Action
 
     ''' <summary>A job holding only the known points (name, N, E): column 50, as the known-coordinates form leaves them.</summary>
-    Private Shared Function MapWith(ByVal ParamArray points() As Object) As Ӗ
+    Private Shared Function MapWith(ByVal ParamArray points() As Object) As MainForm
         restore = Snapshot(MapDriver.Map())
         For column As Integer = 50 To 59
             For row As Integer = 0 To 60
@@ -33,13 +33,13 @@ Public Class PointJobsTests
         RoundingModule.UnitValue = 1
         SurveyCalculator.CurrentCommand = ""
         SurveyCalculator.AllowDuplicateNames = 0
-        Dim form As Ӗ = MapDriver.Map()
+        Dim form As MainForm = MapDriver.Map()
         form.pnlInput.Visible = False
         form.Refresh()
         Return form
     End Function
 
-    Private Shared Sub Finish(ByVal form As Ӗ)
+    Private Shared Sub Finish(ByVal form As MainForm)
         SurveyCalculator.CurrentCommand = ""
         restore()
         form.Refresh()
@@ -47,7 +47,7 @@ Public Class PointJobsTests
 
     ''' <summary>What the tests change on the map (its controls and menus, the point columns, the counts):
     ''' the action puts it back, so the next test finds the map as this one did (behind the licence screen).</summary>
-    Private Shared Function Snapshot(ByVal form As Ӗ) As Action
+    Private Shared Function Snapshot(ByVal form As MainForm) As Action
         Dim flags = GetType(Control).GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Where(Function(f) f.Name = "is_visible" Or f.Name = "is_enabled").ToList()
         Dim controls As New List(Of Control)
         Dim collect As Action(Of Control) = Sub(c)
@@ -98,7 +98,7 @@ Public Class PointJobsTests
     End Function
 
     ''' <summary>Types a value into the input panel's fields and presses its OK; returns the messages shown.</summary>
-    Private Shared Function Ok(ByVal form As Ӗ, ByVal button As Control, ByVal field1 As String, Optional ByVal field2 As String = Nothing, Optional ByVal field3 As String = Nothing) As List(Of String)
+    Private Shared Function Ok(ByVal form As MainForm, ByVal button As Control, ByVal field1 As String, Optional ByVal field2 As String = Nothing, Optional ByVal field3 As String = Nothing) As List(Of String)
         form.InputTextBox.Text = field1
         If field2 IsNot Nothing Then form.txtField2.Text = field2
         If field3 IsNot Nothing Then form.SecondInputTextBox.Text = field3
@@ -108,7 +108,7 @@ Public Class PointJobsTests
     ' J20: distance and azimuth from the first tapped point to the second, and on to the next one (chained).
     <Fact>
     Public Sub DistanceAndAzimuthBetweenTappedPointsChainToTheNextPoint()
-        Dim form As Ӗ = MapWith("A", 1000, 1000, "B", 1000, 1100, "C", 1100, 1100)
+        Dim form As MainForm = MapWith("A", 1000, 1000, "B", 1000, 1100, "C", 1100, 1100)
         Try
             form.askDistanceMenu.PerformClick()
             MapDriver.Tap(form, 1000, 1000)
@@ -129,7 +129,7 @@ Public Class PointJobsTests
     ' J21: the angle at the station from the backsight to each foresight, and the distance to the foresight.
     <Fact>
     Public Sub AngleAndDistanceAtAStationForEachForesight()
-        Dim form As Ӗ = MapWith("S", 1000, 1000, "B", 1100, 1000, "F1", 1000, 1100, "F2", 900, 1000)
+        Dim form As MainForm = MapWith("S", 1000, 1000, "B", 1100, 1000, "F1", 1000, 1100, "F2", 900, 1000)
         Try
             form.askMenuItem.PerformClick()
             MapDriver.Tap(form, 1000, 1000)
@@ -149,7 +149,7 @@ Public Class PointJobsTests
     ' J22: a tap places a point where it is drawn; its name must be given and unique.
     <Fact>
     Public Sub PenPlacesANamedPointAtTheTap()
-        Dim form As Ӗ = MapWith("A", 1000, 1000, "B", 1100, 1100)
+        Dim form As MainForm = MapWith("A", 1000, 1000, "B", 1100, 1100)
         Try
             form.mnPen.PerformClick()
             Dim spot As System.Drawing.Point = MapDriver.ScreenOf(form, 1050, 1040)
@@ -172,7 +172,7 @@ Public Class PointJobsTests
     ' fields only when minus_type = "10000" (frmMap.vb:247), which nothing sets, so here the values are typed directly.
     <Fact>
     Public Sub PenScaleFromKAndHeight()
-        Dim form As Ӗ = MapWith("A", 1000, 1000, "B", 1100, 1100)
+        Dim form As MainForm = MapWith("A", 1000, 1000, "B", 1100, 1100)
         Try
             form.mnPen.PerformClick()
             Assert.Equal({"กรุณาป้อนค่าความสูงเฉลี่ย เป็นตัวเลขเท่านั้น"}, Ok(form, form.ActionButton, "0.9996", ""))
@@ -186,7 +186,7 @@ Public Class PointJobsTests
     ' J23: the point where two lines, each given by two tapped points, cross (column 59).
     <Fact>
     Public Sub IntersectionOfTwoCrossingLines()
-        Dim form As Ӗ = MapWith("A", 1000, 1000, "B", 1100, 1100, "C", 1000, 1100, "D", 1100, 1000)
+        Dim form As MainForm = MapWith("A", 1000, 1000, "B", 1100, 1100, "C", 1000, 1100, "D", 1100, 1000)
         Try
             form.intersectionMenuItem.PerformClick()
             MapDriver.Tap(form, 1000, 1000)
@@ -219,7 +219,7 @@ Public Class PointJobsTests
     ' J25: the foot of the perpendicular from the tapped station to the tapped line (column 58).
     <Fact>
     Public Sub RightAngleOffsetFromAStationToALine()
-        Dim form As Ӗ = MapWith("P", 1100, 1000, "A", 1000, 1000, "B", 1100, 1200)
+        Dim form As MainForm = MapWith("P", 1100, 1000, "A", 1000, 1000, "B", 1100, 1200)
         Try
             form.rotate90MenuItem.PerformClick()
             MapDriver.Tap(form, 1000, 1100)
@@ -239,7 +239,7 @@ Public Class PointJobsTests
     ' J26: the angle is turned clockwise from the backsight at the station (column 57).
     <Fact>
     Public Sub AngleAndDistancePointFromStationAndBacksight()
-        Dim form As Ӗ = MapWith("S", 1000, 1000, "B", 1100, 1000)
+        Dim form As MainForm = MapWith("S", 1000, 1000, "B", 1100, 1000)
         Try
             MapDriver.ClickOn(form.btnAngDlg)
             MapDriver.Tap(form, 1000, 1000)
@@ -259,7 +259,7 @@ Public Class PointJobsTests
     ' J27: azimuth 45°00'00" and 100 m from (1000, 1000) give N 1070.711, E 1070.711 (column 56).
     <Fact>
     Public Sub AzimuthAndDistancePlacesThePointInColumn56()
-        Dim form As Ӗ = MapWith("A", 1000, 1000, "B", 1200, 1200)
+        Dim form As MainForm = MapWith("A", 1000, 1000, "B", 1200, 1200)
         Try
             form.azimuthDistanceMenuItem.PerformClick()
             MapDriver.Tap(form, 1000, 1000)
@@ -278,7 +278,7 @@ Public Class PointJobsTests
     ' J28: the point 60 m from the left and 80 m from the right point, 100 m apart (law of cosines; column 55).
     <Fact>
     Public Sub PointFromTwoDistances()
-        Dim form As Ӗ = MapWith("L", 1000, 1000, "R", 1000, 1100)
+        Dim form As MainForm = MapWith("L", 1000, 1000, "R", 1000, 1100)
         Try
             form.triangleDistancesMenuItem.PerformClick()
             MapDriver.Tap(form, 1000, 1000)
@@ -306,7 +306,7 @@ Public Class PointJobsTests
     ' J28: sides that make no triangle with the base (10 + 10 < 100) are refused and the command ends.
     <Fact>
     Public Sub TwoDistancesThatMakeNoTriangleAreRefused()
-        Dim form As Ӗ = MapWith("L", 1000, 1000, "R", 1000, 1100)
+        Dim form As MainForm = MapWith("L", 1000, 1000, "R", 1000, 1100)
         Try
             form.triangleDistancesMenuItem.PerformClick()
             MapDriver.Tap(form, 1000, 1000)
@@ -325,7 +325,7 @@ Public Class PointJobsTests
     ' J29: a 40 x 40 m square split into two 800 m² parts by one line from the south side's midpoint (column 54).
     <Fact>
     Public Sub SplitASquareInHalfWithOneLine()
-        Dim form As Ӗ = MapWith("SW", 1000, 1000, "M", 1000, 1020, "SE", 1000, 1040, "NE", 1040, 1040, "NW", 1040, 1000)
+        Dim form As MainForm = MapWith("SW", 1000, 1000, "M", 1000, 1020, "SE", 1000, 1040, "NE", 1040, 1040, "NW", 1040, 1000)
         Try
             form.oneDotLimitMenuItem.PerformClick()
             MapDriver.Tap(form, 1020, 1000)
@@ -350,7 +350,7 @@ Public Class PointJobsTests
     ' J29: an area the line cannot cut off (more than the whole 1600 m² square) is refused.
     <Fact>
     Public Sub SplitAreaBeyondTheOnlineLineIsRefused()
-        Dim form As Ӗ = MapWith("SW", 1000, 1000, "M", 1000, 1020, "SE", 1000, 1040, "NE", 1040, 1040, "NW", 1040, 1000)
+        Dim form As MainForm = MapWith("SW", 1000, 1000, "M", 1000, 1020, "SE", 1000, 1040, "NE", 1040, 1040, "NW", 1040, 1000)
         Try
             form.oneDotLimitMenuItem.PerformClick()
             MapDriver.Tap(form, 1020, 1000)
@@ -370,7 +370,7 @@ Public Class PointJobsTests
     ' 1000 m² part: h = (60 - √2600) / 0.5 on both sides (column 53).
     <Fact>
     Public Sub SplitAnAreaWithTwoLines()
-        Dim form As Ӗ = MapWith("SW", 1000, 1000, "SE", 1000, 1060, "NE", 1040, 1040, "NW", 1040, 1000)
+        Dim form As MainForm = MapWith("SW", 1000, 1000, "SE", 1000, 1060, "NE", 1040, 1040, "NW", 1040, 1000)
         Try
             form.twoPointMenuItem.PerformClick()
             MapDriver.Tap(form, 1000, 1000)
@@ -397,11 +397,11 @@ Public Class PointJobsTests
         End Try
     End Sub
 
-    ' J31: the online walk takes the tapped line to the walk form Ӛ, whose marks land in column 51.
+    ' J31: the online walk takes the tapped line to the walk form WalkForm, whose marks land in column 51.
     <Fact>
     Public Sub OnlineWalkContinuesInTheWalkForm()
-        Dim form As Ӗ = MapWith("A", 1000, 1000, "B", 1060, 1080)
-        Dim walk As Ӛ = lanrenix.My.AppContext.ex().Ӛ
+        Dim form As MainForm = MapWith("A", 1000, 1000, "B", 1060, 1080)
+        Dim walk As WalkForm = lanrenix.My.Forms.WalkForm
         Try
             form.onlineWalkMenuItem.PerformClick()
             MapDriver.Tap(form, 1000, 1000)
@@ -423,11 +423,11 @@ Public Class PointJobsTests
         End Try
     End Sub
 
-    ' J31: the online interval hands the tapped line to the same form (pnlInterval is Ӛ).
+    ' J31: the online interval hands the tapped line to the same form (pnlInterval is WalkForm).
     <Fact>
     Public Sub OnlineIntervalOpensTheFormOfTheLine()
-        Dim form As Ӗ = MapWith("A", 1000, 1000, "B", 1060, 1080)
-        Dim walk As Ӛ = lanrenix.My.AppContext.ex().Ӛ
+        Dim form As MainForm = MapWith("A", 1000, 1000, "B", 1060, 1080)
+        Dim walk As WalkForm = lanrenix.My.Forms.WalkForm
         Try
             form.onlineIntervalMenuItem.PerformClick()
             MapDriver.Tap(form, 1000, 1000)
@@ -446,7 +446,7 @@ Public Class PointJobsTests
     ' J32: the station 60 m from the backsight and 80 m from the foresight, 90° between them, 100 m apart.
     <Fact>
     Public Sub FindTheInstrumentStation()
-        Dim form As Ӗ = MapWith("L", 1000, 1000, "R", 1000, 1100)
+        Dim form As MainForm = MapWith("L", 1000, 1000, "R", 1000, 1100)
         Try
             MapDriver.ClickOn(form.btnfindstart)
             MapDriver.Tap(form, 1000, 1000)
@@ -470,7 +470,7 @@ Public Class PointJobsTests
     ' cosine past -1 end the command with nothing stored and no name asked for.
     <Fact>
     Public Sub FindStationRefusesAnEmptyFieldAndSidesThatMakeNoTriangle()
-        Dim form As Ӗ = MapWith("L", 1000, 1000, "R", 1000, 1100)
+        Dim form As MainForm = MapWith("L", 1000, 1000, "R", 1000, 1100)
         Try
             MapDriver.ClickOn(form.btnfindstart)
             MapDriver.Tap(form, 1000, 1000)
@@ -495,7 +495,7 @@ Public Class PointJobsTests
     ' J32: worked from the foresight's end (EXS), the solution is the same station; a non-number is refused on Enter.
     <Fact>
     Public Sub FindStationFromTheForesightEndGivesTheSameStation()
-        Dim form As Ӗ = MapWith("L", 1000, 1000, "R", 1000, 1100)
+        Dim form As MainForm = MapWith("L", 1000, 1000, "R", 1000, 1100)
         Try
             MapDriver.ClickOn(form.btnfindstart)
             MapDriver.Tap(form, 1000, 1000)

@@ -10,7 +10,7 @@ Public Class ViewJobsTests
     Private ReadOnly Names() As String = {"P1", "P2", "P3", "P4"}
     Private ReadOnly North() As Double = {1000, 1000, 1100, 1100}
     Private ReadOnly East() As Double = {2000, 2100, 2100, 2000}
-    Private ReadOnly form As Ӗ
+    Private ReadOnly form As MainForm
 
     Public Sub New()
         form = MapDriver.Map()
@@ -42,7 +42,7 @@ Public Class ViewJobsTests
     End Sub
 
     Private Function Canvas() As Bitmap
-        Return CType(GetType(Ӗ).GetField("ڍ", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form), Bitmap)
+        Return CType(GetType(MainForm).GetField("ڍ", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form), Bitmap)
     End Function
 
     ''' <summary>How many pixels of the drawn map in the box (dx1..dx2, dy1..dy2) around the world point are not white.</summary>

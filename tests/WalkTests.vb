@@ -1,4 +1,4 @@
-' Ӛ (online walk "Online ระยะเดิน"): marks by running distance on the line between the two points picked on the map.
+' WalkForm (online walk "Online ระยะเดิน"): marks by running distance on the line between the two points picked on the map.
 Public Class WalkTests
     ' The map's pick (Form1.vb online step): A at 1000/2000, B at 1060/2080, 100 m apart; column 51 starts at row 1.
     Private Shared Sub PickLineAB()
@@ -15,7 +15,7 @@ Public Class WalkTests
     <Fact>
     Public Sub RunningDistancesPlaceMarksOnThePickedLine()
         PickLineAB()
-        Dim form As New lanrenix.Ӛ()
+        Dim form As New lanrenix.WalkForm()
         Try
             form.Show()
             Application.DoEvents()
@@ -44,20 +44,20 @@ Public Class WalkTests
             Assert.Equal(2048, lanrenix.RoundingModule.MatrixJ(2, 51), 6)
             Assert.Equal(1048, lanrenix.RoundingModule.MatrixK(3, 51), 6)
             Assert.Equal(2064, lanrenix.RoundingModule.MatrixJ(3, 51), 6)
-            Dim map = lanrenix.My.AppContext.ex().Ӗ
+            Dim map = lanrenix.My.Forms.MainForm
             Assert.True(map.Ԍ.Checked)
             Assert.True(map.Visible)
             Assert.False(form.Visible)
         Finally
             form.Dispose()
-            lanrenix.My.AppContext.ex().Ӗ.Visible = False
+            lanrenix.My.Forms.MainForm.Visible = False
         End Try
     End Sub
 
     <Fact>
     Public Sub SixtyMarksScaleToTheMeasuredTotal()
         PickLineAB()
-        Dim form As New lanrenix.Ӛ()
+        Dim form As New lanrenix.WalkForm()
         Try
             FormDriver.Showing(form)
             For i = 0 To 59 ' every row; marks 1 and 2 stand at one chainage, so row 2's distance is empty
@@ -79,7 +79,7 @@ Public Class WalkTests
             Assert.Equal(2023.6, lanrenix.RoundingModule.MatrixJ(60, 51), 6)
         Finally
             form.Dispose()
-            lanrenix.My.AppContext.ex().Ӗ.Visible = False
+            lanrenix.My.Forms.MainForm.Visible = False
         End Try
     End Sub
 End Class
