@@ -151,11 +151,11 @@ LoadProgressBar.Visible = True
 LoadProgressBar.Value = 0
 fo = New StreamWriter(fpoint, False, Encoding.Default)
 
-If RoundingModule.IntSlotL > 0 Then
-For chky = 1 To RoundingModule.IntSlotL
-If RoundingModule.IndexVector(chky) > 0 Then
-For chki = 1 To RoundingModule.IndexVector(chky)
-fo.WriteLine(RoundingModule.LabelGridB(chki - 1, chky) & "," & Format(RoundingModule.MatrixK(chki - 1, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MatrixJ(chki - 1, chky), SurveyCalculator.DisplayText))
+If RoundingModule.TieSetupCount > 0 Then
+For chky = 1 To RoundingModule.TieSetupCount
+If RoundingModule.TiesPerSetup(chky) > 0 Then
+For chki = 1 To RoundingModule.TiesPerSetup(chky)
+fo.WriteLine(RoundingModule.MarkerNames(chki - 1, chky) & "," & Format(RoundingModule.MarkerNorth(chki - 1, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(chki - 1, chky), SurveyCalculator.DisplayText))
 Next
 End If
 Next
@@ -163,94 +163,94 @@ End If
 
 LoadProgressBar.Value = 25
 chky = 59
-If SurveyCalculator.Column59Count > 1 Then
-For chki = 1 To SurveyCalculator.Column59Count - 1
-If RoundingModule.MatrixK(chki, chky) <> -9999.99999 Then
-fo.WriteLine(RoundingModule.LabelGridB(chki, chky) & "," & Format(RoundingModule.MatrixK(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MatrixJ(chki, chky), SurveyCalculator.DisplayText))
+If SurveyCalculator.PlacedPointCount > 1 Then
+For chki = 1 To SurveyCalculator.PlacedPointCount - 1
+If RoundingModule.MarkerNorth(chki, chky) <> -9999.99999 Then
+fo.WriteLine(RoundingModule.MarkerNames(chki, chky) & "," & Format(RoundingModule.MarkerNorth(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(chki, chky), SurveyCalculator.DisplayText))
 End If
 Next
 End If
 
 chky = 58
-If SurveyCalculator.Column58Count > 1 Then
-For chki = 1 To SurveyCalculator.Column58Count - 1
-If RoundingModule.MatrixK(chki, chky) <> -9999.99999 Then
-fo.WriteLine(RoundingModule.LabelGridB(chki, chky) & "," & Format(RoundingModule.MatrixK(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MatrixJ(chki, chky), SurveyCalculator.DisplayText))
+If SurveyCalculator.PerpPointCount > 1 Then
+For chki = 1 To SurveyCalculator.PerpPointCount - 1
+If RoundingModule.MarkerNorth(chki, chky) <> -9999.99999 Then
+fo.WriteLine(RoundingModule.MarkerNames(chki, chky) & "," & Format(RoundingModule.MarkerNorth(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(chki, chky), SurveyCalculator.DisplayText))
 End If
 Next
 End If
 
 LoadProgressBar.Value = 50
 chky = 57
-If SurveyCalculator.Column57Count > 1 Then
-For chki = 1 To SurveyCalculator.Column57Count - 1
-If RoundingModule.MatrixK(chki, chky) <> -9999.99999 Then
-fo.WriteLine(RoundingModule.LabelGridB(chki, chky) & "," & Format(RoundingModule.MatrixK(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MatrixJ(chki, chky), SurveyCalculator.DisplayText))
+If SurveyCalculator.AngDistPointCount > 1 Then
+For chki = 1 To SurveyCalculator.AngDistPointCount - 1
+If RoundingModule.MarkerNorth(chki, chky) <> -9999.99999 Then
+fo.WriteLine(RoundingModule.MarkerNames(chki, chky) & "," & Format(RoundingModule.MarkerNorth(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(chki, chky), SurveyCalculator.DisplayText))
 End If
 Next
 End If
 
 chky = 56
-If SurveyCalculator.Column56Count > 1 Then
-For chki = 1 To SurveyCalculator.Column56Count - 1
-If RoundingModule.MatrixK(chki, chky) <> -9999.99999 Then
-fo.WriteLine(RoundingModule.LabelGridB(chki, chky) & "," & Format(RoundingModule.MatrixK(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MatrixJ(chki, chky), SurveyCalculator.DisplayText))
+If SurveyCalculator.AzDistPointCount > 1 Then
+For chki = 1 To SurveyCalculator.AzDistPointCount - 1
+If RoundingModule.MarkerNorth(chki, chky) <> -9999.99999 Then
+fo.WriteLine(RoundingModule.MarkerNames(chki, chky) & "," & Format(RoundingModule.MarkerNorth(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(chki, chky), SurveyCalculator.DisplayText))
 End If
 Next
 End If
 
 chky = 55
-If SurveyCalculator.Column55Count > 1 Then
+If SurveyCalculator.DistDistPointCount > 1 Then
 chky = 55
-For chki = 1 To SurveyCalculator.Column55Count - 1
-If RoundingModule.MatrixK(chki, chky) <> -9999.99999 Then
-fo.WriteLine(RoundingModule.LabelGridB(chki, chky) & "," & Format(RoundingModule.MatrixK(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MatrixJ(chki, chky), SurveyCalculator.DisplayText))
+For chki = 1 To SurveyCalculator.DistDistPointCount - 1
+If RoundingModule.MarkerNorth(chki, chky) <> -9999.99999 Then
+fo.WriteLine(RoundingModule.MarkerNames(chki, chky) & "," & Format(RoundingModule.MarkerNorth(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(chki, chky), SurveyCalculator.DisplayText))
 End If
 Next
 End If
 
 chky = 54
-If SurveyCalculator.Column54Count > 1 Then
-For chki = 1 To SurveyCalculator.Column54Count - 1
-If RoundingModule.MatrixK(chki, chky) <> -9999.99999 Then
-fo.WriteLine(RoundingModule.LabelGridB(chki, chky) & "," & Format(RoundingModule.MatrixK(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MatrixJ(chki, chky), SurveyCalculator.DisplayText))
+If SurveyCalculator.SplitOnePointCount > 1 Then
+For chki = 1 To SurveyCalculator.SplitOnePointCount - 1
+If RoundingModule.MarkerNorth(chki, chky) <> -9999.99999 Then
+fo.WriteLine(RoundingModule.MarkerNames(chki, chky) & "," & Format(RoundingModule.MarkerNorth(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(chki, chky), SurveyCalculator.DisplayText))
 End If
 Next
 End If
 
 chky = 53
-If SurveyCalculator.Column53Count > 1 Then
-For chki = 1 To SurveyCalculator.Column53Count - 1
-If RoundingModule.MatrixK(chki, chky) <> -9999.99999 Then
-fo.WriteLine(RoundingModule.LabelGridB(chki, chky) & "," & Format(RoundingModule.MatrixK(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MatrixJ(chki, chky), SurveyCalculator.DisplayText))
+If SurveyCalculator.SplitTwoPointCount > 1 Then
+For chki = 1 To SurveyCalculator.SplitTwoPointCount - 1
+If RoundingModule.MarkerNorth(chki, chky) <> -9999.99999 Then
+fo.WriteLine(RoundingModule.MarkerNames(chki, chky) & "," & Format(RoundingModule.MarkerNorth(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(chki, chky), SurveyCalculator.DisplayText))
 End If
 Next
 End If
 
 LoadProgressBar.Value = 75
 chky = 52
-If SurveyCalculator.Column52Count > 1 Then
-For chki = 1 To SurveyCalculator.Column52Count - 1
-If RoundingModule.MatrixK(chki, chky) <> -9999.99999 Then
-fo.WriteLine(RoundingModule.LabelGridB(chki, chky) & "," & Format(RoundingModule.MatrixK(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MatrixJ(chki, chky), SurveyCalculator.DisplayText))
+If SurveyCalculator.IntervalPointCount > 1 Then
+For chki = 1 To SurveyCalculator.IntervalPointCount - 1
+If RoundingModule.MarkerNorth(chki, chky) <> -9999.99999 Then
+fo.WriteLine(RoundingModule.MarkerNames(chki, chky) & "," & Format(RoundingModule.MarkerNorth(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(chki, chky), SurveyCalculator.DisplayText))
 End If
 Next
 End If
 
 chky = 51
-If SurveyCalculator.Column51Count > 1 Then
-For chki = 1 To SurveyCalculator.Column51Count - 1
-If RoundingModule.MatrixK(chki, chky) <> -9999.99999 Then
-fo.WriteLine(RoundingModule.LabelGridB(chki, chky) & "," & Format(RoundingModule.MatrixK(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MatrixJ(chki, chky), SurveyCalculator.DisplayText))
+If SurveyCalculator.WalkPointCount > 1 Then
+For chki = 1 To SurveyCalculator.WalkPointCount - 1
+If RoundingModule.MarkerNorth(chki, chky) <> -9999.99999 Then
+fo.WriteLine(RoundingModule.MarkerNames(chki, chky) & "," & Format(RoundingModule.MarkerNorth(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(chki, chky), SurveyCalculator.DisplayText))
 End If
 Next
 End If
 
 chky = 50
-If SurveyCalculator.Column50Count > 0 Then
-For chki = 1 To SurveyCalculator.Column50Count
-If RoundingModule.MatrixK(chki, chky) <> -9999.99999 Then
-fo.WriteLine(RoundingModule.LabelGridB(chki, chky) & "," & Format(RoundingModule.MatrixK(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MatrixJ(chki, chky), SurveyCalculator.DisplayText))
+If SurveyCalculator.KnownPointCount > 0 Then
+For chki = 1 To SurveyCalculator.KnownPointCount
+If RoundingModule.MarkerNorth(chki, chky) <> -9999.99999 Then
+fo.WriteLine(RoundingModule.MarkerNames(chki, chky) & "," & Format(RoundingModule.MarkerNorth(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(chki, chky), SurveyCalculator.DisplayText))
 End If
 Next
 End If

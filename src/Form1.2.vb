@@ -553,7 +553,7 @@ Partial Public Class MainForm
             End Select
         End If
 
-        ' The old angle and distance come from MatrixO and MatrixP at the edited cell. The name is
+        ' The old angle and distance come from TieAngles and TieDistances at the edited cell. The name is
         ' only shown in lblField3, and its text box stays hidden, so the name cannot be changed
         ' here.
         If SurveyCalculator.CurrentCommand = "editde" Then
@@ -563,15 +563,15 @@ Partial Public Class MainForm
                     TitleLabel.Text = "กรุณาป้อนข้อมูลใหม่"
                     lblField1.Font = SurveyCalculator.TahomaRegularTiny
                     lblField2.Font = SurveyCalculator.TahomaRegularTiny
-                    lblField1.Text = "มุม(เดิม" & CStr(RoundingModule.MatrixO(SurveyCalculator.EditRow, SurveyCalculator.EditColumn)) & ")"
+                    lblField1.Text = "มุม(เดิม" & CStr(RoundingModule.TieAngles(SurveyCalculator.EditRow, SurveyCalculator.EditColumn)) & ")"
                     lblField2.Visible = True
-                    lblField2.Text = "ระยะ(เดิม" & CStr(RoundingModule.MatrixP(SurveyCalculator.EditRow, SurveyCalculator.EditColumn)) & ")"
+                    lblField2.Text = "ระยะ(เดิม" & CStr(RoundingModule.TieDistances(SurveyCalculator.EditRow, SurveyCalculator.EditColumn)) & ")"
                     txtField2.Visible = True
                     lblField3.Visible = True
                     txtField2.Text = ""
                     InputTextBox.Text = ""
                     SecondInputTextBox.Text = ""
-                    lblField3.Text = RoundingModule.LabelGridB(SurveyCalculator.EditRow, SurveyCalculator.EditColumn)
+                    lblField3.Text = RoundingModule.MarkerNames(SurveyCalculator.EditRow, SurveyCalculator.EditColumn)
                     SecondInputTextBox.Visible = False
                     ActionButton.Visible = True
                     AddPointButton.Visible = False
@@ -765,13 +765,13 @@ Partial Public Class MainForm
         If SurveyCalculator.CurrentCommand = "delete" Then
             Select Case SurveyCalculator.DeleteStep
                 Case 2
-                    SurveyCalculator.DeletedJ(SurveyCalculator.DeletedCount) = RoundingModule.MatrixJ(CInt(SurveyCalculator.SelectedRow), CInt(SurveyCalculator.SelectedColumn))
-                    SurveyCalculator.DeletedK(SurveyCalculator.DeletedCount) = RoundingModule.MatrixK(CInt(SurveyCalculator.SelectedRow), CInt(SurveyCalculator.SelectedColumn))
-                    ' The coordinates are copied into DeletedJ and DeletedK before being
+                    SurveyCalculator.DeletedEast(SurveyCalculator.DeletedCount) = RoundingModule.MarkerEast(CInt(SurveyCalculator.SelectedRow), CInt(SurveyCalculator.SelectedColumn))
+                    SurveyCalculator.DeletedNorth(SurveyCalculator.DeletedCount) = RoundingModule.MarkerNorth(CInt(SurveyCalculator.SelectedRow), CInt(SurveyCalculator.SelectedColumn))
+                    ' The coordinates are copied into DeletedEast and DeletedNorth before being
                     ' overwritten, so the saved values are the real ones and not the -9999.99999
                     ' marker. Swapping these steps would store the marker.
-                    RoundingModule.MatrixJ(CInt(SurveyCalculator.SelectedRow), CInt(SurveyCalculator.SelectedColumn)) = -9999.99999
-                    RoundingModule.MatrixK(CInt(SurveyCalculator.SelectedRow), CInt(SurveyCalculator.SelectedColumn)) = -9999.99999
+                    RoundingModule.MarkerEast(CInt(SurveyCalculator.SelectedRow), CInt(SurveyCalculator.SelectedColumn)) = -9999.99999
+                    RoundingModule.MarkerNorth(CInt(SurveyCalculator.SelectedRow), CInt(SurveyCalculator.SelectedColumn)) = -9999.99999
                     SurveyCalculator.DeletedRows(SurveyCalculator.DeletedCount) = CInt(SurveyCalculator.SelectedRow)
                     SurveyCalculator.DeletedColumns(SurveyCalculator.DeletedCount) = CInt(SurveyCalculator.SelectedColumn)
                     ' DeletedCount rises by one for each deleted point, so the Deleted arrays form
@@ -836,7 +836,7 @@ Partial Public Class MainForm
                         lblField2.Font = SurveyCalculator.TahomaRegularTiny
                         ' The old name is read with MoveGroup and MoveIndex, not with the
                         ' PointGroup/PointIndex values filled in by the call above.
-                        lblField2.Text = "(เดิม  " & RoundingModule.LabelGridB(SurveyCalculator.MoveGroup, SurveyCalculator.MoveIndex) & ")"
+                        lblField2.Text = "(เดิม  " & RoundingModule.MarkerNames(SurveyCalculator.MoveGroup, SurveyCalculator.MoveIndex) & ")"
                         txtField2.Visible = False
                         ActionButton.Visible = True
                         btnCancel.Visible = True
@@ -852,7 +852,7 @@ Partial Public Class MainForm
                         TitleLabel.Text = "กรุณาป้อนชื่อหมุดวงรอบ"
                         lblField1.Text = "ชื่อหมุด"
                         lblField2.Visible = True
-                        lblField2.Text = "(เดิม  " & RoundingModule.LabelArray(SurveyCalculator.PickKind) & ")"
+                        lblField2.Text = "(เดิม  " & RoundingModule.TraverseNames(SurveyCalculator.PickKind) & ")"
                         txtField2.Visible = False
                         ActionButton.Visible = True
                         lblField3.Visible = False
@@ -868,7 +868,7 @@ Partial Public Class MainForm
                         TitleLabel.Text = "กรุณาป้อนชื่อหมุดโด่"
                         lblField1.Text = "ชื่อหมุด"
                         lblField2.Visible = True
-                        lblField2.Text = "(เดิม  " & RoundingModule.LabelGridA(SurveyCalculator.MoveStationGroup, SurveyCalculator.MoveStationIndex) & ")"
+                        lblField2.Text = "(เดิม  " & RoundingModule.SideShotNames(SurveyCalculator.MoveStationGroup, SurveyCalculator.MoveStationIndex) & ")"
                         txtField2.Visible = False
                         ActionButton.Visible = True
                         lblField3.Visible = False

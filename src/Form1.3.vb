@@ -85,8 +85,8 @@ Partial Public Class MainForm
                 mnBuatPlangSeparate.Checked = False
                 mnBuatPlangRamim.Checked = False
                 ډ = 1
-                RoundingModule.StepX = 1
-                RoundingModule.StepY = 1
+                RoundingModule.SideShotLastStation = 1
+                RoundingModule.TieLastSetup = 1
                 SurveyCalculator.IsModified = 0
                 SurveyCalculator.cpic = False
                 SurveyCalculator.adplanx = 0
@@ -95,15 +95,15 @@ Partial Public Class MainForm
                 SurveyCalculator.adplanendy = 0
                 SurveyCalculator.CurrentCommand = ""
                 SurveyCalculator.ToolMode = 1
-                SurveyCalculator.Column59Count = 1
-                SurveyCalculator.Column58Count = 1
+                SurveyCalculator.PlacedPointCount = 1
+                SurveyCalculator.PerpPointCount = 1
                 SurveyCalculator.ދ = 1.0
                 SurveyCalculator.GridVisible = False
-                SurveyCalculator.Column57Count = 1
-                SurveyCalculator.Column56Count = 1
-                SurveyCalculator.Column55Count = 1
-                SurveyCalculator.Column54Count = 1
-                SurveyCalculator.Column53Count = 1
+                SurveyCalculator.AngDistPointCount = 1
+                SurveyCalculator.AzDistPointCount = 1
+                SurveyCalculator.DistDistPointCount = 1
+                SurveyCalculator.SplitOnePointCount = 1
+                SurveyCalculator.SplitTwoPointCount = 1
                 SurveyCalculator.ࡰ = 1
                 SurveyCalculator.PolygonIndex = 1
                 SurveyCalculator.MarkerCount = 1
@@ -159,16 +159,16 @@ Partial Public Class MainForm
                 showNamesMenu.Checked = False
                 showDistancesMenu.Checked = False
                 showAreasMenu.Checked = False
-                For RoundingModule.IntSlotF = 0 To 59
-                    SurveyCalculator.lu(RoundingModule.IntSlotF) = 10
-                    SurveyCalculator.lv(RoundingModule.IntSlotF) = 10
+                For RoundingModule.SharedLoopI = 0 To 59
+                    SurveyCalculator.TraverseLabelDx(RoundingModule.SharedLoopI) = 10
+                    SurveyCalculator.TraverseLabelDy(RoundingModule.SharedLoopI) = 10
                 Next
-                For RoundingModule.IntSlotF = 0 To 59
-                    For RoundingModule.IntSlotE = 0 To 59
-                        SurveyCalculator.lq(RoundingModule.IntSlotF, RoundingModule.IntSlotE) = 11
-                        SurveyCalculator.lr(RoundingModule.IntSlotF, RoundingModule.IntSlotE) = 9
-                        SurveyCalculator.ls(RoundingModule.IntSlotF, RoundingModule.IntSlotE) = 10
-                        SurveyCalculator.lt(RoundingModule.IntSlotF, RoundingModule.IntSlotE) = 10
+                For RoundingModule.SharedLoopI = 0 To 59
+                    For RoundingModule.SharedLoopJ = 0 To 59
+                        SurveyCalculator.MarkerLabelDx(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) = 11
+                        SurveyCalculator.MarkerLabelDy(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) = 9
+                        SurveyCalculator.SideShotLabelDx(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) = 10
+                        SurveyCalculator.SideShotLabelDy(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) = 10
                     Next
                 Next
                 SurveyCalculator.AngleE0 = -9999.999
@@ -376,12 +376,12 @@ Partial Public Class MainForm
                     MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                     MessageBoxDefaultButton.Button1)
                 InputTextBox.Focus()
-            ElseIf Not SurveyCalculator.ExistsLabelInGrid(59, SurveyCalculator.Column59Count, InputTextBox.Text) Or _
+            ElseIf Not SurveyCalculator.ExistsLabelInGrid(59, SurveyCalculator.PlacedPointCount, InputTextBox.Text) Or _
                 SurveyCalculator.AllowDuplicateNames = 1 Then
-                RoundingModule.LabelGridB(SurveyCalculator.Column59Count, 59) = InputTextBox.Text
+                RoundingModule.MarkerNames(SurveyCalculator.PlacedPointCount, 59) = InputTextBox.Text
                 pnlInput.Visible = False
                 InputTextBox.Text = ""
-                SurveyCalculator.Column59Count = SurveyCalculator.Column59Count + 1
+                SurveyCalculator.PlacedPointCount = SurveyCalculator.PlacedPointCount + 1
                 SurveyCalculator.IsModified = 1
                 btnCal.Visible = False
                 EnableEditControls()
@@ -403,12 +403,12 @@ Partial Public Class MainForm
                     MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                     MessageBoxDefaultButton.Button1)
                 InputTextBox.Focus()
-            ElseIf Not SurveyCalculator.ExistsLabelInGrid(58, SurveyCalculator.Column58Count, InputTextBox.Text) Or _
+            ElseIf Not SurveyCalculator.ExistsLabelInGrid(58, SurveyCalculator.PerpPointCount, InputTextBox.Text) Or _
                 SurveyCalculator.AllowDuplicateNames = 1 Then
-                RoundingModule.LabelGridB(SurveyCalculator.Column58Count, 58) = InputTextBox.Text
+                RoundingModule.MarkerNames(SurveyCalculator.PerpPointCount, 58) = InputTextBox.Text
                 pnlInput.Visible = False
                 InputTextBox.Text = ""
-                SurveyCalculator.Column58Count = SurveyCalculator.Column58Count + 1
+                SurveyCalculator.PerpPointCount = SurveyCalculator.PerpPointCount + 1
                 SurveyCalculator.IsModified = 1
                 btnCal.Visible = False
                 EnableEditControls()
@@ -427,20 +427,20 @@ Partial Public Class MainForm
         ' มุมราบ + ระยะทาง
         If SurveyCalculator.CurrentCommand = "angdist" Then
             If IsNumeric(InputTextBox.Text) And IsNumeric(txtField2.Text) And Not SecondInputTextBox.Text = "" Then
-                If Not SurveyCalculator.ExistsLabelInGrid(57, SurveyCalculator.Column57Count, SecondInputTextBox.Text) Or _
+                If Not SurveyCalculator.ExistsLabelInGrid(57, SurveyCalculator.AngDistPointCount, SecondInputTextBox.Text) Or _
                     SurveyCalculator.AllowDuplicateNames = 1 Then
-                    RoundingModule.LabelGridB(SurveyCalculator.Column57Count, 57) = SecondInputTextBox.Text
+                    RoundingModule.MarkerNames(SurveyCalculator.AngDistPointCount, 57) = SecondInputTextBox.Text
                     SurveyCalculator.InputAngle = CDbl(InputTextBox.Text)
                     SurveyCalculator.AngleDecimal = SurveyCalculator.DegreesMinutesToDecimal(SurveyCalculator.InputAngle)
                     SurveyCalculator.AngDistance = CDbl(txtField2.Text)
                     SurveyCalculator.AngBearing = 57.29577951308238 * SurveyCalculator.CalculateBearing(SurveyCalculator.AngE1, _
                         SurveyCalculator.AngN1, SurveyCalculator.AngE2, SurveyCalculator.AngN2)
                     SurveyCalculator.AngBearing += SurveyCalculator.AngleDecimal
-                    RoundingModule.MatrixJ(SurveyCalculator.Column57Count, 57) = SurveyCalculator.AngE1 + SurveyCalculator.AngDistance * _
-                        RoundingModule.UnitValue * Math.Sin(SurveyCalculator.AngBearing * 3.14159265358979 / 180)
-                    RoundingModule.MatrixK(SurveyCalculator.Column57Count, 57) = SurveyCalculator.AngN1 + SurveyCalculator.AngDistance * _
-                        RoundingModule.UnitValue * Math.Cos(SurveyCalculator.AngBearing * 3.14159265358979 / 180)
-                    SurveyCalculator.Column57Count = SurveyCalculator.Column57Count + 1
+                    RoundingModule.MarkerEast(SurveyCalculator.AngDistPointCount, 57) = SurveyCalculator.AngE1 + SurveyCalculator.AngDistance * _
+                        RoundingModule.CombinedScaleFactor * Math.Sin(SurveyCalculator.AngBearing * 3.14159265358979 / 180)
+                    RoundingModule.MarkerNorth(SurveyCalculator.AngDistPointCount, 57) = SurveyCalculator.AngN1 + SurveyCalculator.AngDistance * _
+                        RoundingModule.CombinedScaleFactor * Math.Cos(SurveyCalculator.AngBearing * 3.14159265358979 / 180)
+                    SurveyCalculator.AngDistPointCount = SurveyCalculator.AngDistPointCount + 1
                     SurveyCalculator.AngDistDone = 1
                     pnlInput.Visible = False
                     InputTextBox.Text = ""
@@ -480,18 +480,18 @@ Partial Public Class MainForm
         ' ภาคทิศ + ระยะทาง
         If SurveyCalculator.CurrentCommand = "azdist" Then
             If IsNumeric(InputTextBox.Text) And IsNumeric(txtField2.Text) And Not SecondInputTextBox.Text = "" Then
-                If Not SurveyCalculator.ExistsLabelInGrid(56, SurveyCalculator.Column56Count, SecondInputTextBox.Text) Or _
+                If Not SurveyCalculator.ExistsLabelInGrid(56, SurveyCalculator.AzDistPointCount, SecondInputTextBox.Text) Or _
                     SurveyCalculator.AllowDuplicateNames = 1 Then
-                    RoundingModule.LabelGridB(SurveyCalculator.Column56Count, 56) = SecondInputTextBox.Text
+                    RoundingModule.MarkerNames(SurveyCalculator.AzDistPointCount, 56) = SecondInputTextBox.Text
                     SurveyCalculator.InputAngle = CDbl(InputTextBox.Text)
                     SurveyCalculator.AzimuthDeg = SurveyCalculator.DegreesMinutesToDecimal(SurveyCalculator.InputAngle)
                     SurveyCalculator.InputDistance = CDbl(txtField2.Text)
-                    RoundingModule.MatrixJ(SurveyCalculator.Column56Count, 56) = SurveyCalculator.AzE + SurveyCalculator.InputDistance * _
-                        RoundingModule.UnitValue * Math.Sin(SurveyCalculator.AzimuthDeg * 3.14159265358979 / 180)
-                    RoundingModule.MatrixK(SurveyCalculator.Column56Count, 56) = SurveyCalculator.AzN + SurveyCalculator.InputDistance * _
-                        RoundingModule.UnitValue * Math.Cos(SurveyCalculator.AzimuthDeg * 3.14159265358979 / 180)
+                    RoundingModule.MarkerEast(SurveyCalculator.AzDistPointCount, 56) = SurveyCalculator.AzE + SurveyCalculator.InputDistance * _
+                        RoundingModule.CombinedScaleFactor * Math.Sin(SurveyCalculator.AzimuthDeg * 3.14159265358979 / 180)
+                    RoundingModule.MarkerNorth(SurveyCalculator.AzDistPointCount, 56) = SurveyCalculator.AzN + SurveyCalculator.InputDistance * _
+                        RoundingModule.CombinedScaleFactor * Math.Cos(SurveyCalculator.AzimuthDeg * 3.14159265358979 / 180)
                     SurveyCalculator.AzDistDone = 1
-                    SurveyCalculator.Column56Count = SurveyCalculator.Column56Count + 1
+                    SurveyCalculator.AzDistPointCount = SurveyCalculator.AzDistPointCount + 1
                     pnlInput.Visible = False
                     InputTextBox.Text = ""
                     txtField2.Text = ""
@@ -543,7 +543,7 @@ Partial Public Class MainForm
                 If SurveyCalculator.DistStep = 4 Then
                     SurveyCalculator.DistB = CDbl(InputTextBox.Text)
                     SurveyCalculator.DistBase = Math.Sqrt((SurveyCalculator.DistE2 - SurveyCalculator.DistE1) ^ 2 + _
-                        (SurveyCalculator.DistN2 - SurveyCalculator.DistN1) ^ 2) / RoundingModule.UnitValue
+                        (SurveyCalculator.DistN2 - SurveyCalculator.DistN1) ^ 2) / RoundingModule.CombinedScaleFactor
                     SurveyCalculator.CosAngle = (SurveyCalculator.DistA ^ 2 - SurveyCalculator.DistB ^ 2 + SurveyCalculator.DistBase ^ 2) / _
                         (2 * SurveyCalculator.DistA * SurveyCalculator.DistBase)
                     If SurveyCalculator.CosAngle > 1 Or SurveyCalculator.CosAngle < -1 Then
@@ -575,10 +575,10 @@ Partial Public Class MainForm
                         SurveyCalculator.BearingDeg = 57.29577951308238 * SurveyCalculator.CalculateBearing(SurveyCalculator.DistE1, _
                             SurveyCalculator.DistN1, SurveyCalculator.DistE2, SurveyCalculator.DistN2)
                         SurveyCalculator.BearingDeg += SurveyCalculator.AngleDeg
-                        RoundingModule.MatrixJ(SurveyCalculator.Column55Count, 55) = SurveyCalculator.DistE1 + SurveyCalculator.DistA * _
-                            RoundingModule.UnitValue * Math.Sin(SurveyCalculator.BearingDeg * 3.14159265358979 / 180)
-                        RoundingModule.MatrixK(SurveyCalculator.Column55Count, 55) = SurveyCalculator.DistN1 + SurveyCalculator.DistA * _
-                            RoundingModule.UnitValue * Math.Cos(SurveyCalculator.BearingDeg * 3.14159265358979 / 180)
+                        RoundingModule.MarkerEast(SurveyCalculator.DistDistPointCount, 55) = SurveyCalculator.DistE1 + SurveyCalculator.DistA * _
+                            RoundingModule.CombinedScaleFactor * Math.Sin(SurveyCalculator.BearingDeg * 3.14159265358979 / 180)
+                        RoundingModule.MarkerNorth(SurveyCalculator.DistDistPointCount, 55) = SurveyCalculator.DistN1 + SurveyCalculator.DistA * _
+                            RoundingModule.CombinedScaleFactor * Math.Cos(SurveyCalculator.BearingDeg * 3.14159265358979 / 180)
                         TitleLabel.Text = "กรุณาป้อนข้อมูล"
                         lblField1.Text = "ชื่อหมุด"
                         lblField2.Text = ""
@@ -609,30 +609,30 @@ Partial Public Class MainForm
         ' แก้ไขมุมและระยะหมุดหลักเขต
         If SurveyCalculator.CurrentCommand = "editde" Then
             If IsNumeric(InputTextBox.Text) And IsNumeric(txtField2.Text) Then
-                RoundingModule.MatrixO(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) = CDbl(InputTextBox.Text)
-                RoundingModule.MatrixP(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) = CDbl(txtField2.Text)
-                SurveyCalculator.EditAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) = _
-                    SurveyCalculator.DegreesMinutesToDecimal(RoundingModule.VectorG(SurveyCalculator.EditColumn)) + _
-                    SurveyCalculator.DegreesMinutesToDecimal(RoundingModule.MatrixO(SurveyCalculator.EditRow, SurveyCalculator.EditColumn))
-                If SurveyCalculator.EditAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) >= 180 Then
-                    If SurveyCalculator.EditAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) >= 180 And _
-                        SurveyCalculator.EditAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) < 540 Then
-                        SurveyCalculator.EditAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) = _
-                            SurveyCalculator.EditAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) - 180
-                    ElseIf SurveyCalculator.EditAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) >= 540 Then
-                        SurveyCalculator.EditAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) = _
-                            SurveyCalculator.EditAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) - 540
+                RoundingModule.TieAngles(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) = CDbl(InputTextBox.Text)
+                RoundingModule.TieDistances(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) = CDbl(txtField2.Text)
+                SurveyCalculator.EditedTieAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) = _
+                    SurveyCalculator.DegreesMinutesToDecimal(RoundingModule.TieBackAzimuths(SurveyCalculator.EditColumn)) + _
+                    SurveyCalculator.DegreesMinutesToDecimal(RoundingModule.TieAngles(SurveyCalculator.EditRow, SurveyCalculator.EditColumn))
+                If SurveyCalculator.EditedTieAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) >= 180 Then
+                    If SurveyCalculator.EditedTieAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) >= 180 And _
+                        SurveyCalculator.EditedTieAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) < 540 Then
+                        SurveyCalculator.EditedTieAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) = _
+                            SurveyCalculator.EditedTieAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) - 180
+                    ElseIf SurveyCalculator.EditedTieAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) >= 540 Then
+                        SurveyCalculator.EditedTieAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) = _
+                            SurveyCalculator.EditedTieAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) - 540
                     End If
                 Else
-                    SurveyCalculator.EditAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) = _
-                        SurveyCalculator.EditAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) + 180
+                    SurveyCalculator.EditedTieAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) = _
+                        SurveyCalculator.EditedTieAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) + 180
                 End If
-                RoundingModule.MatrixK(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) = RoundingModule.VectorF(SurveyCalculator.EditColumn) + _
-                    RoundingModule.UnitValue * RoundingModule.MatrixP(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) * _
-                    Math.Cos(SurveyCalculator.EditAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) * 3.14159265358979 / 180)
-                RoundingModule.MatrixJ(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) = RoundingModule.VectorE(SurveyCalculator.EditColumn) + _
-                    RoundingModule.UnitValue * RoundingModule.MatrixP(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) * _
-                    Math.Sin(SurveyCalculator.EditAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) * 3.14159265358979 / 180)
+                RoundingModule.MarkerNorth(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) = RoundingModule.TieStationNorth(SurveyCalculator.EditColumn) + _
+                    RoundingModule.CombinedScaleFactor * RoundingModule.TieDistances(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) * _
+                    Math.Cos(SurveyCalculator.EditedTieAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) * 3.14159265358979 / 180)
+                RoundingModule.MarkerEast(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) = RoundingModule.TieStationEast(SurveyCalculator.EditColumn) + _
+                    RoundingModule.CombinedScaleFactor * RoundingModule.TieDistances(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) * _
+                    Math.Sin(SurveyCalculator.EditedTieAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) * 3.14159265358979 / 180)
                 Me.Refresh()
                 label1.Text = "เลือกหมุดหลักเขตที่ต้องการต่อไป "
                 label2.Text = ""
@@ -665,7 +665,7 @@ Partial Public Class MainForm
         If SurveyCalculator.CurrentCommand = "1p" Then
             If IsNumeric(InputTextBox.Text) Then
                 If SurveyCalculator.mr = "" Then
-                    SurveyCalculator.TargetArea = SurveyCalculator.ConvertFromSingleCode(CSng(InputTextBox.Text)) * RoundingModule.UnitValue ^ 2
+                    SurveyCalculator.TargetArea = SurveyCalculator.ConvertFromSingleCode(CSng(InputTextBox.Text)) * RoundingModule.CombinedScaleFactor ^ 2
                 Else
                     SurveyCalculator.TargetArea = SurveyCalculator.ConvertFromCompactCode(CDbl(InputTextBox.Text))
                 End If
@@ -680,8 +680,8 @@ Partial Public Class MainForm
                         (SurveyCalculator.SlotE(SurveyCalculator.OnePointSlot) - SurveyCalculator.SlotE(1))
                     If SurveyCalculator.RootA > SurveyCalculator.LineN1 And SurveyCalculator.RootA < SurveyCalculator.LineN2 Or _
                         SurveyCalculator.RootA > SurveyCalculator.LineN2 And SurveyCalculator.RootA < SurveyCalculator.LineN1 Then
-                        RoundingModule.MatrixK(SurveyCalculator.Column54Count, 54) = SurveyCalculator.RootA
-                        RoundingModule.MatrixJ(SurveyCalculator.Column54Count, 54) = SurveyCalculator.LineE1
+                        RoundingModule.MarkerNorth(SurveyCalculator.SplitOnePointCount, 54) = SurveyCalculator.RootA
+                        RoundingModule.MarkerEast(SurveyCalculator.SplitOnePointCount, 54) = SurveyCalculator.LineE1
                         TitleLabel.Text = "กรุณาป้อนข้อมูล"
                         lblField1.Text = "ชื่อหมุด"
                         lblField2.Text = ""
@@ -705,8 +705,8 @@ Partial Public Class MainForm
                         (SurveyCalculator.SlotN(1) - SurveyCalculator.SlotN(SurveyCalculator.OnePointSlot))
                     If SurveyCalculator.RootA > SurveyCalculator.LineE1 And SurveyCalculator.RootA < SurveyCalculator.LineE2 Or _
                         SurveyCalculator.RootA > SurveyCalculator.LineE2 And SurveyCalculator.RootA < SurveyCalculator.LineE1 Then
-                        RoundingModule.MatrixJ(SurveyCalculator.Column54Count, 54) = SurveyCalculator.RootA
-                        RoundingModule.MatrixK(SurveyCalculator.Column54Count, 54) = SurveyCalculator.LineN1
+                        RoundingModule.MarkerEast(SurveyCalculator.SplitOnePointCount, 54) = SurveyCalculator.RootA
+                        RoundingModule.MarkerNorth(SurveyCalculator.SplitOnePointCount, 54) = SurveyCalculator.LineN1
                         TitleLabel.Text = "กรุณาป้อนข้อมูล"
                         lblField1.Text = "ชื่อหมุด"
                         lblField2.Text = ""
@@ -730,9 +730,9 @@ Partial Public Class MainForm
                         SurveyCalculator.LineSlope * SurveyCalculator.SlotN(SurveyCalculator.OnePointSlot) - SurveyCalculator.SlotE(1))
                     If SurveyCalculator.RootA > SurveyCalculator.LineN1 And SurveyCalculator.RootA < SurveyCalculator.LineN2 Or _
                         SurveyCalculator.RootA > SurveyCalculator.LineN2 And SurveyCalculator.RootA < SurveyCalculator.LineN1 Then
-                        RoundingModule.MatrixK(SurveyCalculator.Column54Count, 54) = SurveyCalculator.RootA
-                        RoundingModule.MatrixJ(SurveyCalculator.Column54Count, 54) = SurveyCalculator.LineSlope * _
-                            RoundingModule.MatrixK(SurveyCalculator.Column54Count, 54) + SurveyCalculator.LineIntercept
+                        RoundingModule.MarkerNorth(SurveyCalculator.SplitOnePointCount, 54) = SurveyCalculator.RootA
+                        RoundingModule.MarkerEast(SurveyCalculator.SplitOnePointCount, 54) = SurveyCalculator.LineSlope * _
+                            RoundingModule.MarkerNorth(SurveyCalculator.SplitOnePointCount, 54) + SurveyCalculator.LineIntercept
                         TitleLabel.Text = "กรุณาป้อนข้อมูล"
                         lblField1.Text = "ชื่อหมุด"
                         lblField2.Text = ""
@@ -763,7 +763,7 @@ Partial Public Class MainForm
         If SurveyCalculator.CurrentCommand = "2p" Then
             If IsNumeric(InputTextBox.Text) And IsNumeric(txtField2.Text) Then
                 If SurveyCalculator.mr = "" Then
-                    SurveyCalculator.SplitArea = SurveyCalculator.ConvertFromSingleCode(CSng(txtField2.Text)) * RoundingModule.UnitValue ^ 2
+                    SurveyCalculator.SplitArea = SurveyCalculator.ConvertFromSingleCode(CSng(txtField2.Text)) * RoundingModule.CombinedScaleFactor ^ 2
                 Else
                     SurveyCalculator.SplitArea = SurveyCalculator.ConvertFromCompactCode(CDbl(txtField2.Text))
                 End If
@@ -795,9 +795,9 @@ Partial Public Class MainForm
                         SurveyCalculator.RootA = -SurveyCalculator.QuadB / (2 * SurveyCalculator.QuadA)
                         If SurveyCalculator.RootA > SurveyCalculator.LineN1 And SurveyCalculator.RootA < SurveyCalculator.LineN2 Or _
                             SurveyCalculator.RootA > SurveyCalculator.LineN2 And SurveyCalculator.RootA < SurveyCalculator.LineN1 Then
-                            RoundingModule.MatrixK(SurveyCalculator.Column53Count, 53) = SurveyCalculator.RootA
-                            RoundingModule.MatrixJ(SurveyCalculator.Column53Count, 53) = SurveyCalculator.LineSlope * _
-                                RoundingModule.MatrixK(SurveyCalculator.Column53Count, 53) + SurveyCalculator.LineConstant
+                            RoundingModule.MarkerNorth(SurveyCalculator.SplitTwoPointCount, 53) = SurveyCalculator.RootA
+                            RoundingModule.MarkerEast(SurveyCalculator.SplitTwoPointCount, 53) = SurveyCalculator.LineSlope * _
+                                RoundingModule.MarkerNorth(SurveyCalculator.SplitTwoPointCount, 53) + SurveyCalculator.LineConstant
                             TitleLabel.Text = "กรุณาป้อนข้อมูล"
                             lblField1.Text = "ชื่อหมุด"
                             lblField2.Text = ""
@@ -828,9 +828,9 @@ Partial Public Class MainForm
                     SurveyCalculator.RootB = (-SurveyCalculator.QuadB + Math.Sqrt(SurveyCalculator.Discriminant)) / (2 * SurveyCalculator.QuadA)
                     If SurveyCalculator.RootA > SurveyCalculator.LineN1 And SurveyCalculator.RootA < SurveyCalculator.LineN2 Or _
                         SurveyCalculator.RootA > SurveyCalculator.LineN2 And SurveyCalculator.RootA < SurveyCalculator.LineN1 Then
-                        RoundingModule.MatrixK(SurveyCalculator.Column53Count, 53) = SurveyCalculator.RootA
-                        RoundingModule.MatrixJ(SurveyCalculator.Column53Count, 53) = SurveyCalculator.LineSlope * _
-                            RoundingModule.MatrixK(SurveyCalculator.Column53Count, 53) + SurveyCalculator.LineConstant
+                        RoundingModule.MarkerNorth(SurveyCalculator.SplitTwoPointCount, 53) = SurveyCalculator.RootA
+                        RoundingModule.MarkerEast(SurveyCalculator.SplitTwoPointCount, 53) = SurveyCalculator.LineSlope * _
+                            RoundingModule.MarkerNorth(SurveyCalculator.SplitTwoPointCount, 53) + SurveyCalculator.LineConstant
                         TitleLabel.Text = "กรุณาป้อนข้อมูล"
                         lblField1.Text = "ชื่อหมุด"
                         lblField2.Text = ""
@@ -847,9 +847,9 @@ Partial Public Class MainForm
                         LabelInfoB.Visible = False
                     ElseIf SurveyCalculator.RootB > SurveyCalculator.LineN1 And SurveyCalculator.RootB < SurveyCalculator.LineN2 Or _
                         SurveyCalculator.RootB > SurveyCalculator.LineN2 And SurveyCalculator.RootB < SurveyCalculator.LineN1 Then
-                        RoundingModule.MatrixK(SurveyCalculator.Column53Count, 53) = SurveyCalculator.RootB
-                        RoundingModule.MatrixJ(SurveyCalculator.Column53Count, 53) = SurveyCalculator.LineSlope * _
-                            RoundingModule.MatrixK(SurveyCalculator.Column53Count, 53) + SurveyCalculator.LineConstant
+                        RoundingModule.MarkerNorth(SurveyCalculator.SplitTwoPointCount, 53) = SurveyCalculator.RootB
+                        RoundingModule.MarkerEast(SurveyCalculator.SplitTwoPointCount, 53) = SurveyCalculator.LineSlope * _
+                            RoundingModule.MarkerNorth(SurveyCalculator.SplitTwoPointCount, 53) + SurveyCalculator.LineConstant
                         TitleLabel.Text = "กรุณาป้อนข้อมูล"
                         lblField1.Text = "ชื่อหมุด"
                         lblField2.Text = ""
@@ -889,12 +889,12 @@ Partial Public Class MainForm
         ' ค่า k และความสูงเฉลี่ย
         If SurveyCalculator.CurrentCommand = "pen" Then
             If IsNumeric(InputTextBox.Text) And IsNumeric(txtField2.Text) Then
-                RoundingModule.TextKeyB = CStr(Val(InputTextBox.Text))
-                RoundingModule.TextKeyA = CStr(Val(txtField2.Text))
-                RoundingModule.ScalarE = Val(InputTextBox.Text)
-                RoundingModule.ScalarI = Val(txtField2.Text)
-                RoundingModule.ScalarA = 6358211.105 / (6358211.105 + RoundingModule.ScalarI)
-                RoundingModule.UnitValue = RoundingModule.ScalarA * RoundingModule.ScalarE
+                RoundingModule.KFactorText = CStr(Val(InputTextBox.Text))
+                RoundingModule.MeanHeightText = CStr(Val(txtField2.Text))
+                RoundingModule.ScaleFactorK = Val(InputTextBox.Text)
+                RoundingModule.MeanHeight = Val(txtField2.Text)
+                RoundingModule.HeightFactor = 6358211.105 / (6358211.105 + RoundingModule.MeanHeight)
+                RoundingModule.CombinedScaleFactor = RoundingModule.HeightFactor * RoundingModule.ScaleFactorK
                 pnlInput.Visible = False
                 SecondInputTextBox.Visible = False
                 lblField3.Visible = False
@@ -929,7 +929,7 @@ Partial Public Class MainForm
                         InputTextBox.Focus()
                     ElseIf Not SurveyCalculator.ExistsLabelInGrid(SurveyCalculator.MoveIndex, SurveyCalculator.MoveIndex, _
                         InputTextBox.Text) Or SurveyCalculator.AllowDuplicateNames = 1 Then
-                        RoundingModule.LabelGridB(SurveyCalculator.MoveGroup, SurveyCalculator.MoveIndex) = InputTextBox.Text
+                        RoundingModule.MarkerNames(SurveyCalculator.MoveGroup, SurveyCalculator.MoveIndex) = InputTextBox.Text
                         Me.Refresh()
                         label1.Text = "เลือกหมุด ที่ต้องการเปลี่ยนชื่อต่อไป"
                         label2.Text = ""
@@ -961,7 +961,7 @@ Partial Public Class MainForm
                             MessageBoxDefaultButton.Button1)
                         InputTextBox.Focus()
                     Else
-                        RoundingModule.LabelArray(SurveyCalculator.PickKind) = InputTextBox.Text
+                        RoundingModule.TraverseNames(SurveyCalculator.PickKind) = InputTextBox.Text
                         Me.Refresh()
                         label1.Text = "เลือกหมุด ที่ต้องการเปลี่ยนชื่อต่อไป"
                         label2.Text = ""
@@ -988,7 +988,7 @@ Partial Public Class MainForm
                             MessageBoxDefaultButton.Button1)
                         InputTextBox.Focus()
                     Else
-                        RoundingModule.LabelGridA(SurveyCalculator.MoveStationGroup, SurveyCalculator.MoveStationIndex) = InputTextBox.Text
+                        RoundingModule.SideShotNames(SurveyCalculator.MoveStationGroup, SurveyCalculator.MoveStationIndex) = InputTextBox.Text
                         Me.Refresh()
                         label1.Text = "เลือกหมุด ที่ต้องการเปลี่ยนชื่อต่อไป"
                         label2.Text = ""

@@ -10,8 +10,8 @@ Partial Public Class MainForm
             If (InputTextBox.Text = "") Then
                 MessageBox.Show("กรุณาป้อนชื่อหมุด", "lanrenix", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 InputTextBox.Focus()
-            ElseIf (Not ExistsLabelInGrid(59, Column59Count, InputTextBox.Text) Or AllowDuplicateNames = 1) Then
-                LabelGridB(Column59Count, 59) = InputTextBox.Text
+            ElseIf (Not ExistsLabelInGrid(59, PlacedPointCount, InputTextBox.Text) Or AllowDuplicateNames = 1) Then
+                MarkerNames(PlacedPointCount, 59) = InputTextBox.Text
                 pnlInput.Visible = False
                 InputTextBox.Text = ""
                 txtField2.Text = ""
@@ -24,7 +24,7 @@ Partial Public Class MainForm
                 AddPointButton.Visible = False
                 ActionButton.Visible = True
                 btnNext.Visible = False
-                Column59Count = Column59Count + 1
+                PlacedPointCount = PlacedPointCount + 1
                 Me.Refresh()
                 If CurrentCommand = "findsta" Then
                     btnCal.Visible = False
@@ -46,10 +46,10 @@ Partial Public Class MainForm
             If (InputTextBox.Text = "") Then
                 MessageBox.Show("กรุณาป้อนชื่อหมุด", "lanrenix", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 InputTextBox.Focus()
-            ElseIf (Not ExistsLabelInGrid(55, Column55Count, InputTextBox.Text) Or AllowDuplicateNames = 1) Then
+            ElseIf (Not ExistsLabelInGrid(55, DistDistPointCount, InputTextBox.Text) Or AllowDuplicateNames = 1) Then
                 PictureBox1.Enabled = False
-                LabelGridB(Column55Count, 55) = InputTextBox.Text
-                Column55Count = Column55Count + 1
+                MarkerNames(DistDistPointCount, 55) = InputTextBox.Text
+                DistDistPointCount = DistDistPointCount + 1
                 CurrentCommand = ""
                 pnlInput.Visible = False
                 InputTextBox.Text = ""
@@ -81,9 +81,9 @@ Partial Public Class MainForm
             If (InputTextBox.Text = "") Then
                 MessageBox.Show("กรุณาป้อนชื่อหมุด", "lanrenix", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 InputTextBox.Focus()
-            ElseIf (Not ExistsLabelInGrid(54, Column54Count, InputTextBox.Text) Or AllowDuplicateNames = 1) Then
+            ElseIf (Not ExistsLabelInGrid(54, SplitOnePointCount, InputTextBox.Text) Or AllowDuplicateNames = 1) Then
                 PictureBox1.Enabled = False
-                LabelGridB(Column54Count, 54) = InputTextBox.Text
+                MarkerNames(SplitOnePointCount, 54) = InputTextBox.Text
                 CurrentCommand = ""
                 pnlInput.Visible = False
                 InputTextBox.Text = ""
@@ -105,7 +105,7 @@ Partial Public Class MainForm
                 OnePointSlot = 1
                 CurrentCommand = ""
                 ࡘ = 1
-                Column54Count = Column54Count + 1
+                SplitOnePointCount = SplitOnePointCount + 1
                 Me.Refresh()
             Else
                 MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "lanrenix", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
@@ -117,12 +117,12 @@ Partial Public Class MainForm
             If (InputTextBox.Text = "") Then
                 MessageBox.Show("กรุณาป้อนชื่อหมุด", "lanrenix", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 InputTextBox.Focus()
-            ElseIf (Not ExistsLabelInGrid(53, Column53Count, InputTextBox.Text) Or AllowDuplicateNames = 1) Then
-                LabelGridB(Column53Count, 53) = InputTextBox.Text
-                Column53Count = Column53Count + 1
+            ElseIf (Not ExistsLabelInGrid(53, SplitTwoPointCount, InputTextBox.Text) Or AllowDuplicateNames = 1) Then
+                MarkerNames(SplitTwoPointCount, 53) = InputTextBox.Text
+                SplitTwoPointCount = SplitTwoPointCount + 1
                 Me.Refresh()
-                MatrixK(Column53Count, 53) = CoefP * MatrixK(Column53Count - 1, 53) + CoefQ
-                MatrixJ(Column53Count, 53) = Line2Slope * MatrixK(Column53Count, 53) + Line2Constant
+                MarkerNorth(SplitTwoPointCount, 53) = CoefP * MarkerNorth(SplitTwoPointCount - 1, 53) + CoefQ
+                MarkerEast(SplitTwoPointCount, 53) = Line2Slope * MarkerNorth(SplitTwoPointCount, 53) + Line2Constant
                 TitleLabel.Text = "กรุณาป้อนข้อมูล"
                 lblField1.Text = "ชื่อหมุด"
                 lblField2.Text = ""
@@ -286,11 +286,11 @@ Partial Public Class MainForm
         If (InputTextBox.Text = "") Then
             MessageBox.Show("กรุณาป้อนชื่อหมุด", "lanrenix", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             InputTextBox.Focus()
-        ElseIf (Not ExistsLabelInGrid(53, Column53Count, InputTextBox.Text) Or AllowDuplicateNames = 1) Then
-            LabelGridB(Column53Count, 53) = InputTextBox.Text
-            temp = LabelGridB(Column53Count, 53)
-            LabelGridB(Column53Count, 53) = LabelGridB(Column53Count - 1, 53)
-            LabelGridB(Column53Count - 1, 53) = temp
+        ElseIf (Not ExistsLabelInGrid(53, SplitTwoPointCount, InputTextBox.Text) Or AllowDuplicateNames = 1) Then
+            MarkerNames(SplitTwoPointCount, 53) = InputTextBox.Text
+            temp = MarkerNames(SplitTwoPointCount, 53)
+            MarkerNames(SplitTwoPointCount, 53) = MarkerNames(SplitTwoPointCount - 1, 53)
+            MarkerNames(SplitTwoPointCount - 1, 53) = temp
             PictureBox1.Enabled = False
             btnCal.Visible = False
             EnableEditControls()
@@ -310,7 +310,7 @@ Partial Public Class MainForm
             btnNext.SendToBack()
             AddPointButton.BringToFront()
             SecondInputTextBox.Text = ""
-            Column53Count = Column53Count + 1
+            SplitTwoPointCount = SplitTwoPointCount + 1
             TwoPointStep = 1
             For i = 1 To TwoPointSlot
                 SlotE(i) = 0
@@ -393,13 +393,13 @@ Partial Public Class MainForm
         If DeletedCount > 1 Then
 
             DeletedCount = DeletedCount - 1
-            label1.Text = "ยกเลิกการลบหมุด  " & LabelGridB(DeletedRows(DeletedCount), DeletedColumns(DeletedCount))
+            label1.Text = "ยกเลิกการลบหมุด  " & MarkerNames(DeletedRows(DeletedCount), DeletedColumns(DeletedCount))
             label2.Text = ""
             ࡘ = 1
             disable_down_bri = False
             disable_up_bri = False
-            MatrixJ(DeletedRows(DeletedCount), DeletedColumns(DeletedCount)) = DeletedJ(DeletedCount)
-            MatrixK(DeletedRows(DeletedCount), DeletedColumns(DeletedCount)) = DeletedK(DeletedCount)
+            MarkerEast(DeletedRows(DeletedCount), DeletedColumns(DeletedCount)) = DeletedEast(DeletedCount)
+            MarkerNorth(DeletedRows(DeletedCount), DeletedColumns(DeletedCount)) = DeletedNorth(DeletedCount)
         End If
     End Sub
 

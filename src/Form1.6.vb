@@ -12,13 +12,13 @@ Partial Public Class MainForm
         Dim es, cs As Integer
         Dim e, c, f, g As Double
 
-        For es = 1 To RoundingModule.IntSlotI
-            For cs = 0 To RoundingModule.IndexTable(es) - 1
+        For es = 1 To RoundingModule.SideShotStationCount
+            For cs = 0 To RoundingModule.ShotsPerStation(es) - 1
 
                 'ตรวจสอบตำแหน่ง x
-                e = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixD(cs, es) - SurveyCalculator.ޏ)) + (ډ * SurveyCalculator.ls(cs, es))
+                e = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.SideShotEast(cs, es) - SurveyCalculator.ޏ)) + (ډ * SurveyCalculator.SideShotLabelDx(cs, es))
                 'ตรวจสอบตำแหน่ง y
-                f = SurveyCalculator.ދ * (Me.CanvasPicture.Height - (Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixB(cs, es) - SurveyCalculator.ސ))) + (ډ * SurveyCalculator.lt(cs, es))
+                f = SurveyCalculator.ދ * (Me.CanvasPicture.Height - (Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.SideShotNorth(cs, es) - SurveyCalculator.ސ))) + (ډ * SurveyCalculator.SideShotLabelDy(cs, es))
                 e -= ډ * 6
                 f -= ډ * 6
                 c = e + (ډ * 20)
@@ -26,12 +26,12 @@ Partial Public Class MainForm
                 If ((x > e And x < c) Or (x < e And x > c)) And ((y > f And y < g) Or (y < f And y > g)) Then
                     If SurveyCalculator.CurrentCommand = "total" Or SurveyCalculator.CurrentCommand = "seperate" Or SurveyCalculator.CurrentCommand = "remain" Then
                         If SurveyCalculator.ShowMarkers Then
-                            bitmaps2(CInt(e + ډ * 1 - ډ * SurveyCalculator.ls(cs, es)), CInt(f + ډ * 1 - ډ * SurveyCalculator.lt(cs, es)), CInt(ډ * 9), CInt(ډ * 9))
+                            bitmaps2(CInt(e + ډ * 1 - ډ * SurveyCalculator.SideShotLabelDx(cs, es)), CInt(f + ډ * 1 - ډ * SurveyCalculator.SideShotLabelDy(cs, es)), CInt(ډ * 9), CInt(ډ * 9))
                             bitmaps(CInt(e), CInt(f), CInt(ډ * 9), CInt(ډ * 9))
                         End If
                     Else
                         bitmaps(CInt(e), CInt(f), CInt(ډ * 9), CInt(ډ * 9))
-                        bitmaps2(CInt(e + ډ * 1 - ډ * SurveyCalculator.ls(cs, es)), CInt(f + ډ * 1 - ډ * SurveyCalculator.lt(cs, es)), CInt(ډ * 9), CInt(ډ * 9))
+                        bitmaps2(CInt(e + ډ * 1 - ډ * SurveyCalculator.SideShotLabelDx(cs, es)), CInt(f + ډ * 1 - ډ * SurveyCalculator.SideShotLabelDy(cs, es)), CInt(ډ * 9), CInt(ډ * 9))
                     End If
                     GoTo exits
                 End If
@@ -42,7 +42,7 @@ exits:
         seekelevati = True
         h = cs
         v = es
-        elevation = RoundingModule.LabelGridA(cs, es)
+        elevation = RoundingModule.SideShotNames(cs, es)
 ends:
         seekelevation = seekelevati
     End Function
@@ -50,11 +50,11 @@ ends:
     Public Function HitTestName(ByVal x As Integer, ByVal y As Integer, ByRef h As Integer, ByRef elevation As String, ByVal msmodify As Boolean) As Boolean
         Dim cs As Integer
         Dim e, c, f, g As Double
-        For cs = 0 To RoundingModule.IntSlotG - 1
+        For cs = 0 To RoundingModule.TraverseCount - 1
             'ตรวจสอบตำแหน่ง x
-            e = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.SeriesL(cs) - SurveyCalculator.ޏ)) + (ډ * SurveyCalculator.lu(cs))
+            e = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.TraverseEast(cs) - SurveyCalculator.ޏ)) + (ډ * SurveyCalculator.TraverseLabelDx(cs))
             'ตรวจสอบตำแหน่ง y
-            f = SurveyCalculator.ދ * (Me.CanvasPicture.Height - (Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.SeriesK(cs) - SurveyCalculator.ސ))) + (ډ * SurveyCalculator.lv(cs))
+            f = SurveyCalculator.ދ * (Me.CanvasPicture.Height - (Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.TraverseNorth(cs) - SurveyCalculator.ސ))) + (ډ * SurveyCalculator.TraverseLabelDy(cs))
             e -= ډ * 6
             f -= ډ * 6
             c = e + (ډ * 20)
@@ -63,11 +63,11 @@ ends:
                 If SurveyCalculator.CurrentCommand = "total" Or SurveyCalculator.CurrentCommand = "seperate" Or SurveyCalculator.CurrentCommand = "remain" Then
                     If SurveyCalculator.ShowMarkers Then
                         bitmaps(CInt(e), CInt(f), CInt(ډ * 9), CInt(ډ * 9))
-                        bitmaps2(CInt(e + ډ * 1 - ډ * SurveyCalculator.lu(cs)), CInt(f + ډ * 1 - ډ * SurveyCalculator.lv(cs)), CInt(ډ * 9), CInt(ډ * 9))
+                        bitmaps2(CInt(e + ډ * 1 - ډ * SurveyCalculator.TraverseLabelDx(cs)), CInt(f + ډ * 1 - ډ * SurveyCalculator.TraverseLabelDy(cs)), CInt(ډ * 9), CInt(ډ * 9))
                     End If
                 Else
                     bitmaps(CInt(e), CInt(f), CInt(ډ * 9), CInt(ډ * 9))
-                    bitmaps2(CInt(e + ډ * 1 - ډ * SurveyCalculator.lu(cs)), CInt(f + ډ * 1 - ډ * SurveyCalculator.lv(cs)), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps2(CInt(e + ډ * 1 - ډ * SurveyCalculator.TraverseLabelDx(cs)), CInt(f + ډ * 1 - ډ * SurveyCalculator.TraverseLabelDy(cs)), CInt(ډ * 9), CInt(ډ * 9))
                 End If
                 GoTo exits
             End If
@@ -76,7 +76,7 @@ ends:
 exits:
         HitTestName = True
         h = cs
-        elevation = RoundingModule.LabelArray(cs)
+        elevation = RoundingModule.TraverseNames(cs)
 ends:
     End Function
 

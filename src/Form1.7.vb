@@ -15,238 +15,238 @@ Partial Public Class MainForm
         itemList.Items.Clear()
         pinSearchTextBox.Focus()
         SurveyCalculator.ދ = 1
-        UnitValue = 1
+        CombinedScaleFactor = 1
         SurveyCalculator.adplanx = 0
         SurveyCalculator.adplany = 0
         SurveyCalculator.adplanendx = 0
         SurveyCalculator.adplanendy = 0
-        IntSlotP = 0
-        IntSlotO = 0
-        ScalarH = 0
-        ScalarF = 0
-        ScalarB = 0
-        LabelText = ""
-        RoundingModule.StepX = 1
-        RoundingModule.StepY = 1
-        NameC = "" : NameB = ""
-        NameD = "" : NameA = ""
-        ScalarX = 0
-        ScalarAb = 0 : ScalarAa = 0 : ScalarZ = 0
-        ScalarY = 0 : ScalarAc = 0
-        ' IntSlotF and IntSlotE are not declared here, so these loops overwrite whatever
+        TraverseKind = 0
+        SideShotFlag = 0
+        ClosedStartN = 0
+        ClosedStartE = 0
+        ClosedStartAzimuth = 0
+        ClosedBacksightName = ""
+        RoundingModule.SideShotLastStation = 1
+        RoundingModule.TieLastSetup = 1
+        OpenBacksightName = "" : OpenStartName = ""
+        OpenEndName = "" : OpenForesightName = ""
+        OpenStartAzimuth = 0
+        OpenEndAzimuth = 0 : OpenStartN = 0 : OpenStartE = 0
+        OpenEndN = 0 : OpenEndE = 0
+        ' SharedLoopI and SharedLoopJ are not declared here, so these loops overwrite whatever
         ' values they held.
-        For IntSlotF = 0 To 59
-            SurveyCalculator.lu(IntSlotF) = 10
-            SurveyCalculator.lv(IntSlotF) = 10
+        For SharedLoopI = 0 To 59
+            SurveyCalculator.TraverseLabelDx(SharedLoopI) = 10
+            SurveyCalculator.TraverseLabelDy(SharedLoopI) = 10
         Next
-        For IntSlotF = 0 To 59
-            For IntSlotE = 0 To 59
-                SurveyCalculator.lq(IntSlotF, IntSlotE) = 11
-                SurveyCalculator.lr(IntSlotF, IntSlotE) = 9
-                SurveyCalculator.ls(IntSlotF, IntSlotE) = 10
-                SurveyCalculator.lt(IntSlotF, IntSlotE) = 10
+        For SharedLoopI = 0 To 59
+            For SharedLoopJ = 0 To 59
+                SurveyCalculator.MarkerLabelDx(SharedLoopI, SharedLoopJ) = 11
+                SurveyCalculator.MarkerLabelDy(SharedLoopI, SharedLoopJ) = 9
+                SurveyCalculator.SideShotLabelDx(SharedLoopI, SharedLoopJ) = 10
+                SurveyCalculator.SideShotLabelDy(SharedLoopI, SharedLoopJ) = 10
             Next
         Next
-        ' Entries 1..IntSlotG map to zero-based indexes 0..IntSlotG-1.
-        If (IntSlotG > 0) Then
-            For IntSlotF = 1 To IntSlotG
-                LabelArray(IntSlotF - 1) = ""
-                SeriesN(IntSlotF - 1) = 0
-                SeriesE(IntSlotF - 1) = 0
+        ' Entries 1..TraverseCount map to zero-based indexes 0..TraverseCount-1.
+        If (TraverseCount > 0) Then
+            For SharedLoopI = 1 To TraverseCount
+                TraverseNames(SharedLoopI - 1) = ""
+                TraverseAngles(SharedLoopI - 1) = 0
+                TraverseDistances(SharedLoopI - 1) = 0
             Next
-            For IntSlotF = 1 To IntSlotG
-                SeriesK(IntSlotF - 1) = 0
-                SeriesL(IntSlotF - 1) = 0
-                SeriesB(IntSlotF - 1) = 0
+            For SharedLoopI = 1 To TraverseCount
+                TraverseNorth(SharedLoopI - 1) = 0
+                TraverseEast(SharedLoopI - 1) = 0
+                TraverseAzimuths(SharedLoopI - 1) = 0
             Next
         End If
-        IntSlotG = 0
-        ' Here the row index runs from 1 to IntSlotI directly, so row 0 is not touched. The
+        TraverseCount = 0
+        ' Here the row index runs from 1 to SideShotStationCount directly, so row 0 is not touched. The
         ' first grid index is zero-based.
-        If (IntSlotI > 0) Then
-            For IntSlotE = 1 To IntSlotI
-                LabelRowsA(IntSlotE) = ""
-                VectorB(IntSlotE) = 0
-                LabelRowsB(IntSlotE) = ""
-                VectorD(IntSlotE) = 0
-                VectorA(IntSlotE) = 0
-                If (IndexTable(IntSlotE) > 0) Then
-                    For IntSlotF = 1 To IndexTable(IntSlotE)
-                        LabelGridA(IntSlotF - 1, IntSlotE) = ""
-                        MatrixG(IntSlotF - 1, IntSlotE) = 0
-                        MatrixH(IntSlotF - 1, IntSlotE) = 0
-                        MatrixB(IntSlotF - 1, IntSlotE) = 0
-                        MatrixD(IntSlotF - 1, IntSlotE) = 0
+        If (SideShotStationCount > 0) Then
+            For SharedLoopJ = 1 To SideShotStationCount
+                SideShotBacksightNames(SharedLoopJ) = ""
+                SideShotBackAzimuths(SharedLoopJ) = 0
+                SideShotStationNames(SharedLoopJ) = ""
+                SideShotStationNorth(SharedLoopJ) = 0
+                SideShotStationEast(SharedLoopJ) = 0
+                If (ShotsPerStation(SharedLoopJ) > 0) Then
+                    For SharedLoopI = 1 To ShotsPerStation(SharedLoopJ)
+                        SideShotNames(SharedLoopI - 1, SharedLoopJ) = ""
+                        SideShotAngles(SharedLoopI - 1, SharedLoopJ) = 0
+                        SideShotDistances(SharedLoopI - 1, SharedLoopJ) = 0
+                        SideShotNorth(SharedLoopI - 1, SharedLoopJ) = 0
+                        SideShotEast(SharedLoopI - 1, SharedLoopJ) = 0
                     Next
                 End If
-                ' IndexTable(IntSlotE) is the bound of the inner loop above, so it is zeroed
+                ' ShotsPerStation(SharedLoopJ) is the bound of the inner loop above, so it is zeroed
                 ' only after that loop has run.
-                IndexTable(IntSlotE) = 0
+                ShotsPerStation(SharedLoopJ) = 0
             Next
         End If
-        IntSlotI = 0
-        If (IntSlotL > 0) Then
-            For IntSlotE = 1 To IntSlotL
-                LabelsD(IntSlotE) = ""
-                VectorG(IntSlotE) = 0
-                LabelsC(IntSlotE) = ""
-                VectorF(IntSlotE) = 0
-                VectorE(IntSlotE) = 0
-                If (IndexVector(IntSlotE) > 0) Then
-                    For IntSlotF = 1 To IndexVector(IntSlotE)
-                        LabelGridB(IntSlotF - 1, IntSlotE) = ""
-                        MatrixO(IntSlotF - 1, IntSlotE) = 0
-                        MatrixP(IntSlotF - 1, IntSlotE) = 0
-                        MatrixK(IntSlotF - 1, IntSlotE) = 0
-                        MatrixJ(IntSlotF - 1, IntSlotE) = 0
+        SideShotStationCount = 0
+        If (TieSetupCount > 0) Then
+            For SharedLoopJ = 1 To TieSetupCount
+                TieBacksightNames(SharedLoopJ) = ""
+                TieBackAzimuths(SharedLoopJ) = 0
+                TieStationNames(SharedLoopJ) = ""
+                TieStationNorth(SharedLoopJ) = 0
+                TieStationEast(SharedLoopJ) = 0
+                If (TiesPerSetup(SharedLoopJ) > 0) Then
+                    For SharedLoopI = 1 To TiesPerSetup(SharedLoopJ)
+                        MarkerNames(SharedLoopI - 1, SharedLoopJ) = ""
+                        TieAngles(SharedLoopI - 1, SharedLoopJ) = 0
+                        TieDistances(SharedLoopI - 1, SharedLoopJ) = 0
+                        MarkerNorth(SharedLoopI - 1, SharedLoopJ) = 0
+                        MarkerEast(SharedLoopI - 1, SharedLoopJ) = 0
                     Next
                 End If
-                ' Zeroed after the inner loop for the same reason as IndexTable.
-                IndexVector(IntSlotE) = 0
+                ' Zeroed after the inner loop for the same reason as ShotsPerStation.
+                TiesPerSetup(SharedLoopJ) = 0
             Next
         End If
-        IntSlotL = 0
+        TieSetupCount = 0
         ' Rows 59 down to 51 keep a count of 1 after reset. Only indexes 1..count-1 are
-        ' cleared, so index 0 of each row stays. For example, Column59Count = 4 clears indexes 1,
+        ' cleared, so index 0 of each row stays. For example, PlacedPointCount = 4 clears indexes 1,
         ' 2 and 3.
-        IntSlotE = 59
-        If (SurveyCalculator.Column59Count > 1) Then
-            For IntSlotF = 1 To SurveyCalculator.Column59Count - 1
-                LabelGridB(IntSlotF, IntSlotE) = ""
-                MatrixK(IntSlotF, IntSlotE) = 0
-                MatrixJ(IntSlotF, IntSlotE) = 0
+        SharedLoopJ = 59
+        If (SurveyCalculator.PlacedPointCount > 1) Then
+            For SharedLoopI = 1 To SurveyCalculator.PlacedPointCount - 1
+                MarkerNames(SharedLoopI, SharedLoopJ) = ""
+                MarkerNorth(SharedLoopI, SharedLoopJ) = 0
+                MarkerEast(SharedLoopI, SharedLoopJ) = 0
             Next
         End If
-        SurveyCalculator.Column59Count = 1
-        IntSlotE = 58
-        If (SurveyCalculator.Column58Count > 1) Then
-            For IntSlotF = 1 To SurveyCalculator.Column58Count - 1
-                LabelGridB(IntSlotF, IntSlotE) = ""
-                MatrixK(IntSlotF, IntSlotE) = 0
-                MatrixJ(IntSlotF, IntSlotE) = 0
+        SurveyCalculator.PlacedPointCount = 1
+        SharedLoopJ = 58
+        If (SurveyCalculator.PerpPointCount > 1) Then
+            For SharedLoopI = 1 To SurveyCalculator.PerpPointCount - 1
+                MarkerNames(SharedLoopI, SharedLoopJ) = ""
+                MarkerNorth(SharedLoopI, SharedLoopJ) = 0
+                MarkerEast(SharedLoopI, SharedLoopJ) = 0
             Next
         End If
-        SurveyCalculator.Column58Count = 1
-        IntSlotE = 57
-        If (SurveyCalculator.Column57Count > 1) Then
-            For IntSlotF = 1 To SurveyCalculator.Column57Count - 1
-                LabelGridB(IntSlotF, IntSlotE) = ""
-                MatrixK(IntSlotF, IntSlotE) = 0
-                MatrixJ(IntSlotF, IntSlotE) = 0
+        SurveyCalculator.PerpPointCount = 1
+        SharedLoopJ = 57
+        If (SurveyCalculator.AngDistPointCount > 1) Then
+            For SharedLoopI = 1 To SurveyCalculator.AngDistPointCount - 1
+                MarkerNames(SharedLoopI, SharedLoopJ) = ""
+                MarkerNorth(SharedLoopI, SharedLoopJ) = 0
+                MarkerEast(SharedLoopI, SharedLoopJ) = 0
             Next
         End If
-        SurveyCalculator.Column57Count = 1
-        IntSlotE = 56
-        If (SurveyCalculator.Column56Count > 1) Then
-            For IntSlotF = 1 To SurveyCalculator.Column56Count - 1
-                LabelGridB(IntSlotF, IntSlotE) = ""
-                MatrixK(IntSlotF, IntSlotE) = 0
-                MatrixJ(IntSlotF, IntSlotE) = 0
+        SurveyCalculator.AngDistPointCount = 1
+        SharedLoopJ = 56
+        If (SurveyCalculator.AzDistPointCount > 1) Then
+            For SharedLoopI = 1 To SurveyCalculator.AzDistPointCount - 1
+                MarkerNames(SharedLoopI, SharedLoopJ) = ""
+                MarkerNorth(SharedLoopI, SharedLoopJ) = 0
+                MarkerEast(SharedLoopI, SharedLoopJ) = 0
             Next
         End If
-        SurveyCalculator.Column56Count = 1
-        IntSlotE = 55
-        If (SurveyCalculator.Column55Count > 1) Then
+        SurveyCalculator.AzDistPointCount = 1
+        SharedLoopJ = 55
+        If (SurveyCalculator.DistDistPointCount > 1) Then
             ' This repeats the assignment just above and has no effect.
-            IntSlotE = 55
-            For IntSlotF = 1 To SurveyCalculator.Column55Count - 1
-                LabelGridB(IntSlotF, IntSlotE) = ""
-                MatrixK(IntSlotF, IntSlotE) = 0
-                MatrixJ(IntSlotF, IntSlotE) = 0
+            SharedLoopJ = 55
+            For SharedLoopI = 1 To SurveyCalculator.DistDistPointCount - 1
+                MarkerNames(SharedLoopI, SharedLoopJ) = ""
+                MarkerNorth(SharedLoopI, SharedLoopJ) = 0
+                MarkerEast(SharedLoopI, SharedLoopJ) = 0
             Next
         End If
-        SurveyCalculator.Column55Count = 1
-        IntSlotE = 54
-        If (SurveyCalculator.Column54Count > 1) Then
-            For IntSlotF = 1 To SurveyCalculator.Column54Count - 1
-                LabelGridB(IntSlotF, IntSlotE) = ""
-                MatrixK(IntSlotF, IntSlotE) = 0
-                MatrixJ(IntSlotF, IntSlotE) = 0
+        SurveyCalculator.DistDistPointCount = 1
+        SharedLoopJ = 54
+        If (SurveyCalculator.SplitOnePointCount > 1) Then
+            For SharedLoopI = 1 To SurveyCalculator.SplitOnePointCount - 1
+                MarkerNames(SharedLoopI, SharedLoopJ) = ""
+                MarkerNorth(SharedLoopI, SharedLoopJ) = 0
+                MarkerEast(SharedLoopI, SharedLoopJ) = 0
             Next
         End If
-        SurveyCalculator.Column54Count = 1
-        IntSlotE = 53
-        If (SurveyCalculator.Column53Count > 1) Then
-            For IntSlotF = 1 To SurveyCalculator.Column53Count - 1
-                LabelGridB(IntSlotF, IntSlotE) = ""
-                MatrixK(IntSlotF, IntSlotE) = 0
-                MatrixJ(IntSlotF, IntSlotE) = 0
+        SurveyCalculator.SplitOnePointCount = 1
+        SharedLoopJ = 53
+        If (SurveyCalculator.SplitTwoPointCount > 1) Then
+            For SharedLoopI = 1 To SurveyCalculator.SplitTwoPointCount - 1
+                MarkerNames(SharedLoopI, SharedLoopJ) = ""
+                MarkerNorth(SharedLoopI, SharedLoopJ) = 0
+                MarkerEast(SharedLoopI, SharedLoopJ) = 0
             Next
         End If
-        SurveyCalculator.Column53Count = 1
-        IntSlotE = 52
-        If (SurveyCalculator.Column52Count > 1) Then
-            For IntSlotF = 1 To SurveyCalculator.Column52Count - 1
-                LabelGridB(IntSlotF, IntSlotE) = ""
-                MatrixK(IntSlotF, IntSlotE) = 0
-                MatrixJ(IntSlotF, IntSlotE) = 0
+        SurveyCalculator.SplitTwoPointCount = 1
+        SharedLoopJ = 52
+        If (SurveyCalculator.IntervalPointCount > 1) Then
+            For SharedLoopI = 1 To SurveyCalculator.IntervalPointCount - 1
+                MarkerNames(SharedLoopI, SharedLoopJ) = ""
+                MarkerNorth(SharedLoopI, SharedLoopJ) = 0
+                MarkerEast(SharedLoopI, SharedLoopJ) = 0
             Next
         End If
-        SurveyCalculator.Column52Count = 1
-        IntSlotE = 51
-        If (SurveyCalculator.Column51Count > 1) Then
-            For IntSlotF = 1 To SurveyCalculator.Column51Count - 1
-                LabelGridB(IntSlotF, IntSlotE) = ""
-                MatrixK(IntSlotF, IntSlotE) = 0
-                MatrixJ(IntSlotF, IntSlotE) = 0
+        SurveyCalculator.IntervalPointCount = 1
+        SharedLoopJ = 51
+        If (SurveyCalculator.WalkPointCount > 1) Then
+            For SharedLoopI = 1 To SurveyCalculator.WalkPointCount - 1
+                MarkerNames(SharedLoopI, SharedLoopJ) = ""
+                MarkerNorth(SharedLoopI, SharedLoopJ) = 0
+                MarkerEast(SharedLoopI, SharedLoopJ) = 0
             Next
         End If
-        SurveyCalculator.Column51Count = 1
-        IntSlotE = 50
-        ' Row 50 differs from rows 51 to 59. It clears indexes 1..Column50Count and resets its
+        SurveyCalculator.WalkPointCount = 1
+        SharedLoopJ = 50
+        ' Row 50 differs from rows 51 to 59. It clears indexes 1..KnownPointCount and resets its
         ' count to 0, not 1.
-        If (SurveyCalculator.Column50Count > 0) Then
-            For IntSlotF = 1 To SurveyCalculator.Column50Count
-                LabelGridB(IntSlotF, IntSlotE) = ""
-                MatrixK(IntSlotF, IntSlotE) = 0
-                MatrixJ(IntSlotF, IntSlotE) = 0
+        If (SurveyCalculator.KnownPointCount > 0) Then
+            For SharedLoopI = 1 To SurveyCalculator.KnownPointCount
+                MarkerNames(SharedLoopI, SharedLoopJ) = ""
+                MarkerNorth(SharedLoopI, SharedLoopJ) = 0
+                MarkerEast(SharedLoopI, SharedLoopJ) = 0
             Next
         End If
-        SurveyCalculator.Column50Count = 0
+        SurveyCalculator.KnownPointCount = 0
         ' Total, separate and remaining parcels are one-based and reset to a count of 1. Each entry's flag
         ' becomes 1, and its point grid is cleared up to its own point count.
         If (SurveyCalculator.ࡰ > 1) Then
-            For IntSlotF = 1 To SurveyCalculator.ࡰ
-                SurveyCalculator.ࡺ(IntSlotF) = 0
-                SurveyCalculator.ࡻ(IntSlotF) = 0
-                SurveyCalculator.ࡾ(IntSlotF) = 0
-                SurveyCalculator.iu(IntSlotF) = 1
+            For SharedLoopI = 1 To SurveyCalculator.ࡰ
+                SurveyCalculator.ࡺ(SharedLoopI) = 0
+                SurveyCalculator.ࡻ(SharedLoopI) = 0
+                SurveyCalculator.ࡾ(SharedLoopI) = 0
+                SurveyCalculator.iu(SharedLoopI) = 1
                 ' ࡱ (vertex count) is not reset here, so the old point counts remain.
-                For IntSlotE = 1 To SurveyCalculator.ࡱ(IntSlotF)
-                    SurveyCalculator.ࡳ(IntSlotF, IntSlotE) = 0
-                    SurveyCalculator.ࡴ(IntSlotF, IntSlotE) = 0
+                For SharedLoopJ = 1 To SurveyCalculator.ࡱ(SharedLoopI)
+                    SurveyCalculator.ࡳ(SharedLoopI, SharedLoopJ) = 0
+                    SurveyCalculator.ࡴ(SharedLoopI, SharedLoopJ) = 0
                 Next
             Next
         End If
         SurveyCalculator.ࡰ = 1
         If (SurveyCalculator.ࡿ > 1) Then
-            For IntSlotF = 1 To SurveyCalculator.ࡿ
-                SurveyCalculator.ia(IntSlotF) = 0
-                SurveyCalculator.ࢉ(IntSlotF) = 0
-                SurveyCalculator.ࢍ(IntSlotF) = 0
-                SurveyCalculator.ࢎ(IntSlotF) = 0
-                SurveyCalculator.ࢋ(IntSlotF) = 0
-                SurveyCalculator.it(IntSlotF) = 1
+            For SharedLoopI = 1 To SurveyCalculator.ࡿ
+                SurveyCalculator.ia(SharedLoopI) = 0
+                SurveyCalculator.ࢉ(SharedLoopI) = 0
+                SurveyCalculator.ࢍ(SharedLoopI) = 0
+                SurveyCalculator.ࢎ(SharedLoopI) = 0
+                SurveyCalculator.ࢋ(SharedLoopI) = 0
+                SurveyCalculator.it(SharedLoopI) = 1
                 ' ࢀ is not reset, matching the total parcels.
-                For IntSlotE = 1 To SurveyCalculator.ࢀ(IntSlotF)
-                    SurveyCalculator.ࢁ(IntSlotF, IntSlotE) = 0
-                    SurveyCalculator.ࢂ(IntSlotF, IntSlotE) = 0
+                For SharedLoopJ = 1 To SurveyCalculator.ࢀ(SharedLoopI)
+                    SurveyCalculator.ࢁ(SharedLoopI, SharedLoopJ) = 0
+                    SurveyCalculator.ࢂ(SharedLoopI, SharedLoopJ) = 0
                 Next
             Next
         End If
         SurveyCalculator.ࡿ = 1
         If (SurveyCalculator.ib > 1) Then
-            For IntSlotF = 1 To SurveyCalculator.ib
-                SurveyCalculator.ij(IntSlotF) = 0
-                SurveyCalculator.ik(IntSlotF) = 0
-                SurveyCalculator.io(IntSlotF) = 0
-                SurveyCalculator.ip(IntSlotF) = 0
-                SurveyCalculator.im(IntSlotF) = 0
-                SurveyCalculator.ࢠ(IntSlotF) = 1
+            For SharedLoopI = 1 To SurveyCalculator.ib
+                SurveyCalculator.ij(SharedLoopI) = 0
+                SurveyCalculator.ik(SharedLoopI) = 0
+                SurveyCalculator.io(SharedLoopI) = 0
+                SurveyCalculator.ip(SharedLoopI) = 0
+                SurveyCalculator.im(SharedLoopI) = 0
+                SurveyCalculator.ࢠ(SharedLoopI) = 1
                 ' ic is not reset, matching the total parcels.
-                For IntSlotE = 1 To SurveyCalculator.ic(IntSlotF)
-                    SurveyCalculator.id(IntSlotF, IntSlotE) = 0
-                    SurveyCalculator.ie(IntSlotF, IntSlotE) = 0
+                For SharedLoopJ = 1 To SurveyCalculator.ic(SharedLoopI)
+                    SurveyCalculator.id(SharedLoopI, SharedLoopJ) = 0
+                    SurveyCalculator.ie(SharedLoopI, SharedLoopJ) = 0
                 Next
             Next
         End If

@@ -304,13 +304,13 @@ Partial Public Class MainForm
         If SurveyCalculator.sub3 = 0 Then
             b = SurveyCalculator.CalculateBearing(SurveyCalculator.FindE1, SurveyCalculator.FindN1, SurveyCalculator.FindE2, SurveyCalculator.FindN2)
             b += su2
-            RoundingModule.MatrixJ(SurveyCalculator.Column59Count, 59) = SurveyCalculator.FindE1 + dis1stadAK * RoundingModule.UnitValue * Math.Sin(b)
-            RoundingModule.MatrixK(SurveyCalculator.Column59Count, 59) = SurveyCalculator.FindN1 + dis1stadAK * RoundingModule.UnitValue * Math.Cos(b)
+            RoundingModule.MarkerEast(SurveyCalculator.PlacedPointCount, 59) = SurveyCalculator.FindE1 + dis1stadAK * RoundingModule.CombinedScaleFactor * Math.Sin(b)
+            RoundingModule.MarkerNorth(SurveyCalculator.PlacedPointCount, 59) = SurveyCalculator.FindN1 + dis1stadAK * RoundingModule.CombinedScaleFactor * Math.Cos(b)
         Else
             b = SurveyCalculator.CalculateBearing(SurveyCalculator.FindE2, SurveyCalculator.FindN2, SurveyCalculator.FindE1, SurveyCalculator.FindN1)
             b = b + 6.28318530717958 - su2
-            RoundingModule.MatrixJ(SurveyCalculator.Column59Count, 59) = SurveyCalculator.FindE2 + dis2stadAK * RoundingModule.UnitValue * Math.Sin(b)
-            RoundingModule.MatrixK(SurveyCalculator.Column59Count, 59) = SurveyCalculator.FindN2 + dis2stadAK * RoundingModule.UnitValue * Math.Cos(b)
+            RoundingModule.MarkerEast(SurveyCalculator.PlacedPointCount, 59) = SurveyCalculator.FindE2 + dis2stadAK * RoundingModule.CombinedScaleFactor * Math.Sin(b)
+            RoundingModule.MarkerNorth(SurveyCalculator.PlacedPointCount, 59) = SurveyCalculator.FindN2 + dis2stadAK * RoundingModule.CombinedScaleFactor * Math.Cos(b)
         End If
 
         If Not Me.pnlInput.Visible Then

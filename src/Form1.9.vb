@@ -90,12 +90,12 @@ Partial Public Class OpenTraverseForm
         lblangle.BringToFront()
         lbldist.BringToFront()
         ProgressBar1.Value = 90
-        If RoundingModule.IntSlotP = 2 Then
-            If RoundingModule.IntSlotG > 4 Then
-                For rowNumber = 5 To RoundingModule.IntSlotG
-                    TB11(rowNumber - 1).Text = RoundingModule.LabelArray(rowNumber - 1)
-                    AngleTextBoxes(rowNumber - 1).Text = Format(RoundingModule.SeriesN(rowNumber - 1), "0.0000")
-                    DistanceTextBoxes(rowNumber - 1).Text = Format(RoundingModule.SeriesE(rowNumber - 1), SurveyCalculator.DisplayText)
+        If RoundingModule.TraverseKind = 2 Then
+            If RoundingModule.TraverseCount > 4 Then
+                For rowNumber = 5 To RoundingModule.TraverseCount
+                    TB11(rowNumber - 1).Text = RoundingModule.TraverseNames(rowNumber - 1)
+                    AngleTextBoxes(rowNumber - 1).Text = Format(RoundingModule.TraverseAngles(rowNumber - 1), "0.0000")
+                    DistanceTextBoxes(rowNumber - 1).Text = Format(RoundingModule.TraverseDistances(rowNumber - 1), SurveyCalculator.DisplayText)
                 Next rowNumber
             End If
         End If

@@ -32,22 +32,22 @@ Partial Public Class MainForm
 
         If CurrentCommand = "" Or CurrentCommand = "ask" Or CurrentCommand = "askdistaz" Or CurrentCommand = "rename" Or CurrentCommand = "move" Then
             If HitTestBenchmark(e.X, e.Y, BenchmarkIndex, BenchmarkName, True) Then
-                label1.Text = "หมุด " & LabelArray(BenchmarkIndex)
-                label2.Text = "N= " & Format(SeriesK(BenchmarkIndex), DisplayText) & "  E= " & Format(SeriesL(BenchmarkIndex), DisplayText)
+                label1.Text = "หมุด " & TraverseNames(BenchmarkIndex)
+                label2.Text = "N= " & Format(TraverseNorth(BenchmarkIndex), DisplayText) & "  E= " & Format(TraverseEast(BenchmarkIndex), DisplayText)
             End If
         End If
 
         If Not CurrentCommand = "xy" And Not CurrentCommand = "renameplang" And Not CurrentCommand = "delplang" And Not CurrentCommand = "changenoplang" Then
             If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
-                label1.Text = "หมุด " & LabelGridB(PointGroup, PointIndex)
-                label2.Text = "N= " & Format(MatrixK(PointGroup, PointIndex), DisplayText) & "  E= " & Format(MatrixJ(PointGroup, PointIndex), DisplayText)
+                label1.Text = "หมุด " & MarkerNames(PointGroup, PointIndex)
+                label2.Text = "N= " & Format(MarkerNorth(PointGroup, PointIndex), DisplayText) & "  E= " & Format(MarkerEast(PointGroup, PointIndex), DisplayText)
             End If
         End If
 
         If CurrentCommand = "" Or CurrentCommand = "ask" Or CurrentCommand = "askdistaz" Or CurrentCommand = "rename" Or CurrentCommand = "move" Then
             If HitTestStation(e.X, e.Y, StationGroup, StationIndex, StationName, True) Then
-                label1.Text = "หมุด " & LabelGridA(StationGroup, StationIndex)
-                label2.Text = "N= " & Format(MatrixB(StationGroup, StationIndex), DisplayText) & "  E= " & Format(MatrixD(StationGroup, StationIndex), DisplayText)
+                label1.Text = "หมุด " & SideShotNames(StationGroup, StationIndex)
+                label2.Text = "N= " & Format(SideShotNorth(StationGroup, StationIndex), DisplayText) & "  E= " & Format(SideShotEast(StationGroup, StationIndex), DisplayText)
             End If
         End If
 
@@ -56,24 +56,24 @@ Partial Public Class MainForm
                 Case 1
                     If HitTestBenchmark(e.X, e.Y, BenchmarkIndex, BenchmarkName, True) Then
                         Beep()
-                        AskFromE = SeriesL(BenchmarkIndex)
-                        AskFromN = SeriesK(BenchmarkIndex)
+                        AskFromE = TraverseEast(BenchmarkIndex)
+                        AskFromN = TraverseNorth(BenchmarkIndex)
                         AskToE = -9999.999999
                         AskToN = -9999.999999
                         AskFromName = BenchmarkName
                         AskStep = 2
                     ElseIf HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        AskFromE = MatrixJ(PointGroup, PointIndex)
-                        AskFromN = MatrixK(PointGroup, PointIndex)
+                        AskFromE = MarkerEast(PointGroup, PointIndex)
+                        AskFromN = MarkerNorth(PointGroup, PointIndex)
                         AskToE = -9999.999999
                         AskToN = -9999.999999
                         AskFromName = PointName
                         AskStep = 2
                     ElseIf HitTestStation(e.X, e.Y, StationGroup, StationIndex, StationName, True) Then
                         Beep()
-                        AskFromE = MatrixD(StationGroup, StationIndex)
-                        AskFromN = MatrixB(StationGroup, StationIndex)
+                        AskFromE = SideShotEast(StationGroup, StationIndex)
+                        AskFromN = SideShotNorth(StationGroup, StationIndex)
                         AskToE = -9999.999999
                         AskToN = -9999.999999
                         AskFromName = StationName
@@ -86,13 +86,13 @@ Partial Public Class MainForm
                             AskFromE = AskToE
                             AskFromN = AskToN
                         End If
-                        AskToE = SeriesL(BenchmarkIndex)
-                        AskToN = SeriesK(BenchmarkIndex)
+                        AskToE = TraverseEast(BenchmarkIndex)
+                        AskToN = TraverseNorth(BenchmarkIndex)
                         AskToName = BenchmarkName
                         If AskFromE = AskToE And AskFromN = AskToN Then
                             AskDistance = 0
                         Else
-                            AskDistance = Math.Sqrt((AskToE - AskFromE) ^ 2 + (AskToN - AskFromN) ^ 2) / UnitValue
+                            AskDistance = Math.Sqrt((AskToE - AskFromE) ^ 2 + (AskToN - AskFromN) ^ 2) / CombinedScaleFactor
                         End If
                         AskStep = 3
                     ElseIf HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
@@ -101,13 +101,13 @@ Partial Public Class MainForm
                             AskFromE = AskToE
                             AskFromN = AskToN
                         End If
-                        AskToE = MatrixJ(PointGroup, PointIndex)
-                        AskToN = MatrixK(PointGroup, PointIndex)
+                        AskToE = MarkerEast(PointGroup, PointIndex)
+                        AskToN = MarkerNorth(PointGroup, PointIndex)
                         AskToName = PointName
                         If AskFromE = AskToE And AskFromN = AskToN Then
                             AskDistance = 0
                         Else
-                            AskDistance = Math.Sqrt((AskToE - AskFromE) ^ 2 + (AskToN - AskFromN) ^ 2) / UnitValue
+                            AskDistance = Math.Sqrt((AskToE - AskFromE) ^ 2 + (AskToN - AskFromN) ^ 2) / CombinedScaleFactor
                         End If
                         AskStep = 3
                     ElseIf HitTestStation(e.X, e.Y, StationGroup, StationIndex, StationName, True) Then
@@ -116,13 +116,13 @@ Partial Public Class MainForm
                             AskFromN = AskToN
                         End If
                         Beep()
-                        AskToE = MatrixD(StationGroup, StationIndex)
-                        AskToN = MatrixB(StationGroup, StationIndex)
+                        AskToE = SideShotEast(StationGroup, StationIndex)
+                        AskToN = SideShotNorth(StationGroup, StationIndex)
                         AskToName = StationName
                         If AskFromE = AskToE And AskFromN = AskToN Then
                             AskDistance = 0
                         Else
-                            AskDistance = Math.Sqrt((AskToE - AskFromE) ^ 2 + (AskToN - AskFromN) ^ 2) / UnitValue
+                            AskDistance = Math.Sqrt((AskToE - AskFromE) ^ 2 + (AskToN - AskFromN) ^ 2) / CombinedScaleFactor
                         End If
                         AskStep = 3
                     End If
@@ -162,8 +162,8 @@ Partial Public Class MainForm
                     If Not PointHit Then
                         If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                             Beep()
-                            ࡴ(ࡰ, ࡱ(ࡰ)) = MatrixJ(PointGroup, PointIndex)
-                            ࡳ(ࡰ, ࡱ(ࡰ)) = MatrixK(PointGroup, PointIndex)
+                            ࡴ(ࡰ, ࡱ(ࡰ)) = MarkerEast(PointGroup, PointIndex)
+                            ࡳ(ࡰ, ࡱ(ࡰ)) = MarkerNorth(PointGroup, PointIndex)
                             TotalSumE += ࡴ(ࡰ, ࡱ(ࡰ))
                             TotalSumN += ࡳ(ࡰ, ࡱ(ࡰ))
                             TotalNames(ࡰ, ࡱ(ࡰ)) = PointName
@@ -178,8 +178,8 @@ Partial Public Class MainForm
                         If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                             Beep()
                             If PointGroup = FirstGroup And PointIndex = FirstIndex Then
-                                ࡴ(ࡰ, ࡱ(ࡰ)) = MatrixJ(PointGroup, PointIndex)
-                                ࡳ(ࡰ, ࡱ(ࡰ)) = MatrixK(PointGroup, PointIndex)
+                                ࡴ(ࡰ, ࡱ(ࡰ)) = MarkerEast(PointGroup, PointIndex)
+                                ࡳ(ࡰ, ࡱ(ࡰ)) = MarkerNorth(PointGroup, PointIndex)
                                 TotalSumE += ࡴ(ࡰ, ࡱ(ࡰ))
                                 TotalSumN += ࡳ(ࡰ, ࡱ(ࡰ))
                                 ࡻ(ࡰ) = TotalSumE / ࡱ(ࡰ)
@@ -187,7 +187,7 @@ Partial Public Class MainForm
                                 TotalNames(ࡰ, ࡱ(ࡰ)) = PointName
                                 AreaTerm = (ࡳ(ࡰ, ࡱ(ࡰ)) - ࡳ(ࡰ, ࡱ(ࡰ) - 1)) * (ࡴ(ࡰ, ࡱ(ࡰ)) + ࡴ(ࡰ, ࡱ(ࡰ) - 1))
                                 TotalDoubleArea += AreaTerm
-                                ࡾ(ࡰ) = Math.Abs(TotalDoubleArea) / 2 / UnitValue / UnitValue
+                                ࡾ(ࡰ) = Math.Abs(TotalDoubleArea) / 2 / CombinedScaleFactor / CombinedScaleFactor
                                 If mr = "" Then
                                     ࡾ(ࡰ) = ࡾ(ࡰ) * 1600
                                 End If
@@ -211,14 +211,14 @@ Partial Public Class MainForm
                                 Else
                                     ParcelStep = 4
                                 End If
-                            ElseIf MatrixJ(PointGroup, PointIndex) = ࡴ(ࡰ, ࡱ(ࡰ) - 1) And MatrixK(PointGroup, PointIndex) = ࡳ(ࡰ, ࡱ(ࡰ) - 1) Then
+                            ElseIf MarkerEast(PointGroup, PointIndex) = ࡴ(ࡰ, ࡱ(ࡰ) - 1) And MarkerNorth(PointGroup, PointIndex) = ࡳ(ࡰ, ࡱ(ࡰ) - 1) Then
                                 label1.Text = "เลือกหมุดซ้ำ กรุณาเลือกหมุดอื่น"
                                 label2.Text = ""
                                 PointHit = False
                             Else
                                 ParcelStep = 3
-                                ࡴ(ࡰ, ࡱ(ࡰ)) = MatrixJ(PointGroup, PointIndex)
-                                ࡳ(ࡰ, ࡱ(ࡰ)) = MatrixK(PointGroup, PointIndex)
+                                ࡴ(ࡰ, ࡱ(ࡰ)) = MarkerEast(PointGroup, PointIndex)
+                                ࡳ(ࡰ, ࡱ(ࡰ)) = MarkerNorth(PointGroup, PointIndex)
                                 TotalSumE += ࡴ(ࡰ, ࡱ(ࡰ))
                                 TotalSumN += ࡳ(ࡰ, ࡱ(ࡰ))
                                 TotalNames(ࡰ, ࡱ(ࡰ)) = PointName
@@ -237,8 +237,8 @@ Partial Public Class MainForm
                     If Not PointHit Then
                         If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                             Beep()
-                            ࢂ(ࡿ, ࢀ(ࡿ)) = MatrixJ(PointGroup, PointIndex)
-                            ࢁ(ࡿ, ࢀ(ࡿ)) = MatrixK(PointGroup, PointIndex)
+                            ࢂ(ࡿ, ࢀ(ࡿ)) = MarkerEast(PointGroup, PointIndex)
+                            ࢁ(ࡿ, ࢀ(ࡿ)) = MarkerNorth(PointGroup, PointIndex)
                             SeparateSumE += ࢂ(ࡿ, ࢀ(ࡿ))
                             SeparateSumN += ࢁ(ࡿ, ࢀ(ࡿ))
                             SeparateNames(ࡿ, ࢀ(ࡿ)) = PointName
@@ -253,8 +253,8 @@ Partial Public Class MainForm
                         If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                             Beep()
                             If PointGroup = FirstGroup And PointIndex = FirstIndex Then
-                                ࢂ(ࡿ, ࢀ(ࡿ)) = MatrixJ(PointGroup, PointIndex)
-                                ࢁ(ࡿ, ࢀ(ࡿ)) = MatrixK(PointGroup, PointIndex)
+                                ࢂ(ࡿ, ࢀ(ࡿ)) = MarkerEast(PointGroup, PointIndex)
+                                ࢁ(ࡿ, ࢀ(ࡿ)) = MarkerNorth(PointGroup, PointIndex)
                                 SeparateSumE += ࢂ(ࡿ, ࢀ(ࡿ))
                                 SeparateSumN += ࢁ(ࡿ, ࢀ(ࡿ))
                                 ࢉ(ࡿ) = SeparateSumE / ࢀ(ࡿ)
@@ -262,7 +262,7 @@ Partial Public Class MainForm
                                 SeparateNames(ࡿ, ࢀ(ࡿ)) = PointName
                                 AreaTerm = (ࢁ(ࡿ, ࢀ(ࡿ)) - ࢁ(ࡿ, ࢀ(ࡿ) - 1)) * (ࢂ(ࡿ, ࢀ(ࡿ)) + ࢂ(ࡿ, ࢀ(ࡿ) - 1))
                                 SeparateDoubleArea += AreaTerm
-                                ࢋ(ࡿ) = Math.Abs(SeparateDoubleArea) / 2 / UnitValue / UnitValue
+                                ࢋ(ࡿ) = Math.Abs(SeparateDoubleArea) / 2 / CombinedScaleFactor / CombinedScaleFactor
                                 If mr = "" Then
                                     ࢋ(ࡿ) = ࢋ(ࡿ) * 1600
                                 End If
@@ -287,14 +287,14 @@ Partial Public Class MainForm
                                 Else
                                     ParcelStep = 4
                                 End If
-                            ElseIf MatrixJ(PointGroup, PointIndex) = ࢂ(ࡿ, ࢀ(ࡿ) - 1) And MatrixK(PointGroup, PointIndex) = ࢁ(ࡿ, ࢀ(ࡿ) - 1) Then
+                            ElseIf MarkerEast(PointGroup, PointIndex) = ࢂ(ࡿ, ࢀ(ࡿ) - 1) And MarkerNorth(PointGroup, PointIndex) = ࢁ(ࡿ, ࢀ(ࡿ) - 1) Then
                                 label1.Text = "เลือกหมุดซ้ำ กรุณาเลือกหมุดอื่น"
                                 label2.Text = ""
                                 PointHit = False
                             Else
                                 ParcelStep = 3
-                                ࢂ(ࡿ, ࢀ(ࡿ)) = MatrixJ(PointGroup, PointIndex)
-                                ࢁ(ࡿ, ࢀ(ࡿ)) = MatrixK(PointGroup, PointIndex)
+                                ࢂ(ࡿ, ࢀ(ࡿ)) = MarkerEast(PointGroup, PointIndex)
+                                ࢁ(ࡿ, ࢀ(ࡿ)) = MarkerNorth(PointGroup, PointIndex)
                                 SeparateSumE += ࢂ(ࡿ, ࢀ(ࡿ))
                                 SeparateSumN += ࢁ(ࡿ, ࢀ(ࡿ))
                                 SeparateNames(ࡿ, ࢀ(ࡿ)) = PointName
@@ -313,8 +313,8 @@ Partial Public Class MainForm
                     If Not PointHit Then
                         If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                             Beep()
-                            ie(ib, ic(ib)) = MatrixJ(PointGroup, PointIndex)
-                            id(ib, ic(ib)) = MatrixK(PointGroup, PointIndex)
+                            ie(ib, ic(ib)) = MarkerEast(PointGroup, PointIndex)
+                            id(ib, ic(ib)) = MarkerNorth(PointGroup, PointIndex)
                             RemainSumE += ie(ib, ic(ib))
                             RemainSumN += id(ib, ic(ib))
                             RemainNames(ib, ic(ib)) = PointName
@@ -330,8 +330,8 @@ Partial Public Class MainForm
                         If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                             Beep()
                             If PointGroup = FirstGroup And PointIndex = FirstIndex Then
-                                ie(ib, ic(ib)) = MatrixJ(PointGroup, PointIndex)
-                                id(ib, ic(ib)) = MatrixK(PointGroup, PointIndex)
+                                ie(ib, ic(ib)) = MarkerEast(PointGroup, PointIndex)
+                                id(ib, ic(ib)) = MarkerNorth(PointGroup, PointIndex)
                                 RemainSumE += ie(ib, ic(ib))
                                 RemainSumN += id(ib, ic(ib))
                                 ik(ib) = RemainSumE / ic(ib)
@@ -339,7 +339,7 @@ Partial Public Class MainForm
                                 RemainNames(ib, ic(ib)) = PointName
                                 AreaTerm = (id(ib, ic(ib)) - id(ib, ic(ib) - 1)) * (ie(ib, ic(ib)) + ie(ib, ic(ib) - 1))
                                 RemainDoubleArea += AreaTerm
-                                im(ib) = Math.Abs(RemainDoubleArea) / 2 / UnitValue / UnitValue
+                                im(ib) = Math.Abs(RemainDoubleArea) / 2 / CombinedScaleFactor / CombinedScaleFactor
                                 If mr = "" Then
                                     im(ib) = im(ib) * 1600
                                 End If
@@ -363,14 +363,14 @@ Partial Public Class MainForm
                                 Else
                                     ParcelStep = 4
                                 End If
-                            ElseIf MatrixJ(PointGroup, PointIndex) = ie(ib, ic(ib) - 1) And MatrixK(PointGroup, PointIndex) = id(ib, ic(ib) - 1) Then
+                            ElseIf MarkerEast(PointGroup, PointIndex) = ie(ib, ic(ib) - 1) And MarkerNorth(PointGroup, PointIndex) = id(ib, ic(ib) - 1) Then
                                 label1.Text = "เลือกหมุดซ้ำ กรุณาเลือกหมุดอื่น"
                                 label2.Text = ""
                                 PointHit = False
                             Else
                                 ParcelStep = 3
-                                ie(ib, ic(ib)) = MatrixJ(PointGroup, PointIndex)
-                                id(ib, ic(ib)) = MatrixK(PointGroup, PointIndex)
+                                ie(ib, ic(ib)) = MarkerEast(PointGroup, PointIndex)
+                                id(ib, ic(ib)) = MarkerNorth(PointGroup, PointIndex)
                                 RemainSumE += ie(ib, ic(ib))
                                 RemainSumN += id(ib, ic(ib))
                                 RemainNames(ib, ic(ib)) = PointName
@@ -396,7 +396,7 @@ Partial Public Class MainForm
 
         If CurrentCommand = "pen" Then
             If Not pnlInput.Visible Then
-                If Column59Count = 1 And IntSlotP = 0 And IntSlotO = 0 And Column50Count = 0 Then
+                If PlacedPointCount = 1 And TraverseKind = 0 And SideShotFlag = 0 And KnownPointCount = 0 Then
                     If mr = "" Then
                         ޏ = 400
                         ސ = 400
@@ -411,8 +411,8 @@ Partial Public Class MainForm
                     ࡉ = 1.1 * (ࡃ - ޏ)
                 End If
                 Beep()
-                MatrixJ(Column59Count, 59) = ࡉ * e.X / ދ / CanvasPicture.Width + ޏ
-                MatrixK(Column59Count, 59) = (CanvasPicture.Height - e.Y / ދ) * ࡉ / CanvasPicture.Height + ސ
+                MarkerEast(PlacedPointCount, 59) = ࡉ * e.X / ދ / CanvasPicture.Width + ޏ
+                MarkerNorth(PlacedPointCount, 59) = (CanvasPicture.Height - e.Y / ދ) * ࡉ / CanvasPicture.Height + ސ
             End If
         End If
 
@@ -428,15 +428,15 @@ Partial Public Class MainForm
                 Case 1
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        FindE1 = MatrixJ(PointGroup, PointIndex)
-                        FindN1 = MatrixK(PointGroup, PointIndex)
+                        FindE1 = MarkerEast(PointGroup, PointIndex)
+                        FindN1 = MarkerNorth(PointGroup, PointIndex)
                         FindStep = 2
                     End If
                 Case 3
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        FindE2 = MatrixJ(PointGroup, PointIndex)
-                        FindN2 = MatrixK(PointGroup, PointIndex)
+                        FindE2 = MarkerEast(PointGroup, PointIndex)
+                        FindN2 = MarkerNorth(PointGroup, PointIndex)
                         FindStep = 4
                     End If
             End Select
@@ -447,41 +447,41 @@ Partial Public Class MainForm
                 Case 1
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        LineE1 = MatrixJ(PointGroup, PointIndex)
-                        LineN1 = MatrixK(PointGroup, PointIndex)
+                        LineE1 = MarkerEast(PointGroup, PointIndex)
+                        LineN1 = MarkerNorth(PointGroup, PointIndex)
                         InterStep = 2
                     End If
                 Case 3
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        LineE2 = MatrixJ(PointGroup, PointIndex)
-                        LineN2 = MatrixK(PointGroup, PointIndex)
+                        LineE2 = MarkerEast(PointGroup, PointIndex)
+                        LineN2 = MarkerNorth(PointGroup, PointIndex)
                         InterStep = 4
                     End If
                 Case 5
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        LineE3 = MatrixJ(PointGroup, PointIndex)
-                        LineN3 = MatrixK(PointGroup, PointIndex)
+                        LineE3 = MarkerEast(PointGroup, PointIndex)
+                        LineN3 = MarkerNorth(PointGroup, PointIndex)
                         InterStep = 6
                     End If
                 Case 7
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        LineE4 = MatrixJ(PointGroup, PointIndex)
-                        LineN4 = MatrixK(PointGroup, PointIndex)
+                        LineE4 = MarkerEast(PointGroup, PointIndex)
+                        LineN4 = MarkerNorth(PointGroup, PointIndex)
                         InterStep = 8
                         SlopeA = (LineE1 - LineE2) / (LineN1 - LineN2)
                         SlopeB = (LineE3 - LineE4) / (LineN3 - LineN4)
                         If LineN1 = LineN2 Then
-                            MatrixK(Column59Count, 59) = LineN1
-                            MatrixJ(Column59Count, 59) = SlopeB * LineN1 - SlopeB * LineN3 + LineE3
+                            MarkerNorth(PlacedPointCount, 59) = LineN1
+                            MarkerEast(PlacedPointCount, 59) = SlopeB * LineN1 - SlopeB * LineN3 + LineE3
                         ElseIf LineN3 = LineN4 Then
-                            MatrixK(Column59Count, 59) = LineN3
-                            MatrixJ(Column59Count, 59) = SlopeA * LineN3 - SlopeA * LineN1 + LineE1
+                            MarkerNorth(PlacedPointCount, 59) = LineN3
+                            MarkerEast(PlacedPointCount, 59) = SlopeA * LineN3 - SlopeA * LineN1 + LineE1
                         Else
-                            MatrixK(Column59Count, 59) = (SlopeA * LineN1 - SlopeB * LineN3 + LineE3 - LineE1) / (SlopeA - SlopeB)
-                            MatrixJ(Column59Count, 59) = SlopeA * MatrixK(Column59Count, 59) - SlopeA * LineN1 + LineE1
+                            MarkerNorth(PlacedPointCount, 59) = (SlopeA * LineN1 - SlopeB * LineN3 + LineE3 - LineE1) / (SlopeA - SlopeB)
+                            MarkerEast(PlacedPointCount, 59) = SlopeA * MarkerNorth(PlacedPointCount, 59) - SlopeA * LineN1 + LineE1
                         End If
                     End If
             End Select
@@ -492,41 +492,41 @@ Partial Public Class MainForm
                 Case 1
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        LineE1 = MatrixJ(PointGroup, PointIndex)
-                        LineN1 = MatrixK(PointGroup, PointIndex)
+                        LineE1 = MarkerEast(PointGroup, PointIndex)
+                        LineN1 = MarkerNorth(PointGroup, PointIndex)
                         PerpStep = 2
                     End If
                 Case 3
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        LineE2 = MatrixJ(PointGroup, PointIndex)
-                        LineN2 = MatrixK(PointGroup, PointIndex)
+                        LineE2 = MarkerEast(PointGroup, PointIndex)
+                        LineN2 = MarkerNorth(PointGroup, PointIndex)
                         PerpStep = 4
                     End If
                 Case 5
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        LineE3 = MatrixJ(PointGroup, PointIndex)
-                        LineN3 = MatrixK(PointGroup, PointIndex)
+                        LineE3 = MarkerEast(PointGroup, PointIndex)
+                        LineN3 = MarkerNorth(PointGroup, PointIndex)
                         PerpStep = 6
                     End If
                 Case 7
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        LineE4 = MatrixJ(PointGroup, PointIndex)
-                        LineN4 = MatrixK(PointGroup, PointIndex)
+                        LineE4 = MarkerEast(PointGroup, PointIndex)
+                        LineN4 = MarkerNorth(PointGroup, PointIndex)
                         PerpStep = 8
                         If LineE1 = LineE2 Then
-                            MatrixK(Column58Count, 58) = LineN1
-                            MatrixJ(Column58Count, 58) = LineE3
+                            MarkerNorth(PerpPointCount, 58) = LineN1
+                            MarkerEast(PerpPointCount, 58) = LineE3
                         ElseIf LineN1 = LineN2 Then
-                            MatrixK(Column58Count, 58) = LineN3
-                            MatrixJ(Column58Count, 58) = LineE1
+                            MarkerNorth(PerpPointCount, 58) = LineN3
+                            MarkerEast(PerpPointCount, 58) = LineE1
                         Else
                             SlopeA = (LineN2 - LineN1) / (LineE1 - LineE2)
                             SlopeB = (LineE3 - LineE4) / (LineN3 - LineN4)
-                            MatrixK(Column58Count, 58) = (SlopeA * LineN1 - SlopeB * LineN3 + LineE3 - LineE1) / (SlopeA - SlopeB)
-                            MatrixJ(Column58Count, 58) = SlopeB * MatrixK(Column58Count, 58) - SlopeB * LineN3 + LineE3
+                            MarkerNorth(PerpPointCount, 58) = (SlopeA * LineN1 - SlopeB * LineN3 + LineE3 - LineE1) / (SlopeA - SlopeB)
+                            MarkerEast(PerpPointCount, 58) = SlopeB * MarkerNorth(PerpPointCount, 58) - SlopeB * LineN3 + LineE3
                         End If
                     End If
             End Select
@@ -537,27 +537,27 @@ Partial Public Class MainForm
                 Case 1
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        BaseE = MatrixJ(PointGroup, PointIndex)
-                        BaseN = MatrixK(PointGroup, PointIndex)
+                        BaseE = MarkerEast(PointGroup, PointIndex)
+                        BaseN = MarkerNorth(PointGroup, PointIndex)
                         Right90Step = 2
                     End If
                 Case 3
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        FromE = MatrixJ(PointGroup, PointIndex)
-                        FromN = MatrixK(PointGroup, PointIndex)
+                        FromE = MarkerEast(PointGroup, PointIndex)
+                        FromN = MarkerNorth(PointGroup, PointIndex)
                         Right90Step = 4
                     End If
                 Case 5
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        ToE = MatrixJ(PointGroup, PointIndex)
-                        ToN = MatrixK(PointGroup, PointIndex)
+                        ToE = MarkerEast(PointGroup, PointIndex)
+                        ToN = MarkerNorth(PointGroup, PointIndex)
                         Right90Step = 6
                         SlopeLine = (ToN - FromN) / (ToE - FromE)
                         SlopePerp = (FromE - ToE) / (ToN - FromN)
-                        MatrixJ(Column58Count, 58) = (FromN - SlopeLine * FromE + SlopePerp * BaseE - BaseN) / (SlopePerp - SlopeLine)
-                        MatrixK(Column58Count, 58) = (SlopeLine * (SlopePerp * BaseE - BaseN) - SlopePerp * (SlopeLine * FromE - FromN)) / (SlopePerp - SlopeLine)
+                        MarkerEast(PerpPointCount, 58) = (FromN - SlopeLine * FromE + SlopePerp * BaseE - BaseN) / (SlopePerp - SlopeLine)
+                        MarkerNorth(PerpPointCount, 58) = (SlopeLine * (SlopePerp * BaseE - BaseN) - SlopePerp * (SlopeLine * FromE - FromN)) / (SlopePerp - SlopeLine)
                     End If
             End Select
         End If
@@ -567,16 +567,16 @@ Partial Public Class MainForm
                 Case 1
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        AngE1 = MatrixJ(PointGroup, PointIndex)
-                        AngN1 = MatrixK(PointGroup, PointIndex)
+                        AngE1 = MarkerEast(PointGroup, PointIndex)
+                        AngN1 = MarkerNorth(PointGroup, PointIndex)
                         AngStep = 2
                     End If
                 Case 2
                 Case 3
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        AngE2 = MatrixJ(PointGroup, PointIndex)
-                        AngN2 = MatrixK(PointGroup, PointIndex)
+                        AngE2 = MarkerEast(PointGroup, PointIndex)
+                        AngN2 = MarkerNorth(PointGroup, PointIndex)
                         AngStep = 4
                     End If
             End Select
@@ -587,8 +587,8 @@ Partial Public Class MainForm
                 Case 1
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        AzE = MatrixJ(PointGroup, PointIndex)
-                        AzN = MatrixK(PointGroup, PointIndex)
+                        AzE = MarkerEast(PointGroup, PointIndex)
+                        AzN = MarkerNorth(PointGroup, PointIndex)
                         AzStep = 2
                     End If
             End Select
@@ -599,15 +599,15 @@ Partial Public Class MainForm
                 Case 1
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        DistE1 = MatrixJ(PointGroup, PointIndex)
-                        DistN1 = MatrixK(PointGroup, PointIndex)
+                        DistE1 = MarkerEast(PointGroup, PointIndex)
+                        DistN1 = MarkerNorth(PointGroup, PointIndex)
                         DistStep = 2
                     End If
                 Case 3
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        DistE2 = MatrixJ(PointGroup, PointIndex)
-                        DistN2 = MatrixK(PointGroup, PointIndex)
+                        DistE2 = MarkerEast(PointGroup, PointIndex)
+                        DistN2 = MarkerNorth(PointGroup, PointIndex)
                         DistStep = 4
                     End If
             End Select
@@ -637,84 +637,84 @@ Partial Public Class MainForm
                 Case 1
                     If HitTestBenchmark(e.X, e.Y, BenchmarkIndex, BenchmarkName, True) Then
                         Beep()
-                        AngleSign0 = CShort(Math.Sign(lu(BenchmarkIndex)))
-                        AngleE0 = SeriesL(BenchmarkIndex)
-                        AngleN0 = SeriesK(BenchmarkIndex)
+                        AngleSign0 = CShort(Math.Sign(TraverseLabelDx(BenchmarkIndex)))
+                        AngleE0 = TraverseEast(BenchmarkIndex)
+                        AngleN0 = TraverseNorth(BenchmarkIndex)
                         AngleName0 = BenchmarkName
                         AngleStep = 2
                     ElseIf HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        AngleSign0 = CShort(Math.Sign(lq(PointGroup, PointIndex)))
-                        AngleE0 = MatrixJ(PointGroup, PointIndex)
-                        AngleN0 = MatrixK(PointGroup, PointIndex)
+                        AngleSign0 = CShort(Math.Sign(MarkerLabelDx(PointGroup, PointIndex)))
+                        AngleE0 = MarkerEast(PointGroup, PointIndex)
+                        AngleN0 = MarkerNorth(PointGroup, PointIndex)
                         AngleName0 = PointName
                         AngleStep = 2
                     ElseIf HitTestStation(e.X, e.Y, StationGroup, StationIndex, StationName, True) Then
                         Beep()
-                        AngleSign0 = CShort(Math.Sign(ls(StationGroup, StationIndex)))
-                        AngleE0 = MatrixD(StationGroup, StationIndex)
-                        AngleN0 = MatrixB(StationGroup, StationIndex)
+                        AngleSign0 = CShort(Math.Sign(SideShotLabelDx(StationGroup, StationIndex)))
+                        AngleE0 = SideShotEast(StationGroup, StationIndex)
+                        AngleN0 = SideShotNorth(StationGroup, StationIndex)
                         AngleName0 = StationName
                         AngleStep = 2
                     End If
                 Case 3
                     If HitTestBenchmark(e.X, e.Y, BenchmarkIndex, BenchmarkName, True) Then
                         Beep()
-                        AngleSign1 = CShort(Math.Sign(lu(BenchmarkIndex)))
-                        AngleE1 = SeriesL(BenchmarkIndex)
-                        AngleN1 = SeriesK(BenchmarkIndex)
+                        AngleSign1 = CShort(Math.Sign(TraverseLabelDx(BenchmarkIndex)))
+                        AngleE1 = TraverseEast(BenchmarkIndex)
+                        AngleN1 = TraverseNorth(BenchmarkIndex)
                         AngleName1 = BenchmarkName
                         AngleStep = 4
                     ElseIf HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        AngleSign1 = CShort(Math.Sign(lq(PointGroup, PointIndex)))
-                        AngleE1 = MatrixJ(PointGroup, PointIndex)
-                        AngleN1 = MatrixK(PointGroup, PointIndex)
+                        AngleSign1 = CShort(Math.Sign(MarkerLabelDx(PointGroup, PointIndex)))
+                        AngleE1 = MarkerEast(PointGroup, PointIndex)
+                        AngleN1 = MarkerNorth(PointGroup, PointIndex)
                         AngleName1 = PointName
                         AngleStep = 4
                     ElseIf HitTestStation(e.X, e.Y, StationGroup, StationIndex, StationName, True) Then
                         Beep()
-                        AngleSign1 = CShort(Math.Sign(ls(StationGroup, StationIndex)))
-                        AngleE1 = MatrixD(StationGroup, StationIndex)
-                        AngleN1 = MatrixB(StationGroup, StationIndex)
+                        AngleSign1 = CShort(Math.Sign(SideShotLabelDx(StationGroup, StationIndex)))
+                        AngleE1 = SideShotEast(StationGroup, StationIndex)
+                        AngleN1 = SideShotNorth(StationGroup, StationIndex)
                         AngleName1 = StationName
                         AngleStep = 4
                     End If
                 Case 5
                     If HitTestBenchmark(e.X, e.Y, BenchmarkIndex, BenchmarkName, True) Then
                         Beep()
-                        AngleSign2 = CShort(Math.Sign(lu(BenchmarkIndex)))
-                        AngleE2 = SeriesL(BenchmarkIndex)
-                        AngleN2 = SeriesK(BenchmarkIndex)
+                        AngleSign2 = CShort(Math.Sign(TraverseLabelDx(BenchmarkIndex)))
+                        AngleE2 = TraverseEast(BenchmarkIndex)
+                        AngleN2 = TraverseNorth(BenchmarkIndex)
                         AngleName2 = BenchmarkName
                         If AngleE2 = AngleE0 And AngleN2 = AngleN0 Then
                             AngleDistance = 0
                         Else
-                            AngleDistance = Math.Sqrt((AngleE2 - AngleE0) ^ 2 + (AngleN2 - AngleN0) ^ 2) / UnitValue
+                            AngleDistance = Math.Sqrt((AngleE2 - AngleE0) ^ 2 + (AngleN2 - AngleN0) ^ 2) / CombinedScaleFactor
                         End If
                         AngleStep = 6
                     ElseIf HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        AngleSign2 = CShort(Math.Sign(lq(PointGroup, PointIndex)))
-                        AngleE2 = MatrixJ(PointGroup, PointIndex)
-                        AngleN2 = MatrixK(PointGroup, PointIndex)
+                        AngleSign2 = CShort(Math.Sign(MarkerLabelDx(PointGroup, PointIndex)))
+                        AngleE2 = MarkerEast(PointGroup, PointIndex)
+                        AngleN2 = MarkerNorth(PointGroup, PointIndex)
                         AngleName2 = PointName
                         If AngleE2 = AngleE0 And AngleN2 = AngleN0 Then
                             AngleDistance = 0
                         Else
-                            AngleDistance = Math.Sqrt((AngleE2 - AngleE0) ^ 2 + (AngleN2 - AngleN0) ^ 2) / UnitValue
+                            AngleDistance = Math.Sqrt((AngleE2 - AngleE0) ^ 2 + (AngleN2 - AngleN0) ^ 2) / CombinedScaleFactor
                         End If
                         AngleStep = 6
                     ElseIf HitTestStation(e.X, e.Y, StationGroup, StationIndex, StationName, True) Then
                         Beep()
-                        AngleSign2 = CShort(Math.Sign(ls(StationGroup, StationIndex)))
-                        AngleE2 = MatrixD(StationGroup, StationIndex)
-                        AngleN2 = MatrixB(StationGroup, StationIndex)
+                        AngleSign2 = CShort(Math.Sign(SideShotLabelDx(StationGroup, StationIndex)))
+                        AngleE2 = SideShotEast(StationGroup, StationIndex)
+                        AngleN2 = SideShotNorth(StationGroup, StationIndex)
                         AngleName2 = StationName
                         If AngleE2 = AngleE0 And AngleN2 = AngleN0 Then
                             AngleDistance = 0
                         Else
-                            AngleDistance = Math.Sqrt((AngleE2 - AngleE0) ^ 2 + (AngleN2 - AngleN0) ^ 2) / UnitValue
+                            AngleDistance = Math.Sqrt((AngleE2 - AngleE0) ^ 2 + (AngleN2 - AngleN0) ^ 2) / CombinedScaleFactor
                         End If
                         AngleStep = 6
                     End If
@@ -747,28 +747,28 @@ Partial Public Class MainForm
                 Case 1
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        SlotE(OnePointSlot) = MatrixJ(PointGroup, PointIndex)
-                        SlotN(OnePointSlot) = MatrixK(PointGroup, PointIndex)
+                        SlotE(OnePointSlot) = MarkerEast(PointGroup, PointIndex)
+                        SlotN(OnePointSlot) = MarkerNorth(PointGroup, PointIndex)
                         OnePointStep = 2
                     End If
                 Case 2
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        SlotE(OnePointSlot) = MatrixJ(PointGroup, PointIndex)
-                        SlotN(OnePointSlot) = MatrixK(PointGroup, PointIndex)
+                        SlotE(OnePointSlot) = MarkerEast(PointGroup, PointIndex)
+                        SlotN(OnePointSlot) = MarkerNorth(PointGroup, PointIndex)
                     End If
                 Case 3
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        LineE1 = MatrixJ(PointGroup, PointIndex)
-                        LineN1 = MatrixK(PointGroup, PointIndex)
+                        LineE1 = MarkerEast(PointGroup, PointIndex)
+                        LineN1 = MarkerNorth(PointGroup, PointIndex)
                         OnePointStep = 4
                     End If
                 Case 5
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        LineE2 = MatrixJ(PointGroup, PointIndex)
-                        LineN2 = MatrixK(PointGroup, PointIndex)
+                        LineE2 = MarkerEast(PointGroup, PointIndex)
+                        LineN2 = MarkerNorth(PointGroup, PointIndex)
                         OnePointStep = 6
                     End If
             End Select
@@ -779,42 +779,42 @@ Partial Public Class MainForm
                 Case 1
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        SlotE(TwoPointSlot) = MatrixJ(PointGroup, PointIndex)
-                        SlotN(TwoPointSlot) = MatrixK(PointGroup, PointIndex)
+                        SlotE(TwoPointSlot) = MarkerEast(PointGroup, PointIndex)
+                        SlotN(TwoPointSlot) = MarkerNorth(PointGroup, PointIndex)
                         TwoPointStep = 2
                     End If
                 Case 2
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        SlotE(TwoPointSlot) = MatrixJ(PointGroup, PointIndex)
-                        SlotN(TwoPointSlot) = MatrixK(PointGroup, PointIndex)
+                        SlotE(TwoPointSlot) = MarkerEast(PointGroup, PointIndex)
+                        SlotN(TwoPointSlot) = MarkerNorth(PointGroup, PointIndex)
                     End If
                 Case 3
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        LineE3 = MatrixJ(PointGroup, PointIndex)
-                        LineN3 = MatrixK(PointGroup, PointIndex)
+                        LineE3 = MarkerEast(PointGroup, PointIndex)
+                        LineN3 = MarkerNorth(PointGroup, PointIndex)
                         TwoPointStep = 4
                     End If
                 Case 5
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        LineE4 = MatrixJ(PointGroup, PointIndex)
-                        LineN4 = MatrixK(PointGroup, PointIndex)
+                        LineE4 = MarkerEast(PointGroup, PointIndex)
+                        LineN4 = MarkerNorth(PointGroup, PointIndex)
                         TwoPointStep = 6
                     End If
                 Case 7
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        LineE1 = MatrixJ(PointGroup, PointIndex)
-                        LineN1 = MatrixK(PointGroup, PointIndex)
+                        LineE1 = MarkerEast(PointGroup, PointIndex)
+                        LineN1 = MarkerNorth(PointGroup, PointIndex)
                         TwoPointStep = 8
                     End If
                 Case 9
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        LineE2 = MatrixJ(PointGroup, PointIndex)
-                        LineN2 = MatrixK(PointGroup, PointIndex)
+                        LineE2 = MarkerEast(PointGroup, PointIndex)
+                        LineN2 = MarkerNorth(PointGroup, PointIndex)
                         TwoPointStep = 10
                     End If
             End Select
@@ -825,19 +825,19 @@ Partial Public Class MainForm
                 Case 1
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        OnlineE1 = MatrixJ(PointGroup, PointIndex)
-                        OnlineN1 = MatrixK(PointGroup, PointIndex)
+                        OnlineE1 = MarkerEast(PointGroup, PointIndex)
+                        OnlineN1 = MarkerNorth(PointGroup, PointIndex)
                         OnlineName1 = PointName
                         OnlineStep = 2
                     End If
                 Case 3
                     If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
-                        OnlineE2 = MatrixJ(PointGroup, PointIndex)
-                        OnlineN2 = MatrixK(PointGroup, PointIndex)
+                        OnlineE2 = MarkerEast(PointGroup, PointIndex)
+                        OnlineN2 = MarkerNorth(PointGroup, PointIndex)
                         OnlineName2 = PointName
                         OnlineStep = 4
-                        OnlineDistance = Math.Sqrt((OnlineE2 - OnlineE1) ^ 2 + (OnlineN2 - OnlineN1) ^ 2) / UnitValue
+                        OnlineDistance = Math.Sqrt((OnlineE2 - OnlineE1) ^ 2 + (OnlineN2 - OnlineN1) ^ 2) / CombinedScaleFactor
                     End If
             End Select
         End If
@@ -887,16 +887,16 @@ Partial Public Class MainForm
                 Case 3
                     Beep()
                     If PickKind = 0 Then
-                        lq(MoveGroup, MoveIndex) = (e.X - ދ * (CanvasPicture.Width / ࡉ * (MatrixJ(MoveGroup, MoveIndex) - ޏ))) / ډ
-                        lr(MoveGroup, MoveIndex) = (e.Y - ދ * (CanvasPicture.Height - CanvasPicture.Height / ࡉ * (MatrixK(MoveGroup, MoveIndex) - ސ))) / ډ
+                        MarkerLabelDx(MoveGroup, MoveIndex) = (e.X - ދ * (CanvasPicture.Width / ࡉ * (MarkerEast(MoveGroup, MoveIndex) - ޏ))) / ډ
+                        MarkerLabelDy(MoveGroup, MoveIndex) = (e.Y - ދ * (CanvasPicture.Height - CanvasPicture.Height / ࡉ * (MarkerNorth(MoveGroup, MoveIndex) - ސ))) / ډ
                         MoveStep = 4
                     ElseIf PickKind = -1 Then
-                        ls(MoveStationGroup, MoveStationIndex) = (e.X - ދ * (CanvasPicture.Width / ࡉ * (MatrixD(MoveStationGroup, MoveStationIndex) - ޏ))) / ډ
-                        lt(MoveStationGroup, MoveStationIndex) = (e.Y - ދ * (CanvasPicture.Height - CanvasPicture.Height / ࡉ * (MatrixB(MoveStationGroup, MoveStationIndex) - ސ))) / ډ
+                        SideShotLabelDx(MoveStationGroup, MoveStationIndex) = (e.X - ދ * (CanvasPicture.Width / ࡉ * (SideShotEast(MoveStationGroup, MoveStationIndex) - ޏ))) / ډ
+                        SideShotLabelDy(MoveStationGroup, MoveStationIndex) = (e.Y - ދ * (CanvasPicture.Height - CanvasPicture.Height / ࡉ * (SideShotNorth(MoveStationGroup, MoveStationIndex) - ސ))) / ډ
                         MoveStep = 4
                     Else
-                        lu(MoveBenchmark) = (e.X - ދ * (CanvasPicture.Width / ࡉ * (SeriesL(MoveBenchmark) - ޏ))) / ډ
-                        lv(MoveBenchmark) = (e.Y - ދ * (CanvasPicture.Height - CanvasPicture.Height / ࡉ * (SeriesK(MoveBenchmark) - ސ))) / ډ
+                        TraverseLabelDx(MoveBenchmark) = (e.X - ދ * (CanvasPicture.Width / ࡉ * (TraverseEast(MoveBenchmark) - ޏ))) / ډ
+                        TraverseLabelDy(MoveBenchmark) = (e.Y - ދ * (CanvasPicture.Height - CanvasPicture.Height / ࡉ * (TraverseNorth(MoveBenchmark) - ސ))) / ډ
                         MoveStep = 4
                     End If
             End Select

@@ -22,19 +22,19 @@ Partial Public Class OpenTraverseForm
 
         If SelectedIndex < BLK3 Then
             If BLK3 >= PointCount Then
-                IntSlotG = BLK3 - 1
+                TraverseCount = BLK3 - 1
             Else
-                IntSlotG = PointCount - 1
+                TraverseCount = PointCount - 1
             End If
         ElseIf SelectedIndex < PointCount Then
-            IntSlotG = PointCount - 1
+            TraverseCount = PointCount - 1
         Else
-            IntSlotG = SelectedIndex - 1
+            TraverseCount = SelectedIndex - 1
         End If
         If SurveyCalculator.EnteredCode <> SurveyCalculator.ExpectedCode Then
             Me.Visible = False
         End If
-        If IntSlotG <= 2 Then
+        If TraverseCount <= 2 Then
             MessageBox.Show("กรุณาป้อนค่าตั้งแต่ 3 หมุดขึ้นไป", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1163491753), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             Exit Sub
         End If
@@ -42,12 +42,12 @@ Partial Public Class OpenTraverseForm
         _savedStateB = 0
         _savedStateA = 0
         _savedStateC = 0
-        TextKeyB = DataK.Text
-        TextKeyA = DataHAv.Text
-        NameC = DataName1.Text
-        NameB = DataName2.Text
-        NameD = DataName3.Text
-        NameA = DataName4.Text
+        KFactorText = DataK.Text
+        MeanHeightText = DataHAv.Text
+        OpenBacksightName = DataName1.Text
+        OpenStartName = DataName2.Text
+        OpenEndName = DataName3.Text
+        OpenForesightName = DataName4.Text
         If SurveyCalculator.EnteredCode <> SurveyCalculator.ExpectedCode Then
             Me.Visible = False
         End If
@@ -152,67 +152,67 @@ Partial Public Class OpenTraverseForm
         End If
 
         If _savedStateB <> 1 Then
-            ScalarX = CDbl(ElevNOut.Text)
-            ScalarAb = CDbl(ElevNIn.Text)
-            ScalarE = CDbl(DataK.Text)
-            ScalarI = CDbl(DataHAv.Text)
-            ScalarAa = CDbl(DataNOut.Text)
-            ScalarZ = CDbl(DataEOut.Text)
-            ScalarY = CDbl(DataNIn.Text)
-            ScalarAc = CDbl(DataEIn.Text)
+            OpenStartAzimuth = CDbl(ElevNOut.Text)
+            OpenEndAzimuth = CDbl(ElevNIn.Text)
+            ScaleFactorK = CDbl(DataK.Text)
+            MeanHeight = CDbl(DataHAv.Text)
+            OpenStartN = CDbl(DataNOut.Text)
+            OpenStartE = CDbl(DataEOut.Text)
+            OpenEndN = CDbl(DataNIn.Text)
+            OpenEndE = CDbl(DataEIn.Text)
 
-            ReDim LabelArray(IntSlotG)
-            ReDim SeriesN(IntSlotG)
-            ReDim SeriesE(IntSlotG)
-            ReDim SeriesO(IntSlotG)
-            ReDim SeriesP(IntSlotG)
-            ReDim SeriesC(IntSlotG)
-            ReDim SeriesB(IntSlotG)
-            ReDim SeriesD(IntSlotG)
-            ReDim SeriesF(IntSlotG)
-            ReDim SeriesG(IntSlotG)
-            ReDim SeriesH(IntSlotG)
-            ReDim SeriesI(IntSlotG)
-            ReDim SeriesM(IntSlotG)
-            ReDim SeriesJ(IntSlotG)
-            ReDim SeriesK(IntSlotG)
-            ReDim SeriesL(IntSlotG)
+            ReDim TraverseNames(TraverseCount)
+            ReDim TraverseAngles(TraverseCount)
+            ReDim TraverseDistances(TraverseCount)
+            ReDim TraverseAnglesDec(TraverseCount)
+            ReDim OpenAngleCorrections(TraverseCount)
+            ReDim TraverseCorrectedAngles(TraverseCount)
+            ReDim TraverseAzimuths(TraverseCount)
+            ReDim TraverseGridDistances(TraverseCount)
+            ReDim TraverseDeltaN(TraverseCount)
+            ReDim TraverseDeltaE(TraverseCount)
+            ReDim DeltaNCorrections(TraverseCount)
+            ReDim DeltaECorrections(TraverseCount)
+            ReDim AdjustedDeltaN(TraverseCount)
+            ReDim AdjustedDeltaE(TraverseCount)
+            ReDim TraverseNorth(TraverseCount)
+            ReDim TraverseEast(TraverseCount)
 
-            For IntSlotF = 1 To IntSlotG
-                If TB11(IntSlotF - 1).Text = "" Then
+            For SharedLoopI = 1 To TraverseCount
+                If TB11(SharedLoopI - 1).Text = "" Then
                     _savedStateC = 1
-                    MessageBox.Show("กรุณาป้อนชื่อหมุด ลำดับที่ " & IntSlotF, xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1380318059), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                    MessageBox.Show("กรุณาป้อนชื่อหมุด ลำดับที่ " & SharedLoopI, xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1380318059), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                     If Not InputPanel1.Enabled Then
                         InputPanel1.Enabled = True
                     End If
                 End If
-                If AngleTextBoxes(IntSlotF - 1).Text <> "" Then
-                    If Not IsNumeric(AngleTextBoxes(IntSlotF - 1).Text) Then
+                If AngleTextBoxes(SharedLoopI - 1).Text <> "" Then
+                    If Not IsNumeric(AngleTextBoxes(SharedLoopI - 1).Text) Then
                         _savedStateC = 1
                         MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 30794842), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                        VScrollBar1.Value = CInt(Fix((IntSlotF - 1) / 4))
-                        AngleTextBoxes(IntSlotF - 1).Focus()
+                        VScrollBar1.Value = CInt(Fix((SharedLoopI - 1) / 4))
+                        AngleTextBoxes(SharedLoopI - 1).Focus()
                         If Not InputPanel1.Enabled Then
                             InputPanel1.Enabled = True
                         End If
                     End If
                 Else
                     _savedStateC = 1
-                    MessageBox.Show("กรุณาป้อนค่ามุมราบ ลำดับที่ " & IntSlotF, xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1416436863), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                    MessageBox.Show("กรุณาป้อนค่ามุมราบ ลำดับที่ " & SharedLoopI, xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1416436863), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 End If
             Next
-            For IntSlotF = 1 To IntSlotG
-                If DistanceTextBoxes(IntSlotF - 1).Text = "" Then
+            For SharedLoopI = 1 To TraverseCount
+                If DistanceTextBoxes(SharedLoopI - 1).Text = "" Then
                     _savedStateC = 1
-                    MessageBox.Show("กรุณาป้อนระยะทาง ลำดับที่ " & IntSlotF, xb9d8bb5e6df032aa.ResourceStrings.GetText("", 192789061), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                    MessageBox.Show("กรุณาป้อนระยะทาง ลำดับที่ " & SharedLoopI, xb9d8bb5e6df032aa.ResourceStrings.GetText("", 192789061), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                     If Not InputPanel1.Enabled Then
                         InputPanel1.Enabled = True
                     End If
-                ElseIf Not IsNumeric(DistanceTextBoxes(IntSlotF - 1).Text) Then
+                ElseIf Not IsNumeric(DistanceTextBoxes(SharedLoopI - 1).Text) Then
                     _savedStateC = 1
                     MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1952121052), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                    VScrollBar1.Value = CInt(Fix((IntSlotF - 1) / 4))
-                    DistanceTextBoxes(IntSlotF - 1).Focus()
+                    VScrollBar1.Value = CInt(Fix((SharedLoopI - 1) / 4))
+                    DistanceTextBoxes(SharedLoopI - 1).Focus()
                     If Not InputPanel1.Enabled Then
                         InputPanel1.Enabled = True
                     End If
@@ -220,35 +220,35 @@ Partial Public Class OpenTraverseForm
             Next
 
             If _savedStateC <> 1 Then
-                For IntSlotF = 1 To IntSlotG
-                    LabelArray(IntSlotF - 1) = TB11(IntSlotF - 1).Text
-                    SeriesN(IntSlotF - 1) = CDbl(AngleTextBoxes(IntSlotF - 1).Text)
-                    SeriesE(IntSlotF - 1) = CDbl(DistanceTextBoxes(IntSlotF - 1).Text)
+                For SharedLoopI = 1 To TraverseCount
+                    TraverseNames(SharedLoopI - 1) = TB11(SharedLoopI - 1).Text
+                    TraverseAngles(SharedLoopI - 1) = CDbl(AngleTextBoxes(SharedLoopI - 1).Text)
+                    TraverseDistances(SharedLoopI - 1) = CDbl(DistanceTextBoxes(SharedLoopI - 1).Text)
                 Next
-                For IntSlotF = 1 To IntSlotG - 1
-                    For IntSlotE = IntSlotF To IntSlotG - 1
-                        If LabelArray(IntSlotF - 1) = LabelArray(IntSlotE) Then
-                            If LabelArray(IntSlotE) <> LabelArray(IntSlotG - 1) Then
+                For SharedLoopI = 1 To TraverseCount - 1
+                    For SharedLoopJ = SharedLoopI To TraverseCount - 1
+                        If TraverseNames(SharedLoopI - 1) = TraverseNames(SharedLoopJ) Then
+                            If TraverseNames(SharedLoopJ) <> TraverseNames(TraverseCount - 1) Then
                                 _savedStateA = 2
                                 MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อหมุดใหม่", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 837405601), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                                VScrollBar1.Value = CInt(Fix(IntSlotE / 4))
-                                TB11(IntSlotE).Focus()
+                                VScrollBar1.Value = CInt(Fix(SharedLoopJ / 4))
+                                TB11(SharedLoopJ).Focus()
                                 If Not InputPanel1.Enabled Then
                                     InputPanel1.Enabled = True
                                 End If
-                            ElseIf LabelArray(IntSlotF - 1) = LabelArray(0) Then
+                            ElseIf TraverseNames(SharedLoopI - 1) = TraverseNames(0) Then
                                 _savedStateA = 2
                                 MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อหมุดใหม่", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 684741001), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                                VScrollBar1.Value = CInt(Fix((IntSlotG - 1) / 4))
-                                TB11(IntSlotG - 1).Focus()
+                                VScrollBar1.Value = CInt(Fix((TraverseCount - 1) / 4))
+                                TB11(TraverseCount - 1).Focus()
                                 If Not InputPanel1.Enabled Then
                                     InputPanel1.Enabled = True
                                 End If
                             Else
                                 _savedStateA = 2
                                 MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อหมุดใหม่", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 360004855), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                                VScrollBar1.Value = CInt(Fix((IntSlotF - 1) / 4))
-                                TB11(IntSlotF - 1).Focus()
+                                VScrollBar1.Value = CInt(Fix((SharedLoopI - 1) / 4))
+                                TB11(SharedLoopI - 1).Focus()
                                 If Not InputPanel1.Enabled Then
                                     InputPanel1.Enabled = True
                                 End If
@@ -258,189 +258,189 @@ Partial Public Class OpenTraverseForm
                 Next
 
                 If _savedStateA <> 2 Then
-                    ScalarW = SurveyCalculator.DegreesMinutesToDecimal(ScalarX)
-                    ScalarAi = SurveyCalculator.DegreesMinutesToDecimal(ScalarAb)
-                    For IntSlotF = 1 To IntSlotG
-                        SeriesO(IntSlotF - 1) = SurveyCalculator.DegreesMinutesToDecimal(SeriesN(IntSlotF - 1))
+                    OpenStartAzimuthDeg = SurveyCalculator.DegreesMinutesToDecimal(OpenStartAzimuth)
+                    OpenEndAzimuthDeg = SurveyCalculator.DegreesMinutesToDecimal(OpenEndAzimuth)
+                    For SharedLoopI = 1 To TraverseCount
+                        TraverseAnglesDec(SharedLoopI - 1) = SurveyCalculator.DegreesMinutesToDecimal(TraverseAngles(SharedLoopI - 1))
                     Next
-                    ScalarD = 0
-                    For IntSlotF = 1 To IntSlotG
-                        ScalarD += SeriesO(IntSlotF - 1)
+                    AngleSum = 0
+                    For SharedLoopI = 1 To TraverseCount
+                        AngleSum += TraverseAnglesDec(SharedLoopI - 1)
                     Next
-                    ScalarV = ScalarW + IntSlotG * 180 + ScalarD
+                    ComputedEndAzimuth = OpenStartAzimuthDeg + TraverseCount * 180 + AngleSum
                     Do
-                        ScalarV -= 360
-                    Loop Until ScalarV < 360
-                    ScalarAh = ScalarAi - ScalarV
+                        ComputedEndAzimuth -= 360
+                    Loop Until ComputedEndAzimuth < 360
+                    TotalAngleCorrection = OpenEndAzimuthDeg - ComputedEndAzimuth
 
-                    If ScalarAh <> 0 Then
-                        If RoundToNearestWhole(ScalarAh * 3600) Mod IntSlotG = 0 Then
-                            For IntSlotF = 1 To IntSlotG
-                                SeriesP(IntSlotF - 1) = ScalarAh / IntSlotG
-                                SeriesC(IntSlotF - 1) = SeriesO(IntSlotF - 1) + SeriesP(IntSlotF - 1)
+                    If TotalAngleCorrection <> 0 Then
+                        If RoundToNearestWhole(TotalAngleCorrection * 3600) Mod TraverseCount = 0 Then
+                            For SharedLoopI = 1 To TraverseCount
+                                OpenAngleCorrections(SharedLoopI - 1) = TotalAngleCorrection / TraverseCount
+                                TraverseCorrectedAngles(SharedLoopI - 1) = TraverseAnglesDec(SharedLoopI - 1) + OpenAngleCorrections(SharedLoopI - 1)
                             Next
                         Else
-                            For IntSlotF = 1 To IntSlotG
-                                SeriesP(IntSlotF - 1) = Fix(RoundToNearestWhole(ScalarAh * 3600) / IntSlotG) / 3600
+                            For SharedLoopI = 1 To TraverseCount
+                                OpenAngleCorrections(SharedLoopI - 1) = Fix(RoundToNearestWhole(TotalAngleCorrection * 3600) / TraverseCount) / 3600
                             Next
-                            For IntSlotF = 1 To CInt(Math.Abs(RoundToNearestWhole(ScalarAh * 3600) Mod IntSlotG))
-                                If ScalarAh < 0 Then
-                                    SeriesP(IntSlotF - 1) = SeriesP(IntSlotF - 1) - 1 / 3600
+                            For SharedLoopI = 1 To CInt(Math.Abs(RoundToNearestWhole(TotalAngleCorrection * 3600) Mod TraverseCount))
+                                If TotalAngleCorrection < 0 Then
+                                    OpenAngleCorrections(SharedLoopI - 1) = OpenAngleCorrections(SharedLoopI - 1) - 1 / 3600
                                 Else
-                                    SeriesP(IntSlotF - 1) = SeriesP(IntSlotF - 1) + 1 / 3600
+                                    OpenAngleCorrections(SharedLoopI - 1) = OpenAngleCorrections(SharedLoopI - 1) + 1 / 3600
                                 End If
                             Next
-                            For IntSlotF = 1 To IntSlotG
-                                SeriesC(IntSlotF - 1) = SeriesO(IntSlotF - 1) + SeriesP(IntSlotF - 1)
+                            For SharedLoopI = 1 To TraverseCount
+                                TraverseCorrectedAngles(SharedLoopI - 1) = TraverseAnglesDec(SharedLoopI - 1) + OpenAngleCorrections(SharedLoopI - 1)
                             Next
                         End If
                     Else
-                        For IntSlotF = 1 To IntSlotG
-                            SeriesP(IntSlotF - 1) = 0
-                            SeriesC(IntSlotF - 1) = SeriesO(IntSlotF - 1) + SeriesP(IntSlotF - 1)
+                        For SharedLoopI = 1 To TraverseCount
+                            OpenAngleCorrections(SharedLoopI - 1) = 0
+                            TraverseCorrectedAngles(SharedLoopI - 1) = TraverseAnglesDec(SharedLoopI - 1) + OpenAngleCorrections(SharedLoopI - 1)
                         Next
                     End If
 
-                    SeriesB(0) = ScalarW + SeriesC(0) + 180
-                    For IntSlotF = 1 To IntSlotG - 1
-                        SeriesB(IntSlotF) = SeriesB(IntSlotF - 1) + SeriesC(IntSlotF) + 180
+                    TraverseAzimuths(0) = OpenStartAzimuthDeg + TraverseCorrectedAngles(0) + 180
+                    For SharedLoopI = 1 To TraverseCount - 1
+                        TraverseAzimuths(SharedLoopI) = TraverseAzimuths(SharedLoopI - 1) + TraverseCorrectedAngles(SharedLoopI) + 180
                     Next
-                    For IntSlotF = 1 To IntSlotG
-                        If SeriesB(IntSlotF - 1) - 360 >= 0 Then
+                    For SharedLoopI = 1 To TraverseCount
+                        If TraverseAzimuths(SharedLoopI - 1) - 360 >= 0 Then
                             Do
-                                SeriesB(IntSlotF - 1) = SeriesB(IntSlotF - 1) - 360
-                            Loop Until SeriesB(IntSlotF - 1) - 360 < 0
+                                TraverseAzimuths(SharedLoopI - 1) = TraverseAzimuths(SharedLoopI - 1) - 360
+                            Loop Until TraverseAzimuths(SharedLoopI - 1) - 360 < 0
                         End If
                     Next
 
-                    ScalarS = 0
-                    For IntSlotF = 1 To IntSlotG - 1
-                        ScalarS += SeriesE(IntSlotF)
+                    TotalDistance = 0
+                    For SharedLoopI = 1 To TraverseCount - 1
+                        TotalDistance += TraverseDistances(SharedLoopI)
                     Next
                     If SurveyCalculator.AdjustmentMode = xb9d8bb5e6df032aa.ResourceStrings.GetText("", 522170769) Then
-                        ScalarA = 6358211.105 / (6358211.105 + ScalarI)
-                        UnitValue = ScalarA * ScalarE
+                        HeightFactor = 6358211.105 / (6358211.105 + MeanHeight)
+                        CombinedScaleFactor = HeightFactor * ScaleFactorK
                     Else
-                        UnitValue = 1
+                        CombinedScaleFactor = 1
                     End If
-                    For IntSlotF = 1 To IntSlotG - 1
-                        SeriesD(IntSlotF) = SeriesE(IntSlotF) * UnitValue
+                    For SharedLoopI = 1 To TraverseCount - 1
+                        TraverseGridDistances(SharedLoopI) = TraverseDistances(SharedLoopI) * CombinedScaleFactor
                     Next
-                    For IntSlotF = 1 To IntSlotG - 1
-                        SeriesF(IntSlotF) = SeriesD(IntSlotF) * Math.Cos(SeriesB(IntSlotF - 1) * 3.14159265358979 / 180)
-                        SeriesG(IntSlotF) = SeriesD(IntSlotF) * Math.Sin(SeriesB(IntSlotF - 1) * 3.14159265358979 / 180)
+                    For SharedLoopI = 1 To TraverseCount - 1
+                        TraverseDeltaN(SharedLoopI) = TraverseGridDistances(SharedLoopI) * Math.Cos(TraverseAzimuths(SharedLoopI - 1) * 3.14159265358979 / 180)
+                        TraverseDeltaE(SharedLoopI) = TraverseGridDistances(SharedLoopI) * Math.Sin(TraverseAzimuths(SharedLoopI - 1) * 3.14159265358979 / 180)
                     Next
 
-                    ScalarJ = 0
-                    ScalarO = 0
-                    ScalarN = 0
-                    ScalarQ = 0
-                    ScalarAm = 0
-                    ScalarAl = 0
-                    ScalarAo = 0
-                    ScalarAn = 0
-                    For IntSlotF = 1 To IntSlotG - 1
-                        If SeriesF(IntSlotF) < 0 Then
-                            ScalarO += SeriesF(IntSlotF)
-                            ScalarAl += Math.Abs(SeriesF(IntSlotF))
+                    PlusDeltaN = 0
+                    MinusDeltaN = 0
+                    PlusDeltaE = 0
+                    MinusDeltaE = 0
+                    AbsPlusDeltaN = 0
+                    AbsMinusDeltaN = 0
+                    AbsPlusDeltaE = 0
+                    AbsMinusDeltaE = 0
+                    For SharedLoopI = 1 To TraverseCount - 1
+                        If TraverseDeltaN(SharedLoopI) < 0 Then
+                            MinusDeltaN += TraverseDeltaN(SharedLoopI)
+                            AbsMinusDeltaN += Math.Abs(TraverseDeltaN(SharedLoopI))
                         Else
-                            ScalarJ += SeriesF(IntSlotF)
-                            ScalarAm += Math.Abs(SeriesF(IntSlotF))
+                            PlusDeltaN += TraverseDeltaN(SharedLoopI)
+                            AbsPlusDeltaN += Math.Abs(TraverseDeltaN(SharedLoopI))
                         End If
-                        If SeriesG(IntSlotF) < 0 Then
-                            ScalarQ += SeriesG(IntSlotF)
-                            ScalarAn += Math.Abs(SeriesG(IntSlotF))
+                        If TraverseDeltaE(SharedLoopI) < 0 Then
+                            MinusDeltaE += TraverseDeltaE(SharedLoopI)
+                            AbsMinusDeltaE += Math.Abs(TraverseDeltaE(SharedLoopI))
                         Else
-                            ScalarN += SeriesG(IntSlotF)
-                            ScalarAo += Math.Abs(SeriesG(IntSlotF))
+                            PlusDeltaE += TraverseDeltaE(SharedLoopI)
+                            AbsPlusDeltaE += Math.Abs(TraverseDeltaE(SharedLoopI))
                         End If
                     Next
-                    ScalarP = ScalarJ + ScalarO
-                    ScalarT = ScalarN + ScalarQ
-                    ScalarAk = ScalarY - ScalarAa
-                    ScalarAj = ScalarAc - ScalarZ
-                    ScalarR = ScalarAk - ScalarP
-                    ScalarM = ScalarAj - ScalarT
+                    SumDeltaN = PlusDeltaN + MinusDeltaN
+                    SumDeltaE = PlusDeltaE + MinusDeltaE
+                    SpanN = OpenEndN - OpenStartN
+                    SpanE = OpenEndE - OpenStartE
+                    TotalCorrectionN = SpanN - SumDeltaN
+                    TotalCorrectionE = SpanE - SumDeltaE
 
                     If SurveyCalculator.AdjustmentMode = xb9d8bb5e6df032aa.ResourceStrings.GetText("", 796164497) Then
-                        For IntSlotF = 1 To IntSlotG - 1
-                            SeriesH(IntSlotF) = SeriesE(IntSlotF) * ScalarR / ScalarS
-                            SeriesI(IntSlotF) = SeriesE(IntSlotF) * ScalarM / ScalarS
+                        For SharedLoopI = 1 To TraverseCount - 1
+                            DeltaNCorrections(SharedLoopI) = TraverseDistances(SharedLoopI) * TotalCorrectionN / TotalDistance
+                            DeltaECorrections(SharedLoopI) = TraverseDistances(SharedLoopI) * TotalCorrectionE / TotalDistance
                         Next
-                        For IntSlotF = 1 To IntSlotG - 1
-                            SeriesM(IntSlotF) = SeriesF(IntSlotF) + SeriesH(IntSlotF)
-                            SeriesJ(IntSlotF) = SeriesG(IntSlotF) + SeriesI(IntSlotF)
+                        For SharedLoopI = 1 To TraverseCount - 1
+                            AdjustedDeltaN(SharedLoopI) = TraverseDeltaN(SharedLoopI) + DeltaNCorrections(SharedLoopI)
+                            AdjustedDeltaE(SharedLoopI) = TraverseDeltaE(SharedLoopI) + DeltaECorrections(SharedLoopI)
                         Next
                     Else
-                        For IntSlotF = 1 To IntSlotG - 1
-                            SeriesH(IntSlotF) = Math.Abs(SeriesF(IntSlotF)) * ScalarR / (ScalarAl + ScalarAm)
-                            SeriesI(IntSlotF) = Math.Abs(SeriesG(IntSlotF)) * ScalarM / (ScalarAn + ScalarAo)
+                        For SharedLoopI = 1 To TraverseCount - 1
+                            DeltaNCorrections(SharedLoopI) = Math.Abs(TraverseDeltaN(SharedLoopI)) * TotalCorrectionN / (AbsMinusDeltaN + AbsPlusDeltaN)
+                            DeltaECorrections(SharedLoopI) = Math.Abs(TraverseDeltaE(SharedLoopI)) * TotalCorrectionE / (AbsMinusDeltaE + AbsPlusDeltaE)
                         Next
-                        For IntSlotF = 1 To IntSlotG - 1
-                            SeriesM(IntSlotF) = SeriesF(IntSlotF) + SeriesH(IntSlotF)
-                            SeriesJ(IntSlotF) = SeriesG(IntSlotF) + SeriesI(IntSlotF)
+                        For SharedLoopI = 1 To TraverseCount - 1
+                            AdjustedDeltaN(SharedLoopI) = TraverseDeltaN(SharedLoopI) + DeltaNCorrections(SharedLoopI)
+                            AdjustedDeltaE(SharedLoopI) = TraverseDeltaE(SharedLoopI) + DeltaECorrections(SharedLoopI)
                         Next
                     End If
 
-                    SeriesK(0) = ScalarAa
-                    SeriesL(0) = ScalarZ
-                    For IntSlotF = 1 To IntSlotG - 1
-                        SeriesK(IntSlotF) = SeriesK(IntSlotF - 1) + SeriesM(IntSlotF)
-                        SeriesL(IntSlotF) = SeriesL(IntSlotF - 1) + SeriesJ(IntSlotF)
+                    TraverseNorth(0) = OpenStartN
+                    TraverseEast(0) = OpenStartE
+                    For SharedLoopI = 1 To TraverseCount - 1
+                        TraverseNorth(SharedLoopI) = TraverseNorth(SharedLoopI - 1) + AdjustedDeltaN(SharedLoopI)
+                        TraverseEast(SharedLoopI) = TraverseEast(SharedLoopI - 1) + AdjustedDeltaE(SharedLoopI)
                     Next
 
-                    If TB11(IntSlotG - 1).Text = DataName3.Text Then
-                        ScalarK = 45 * Math.Sqrt(IntSlotG)
-                        ScalarL = RoundToNearestWhole(ScalarAh * 3600)
-                        ScalarU = Fix(ScalarS / TruncateToTenMillionths(Math.Sqrt(ScalarR ^ 2 + ScalarM ^ 2)))
-                        If ScalarU >= 3000 And Math.Abs(ScalarL) <= ScalarK Then
-                            MessageBox.Show("ACCURACY = 1: " & ScalarU &
+                    If TB11(TraverseCount - 1).Text = DataName3.Text Then
+                        AngleToleranceSec = 45 * Math.Sqrt(TraverseCount)
+                        AngleCorrectionSec = RoundToNearestWhole(TotalAngleCorrection * 3600)
+                        AccuracyRatio = Fix(TotalDistance / TruncateToTenMillionths(Math.Sqrt(TotalCorrectionN ^ 2 + TotalCorrectionE ^ 2)))
+                        If AccuracyRatio >= 3000 And Math.Abs(AngleCorrectionSec) <= AngleToleranceSec Then
+                            MessageBox.Show("ACCURACY = 1: " & AccuracyRatio &
                                 vbCrLf & vbCrLf & "ค่าความคลาดเคลื่อนทางมุม " & vbCrLf &
-                                SurveyCalculator.FormatDmsString(-1 * ScalarAh) &
+                                SurveyCalculator.FormatDmsString(-1 * TotalAngleCorrection) &
                                 vbCrLf & "ค่าที่ยอมรับได้" & vbCrLf &
-                                SurveyCalculator.FormatDmsString(ScalarK / 3600) &
+                                SurveyCalculator.FormatDmsString(AngleToleranceSec / 3600) &
                                 vbCrLf & vbCrLf & "ผลรวมระยะฉากตั้ง  " & vbCrLf &
-                                Format(ScalarP, SurveyCalculator.DisplayText) &
+                                Format(SumDeltaN, SurveyCalculator.DisplayText) &
                                 vbCrLf & "ผลรวมระยะฉากราบ " & vbCrLf &
-                                Format(ScalarT, SurveyCalculator.DisplayText) &
+                                Format(SumDeltaE, SurveyCalculator.DisplayText) &
                                 vbCrLf & "ค่าความคลาดเคลื่อนบรรจบ " & vbCrLf &
-                                Format(TruncateToTenMillionths(Math.Sqrt(ScalarR ^ 2 + ScalarM ^ 2)), SurveyCalculator.DisplayText),
+                                Format(TruncateToTenMillionths(Math.Sqrt(TotalCorrectionN ^ 2 + TotalCorrectionE ^ 2)), SurveyCalculator.DisplayText),
                                 "ผ่านเกณฑ์", MessageBoxButtons.OK, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button1)
-                        ElseIf Math.Abs(ScalarL) > ScalarK Then
-                            MessageBox.Show("ACCURACY = 1: " & ScalarU &
+                        ElseIf Math.Abs(AngleCorrectionSec) > AngleToleranceSec Then
+                            MessageBox.Show("ACCURACY = 1: " & AccuracyRatio &
                                 vbCrLf & vbCrLf & "ค่าความคลาดเคลื่อนทางมุม  " & vbCrLf &
-                                SurveyCalculator.FormatDmsString(-1 * ScalarAh) &
+                                SurveyCalculator.FormatDmsString(-1 * TotalAngleCorrection) &
                                 vbCrLf & "ค่าที่ยอมรับได้" & vbCrLf &
-                                SurveyCalculator.FormatDmsString(ScalarK / 3600) &
+                                SurveyCalculator.FormatDmsString(AngleToleranceSec / 3600) &
                                 vbCrLf & "เกินเกณฑ์" & vbCrLf &
-                                SurveyCalculator.FormatDmsString(Math.Sign(-1 * ScalarAh) * (Math.Abs(-1 * ScalarAh) - ScalarK / 3600)) &
+                                SurveyCalculator.FormatDmsString(Math.Sign(-1 * TotalAngleCorrection) * (Math.Abs(-1 * TotalAngleCorrection) - AngleToleranceSec / 3600)) &
                                 vbCrLf & vbCrLf & "ผลรวมระยะฉากตั้ง" & vbCrLf &
-                                Format(ScalarP, SurveyCalculator.DisplayText) &
+                                Format(SumDeltaN, SurveyCalculator.DisplayText) &
                                 vbCrLf & "ผลรวมระยะฉากราบ" & vbCrLf &
-                                Format(ScalarT, SurveyCalculator.DisplayText) &
+                                Format(SumDeltaE, SurveyCalculator.DisplayText) &
                                 vbCrLf & "ค่าความคลาดเคลื่อนบรรจบ" & vbCrLf &
-                                Format(TruncateToTenMillionths(Math.Sqrt(ScalarR ^ 2 + ScalarM ^ 2)), SurveyCalculator.DisplayText),
+                                Format(TruncateToTenMillionths(Math.Sqrt(TotalCorrectionN ^ 2 + TotalCorrectionE ^ 2)), SurveyCalculator.DisplayText),
                                 "ไม่ผ่านเกณฑ์ !", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                         Else
-                            MessageBox.Show("ACCURACY = 1: " & ScalarU &
+                            MessageBox.Show("ACCURACY = 1: " & AccuracyRatio &
                                 vbCrLf & vbCrLf & "ค่าความคลาดเคลื่อนทางมุม  " & vbCrLf &
-                                SurveyCalculator.FormatDmsString(-1 * ScalarAh) &
+                                SurveyCalculator.FormatDmsString(-1 * TotalAngleCorrection) &
                                 vbCrLf & "ค่าที่ยอมรับได้" & vbCrLf &
-                                SurveyCalculator.FormatDmsString(ScalarK / 3600) &
+                                SurveyCalculator.FormatDmsString(AngleToleranceSec / 3600) &
                                 vbCrLf & vbCrLf & "ผลรวมระยะฉากตั้ง" & vbCrLf &
-                                Format(ScalarP, SurveyCalculator.DisplayText) &
+                                Format(SumDeltaN, SurveyCalculator.DisplayText) &
                                 vbCrLf & "ผลรวมระยะฉากราบ" & vbCrLf &
-                                Format(ScalarT, SurveyCalculator.DisplayText) &
+                                Format(SumDeltaE, SurveyCalculator.DisplayText) &
                                 vbCrLf & "ค่าความคลาดเคลื่อนบรรจบ" & vbCrLf &
-                                Format(TruncateToTenMillionths(Math.Sqrt(ScalarR ^ 2 + ScalarM ^ 2)), SurveyCalculator.DisplayText),
+                                Format(TruncateToTenMillionths(Math.Sqrt(TotalCorrectionN ^ 2 + TotalCorrectionE ^ 2)), SurveyCalculator.DisplayText),
                                 "ไม่ผ่านเกณฑ์ !", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                         End If
-                        IntSlotP = 2
+                        TraverseKind = 2
                         SurveyCalculator.ClearFlag = 0
                         My.Forms.MainForm.ResultOption.Checked = True
                     Else
                         MessageBox.Show("กรุณาป้อนชื่อหมุดเข้าบรรจบใหม่", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1517816811), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                        TB11(IntSlotG - 1).Focus()
+                        TB11(TraverseCount - 1).Focus()
                     End If
                 End If
             End If

@@ -19,11 +19,11 @@ Partial Public Class OpenTraverseForm
                 DataHAv.Visible = True
                 Label5.Visible = True
                 Label6.Visible = True
-                If RoundingModule.TextKeyB <> "" Then
-                    DataK.Text = RoundingModule.TextKeyB
+                If RoundingModule.KFactorText <> "" Then
+                    DataK.Text = RoundingModule.KFactorText
                 End If
-                If RoundingModule.TextKeyA <> "" Then
-                    DataHAv.Text = RoundingModule.TextKeyA
+                If RoundingModule.MeanHeightText <> "" Then
+                    DataHAv.Text = RoundingModule.MeanHeightText
                 End If
             End If
 
@@ -44,62 +44,62 @@ Partial Public Class OpenTraverseForm
                 DataNOut.Text = ""
                 DataEOut.Text = ""
                 NameLine.Text = ""
-            ElseIf RoundingModule.IntSlotP = 2 Or RoundingModule.IntSlotP = 0 Then
-                If RoundingModule.ScalarY = 0 Then
+            ElseIf RoundingModule.TraverseKind = 2 Or RoundingModule.TraverseKind = 0 Then
+                If RoundingModule.OpenEndN = 0 Then
                     DataNIn.Text = ""
                 Else
-                    DataNIn.Text = CStr(RoundingModule.ScalarY)
+                    DataNIn.Text = CStr(RoundingModule.OpenEndN)
                 End If
-                If RoundingModule.ScalarAc = 0 Then
+                If RoundingModule.OpenEndE = 0 Then
                     DataEIn.Text = ""
                 Else
-                    DataEIn.Text = CStr(RoundingModule.ScalarAc)
+                    DataEIn.Text = CStr(RoundingModule.OpenEndE)
                 End If
-                If RoundingModule.ScalarAa = 0 Then
+                If RoundingModule.OpenStartN = 0 Then
                     DataNOut.Text = ""
                 Else
-                    DataNOut.Text = CStr(RoundingModule.ScalarAa)
+                    DataNOut.Text = CStr(RoundingModule.OpenStartN)
                 End If
-                If RoundingModule.ScalarZ = 0 Then
+                If RoundingModule.OpenStartE = 0 Then
                     DataEOut.Text = ""
                 Else
-                    DataEOut.Text = CStr(RoundingModule.ScalarZ)
+                    DataEOut.Text = CStr(RoundingModule.OpenStartE)
                 End If
-                If RoundingModule.ScalarAb = 0 Then
+                If RoundingModule.OpenEndAzimuth = 0 Then
                     ElevNIn.Text = ""
                 Else
-                    ElevNIn.Text = Format(RoundingModule.ScalarAb, "0.0000")
+                    ElevNIn.Text = Format(RoundingModule.OpenEndAzimuth, "0.0000")
                 End If
-                If RoundingModule.ScalarX = 0 Then
+                If RoundingModule.OpenStartAzimuth = 0 Then
                     ElevNOut.Text = ""
                 Else
-                    ElevNOut.Text = Format(RoundingModule.ScalarX, "0.0000")
+                    ElevNOut.Text = Format(RoundingModule.OpenStartAzimuth, "0.0000")
                 End If
-                If RoundingModule.NameC = "" Then
+                If RoundingModule.OpenBacksightName = "" Then
                     DataName1.Text = ""
                 Else
-                    DataName1.Text = RoundingModule.NameC
+                    DataName1.Text = RoundingModule.OpenBacksightName
                 End If
-                If RoundingModule.NameB = "" Then
+                If RoundingModule.OpenStartName = "" Then
                     DataName2.Text = ""
                 Else
-                    DataName2.Text = RoundingModule.NameB
+                    DataName2.Text = RoundingModule.OpenStartName
                 End If
-                If RoundingModule.NameD = "" Then
+                If RoundingModule.OpenEndName = "" Then
                     DataName3.Text = ""
                 Else
-                    DataName3.Text = RoundingModule.NameD
+                    DataName3.Text = RoundingModule.OpenEndName
                 End If
-                If RoundingModule.NameA = "" Then
+                If RoundingModule.OpenForesightName = "" Then
                     DataName4.Text = ""
                 Else
-                    DataName4.Text = RoundingModule.NameA
+                    DataName4.Text = RoundingModule.OpenForesightName
                 End If
-                If RoundingModule.IntSlotG > 0 Then
-                    For i = 1 To RoundingModule.IntSlotG
-                        TB11(i - 1).Text = RoundingModule.LabelArray(i - 1)
-                        AngleTextBoxes(i - 1).Text = Format(RoundingModule.SeriesN(i - 1), "0.0000")
-                        DistanceTextBoxes(i - 1).Text = Format(RoundingModule.SeriesE(i - 1), SurveyCalculator.DisplayText)
+                If RoundingModule.TraverseCount > 0 Then
+                    For i = 1 To RoundingModule.TraverseCount
+                        TB11(i - 1).Text = RoundingModule.TraverseNames(i - 1)
+                        AngleTextBoxes(i - 1).Text = Format(RoundingModule.TraverseAngles(i - 1), "0.0000")
+                        DistanceTextBoxes(i - 1).Text = Format(RoundingModule.TraverseDistances(i - 1), SurveyCalculator.DisplayText)
                     Next i
                 Else
                     For i = 1 To 60
@@ -146,11 +146,11 @@ Partial Public Class OpenTraverseForm
                 DataHAv.Visible = True
                 Label5.Visible = True
                 Label6.Visible = True
-                If RoundingModule.TextKeyB <> "" Then
-                    DataK.Text = RoundingModule.TextKeyB
+                If RoundingModule.KFactorText <> "" Then
+                    DataK.Text = RoundingModule.KFactorText
                 End If
-                If RoundingModule.TextKeyA <> "" Then
-                    DataHAv.Text = RoundingModule.TextKeyA
+                If RoundingModule.MeanHeightText <> "" Then
+                    DataHAv.Text = RoundingModule.MeanHeightText
                 End If
             End If
             RowPanels(0).Visible = True
@@ -234,54 +234,54 @@ Partial Public Class OpenTraverseForm
         lblst.BringToFront()
         lblangle.BringToFront()
         lbldist.BringToFront()
-        If RoundingModule.TextKeyA <> "" Then
-            DataHAv.Text = RoundingModule.TextKeyA
+        If RoundingModule.MeanHeightText <> "" Then
+            DataHAv.Text = RoundingModule.MeanHeightText
         End If
-        If RoundingModule.TextKeyB <> "" Then
-            DataK.Text = RoundingModule.TextKeyB
+        If RoundingModule.KFactorText <> "" Then
+            DataK.Text = RoundingModule.KFactorText
         End If
         If SurveyCalculator.ClearFlag <> 1 Then
-            If RoundingModule.IntSlotP = 2 Then
-                If RoundingModule.ScalarY <> 0 Then
-                    DataNIn.Text = CStr(RoundingModule.ScalarY)
+            If RoundingModule.TraverseKind = 2 Then
+                If RoundingModule.OpenEndN <> 0 Then
+                    DataNIn.Text = CStr(RoundingModule.OpenEndN)
                 End If
-                If RoundingModule.ScalarAc <> 0 Then
-                    DataEIn.Text = CStr(RoundingModule.ScalarAc)
+                If RoundingModule.OpenEndE <> 0 Then
+                    DataEIn.Text = CStr(RoundingModule.OpenEndE)
                 End If
-                If RoundingModule.ScalarAb <> 0 Then
-                    ElevNIn.Text = Format(RoundingModule.ScalarAb, "0.0000")
+                If RoundingModule.OpenEndAzimuth <> 0 Then
+                    ElevNIn.Text = Format(RoundingModule.OpenEndAzimuth, "0.0000")
                 End If
-                If RoundingModule.ScalarAa <> 0 Then
-                    DataNOut.Text = CStr(RoundingModule.ScalarAa)
+                If RoundingModule.OpenStartN <> 0 Then
+                    DataNOut.Text = CStr(RoundingModule.OpenStartN)
                 End If
-                If RoundingModule.ScalarZ <> 0 Then
-                    DataEOut.Text = CStr(RoundingModule.ScalarZ)
+                If RoundingModule.OpenStartE <> 0 Then
+                    DataEOut.Text = CStr(RoundingModule.OpenStartE)
                 End If
-                If RoundingModule.ScalarX <> 0 Then
-                    ElevNOut.Text = Format(RoundingModule.ScalarX, "0.0000")
+                If RoundingModule.OpenStartAzimuth <> 0 Then
+                    ElevNOut.Text = Format(RoundingModule.OpenStartAzimuth, "0.0000")
                 End If
-                If RoundingModule.NameC <> "" Then
-                    DataName1.Text = RoundingModule.NameC
+                If RoundingModule.OpenBacksightName <> "" Then
+                    DataName1.Text = RoundingModule.OpenBacksightName
                 End If
-                If RoundingModule.NameB <> "" Then
-                    DataName2.Text = RoundingModule.NameB
+                If RoundingModule.OpenStartName <> "" Then
+                    DataName2.Text = RoundingModule.OpenStartName
                 End If
-                If RoundingModule.NameD <> "" Then
-                    DataName3.Text = RoundingModule.NameD
+                If RoundingModule.OpenEndName <> "" Then
+                    DataName3.Text = RoundingModule.OpenEndName
                 End If
-                If RoundingModule.NameA <> "" Then
-                    DataName4.Text = RoundingModule.NameA
+                If RoundingModule.OpenForesightName <> "" Then
+                    DataName4.Text = RoundingModule.OpenForesightName
                 End If
-                If RoundingModule.IntSlotG > 0 Then
-                    If RoundingModule.IntSlotG <= 4 Then
-                        rowCount = CShort(RoundingModule.IntSlotG)
+                If RoundingModule.TraverseCount > 0 Then
+                    If RoundingModule.TraverseCount <= 4 Then
+                        rowCount = CShort(RoundingModule.TraverseCount)
                     Else
                         rowCount = 4
                     End If
                     For i = 1 To rowCount
-                        TB11(i - 1).Text = RoundingModule.LabelArray(i - 1)
-                        AngleTextBoxes(i - 1).Text = Format(RoundingModule.SeriesN(i - 1), "0.0000")
-                        DistanceTextBoxes(i - 1).Text = Format(RoundingModule.SeriesE(i - 1), SurveyCalculator.DisplayText)
+                        TB11(i - 1).Text = RoundingModule.TraverseNames(i - 1)
+                        AngleTextBoxes(i - 1).Text = Format(RoundingModule.TraverseAngles(i - 1), "0.0000")
+                        DistanceTextBoxes(i - 1).Text = Format(RoundingModule.TraverseDistances(i - 1), SurveyCalculator.DisplayText)
                     Next i
                 End If
             End If

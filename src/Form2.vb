@@ -19,14 +19,14 @@ Partial Public Class MainForm
         Dim y9 As Double
         If SurveyCalculator.holelast = 1 Or SurveyCalculator.holeselect1 = 1 Or SurveyCalculator.holeselect2 = 1 Then
 
-            For y7 = 1 To RoundingModule.IntSlotI
-                For x7 = 0 To RoundingModule.IndexTable(y7) - 1
+            For y7 = 1 To RoundingModule.SideShotStationCount
+                For x7 = 0 To RoundingModule.ShotsPerStation(y7) - 1
                     ' Map x to screen. Example: Width 400, ࡉ 100, ޏ 0, ދ 1, map x 25
                     ' gives 100.
-                    x8 = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixD(x7, y7) - SurveyCalculator.ޏ))
+                    x8 = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.SideShotEast(x7, y7) - SurveyCalculator.ޏ))
                     ' Screen y is flipped so larger map y is higher on screen. Example: Height
                     ' 400, ࡉ 100, ސ 0, ދ 1, map y 25 gives 400 - 100 = 300.
-                    y9 = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixB(x7, y7) - SurveyCalculator.ސ))
+                    y9 = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.SideShotNorth(x7, y7) - SurveyCalculator.ސ))
                     ' The hit box spans 20 * ډ and starts 6 * ډ left of and above
                     ' the point. Example: ډ 1, point (100, 50) gives x 94..114 and y
                     ' 44..64.
@@ -53,7 +53,7 @@ Partial Public Class MainForm
                         test1 = True
                         x2 = x7
                         y2 = y7
-                        result = RoundingModule.LabelGridA(x7, y7)
+                        result = RoundingModule.SideShotNames(x7, y7)
                         ' Jump straight to the return so an earlier hit is never replaced by a
                         ' later one.
                         GoTo 16

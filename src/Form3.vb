@@ -110,15 +110,15 @@ Partial Public Class MainForm
             SurveyCalculator.CurrentCommand = ""
             SurveyCalculator.ToolMode = 1
 
-            SurveyCalculator.Column59Count = 1
-            SurveyCalculator.Column58Count = 1
+            SurveyCalculator.PlacedPointCount = 1
+            SurveyCalculator.PerpPointCount = 1
             SurveyCalculator.ދ = 1
             SurveyCalculator.GridVisible = False
-            SurveyCalculator.Column57Count = 1
-            SurveyCalculator.Column56Count = 1
-            SurveyCalculator.Column55Count = 1
-            SurveyCalculator.Column54Count = 1
-            SurveyCalculator.Column53Count = 1
+            SurveyCalculator.AngDistPointCount = 1
+            SurveyCalculator.AzDistPointCount = 1
+            SurveyCalculator.DistDistPointCount = 1
+            SurveyCalculator.SplitOnePointCount = 1
+            SurveyCalculator.SplitTwoPointCount = 1
             SurveyCalculator.ࡰ = 1
             SurveyCalculator.PolygonIndex = 1
             SurveyCalculator.MarkerCount = 1
@@ -186,17 +186,17 @@ Partial Public Class MainForm
 
             ButtonBack.Enabled = False
 
-            For RoundingModule.IntSlotF = 0 To 59
-                SurveyCalculator.lu(RoundingModule.IntSlotF) = 10
-                SurveyCalculator.lv(RoundingModule.IntSlotF) = 10
+            For RoundingModule.SharedLoopI = 0 To 59
+                SurveyCalculator.TraverseLabelDx(RoundingModule.SharedLoopI) = 10
+                SurveyCalculator.TraverseLabelDy(RoundingModule.SharedLoopI) = 10
             Next
 
-            For RoundingModule.IntSlotF = 0 To 59
-                For RoundingModule.IntSlotE = 0 To 59
-                    SurveyCalculator.lq(RoundingModule.IntSlotF, RoundingModule.IntSlotE) = 11
-                    SurveyCalculator.lr(RoundingModule.IntSlotF, RoundingModule.IntSlotE) = 9
-                    SurveyCalculator.ls(RoundingModule.IntSlotF, RoundingModule.IntSlotE) = 10
-                    SurveyCalculator.lt(RoundingModule.IntSlotF, RoundingModule.IntSlotE) = 10
+            For RoundingModule.SharedLoopI = 0 To 59
+                For RoundingModule.SharedLoopJ = 0 To 59
+                    SurveyCalculator.MarkerLabelDx(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) = 11
+                    SurveyCalculator.MarkerLabelDy(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) = 9
+                    SurveyCalculator.SideShotLabelDx(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) = 10
+                    SurveyCalculator.SideShotLabelDy(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) = 10
                 Next
             Next
 
@@ -294,16 +294,16 @@ Partial Public Class MainForm
     Public Sub seteZ()
         key = Microsoft.Win32.Registry.CurrentUser
         addKey = key.CreateSubKey("Software\Minnesota\EZ converted video3")
-        RoundingModule.TextKeyB = CStr(addKey.GetValue("C1"))
-        RoundingModule.TextKeyA = CStr(addKey.GetValue("C2"))
+        RoundingModule.KFactorText = CStr(addKey.GetValue("C1"))
+        RoundingModule.MeanHeightText = CStr(addKey.GetValue("C2"))
         addKey.Close()
     End Sub
 
     Public Sub saveeZ()
         key = Microsoft.Win32.Registry.CurrentUser
         addKey = key.CreateSubKey("")
-        addKey.SetValue("", RoundingModule.TextKeyB)
-        addKey.SetValue("", RoundingModule.TextKeyA)
+        addKey.SetValue("", RoundingModule.KFactorText)
+        addKey.SetValue("", RoundingModule.MeanHeightText)
         addKey.Close()
     End Sub
 

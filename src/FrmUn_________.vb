@@ -36,106 +36,106 @@ Partial Public Class MainForm
 			SurveyCalculator.MinNorth = 0
 			SurveyCalculator.MaxEast = 0
 			SurveyCalculator.MaxNorth = 0
-			If RoundingModule.IntSlotG >= 2 Then
-				SurveyCalculator.MinEast = RoundingModule.SeriesL(0)
-				SurveyCalculator.MinNorth = RoundingModule.SeriesK(0)
-				SurveyCalculator.MaxEast = RoundingModule.SeriesL(0)
-				SurveyCalculator.MaxNorth = RoundingModule.SeriesK(0)
-				For RoundingModule.IntSlotF = 0 To RoundingModule.IntSlotG - 1
-					If RoundingModule.SeriesL(RoundingModule.IntSlotF) >= SurveyCalculator.MaxEast Then SurveyCalculator.MaxEast = RoundingModule.SeriesL(RoundingModule.IntSlotF)
-					If RoundingModule.SeriesL(RoundingModule.IntSlotF) <= SurveyCalculator.MinEast Then SurveyCalculator.MinEast = RoundingModule.SeriesL(RoundingModule.IntSlotF)
-					If RoundingModule.SeriesK(RoundingModule.IntSlotF) >= SurveyCalculator.MaxNorth Then SurveyCalculator.MaxNorth = RoundingModule.SeriesK(RoundingModule.IntSlotF)
-					If RoundingModule.SeriesK(RoundingModule.IntSlotF) <= SurveyCalculator.MinNorth Then SurveyCalculator.MinNorth = RoundingModule.SeriesK(RoundingModule.IntSlotF)
+			If RoundingModule.TraverseCount >= 2 Then
+				SurveyCalculator.MinEast = RoundingModule.TraverseEast(0)
+				SurveyCalculator.MinNorth = RoundingModule.TraverseNorth(0)
+				SurveyCalculator.MaxEast = RoundingModule.TraverseEast(0)
+				SurveyCalculator.MaxNorth = RoundingModule.TraverseNorth(0)
+				For RoundingModule.SharedLoopI = 0 To RoundingModule.TraverseCount - 1
+					If RoundingModule.TraverseEast(RoundingModule.SharedLoopI) >= SurveyCalculator.MaxEast Then SurveyCalculator.MaxEast = RoundingModule.TraverseEast(RoundingModule.SharedLoopI)
+					If RoundingModule.TraverseEast(RoundingModule.SharedLoopI) <= SurveyCalculator.MinEast Then SurveyCalculator.MinEast = RoundingModule.TraverseEast(RoundingModule.SharedLoopI)
+					If RoundingModule.TraverseNorth(RoundingModule.SharedLoopI) >= SurveyCalculator.MaxNorth Then SurveyCalculator.MaxNorth = RoundingModule.TraverseNorth(RoundingModule.SharedLoopI)
+					If RoundingModule.TraverseNorth(RoundingModule.SharedLoopI) <= SurveyCalculator.MinNorth Then SurveyCalculator.MinNorth = RoundingModule.TraverseNorth(RoundingModule.SharedLoopI)
 				Next
 			End If
 
-			If RoundingModule.IntSlotI > 0 Then
+			If RoundingModule.SideShotStationCount > 0 Then
 				' If fewer than two traverse points exist, the bounds are seeded from the first
 				' shot of station 1. A station with no shots adds nothing, because its coordinates
 				' are only read inside the shot loop.
-				If RoundingModule.IntSlotG < 2 Then
-					SurveyCalculator.MinEast = RoundingModule.MatrixD(0, 1)
-					SurveyCalculator.MinNorth = RoundingModule.MatrixB(0, 1)
-					SurveyCalculator.MaxEast = RoundingModule.MatrixD(0, 1)
-					SurveyCalculator.MaxNorth = RoundingModule.MatrixB(0, 1)
+				If RoundingModule.TraverseCount < 2 Then
+					SurveyCalculator.MinEast = RoundingModule.SideShotEast(0, 1)
+					SurveyCalculator.MinNorth = RoundingModule.SideShotNorth(0, 1)
+					SurveyCalculator.MaxEast = RoundingModule.SideShotEast(0, 1)
+					SurveyCalculator.MaxNorth = RoundingModule.SideShotNorth(0, 1)
 				End If
-				For RoundingModule.IntSlotE = 1 To RoundingModule.IntSlotI
-					For RoundingModule.IntSlotF = 0 To RoundingModule.IndexTable(RoundingModule.IntSlotE) - 1
-						If RoundingModule.VectorA(RoundingModule.IntSlotE) >= SurveyCalculator.MaxEast Then SurveyCalculator.MaxEast = RoundingModule.VectorA(RoundingModule.IntSlotE)
-						If RoundingModule.VectorA(RoundingModule.IntSlotE) <= SurveyCalculator.MinEast Then SurveyCalculator.MinEast = RoundingModule.VectorA(RoundingModule.IntSlotE)
-						If RoundingModule.VectorD(RoundingModule.IntSlotE) >= SurveyCalculator.MaxNorth Then SurveyCalculator.MaxNorth = RoundingModule.VectorD(RoundingModule.IntSlotE)
-						If RoundingModule.VectorD(RoundingModule.IntSlotE) <= SurveyCalculator.MinNorth Then SurveyCalculator.MinNorth = RoundingModule.VectorD(RoundingModule.IntSlotE)
-						If RoundingModule.MatrixD(RoundingModule.IntSlotF, RoundingModule.IntSlotE) >= SurveyCalculator.MaxEast Then SurveyCalculator.MaxEast = RoundingModule.MatrixD(RoundingModule.IntSlotF, RoundingModule.IntSlotE)
-						If RoundingModule.MatrixD(RoundingModule.IntSlotF, RoundingModule.IntSlotE) <= SurveyCalculator.MinEast Then SurveyCalculator.MinEast = RoundingModule.MatrixD(RoundingModule.IntSlotF, RoundingModule.IntSlotE)
-						If RoundingModule.MatrixB(RoundingModule.IntSlotF, RoundingModule.IntSlotE) >= SurveyCalculator.MaxNorth Then SurveyCalculator.MaxNorth = RoundingModule.MatrixB(RoundingModule.IntSlotF, RoundingModule.IntSlotE)
-						If RoundingModule.MatrixB(RoundingModule.IntSlotF, RoundingModule.IntSlotE) <= SurveyCalculator.MinNorth Then SurveyCalculator.MinNorth = RoundingModule.MatrixB(RoundingModule.IntSlotF, RoundingModule.IntSlotE)
+				For RoundingModule.SharedLoopJ = 1 To RoundingModule.SideShotStationCount
+					For RoundingModule.SharedLoopI = 0 To RoundingModule.ShotsPerStation(RoundingModule.SharedLoopJ) - 1
+						If RoundingModule.SideShotStationEast(RoundingModule.SharedLoopJ) >= SurveyCalculator.MaxEast Then SurveyCalculator.MaxEast = RoundingModule.SideShotStationEast(RoundingModule.SharedLoopJ)
+						If RoundingModule.SideShotStationEast(RoundingModule.SharedLoopJ) <= SurveyCalculator.MinEast Then SurveyCalculator.MinEast = RoundingModule.SideShotStationEast(RoundingModule.SharedLoopJ)
+						If RoundingModule.SideShotStationNorth(RoundingModule.SharedLoopJ) >= SurveyCalculator.MaxNorth Then SurveyCalculator.MaxNorth = RoundingModule.SideShotStationNorth(RoundingModule.SharedLoopJ)
+						If RoundingModule.SideShotStationNorth(RoundingModule.SharedLoopJ) <= SurveyCalculator.MinNorth Then SurveyCalculator.MinNorth = RoundingModule.SideShotStationNorth(RoundingModule.SharedLoopJ)
+						If RoundingModule.SideShotEast(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) >= SurveyCalculator.MaxEast Then SurveyCalculator.MaxEast = RoundingModule.SideShotEast(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ)
+						If RoundingModule.SideShotEast(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) <= SurveyCalculator.MinEast Then SurveyCalculator.MinEast = RoundingModule.SideShotEast(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ)
+						If RoundingModule.SideShotNorth(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) >= SurveyCalculator.MaxNorth Then SurveyCalculator.MaxNorth = RoundingModule.SideShotNorth(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ)
+						If RoundingModule.SideShotNorth(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) <= SurveyCalculator.MinNorth Then SurveyCalculator.MinNorth = RoundingModule.SideShotNorth(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ)
 					Next
 				Next
 			End If
 
 			' Detail points widen the bounds set above; with no traverse and no station they seed
 			' them from the first detail point.
-			If RoundingModule.IntSlotL > 0 Then
-				If RoundingModule.IntSlotG < 2 And RoundingModule.IntSlotI = 0 Then
-					SurveyCalculator.MinEast = RoundingModule.MatrixJ(0, 1)
-					SurveyCalculator.MinNorth = RoundingModule.MatrixK(0, 1)
-					SurveyCalculator.MaxEast = RoundingModule.MatrixJ(0, 1)
-					SurveyCalculator.MaxNorth = RoundingModule.MatrixK(0, 1)
+			If RoundingModule.TieSetupCount > 0 Then
+				If RoundingModule.TraverseCount < 2 And RoundingModule.SideShotStationCount = 0 Then
+					SurveyCalculator.MinEast = RoundingModule.MarkerEast(0, 1)
+					SurveyCalculator.MinNorth = RoundingModule.MarkerNorth(0, 1)
+					SurveyCalculator.MaxEast = RoundingModule.MarkerEast(0, 1)
+					SurveyCalculator.MaxNorth = RoundingModule.MarkerNorth(0, 1)
 				End If
-				For RoundingModule.IntSlotE = 1 To RoundingModule.IntSlotL
-					For RoundingModule.IntSlotF = 0 To RoundingModule.IndexVector(RoundingModule.IntSlotE) - 1
-						If RoundingModule.MatrixJ(RoundingModule.IntSlotF, RoundingModule.IntSlotE) >= SurveyCalculator.MaxEast Then SurveyCalculator.MaxEast = RoundingModule.MatrixJ(RoundingModule.IntSlotF, RoundingModule.IntSlotE)
-						If RoundingModule.MatrixJ(RoundingModule.IntSlotF, RoundingModule.IntSlotE) <= SurveyCalculator.MinEast Then SurveyCalculator.MinEast = RoundingModule.MatrixJ(RoundingModule.IntSlotF, RoundingModule.IntSlotE)
-						If RoundingModule.MatrixK(RoundingModule.IntSlotF, RoundingModule.IntSlotE) >= SurveyCalculator.MaxNorth Then SurveyCalculator.MaxNorth = RoundingModule.MatrixK(RoundingModule.IntSlotF, RoundingModule.IntSlotE)
-						If RoundingModule.MatrixK(RoundingModule.IntSlotF, RoundingModule.IntSlotE) <= SurveyCalculator.MinNorth Then SurveyCalculator.MinNorth = RoundingModule.MatrixK(RoundingModule.IntSlotF, RoundingModule.IntSlotE)
+				For RoundingModule.SharedLoopJ = 1 To RoundingModule.TieSetupCount
+					For RoundingModule.SharedLoopI = 0 To RoundingModule.TiesPerSetup(RoundingModule.SharedLoopJ) - 1
+						If RoundingModule.MarkerEast(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) >= SurveyCalculator.MaxEast Then SurveyCalculator.MaxEast = RoundingModule.MarkerEast(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ)
+						If RoundingModule.MarkerEast(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) <= SurveyCalculator.MinEast Then SurveyCalculator.MinEast = RoundingModule.MarkerEast(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ)
+						If RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) >= SurveyCalculator.MaxNorth Then SurveyCalculator.MaxNorth = RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ)
+						If RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) <= SurveyCalculator.MinNorth Then SurveyCalculator.MinNorth = RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ)
 					Next
 				Next
 			End If
 
-			If SurveyCalculator.Column50Count > 0 Then
-				If SurveyCalculator.Column50Count = 1 And RoundingModule.IntSlotG < 2 And RoundingModule.IntSlotI = 0 Then
+			If SurveyCalculator.KnownPointCount > 0 Then
+				If SurveyCalculator.KnownPointCount = 1 And RoundingModule.TraverseCount < 2 And RoundingModule.SideShotStationCount = 0 Then
 					' The sentinel test is exact equality with this literal. Empty slots must be
 					' stored with exactly -9999.99999. Other checks in this method use their own
 					' literals, -9999.999 and -9999.999999.
-					If RoundingModule.MatrixJ(1, 50) <> -9999.99999 Then
-						SurveyCalculator.MinEast = RoundingModule.MatrixJ(1, 50)
-						SurveyCalculator.MinNorth = RoundingModule.MatrixK(1, 50)
+					If RoundingModule.MarkerEast(1, 50) <> -9999.99999 Then
+						SurveyCalculator.MinEast = RoundingModule.MarkerEast(1, 50)
+						SurveyCalculator.MinNorth = RoundingModule.MarkerNorth(1, 50)
 						' With a single stored point and nothing else to fit, the window runs from
 						' the point to the point plus a fifth of its own coordinates' size. For example,
 						' (1000, 2000) gives x 1000..1200 and y 2000..2400, (-1000, 2000) x -1000..-800.
 						' This replaces any bounds taken from detail points above.
-						SurveyCalculator.MaxEast = RoundingModule.MatrixJ(1, 50) + Math.Abs(RoundingModule.MatrixJ(1, 50)) / 5
-						SurveyCalculator.MaxNorth = RoundingModule.MatrixK(1, 50) + Math.Abs(RoundingModule.MatrixK(1, 50)) / 5
+						SurveyCalculator.MaxEast = RoundingModule.MarkerEast(1, 50) + Math.Abs(RoundingModule.MarkerEast(1, 50)) / 5
+						SurveyCalculator.MaxNorth = RoundingModule.MarkerNorth(1, 50) + Math.Abs(RoundingModule.MarkerNorth(1, 50)) / 5
 					End If
 				Else
 					Dim firstRow As Integer = 1
-					Do While firstRow < SurveyCalculator.Column50Count And RoundingModule.MatrixJ(firstRow, 50) = -9999.99999
+					Do While firstRow < SurveyCalculator.KnownPointCount And RoundingModule.MarkerEast(firstRow, 50) = -9999.99999
 						firstRow += 1
 					Loop
-					If RoundingModule.MatrixJ(firstRow, 50) <> -9999.99999 Then
+					If RoundingModule.MarkerEast(firstRow, 50) <> -9999.99999 Then
 						' A bound of exactly 0 is treated as not yet set and is seeded from the
 						' first stored point not deleted. Real coordinates of 0 are therefore
 						' overwritten here.
-						If SurveyCalculator.MinEast = 0 Then SurveyCalculator.MinEast = RoundingModule.MatrixJ(firstRow, 50)
-						If SurveyCalculator.MinNorth = 0 Then SurveyCalculator.MinNorth = RoundingModule.MatrixK(firstRow, 50)
-						If SurveyCalculator.MaxEast = 0 Then SurveyCalculator.MaxEast = RoundingModule.MatrixJ(firstRow, 50)
-						If SurveyCalculator.MaxNorth = 0 Then SurveyCalculator.MaxNorth = RoundingModule.MatrixK(firstRow, 50)
+						If SurveyCalculator.MinEast = 0 Then SurveyCalculator.MinEast = RoundingModule.MarkerEast(firstRow, 50)
+						If SurveyCalculator.MinNorth = 0 Then SurveyCalculator.MinNorth = RoundingModule.MarkerNorth(firstRow, 50)
+						If SurveyCalculator.MaxEast = 0 Then SurveyCalculator.MaxEast = RoundingModule.MarkerEast(firstRow, 50)
+						If SurveyCalculator.MaxNorth = 0 Then SurveyCalculator.MaxNorth = RoundingModule.MarkerNorth(firstRow, 50)
 					End If
-					For RoundingModule.IntSlotF = 1 To SurveyCalculator.Column50Count
-						If RoundingModule.MatrixJ(RoundingModule.IntSlotF, 50) <> -9999.99999 Then
-							If RoundingModule.MatrixJ(RoundingModule.IntSlotF, 50) >= SurveyCalculator.MaxEast Then SurveyCalculator.MaxEast = RoundingModule.MatrixJ(RoundingModule.IntSlotF, 50)
-							If RoundingModule.MatrixJ(RoundingModule.IntSlotF, 50) <= SurveyCalculator.MinEast Then SurveyCalculator.MinEast = RoundingModule.MatrixJ(RoundingModule.IntSlotF, 50)
-							If RoundingModule.MatrixK(RoundingModule.IntSlotF, 50) >= SurveyCalculator.MaxNorth Then SurveyCalculator.MaxNorth = RoundingModule.MatrixK(RoundingModule.IntSlotF, 50)
-							If RoundingModule.MatrixK(RoundingModule.IntSlotF, 50) <= SurveyCalculator.MinNorth Then SurveyCalculator.MinNorth = RoundingModule.MatrixK(RoundingModule.IntSlotF, 50)
+					For RoundingModule.SharedLoopI = 1 To SurveyCalculator.KnownPointCount
+						If RoundingModule.MarkerEast(RoundingModule.SharedLoopI, 50) <> -9999.99999 Then
+							If RoundingModule.MarkerEast(RoundingModule.SharedLoopI, 50) >= SurveyCalculator.MaxEast Then SurveyCalculator.MaxEast = RoundingModule.MarkerEast(RoundingModule.SharedLoopI, 50)
+							If RoundingModule.MarkerEast(RoundingModule.SharedLoopI, 50) <= SurveyCalculator.MinEast Then SurveyCalculator.MinEast = RoundingModule.MarkerEast(RoundingModule.SharedLoopI, 50)
+							If RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, 50) >= SurveyCalculator.MaxNorth Then SurveyCalculator.MaxNorth = RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, 50)
+							If RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, 50) <= SurveyCalculator.MinNorth Then SurveyCalculator.MinNorth = RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, 50)
 						End If
 					Next
 				End If
 			End If
 
 			' The data bounds are ignored here, and a fixed square window is used. This happens
-			' only when Column59Count exceeds 1 while IntSlotP, IntSlotO and Column50Count are all 0. The window chosen
+			' only when PlacedPointCount exceeds 1 while TraverseKind, SideShotFlag and KnownPointCount are all 0. The window chosen
 			' depends on mr.
-			If SurveyCalculator.Column59Count > 1 And RoundingModule.IntSlotP = 0 And RoundingModule.IntSlotO = 0 And SurveyCalculator.Column50Count = 0 Then
+			If SurveyCalculator.PlacedPointCount > 1 And RoundingModule.TraverseKind = 0 And RoundingModule.SideShotFlag = 0 And SurveyCalculator.KnownPointCount = 0 Then
 				If SurveyCalculator.mr = xb9d8bb5e6df032aa.ӟ._Ӡ("jpfl", 271234444) Then
 					SurveyCalculator.ޏ = 400
 					SurveyCalculator.ސ = 400
@@ -267,18 +267,18 @@ Partial Public Class MainForm
 		End If
 
 		' closed traverse
-		If RoundingModule.IntSlotP = 1 Then
-			If RoundingModule.IntSlotG > 0 Then
-				For RoundingModule.IntSlotF = 0 To RoundingModule.IntSlotG - 2
+		If RoundingModule.TraverseKind = 1 Then
+			If RoundingModule.TraverseCount > 0 Then
+				For RoundingModule.SharedLoopI = 0 To RoundingModule.TraverseCount - 2
 					' Every world-to-pixel conversion in this method has this form: X = ދ *
 					' CanvasPicture.Width / ࡉ * (x - ޏ) and Y = ދ * (CanvasPicture.Height - CanvasPicture.Height / ࡉ * (y - ސ)). Y is
 					' flipped, so larger K values are drawn higher. ޏ and ސ are the world
 					' coordinates of the left and bottom edges of the view. Any change to the view
 					' math must keep every copy of this pair in step.
-					SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.SeriesL(RoundingModule.IntSlotF) - SurveyCalculator.ޏ))
-					SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.SeriesK(RoundingModule.IntSlotF) - SurveyCalculator.ސ))
-					SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.SeriesL(RoundingModule.IntSlotF + 1) - SurveyCalculator.ޏ))
-					SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.SeriesK(RoundingModule.IntSlotF + 1) - SurveyCalculator.ސ))
+					SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.TraverseEast(RoundingModule.SharedLoopI) - SurveyCalculator.ޏ))
+					SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.TraverseNorth(RoundingModule.SharedLoopI) - SurveyCalculator.ސ))
+					SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.TraverseEast(RoundingModule.SharedLoopI + 1) - SurveyCalculator.ޏ))
+					SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.TraverseNorth(RoundingModule.SharedLoopI + 1) - SurveyCalculator.ސ))
 					If SurveyCalculator.check = 1 Then
 						' Both end symbols are drawn after each line. The white fill hides the
 						' line end inside the ring, and every station symbol ends up above all
@@ -292,20 +292,20 @@ Partial Public Class MainForm
 						gr.DrawRectangle(SurveyCalculator.BluePen, SurveyCalculator.ScreenX2 - ډ * 1, SurveyCalculator.ScreenY2 - ډ * 1, ډ * 1, ډ * 1)
 					End If
 					If SurveyCalculator.check2 = 1 Then
-						gr.DrawString(RoundingModule.LabelArray(RoundingModule.IntSlotF), SurveyCalculator.TahomaRegularFont, SurveyCalculator.BlueBrush, SurveyCalculator.ScreenX1 + ډ * SurveyCalculator.lu(RoundingModule.IntSlotF), SurveyCalculator.ScreenY1 + ډ * SurveyCalculator.lv(RoundingModule.IntSlotF), SurveyCalculator.CenterStringFormat)
+						gr.DrawString(RoundingModule.TraverseNames(RoundingModule.SharedLoopI), SurveyCalculator.TahomaRegularFont, SurveyCalculator.BlueBrush, SurveyCalculator.ScreenX1 + ډ * SurveyCalculator.TraverseLabelDx(RoundingModule.SharedLoopI), SurveyCalculator.ScreenY1 + ډ * SurveyCalculator.TraverseLabelDy(RoundingModule.SharedLoopI), SurveyCalculator.CenterStringFormat)
 					End If
 				Next
 				' This is the closing segment from the last point back to point 0, drawn after the
 				' loop so both end symbols cover it.
-				SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.SeriesL(0) - SurveyCalculator.ޏ))
-				SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.SeriesK(0) - SurveyCalculator.ސ))
-				SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.SeriesL(RoundingModule.IntSlotG - 1) - SurveyCalculator.ޏ))
-				SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.SeriesK(RoundingModule.IntSlotG - 1) - SurveyCalculator.ސ))
+				SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.TraverseEast(0) - SurveyCalculator.ޏ))
+				SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.TraverseNorth(0) - SurveyCalculator.ސ))
+				SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.TraverseEast(RoundingModule.TraverseCount - 1) - SurveyCalculator.ޏ))
+				SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.TraverseNorth(RoundingModule.TraverseCount - 1) - SurveyCalculator.ސ))
 				If SurveyCalculator.check2 = 1 Then
-					' After the loop above, IntSlotF has run past its last value and equals
-					' IntSlotG - 1. This label is therefore the last point's label, even when
-					' IntSlotG is 1 and the loop body never ran.
-					gr.DrawString(RoundingModule.LabelArray(RoundingModule.IntSlotF), SurveyCalculator.TahomaRegularFont, SurveyCalculator.BlueBrush, SurveyCalculator.ScreenX2 + ډ * SurveyCalculator.lu(RoundingModule.IntSlotG - 1), SurveyCalculator.ScreenY2 + ډ * SurveyCalculator.lv(RoundingModule.IntSlotG - 1), SurveyCalculator.CenterStringFormat)
+					' After the loop above, SharedLoopI has run past its last value and equals
+					' TraverseCount - 1. This label is therefore the last point's label, even when
+					' TraverseCount is 1 and the loop body never ran.
+					gr.DrawString(RoundingModule.TraverseNames(RoundingModule.SharedLoopI), SurveyCalculator.TahomaRegularFont, SurveyCalculator.BlueBrush, SurveyCalculator.ScreenX2 + ډ * SurveyCalculator.TraverseLabelDx(RoundingModule.TraverseCount - 1), SurveyCalculator.ScreenY2 + ډ * SurveyCalculator.TraverseLabelDy(RoundingModule.TraverseCount - 1), SurveyCalculator.CenterStringFormat)
 				End If
 				If SurveyCalculator.check = 1 Then
 					gr.DrawLine(SurveyCalculator.BluePen, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.ScreenX2, SurveyCalculator.ScreenY2)
@@ -320,13 +320,13 @@ Partial Public Class MainForm
 		End If
 
 		' open traverse
-		If RoundingModule.IntSlotP = 2 Then
-			If RoundingModule.IntSlotG > 0 Then
-				For RoundingModule.IntSlotF = 0 To RoundingModule.IntSlotG - 2
-					SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.SeriesL(RoundingModule.IntSlotF) - SurveyCalculator.ޏ))
-					SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.SeriesK(RoundingModule.IntSlotF) - SurveyCalculator.ސ))
-					SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.SeriesL(RoundingModule.IntSlotF + 1) - SurveyCalculator.ޏ))
-					SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.SeriesK(RoundingModule.IntSlotF + 1) - SurveyCalculator.ސ))
+		If RoundingModule.TraverseKind = 2 Then
+			If RoundingModule.TraverseCount > 0 Then
+				For RoundingModule.SharedLoopI = 0 To RoundingModule.TraverseCount - 2
+					SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.TraverseEast(RoundingModule.SharedLoopI) - SurveyCalculator.ޏ))
+					SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.TraverseNorth(RoundingModule.SharedLoopI) - SurveyCalculator.ސ))
+					SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.TraverseEast(RoundingModule.SharedLoopI + 1) - SurveyCalculator.ޏ))
+					SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.TraverseNorth(RoundingModule.SharedLoopI + 1) - SurveyCalculator.ސ))
 					If SurveyCalculator.check = 1 Then
 						gr.DrawLine(SurveyCalculator.BluePen, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.ScreenX2, SurveyCalculator.ScreenY2)
 						gr.DrawEllipse(SurveyCalculator.BluePen, SurveyCalculator.ScreenX1 - ډ * 6, SurveyCalculator.ScreenY1 - ډ * 6, ډ * 10, ډ * 10)
@@ -337,29 +337,29 @@ Partial Public Class MainForm
 						gr.DrawRectangle(SurveyCalculator.BluePen, SurveyCalculator.ScreenX2 - ډ * 1, SurveyCalculator.ScreenY2 - ډ * 1, ډ * 1, ډ * 1)
 					End If
 					If SurveyCalculator.check2 = 1 Then
-						gr.DrawString(RoundingModule.LabelArray(RoundingModule.IntSlotF), SurveyCalculator.TahomaRegularFont, SurveyCalculator.BlueBrush, SurveyCalculator.ScreenX1 + ډ * SurveyCalculator.lu(RoundingModule.IntSlotF), SurveyCalculator.ScreenY1 + ډ * SurveyCalculator.lv(RoundingModule.IntSlotF), SurveyCalculator.CenterStringFormat)
+						gr.DrawString(RoundingModule.TraverseNames(RoundingModule.SharedLoopI), SurveyCalculator.TahomaRegularFont, SurveyCalculator.BlueBrush, SurveyCalculator.ScreenX1 + ډ * SurveyCalculator.TraverseLabelDx(RoundingModule.SharedLoopI), SurveyCalculator.ScreenY1 + ډ * SurveyCalculator.TraverseLabelDy(RoundingModule.SharedLoopI), SurveyCalculator.CenterStringFormat)
 					End If
 				Next
 				' An open traverse has no closing segment. The loop already drew the last point's
 				' symbol, so only its label remains.
-				SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.SeriesL(RoundingModule.IntSlotG - 1) - SurveyCalculator.ޏ))
-				SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.SeriesK(RoundingModule.IntSlotG - 1) - SurveyCalculator.ސ))
+				SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.TraverseEast(RoundingModule.TraverseCount - 1) - SurveyCalculator.ޏ))
+				SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.TraverseNorth(RoundingModule.TraverseCount - 1) - SurveyCalculator.ސ))
 				If SurveyCalculator.check2 = 1 Then
-					' As in the closed traverse, IntSlotF equals IntSlotG - 1 here, so this draws
+					' As in the closed traverse, SharedLoopI equals TraverseCount - 1 here, so this draws
 					' the last point's label next to the last point.
-					gr.DrawString(RoundingModule.LabelArray(RoundingModule.IntSlotF), SurveyCalculator.TahomaRegularFont, SurveyCalculator.BlueBrush, SurveyCalculator.ScreenX2 + ډ * SurveyCalculator.lu(RoundingModule.IntSlotG - 1), SurveyCalculator.ScreenY2 + ډ * SurveyCalculator.lv(RoundingModule.IntSlotG - 1), SurveyCalculator.CenterStringFormat)
+					gr.DrawString(RoundingModule.TraverseNames(RoundingModule.SharedLoopI), SurveyCalculator.TahomaRegularFont, SurveyCalculator.BlueBrush, SurveyCalculator.ScreenX2 + ډ * SurveyCalculator.TraverseLabelDx(RoundingModule.TraverseCount - 1), SurveyCalculator.ScreenY2 + ډ * SurveyCalculator.TraverseLabelDy(RoundingModule.TraverseCount - 1), SurveyCalculator.CenterStringFormat)
 				End If
 			End If
 		End If
 
 		' radial shots
-		If RoundingModule.IntSlotI > 0 Then
-			For RoundingModule.IntSlotE = 1 To RoundingModule.IntSlotI
-				For RoundingModule.IntSlotF = 0 To RoundingModule.IndexTable(RoundingModule.IntSlotE) - 1
-					SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.VectorA(RoundingModule.IntSlotE) - SurveyCalculator.ޏ))
-					SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.VectorD(RoundingModule.IntSlotE) - SurveyCalculator.ސ))
-					SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixD(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - SurveyCalculator.ޏ))
-					SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixB(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - SurveyCalculator.ސ))
+		If RoundingModule.SideShotStationCount > 0 Then
+			For RoundingModule.SharedLoopJ = 1 To RoundingModule.SideShotStationCount
+				For RoundingModule.SharedLoopI = 0 To RoundingModule.ShotsPerStation(RoundingModule.SharedLoopJ) - 1
+					SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.SideShotStationEast(RoundingModule.SharedLoopJ) - SurveyCalculator.ޏ))
+					SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.SideShotStationNorth(RoundingModule.SharedLoopJ) - SurveyCalculator.ސ))
+					SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.SideShotEast(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - SurveyCalculator.ޏ))
+					SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.SideShotNorth(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - SurveyCalculator.ސ))
 					If SurveyCalculator.check = 1 Then
 						gr.DrawLine(SurveyCalculator.BluePen, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.ScreenX2, SurveyCalculator.ScreenY2)
 						gr.DrawEllipse(SurveyCalculator.BluePen, SurveyCalculator.ScreenX1 - ډ * 6, SurveyCalculator.ScreenY1 - ډ * 6, ډ * 10, ډ * 10)
@@ -372,18 +372,18 @@ Partial Public Class MainForm
 					' With no traverse points, the station symbol and its label are drawn here
 					' instead. The symbol is redrawn for each shot, so it stays above that
 					' station's shot lines.
-					If RoundingModule.IntSlotG < 1 Then
+					If RoundingModule.TraverseCount < 1 Then
 						If SurveyCalculator.check = 1 Then
 							gr.DrawEllipse(SurveyCalculator.BluePen, SurveyCalculator.ScreenX1 - ډ * 6, SurveyCalculator.ScreenY1 - ډ * 6, ډ * 10, ډ * 10)
 							gr.FillEllipse(SurveyCalculator.WhiteBrush, SurveyCalculator.ScreenX1 - ډ * 5, SurveyCalculator.ScreenY1 - ډ * 5, ډ * 8, ډ * 8)
 							gr.DrawRectangle(SurveyCalculator.BluePen, SurveyCalculator.ScreenX1 - ډ * 1, SurveyCalculator.ScreenY1 - ډ * 1, ډ * 1, ډ * 1)
 						End If
 						If SurveyCalculator.check2 = 1 Then
-							gr.DrawString(RoundingModule.LabelRowsB(RoundingModule.IntSlotE), SurveyCalculator.TahomaRegularFont, SurveyCalculator.BlueBrush, SurveyCalculator.ScreenX1 + ډ * 10, SurveyCalculator.ScreenY1 + ډ * 10, SurveyCalculator.CenterStringFormat)
+							gr.DrawString(RoundingModule.SideShotStationNames(RoundingModule.SharedLoopJ), SurveyCalculator.TahomaRegularFont, SurveyCalculator.BlueBrush, SurveyCalculator.ScreenX1 + ډ * 10, SurveyCalculator.ScreenY1 + ډ * 10, SurveyCalculator.CenterStringFormat)
 						End If
 					End If
 					If SurveyCalculator.check2 = 1 Then
-						gr.DrawString(RoundingModule.LabelGridA(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.TahomaRegularFont, SurveyCalculator.BlueBrush, SurveyCalculator.ScreenX2 + ډ * SurveyCalculator.ls(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ScreenY2 + ډ * SurveyCalculator.lt(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.CenterStringFormat)
+						gr.DrawString(RoundingModule.SideShotNames(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.TahomaRegularFont, SurveyCalculator.BlueBrush, SurveyCalculator.ScreenX2 + ډ * SurveyCalculator.SideShotLabelDx(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ScreenY2 + ډ * SurveyCalculator.SideShotLabelDy(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.CenterStringFormat)
 					End If
 				Next
 			Next
@@ -393,11 +393,11 @@ Partial Public Class MainForm
 		SurveyCalculator.BluePenThin.DashStyle = DashStyle.Dash
 
 		' detail points
-		If RoundingModule.IntSlotL > 0 Then
-			For RoundingModule.IntSlotE = 1 To RoundingModule.IntSlotL
-				For RoundingModule.IntSlotF = 0 To RoundingModule.IndexVector(RoundingModule.IntSlotE) - 1
-					SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - SurveyCalculator.ޏ))
-					SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - SurveyCalculator.ސ))
+		If RoundingModule.TieSetupCount > 0 Then
+			For RoundingModule.SharedLoopJ = 1 To RoundingModule.TieSetupCount
+				For RoundingModule.SharedLoopI = 0 To RoundingModule.TiesPerSetup(RoundingModule.SharedLoopJ) - 1
+					SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MarkerEast(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - SurveyCalculator.ޏ))
+					SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - SurveyCalculator.ސ))
 					If SurveyCalculator.check_detail_minute_tenthsecond = 1 Then
 						gr.DrawEllipse(SurveyCalculator.BlackPenThick, SurveyCalculator.ScreenX1 - ډ * 3, SurveyCalculator.ScreenY1 - ډ * 3, ډ * 7, ډ * 7)
 					End If
@@ -413,28 +413,28 @@ Partial Public Class MainForm
 						' of "7" drawn 10 units lower. With no dash, including an empty label, the
 						' whole label is drawn once. A leading dash gives an empty first part.
 						Do While currentChar <> "-"
-							currentChar = Mid(RoundingModule.LabelGridB(RoundingModule.IntSlotF, RoundingModule.IntSlotE), charIndex, 1)
+							currentChar = Mid(RoundingModule.MarkerNames(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), charIndex, 1)
 							If currentChar = "-" Then
 								dashPos = charIndex
 								found = True
 								Exit Do
 							End If
-							If charIndex > Len(RoundingModule.LabelGridB(RoundingModule.IntSlotF, RoundingModule.IntSlotE)) Then Exit Do
+							If charIndex > Len(RoundingModule.MarkerNames(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ)) Then Exit Do
 							charIndex += 1
 						Loop
 						If found Then
-							firstPart = RoundingModule.LabelGridB(RoundingModule.IntSlotF, RoundingModule.IntSlotE).Substring(0, dashPos - 1)
-							secondPart = Mid(RoundingModule.LabelGridB(RoundingModule.IntSlotF, RoundingModule.IntSlotE), dashPos + 1, Len(RoundingModule.LabelGridB(RoundingModule.IntSlotF, RoundingModule.IntSlotE)) - dashPos)
-							gr.DrawString(firstPart, SurveyCalculator.TahomaRegularSmall, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + ډ * SurveyCalculator.lq(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ScreenY1 + ډ * SurveyCalculator.lr(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.CenterStringFormat)
-							gr.DrawString(secondPart, SurveyCalculator.TahomaRegularSmall, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + ډ * SurveyCalculator.lq(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - ډ * 1, SurveyCalculator.ScreenY1 + ډ * SurveyCalculator.lr(RoundingModule.IntSlotF, RoundingModule.IntSlotE) + ډ * 10, SurveyCalculator.CenterStringFormat)
+							firstPart = RoundingModule.MarkerNames(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ).Substring(0, dashPos - 1)
+							secondPart = Mid(RoundingModule.MarkerNames(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), dashPos + 1, Len(RoundingModule.MarkerNames(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ)) - dashPos)
+							gr.DrawString(firstPart, SurveyCalculator.TahomaRegularSmall, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + ډ * SurveyCalculator.MarkerLabelDx(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ScreenY1 + ډ * SurveyCalculator.MarkerLabelDy(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.CenterStringFormat)
+							gr.DrawString(secondPart, SurveyCalculator.TahomaRegularSmall, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + ډ * SurveyCalculator.MarkerLabelDx(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - ډ * 1, SurveyCalculator.ScreenY1 + ډ * SurveyCalculator.MarkerLabelDy(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) + ډ * 10, SurveyCalculator.CenterStringFormat)
 						Else
-							gr.DrawString(RoundingModule.LabelGridB(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.TahomaRegularSmall, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + ډ * SurveyCalculator.lq(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ScreenY1 + ډ * SurveyCalculator.lr(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.CenterStringFormat)
+							gr.DrawString(RoundingModule.MarkerNames(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.TahomaRegularSmall, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + ډ * SurveyCalculator.MarkerLabelDx(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ScreenY1 + ډ * SurveyCalculator.MarkerLabelDy(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.CenterStringFormat)
 						End If
 					End If
-					' Every detail point in group IntSlotE is joined to that group's station at
-					' VectorE and VectorF.
-					SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.VectorE(RoundingModule.IntSlotE) - SurveyCalculator.ޏ))
-					SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.VectorF(RoundingModule.IntSlotE) - SurveyCalculator.ސ))
+					' Every detail point in group SharedLoopJ is joined to that group's station at
+					' TieStationEast and TieStationNorth.
+					SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.TieStationEast(RoundingModule.SharedLoopJ) - SurveyCalculator.ޏ))
+					SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.TieStationNorth(RoundingModule.SharedLoopJ) - SurveyCalculator.ސ))
 					If SurveyCalculator.check3 = 1 Then
 						gr.DrawLine(SurveyCalculator.BluePenThin, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.ScreenX2, SurveyCalculator.ScreenY2)
 						gr.DrawEllipse(SurveyCalculator.BluePen, SurveyCalculator.ScreenX2 - ډ * 6, SurveyCalculator.ScreenY2 - ډ * 6, ډ * 10, ډ * 10)
@@ -449,38 +449,38 @@ Partial Public Class MainForm
 		End If
 
 		If menuTotal.Checked Then
-			For RoundingModule.IntSlotF = 1 To SurveyCalculator.ࡰ
-				If SurveyCalculator.iu(RoundingModule.IntSlotF) = 1 Then
-					If SurveyCalculator.ࡱ(RoundingModule.IntSlotF) = 2 Then
+			For RoundingModule.SharedLoopI = 1 To SurveyCalculator.ࡰ
+				If SurveyCalculator.iu(RoundingModule.SharedLoopI) = 1 Then
+					If SurveyCalculator.ࡱ(RoundingModule.SharedLoopI) = 2 Then
 						' A vertex with an x or y of exactly 0 counts as empty. Only the end
 						' vertex of each segment is tested, so the start vertex is used as stored.
-						If SurveyCalculator.ࡴ(RoundingModule.IntSlotF, 2) <> 0 And SurveyCalculator.ࡳ(RoundingModule.IntSlotF, 2) <> 0 Then
-							SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࡴ(RoundingModule.IntSlotF, 1) - SurveyCalculator.ޏ))
-							SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࡳ(RoundingModule.IntSlotF, 1) - SurveyCalculator.ސ))
-							SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࡴ(RoundingModule.IntSlotF, 2) - SurveyCalculator.ޏ))
-							SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࡳ(RoundingModule.IntSlotF, 2) - SurveyCalculator.ސ))
+						If SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, 2) <> 0 And SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, 2) <> 0 Then
+							SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, 1) - SurveyCalculator.ޏ))
+							SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, 1) - SurveyCalculator.ސ))
+							SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, 2) - SurveyCalculator.ޏ))
+							SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, 2) - SurveyCalculator.ސ))
 							If SurveyCalculator.check_tenthsecond = 1 Then
-								If SurveyCalculator.ࡾ(RoundingModule.IntSlotF) = 0 Then
+								If SurveyCalculator.ࡾ(RoundingModule.SharedLoopI) = 0 Then
 									gr.DrawLine(SurveyCalculator.MagentaPenHeavy, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.ScreenX2, SurveyCalculator.ScreenY2)
 								Else
 									gr.DrawLine(SurveyCalculator.BlackPenHeavy, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.ScreenX2, SurveyCalculator.ScreenY2)
 								End If
 							End If
 						End If
-					ElseIf SurveyCalculator.ࡱ(RoundingModule.IntSlotF) > 2 Then
-						For RoundingModule.IntSlotE = 1 To SurveyCalculator.ࡱ(RoundingModule.IntSlotF) - 1
+					ElseIf SurveyCalculator.ࡱ(RoundingModule.SharedLoopI) > 2 Then
+						For RoundingModule.SharedLoopJ = 1 To SurveyCalculator.ࡱ(RoundingModule.SharedLoopI) - 1
 							' A segment is skipped when its end vertex has a zero coordinate. The
 							' segments on either side are still drawn, so a gap appears in the
 							' boundary.
-							If SurveyCalculator.ࡴ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) <> 0 And SurveyCalculator.ࡳ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) <> 0 Then
-								SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࡴ(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - SurveyCalculator.ޏ))
-								SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࡳ(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - SurveyCalculator.ސ))
-								SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࡴ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) - SurveyCalculator.ޏ))
-								SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࡳ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) - SurveyCalculator.ސ))
+							If SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 And SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 Then
+								SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - SurveyCalculator.ޏ))
+								SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - SurveyCalculator.ސ))
+								SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - SurveyCalculator.ޏ))
+								SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - SurveyCalculator.ސ))
 								If SurveyCalculator.check_tenthsecond = 1 Then
-									If SurveyCalculator.ࡾ(RoundingModule.IntSlotF) <> 0 Then
+									If SurveyCalculator.ࡾ(RoundingModule.SharedLoopI) <> 0 Then
 										gr.DrawLine(SurveyCalculator.BlackPenHeavy, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.ScreenX2, SurveyCalculator.ScreenY2)
-										GetQuadrantSigns(SurveyCalculator.CalculateBearing(SurveyCalculator.ࡴ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࡳ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࡴ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), SurveyCalculator.ࡳ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
+										GetQuadrantSigns(SurveyCalculator.CalculateBearing(SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
 										' The red copy is offset by ډ times the OffsetX and OffsetY that
 										' GetQuadrantSigns sets from the segment's bearing. The
 										' white dots drawn next cover the vertices on top of both
@@ -496,9 +496,9 @@ Partial Public Class MainForm
 						Next
 					End If
 					' Only the x coordinate is tested against 0 before the marker square is drawn.
-					If SurveyCalculator.ࡻ(RoundingModule.IntSlotF) <> 0 Then
-						SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࡻ(RoundingModule.IntSlotF) - SurveyCalculator.ޏ))
-						SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࡺ(RoundingModule.IntSlotF) - SurveyCalculator.ސ))
+					If SurveyCalculator.ࡻ(RoundingModule.SharedLoopI) <> 0 Then
+						SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࡻ(RoundingModule.SharedLoopI) - SurveyCalculator.ޏ))
+						SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࡺ(RoundingModule.SharedLoopI) - SurveyCalculator.ސ))
 						If SurveyCalculator.check_tenthsecond = 1 Then
 							gr.FillRectangle(SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 - ډ * 2, SurveyCalculator.ScreenY1 - ډ * 2, ډ * 4, ډ * 4)
 						End If
@@ -508,54 +508,54 @@ Partial Public Class MainForm
 		End If
 
 		If mnBuatPlangSeparate.Checked Then
-			For RoundingModule.IntSlotF = 1 To SurveyCalculator.ࡿ
-				If SurveyCalculator.it(RoundingModule.IntSlotF) = 1 Then
-					If SurveyCalculator.ࢀ(RoundingModule.IntSlotF) = 2 Then
-						If SurveyCalculator.ࢂ(RoundingModule.IntSlotF, 2) <> 0 And SurveyCalculator.ࢁ(RoundingModule.IntSlotF, 2) <> 0 Then
-							SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࢂ(RoundingModule.IntSlotF, 1) - SurveyCalculator.ޏ))
-							SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࢁ(RoundingModule.IntSlotF, 1) - SurveyCalculator.ސ))
-							SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࢂ(RoundingModule.IntSlotF, 2) - SurveyCalculator.ޏ))
-							SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࢁ(RoundingModule.IntSlotF, 2) - SurveyCalculator.ސ))
+			For RoundingModule.SharedLoopI = 1 To SurveyCalculator.ࡿ
+				If SurveyCalculator.it(RoundingModule.SharedLoopI) = 1 Then
+					If SurveyCalculator.ࢀ(RoundingModule.SharedLoopI) = 2 Then
+						If SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, 2) <> 0 And SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, 2) <> 0 Then
+							SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, 1) - SurveyCalculator.ޏ))
+							SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, 1) - SurveyCalculator.ސ))
+							SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, 2) - SurveyCalculator.ޏ))
+							SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, 2) - SurveyCalculator.ސ))
 							If SurveyCalculator.check_tenthsecond = 1 Then
-								If SurveyCalculator.ࢋ(RoundingModule.IntSlotF) = 0 Then
+								If SurveyCalculator.ࢋ(RoundingModule.SharedLoopI) = 0 Then
 									gr.DrawLine(SurveyCalculator.MagentaPenHeavy, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.ScreenX2, SurveyCalculator.ScreenY2)
 								Else
 									' With only two vertices and a non-zero ࢋ, only the green
 									' offset line is drawn, with no black base line.
-									GetQuadrantSignsAlt(SurveyCalculator.CalculateBearing(SurveyCalculator.ࢂ(RoundingModule.IntSlotF, 1), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, 1), SurveyCalculator.ࢂ(RoundingModule.IntSlotF, 2), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, 2)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
+									GetQuadrantSignsAlt(SurveyCalculator.CalculateBearing(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, 1), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, 2), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, 2)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
 									gr.DrawLine(SurveyCalculator.GreenPen, SurveyCalculator.ScreenX1 + ډ * SurveyCalculator.OffsetX, SurveyCalculator.ScreenY1 + ډ * SurveyCalculator.OffsetY, SurveyCalculator.ScreenX2 + ډ * SurveyCalculator.OffsetX, SurveyCalculator.ScreenY2 + ډ * SurveyCalculator.OffsetY)
 								End If
 							End If
 						End If
-					ElseIf SurveyCalculator.ࢀ(RoundingModule.IntSlotF) > 2 Then
-						For RoundingModule.IntSlotE = 1 To SurveyCalculator.ࢀ(RoundingModule.IntSlotF) - 1
-							If SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) <> 0 And SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) <> 0 Then
-								SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - SurveyCalculator.ޏ))
-								SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - SurveyCalculator.ސ))
-								SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) - SurveyCalculator.ޏ))
-								SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) - SurveyCalculator.ސ))
+					ElseIf SurveyCalculator.ࢀ(RoundingModule.SharedLoopI) > 2 Then
+						For RoundingModule.SharedLoopJ = 1 To SurveyCalculator.ࢀ(RoundingModule.SharedLoopI) - 1
+							If SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 And SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 Then
+								SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - SurveyCalculator.ޏ))
+								SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - SurveyCalculator.ސ))
+								SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - SurveyCalculator.ޏ))
+								SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - SurveyCalculator.ސ))
 								If SurveyCalculator.check_tenthsecond = 1 Then
-									If SurveyCalculator.ࢋ(RoundingModule.IntSlotF) <> 0 Then
+									If SurveyCalculator.ࢋ(RoundingModule.SharedLoopI) <> 0 Then
 										' Both results are cleared before the tests, so a segment
 										' never inherits the previous segment's outcome from these
 										' two fields.
 										SurveyCalculator.InsideFlag = 0
 										SurveyCalculator.BoundaryFlag = 0
-										TestPointInside(SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), SurveyCalculator.InsideFlag)
+										TestPointInside(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.InsideFlag)
 										' When InsideFlag is 1, only the green offset line is drawn, with
 										' the alternate signs. Otherwise the black base line is
 										' drawn first.
 										If SurveyCalculator.InsideFlag = 1 Then
-											GetQuadrantSignsAlt(SurveyCalculator.CalculateBearing(SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
+											GetQuadrantSignsAlt(SurveyCalculator.CalculateBearing(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
 										Else
 											gr.DrawLine(SurveyCalculator.BlackPenHeavy, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.ScreenX2, SurveyCalculator.ScreenY2)
-											TestPointOnBoundary(SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), CShort(RoundingModule.IntSlotF), SurveyCalculator.BoundaryFlag)
+											TestPointOnBoundary(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), CShort(RoundingModule.SharedLoopI), SurveyCalculator.BoundaryFlag)
 											' For BoundaryFlag other than 0 or 1, OffsetX and OffsetY keep the values
 											' left by the previous call.
 											If SurveyCalculator.BoundaryFlag = 0 Then
-												GetQuadrantSigns(SurveyCalculator.CalculateBearing(SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
+												GetQuadrantSigns(SurveyCalculator.CalculateBearing(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
 											ElseIf SurveyCalculator.BoundaryFlag = 1 Then
-												GetQuadrantSignsAlt(SurveyCalculator.CalculateBearing(SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
+												GetQuadrantSignsAlt(SurveyCalculator.CalculateBearing(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
 											End If
 										End If
 										gr.DrawLine(SurveyCalculator.GreenPen, SurveyCalculator.ScreenX1 + ډ * SurveyCalculator.OffsetX, SurveyCalculator.ScreenY1 + ډ * SurveyCalculator.OffsetY, SurveyCalculator.ScreenX2 + ډ * SurveyCalculator.OffsetX, SurveyCalculator.ScreenY2 + ډ * SurveyCalculator.OffsetY)
@@ -568,9 +568,9 @@ Partial Public Class MainForm
 							End If
 						Next
 					End If
-					If SurveyCalculator.ࢉ(RoundingModule.IntSlotF) <> 0 Then
-						SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࢉ(RoundingModule.IntSlotF) - SurveyCalculator.ޏ))
-						SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ia(RoundingModule.IntSlotF) - SurveyCalculator.ސ))
+					If SurveyCalculator.ࢉ(RoundingModule.SharedLoopI) <> 0 Then
+						SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࢉ(RoundingModule.SharedLoopI) - SurveyCalculator.ޏ))
+						SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ia(RoundingModule.SharedLoopI) - SurveyCalculator.ސ))
 						If SurveyCalculator.check_tenthsecond = 1 Then
 							gr.FillRectangle(SurveyCalculator.GreenBrush, SurveyCalculator.ScreenX1 - ډ * 2, SurveyCalculator.ScreenY1 - ډ * 2, ډ * 4, ډ * 4)
 						End If
@@ -580,31 +580,31 @@ Partial Public Class MainForm
 		End If
 
 		If mnBuatPlangRamim.Checked Then
-			For RoundingModule.IntSlotF = 1 To SurveyCalculator.ib
-				If SurveyCalculator.ࢠ(RoundingModule.IntSlotF) = 1 Then
-					If SurveyCalculator.ic(RoundingModule.IntSlotF) = 2 Then
-						If SurveyCalculator.ie(RoundingModule.IntSlotF, 2) <> 0 And SurveyCalculator.id(RoundingModule.IntSlotF, 2) <> 0 Then
-							SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ie(RoundingModule.IntSlotF, 1) - SurveyCalculator.ޏ))
-							SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.id(RoundingModule.IntSlotF, 1) - SurveyCalculator.ސ))
-							SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ie(RoundingModule.IntSlotF, 2) - SurveyCalculator.ޏ))
-							SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.id(RoundingModule.IntSlotF, 2) - SurveyCalculator.ސ))
+			For RoundingModule.SharedLoopI = 1 To SurveyCalculator.ib
+				If SurveyCalculator.ࢠ(RoundingModule.SharedLoopI) = 1 Then
+					If SurveyCalculator.ic(RoundingModule.SharedLoopI) = 2 Then
+						If SurveyCalculator.ie(RoundingModule.SharedLoopI, 2) <> 0 And SurveyCalculator.id(RoundingModule.SharedLoopI, 2) <> 0 Then
+							SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ie(RoundingModule.SharedLoopI, 1) - SurveyCalculator.ޏ))
+							SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.id(RoundingModule.SharedLoopI, 1) - SurveyCalculator.ސ))
+							SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ie(RoundingModule.SharedLoopI, 2) - SurveyCalculator.ޏ))
+							SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.id(RoundingModule.SharedLoopI, 2) - SurveyCalculator.ސ))
 							If SurveyCalculator.check_tenthsecond = 1 Then
-								If SurveyCalculator.im(RoundingModule.IntSlotF) <> 0 Then
+								If SurveyCalculator.im(RoundingModule.SharedLoopI) <> 0 Then
 									gr.DrawLine(SurveyCalculator.BlackPenThick, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.ScreenX2, SurveyCalculator.ScreenY2)
 								Else
 									gr.DrawLine(SurveyCalculator.MagentaPenHeavy, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.ScreenX2, SurveyCalculator.ScreenY2)
 								End If
 							End If
 						End If
-					ElseIf SurveyCalculator.ic(RoundingModule.IntSlotF) > 2 Then
-						For RoundingModule.IntSlotE = 1 To SurveyCalculator.ic(RoundingModule.IntSlotF) - 1
-							If SurveyCalculator.ie(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) <> 0 And SurveyCalculator.id(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) <> 0 Then
-								SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ie(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - SurveyCalculator.ޏ))
-								SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.id(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - SurveyCalculator.ސ))
-								SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ie(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) - SurveyCalculator.ޏ))
-								SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.id(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) - SurveyCalculator.ސ))
+					ElseIf SurveyCalculator.ic(RoundingModule.SharedLoopI) > 2 Then
+						For RoundingModule.SharedLoopJ = 1 To SurveyCalculator.ic(RoundingModule.SharedLoopI) - 1
+							If SurveyCalculator.ie(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 And SurveyCalculator.id(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 Then
+								SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ie(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - SurveyCalculator.ޏ))
+								SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.id(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - SurveyCalculator.ސ))
+								SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ie(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - SurveyCalculator.ޏ))
+								SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.id(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - SurveyCalculator.ސ))
 								If SurveyCalculator.check_tenthsecond = 1 Then
-									If SurveyCalculator.im(RoundingModule.IntSlotF) <> 0 Then
+									If SurveyCalculator.im(RoundingModule.SharedLoopI) <> 0 Then
 										gr.DrawLine(SurveyCalculator.BlackPenThick, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.ScreenX2, SurveyCalculator.ScreenY2)
 										gr.FillEllipse(SurveyCalculator.WhiteBrush, SurveyCalculator.ScreenX2 - ډ * 2, SurveyCalculator.ScreenY2 - ډ * 2, ډ * 5, ډ * 5)
 										gr.FillEllipse(SurveyCalculator.WhiteBrush, SurveyCalculator.ScreenX1 - ډ * 2, SurveyCalculator.ScreenY1 - ډ * 2, ډ * 5, ډ * 5)
@@ -615,9 +615,9 @@ Partial Public Class MainForm
 							End If
 						Next
 					End If
-					If SurveyCalculator.ik(RoundingModule.IntSlotF) <> 0 Then
-						SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ik(RoundingModule.IntSlotF) - SurveyCalculator.ޏ))
-						SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ij(RoundingModule.IntSlotF) - SurveyCalculator.ސ))
+					If SurveyCalculator.ik(RoundingModule.SharedLoopI) <> 0 Then
+						SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ik(RoundingModule.SharedLoopI) - SurveyCalculator.ޏ))
+						SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ij(RoundingModule.SharedLoopI) - SurveyCalculator.ސ))
 						If SurveyCalculator.check_tenthsecond = 1 Then
 							gr.FillRectangle(SurveyCalculator.RedBrush, SurveyCalculator.ScreenX1 - ډ * 2, SurveyCalculator.ScreenY1 - ډ * 2, ډ * 4, ډ * 4)
 						End If
@@ -702,27 +702,27 @@ Partial Public Class MainForm
 			End If
 		End If
 
-		' These counters are passed to DrawPoints less one, together with the column they use. Column50Count
-		' below is passed unchanged, matching the 1 To Column50Count loop over column 50 in the bounds step.
-		If SurveyCalculator.Column59Count > 1 Then DrawPoints(gr, SurveyCalculator.Column59Count - 1, 59)
-		If SurveyCalculator.Column58Count > 1 Then DrawPoints(gr, SurveyCalculator.Column58Count - 1, 58)
-		If SurveyCalculator.Column57Count > 1 Then DrawPoints(gr, SurveyCalculator.Column57Count - 1, 57)
-		If SurveyCalculator.Column56Count > 1 Then DrawPoints(gr, SurveyCalculator.Column56Count - 1, 56)
-		If SurveyCalculator.Column55Count > 1 Then DrawPoints(gr, SurveyCalculator.Column55Count - 1, 55)
-		If SurveyCalculator.Column54Count > 1 Then DrawPoints(gr, SurveyCalculator.Column54Count - 1, 54)
-		If SurveyCalculator.Column53Count > 1 Then DrawPoints(gr, SurveyCalculator.Column53Count - 1, 53)
+		' These counters are passed to DrawPoints less one, together with the column they use. KnownPointCount
+		' below is passed unchanged, matching the 1 To KnownPointCount loop over column 50 in the bounds step.
+		If SurveyCalculator.PlacedPointCount > 1 Then DrawPoints(gr, SurveyCalculator.PlacedPointCount - 1, 59)
+		If SurveyCalculator.PerpPointCount > 1 Then DrawPoints(gr, SurveyCalculator.PerpPointCount - 1, 58)
+		If SurveyCalculator.AngDistPointCount > 1 Then DrawPoints(gr, SurveyCalculator.AngDistPointCount - 1, 57)
+		If SurveyCalculator.AzDistPointCount > 1 Then DrawPoints(gr, SurveyCalculator.AzDistPointCount - 1, 56)
+		If SurveyCalculator.DistDistPointCount > 1 Then DrawPoints(gr, SurveyCalculator.DistDistPointCount - 1, 55)
+		If SurveyCalculator.SplitOnePointCount > 1 Then DrawPoints(gr, SurveyCalculator.SplitOnePointCount - 1, 54)
+		If SurveyCalculator.SplitTwoPointCount > 1 Then DrawPoints(gr, SurveyCalculator.SplitTwoPointCount - 1, 53)
 
 		Select Case SurveyCalculator.CurrentCommand
 			Case "1p"
 				If picStepMarker.Visible Then
 					' The "1p" mode walks SlotE and SlotN up to OnePointSlot, while "2p" walks the same arrays up
 					' to TwoPointSlot. Both draw only while picStepMarker is visible.
-					For RoundingModule.IntSlotF = 1 To SurveyCalculator.OnePointSlot - 1
-						If SurveyCalculator.SlotE(RoundingModule.IntSlotF + 1) <> 0 And SurveyCalculator.SlotN(RoundingModule.IntSlotF + 1) <> 0 Then
-							SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.SlotE(RoundingModule.IntSlotF) - SurveyCalculator.ޏ))
-							SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.SlotN(RoundingModule.IntSlotF) - SurveyCalculator.ސ))
-							SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.SlotE(RoundingModule.IntSlotF + 1) - SurveyCalculator.ޏ))
-							SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.SlotN(RoundingModule.IntSlotF + 1) - SurveyCalculator.ސ))
+					For RoundingModule.SharedLoopI = 1 To SurveyCalculator.OnePointSlot - 1
+						If SurveyCalculator.SlotE(RoundingModule.SharedLoopI + 1) <> 0 And SurveyCalculator.SlotN(RoundingModule.SharedLoopI + 1) <> 0 Then
+							SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.SlotE(RoundingModule.SharedLoopI) - SurveyCalculator.ޏ))
+							SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.SlotN(RoundingModule.SharedLoopI) - SurveyCalculator.ސ))
+							SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.SlotE(RoundingModule.SharedLoopI + 1) - SurveyCalculator.ޏ))
+							SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.SlotN(RoundingModule.SharedLoopI + 1) - SurveyCalculator.ސ))
 							' Segments spanning at most one pixel on both axes are skipped.
 							' Segments whose end vertex has a zero coordinate are also skipped.
 							If Math.Abs(SurveyCalculator.ScreenX1 - SurveyCalculator.ScreenX2) > 1 Or Math.Abs(SurveyCalculator.ScreenY1 - SurveyCalculator.ScreenY2) > 1 Then
@@ -733,12 +733,12 @@ Partial Public Class MainForm
 				End If
 			Case "2p"
 				If picStepMarker.Visible Then
-					For RoundingModule.IntSlotF = 1 To SurveyCalculator.TwoPointSlot - 1
-						If SurveyCalculator.SlotE(RoundingModule.IntSlotF + 1) <> 0 And SurveyCalculator.SlotN(RoundingModule.IntSlotF + 1) <> 0 Then
-							SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.SlotE(RoundingModule.IntSlotF) - SurveyCalculator.ޏ))
-							SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.SlotN(RoundingModule.IntSlotF) - SurveyCalculator.ސ))
-							SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.SlotE(RoundingModule.IntSlotF + 1) - SurveyCalculator.ޏ))
-							SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.SlotN(RoundingModule.IntSlotF + 1) - SurveyCalculator.ސ))
+					For RoundingModule.SharedLoopI = 1 To SurveyCalculator.TwoPointSlot - 1
+						If SurveyCalculator.SlotE(RoundingModule.SharedLoopI + 1) <> 0 And SurveyCalculator.SlotN(RoundingModule.SharedLoopI + 1) <> 0 Then
+							SurveyCalculator.ScreenX1 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.SlotE(RoundingModule.SharedLoopI) - SurveyCalculator.ޏ))
+							SurveyCalculator.ScreenY1 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.SlotN(RoundingModule.SharedLoopI) - SurveyCalculator.ސ))
+							SurveyCalculator.ScreenX2 = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.SlotE(RoundingModule.SharedLoopI + 1) - SurveyCalculator.ޏ))
+							SurveyCalculator.ScreenY2 = SurveyCalculator.ދ * (Me.CanvasPicture.Height - Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.SlotN(RoundingModule.SharedLoopI + 1) - SurveyCalculator.ސ))
 							If Math.Abs(SurveyCalculator.ScreenX1 - SurveyCalculator.ScreenX2) > 1 Or Math.Abs(SurveyCalculator.ScreenY1 - SurveyCalculator.ScreenY2) > 1 Then
 								gr.DrawLine(SurveyCalculator.MagentaPenHeavy, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.ScreenX2, SurveyCalculator.ScreenY2)
 							End If
@@ -747,10 +747,10 @@ Partial Public Class MainForm
 				End If
 		End Select
 
-		If SurveyCalculator.Column52Count > 1 Then DrawPoints(gr, SurveyCalculator.Column52Count - 1, 52)
-		If SurveyCalculator.Column51Count > 1 Then DrawPoints(gr, SurveyCalculator.Column51Count - 1, 51)
+		If SurveyCalculator.IntervalPointCount > 1 Then DrawPoints(gr, SurveyCalculator.IntervalPointCount - 1, 52)
+		If SurveyCalculator.WalkPointCount > 1 Then DrawPoints(gr, SurveyCalculator.WalkPointCount - 1, 51)
 		' Column 50 is drawn last, so its points sit above every other layer.
-		If SurveyCalculator.Column50Count > 0 Then DrawPoints(gr, SurveyCalculator.Column50Count, 50)
+		If SurveyCalculator.KnownPointCount > 0 Then DrawPoints(gr, SurveyCalculator.KnownPointCount, 50)
 		' The finished image is copied to the screen in one call. Only the Graphics is released,
 		' and the image is kept for the next paint.
 		e.Graphics.DrawImage(ڍ, 0, 0)

@@ -62,367 +62,367 @@ Partial Public Class MainForm
                 line = reader.ReadLine
                 If SurveyCalculator.mr = "" Then
                     SplitTriple(line, part1, part2, part3)
-                    RoundingModule.TextKeyB = part1
-                    RoundingModule.TextKeyA = part2
-                    RoundingModule.UnitValue = CDbl(part3)
+                    RoundingModule.KFactorText = part1
+                    RoundingModule.MeanHeightText = part2
+                    RoundingModule.CombinedScaleFactor = CDbl(part3)
                 Else
-                    RoundingModule.UnitValue = CDbl(line)
+                    RoundingModule.CombinedScaleFactor = CDbl(line)
                 End If
 
                 line = reader.ReadLine
                 SplitTriple(line, part1, part2, part3)
-                RoundingModule.IntSlotP = CInt(part1)
-                RoundingModule.IntSlotO = CInt(part2)
-                If RoundingModule.IntSlotO = 3 Then
+                RoundingModule.TraverseKind = CInt(part1)
+                RoundingModule.SideShotFlag = CInt(part2)
+                If RoundingModule.SideShotFlag = 3 Then
                     chkStep3.Checked = True
                 End If
                 SurveyCalculator.क़ = CInt(part3)
-                If RoundingModule.IntSlotP = 1 And SurveyCalculator.क़ = 0 Then
+                If RoundingModule.TraverseKind = 1 And SurveyCalculator.क़ = 0 Then
                     TraverseMenuItem.Checked = True
                 End If
-                If RoundingModule.IntSlotP = 2 And SurveyCalculator.क़ = 0 Then
+                If RoundingModule.TraverseKind = 2 And SurveyCalculator.क़ = 0 Then
                     ResultOption.Checked = True
                 End If
 
-                If RoundingModule.IntSlotP = 1 Then
+                If RoundingModule.TraverseKind = 1 Then
                     line = reader.ReadLine
                     SplitPair(line, part1, part2)
-                    RoundingModule.LabelText = part1
-                    RoundingModule.ScalarB = CDbl(part2)
+                    RoundingModule.ClosedBacksightName = part1
+                    RoundingModule.ClosedStartAzimuth = CDbl(part2)
                     line = reader.ReadLine
                     SplitPair(line, part1, part2)
-                    RoundingModule.ScalarH = CDbl(part1)
-                    RoundingModule.ScalarF = CDbl(part2)
-                ElseIf RoundingModule.IntSlotP = 2 Then
+                    RoundingModule.ClosedStartN = CDbl(part1)
+                    RoundingModule.ClosedStartE = CDbl(part2)
+                ElseIf RoundingModule.TraverseKind = 2 Then
                     line = reader.ReadLine
                     SplitPair(line, part1, part2)
-                    RoundingModule.NameC = part1
-                    RoundingModule.NameB = part2
+                    RoundingModule.OpenBacksightName = part1
+                    RoundingModule.OpenStartName = part2
                     line = reader.ReadLine
                     SplitPair(line, part1, part2)
-                    RoundingModule.NameD = part1
-                    RoundingModule.NameA = part2
+                    RoundingModule.OpenEndName = part1
+                    RoundingModule.OpenForesightName = part2
                     line = reader.ReadLine
                     SplitPair(line, part1, part2)
-                    RoundingModule.ScalarX = CDbl(part1)
-                    RoundingModule.ScalarAb = CDbl(part2)
+                    RoundingModule.OpenStartAzimuth = CDbl(part1)
+                    RoundingModule.OpenEndAzimuth = CDbl(part2)
                     line = reader.ReadLine
                     SplitPair(line, part1, part2)
-                    RoundingModule.ScalarAa = CDbl(part1)
-                    RoundingModule.ScalarZ = CDbl(part2)
+                    RoundingModule.OpenStartN = CDbl(part1)
+                    RoundingModule.OpenStartE = CDbl(part2)
                     line = reader.ReadLine
                     SplitPair(line, part1, part2)
-                    RoundingModule.ScalarY = CDbl(part1)
-                    RoundingModule.ScalarAc = CDbl(part2)
+                    RoundingModule.OpenEndN = CDbl(part1)
+                    RoundingModule.OpenEndE = CDbl(part2)
                 End If
 
                 line = reader.ReadLine
-                RoundingModule.IntSlotG = CInt(line)
-                ReDim RoundingModule.LabelArray(RoundingModule.IntSlotG)
-                ReDim RoundingModule.SeriesN(RoundingModule.IntSlotG)
-                ReDim RoundingModule.SeriesE(RoundingModule.IntSlotG)
-                ReDim RoundingModule.SeriesK(RoundingModule.IntSlotG)
-                ReDim RoundingModule.SeriesL(RoundingModule.IntSlotG)
-                ReDim RoundingModule.SeriesB(RoundingModule.IntSlotG)
+                RoundingModule.TraverseCount = CInt(line)
+                ReDim RoundingModule.TraverseNames(RoundingModule.TraverseCount)
+                ReDim RoundingModule.TraverseAngles(RoundingModule.TraverseCount)
+                ReDim RoundingModule.TraverseDistances(RoundingModule.TraverseCount)
+                ReDim RoundingModule.TraverseNorth(RoundingModule.TraverseCount)
+                ReDim RoundingModule.TraverseEast(RoundingModule.TraverseCount)
+                ReDim RoundingModule.TraverseAzimuths(RoundingModule.TraverseCount)
 
-                If SurveyCalculator.क़ = 1 And RoundingModule.IntSlotG > 0 Then
+                If SurveyCalculator.क़ = 1 And RoundingModule.TraverseCount > 0 Then
                     seriesCheck.Checked = True
                 End If
 
-                If RoundingModule.IntSlotG > 1 Then
+                If RoundingModule.TraverseCount > 1 Then
                     If SurveyCalculator.क़ = 0 Then
-                        For i = 1 To RoundingModule.IntSlotG
+                        For i = 1 To RoundingModule.TraverseCount
                             line = reader.ReadLine
                             SplitTriple(line, part1, part2, part3)
-                            RoundingModule.LabelArray(i - 1) = part1
-                            RoundingModule.SeriesN(i - 1) = CDbl(part2)
-                            RoundingModule.SeriesE(i - 1) = CDbl(part3)
+                            RoundingModule.TraverseNames(i - 1) = part1
+                            RoundingModule.TraverseAngles(i - 1) = CDbl(part2)
+                            RoundingModule.TraverseDistances(i - 1) = CDbl(part3)
                         Next
                     End If
 
-                    For i = 1 To RoundingModule.IntSlotG
+                    For i = 1 To RoundingModule.TraverseCount
                         line = reader.ReadLine
                         If SurveyCalculator.क़ = 0 Then
                             SplitTriple(line, part1, part2, part3)
-                            RoundingModule.SeriesK(i - 1) = CDbl(part1)
-                            RoundingModule.SeriesL(i - 1) = CDbl(part2)
-                            RoundingModule.SeriesB(i - 1) = CDbl(part3)
+                            RoundingModule.TraverseNorth(i - 1) = CDbl(part1)
+                            RoundingModule.TraverseEast(i - 1) = CDbl(part2)
+                            RoundingModule.TraverseAzimuths(i - 1) = CDbl(part3)
                         Else
                             SplitTriple(line, part1, part2, part3)
-                            RoundingModule.LabelArray(i - 1) = part1
-                            RoundingModule.SeriesK(i - 1) = CDbl(part2)
-                            RoundingModule.SeriesL(i - 1) = CDbl(part3)
+                            RoundingModule.TraverseNames(i - 1) = part1
+                            RoundingModule.TraverseNorth(i - 1) = CDbl(part2)
+                            RoundingModule.TraverseEast(i - 1) = CDbl(part3)
                         End If
                     Next
 
-                    For i = 1 To RoundingModule.IntSlotG
+                    For i = 1 To RoundingModule.TraverseCount
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.lv(i - 1) = CDbl(part1)
-                        SurveyCalculator.lu(i - 1) = CDbl(part2)
+                        SurveyCalculator.TraverseLabelDy(i - 1) = CDbl(part1)
+                        SurveyCalculator.TraverseLabelDx(i - 1) = CDbl(part2)
                     Next
                 End If
 
                 line = reader.ReadLine
-                RoundingModule.IntSlotI = CInt(line)
-                If RoundingModule.IntSlotI > 0 Then
+                RoundingModule.SideShotStationCount = CInt(line)
+                If RoundingModule.SideShotStationCount > 0 Then
                     chkStep3.Checked = True
-                    For RoundingModule.IntSlotE = 1 To RoundingModule.IntSlotI
+                    For RoundingModule.SharedLoopJ = 1 To RoundingModule.SideShotStationCount
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
-                        RoundingModule.IndexTable(RoundingModule.IntSlotE) = CInt(part1)
-                        RoundingModule.LabelRowsA(RoundingModule.IntSlotE) = part2
-                        RoundingModule.VectorB(RoundingModule.IntSlotE) = CDbl(part3)
+                        RoundingModule.ShotsPerStation(RoundingModule.SharedLoopJ) = CInt(part1)
+                        RoundingModule.SideShotBacksightNames(RoundingModule.SharedLoopJ) = part2
+                        RoundingModule.SideShotBackAzimuths(RoundingModule.SharedLoopJ) = CDbl(part3)
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
-                        RoundingModule.LabelRowsB(RoundingModule.IntSlotE) = part1
-                        RoundingModule.VectorD(RoundingModule.IntSlotE) = CDbl(part2)
-                        RoundingModule.VectorA(RoundingModule.IntSlotE) = CDbl(part3)
-                        If RoundingModule.IndexTable(RoundingModule.IntSlotE) > 0 Then
-                            For i = 1 To RoundingModule.IndexTable(RoundingModule.IntSlotE)
+                        RoundingModule.SideShotStationNames(RoundingModule.SharedLoopJ) = part1
+                        RoundingModule.SideShotStationNorth(RoundingModule.SharedLoopJ) = CDbl(part2)
+                        RoundingModule.SideShotStationEast(RoundingModule.SharedLoopJ) = CDbl(part3)
+                        If RoundingModule.ShotsPerStation(RoundingModule.SharedLoopJ) > 0 Then
+                            For i = 1 To RoundingModule.ShotsPerStation(RoundingModule.SharedLoopJ)
                                 line = reader.ReadLine
                                 SplitTriple(line, part1, part2, part3)
-                                RoundingModule.LabelGridA(i - 1, RoundingModule.IntSlotE) = part1
-                                RoundingModule.MatrixG(i - 1, RoundingModule.IntSlotE) = CDbl(part2)
-                                RoundingModule.MatrixH(i - 1, RoundingModule.IntSlotE) = CDbl(part3)
+                                RoundingModule.SideShotNames(i - 1, RoundingModule.SharedLoopJ) = part1
+                                RoundingModule.SideShotAngles(i - 1, RoundingModule.SharedLoopJ) = CDbl(part2)
+                                RoundingModule.SideShotDistances(i - 1, RoundingModule.SharedLoopJ) = CDbl(part3)
                                 line = reader.ReadLine
                                 SplitPair(line, part1, part2)
-                                RoundingModule.MatrixB(i - 1, RoundingModule.IntSlotE) = CDbl(part1)
-                                RoundingModule.MatrixD(i - 1, RoundingModule.IntSlotE) = CDbl(part2)
+                                RoundingModule.SideShotNorth(i - 1, RoundingModule.SharedLoopJ) = CDbl(part1)
+                                RoundingModule.SideShotEast(i - 1, RoundingModule.SharedLoopJ) = CDbl(part2)
                                 line = reader.ReadLine
                                 SplitPair(line, part1, part2)
-                                SurveyCalculator.lt(i - 1, RoundingModule.IntSlotE) = CDbl(part1)
-                                SurveyCalculator.ls(i - 1, RoundingModule.IntSlotE) = CDbl(part2)
+                                SurveyCalculator.SideShotLabelDy(i - 1, RoundingModule.SharedLoopJ) = CDbl(part1)
+                                SurveyCalculator.SideShotLabelDx(i - 1, RoundingModule.SharedLoopJ) = CDbl(part2)
                             Next
                         End If
                     Next
                 End If
 
                 line = reader.ReadLine
-                RoundingModule.IntSlotL = CInt(line)
-                If RoundingModule.IntSlotL > 0 Then
+                RoundingModule.TieSetupCount = CInt(line)
+                If RoundingModule.TieSetupCount > 0 Then
                     DetailMenuItem.Checked = True
-                    For RoundingModule.IntSlotE = 1 To RoundingModule.IntSlotL
+                    For RoundingModule.SharedLoopJ = 1 To RoundingModule.TieSetupCount
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
-                        RoundingModule.IndexVector(RoundingModule.IntSlotE) = CInt(part1)
-                        RoundingModule.LabelsD(RoundingModule.IntSlotE) = part2
-                        RoundingModule.VectorG(RoundingModule.IntSlotE) = CDbl(part3)
+                        RoundingModule.TiesPerSetup(RoundingModule.SharedLoopJ) = CInt(part1)
+                        RoundingModule.TieBacksightNames(RoundingModule.SharedLoopJ) = part2
+                        RoundingModule.TieBackAzimuths(RoundingModule.SharedLoopJ) = CDbl(part3)
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
-                        RoundingModule.LabelsC(RoundingModule.IntSlotE) = part1
-                        RoundingModule.VectorF(RoundingModule.IntSlotE) = CDbl(part2)
-                        RoundingModule.VectorE(RoundingModule.IntSlotE) = CDbl(part3)
-                        If RoundingModule.IndexVector(RoundingModule.IntSlotE) > 0 Then
-                            For i = 1 To RoundingModule.IndexVector(RoundingModule.IntSlotE)
+                        RoundingModule.TieStationNames(RoundingModule.SharedLoopJ) = part1
+                        RoundingModule.TieStationNorth(RoundingModule.SharedLoopJ) = CDbl(part2)
+                        RoundingModule.TieStationEast(RoundingModule.SharedLoopJ) = CDbl(part3)
+                        If RoundingModule.TiesPerSetup(RoundingModule.SharedLoopJ) > 0 Then
+                            For i = 1 To RoundingModule.TiesPerSetup(RoundingModule.SharedLoopJ)
                                 line = reader.ReadLine
                                 SplitTriple(line, part1, part2, part3)
-                                RoundingModule.LabelGridB(i - 1, RoundingModule.IntSlotE) = part1
-                                RoundingModule.MatrixO(i - 1, RoundingModule.IntSlotE) = CDbl(part2)
-                                RoundingModule.MatrixP(i - 1, RoundingModule.IntSlotE) = CDbl(part3)
+                                RoundingModule.MarkerNames(i - 1, RoundingModule.SharedLoopJ) = part1
+                                RoundingModule.TieAngles(i - 1, RoundingModule.SharedLoopJ) = CDbl(part2)
+                                RoundingModule.TieDistances(i - 1, RoundingModule.SharedLoopJ) = CDbl(part3)
                                 line = reader.ReadLine
                                 SplitPair(line, part1, part2)
-                                RoundingModule.MatrixK(i - 1, RoundingModule.IntSlotE) = CDbl(part1)
-                                RoundingModule.MatrixJ(i - 1, RoundingModule.IntSlotE) = CDbl(part2)
+                                RoundingModule.MarkerNorth(i - 1, RoundingModule.SharedLoopJ) = CDbl(part1)
+                                RoundingModule.MarkerEast(i - 1, RoundingModule.SharedLoopJ) = CDbl(part2)
                                 line = reader.ReadLine
                                 SplitPair(line, part1, part2)
-                                SurveyCalculator.lr(i - 1, RoundingModule.IntSlotE) = CDbl(part1)
-                                SurveyCalculator.lq(i - 1, RoundingModule.IntSlotE) = CDbl(part2)
+                                SurveyCalculator.MarkerLabelDy(i - 1, RoundingModule.SharedLoopJ) = CDbl(part1)
+                                SurveyCalculator.MarkerLabelDx(i - 1, RoundingModule.SharedLoopJ) = CDbl(part2)
                             Next
                         End If
                     Next
                 End If
 
                 line = reader.ReadLine
-                SurveyCalculator.Column59Count = CInt(line)
-                RoundingModule.IntSlotE = 59
-                If SurveyCalculator.Column59Count > 1 Then
-                    For i = 1 To SurveyCalculator.Column59Count - 1
+                SurveyCalculator.PlacedPointCount = CInt(line)
+                RoundingModule.SharedLoopJ = 59
+                If SurveyCalculator.PlacedPointCount > 1 Then
+                    For i = 1 To SurveyCalculator.PlacedPointCount - 1
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
-                        RoundingModule.LabelGridB(i, RoundingModule.IntSlotE) = part1
-                        RoundingModule.MatrixK(i, RoundingModule.IntSlotE) = CDbl(part2)
-                        RoundingModule.MatrixJ(i, RoundingModule.IntSlotE) = CDbl(part3)
+                        RoundingModule.MarkerNames(i, RoundingModule.SharedLoopJ) = part1
+                        RoundingModule.MarkerNorth(i, RoundingModule.SharedLoopJ) = CDbl(part2)
+                        RoundingModule.MarkerEast(i, RoundingModule.SharedLoopJ) = CDbl(part3)
                     Next
-                    For i = 1 To SurveyCalculator.Column59Count - 1
+                    For i = 1 To SurveyCalculator.PlacedPointCount - 1
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.lr(i, RoundingModule.IntSlotE) = CDbl(part1)
-                        SurveyCalculator.lq(i, RoundingModule.IntSlotE) = CDbl(part2)
+                        SurveyCalculator.MarkerLabelDy(i, RoundingModule.SharedLoopJ) = CDbl(part1)
+                        SurveyCalculator.MarkerLabelDx(i, RoundingModule.SharedLoopJ) = CDbl(part2)
                     Next
                 End If
 
                 line = reader.ReadLine
-                SurveyCalculator.Column58Count = CInt(line)
-                RoundingModule.IntSlotE = 58
-                If SurveyCalculator.Column58Count > 1 Then
-                    For i = 1 To SurveyCalculator.Column58Count - 1
+                SurveyCalculator.PerpPointCount = CInt(line)
+                RoundingModule.SharedLoopJ = 58
+                If SurveyCalculator.PerpPointCount > 1 Then
+                    For i = 1 To SurveyCalculator.PerpPointCount - 1
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
-                        RoundingModule.LabelGridB(i, RoundingModule.IntSlotE) = part1
-                        RoundingModule.MatrixK(i, RoundingModule.IntSlotE) = CDbl(part2)
-                        RoundingModule.MatrixJ(i, RoundingModule.IntSlotE) = CDbl(part3)
+                        RoundingModule.MarkerNames(i, RoundingModule.SharedLoopJ) = part1
+                        RoundingModule.MarkerNorth(i, RoundingModule.SharedLoopJ) = CDbl(part2)
+                        RoundingModule.MarkerEast(i, RoundingModule.SharedLoopJ) = CDbl(part3)
                     Next
-                    For i = 1 To SurveyCalculator.Column58Count - 1
+                    For i = 1 To SurveyCalculator.PerpPointCount - 1
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.lr(i, RoundingModule.IntSlotE) = CDbl(part1)
-                        SurveyCalculator.lq(i, RoundingModule.IntSlotE) = CDbl(part2)
+                        SurveyCalculator.MarkerLabelDy(i, RoundingModule.SharedLoopJ) = CDbl(part1)
+                        SurveyCalculator.MarkerLabelDx(i, RoundingModule.SharedLoopJ) = CDbl(part2)
                     Next
                 End If
 
                 line = reader.ReadLine
-                SurveyCalculator.Column57Count = CInt(line)
-                RoundingModule.IntSlotE = 57
-                If SurveyCalculator.Column57Count > 1 Then
-                    For i = 1 To SurveyCalculator.Column57Count - 1
+                SurveyCalculator.AngDistPointCount = CInt(line)
+                RoundingModule.SharedLoopJ = 57
+                If SurveyCalculator.AngDistPointCount > 1 Then
+                    For i = 1 To SurveyCalculator.AngDistPointCount - 1
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
-                        RoundingModule.LabelGridB(i, RoundingModule.IntSlotE) = part1
-                        RoundingModule.MatrixK(i, RoundingModule.IntSlotE) = CDbl(part2)
-                        RoundingModule.MatrixJ(i, RoundingModule.IntSlotE) = CDbl(part3)
+                        RoundingModule.MarkerNames(i, RoundingModule.SharedLoopJ) = part1
+                        RoundingModule.MarkerNorth(i, RoundingModule.SharedLoopJ) = CDbl(part2)
+                        RoundingModule.MarkerEast(i, RoundingModule.SharedLoopJ) = CDbl(part3)
                     Next
-                    For i = 1 To SurveyCalculator.Column57Count - 1
+                    For i = 1 To SurveyCalculator.AngDistPointCount - 1
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.lr(i, RoundingModule.IntSlotE) = CDbl(part1)
-                        SurveyCalculator.lq(i, RoundingModule.IntSlotE) = CDbl(part2)
+                        SurveyCalculator.MarkerLabelDy(i, RoundingModule.SharedLoopJ) = CDbl(part1)
+                        SurveyCalculator.MarkerLabelDx(i, RoundingModule.SharedLoopJ) = CDbl(part2)
                     Next
                 End If
 
                 line = reader.ReadLine
-                SurveyCalculator.Column56Count = CInt(line)
-                RoundingModule.IntSlotE = 56
-                If SurveyCalculator.Column56Count > 1 Then
-                    For i = 1 To SurveyCalculator.Column56Count - 1
+                SurveyCalculator.AzDistPointCount = CInt(line)
+                RoundingModule.SharedLoopJ = 56
+                If SurveyCalculator.AzDistPointCount > 1 Then
+                    For i = 1 To SurveyCalculator.AzDistPointCount - 1
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
-                        RoundingModule.LabelGridB(i, RoundingModule.IntSlotE) = part1
-                        RoundingModule.MatrixK(i, RoundingModule.IntSlotE) = CDbl(part2)
-                        RoundingModule.MatrixJ(i, RoundingModule.IntSlotE) = CDbl(part3)
+                        RoundingModule.MarkerNames(i, RoundingModule.SharedLoopJ) = part1
+                        RoundingModule.MarkerNorth(i, RoundingModule.SharedLoopJ) = CDbl(part2)
+                        RoundingModule.MarkerEast(i, RoundingModule.SharedLoopJ) = CDbl(part3)
                     Next
-                    For i = 1 To SurveyCalculator.Column56Count - 1
+                    For i = 1 To SurveyCalculator.AzDistPointCount - 1
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.lr(i, RoundingModule.IntSlotE) = CDbl(part1)
-                        SurveyCalculator.lq(i, RoundingModule.IntSlotE) = CDbl(part2)
+                        SurveyCalculator.MarkerLabelDy(i, RoundingModule.SharedLoopJ) = CDbl(part1)
+                        SurveyCalculator.MarkerLabelDx(i, RoundingModule.SharedLoopJ) = CDbl(part2)
                     Next
                 End If
 
                 line = reader.ReadLine
-                SurveyCalculator.Column55Count = CInt(line)
-                RoundingModule.IntSlotE = 55
-                If SurveyCalculator.Column55Count > 1 Then
-                    For i = 1 To SurveyCalculator.Column55Count - 1
+                SurveyCalculator.DistDistPointCount = CInt(line)
+                RoundingModule.SharedLoopJ = 55
+                If SurveyCalculator.DistDistPointCount > 1 Then
+                    For i = 1 To SurveyCalculator.DistDistPointCount - 1
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
-                        RoundingModule.LabelGridB(i, RoundingModule.IntSlotE) = part1
-                        RoundingModule.MatrixK(i, RoundingModule.IntSlotE) = CDbl(part2)
-                        RoundingModule.MatrixJ(i, RoundingModule.IntSlotE) = CDbl(part3)
+                        RoundingModule.MarkerNames(i, RoundingModule.SharedLoopJ) = part1
+                        RoundingModule.MarkerNorth(i, RoundingModule.SharedLoopJ) = CDbl(part2)
+                        RoundingModule.MarkerEast(i, RoundingModule.SharedLoopJ) = CDbl(part3)
                     Next
-                    For i = 1 To SurveyCalculator.Column55Count - 1
+                    For i = 1 To SurveyCalculator.DistDistPointCount - 1
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.lr(i, RoundingModule.IntSlotE) = CDbl(part1)
-                        SurveyCalculator.lq(i, RoundingModule.IntSlotE) = CDbl(part2)
+                        SurveyCalculator.MarkerLabelDy(i, RoundingModule.SharedLoopJ) = CDbl(part1)
+                        SurveyCalculator.MarkerLabelDx(i, RoundingModule.SharedLoopJ) = CDbl(part2)
                     Next
                 End If
 
                 line = reader.ReadLine
-                SurveyCalculator.Column54Count = CInt(line)
-                RoundingModule.IntSlotE = 54
-                If SurveyCalculator.Column54Count > 1 Then
-                    For i = 1 To SurveyCalculator.Column54Count - 1
+                SurveyCalculator.SplitOnePointCount = CInt(line)
+                RoundingModule.SharedLoopJ = 54
+                If SurveyCalculator.SplitOnePointCount > 1 Then
+                    For i = 1 To SurveyCalculator.SplitOnePointCount - 1
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
-                        RoundingModule.LabelGridB(i, RoundingModule.IntSlotE) = part1
-                        RoundingModule.MatrixK(i, RoundingModule.IntSlotE) = CDbl(part2)
-                        RoundingModule.MatrixJ(i, RoundingModule.IntSlotE) = CDbl(part3)
+                        RoundingModule.MarkerNames(i, RoundingModule.SharedLoopJ) = part1
+                        RoundingModule.MarkerNorth(i, RoundingModule.SharedLoopJ) = CDbl(part2)
+                        RoundingModule.MarkerEast(i, RoundingModule.SharedLoopJ) = CDbl(part3)
                     Next
-                    For i = 1 To SurveyCalculator.Column54Count - 1
+                    For i = 1 To SurveyCalculator.SplitOnePointCount - 1
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.lr(i, RoundingModule.IntSlotE) = CDbl(part1)
-                        SurveyCalculator.lq(i, RoundingModule.IntSlotE) = CDbl(part2)
+                        SurveyCalculator.MarkerLabelDy(i, RoundingModule.SharedLoopJ) = CDbl(part1)
+                        SurveyCalculator.MarkerLabelDx(i, RoundingModule.SharedLoopJ) = CDbl(part2)
                     Next
                 End If
 
                 line = reader.ReadLine
-                SurveyCalculator.Column53Count = CInt(line)
-                RoundingModule.IntSlotE = 53
-                If SurveyCalculator.Column53Count > 1 Then
-                    For i = 1 To SurveyCalculator.Column53Count - 1
+                SurveyCalculator.SplitTwoPointCount = CInt(line)
+                RoundingModule.SharedLoopJ = 53
+                If SurveyCalculator.SplitTwoPointCount > 1 Then
+                    For i = 1 To SurveyCalculator.SplitTwoPointCount - 1
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
-                        RoundingModule.LabelGridB(i, RoundingModule.IntSlotE) = part1
-                        RoundingModule.MatrixK(i, RoundingModule.IntSlotE) = CDbl(part2)
-                        RoundingModule.MatrixJ(i, RoundingModule.IntSlotE) = CDbl(part3)
+                        RoundingModule.MarkerNames(i, RoundingModule.SharedLoopJ) = part1
+                        RoundingModule.MarkerNorth(i, RoundingModule.SharedLoopJ) = CDbl(part2)
+                        RoundingModule.MarkerEast(i, RoundingModule.SharedLoopJ) = CDbl(part3)
                     Next
-                    For i = 1 To SurveyCalculator.Column53Count - 1
+                    For i = 1 To SurveyCalculator.SplitTwoPointCount - 1
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.lr(i, RoundingModule.IntSlotE) = CDbl(part1)
-                        SurveyCalculator.lq(i, RoundingModule.IntSlotE) = CDbl(part2)
+                        SurveyCalculator.MarkerLabelDy(i, RoundingModule.SharedLoopJ) = CDbl(part1)
+                        SurveyCalculator.MarkerLabelDx(i, RoundingModule.SharedLoopJ) = CDbl(part2)
                     Next
                 End If
 
                 line = reader.ReadLine
-                SurveyCalculator.Column52Count = CInt(line)
-                RoundingModule.IntSlotE = 52
-                If SurveyCalculator.Column52Count > 1 Then
+                SurveyCalculator.IntervalPointCount = CInt(line)
+                RoundingModule.SharedLoopJ = 52
+                If SurveyCalculator.IntervalPointCount > 1 Then
                     table52Check.Checked = True
-                    For i = 1 To SurveyCalculator.Column52Count - 1
+                    For i = 1 To SurveyCalculator.IntervalPointCount - 1
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
-                        RoundingModule.LabelGridB(i, RoundingModule.IntSlotE) = part1
-                        RoundingModule.MatrixK(i, RoundingModule.IntSlotE) = CDbl(part2)
-                        RoundingModule.MatrixJ(i, RoundingModule.IntSlotE) = CDbl(part3)
+                        RoundingModule.MarkerNames(i, RoundingModule.SharedLoopJ) = part1
+                        RoundingModule.MarkerNorth(i, RoundingModule.SharedLoopJ) = CDbl(part2)
+                        RoundingModule.MarkerEast(i, RoundingModule.SharedLoopJ) = CDbl(part3)
                     Next
-                    For i = 1 To SurveyCalculator.Column52Count - 1
+                    For i = 1 To SurveyCalculator.IntervalPointCount - 1
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.lr(i, RoundingModule.IntSlotE) = CDbl(part1)
-                        SurveyCalculator.lq(i, RoundingModule.IntSlotE) = CDbl(part2)
+                        SurveyCalculator.MarkerLabelDy(i, RoundingModule.SharedLoopJ) = CDbl(part1)
+                        SurveyCalculator.MarkerLabelDx(i, RoundingModule.SharedLoopJ) = CDbl(part2)
                     Next
                 End If
 
                 line = reader.ReadLine
-                SurveyCalculator.Column51Count = CInt(line)
-                RoundingModule.IntSlotE = 51
-                If SurveyCalculator.Column51Count > 1 Then
+                SurveyCalculator.WalkPointCount = CInt(line)
+                RoundingModule.SharedLoopJ = 51
+                If SurveyCalculator.WalkPointCount > 1 Then
                     Ԍ.Checked = True
-                    For i = 1 To SurveyCalculator.Column51Count - 1
+                    For i = 1 To SurveyCalculator.WalkPointCount - 1
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
-                        RoundingModule.LabelGridB(i, RoundingModule.IntSlotE) = part1
-                        RoundingModule.MatrixK(i, RoundingModule.IntSlotE) = CDbl(part2)
-                        RoundingModule.MatrixJ(i, RoundingModule.IntSlotE) = CDbl(part3)
+                        RoundingModule.MarkerNames(i, RoundingModule.SharedLoopJ) = part1
+                        RoundingModule.MarkerNorth(i, RoundingModule.SharedLoopJ) = CDbl(part2)
+                        RoundingModule.MarkerEast(i, RoundingModule.SharedLoopJ) = CDbl(part3)
                     Next
-                    For i = 1 To SurveyCalculator.Column51Count - 1
+                    For i = 1 To SurveyCalculator.WalkPointCount - 1
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.lr(i, RoundingModule.IntSlotE) = CDbl(part1)
-                        SurveyCalculator.lq(i, RoundingModule.IntSlotE) = CDbl(part2)
+                        SurveyCalculator.MarkerLabelDy(i, RoundingModule.SharedLoopJ) = CDbl(part1)
+                        SurveyCalculator.MarkerLabelDx(i, RoundingModule.SharedLoopJ) = CDbl(part2)
                     Next
                 End If
 
                 line = reader.ReadLine
-                SurveyCalculator.Column50Count = CInt(line)
-                RoundingModule.IntSlotE = 50
-                If SurveyCalculator.Column50Count > 0 Then
+                SurveyCalculator.KnownPointCount = CInt(line)
+                RoundingModule.SharedLoopJ = 50
+                If SurveyCalculator.KnownPointCount > 0 Then
                     CompleteMenuItem.Checked = True
-                    For i = 1 To SurveyCalculator.Column50Count
+                    For i = 1 To SurveyCalculator.KnownPointCount
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
-                        RoundingModule.LabelGridB(i, RoundingModule.IntSlotE) = part1
-                        RoundingModule.MatrixK(i, RoundingModule.IntSlotE) = CDbl(part2)
-                        RoundingModule.MatrixJ(i, RoundingModule.IntSlotE) = CDbl(part3)
+                        RoundingModule.MarkerNames(i, RoundingModule.SharedLoopJ) = part1
+                        RoundingModule.MarkerNorth(i, RoundingModule.SharedLoopJ) = CDbl(part2)
+                        RoundingModule.MarkerEast(i, RoundingModule.SharedLoopJ) = CDbl(part3)
                     Next
-                    For i = 1 To SurveyCalculator.Column50Count
+                    For i = 1 To SurveyCalculator.KnownPointCount
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.lr(i, RoundingModule.IntSlotE) = CDbl(part1)
-                        SurveyCalculator.lq(i, RoundingModule.IntSlotE) = CDbl(part2)
+                        SurveyCalculator.MarkerLabelDy(i, RoundingModule.SharedLoopJ) = CDbl(part1)
+                        SurveyCalculator.MarkerLabelDx(i, RoundingModule.SharedLoopJ) = CDbl(part2)
                     Next
                 End If
 
@@ -434,11 +434,11 @@ Partial Public Class MainForm
                         line = reader.ReadLine
                         SurveyCalculator.ࡱ(i) = CInt(line)
                         If SurveyCalculator.ࡱ(i) > 1 Then
-                            For RoundingModule.IntSlotE = 1 To SurveyCalculator.ࡱ(i)
+                            For RoundingModule.SharedLoopJ = 1 To SurveyCalculator.ࡱ(i)
                                 line = reader.ReadLine
                                 SplitPair(line, part1, part2)
-                                SurveyCalculator.ࡳ(i, RoundingModule.IntSlotE) = CDbl(part1)
-                                SurveyCalculator.ࡴ(i, RoundingModule.IntSlotE) = CDbl(part2)
+                                SurveyCalculator.ࡳ(i, RoundingModule.SharedLoopJ) = CDbl(part1)
+                                SurveyCalculator.ࡴ(i, RoundingModule.SharedLoopJ) = CDbl(part2)
                             Next
                         End If
                     Next
@@ -452,11 +452,11 @@ Partial Public Class MainForm
                         line = reader.ReadLine
                         SurveyCalculator.ࢀ(i) = CInt(line)
                         If SurveyCalculator.ࢀ(i) > 1 Then
-                            For RoundingModule.IntSlotE = 1 To SurveyCalculator.ࢀ(i)
+                            For RoundingModule.SharedLoopJ = 1 To SurveyCalculator.ࢀ(i)
                                 line = reader.ReadLine
                                 SplitPair(line, part1, part2)
-                                SurveyCalculator.ࢁ(i, RoundingModule.IntSlotE) = CDbl(part1)
-                                SurveyCalculator.ࢂ(i, RoundingModule.IntSlotE) = CDbl(part2)
+                                SurveyCalculator.ࢁ(i, RoundingModule.SharedLoopJ) = CDbl(part1)
+                                SurveyCalculator.ࢂ(i, RoundingModule.SharedLoopJ) = CDbl(part2)
                             Next
                         End If
                     Next
@@ -470,11 +470,11 @@ Partial Public Class MainForm
                         line = reader.ReadLine
                         SurveyCalculator.ic(i) = CInt(line)
                         If SurveyCalculator.ic(i) > 1 Then
-                            For RoundingModule.IntSlotE = 1 To SurveyCalculator.ic(i)
+                            For RoundingModule.SharedLoopJ = 1 To SurveyCalculator.ic(i)
                                 line = reader.ReadLine
                                 SplitPair(line, part1, part2)
-                                SurveyCalculator.id(i, RoundingModule.IntSlotE) = CDbl(part1)
-                                SurveyCalculator.ie(i, RoundingModule.IntSlotE) = CDbl(part2)
+                                SurveyCalculator.id(i, RoundingModule.SharedLoopJ) = CDbl(part1)
+                                SurveyCalculator.ie(i, RoundingModule.SharedLoopJ) = CDbl(part2)
                             Next
                         End If
                     Next

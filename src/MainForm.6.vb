@@ -12,9 +12,9 @@ Partial Public Class MainForm
         If SurveyCalculator.PointLayerA = 1 Or SurveyCalculator.PointLayerB = 1 Or SurveyCalculator.PointLayerC = 1 Then
             Dim i As Integer
             Dim markTop, markLeft As Double
-            For i = 0 To RoundingModule.IntSlotG - 1
-                markLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.SeriesL(i) - SurveyCalculator.ޏ))    '左
-                markTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.SeriesK(i) - SurveyCalculator.ސ))   '上
+            For i = 0 To RoundingModule.TraverseCount - 1
+                markLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.TraverseEast(i) - SurveyCalculator.ޏ))    '左
+                markTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.TraverseNorth(i) - SurveyCalculator.ސ))   '上
                 ' With ډ 1 the hit box runs from 6 left and up of the point to 14 right
                 ' and down, 20 units square.
                 markLeft = markLeft - ډ * 6
@@ -34,7 +34,7 @@ Partial Public Class MainForm
                     End If
                     HitTestBenchmark = True
                     hitIndex = i
-                    hitLabel = RoundingModule.LabelArray(i)
+                    hitLabel = RoundingModule.TraverseNames(i)
                     ' When boxes overlap, the lowest index wins.
                     Exit For
                 End If

@@ -6,36 +6,36 @@ Partial Public Class MainForm
         Dim firstRow As Integer = 1
 
         ' Unset bounds (0) are seeded from the first point of the column not deleted.
-        Do While firstRow < intx And RoundingModule.MatrixJ(firstRow, inting) = -9999.99999
+        Do While firstRow < intx And RoundingModule.MarkerEast(firstRow, inting) = -9999.99999
             firstRow += 1
         Loop
-        If RoundingModule.MatrixJ(firstRow, inting) <> -9999.99999 Then
+        If RoundingModule.MarkerEast(firstRow, inting) <> -9999.99999 Then
             If SurveyCalculator.MinEast = 0 Then
-                SurveyCalculator.MinEast = RoundingModule.MatrixJ(firstRow, inting)
+                SurveyCalculator.MinEast = RoundingModule.MarkerEast(firstRow, inting)
             End If
             If SurveyCalculator.MinNorth = 0 Then
-                SurveyCalculator.MinNorth = RoundingModule.MatrixK(firstRow, inting)
+                SurveyCalculator.MinNorth = RoundingModule.MarkerNorth(firstRow, inting)
             End If
             If SurveyCalculator.MaxEast = 0 Then
-                SurveyCalculator.MaxEast = RoundingModule.MatrixJ(firstRow, inting)
+                SurveyCalculator.MaxEast = RoundingModule.MarkerEast(firstRow, inting)
             End If
             If SurveyCalculator.MaxNorth = 0 Then
-                SurveyCalculator.MaxNorth = RoundingModule.MatrixK(firstRow, inting)
+                SurveyCalculator.MaxNorth = RoundingModule.MarkerNorth(firstRow, inting)
             End If
         End If
-        For RoundingModule.IntSlotE = 1 To intx
-            If RoundingModule.MatrixJ(RoundingModule.IntSlotE, inting) <> -9999.99999 Then
-                If RoundingModule.MatrixJ(RoundingModule.IntSlotE, inting) >= SurveyCalculator.MaxEast Then
-                    SurveyCalculator.MaxEast = RoundingModule.MatrixJ(RoundingModule.IntSlotE, inting)
+        For RoundingModule.SharedLoopJ = 1 To intx
+            If RoundingModule.MarkerEast(RoundingModule.SharedLoopJ, inting) <> -9999.99999 Then
+                If RoundingModule.MarkerEast(RoundingModule.SharedLoopJ, inting) >= SurveyCalculator.MaxEast Then
+                    SurveyCalculator.MaxEast = RoundingModule.MarkerEast(RoundingModule.SharedLoopJ, inting)
                 End If
-                If RoundingModule.MatrixJ(RoundingModule.IntSlotE, inting) <= SurveyCalculator.MinEast Then
-                    SurveyCalculator.MinEast = RoundingModule.MatrixJ(RoundingModule.IntSlotE, inting)
+                If RoundingModule.MarkerEast(RoundingModule.SharedLoopJ, inting) <= SurveyCalculator.MinEast Then
+                    SurveyCalculator.MinEast = RoundingModule.MarkerEast(RoundingModule.SharedLoopJ, inting)
                 End If
-                If RoundingModule.MatrixK(RoundingModule.IntSlotE, inting) >= SurveyCalculator.MaxNorth Then
-                    SurveyCalculator.MaxNorth = RoundingModule.MatrixK(RoundingModule.IntSlotE, inting)
+                If RoundingModule.MarkerNorth(RoundingModule.SharedLoopJ, inting) >= SurveyCalculator.MaxNorth Then
+                    SurveyCalculator.MaxNorth = RoundingModule.MarkerNorth(RoundingModule.SharedLoopJ, inting)
                 End If
-                If RoundingModule.MatrixK(RoundingModule.IntSlotE, inting) <= SurveyCalculator.MinNorth Then
-                    SurveyCalculator.MinNorth = RoundingModule.MatrixK(RoundingModule.IntSlotE, inting)
+                If RoundingModule.MarkerNorth(RoundingModule.SharedLoopJ, inting) <= SurveyCalculator.MinNorth Then
+                    SurveyCalculator.MinNorth = RoundingModule.MarkerNorth(RoundingModule.SharedLoopJ, inting)
                 End If
             End If
         Next
@@ -54,10 +54,10 @@ Partial Public Class MainForm
         m = ClickTolerance / 96
         labelFont = New System.Drawing.Font("tahoma", 8 * m, System.Drawing.FontStyle.Regular)
         dotPen = New System.Drawing.Pen(Color.Black, 1 * m)
-        For RoundingModule.IntSlotE = 1 To arg
-            If RoundingModule.MatrixJ(RoundingModule.IntSlotE, Arg2) <> -9999.99999 And RoundingModule.MatrixK(RoundingModule.IntSlotE, Arg2) <> -9999.99999 Then
-                SurveyCalculator.ScreenX1 = scaleFactor * (RoundingModule.MatrixJ(RoundingModule.IntSlotE, Arg2) - offsetX)
-                SurveyCalculator.ScreenY1 = GridHeight - scaleFactor * (RoundingModule.MatrixK(RoundingModule.IntSlotE, Arg2) - offsetY)
+        For RoundingModule.SharedLoopJ = 1 To arg
+            If RoundingModule.MarkerEast(RoundingModule.SharedLoopJ, Arg2) <> -9999.99999 And RoundingModule.MarkerNorth(RoundingModule.SharedLoopJ, Arg2) <> -9999.99999 Then
+                SurveyCalculator.ScreenX1 = scaleFactor * (RoundingModule.MarkerEast(RoundingModule.SharedLoopJ, Arg2) - offsetX)
+                SurveyCalculator.ScreenY1 = GridHeight - scaleFactor * (RoundingModule.MarkerNorth(RoundingModule.SharedLoopJ, Arg2) - offsetY)
                 g.DrawEllipse(dotPen, CInt(SurveyCalculator.ScreenX1 - 0.03937007874015748 * ClickTolerance), CInt(SurveyCalculator.ScreenY1 - 0.03937007874015748 * ClickTolerance), CInt(0.07874015748031496 * ClickTolerance), CInt(0.07874015748031496 * ClickTolerance))
                 g.DrawEllipse(dotPen, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), 1, 1)
                 charPos = 1
@@ -66,23 +66,23 @@ Partial Public Class MainForm
                 ch = ""
                 hasDash = False
                 Do While ch <> "-"
-                    ch = Mid(RoundingModule.LabelGridB(RoundingModule.IntSlotE, Arg2), charPos, 1)
+                    ch = Mid(RoundingModule.MarkerNames(RoundingModule.SharedLoopJ, Arg2), charPos, 1)
                     If ch = "-" Then
                         dashPos = charPos
                         hasDash = True
-                    ElseIf charPos <= Len(RoundingModule.LabelGridB(RoundingModule.IntSlotE, Arg2)) Then
+                    ElseIf charPos <= Len(RoundingModule.MarkerNames(RoundingModule.SharedLoopJ, Arg2)) Then
                         charPos = charPos + 1
                     Else
                         Exit Do
                     End If
                 Loop
                 If hasDash Then
-                    firstPart = RoundingModule.LabelGridB(RoundingModule.IntSlotE, Arg2).Substring(0, dashPos - 1)
-                    secondPart = Mid(RoundingModule.LabelGridB(RoundingModule.IntSlotE, Arg2), dashPos + 1, Len(RoundingModule.LabelGridB(RoundingModule.IntSlotE, Arg2)) - dashPos)
-                    g.DrawString(firstPart, labelFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + SurveyCalculator.lq(RoundingModule.IntSlotE, Arg2) * m, SurveyCalculator.ScreenY1 + SurveyCalculator.lr(RoundingModule.IntSlotE, Arg2) * m, SurveyCalculator.CenterStringFormat)
-                    g.DrawString(secondPart, labelFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + SurveyCalculator.lq(RoundingModule.IntSlotE, Arg2) * m - 1 * m, SurveyCalculator.ScreenY1 + SurveyCalculator.lr(RoundingModule.IntSlotE, Arg2) * m + 10 * m, SurveyCalculator.CenterStringFormat)
+                    firstPart = RoundingModule.MarkerNames(RoundingModule.SharedLoopJ, Arg2).Substring(0, dashPos - 1)
+                    secondPart = Mid(RoundingModule.MarkerNames(RoundingModule.SharedLoopJ, Arg2), dashPos + 1, Len(RoundingModule.MarkerNames(RoundingModule.SharedLoopJ, Arg2)) - dashPos)
+                    g.DrawString(firstPart, labelFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + SurveyCalculator.MarkerLabelDx(RoundingModule.SharedLoopJ, Arg2) * m, SurveyCalculator.ScreenY1 + SurveyCalculator.MarkerLabelDy(RoundingModule.SharedLoopJ, Arg2) * m, SurveyCalculator.CenterStringFormat)
+                    g.DrawString(secondPart, labelFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + SurveyCalculator.MarkerLabelDx(RoundingModule.SharedLoopJ, Arg2) * m - 1 * m, SurveyCalculator.ScreenY1 + SurveyCalculator.MarkerLabelDy(RoundingModule.SharedLoopJ, Arg2) * m + 10 * m, SurveyCalculator.CenterStringFormat)
                 Else
-                    g.DrawString(RoundingModule.LabelGridB(RoundingModule.IntSlotE, Arg2), labelFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + SurveyCalculator.lq(RoundingModule.IntSlotE, Arg2) * m, SurveyCalculator.ScreenY1 + SurveyCalculator.lr(RoundingModule.IntSlotE, Arg2) * m, SurveyCalculator.CenterStringFormat)
+                    g.DrawString(RoundingModule.MarkerNames(RoundingModule.SharedLoopJ, Arg2), labelFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + SurveyCalculator.MarkerLabelDx(RoundingModule.SharedLoopJ, Arg2) * m, SurveyCalculator.ScreenY1 + SurveyCalculator.MarkerLabelDy(RoundingModule.SharedLoopJ, Arg2) * m, SurveyCalculator.CenterStringFormat)
                 End If
             End If
         Next
@@ -218,32 +218,32 @@ Partial Public Class MainForm
         SoftInputPanel.Enabled = True
         pinSearchTextBox.Text = ""
 
-        If RoundingModule.IntSlotG > 1 Then
-            For i = 1 To RoundingModule.IntSlotG
-                If Not itemList.Items.Contains(RoundingModule.LabelArray(i - 1)) Then
-                    itemList.Items.Add(RoundingModule.LabelArray(i - 1))
+        If RoundingModule.TraverseCount > 1 Then
+            For i = 1 To RoundingModule.TraverseCount
+                If Not itemList.Items.Contains(RoundingModule.TraverseNames(i - 1)) Then
+                    itemList.Items.Add(RoundingModule.TraverseNames(i - 1))
                 End If
             Next
         End If
 
-        If RoundingModule.IntSlotI > 0 Then
-            For col = 1 To RoundingModule.IntSlotI
-                If RoundingModule.IndexTable(col) > 0 Then
-                    For i = 1 To RoundingModule.IndexTable(col)
-                        If Not itemList.Items.Contains(RoundingModule.LabelGridA(i - 1, col)) Then
-                            itemList.Items.Add(RoundingModule.LabelGridA(i - 1, col))
+        If RoundingModule.SideShotStationCount > 0 Then
+            For col = 1 To RoundingModule.SideShotStationCount
+                If RoundingModule.ShotsPerStation(col) > 0 Then
+                    For i = 1 To RoundingModule.ShotsPerStation(col)
+                        If Not itemList.Items.Contains(RoundingModule.SideShotNames(i - 1, col)) Then
+                            itemList.Items.Add(RoundingModule.SideShotNames(i - 1, col))
                         End If
                     Next
                 End If
             Next
         End If
 
-        If RoundingModule.IntSlotL > 0 Then
-            For col = 1 To RoundingModule.IntSlotL
-                If RoundingModule.IndexVector(col) > 0 Then
-                    For i = 1 To RoundingModule.IndexVector(col)
-                        If Not itemList.Items.Contains(RoundingModule.LabelGridB(i - 1, col)) Then
-                            itemList.Items.Add(RoundingModule.LabelGridB(i - 1, col))
+        If RoundingModule.TieSetupCount > 0 Then
+            For col = 1 To RoundingModule.TieSetupCount
+                If RoundingModule.TiesPerSetup(col) > 0 Then
+                    For i = 1 To RoundingModule.TiesPerSetup(col)
+                        If Not itemList.Items.Contains(RoundingModule.MarkerNames(i - 1, col)) Then
+                            itemList.Items.Add(RoundingModule.MarkerNames(i - 1, col))
                         End If
                     Next
                 End If
@@ -251,110 +251,110 @@ Partial Public Class MainForm
         End If
 
         col = 59
-        If SurveyCalculator.Column59Count > 1 Then
-            For i = 1 To SurveyCalculator.Column59Count - 1
-                If RoundingModule.MatrixK(i, col) <> -9999.99999 Then
-                    If Not itemList.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
-                        itemList.Items.Add(RoundingModule.LabelGridB(i, col))
+        If SurveyCalculator.PlacedPointCount > 1 Then
+            For i = 1 To SurveyCalculator.PlacedPointCount - 1
+                If RoundingModule.MarkerNorth(i, col) <> -9999.99999 Then
+                    If Not itemList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
+                        itemList.Items.Add(RoundingModule.MarkerNames(i, col))
                     End If
                 End If
             Next
         End If
 
         col = 58
-        If SurveyCalculator.Column58Count > 1 Then
-            For i = 1 To SurveyCalculator.Column58Count - 1
-                If RoundingModule.MatrixK(i, col) <> -9999.99999 Then
-                    If Not itemList.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
-                        itemList.Items.Add(RoundingModule.LabelGridB(i, col))
+        If SurveyCalculator.PerpPointCount > 1 Then
+            For i = 1 To SurveyCalculator.PerpPointCount - 1
+                If RoundingModule.MarkerNorth(i, col) <> -9999.99999 Then
+                    If Not itemList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
+                        itemList.Items.Add(RoundingModule.MarkerNames(i, col))
                     End If
                 End If
             Next
         End If
 
         col = 52
-        If SurveyCalculator.Column52Count > 1 Then
-            For i = 1 To SurveyCalculator.Column52Count - 1
-                If RoundingModule.MatrixK(i, col) <> -9999.99999 Then
-                    If Not itemList.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
-                        itemList.Items.Add(RoundingModule.LabelGridB(i, col))
+        If SurveyCalculator.IntervalPointCount > 1 Then
+            For i = 1 To SurveyCalculator.IntervalPointCount - 1
+                If RoundingModule.MarkerNorth(i, col) <> -9999.99999 Then
+                    If Not itemList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
+                        itemList.Items.Add(RoundingModule.MarkerNames(i, col))
                     End If
                 End If
             Next
         End If
 
         col = 51
-        If SurveyCalculator.Column51Count > 1 Then
-            For i = 1 To SurveyCalculator.Column51Count - 1
-                If RoundingModule.MatrixK(i, col) <> -9999.99999 Then
-                    If Not itemList.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
-                        itemList.Items.Add(RoundingModule.LabelGridB(i, col))
+        If SurveyCalculator.WalkPointCount > 1 Then
+            For i = 1 To SurveyCalculator.WalkPointCount - 1
+                If RoundingModule.MarkerNorth(i, col) <> -9999.99999 Then
+                    If Not itemList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
+                        itemList.Items.Add(RoundingModule.MarkerNames(i, col))
                     End If
                 End If
             Next
         End If
 
         col = 57
-        If SurveyCalculator.Column57Count > 1 Then
-            For i = 1 To SurveyCalculator.Column57Count - 1
-                If RoundingModule.MatrixK(i, col) <> -9999.99999 Then
-                    If Not itemList.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
-                        itemList.Items.Add(RoundingModule.LabelGridB(i, col))
+        If SurveyCalculator.AngDistPointCount > 1 Then
+            For i = 1 To SurveyCalculator.AngDistPointCount - 1
+                If RoundingModule.MarkerNorth(i, col) <> -9999.99999 Then
+                    If Not itemList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
+                        itemList.Items.Add(RoundingModule.MarkerNames(i, col))
                     End If
                 End If
             Next
         End If
 
         col = 56
-        If SurveyCalculator.Column56Count > 1 Then
-            For i = 1 To SurveyCalculator.Column56Count - 1
-                If RoundingModule.MatrixK(i, col) <> -9999.99999 Then
-                    If Not itemList.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
-                        itemList.Items.Add(RoundingModule.LabelGridB(i, col))
+        If SurveyCalculator.AzDistPointCount > 1 Then
+            For i = 1 To SurveyCalculator.AzDistPointCount - 1
+                If RoundingModule.MarkerNorth(i, col) <> -9999.99999 Then
+                    If Not itemList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
+                        itemList.Items.Add(RoundingModule.MarkerNames(i, col))
                     End If
                 End If
             Next
         End If
 
         col = 55
-        If SurveyCalculator.Column55Count > 1 Then
+        If SurveyCalculator.DistDistPointCount > 1 Then
             col = 55
-            For i = 1 To SurveyCalculator.Column55Count - 1
-                If RoundingModule.MatrixK(i, col) <> -9999.99999 Then
-                    If Not itemList.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
-                        itemList.Items.Add(RoundingModule.LabelGridB(i, col))
+            For i = 1 To SurveyCalculator.DistDistPointCount - 1
+                If RoundingModule.MarkerNorth(i, col) <> -9999.99999 Then
+                    If Not itemList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
+                        itemList.Items.Add(RoundingModule.MarkerNames(i, col))
                     End If
                 End If
             Next
         End If
 
         col = 54
-        If SurveyCalculator.Column54Count > 1 Then
-            For i = 1 To SurveyCalculator.Column54Count - 1
-                If RoundingModule.MatrixK(i, col) <> -9999.99999 Then
-                    If Not itemList.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
-                        itemList.Items.Add(RoundingModule.LabelGridB(i, col))
+        If SurveyCalculator.SplitOnePointCount > 1 Then
+            For i = 1 To SurveyCalculator.SplitOnePointCount - 1
+                If RoundingModule.MarkerNorth(i, col) <> -9999.99999 Then
+                    If Not itemList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
+                        itemList.Items.Add(RoundingModule.MarkerNames(i, col))
                     End If
                 End If
             Next
         End If
 
         col = 53
-        If SurveyCalculator.Column53Count > 1 Then
-            For i = 1 To SurveyCalculator.Column53Count - 1
-                If RoundingModule.MatrixK(i, col) <> -9999.99999 Then
-                    If Not itemList.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
-                        itemList.Items.Add(RoundingModule.LabelGridB(i, col))
+        If SurveyCalculator.SplitTwoPointCount > 1 Then
+            For i = 1 To SurveyCalculator.SplitTwoPointCount - 1
+                If RoundingModule.MarkerNorth(i, col) <> -9999.99999 Then
+                    If Not itemList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
+                        itemList.Items.Add(RoundingModule.MarkerNames(i, col))
                     End If
                 End If
             Next
         End If
 
         col = 50
-        If SurveyCalculator.Column50Count > 0 Then
-            For i = 1 To SurveyCalculator.Column50Count
-                If RoundingModule.MatrixK(i, col) <> -9999.99999 AndAlso Not itemList.Items.Contains(RoundingModule.LabelGridB(i, col)) Then
-                    itemList.Items.Add(RoundingModule.LabelGridB(i, col))
+        If SurveyCalculator.KnownPointCount > 0 Then
+            For i = 1 To SurveyCalculator.KnownPointCount
+                If RoundingModule.MarkerNorth(i, col) <> -9999.99999 AndAlso Not itemList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
+                    itemList.Items.Add(RoundingModule.MarkerNames(i, col))
                 End If
             Next
         End If

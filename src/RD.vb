@@ -64,21 +64,21 @@ Partial Public Class OpenTraverseForm
             Exit Sub
         End If
 
-        RoundingModule.IntSlotF = 0
+        RoundingModule.SharedLoopI = 0
         Do
-            RoundingModule.IntSlotF = RoundingModule.IntSlotF + 1
-            If CurrentIndex + RoundingModule.IntSlotF > 59 Then Exit Do ' all 60 rows full: no row may be pushed out
-            If AngleTextBoxes(CurrentIndex + RoundingModule.IntSlotF).Text = "" Then
+            RoundingModule.SharedLoopI = RoundingModule.SharedLoopI + 1
+            If CurrentIndex + RoundingModule.SharedLoopI > 59 Then Exit Do ' all 60 rows full: no row may be pushed out
+            If AngleTextBoxes(CurrentIndex + RoundingModule.SharedLoopI).Text = "" Then
                 'shift text to the next row
-                TB11(CurrentIndex + RoundingModule.IntSlotF).Text = TB11(CurrentIndex + RoundingModule.IntSlotF - 1).Text
-                AngleTextBoxes(CurrentIndex + RoundingModule.IntSlotF).Text = AngleTextBoxes(CurrentIndex + RoundingModule.IntSlotF - 1).Text
-                DistanceTextBoxes(CurrentIndex + RoundingModule.IntSlotF).Text = DistanceTextBoxes(CurrentIndex + RoundingModule.IntSlotF - 1).Text
+                TB11(CurrentIndex + RoundingModule.SharedLoopI).Text = TB11(CurrentIndex + RoundingModule.SharedLoopI - 1).Text
+                AngleTextBoxes(CurrentIndex + RoundingModule.SharedLoopI).Text = AngleTextBoxes(CurrentIndex + RoundingModule.SharedLoopI - 1).Text
+                DistanceTextBoxes(CurrentIndex + RoundingModule.SharedLoopI).Text = DistanceTextBoxes(CurrentIndex + RoundingModule.SharedLoopI - 1).Text
 
                 ' clear last text
-                TB11(CurrentIndex + RoundingModule.IntSlotF - 1).Text = ""
-                AngleTextBoxes(CurrentIndex + RoundingModule.IntSlotF - 1).Text = ""
-                DistanceTextBoxes(CurrentIndex + RoundingModule.IntSlotF - 1).Text = ""
-                RoundingModule.IntSlotF = 0
+                TB11(CurrentIndex + RoundingModule.SharedLoopI - 1).Text = ""
+                AngleTextBoxes(CurrentIndex + RoundingModule.SharedLoopI - 1).Text = ""
+                DistanceTextBoxes(CurrentIndex + RoundingModule.SharedLoopI - 1).Text = ""
+                RoundingModule.SharedLoopI = 0
             End If
         Loop Until AngleTextBoxes(CurrentIndex).Text = ""
 

@@ -1,34 +1,33 @@
 Module RoundingModule
-    Public IntSlotA As Integer
-    Public DoubleSlotB#
-    Public IntSlotC As Integer, IntSlotD As Integer, IntSlotE As Integer, IntSlotF As Integer, IntSlotG As Integer
-    Public DoubleSlotH#
-    Public IntSlotI As Integer
-    Public IntSlotJ As Integer
-    Public TextKeyA$ = "Carrot" : Public TextKeyB$ = "Okra"
+    Public SideShotRowCount As Integer
+    Public BacksightAzimuth#
+    Public SharedLoopK As Integer, SharedLoopJ As Integer, SharedLoopI As Integer, TraverseCount As Integer
+    Public TheoreticalAngleSum#
+    Public SideShotStationCount As Integer
+    Public SelectedStationIndex As Integer
+    Public MeanHeightText$ = "Carrot" : Public KFactorText$ = "Okra"
     ''' <summary>
-    ''' Arrays declared with empty parentheses are Nothing until ReDim gives them a size; UnitValue
+    ''' Arrays declared with empty parentheses are Nothing until ReDim gives them a size; CombinedScaleFactor
     ''' starts at 1.
     ''' </summary>
-    Public LabelArray() As String, LabelText$, SeriesA#(), SeriesB#(), ScalarA#, ScalarB#, SeriesC#() : Public UnitValue# = 1, ScalarD#, ScalarE#, SeriesD#(), ScalarF#, SeriesE#(), ScalarG#, ScalarH#
-    Public ScalarC#, ScalarI#, SeriesG#(), ScalarJ#, SeriesH#(), SeriesI#(), SeriesJ#(), SeriesK#(), ScalarK#, ScalarL#, SeriesL#(), SeriesM#(), SeriesF#()
-    Public ScalarM#, ScalarN#, ScalarO#, ScalarP#, ScalarQ#, ScalarR#, ScalarS#, ScalarT#, LabelGridA$(60, 60)
-    Public LabelRowsA(60) As String
-    Public LabelRowsB(60) As String, IndexTable(60) As Integer, RecordCount As Integer
-    Public NameA$, NameB$, NameC$, NameD$, ScalarU#, ScalarV#, ScalarW#, ScalarX#, ScalarY#, ScalarZ#, ScalarAa#, ScalarAb#, ScalarAc#, ScalarAd#, ScalarAe#
-    Public ScalarAf#, ScalarAg#, SeriesN#(), ScalarAh#, ScalarAi#, ScalarAj#, SeriesO#(), ScalarAk#, SeriesP#()
+    Public TraverseNames() As String, ClosedBacksightName$, ClosedAngleCorrections#(), TraverseAzimuths#(), HeightFactor#, ClosedStartAzimuth#, TraverseCorrectedAngles#() : Public CombinedScaleFactor# = 1, AngleSum#, ScaleFactorK#, TraverseGridDistances#(), ClosedStartE#, TraverseDistances#(), AngleCorrectionEach#, ClosedStartN#
+    Public ClosedStartAzimuthDeg#, MeanHeight#, TraverseDeltaE#(), PlusDeltaN#, DeltaNCorrections#(), DeltaECorrections#(), AdjustedDeltaE#(), TraverseNorth#(), AngleToleranceSec#, AngleCorrectionSec#, TraverseEast#(), AdjustedDeltaN#(), TraverseDeltaN#()
+    Public TotalCorrectionE#, PlusDeltaE#, MinusDeltaN#, SumDeltaN#, MinusDeltaE#, TotalCorrectionN#, TotalDistance#, SumDeltaE#, SideShotNames$(60, 60)
+    Public SideShotBacksightNames(60) As String
+    Public SideShotStationNames(60) As String, ShotsPerStation(60) As Integer
+    Public OpenForesightName$, OpenStartName$, OpenBacksightName$, OpenEndName$, AccuracyRatio#, ComputedEndAzimuth#, OpenStartAzimuthDeg#, OpenStartAzimuth#, OpenEndN#, OpenStartE#, OpenStartN#, OpenEndAzimuth#, OpenEndE#, OpenForesightN#
+    Public OpenForesightE#, TraverseAngles#(), TotalAngleCorrection#, OpenEndAzimuthDeg#, SpanE#, TraverseAnglesDec#(), SpanN#, OpenAngleCorrections#()
     ''' <summary>
     ''' Bounds are upper indexes, so each (60, 60) matrix holds 61 by 61 elements, indexed 0 to 60.
     ''' </summary>
-    Public MatrixA(60, 60) As Double, MatrixB(60, 60) As Double, MatrixC(60, 60) As Double, MatrixD(60, 60) As Double, MatrixE(60, 60) As Double, MatrixF(60, 60) As Double, VectorA(60) As Double, VectorB(60) As Double, MatrixG(60, 60) As Double, MatrixH(60, 60) As Double, VectorC(60) As Double, VectorD(60) As Double, MatrixI(60, 60) As Double
-    Public LabelsC(100) As String, LabelGridB(60, 100) As String, LabelsD(100) As String, VectorE(100) As Double, MatrixJ(60, 100) As Double, MatrixK(60, 100) As Double, VectorF(100) As Double, MatrixL(60, 100) As Double, MatrixM(60, 100) As Double, MatrixN(60, 100) As Double, MatrixO(60, 100) As Double, MatrixP(60, 100) As Double
-    Public VectorG(100) As Double, MatrixQ(60, 100) As Double, MatrixR(60, 100) As Double, VectorH(100) As Double
-    Public IntSlotK As Integer, IntSlotL As Integer, IntSlotM As Integer, LabelArrayB() As String, IndexVector(100) As Integer
-    Public TableA(60, 11) As String, TableB(60, 11) As String, TableC(60, 11) As String
-    Public IntSlotN As Integer
+    Public SideShotDeltaE(60, 60) As Double, SideShotNorth(60, 60) As Double, SideShotDeltaN(60, 60) As Double, SideShotEast(60, 60) As Double, SideShotGridDistances(60, 60) As Double, SideShotAnglesDec(60, 60) As Double, SideShotStationEast(60) As Double, SideShotBackAzimuths(60) As Double, SideShotAngles(60, 60) As Double, SideShotDistances(60, 60) As Double, SideShotBackAzimuthsDec(60) As Double, SideShotStationNorth(60) As Double, SideShotAzimuths(60, 60) As Double
+    Public TieStationNames(100) As String, MarkerNames(60, 100) As String, TieBacksightNames(100) As String, TieStationEast(100) As Double, MarkerEast(60, 100) As Double, MarkerNorth(60, 100) As Double, TieStationNorth(100) As Double, TieDeltaE(60, 100) As Double, TieGridDistances(60, 100) As Double, TieDeltaN(60, 100) As Double, TieAngles(60, 100) As Double, TieDistances(60, 100) As Double
+    Public TieBackAzimuths(100) As Double, TieAzimuths(60, 100) As Double, TieAnglesDec(60, 100) As Double, TieBackAzimuthsDec(100) As Double
+    Public TieTotal As Integer, TieSetupCount As Integer, TieRowCount As Integer, TiesPerSetup(100) As Integer
+    Public SideShotTotal As Integer
     Public Const PiValue As Double = 3.14159265358979
-    Public StepX As Integer = 1, StepY As Integer = 1, ScalarAl#, ScalarAm#, ScalarAn#, ScalarAo#
-    Public IntSlotO As Integer = 0, IntSlotP As Integer = 0
+    Public SideShotLastStation As Integer = 1, TieLastSetup As Integer = 1, AbsMinusDeltaN#, AbsPlusDeltaN#, AbsMinusDeltaE#, AbsPlusDeltaE#
+    Public SideShotFlag As Integer = 0, TraverseKind As Integer = 0
 
     Public Function RoundHalfUpToThousandth(ByVal in1 As Double) As Double
         Dim pointPos As Object

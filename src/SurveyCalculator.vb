@@ -30,16 +30,16 @@ Friend Module SurveyCalculator
     Public DefaultPenState As Short = 1
     Public AreaDashText As String
 
-    Public Column50Count As Integer
-    Public Column51Count As Integer
-    Public Column52Count As Integer
-    Public Column53Count As Integer
-    Public Column54Count As Integer
-    Public Column55Count As Integer
-    Public Column56Count As Integer
-    Public Column57Count As Integer
-    Public Column58Count As Integer
-    Public Column59Count As Integer
+    Public KnownPointCount As Integer
+    Public WalkPointCount As Integer
+    Public IntervalPointCount As Integer
+    Public SplitTwoPointCount As Integer
+    Public SplitOnePointCount As Integer
+    Public DistDistPointCount As Integer
+    Public AzDistPointCount As Integer
+    Public AngDistPointCount As Integer
+    Public PerpPointCount As Integer
+    Public PlacedPointCount As Integer
 
     Public Const IoctlHalGetDeviceId As Integer = &H1010054
     Public Const ErrorNotSupported As Integer = 50
@@ -47,13 +47,13 @@ Friend Module SurveyCalculator
 
     Public Function LookupEntry(ByVal key As String, ByRef index As Integer, ByRef valueK As Double, ByRef valueL As Double) As Boolean
         Dim position As Integer
-        For position = 1 To RoundingModule.IntSlotG
-            If RoundingModule.LabelArray(position - 1) = key Then Exit For
+        For position = 1 To RoundingModule.TraverseCount
+            If RoundingModule.TraverseNames(position - 1) = key Then Exit For
         Next
-        If position <= RoundingModule.IntSlotG Then
+        If position <= RoundingModule.TraverseCount Then
             index = position - 1 'มีคืนจ้า
-            valueK = RoundingModule.SeriesK(index)
-            valueL = RoundingModule.SeriesL(index) : Return True
+            valueK = RoundingModule.TraverseNorth(index)
+            valueL = RoundingModule.TraverseEast(index) : Return True
         Else
             Return False 'ไม่มีจ้า
         End If
@@ -320,80 +320,80 @@ Friend Module SurveyCalculator
     Public Function ExistsLabelInGrid(ByVal rowIndex As Integer, ByVal columnIndex As Integer, ByVal label As String) As Boolean
         Dim i As Integer, j As Integer
 
-        If RoundingModule.IntSlotL > 0 Then
-            For j = 1 To RoundingModule.IntSlotL
-                For i = 0 To RoundingModule.IndexVector(j) - 1
-                    If label = RoundingModule.LabelGridB(i, j) Then Return True
+        If RoundingModule.TieSetupCount > 0 Then
+            For j = 1 To RoundingModule.TieSetupCount
+                For i = 0 To RoundingModule.TiesPerSetup(j) - 1
+                    If label = RoundingModule.MarkerNames(i, j) Then Return True
                 Next
             Next
         End If
-        If Column59Count > 1 Then
-            For j = 1 To Column59Count - 1
-                If RoundingModule.MatrixK(j, 59) <> -9999.99999 And RoundingModule.MatrixJ(j, 59) <> -9999.99999 Then
-                    If label = RoundingModule.LabelGridB(j, 59) Then Return True
+        If PlacedPointCount > 1 Then
+            For j = 1 To PlacedPointCount - 1
+                If RoundingModule.MarkerNorth(j, 59) <> -9999.99999 And RoundingModule.MarkerEast(j, 59) <> -9999.99999 Then
+                    If label = RoundingModule.MarkerNames(j, 59) Then Return True
                 End If
             Next
         End If
-        If Column58Count > 1 Then
-            For j = 1 To Column58Count - 1
-                If RoundingModule.MatrixK(j, 58) <> -9999.99999 And RoundingModule.MatrixJ(j, 58) <> -9999.99999 Then
-                    If label = RoundingModule.LabelGridB(j, 58) Then Return True
+        If PerpPointCount > 1 Then
+            For j = 1 To PerpPointCount - 1
+                If RoundingModule.MarkerNorth(j, 58) <> -9999.99999 And RoundingModule.MarkerEast(j, 58) <> -9999.99999 Then
+                    If label = RoundingModule.MarkerNames(j, 58) Then Return True
                 End If
             Next
         End If
-        If Column57Count > 1 Then
-            For j = 1 To Column57Count - 1
-                If RoundingModule.MatrixK(j, 57) <> -9999.99999 And RoundingModule.MatrixJ(j, 57) <> -9999.99999 Then
-                    If label = RoundingModule.LabelGridB(j, 57) Then Return True
+        If AngDistPointCount > 1 Then
+            For j = 1 To AngDistPointCount - 1
+                If RoundingModule.MarkerNorth(j, 57) <> -9999.99999 And RoundingModule.MarkerEast(j, 57) <> -9999.99999 Then
+                    If label = RoundingModule.MarkerNames(j, 57) Then Return True
                 End If
             Next
         End If
-        If Column56Count > 1 Then
-            For j = 1 To Column56Count - 1
-                If RoundingModule.MatrixK(j, 56) <> -9999.99999 And RoundingModule.MatrixJ(j, 56) <> -9999.99999 Then
-                    If label = RoundingModule.LabelGridB(j, 56) Then Return True
+        If AzDistPointCount > 1 Then
+            For j = 1 To AzDistPointCount - 1
+                If RoundingModule.MarkerNorth(j, 56) <> -9999.99999 And RoundingModule.MarkerEast(j, 56) <> -9999.99999 Then
+                    If label = RoundingModule.MarkerNames(j, 56) Then Return True
                 End If
             Next
         End If
-        If Column55Count > 1 Then
-            For j = 1 To Column55Count - 1
-                If RoundingModule.MatrixK(j, 55) <> -9999.99999 And RoundingModule.MatrixJ(j, 55) <> -9999.99999 Then
-                    If label = RoundingModule.LabelGridB(j, 55) Then Return True
+        If DistDistPointCount > 1 Then
+            For j = 1 To DistDistPointCount - 1
+                If RoundingModule.MarkerNorth(j, 55) <> -9999.99999 And RoundingModule.MarkerEast(j, 55) <> -9999.99999 Then
+                    If label = RoundingModule.MarkerNames(j, 55) Then Return True
                 End If
             Next
         End If
-        If Column54Count > 1 Then
-            For j = 1 To Column54Count - 1
-                If RoundingModule.MatrixK(j, 54) <> -9999.99999 And RoundingModule.MatrixJ(j, 54) <> -9999.99999 Then
-                    If label = RoundingModule.LabelGridB(j, 54) Then Return True
+        If SplitOnePointCount > 1 Then
+            For j = 1 To SplitOnePointCount - 1
+                If RoundingModule.MarkerNorth(j, 54) <> -9999.99999 And RoundingModule.MarkerEast(j, 54) <> -9999.99999 Then
+                    If label = RoundingModule.MarkerNames(j, 54) Then Return True
                 End If
             Next
         End If
-        If Column53Count > 1 Then
-            For j = 1 To Column53Count - 1
-                If RoundingModule.MatrixK(j, 53) <> -9999.99999 And RoundingModule.MatrixJ(j, 53) <> -9999.99999 Then
-                    If label = RoundingModule.LabelGridB(j, 53) Then Return True
+        If SplitTwoPointCount > 1 Then
+            For j = 1 To SplitTwoPointCount - 1
+                If RoundingModule.MarkerNorth(j, 53) <> -9999.99999 And RoundingModule.MarkerEast(j, 53) <> -9999.99999 Then
+                    If label = RoundingModule.MarkerNames(j, 53) Then Return True
                 End If
             Next
         End If
-        If Column52Count > 1 Then
-            For j = 1 To Column52Count - 1
-                If RoundingModule.MatrixK(j, 52) <> -9999.99999 And RoundingModule.MatrixJ(j, 52) <> -9999.99999 Then
-                    If label = RoundingModule.LabelGridB(j, 52) Then Return True
+        If IntervalPointCount > 1 Then
+            For j = 1 To IntervalPointCount - 1
+                If RoundingModule.MarkerNorth(j, 52) <> -9999.99999 And RoundingModule.MarkerEast(j, 52) <> -9999.99999 Then
+                    If label = RoundingModule.MarkerNames(j, 52) Then Return True
                 End If
             Next
         End If
-        If Column51Count > 1 Then
-            For j = 1 To Column51Count - 1
-                If RoundingModule.MatrixK(j, 51) <> -9999.99999 And RoundingModule.MatrixJ(j, 51) <> -9999.99999 Then
-                    If label = RoundingModule.LabelGridB(j, 51) Then Return True
+        If WalkPointCount > 1 Then
+            For j = 1 To WalkPointCount - 1
+                If RoundingModule.MarkerNorth(j, 51) <> -9999.99999 And RoundingModule.MarkerEast(j, 51) <> -9999.99999 Then
+                    If label = RoundingModule.MarkerNames(j, 51) Then Return True
                 End If
             Next
         End If
-        If Column50Count > 0 Then
-            For j = 1 To Column50Count
-                If RoundingModule.MatrixK(j, 50) <> -9999.99999 And RoundingModule.MatrixJ(j, 50) <> -9999.99999 Then
-                    If label = RoundingModule.LabelGridB(j, 50) Then Return True
+        If KnownPointCount > 0 Then
+            For j = 1 To KnownPointCount
+                If RoundingModule.MarkerNorth(j, 50) <> -9999.99999 And RoundingModule.MarkerEast(j, 50) <> -9999.99999 Then
+                    If label = RoundingModule.MarkerNames(j, 50) Then Return True
                 End If
             Next
         End If
@@ -505,7 +505,7 @@ Friend Module SurveyCalculator
     Public SeparateSumE As Double, SeparateSumN As Double, SeparateDoubleArea As Double, SeparateNames(60, 60) As String
     Public RemainSumE As Double, RemainSumN As Double, RemainDoubleArea As Double, RemainNames(60, 60) As String
     ' deleted points (undo stack; its base is 1: Form1.5's undo refuses below 2, the start no file sets)
-    Public DeletedCount As Integer = 1, DeletedJ(100) As Double, DeletedK(100) As Double, DeletedRows(100) As Integer, DeletedColumns(100) As Integer
+    Public DeletedCount As Integer = 1, DeletedEast(100) As Double, DeletedNorth(100) As Double, DeletedRows(100) As Integer, DeletedColumns(100) As Integer
     Public RenameTarget As Integer
     ' Graphics of the hit-test highlight (Form2 bitmaps/bitmaps2/drawline1/2 create it; pen-up disposes it)
     Public SelectionGraphics As System.Drawing.Graphics
@@ -535,7 +535,7 @@ Friend Module SurveyCalculator
     Public AzimuthDeg As Double, InputDistance As Double, AzDistDone As Integer
     Public DistA As Double, DistB As Double, DistBase As Double, CosAngle As Double, AngleDeg As Double, BearingDeg As Double
     ' edit tie angle/distance
-    Public EditAzimuths(60, 100) As Double
+    Public EditedTieAzimuths(60, 100) As Double
     ' Form1.3 states with no counterpart found
     ' The new-job block of the input panel's OK (Form1.3.vb:72) tests the blanked "" (its literal is lost): FileCommand
     ' holds "none" but while the new-file panel's create button runs it, else every OK of every command starts a new job.
@@ -562,8 +562,8 @@ Friend Module SurveyCalculator
     Public ScreenX1 As Single, ScreenY1 As Single, ScreenX2 As Single, ScreenY2 As Single
     Public OffsetX As Single, OffsetY As Single
     Public InsideFlag As Short, BoundaryFlag As Short
-    ' label offsets: details and columns (as MatrixJ), shots (as MatrixD), traverse
-    Public lq(60, 100) As Double, lr(60, 100) As Double, ls(60, 60) As Double, lt(60, 60) As Double, lu(60) As Double, lv(60) As Double
+    ' label offsets: details and columns (as MarkerEast), shots (as SideShotEast), traverse
+    Public MarkerLabelDx(60, 100) As Double, MarkerLabelDy(60, 100) As Double, SideShotLabelDx(60, 60) As Double, SideShotLabelDy(60, 60) As Double, TraverseLabelDx(60) As Double, TraverseLabelDy(60) As Double
     ' parcels: total, separate, remaining (count, vertex counts, vertices E/N, area, label E/N, active)
     Public ࡰ As Integer, ࡱ(60) As Integer, ࡴ(60, 60) As Double, ࡳ(60, 60) As Double, ࡾ(60) As Double, ࡻ(60) As Double, ࡺ(60) As Double, iu(60) As Integer
     Public ࡿ As Integer, ࢀ(60) As Integer, ࢂ(60, 60) As Double, ࢁ(60, 60) As Double, ࢋ(60) As Double, ࢉ(60) As Double, ia(60) As Double, it(60) As Integer, ࢍ(60) As Long, ࢎ(60) As Long, ࢄ(60) As Integer
@@ -580,7 +580,7 @@ Friend Module SurveyCalculator
 
     ' work system: "" = metre, "m" = เส้น (_.2 ConfirmModeChange; ANNEX1's modeText)
     Public ptype As String = ""
-    ' parcels/columns flag written as the 3rd value of the IntSlotP line (_.vb writer; MainForm.3's LabelMode)
+    ' parcels/columns flag written as the 3rd value of the TraverseKind line (_.vb writer; MainForm.3's LabelMode)
     Public क़ As Integer
     ' parcel labels shown (chk27/chk28)
     Public initpllab As Integer

@@ -239,8 +239,8 @@ Partial Public Class MainForm
         Dim condition As Boolean
         Dim i As Integer
         condition = False
-        For i = 1 To RoundingModule.IntSlotG
-            If RoundingModule.LabelArray(i - 1) = mystr Then
+        For i = 1 To RoundingModule.TraverseCount
+            If RoundingModule.TraverseNames(i - 1) = mystr Then
                 condition = True
                 Exit For
             End If
@@ -252,9 +252,9 @@ Partial Public Class MainForm
         Dim i As Integer
         Dim j As Integer
         condition = False
-        For i = 1 To RoundingModule.IntSlotI
-            For j = 1 To RoundingModule.IndexTable(i)
-                If RoundingModule.LabelGridA(j - 1, i) = mystr Then
+        For i = 1 To RoundingModule.SideShotStationCount
+            For j = 1 To RoundingModule.ShotsPerStation(i)
+                If RoundingModule.SideShotNames(j - 1, i) = mystr Then
                     condition = True
                     ContainsNameInGrid = condition
                     Exit Function

@@ -34,109 +34,109 @@ Partial Public Class MainForm
         SurveyCalculator.MaxEast = 0
         SurveyCalculator.MaxNorth = 0
 
-        If RoundingModule.IntSlotL > 0 Then
-            SurveyCalculator.MinEast = RoundingModule.MatrixJ(0, 1)
-            SurveyCalculator.MinNorth = RoundingModule.MatrixK(0, 1)
-            SurveyCalculator.MaxEast = RoundingModule.MatrixJ(0, 1)
-            SurveyCalculator.MaxNorth = RoundingModule.MatrixK(0, 1)
-            For RoundingModule.IntSlotE = 1 To RoundingModule.IntSlotL
-                For RoundingModule.IntSlotF = 0 To RoundingModule.IndexVector(RoundingModule.IntSlotE) - 1
-                    If Not (RoundingModule.MatrixJ(RoundingModule.IntSlotF, RoundingModule.IntSlotE) < SurveyCalculator.MaxEast) Then
-                        SurveyCalculator.MaxEast = RoundingModule.MatrixJ(RoundingModule.IntSlotF, RoundingModule.IntSlotE)
+        If RoundingModule.TieSetupCount > 0 Then
+            SurveyCalculator.MinEast = RoundingModule.MarkerEast(0, 1)
+            SurveyCalculator.MinNorth = RoundingModule.MarkerNorth(0, 1)
+            SurveyCalculator.MaxEast = RoundingModule.MarkerEast(0, 1)
+            SurveyCalculator.MaxNorth = RoundingModule.MarkerNorth(0, 1)
+            For RoundingModule.SharedLoopJ = 1 To RoundingModule.TieSetupCount
+                For RoundingModule.SharedLoopI = 0 To RoundingModule.TiesPerSetup(RoundingModule.SharedLoopJ) - 1
+                    If Not (RoundingModule.MarkerEast(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) < SurveyCalculator.MaxEast) Then
+                        SurveyCalculator.MaxEast = RoundingModule.MarkerEast(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ)
                     End If
-                    If Not (RoundingModule.MatrixJ(RoundingModule.IntSlotF, RoundingModule.IntSlotE) > SurveyCalculator.MinEast) Then
-                        SurveyCalculator.MinEast = RoundingModule.MatrixJ(RoundingModule.IntSlotF, RoundingModule.IntSlotE)
+                    If Not (RoundingModule.MarkerEast(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) > SurveyCalculator.MinEast) Then
+                        SurveyCalculator.MinEast = RoundingModule.MarkerEast(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ)
                     End If
-                    If Not (RoundingModule.MatrixK(RoundingModule.IntSlotF, RoundingModule.IntSlotE) < SurveyCalculator.MaxNorth) Then
-                        SurveyCalculator.MaxNorth = RoundingModule.MatrixK(RoundingModule.IntSlotF, RoundingModule.IntSlotE)
+                    If Not (RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) < SurveyCalculator.MaxNorth) Then
+                        SurveyCalculator.MaxNorth = RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ)
                     End If
-                    If RoundingModule.MatrixK(RoundingModule.IntSlotF, RoundingModule.IntSlotE) <= SurveyCalculator.MinNorth Then
-                        SurveyCalculator.MinNorth = RoundingModule.MatrixK(RoundingModule.IntSlotF, RoundingModule.IntSlotE)
+                    If RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) <= SurveyCalculator.MinNorth Then
+                        SurveyCalculator.MinNorth = RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ)
                     End If
                 Next
             Next
         End If
 
-        If SurveyCalculator.Column50Count > 0 Then
-            If SurveyCalculator.Column50Count = 1 And RoundingModule.IntSlotG < 2 And RoundingModule.IntSlotI = 0 Then
-                If RoundingModule.MatrixJ(1, 50) <> -9999.99999 Then
-                    SurveyCalculator.MinEast = RoundingModule.MatrixJ(1, 50)
-                    SurveyCalculator.MinNorth = RoundingModule.MatrixK(1, 50)
-                    SurveyCalculator.MaxEast = RoundingModule.MatrixJ(1, 50) + Math.Abs(RoundingModule.MatrixJ(1, 50)) / 5
-                    SurveyCalculator.MaxNorth = RoundingModule.MatrixK(1, 50) + Math.Abs(RoundingModule.MatrixK(1, 50)) / 5
+        If SurveyCalculator.KnownPointCount > 0 Then
+            If SurveyCalculator.KnownPointCount = 1 And RoundingModule.TraverseCount < 2 And RoundingModule.SideShotStationCount = 0 Then
+                If RoundingModule.MarkerEast(1, 50) <> -9999.99999 Then
+                    SurveyCalculator.MinEast = RoundingModule.MarkerEast(1, 50)
+                    SurveyCalculator.MinNorth = RoundingModule.MarkerNorth(1, 50)
+                    SurveyCalculator.MaxEast = RoundingModule.MarkerEast(1, 50) + Math.Abs(RoundingModule.MarkerEast(1, 50)) / 5
+                    SurveyCalculator.MaxNorth = RoundingModule.MarkerNorth(1, 50) + Math.Abs(RoundingModule.MarkerNorth(1, 50)) / 5
                 End If
             Else
                 Dim firstRow As Integer = 1
-                Do While firstRow < SurveyCalculator.Column50Count And RoundingModule.MatrixJ(firstRow, 50) = -9999.99999
+                Do While firstRow < SurveyCalculator.KnownPointCount And RoundingModule.MarkerEast(firstRow, 50) = -9999.99999
                     firstRow += 1
                 Loop
-                If RoundingModule.MatrixJ(firstRow, 50) <> -9999.99999 Then
+                If RoundingModule.MarkerEast(firstRow, 50) <> -9999.99999 Then
                     If SurveyCalculator.MinEast = 0 Then
-                        SurveyCalculator.MinEast = RoundingModule.MatrixJ(firstRow, 50)
+                        SurveyCalculator.MinEast = RoundingModule.MarkerEast(firstRow, 50)
                     End If
                     If SurveyCalculator.MinNorth = 0 Then
-                        SurveyCalculator.MinNorth = RoundingModule.MatrixK(firstRow, 50)
+                        SurveyCalculator.MinNorth = RoundingModule.MarkerNorth(firstRow, 50)
                     End If
                     If SurveyCalculator.MaxEast = 0 Then
-                        SurveyCalculator.MaxEast = RoundingModule.MatrixJ(firstRow, 50)
+                        SurveyCalculator.MaxEast = RoundingModule.MarkerEast(firstRow, 50)
                     End If
                     If SurveyCalculator.MaxNorth = 0 Then
-                        SurveyCalculator.MaxNorth = RoundingModule.MatrixK(firstRow, 50)
+                        SurveyCalculator.MaxNorth = RoundingModule.MarkerNorth(firstRow, 50)
                     End If
-                    For RoundingModule.IntSlotF = 1 To SurveyCalculator.Column50Count
-                        If RoundingModule.MatrixJ(RoundingModule.IntSlotF, 50) >= SurveyCalculator.MaxEast Then
-                            SurveyCalculator.MaxEast = RoundingModule.MatrixJ(RoundingModule.IntSlotF, 50)
+                    For RoundingModule.SharedLoopI = 1 To SurveyCalculator.KnownPointCount
+                        If RoundingModule.MarkerEast(RoundingModule.SharedLoopI, 50) >= SurveyCalculator.MaxEast Then
+                            SurveyCalculator.MaxEast = RoundingModule.MarkerEast(RoundingModule.SharedLoopI, 50)
                         End If
-                        If Not (RoundingModule.MatrixJ(RoundingModule.IntSlotF, 50) > SurveyCalculator.MinEast) Then
-                            SurveyCalculator.MinEast = RoundingModule.MatrixJ(RoundingModule.IntSlotF, 50)
+                        If Not (RoundingModule.MarkerEast(RoundingModule.SharedLoopI, 50) > SurveyCalculator.MinEast) Then
+                            SurveyCalculator.MinEast = RoundingModule.MarkerEast(RoundingModule.SharedLoopI, 50)
                         End If
-                        If Not (RoundingModule.MatrixK(RoundingModule.IntSlotF, 50) < SurveyCalculator.MaxNorth) Then
-                            SurveyCalculator.MaxNorth = RoundingModule.MatrixK(RoundingModule.IntSlotF, 50)
+                        If Not (RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, 50) < SurveyCalculator.MaxNorth) Then
+                            SurveyCalculator.MaxNorth = RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, 50)
                         End If
-                        If Not (RoundingModule.MatrixK(RoundingModule.IntSlotF, 50) > SurveyCalculator.MinNorth) Then
-                            SurveyCalculator.MinNorth = RoundingModule.MatrixK(RoundingModule.IntSlotF, 50)
+                        If Not (RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, 50) > SurveyCalculator.MinNorth) Then
+                            SurveyCalculator.MinNorth = RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, 50)
                         End If
                     Next
                 End If
             End If
         End If
 
-        If SurveyCalculator.Column59Count > 1 Then
-            ComputeExtremes(SurveyCalculator.Column59Count - 1, 59)
+        If SurveyCalculator.PlacedPointCount > 1 Then
+            ComputeExtremes(SurveyCalculator.PlacedPointCount - 1, 59)
         End If
-        If SurveyCalculator.Column58Count > 1 Then
-            ComputeExtremes(SurveyCalculator.Column58Count - 1, 58)
+        If SurveyCalculator.PerpPointCount > 1 Then
+            ComputeExtremes(SurveyCalculator.PerpPointCount - 1, 58)
         End If
-        If SurveyCalculator.Column57Count > 1 Then
-            ComputeExtremes(SurveyCalculator.Column57Count - 1, 57)
+        If SurveyCalculator.AngDistPointCount > 1 Then
+            ComputeExtremes(SurveyCalculator.AngDistPointCount - 1, 57)
         End If
-        If SurveyCalculator.Column56Count > 1 Then
-            ComputeExtremes(SurveyCalculator.Column56Count - 1, 56)
+        If SurveyCalculator.AzDistPointCount > 1 Then
+            ComputeExtremes(SurveyCalculator.AzDistPointCount - 1, 56)
         End If
-        If SurveyCalculator.Column55Count > 1 Then
-            ComputeExtremes(SurveyCalculator.Column55Count - 1, 55)
+        If SurveyCalculator.DistDistPointCount > 1 Then
+            ComputeExtremes(SurveyCalculator.DistDistPointCount - 1, 55)
         End If
-        If SurveyCalculator.Column54Count > 1 Then
-            ComputeExtremes(SurveyCalculator.Column54Count - 1, 54)
+        If SurveyCalculator.SplitOnePointCount > 1 Then
+            ComputeExtremes(SurveyCalculator.SplitOnePointCount - 1, 54)
         End If
-        If SurveyCalculator.Column53Count > 1 Then
-            ComputeExtremes(SurveyCalculator.Column53Count - 1, 53)
+        If SurveyCalculator.SplitTwoPointCount > 1 Then
+            ComputeExtremes(SurveyCalculator.SplitTwoPointCount - 1, 53)
         End If
-        If SurveyCalculator.Column52Count > 1 Then
-            ComputeExtremes(SurveyCalculator.Column52Count - 1, 52)
+        If SurveyCalculator.IntervalPointCount > 1 Then
+            ComputeExtremes(SurveyCalculator.IntervalPointCount - 1, 52)
         End If
-        If SurveyCalculator.Column51Count > 1 Then
-            ComputeExtremes(SurveyCalculator.Column51Count - 1, 51)
+        If SurveyCalculator.WalkPointCount > 1 Then
+            ComputeExtremes(SurveyCalculator.WalkPointCount - 1, 51)
         End If
 
         originEast = SurveyCalculator.MinEast - ((GridWidth / pixelsPerUnit) - (SurveyCalculator.MaxEast - SurveyCalculator.MinEast)) / 2
         originNorth = SurveyCalculator.MinNorth - ((GridHeight / pixelsPerUnit) - (SurveyCalculator.MaxNorth - SurveyCalculator.MinNorth)) / 2
 
-        If RoundingModule.IntSlotL > 0 Then
-            For RoundingModule.IntSlotE = 1 To RoundingModule.IntSlotL
-                For RoundingModule.IntSlotF = 0 To RoundingModule.IndexVector(RoundingModule.IntSlotE) - 1
-                    SurveyCalculator.ScreenX1 = pixelsPerUnit * (RoundingModule.MatrixJ(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - originEast)
-                    SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (RoundingModule.MatrixK(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - originNorth)
+        If RoundingModule.TieSetupCount > 0 Then
+            For RoundingModule.SharedLoopJ = 1 To RoundingModule.TieSetupCount
+                For RoundingModule.SharedLoopI = 0 To RoundingModule.TiesPerSetup(RoundingModule.SharedLoopJ) - 1
+                    SurveyCalculator.ScreenX1 = pixelsPerUnit * (RoundingModule.MarkerEast(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originEast)
+                    SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originNorth)
                     g.DrawEllipse(blackPen, CInt(SurveyCalculator.ScreenX1 - 0.03937007874015748 * ClickTolerance), CInt(SurveyCalculator.ScreenY1 - 0.03937007874015748 * ClickTolerance), CInt(0.07874015748031496 * ClickTolerance), CInt(0.07874015748031496 * ClickTolerance))
                     g.DrawEllipse(blackPen, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), 1, 1)
                     currentChar = ""
@@ -145,55 +145,55 @@ Partial Public Class MainForm
                     secondPart = ""
                     hasDash = False
                     Do While currentChar <> "-"
-                        currentChar = Mid(RoundingModule.LabelGridB(RoundingModule.IntSlotF, RoundingModule.IntSlotE), charIndex, 1)
+                        currentChar = Mid(RoundingModule.MarkerNames(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), charIndex, 1)
                         If currentChar = "-" Then
                             dashIndex = charIndex
                             hasDash = True
-                        ElseIf charIndex <= Len(RoundingModule.LabelGridB(RoundingModule.IntSlotF, RoundingModule.IntSlotE)) Then
+                        ElseIf charIndex <= Len(RoundingModule.MarkerNames(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ)) Then
                             charIndex = charIndex + 1
                         Else
                             Exit Do
                         End If
                     Loop
                     If hasDash Then
-                        firstPart = RoundingModule.LabelGridB(RoundingModule.IntSlotF, RoundingModule.IntSlotE).Substring(0, dashIndex - 1)
-                        secondPart = Mid(RoundingModule.LabelGridB(RoundingModule.IntSlotF, RoundingModule.IntSlotE), dashIndex + 1, Len(RoundingModule.LabelGridB(RoundingModule.IntSlotF, RoundingModule.IntSlotE)) - dashIndex)
-                        g.DrawString(firstPart, smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + SurveyCalculator.lq(RoundingModule.IntSlotF, RoundingModule.IntSlotE) * scaleFactor, SurveyCalculator.ScreenY1 + SurveyCalculator.lr(RoundingModule.IntSlotF, RoundingModule.IntSlotE) * scaleFactor, SurveyCalculator.CenterStringFormat)
-                        g.DrawString(secondPart, smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + SurveyCalculator.lq(RoundingModule.IntSlotF, RoundingModule.IntSlotE) * scaleFactor - 1 * scaleFactor, SurveyCalculator.ScreenY1 + SurveyCalculator.lr(RoundingModule.IntSlotF, RoundingModule.IntSlotE) * scaleFactor + 10 * scaleFactor, SurveyCalculator.CenterStringFormat)
+                        firstPart = RoundingModule.MarkerNames(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ).Substring(0, dashIndex - 1)
+                        secondPart = Mid(RoundingModule.MarkerNames(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), dashIndex + 1, Len(RoundingModule.MarkerNames(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ)) - dashIndex)
+                        g.DrawString(firstPart, smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + SurveyCalculator.MarkerLabelDx(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) * scaleFactor, SurveyCalculator.ScreenY1 + SurveyCalculator.MarkerLabelDy(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) * scaleFactor, SurveyCalculator.CenterStringFormat)
+                        g.DrawString(secondPart, smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + SurveyCalculator.MarkerLabelDx(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) * scaleFactor - 1 * scaleFactor, SurveyCalculator.ScreenY1 + SurveyCalculator.MarkerLabelDy(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) * scaleFactor + 10 * scaleFactor, SurveyCalculator.CenterStringFormat)
                     Else
-                        g.DrawString(RoundingModule.LabelGridB(RoundingModule.IntSlotF, RoundingModule.IntSlotE), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + SurveyCalculator.lq(RoundingModule.IntSlotF, RoundingModule.IntSlotE) * scaleFactor, SurveyCalculator.ScreenY1 + SurveyCalculator.lr(RoundingModule.IntSlotF, RoundingModule.IntSlotE) * scaleFactor, SurveyCalculator.CenterStringFormat)
+                        g.DrawString(RoundingModule.MarkerNames(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + SurveyCalculator.MarkerLabelDx(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) * scaleFactor, SurveyCalculator.ScreenY1 + SurveyCalculator.MarkerLabelDy(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) * scaleFactor, SurveyCalculator.CenterStringFormat)
                     End If
                 Next
             Next
         End If
 
         If menuTotal.Checked Then
-            For RoundingModule.IntSlotF = 1 To SurveyCalculator.ࡰ
-                If SurveyCalculator.iu(RoundingModule.IntSlotF) = 1 Then
-                    If SurveyCalculator.ࡱ(RoundingModule.IntSlotF) = 2 Then
-                        If SurveyCalculator.ࡴ(RoundingModule.IntSlotF, 2) <> 0 And SurveyCalculator.ࡳ(RoundingModule.IntSlotF, 2) <> 0 Then
-                            SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ࡴ(RoundingModule.IntSlotF, 1) - originEast)
-                            SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࡳ(RoundingModule.IntSlotF, 1) - originNorth)
-                            SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ࡴ(RoundingModule.IntSlotF, 2) - originEast)
-                            SurveyCalculator.ScreenY2 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࡳ(RoundingModule.IntSlotF, 2) - originNorth)
-                            If SurveyCalculator.ࡾ(RoundingModule.IntSlotF) = 0 Then
+            For RoundingModule.SharedLoopI = 1 To SurveyCalculator.ࡰ
+                If SurveyCalculator.iu(RoundingModule.SharedLoopI) = 1 Then
+                    If SurveyCalculator.ࡱ(RoundingModule.SharedLoopI) = 2 Then
+                        If SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, 2) <> 0 And SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, 2) <> 0 Then
+                            SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, 1) - originEast)
+                            SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, 1) - originNorth)
+                            SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, 2) - originEast)
+                            SurveyCalculator.ScreenY2 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, 2) - originNorth)
+                            If SurveyCalculator.ࡾ(RoundingModule.SharedLoopI) = 0 Then
                                 g.DrawLine(SurveyCalculator.MagentaPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                             Else
                                 g.DrawLine(SurveyCalculator.BlackPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                             End If
                         End If
-                    ElseIf SurveyCalculator.ࡱ(RoundingModule.IntSlotF) > 2 Then
-                        For RoundingModule.IntSlotE = 1 To SurveyCalculator.ࡱ(RoundingModule.IntSlotF) - 1
-                            If SurveyCalculator.ࡴ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) <> 0 And SurveyCalculator.ࡳ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) <> 0 Then
-                                SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ࡴ(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - originEast)
-                                SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࡳ(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - originNorth)
-                                SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ࡴ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) - originEast)
-                                SurveyCalculator.ScreenY2 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࡳ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) - originNorth)
-                                If SurveyCalculator.ࡾ(RoundingModule.IntSlotF) = 0 Then
+                    ElseIf SurveyCalculator.ࡱ(RoundingModule.SharedLoopI) > 2 Then
+                        For RoundingModule.SharedLoopJ = 1 To SurveyCalculator.ࡱ(RoundingModule.SharedLoopI) - 1
+                            If SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 And SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 Then
+                                SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originEast)
+                                SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originNorth)
+                                SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - originEast)
+                                SurveyCalculator.ScreenY2 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - originNorth)
+                                If SurveyCalculator.ࡾ(RoundingModule.SharedLoopI) = 0 Then
                                     g.DrawLine(SurveyCalculator.MagentaPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                                 Else
                                     g.DrawLine(SurveyCalculator.BlackPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
-                                    GetQuadrantSigns(SurveyCalculator.CalculateBearing(SurveyCalculator.ࡴ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࡳ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࡴ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), SurveyCalculator.ࡳ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
+                                    GetQuadrantSigns(SurveyCalculator.CalculateBearing(SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
                                     g.DrawLine(SurveyCalculator.RedPen, CInt(SurveyCalculator.ScreenX1 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ClickTolerance), CInt(SurveyCalculator.ScreenY1 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ClickTolerance), CInt(SurveyCalculator.ScreenX2 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ClickTolerance), CInt(SurveyCalculator.ScreenY2 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ClickTolerance))
                                     g.FillEllipse(SurveyCalculator.WhiteBrush, CInt(SurveyCalculator.ScreenX2 - 0.03149606299212599 * ClickTolerance), CInt(SurveyCalculator.ScreenY2 - 0.03149606299212599 * ClickTolerance), CInt(0.06299212598425198 * ClickTolerance), CInt(0.06299212598425198 * ClickTolerance))
                                     g.FillEllipse(SurveyCalculator.WhiteBrush, CInt(SurveyCalculator.ScreenX1 - 0.03149606299212599 * ClickTolerance), CInt(SurveyCalculator.ScreenY1 - 0.03149606299212599 * ClickTolerance), CInt(0.06299212598425198 * ClickTolerance), CInt(0.06299212598425198 * ClickTolerance))
@@ -208,43 +208,43 @@ Partial Public Class MainForm
         End If
 
         If mnBuatPlangSeparate.Checked Then
-            For RoundingModule.IntSlotF = 1 To SurveyCalculator.ࡿ
-                If SurveyCalculator.it(RoundingModule.IntSlotF) = 1 Then
-                    If SurveyCalculator.ࢀ(RoundingModule.IntSlotF) = 2 Then
-                        If SurveyCalculator.ࢂ(RoundingModule.IntSlotF, 2) <> 0 And SurveyCalculator.ࢁ(RoundingModule.IntSlotF, 2) <> 0 Then
-                            SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ࢂ(RoundingModule.IntSlotF, 1) - originEast)
-                            SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࢁ(RoundingModule.IntSlotF, 1) - originNorth)
-                            SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ࢂ(RoundingModule.IntSlotF, 2) - originEast)
-                            SurveyCalculator.ScreenY2 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࢁ(RoundingModule.IntSlotF, 2) - originNorth)
-                            If SurveyCalculator.ࢋ(RoundingModule.IntSlotF) = 0 Then
+            For RoundingModule.SharedLoopI = 1 To SurveyCalculator.ࡿ
+                If SurveyCalculator.it(RoundingModule.SharedLoopI) = 1 Then
+                    If SurveyCalculator.ࢀ(RoundingModule.SharedLoopI) = 2 Then
+                        If SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, 2) <> 0 And SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, 2) <> 0 Then
+                            SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, 1) - originEast)
+                            SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, 1) - originNorth)
+                            SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, 2) - originEast)
+                            SurveyCalculator.ScreenY2 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, 2) - originNorth)
+                            If SurveyCalculator.ࢋ(RoundingModule.SharedLoopI) = 0 Then
                                 g.DrawLine(SurveyCalculator.MagentaPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                             Else
-                                GetQuadrantSignsAlt(SurveyCalculator.CalculateBearing(SurveyCalculator.ࢂ(RoundingModule.IntSlotF, 1), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, 1), SurveyCalculator.ࢂ(RoundingModule.IntSlotF, 2), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, 2)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
+                                GetQuadrantSignsAlt(SurveyCalculator.CalculateBearing(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, 1), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, 2), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, 2)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
                                 g.DrawLine(SurveyCalculator.GreenPen, CInt(SurveyCalculator.ScreenX1 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ClickTolerance), CInt(SurveyCalculator.ScreenY1 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ClickTolerance), CInt(SurveyCalculator.ScreenX2 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ClickTolerance), CInt(SurveyCalculator.ScreenY2 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ClickTolerance))
                             End If
                         End If
-                    ElseIf SurveyCalculator.ࢀ(RoundingModule.IntSlotF) > 2 Then
-                        For RoundingModule.IntSlotE = 1 To SurveyCalculator.ࢀ(RoundingModule.IntSlotF) - 1
-                            If SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) <> 0 And SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) <> 0 Then
-                                SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - originEast)
-                                SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - originNorth)
-                                SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) - originEast)
-                                SurveyCalculator.ScreenY2 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) - originNorth)
-                                If SurveyCalculator.ࢋ(RoundingModule.IntSlotF) = 0 Then
+                    ElseIf SurveyCalculator.ࢀ(RoundingModule.SharedLoopI) > 2 Then
+                        For RoundingModule.SharedLoopJ = 1 To SurveyCalculator.ࢀ(RoundingModule.SharedLoopI) - 1
+                            If SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 And SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 Then
+                                SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originEast)
+                                SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originNorth)
+                                SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - originEast)
+                                SurveyCalculator.ScreenY2 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - originNorth)
+                                If SurveyCalculator.ࢋ(RoundingModule.SharedLoopI) = 0 Then
                                     g.DrawLine(SurveyCalculator.MagentaPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                                 Else
                                     SurveyCalculator.InsideFlag = 0
                                     SurveyCalculator.BoundaryFlag = 0
-                                    TestPointInside(SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), SurveyCalculator.InsideFlag)
+                                    TestPointInside(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.InsideFlag)
                                     If SurveyCalculator.InsideFlag = 1 Then
-                                        GetQuadrantSignsAlt(SurveyCalculator.CalculateBearing(SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
+                                        GetQuadrantSignsAlt(SurveyCalculator.CalculateBearing(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
                                     Else
                                         g.DrawLine(SurveyCalculator.BlackPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
-                                        TestPointOnBoundary(SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), CShort(RoundingModule.IntSlotF), SurveyCalculator.BoundaryFlag)
+                                        TestPointOnBoundary(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), CShort(RoundingModule.SharedLoopI), SurveyCalculator.BoundaryFlag)
                                         If SurveyCalculator.BoundaryFlag = 0 Then
-                                            GetQuadrantSigns(SurveyCalculator.CalculateBearing(SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
+                                            GetQuadrantSigns(SurveyCalculator.CalculateBearing(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
                                         ElseIf SurveyCalculator.BoundaryFlag = 1 Then
-                                            GetQuadrantSignsAlt(SurveyCalculator.CalculateBearing(SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE), SurveyCalculator.ࢂ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1), SurveyCalculator.ࢁ(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
+                                            GetQuadrantSignsAlt(SurveyCalculator.CalculateBearing(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
                                         End If
                                     End If
                                     g.DrawLine(SurveyCalculator.GreenPen, CInt(SurveyCalculator.ScreenX1 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ClickTolerance), CInt(SurveyCalculator.ScreenY1 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ClickTolerance), CInt(SurveyCalculator.ScreenX2 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ClickTolerance), CInt(SurveyCalculator.ScreenY2 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ClickTolerance))
@@ -256,14 +256,14 @@ Partial Public Class MainForm
                             End If
                         Next
                     End If
-                    If SurveyCalculator.ࢉ(RoundingModule.IntSlotF) <> 0 Then
-                        SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ࢉ(RoundingModule.IntSlotF) - originEast)
-                        SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.ia(RoundingModule.IntSlotF) - originNorth)
-                        plotAreaText = SurveyCalculator.FormatLandArea(SurveyCalculator.ࢋ(RoundingModule.IntSlotF))
-                        If SurveyCalculator.ࢍ(RoundingModule.IntSlotF) = 0 And SurveyCalculator.ࢎ(RoundingModule.IntSlotF) = 0 Then
+                    If SurveyCalculator.ࢉ(RoundingModule.SharedLoopI) <> 0 Then
+                        SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ࢉ(RoundingModule.SharedLoopI) - originEast)
+                        SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.ia(RoundingModule.SharedLoopI) - originNorth)
+                        plotAreaText = SurveyCalculator.FormatLandArea(SurveyCalculator.ࢋ(RoundingModule.SharedLoopI))
+                        If SurveyCalculator.ࢍ(RoundingModule.SharedLoopI) = 0 And SurveyCalculator.ࢎ(RoundingModule.SharedLoopI) = 0 Then
                             g.DrawString(ToThaiDigits(SurveyCalculator.AreaDashText), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.CenterStringFormat)
                         Else
-                            g.DrawString(ToThaiDigits(SurveyCalculator.ࢍ(RoundingModule.IntSlotF) & " (" & SurveyCalculator.ࢎ(RoundingModule.IntSlotF) & ")"), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.CenterStringFormat)
+                            g.DrawString(ToThaiDigits(SurveyCalculator.ࢍ(RoundingModule.SharedLoopI) & " (" & SurveyCalculator.ࢎ(RoundingModule.SharedLoopI) & ")"), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.CenterStringFormat)
                             g.DrawString(ToThaiDigits(SurveyCalculator.AreaDashText), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1 + 10 * scaleFactor, SurveyCalculator.CenterStringFormat)
                         End If
                     End If
@@ -272,28 +272,28 @@ Partial Public Class MainForm
         End If
 
         If mnBuatPlangRamim.Checked Then
-            For RoundingModule.IntSlotF = 1 To SurveyCalculator.ib
-                If SurveyCalculator.ࢠ(RoundingModule.IntSlotF) = 1 Then
-                    If SurveyCalculator.ic(RoundingModule.IntSlotF) = 2 Then
-                        If SurveyCalculator.ie(RoundingModule.IntSlotF, 2) <> 0 And SurveyCalculator.id(RoundingModule.IntSlotF, 2) <> 0 Then
-                            SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ie(RoundingModule.IntSlotF, 1) - originEast)
-                            SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.id(RoundingModule.IntSlotF, 1) - originNorth)
-                            SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ie(RoundingModule.IntSlotF, 2) - originEast)
-                            SurveyCalculator.ScreenY2 = GridHeight - pixelsPerUnit * (SurveyCalculator.id(RoundingModule.IntSlotF, 2) - originNorth)
-                            If SurveyCalculator.im(RoundingModule.IntSlotF) = 0 Then
+            For RoundingModule.SharedLoopI = 1 To SurveyCalculator.ib
+                If SurveyCalculator.ࢠ(RoundingModule.SharedLoopI) = 1 Then
+                    If SurveyCalculator.ic(RoundingModule.SharedLoopI) = 2 Then
+                        If SurveyCalculator.ie(RoundingModule.SharedLoopI, 2) <> 0 And SurveyCalculator.id(RoundingModule.SharedLoopI, 2) <> 0 Then
+                            SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ie(RoundingModule.SharedLoopI, 1) - originEast)
+                            SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.id(RoundingModule.SharedLoopI, 1) - originNorth)
+                            SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ie(RoundingModule.SharedLoopI, 2) - originEast)
+                            SurveyCalculator.ScreenY2 = GridHeight - pixelsPerUnit * (SurveyCalculator.id(RoundingModule.SharedLoopI, 2) - originNorth)
+                            If SurveyCalculator.im(RoundingModule.SharedLoopI) = 0 Then
                                 g.DrawLine(SurveyCalculator.MagentaPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                             Else
                                 g.DrawLine(blackPen, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                             End If
                         End If
-                    ElseIf SurveyCalculator.ic(RoundingModule.IntSlotF) > 2 Then
-                        For RoundingModule.IntSlotE = 1 To SurveyCalculator.ic(RoundingModule.IntSlotF) - 1
-                            If SurveyCalculator.ie(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) <> 0 And SurveyCalculator.id(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) <> 0 Then
-                                SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ie(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - originEast)
-                                SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.id(RoundingModule.IntSlotF, RoundingModule.IntSlotE) - originNorth)
-                                SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ie(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) - originEast)
-                                SurveyCalculator.ScreenY2 = GridHeight - pixelsPerUnit * (SurveyCalculator.id(RoundingModule.IntSlotF, RoundingModule.IntSlotE + 1) - originNorth)
-                                If SurveyCalculator.im(RoundingModule.IntSlotF) = 0 Then
+                    ElseIf SurveyCalculator.ic(RoundingModule.SharedLoopI) > 2 Then
+                        For RoundingModule.SharedLoopJ = 1 To SurveyCalculator.ic(RoundingModule.SharedLoopI) - 1
+                            If SurveyCalculator.ie(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 And SurveyCalculator.id(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 Then
+                                SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ie(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originEast)
+                                SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.id(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originNorth)
+                                SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ie(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - originEast)
+                                SurveyCalculator.ScreenY2 = GridHeight - pixelsPerUnit * (SurveyCalculator.id(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - originNorth)
+                                If SurveyCalculator.im(RoundingModule.SharedLoopI) = 0 Then
                                     g.DrawLine(SurveyCalculator.MagentaPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                                 Else
                                     g.DrawLine(blackPen, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
@@ -305,14 +305,14 @@ Partial Public Class MainForm
                             End If
                         Next
                     End If
-                    If SurveyCalculator.ik(RoundingModule.IntSlotF) <> 0 Then
-                        SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ik(RoundingModule.IntSlotF) - originEast)
-                        SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.ij(RoundingModule.IntSlotF) - originNorth)
-                        parcelAreaText = SurveyCalculator.FormatLandArea(SurveyCalculator.im(RoundingModule.IntSlotF))
-                        If SurveyCalculator.io(RoundingModule.IntSlotF) = 0 And SurveyCalculator.ip(RoundingModule.IntSlotF) = 0 Then
+                    If SurveyCalculator.ik(RoundingModule.SharedLoopI) <> 0 Then
+                        SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ik(RoundingModule.SharedLoopI) - originEast)
+                        SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.ij(RoundingModule.SharedLoopI) - originNorth)
+                        parcelAreaText = SurveyCalculator.FormatLandArea(SurveyCalculator.im(RoundingModule.SharedLoopI))
+                        If SurveyCalculator.io(RoundingModule.SharedLoopI) = 0 And SurveyCalculator.ip(RoundingModule.SharedLoopI) = 0 Then
                             g.DrawString(ToThaiDigits(SurveyCalculator.AreaDashText), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.CenterStringFormat)
                         Else
-                            g.DrawString(ToThaiDigits(SurveyCalculator.io(RoundingModule.IntSlotF) & " (" & SurveyCalculator.ip(RoundingModule.IntSlotF) & ")"), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.CenterStringFormat)
+                            g.DrawString(ToThaiDigits(SurveyCalculator.io(RoundingModule.SharedLoopI) & " (" & SurveyCalculator.ip(RoundingModule.SharedLoopI) & ")"), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.CenterStringFormat)
                             g.DrawString(ToThaiDigits(SurveyCalculator.AreaDashText), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1 + 10 * scaleFactor, SurveyCalculator.CenterStringFormat)
                         End If
                     End If
@@ -320,35 +320,35 @@ Partial Public Class MainForm
             Next
         End If
 
-        If SurveyCalculator.Column59Count > 1 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.Column59Count - 1, 59)
+        If SurveyCalculator.PlacedPointCount > 1 Then
+            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.PlacedPointCount - 1, 59)
         End If
-        If SurveyCalculator.Column58Count > 1 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.Column58Count - 1, 58)
+        If SurveyCalculator.PerpPointCount > 1 Then
+            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.PerpPointCount - 1, 58)
         End If
-        If SurveyCalculator.Column57Count > 1 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.Column57Count - 1, 57)
+        If SurveyCalculator.AngDistPointCount > 1 Then
+            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.AngDistPointCount - 1, 57)
         End If
-        If SurveyCalculator.Column56Count > 1 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.Column56Count - 1, 56)
+        If SurveyCalculator.AzDistPointCount > 1 Then
+            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.AzDistPointCount - 1, 56)
         End If
-        If SurveyCalculator.Column55Count > 1 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.Column55Count - 1, 55)
+        If SurveyCalculator.DistDistPointCount > 1 Then
+            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.DistDistPointCount - 1, 55)
         End If
-        If SurveyCalculator.Column54Count > 1 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.Column54Count - 1, 54)
+        If SurveyCalculator.SplitOnePointCount > 1 Then
+            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.SplitOnePointCount - 1, 54)
         End If
-        If SurveyCalculator.Column53Count > 1 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.Column53Count - 1, 53)
+        If SurveyCalculator.SplitTwoPointCount > 1 Then
+            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.SplitTwoPointCount - 1, 53)
         End If
-        If SurveyCalculator.Column52Count > 1 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.Column52Count - 1, 52)
+        If SurveyCalculator.IntervalPointCount > 1 Then
+            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.IntervalPointCount - 1, 52)
         End If
-        If SurveyCalculator.Column51Count > 1 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.Column51Count - 1, 51)
+        If SurveyCalculator.WalkPointCount > 1 Then
+            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.WalkPointCount - 1, 51)
         End If
-        If SurveyCalculator.Column50Count > 0 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.Column50Count, 50)
+        If SurveyCalculator.KnownPointCount > 0 Then
+            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.KnownPointCount, 50)
         End If
 
         Dim largeFont As Font

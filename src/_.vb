@@ -16,182 +16,182 @@ Partial Public Class MainForm
         setstatus()
         setAdmin()
         If SurveyCalculator.mr <> "" Then
-            writer.WriteLine(RoundingModule.UnitValue)
+            writer.WriteLine(RoundingModule.CombinedScaleFactor)
         Else
-            writer.WriteLine(RoundingModule.TextKeyB & "," & RoundingModule.TextKeyA & "," & RoundingModule.UnitValue)
+            writer.WriteLine(RoundingModule.KFactorText & "," & RoundingModule.MeanHeightText & "," & RoundingModule.CombinedScaleFactor)
             saveeZ()
         End If
-        writer.WriteLine(RoundingModule.IntSlotP & "," & RoundingModule.IntSlotO & "," & SurveyCalculator.क़)
+        writer.WriteLine(RoundingModule.TraverseKind & "," & RoundingModule.SideShotFlag & "," & SurveyCalculator.क़)
 
-        If RoundingModule.IntSlotP = 1 Then
-            writer.WriteLine(RoundingModule.LabelText & "," & RoundingModule.ScalarB)
-            writer.WriteLine(RoundingModule.ScalarH & "," & RoundingModule.ScalarF)
-        ElseIf RoundingModule.IntSlotP = 2 Then
-            writer.WriteLine(RoundingModule.NameC & "," & RoundingModule.NameB)
-            writer.WriteLine(RoundingModule.NameD & "," & RoundingModule.NameA)
-            writer.WriteLine(RoundingModule.ScalarX & "," & RoundingModule.ScalarAb)
-            writer.WriteLine(RoundingModule.ScalarAa & "," & RoundingModule.ScalarZ)
-            writer.WriteLine(RoundingModule.ScalarY & "," & RoundingModule.ScalarAc)
+        If RoundingModule.TraverseKind = 1 Then
+            writer.WriteLine(RoundingModule.ClosedBacksightName & "," & RoundingModule.ClosedStartAzimuth)
+            writer.WriteLine(RoundingModule.ClosedStartN & "," & RoundingModule.ClosedStartE)
+        ElseIf RoundingModule.TraverseKind = 2 Then
+            writer.WriteLine(RoundingModule.OpenBacksightName & "," & RoundingModule.OpenStartName)
+            writer.WriteLine(RoundingModule.OpenEndName & "," & RoundingModule.OpenForesightName)
+            writer.WriteLine(RoundingModule.OpenStartAzimuth & "," & RoundingModule.OpenEndAzimuth)
+            writer.WriteLine(RoundingModule.OpenStartN & "," & RoundingModule.OpenStartE)
+            writer.WriteLine(RoundingModule.OpenEndN & "," & RoundingModule.OpenEndE)
         End If
 
-        writer.WriteLine(RoundingModule.IntSlotG)
-        If RoundingModule.IntSlotG > 1 Then
+        writer.WriteLine(RoundingModule.TraverseCount)
+        If RoundingModule.TraverseCount > 1 Then
             If SurveyCalculator.क़ = 0 Then
-                For i = 1 To RoundingModule.IntSlotG
-                    writer.WriteLine(RoundingModule.LabelArray(i - 1) & "," & RoundingModule.SeriesN(i - 1) & "," & RoundingModule.SeriesE(i - 1))
+                For i = 1 To RoundingModule.TraverseCount
+                    writer.WriteLine(RoundingModule.TraverseNames(i - 1) & "," & RoundingModule.TraverseAngles(i - 1) & "," & RoundingModule.TraverseDistances(i - 1))
                 Next i
             End If
-            For i = 1 To RoundingModule.IntSlotG
+            For i = 1 To RoundingModule.TraverseCount
                 If SurveyCalculator.क़ = 0 Then
-                    writer.WriteLine(RoundingModule.SeriesK(i - 1) & "," & RoundingModule.SeriesL(i - 1) & "," & RoundingModule.SeriesB(i - 1))
+                    writer.WriteLine(RoundingModule.TraverseNorth(i - 1) & "," & RoundingModule.TraverseEast(i - 1) & "," & RoundingModule.TraverseAzimuths(i - 1))
                 Else
-                    writer.WriteLine(RoundingModule.LabelArray(i - 1) & "," & RoundingModule.SeriesK(i - 1) & "," & RoundingModule.SeriesL(i - 1))
+                    writer.WriteLine(RoundingModule.TraverseNames(i - 1) & "," & RoundingModule.TraverseNorth(i - 1) & "," & RoundingModule.TraverseEast(i - 1))
                 End If
             Next i
-            For i = 1 To RoundingModule.IntSlotG
-                writer.WriteLine(SurveyCalculator.lv(i - 1) & "," & SurveyCalculator.lu(i - 1))
+            For i = 1 To RoundingModule.TraverseCount
+                writer.WriteLine(SurveyCalculator.TraverseLabelDy(i - 1) & "," & SurveyCalculator.TraverseLabelDx(i - 1))
             Next i
         End If
 
-        writer.WriteLine(RoundingModule.IntSlotI)
-        If RoundingModule.IntSlotI > 0 Then
-            For j = 1 To RoundingModule.IntSlotI
-                writer.WriteLine(RoundingModule.IndexTable(j) & "," & RoundingModule.LabelRowsA(j) & "," & RoundingModule.VectorB(j))
-                writer.WriteLine(RoundingModule.LabelRowsB(j) & "," & RoundingModule.VectorD(j) & "," & RoundingModule.VectorA(j))
-                If RoundingModule.IndexTable(j) > 0 Then
-                    For i = 1 To RoundingModule.IndexTable(j)
-                        writer.WriteLine(RoundingModule.LabelGridA(i - 1, j) & "," & RoundingModule.MatrixG(i - 1, j) & "," & RoundingModule.MatrixH(i - 1, j))
-                        writer.WriteLine(RoundingModule.MatrixB(i - 1, j) & "," & RoundingModule.MatrixD(i - 1, j))
-                        writer.WriteLine(SurveyCalculator.lt(i - 1, j) & "," & SurveyCalculator.ls(i - 1, j))
+        writer.WriteLine(RoundingModule.SideShotStationCount)
+        If RoundingModule.SideShotStationCount > 0 Then
+            For j = 1 To RoundingModule.SideShotStationCount
+                writer.WriteLine(RoundingModule.ShotsPerStation(j) & "," & RoundingModule.SideShotBacksightNames(j) & "," & RoundingModule.SideShotBackAzimuths(j))
+                writer.WriteLine(RoundingModule.SideShotStationNames(j) & "," & RoundingModule.SideShotStationNorth(j) & "," & RoundingModule.SideShotStationEast(j))
+                If RoundingModule.ShotsPerStation(j) > 0 Then
+                    For i = 1 To RoundingModule.ShotsPerStation(j)
+                        writer.WriteLine(RoundingModule.SideShotNames(i - 1, j) & "," & RoundingModule.SideShotAngles(i - 1, j) & "," & RoundingModule.SideShotDistances(i - 1, j))
+                        writer.WriteLine(RoundingModule.SideShotNorth(i - 1, j) & "," & RoundingModule.SideShotEast(i - 1, j))
+                        writer.WriteLine(SurveyCalculator.SideShotLabelDy(i - 1, j) & "," & SurveyCalculator.SideShotLabelDx(i - 1, j))
                     Next i
                 End If
             Next j
         End If
 
-        writer.WriteLine(RoundingModule.IntSlotL)
-        If RoundingModule.IntSlotL > 0 Then
-            For j = 1 To RoundingModule.IntSlotL
-                writer.WriteLine(RoundingModule.IndexVector(j) & "," & RoundingModule.LabelsD(j) & "," & RoundingModule.VectorG(j))
-                writer.WriteLine(RoundingModule.LabelsC(j) & "," & RoundingModule.VectorF(j) & "," & RoundingModule.VectorE(j))
-                If RoundingModule.IndexVector(j) > 0 Then
-                    For i = 1 To RoundingModule.IndexVector(j) 'iterates each point to write
-                        writer.WriteLine(RoundingModule.LabelGridB(i - 1, j) & "," & RoundingModule.MatrixO(i - 1, j) & "," & RoundingModule.MatrixP(i - 1, j))
-                        writer.WriteLine(RoundingModule.MatrixK(i - 1, j) & "," & RoundingModule.MatrixJ(i - 1, j))
-                        writer.WriteLine(SurveyCalculator.lr(i - 1, j) & "," & SurveyCalculator.lq(i - 1, j))
+        writer.WriteLine(RoundingModule.TieSetupCount)
+        If RoundingModule.TieSetupCount > 0 Then
+            For j = 1 To RoundingModule.TieSetupCount
+                writer.WriteLine(RoundingModule.TiesPerSetup(j) & "," & RoundingModule.TieBacksightNames(j) & "," & RoundingModule.TieBackAzimuths(j))
+                writer.WriteLine(RoundingModule.TieStationNames(j) & "," & RoundingModule.TieStationNorth(j) & "," & RoundingModule.TieStationEast(j))
+                If RoundingModule.TiesPerSetup(j) > 0 Then
+                    For i = 1 To RoundingModule.TiesPerSetup(j) 'iterates each point to write
+                        writer.WriteLine(RoundingModule.MarkerNames(i - 1, j) & "," & RoundingModule.TieAngles(i - 1, j) & "," & RoundingModule.TieDistances(i - 1, j))
+                        writer.WriteLine(RoundingModule.MarkerNorth(i - 1, j) & "," & RoundingModule.MarkerEast(i - 1, j))
+                        writer.WriteLine(SurveyCalculator.MarkerLabelDy(i - 1, j) & "," & SurveyCalculator.MarkerLabelDx(i - 1, j))
                     Next i
                 End If
             Next j
         End If
 
         LoadProgressBar.Value = 50
-        writer.WriteLine(SurveyCalculator.Column59Count)
+        writer.WriteLine(SurveyCalculator.PlacedPointCount)
         j = 59
-        If SurveyCalculator.Column59Count > 1 Then
-            For i = 1 To SurveyCalculator.Column59Count - 1
-                writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
+        If SurveyCalculator.PlacedPointCount > 1 Then
+            For i = 1 To SurveyCalculator.PlacedPointCount - 1
+                writer.WriteLine(RoundingModule.MarkerNames(i, j) & "," & RoundingModule.MarkerNorth(i, j) & "," & RoundingModule.MarkerEast(i, j))
             Next i
-            For i = 1 To SurveyCalculator.Column59Count - 1
-                writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
+            For i = 1 To SurveyCalculator.PlacedPointCount - 1
+                writer.WriteLine(SurveyCalculator.MarkerLabelDy(i, j) & "," & SurveyCalculator.MarkerLabelDx(i, j))
             Next i
         End If
 
-        writer.WriteLine(SurveyCalculator.Column58Count)
+        writer.WriteLine(SurveyCalculator.PerpPointCount)
         j = 58
-        If SurveyCalculator.Column58Count > 1 Then
-            For i = 1 To SurveyCalculator.Column58Count - 1
-                writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
+        If SurveyCalculator.PerpPointCount > 1 Then
+            For i = 1 To SurveyCalculator.PerpPointCount - 1
+                writer.WriteLine(RoundingModule.MarkerNames(i, j) & "," & RoundingModule.MarkerNorth(i, j) & "," & RoundingModule.MarkerEast(i, j))
             Next i
-            For i = 1 To SurveyCalculator.Column58Count - 1
-                writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
+            For i = 1 To SurveyCalculator.PerpPointCount - 1
+                writer.WriteLine(SurveyCalculator.MarkerLabelDy(i, j) & "," & SurveyCalculator.MarkerLabelDx(i, j))
             Next i
         End If
 
-        writer.WriteLine(SurveyCalculator.Column57Count)
+        writer.WriteLine(SurveyCalculator.AngDistPointCount)
         j = 57
-        If SurveyCalculator.Column57Count > 1 Then
-            For i = 1 To SurveyCalculator.Column57Count - 1
-                writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
+        If SurveyCalculator.AngDistPointCount > 1 Then
+            For i = 1 To SurveyCalculator.AngDistPointCount - 1
+                writer.WriteLine(RoundingModule.MarkerNames(i, j) & "," & RoundingModule.MarkerNorth(i, j) & "," & RoundingModule.MarkerEast(i, j))
             Next i
-            For i = 1 To SurveyCalculator.Column57Count - 1
-                writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
+            For i = 1 To SurveyCalculator.AngDistPointCount - 1
+                writer.WriteLine(SurveyCalculator.MarkerLabelDy(i, j) & "," & SurveyCalculator.MarkerLabelDx(i, j))
             Next i
         End If
 
-        writer.WriteLine(SurveyCalculator.Column56Count)
+        writer.WriteLine(SurveyCalculator.AzDistPointCount)
         j = 56
-        If SurveyCalculator.Column56Count > 1 Then
-            For i = 1 To SurveyCalculator.Column56Count - 1
-                writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
+        If SurveyCalculator.AzDistPointCount > 1 Then
+            For i = 1 To SurveyCalculator.AzDistPointCount - 1
+                writer.WriteLine(RoundingModule.MarkerNames(i, j) & "," & RoundingModule.MarkerNorth(i, j) & "," & RoundingModule.MarkerEast(i, j))
             Next i
-            For i = 1 To SurveyCalculator.Column56Count - 1
-                writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
+            For i = 1 To SurveyCalculator.AzDistPointCount - 1
+                writer.WriteLine(SurveyCalculator.MarkerLabelDy(i, j) & "," & SurveyCalculator.MarkerLabelDx(i, j))
             Next i
         End If
 
-        writer.WriteLine(SurveyCalculator.Column55Count)
+        writer.WriteLine(SurveyCalculator.DistDistPointCount)
         j = 55
-        If SurveyCalculator.Column55Count > 1 Then
+        If SurveyCalculator.DistDistPointCount > 1 Then
             j = 55
-            For i = 1 To SurveyCalculator.Column55Count - 1
-                writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
+            For i = 1 To SurveyCalculator.DistDistPointCount - 1
+                writer.WriteLine(RoundingModule.MarkerNames(i, j) & "," & RoundingModule.MarkerNorth(i, j) & "," & RoundingModule.MarkerEast(i, j))
             Next i
-            For i = 1 To SurveyCalculator.Column55Count - 1
-                writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
+            For i = 1 To SurveyCalculator.DistDistPointCount - 1
+                writer.WriteLine(SurveyCalculator.MarkerLabelDy(i, j) & "," & SurveyCalculator.MarkerLabelDx(i, j))
             Next i
         End If
 
-        writer.WriteLine(SurveyCalculator.Column54Count)
+        writer.WriteLine(SurveyCalculator.SplitOnePointCount)
         j = 54
-        If SurveyCalculator.Column54Count > 1 Then
-            For i = 1 To SurveyCalculator.Column54Count - 1
-                writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
+        If SurveyCalculator.SplitOnePointCount > 1 Then
+            For i = 1 To SurveyCalculator.SplitOnePointCount - 1
+                writer.WriteLine(RoundingModule.MarkerNames(i, j) & "," & RoundingModule.MarkerNorth(i, j) & "," & RoundingModule.MarkerEast(i, j))
             Next i
-            For i = 1 To SurveyCalculator.Column54Count - 1
-                writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
+            For i = 1 To SurveyCalculator.SplitOnePointCount - 1
+                writer.WriteLine(SurveyCalculator.MarkerLabelDy(i, j) & "," & SurveyCalculator.MarkerLabelDx(i, j))
             Next i
         End If
 
-        writer.WriteLine(SurveyCalculator.Column53Count)
+        writer.WriteLine(SurveyCalculator.SplitTwoPointCount)
         j = 53
-        If SurveyCalculator.Column53Count > 1 Then
-            For i = 1 To SurveyCalculator.Column53Count - 1
-                writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
+        If SurveyCalculator.SplitTwoPointCount > 1 Then
+            For i = 1 To SurveyCalculator.SplitTwoPointCount - 1
+                writer.WriteLine(RoundingModule.MarkerNames(i, j) & "," & RoundingModule.MarkerNorth(i, j) & "," & RoundingModule.MarkerEast(i, j))
             Next i
-            For i = 1 To SurveyCalculator.Column53Count - 1
-                writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
+            For i = 1 To SurveyCalculator.SplitTwoPointCount - 1
+                writer.WriteLine(SurveyCalculator.MarkerLabelDy(i, j) & "," & SurveyCalculator.MarkerLabelDx(i, j))
             Next i
         End If
 
-        writer.WriteLine(SurveyCalculator.Column52Count)
+        writer.WriteLine(SurveyCalculator.IntervalPointCount)
         j = 52
-        If SurveyCalculator.Column52Count > 1 Then
-            For i = 1 To SurveyCalculator.Column52Count - 1
-                writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
+        If SurveyCalculator.IntervalPointCount > 1 Then
+            For i = 1 To SurveyCalculator.IntervalPointCount - 1
+                writer.WriteLine(RoundingModule.MarkerNames(i, j) & "," & RoundingModule.MarkerNorth(i, j) & "," & RoundingModule.MarkerEast(i, j))
             Next i
-            For i = 1 To SurveyCalculator.Column52Count - 1
-                writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
+            For i = 1 To SurveyCalculator.IntervalPointCount - 1
+                writer.WriteLine(SurveyCalculator.MarkerLabelDy(i, j) & "," & SurveyCalculator.MarkerLabelDx(i, j))
             Next i
         End If
 
-        writer.WriteLine(SurveyCalculator.Column51Count)
+        writer.WriteLine(SurveyCalculator.WalkPointCount)
         j = 51
-        If SurveyCalculator.Column51Count > 1 Then
-            For i = 1 To SurveyCalculator.Column51Count - 1
-                writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
+        If SurveyCalculator.WalkPointCount > 1 Then
+            For i = 1 To SurveyCalculator.WalkPointCount - 1
+                writer.WriteLine(RoundingModule.MarkerNames(i, j) & "," & RoundingModule.MarkerNorth(i, j) & "," & RoundingModule.MarkerEast(i, j))
             Next i
-            For i = 1 To SurveyCalculator.Column51Count - 1
-                writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
+            For i = 1 To SurveyCalculator.WalkPointCount - 1
+                writer.WriteLine(SurveyCalculator.MarkerLabelDy(i, j) & "," & SurveyCalculator.MarkerLabelDx(i, j))
             Next i
         End If
 
-        writer.WriteLine(SurveyCalculator.Column50Count)
+        writer.WriteLine(SurveyCalculator.KnownPointCount)
         j = 50
-        If SurveyCalculator.Column50Count > 0 Then
-            For i = 1 To SurveyCalculator.Column50Count
-                writer.WriteLine(RoundingModule.LabelGridB(i, j) & "," & RoundingModule.MatrixK(i, j) & "," & RoundingModule.MatrixJ(i, j))
+        If SurveyCalculator.KnownPointCount > 0 Then
+            For i = 1 To SurveyCalculator.KnownPointCount
+                writer.WriteLine(RoundingModule.MarkerNames(i, j) & "," & RoundingModule.MarkerNorth(i, j) & "," & RoundingModule.MarkerEast(i, j))
             Next i
-            For i = 1 To SurveyCalculator.Column50Count
-                writer.WriteLine(SurveyCalculator.lr(i, j) & "," & SurveyCalculator.lq(i, j))
+            For i = 1 To SurveyCalculator.KnownPointCount
+                writer.WriteLine(SurveyCalculator.MarkerLabelDy(i, j) & "," & SurveyCalculator.MarkerLabelDx(i, j))
             Next i
         End If
 

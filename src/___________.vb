@@ -31,35 +31,35 @@ Partial Public Class ค่าพิกัดฉาก
                 AverageHeightBox.Visible = True
                 Label5.Visible = True
                 Label6.Visible = True
-                If RoundingModule.TextKeyB <> "" Then
-                    KValueBox.Text = RoundingModule.TextKeyB
+                If RoundingModule.KFactorText <> "" Then
+                    KValueBox.Text = RoundingModule.KFactorText
                 End If
-                If RoundingModule.TextKeyA <> "" Then
-                    AverageHeightBox.Text = RoundingModule.TextKeyA
+                If RoundingModule.MeanHeightText <> "" Then
+                    AverageHeightBox.Text = RoundingModule.MeanHeightText
                 End If
             End If
-            If SurveyCalculator.Column50Count > 0 Then
-                For RoundingModule.IntSlotF = 1 To 60
-                    StationBoxes(RoundingModule.IntSlotF - 1).Text = ""
-                    AngleBoxes(RoundingModule.IntSlotF - 1).Text = ""
-                    DistanceBoxes(RoundingModule.IntSlotF - 1).Text = ""
+            If SurveyCalculator.KnownPointCount > 0 Then
+                For RoundingModule.SharedLoopI = 1 To 60
+                    StationBoxes(RoundingModule.SharedLoopI - 1).Text = ""
+                    AngleBoxes(RoundingModule.SharedLoopI - 1).Text = ""
+                    DistanceBoxes(RoundingModule.SharedLoopI - 1).Text = ""
                 Next
-                For RoundingModule.IntSlotF = 1 To SurveyCalculator.Column50Count
-                    If RoundingModule.MatrixK(RoundingModule.IntSlotF, 50) <> -9999.99999 Then
-                        StationBoxes(RoundingModule.IntSlotF - 1).Text = RoundingModule.LabelGridB(RoundingModule.IntSlotF, 50)
+                For RoundingModule.SharedLoopI = 1 To SurveyCalculator.KnownPointCount
+                    If RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, 50) <> -9999.99999 Then
+                        StationBoxes(RoundingModule.SharedLoopI - 1).Text = RoundingModule.MarkerNames(RoundingModule.SharedLoopI, 50)
                     End If
-                    If RoundingModule.MatrixK(RoundingModule.IntSlotF, 50) <> -9999.99999 Then
-                        AngleBoxes(RoundingModule.IntSlotF - 1).Text = CStr(RoundingModule.MatrixK(RoundingModule.IntSlotF, 50))
+                    If RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, 50) <> -9999.99999 Then
+                        AngleBoxes(RoundingModule.SharedLoopI - 1).Text = CStr(RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, 50))
                     End If
-                    If RoundingModule.MatrixK(RoundingModule.IntSlotF, 50) <> -9999.99999 Then
-                        DistanceBoxes(RoundingModule.IntSlotF - 1).Text = CStr(RoundingModule.MatrixJ(RoundingModule.IntSlotF, 50))
+                    If RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, 50) <> -9999.99999 Then
+                        DistanceBoxes(RoundingModule.SharedLoopI - 1).Text = CStr(RoundingModule.MarkerEast(RoundingModule.SharedLoopI, 50))
                     End If
                 Next
             Else
-                For RoundingModule.IntSlotF = 1 To 60
-                    StationBoxes(RoundingModule.IntSlotF - 1).Text = ""
-                    AngleBoxes(RoundingModule.IntSlotF - 1).Text = ""
-                    DistanceBoxes(RoundingModule.IntSlotF - 1).Text = ""
+                For RoundingModule.SharedLoopI = 1 To 60
+                    StationBoxes(RoundingModule.SharedLoopI - 1).Text = ""
+                    AngleBoxes(RoundingModule.SharedLoopI - 1).Text = ""
+                    DistanceBoxes(RoundingModule.SharedLoopI - 1).Text = ""
                 Next
                 ZoneNameBox.Text = ""
                 Label1.Font = SurveyCalculator.TahomaRegularSmall
@@ -87,11 +87,11 @@ Partial Public Class ค่าพิกัดฉาก
             AverageHeightBox.Visible = True
             Label5.Visible = True
             Label6.Visible = True
-            If RoundingModule.TextKeyB <> "" Then
-                KValueBox.Text = RoundingModule.TextKeyB
+            If RoundingModule.KFactorText <> "" Then
+                KValueBox.Text = RoundingModule.KFactorText
             End If
-            If RoundingModule.TextKeyA <> "" Then
-                AverageHeightBox.Text = RoundingModule.TextKeyA
+            If RoundingModule.MeanHeightText <> "" Then
+                AverageHeightBox.Text = RoundingModule.MeanHeightText
             End If
         End If
         RebuildRows()
@@ -168,18 +168,18 @@ Partial Public Class ค่าพิกัดฉาก
         Next
         Me.AutoScaleDimensions = New SizeF(96.0!, 96.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
-        If SurveyCalculator.Column50Count > 0 Then
-            If SurveyCalculator.Column50Count > 6 Then
+        If SurveyCalculator.KnownPointCount > 0 Then
+            If SurveyCalculator.KnownPointCount > 6 Then
                 For i = 1 To 6
-                    StationBoxes(i - 1).Text = RoundingModule.LabelGridB(i, 50)
-                    AngleBoxes(i - 1).Text = CStr(RoundingModule.MatrixK(i, 50))
-                    DistanceBoxes(i - 1).Text = CStr(RoundingModule.MatrixJ(i, 50))
+                    StationBoxes(i - 1).Text = RoundingModule.MarkerNames(i, 50)
+                    AngleBoxes(i - 1).Text = CStr(RoundingModule.MarkerNorth(i, 50))
+                    DistanceBoxes(i - 1).Text = CStr(RoundingModule.MarkerEast(i, 50))
                 Next
             Else
-                For i = 1 To SurveyCalculator.Column50Count
-                    StationBoxes(i - 1).Text = RoundingModule.LabelGridB(i, 50)
-                    AngleBoxes(i - 1).Text = CStr(RoundingModule.MatrixK(i, 50))
-                    DistanceBoxes(i - 1).Text = CStr(RoundingModule.MatrixJ(i, 50))
+                For i = 1 To SurveyCalculator.KnownPointCount
+                    StationBoxes(i - 1).Text = RoundingModule.MarkerNames(i, 50)
+                    AngleBoxes(i - 1).Text = CStr(RoundingModule.MarkerNorth(i, 50))
+                    DistanceBoxes(i - 1).Text = CStr(RoundingModule.MarkerEast(i, 50))
                 Next
             End If
         End If
@@ -265,11 +265,11 @@ Partial Public Class ค่าพิกัดฉาก
         Next
         Me.AutoScaleDimensions = New SizeF(96.0!, 96.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
-        If SurveyCalculator.Column50Count > 6 Then
-            For i = 7 To SurveyCalculator.Column50Count
-                StationBoxes(i - 1).Text = RoundingModule.LabelGridB(i, 50)
-                AngleBoxes(i - 1).Text = CStr(RoundingModule.MatrixK(i, 50))
-                DistanceBoxes(i - 1).Text = CStr(RoundingModule.MatrixJ(i, 50))
+        If SurveyCalculator.KnownPointCount > 6 Then
+            For i = 7 To SurveyCalculator.KnownPointCount
+                StationBoxes(i - 1).Text = RoundingModule.MarkerNames(i, 50)
+                AngleBoxes(i - 1).Text = CStr(RoundingModule.MarkerNorth(i, 50))
+                DistanceBoxes(i - 1).Text = CStr(RoundingModule.MarkerEast(i, 50))
             Next
         End If
         CalculationProgressBar.Value = 90
@@ -283,7 +283,7 @@ Partial Public Class ค่าพิกัดฉาก
     End Sub
 
     Private Sub ConfirmButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ConfirmButton.Click
-        For RoundingModule.IntSlotF = 1 To 5
+        For RoundingModule.SharedLoopI = 1 To 5
             Beep()
         Next
         FirstBlankRow = 0
@@ -309,27 +309,27 @@ Partial Public Class ค่าพิกัดฉาก
         Loop Until DistanceBoxes(LastFilledRow - 1).Text = "" Or LastFilledRow > 60
         If FirstBlankRow < FilledRowCount Then
             If FilledRowCount < LastFilledRow Then
-                SurveyCalculator.Column50Count = LastFilledRow - 1
+                SurveyCalculator.KnownPointCount = LastFilledRow - 1
             Else
-                SurveyCalculator.Column50Count = FilledRowCount - 1
+                SurveyCalculator.KnownPointCount = FilledRowCount - 1
             End If
         ElseIf FirstBlankRow < LastFilledRow Then
-            SurveyCalculator.Column50Count = LastFilledRow - 1
+            SurveyCalculator.KnownPointCount = LastFilledRow - 1
         Else
-            SurveyCalculator.Column50Count = FirstBlankRow - 1
+            SurveyCalculator.KnownPointCount = FirstBlankRow - 1
         End If
-        If SurveyCalculator.Column50Count < 1 Then
+        If SurveyCalculator.KnownPointCount < 1 Then
             MessageBox.Show("กรุณาป้อนหมุดตั้งแต่ 1 หมุดขึ้นไป", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             Exit Sub
         End If
         DuplicateNameFlag = 0
         RowErrorFlag = 0
         HeaderErrorFlag = 0
-        RoundingModule.TextKeyB = KValueBox.Text
-        RoundingModule.TextKeyA = AverageHeightBox.Text
-        ReDim SurveyCalculator.PointNames(SurveyCalculator.Column50Count)
-        ReDim SurveyCalculator.PointNorths(SurveyCalculator.Column50Count)
-        ReDim SurveyCalculator.PointEasts(SurveyCalculator.Column50Count)
+        RoundingModule.KFactorText = KValueBox.Text
+        RoundingModule.MeanHeightText = AverageHeightBox.Text
+        ReDim SurveyCalculator.PointNames(SurveyCalculator.KnownPointCount)
+        ReDim SurveyCalculator.PointNorths(SurveyCalculator.KnownPointCount)
+        ReDim SurveyCalculator.PointEasts(SurveyCalculator.KnownPointCount)
         If SurveyCalculator.SelectedTopic = "เดินรอบ(พิกัดฉากสมบูรณ์)" Then
             If KValueBox.Text = "" Then
                 HeaderErrorFlag = 1
@@ -354,46 +354,46 @@ Partial Public Class ค่าพิกัดฉาก
             Me.Visible = False
         End If
         If HeaderErrorFlag <> 1 Then
-            For RoundingModule.IntSlotF = 1 To SurveyCalculator.Column50Count
-                If StationBoxes(RoundingModule.IntSlotF - 1).Text = "" Then
+            For RoundingModule.SharedLoopI = 1 To SurveyCalculator.KnownPointCount
+                If StationBoxes(RoundingModule.SharedLoopI - 1).Text = "" Then
                     RowErrorFlag = 1
-                    MessageBox.Show("กรุณาป้อนชื่อหมุด ลำดับที่ " & CStr(RoundingModule.IntSlotF), "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                    PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotF - 1) / 6))
-                    StationBoxes(RoundingModule.IntSlotF - 1).Focus()
+                    MessageBox.Show("กรุณาป้อนชื่อหมุด ลำดับที่ " & CStr(RoundingModule.SharedLoopI), "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                    PinScrollBar.Value = CInt(Fix((RoundingModule.SharedLoopI - 1) / 6))
+                    StationBoxes(RoundingModule.SharedLoopI - 1).Focus()
                     If Not InputPanel1.Enabled Then
                         InputPanel1.Enabled = True
                     End If
                 End If
-                If AngleBoxes(RoundingModule.IntSlotF - 1).Text = "" Then
+                If AngleBoxes(RoundingModule.SharedLoopI - 1).Text = "" Then
                     RowErrorFlag = 1
-                    MessageBox.Show("กรุณาป้อนค่า N ลำดับที่ " & CStr(RoundingModule.IntSlotF), "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                    PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotF - 1) / 6))
-                    AngleBoxes(RoundingModule.IntSlotF - 1).Focus()
+                    MessageBox.Show("กรุณาป้อนค่า N ลำดับที่ " & CStr(RoundingModule.SharedLoopI), "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                    PinScrollBar.Value = CInt(Fix((RoundingModule.SharedLoopI - 1) / 6))
+                    AngleBoxes(RoundingModule.SharedLoopI - 1).Focus()
                     If Not InputPanel1.Enabled Then
                         InputPanel1.Enabled = True
                     End If
-                ElseIf Not IsNumeric(AngleBoxes(RoundingModule.IntSlotF - 1).Text) Then
+                ElseIf Not IsNumeric(AngleBoxes(RoundingModule.SharedLoopI - 1).Text) Then
                     RowErrorFlag = 1
                     MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                    PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotF - 1) / 6))
-                    AngleBoxes(RoundingModule.IntSlotF - 1).Focus()
+                    PinScrollBar.Value = CInt(Fix((RoundingModule.SharedLoopI - 1) / 6))
+                    AngleBoxes(RoundingModule.SharedLoopI - 1).Focus()
                     If Not InputPanel1.Enabled Then
                         InputPanel1.Enabled = True
                     End If
                 End If
-                If DistanceBoxes(RoundingModule.IntSlotF - 1).Text = "" Then
+                If DistanceBoxes(RoundingModule.SharedLoopI - 1).Text = "" Then
                     RowErrorFlag = 1
-                    MessageBox.Show("กรุณาป้อนค่า E ลำดับที่ " & CStr(RoundingModule.IntSlotF), "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                    PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotF - 1) / 6))
-                    DistanceBoxes(RoundingModule.IntSlotF - 1).Focus()
+                    MessageBox.Show("กรุณาป้อนค่า E ลำดับที่ " & CStr(RoundingModule.SharedLoopI), "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                    PinScrollBar.Value = CInt(Fix((RoundingModule.SharedLoopI - 1) / 6))
+                    DistanceBoxes(RoundingModule.SharedLoopI - 1).Focus()
                     If Not InputPanel1.Enabled Then
                         InputPanel1.Enabled = True
                     End If
-                ElseIf Not IsNumeric(DistanceBoxes(RoundingModule.IntSlotF - 1).Text) Then
+                ElseIf Not IsNumeric(DistanceBoxes(RoundingModule.SharedLoopI - 1).Text) Then
                     RowErrorFlag = 1
                     MessageBox.Show("กรุณาค่าตัวเลขเท่านั้น", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                    PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotF - 1) / 6))
-                    DistanceBoxes(RoundingModule.IntSlotF - 1).Focus()
+                    PinScrollBar.Value = CInt(Fix((RoundingModule.SharedLoopI - 1) / 6))
+                    DistanceBoxes(RoundingModule.SharedLoopI - 1).Focus()
                     If Not InputPanel1.Enabled Then
                         InputPanel1.Enabled = True
                     End If
@@ -403,17 +403,17 @@ Partial Public Class ค่าพิกัดฉาก
                 Me.Visible = False
             End If
             If RowErrorFlag <> 1 Then
-                For RoundingModule.IntSlotF = 1 To SurveyCalculator.Column50Count
-                    SurveyCalculator.PointNames(RoundingModule.IntSlotF - 1) = StationBoxes(RoundingModule.IntSlotF - 1).Text
-                    SurveyCalculator.PointNorths(RoundingModule.IntSlotF - 1) = CDbl(AngleBoxes(RoundingModule.IntSlotF - 1).Text)
-                    SurveyCalculator.PointEasts(RoundingModule.IntSlotF - 1) = CDbl(DistanceBoxes(RoundingModule.IntSlotF - 1).Text)
+                For RoundingModule.SharedLoopI = 1 To SurveyCalculator.KnownPointCount
+                    SurveyCalculator.PointNames(RoundingModule.SharedLoopI - 1) = StationBoxes(RoundingModule.SharedLoopI - 1).Text
+                    SurveyCalculator.PointNorths(RoundingModule.SharedLoopI - 1) = CDbl(AngleBoxes(RoundingModule.SharedLoopI - 1).Text)
+                    SurveyCalculator.PointEasts(RoundingModule.SharedLoopI - 1) = CDbl(DistanceBoxes(RoundingModule.SharedLoopI - 1).Text)
                 Next
-                For RoundingModule.IntSlotF = 1 To SurveyCalculator.Column50Count - 1
-                    For RoundingModule.IntSlotE = RoundingModule.IntSlotF To SurveyCalculator.Column50Count - 1
-                        If SurveyCalculator.PointNames(RoundingModule.IntSlotF - 1) = SurveyCalculator.PointNames(RoundingModule.IntSlotE) Then
+                For RoundingModule.SharedLoopI = 1 To SurveyCalculator.KnownPointCount - 1
+                    For RoundingModule.SharedLoopJ = RoundingModule.SharedLoopI To SurveyCalculator.KnownPointCount - 1
+                        If SurveyCalculator.PointNames(RoundingModule.SharedLoopI - 1) = SurveyCalculator.PointNames(RoundingModule.SharedLoopJ) Then
                             MessageBox.Show("ชื่อหมุดซ้ำ กรุณาเปลี่ยนชื่อใหม่", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                            PinScrollBar.Value = CInt(Fix(RoundingModule.IntSlotE / 6))
-                            StationBoxes(RoundingModule.IntSlotE).Focus()
+                            PinScrollBar.Value = CInt(Fix(RoundingModule.SharedLoopJ / 6))
+                            StationBoxes(RoundingModule.SharedLoopJ).Focus()
                             If Not InputPanel1.Enabled Then
                                 InputPanel1.Enabled = True
                             End If
@@ -421,14 +421,14 @@ Partial Public Class ค่าพิกัดฉาก
                         End If
                     Next
                 Next
-                For RoundingModule.IntSlotE = 1 To RoundingModule.IntSlotL
-                    For RoundingModule.IntSlotF = 1 To RoundingModule.IndexVector(RoundingModule.IntSlotE)
-                        For RoundingModule.IntSlotC = 1 To SurveyCalculator.Column50Count
-                            If RoundingModule.LabelGridB(RoundingModule.IntSlotF - 1, RoundingModule.IntSlotE) = SurveyCalculator.PointNames(RoundingModule.IntSlotC - 1) Then
+                For RoundingModule.SharedLoopJ = 1 To RoundingModule.TieSetupCount
+                    For RoundingModule.SharedLoopI = 1 To RoundingModule.TiesPerSetup(RoundingModule.SharedLoopJ)
+                        For RoundingModule.SharedLoopK = 1 To SurveyCalculator.KnownPointCount
+                            If RoundingModule.MarkerNames(RoundingModule.SharedLoopI - 1, RoundingModule.SharedLoopJ) = SurveyCalculator.PointNames(RoundingModule.SharedLoopK - 1) Then
                                 MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                                 DuplicateNameFlag = 1
-                                PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotC - 1) / 6))
-                                StationBoxes(RoundingModule.IntSlotC - 1).Focus()
+                                PinScrollBar.Value = CInt(Fix((RoundingModule.SharedLoopK - 1) / 6))
+                                StationBoxes(RoundingModule.SharedLoopK - 1).Focus()
                                 If Not InputPanel1.Enabled Then
                                     InputPanel1.Enabled = True
                                 End If
@@ -442,17 +442,17 @@ Partial Public Class ค่าพิกัดฉาก
             End If
             If DuplicateNameFlag <> 1 Then
                 If SurveyCalculator.SelectedTopic = "เดินรอบ(พิกัดฉากสมบูรณ์)" Then
-                    RoundingModule.ScalarE = CDbl(KValueBox.Text)
-                    RoundingModule.ScalarI = CDbl(AverageHeightBox.Text)
-                    RoundingModule.ScalarA = 6358211.105 / (6358211.105 + RoundingModule.ScalarI)
-                    RoundingModule.UnitValue = RoundingModule.ScalarA * RoundingModule.ScalarE
+                    RoundingModule.ScaleFactorK = CDbl(KValueBox.Text)
+                    RoundingModule.MeanHeight = CDbl(AverageHeightBox.Text)
+                    RoundingModule.HeightFactor = 6358211.105 / (6358211.105 + RoundingModule.MeanHeight)
+                    RoundingModule.CombinedScaleFactor = RoundingModule.HeightFactor * RoundingModule.ScaleFactorK
                 Else
-                    RoundingModule.UnitValue = 1
+                    RoundingModule.CombinedScaleFactor = 1
                 End If
-                For RoundingModule.IntSlotF = 1 To SurveyCalculator.Column50Count
-                    RoundingModule.LabelGridB(RoundingModule.IntSlotF, 50) = StationBoxes(RoundingModule.IntSlotF - 1).Text
-                    RoundingModule.MatrixK(RoundingModule.IntSlotF, 50) = Val(AngleBoxes(RoundingModule.IntSlotF - 1).Text)
-                    RoundingModule.MatrixJ(RoundingModule.IntSlotF, 50) = Val(DistanceBoxes(RoundingModule.IntSlotF - 1).Text)
+                For RoundingModule.SharedLoopI = 1 To SurveyCalculator.KnownPointCount
+                    RoundingModule.MarkerNames(RoundingModule.SharedLoopI, 50) = StationBoxes(RoundingModule.SharedLoopI - 1).Text
+                    RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, 50) = Val(AngleBoxes(RoundingModule.SharedLoopI - 1).Text)
+                    RoundingModule.MarkerEast(RoundingModule.SharedLoopI, 50) = Val(DistanceBoxes(RoundingModule.SharedLoopI - 1).Text)
                 Next
                 My.Forms.MainForm.CompleteMenuItem.Checked = True
             End If
@@ -461,18 +461,18 @@ Partial Public Class ค่าพิกัดฉาก
 
     Private Sub InsertButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InsertButton.Click
         If SelectedRow <> -1 Then
-            RoundingModule.IntSlotF = 0
+            RoundingModule.SharedLoopI = 0
             Do
-                RoundingModule.IntSlotF = RoundingModule.IntSlotF + 1
-                If SelectedRow + RoundingModule.IntSlotF > 59 Then Exit Do ' no empty row below: nothing moves
-                If AngleBoxes(SelectedRow + RoundingModule.IntSlotF).Text = "" Then
-                    StationBoxes(SelectedRow + RoundingModule.IntSlotF).Text = StationBoxes(SelectedRow + RoundingModule.IntSlotF - 1).Text
-                    AngleBoxes(SelectedRow + RoundingModule.IntSlotF).Text = AngleBoxes(SelectedRow + RoundingModule.IntSlotF - 1).Text
-                    DistanceBoxes(SelectedRow + RoundingModule.IntSlotF).Text = DistanceBoxes(SelectedRow + RoundingModule.IntSlotF - 1).Text
-                    StationBoxes(SelectedRow + RoundingModule.IntSlotF - 1).Text = ""
-                    AngleBoxes(SelectedRow + RoundingModule.IntSlotF - 1).Text = ""
-                    DistanceBoxes(SelectedRow + RoundingModule.IntSlotF - 1).Text = ""
-                    RoundingModule.IntSlotF = 0
+                RoundingModule.SharedLoopI = RoundingModule.SharedLoopI + 1
+                If SelectedRow + RoundingModule.SharedLoopI > 59 Then Exit Do ' no empty row below: nothing moves
+                If AngleBoxes(SelectedRow + RoundingModule.SharedLoopI).Text = "" Then
+                    StationBoxes(SelectedRow + RoundingModule.SharedLoopI).Text = StationBoxes(SelectedRow + RoundingModule.SharedLoopI - 1).Text
+                    AngleBoxes(SelectedRow + RoundingModule.SharedLoopI).Text = AngleBoxes(SelectedRow + RoundingModule.SharedLoopI - 1).Text
+                    DistanceBoxes(SelectedRow + RoundingModule.SharedLoopI).Text = DistanceBoxes(SelectedRow + RoundingModule.SharedLoopI - 1).Text
+                    StationBoxes(SelectedRow + RoundingModule.SharedLoopI - 1).Text = ""
+                    AngleBoxes(SelectedRow + RoundingModule.SharedLoopI - 1).Text = ""
+                    DistanceBoxes(SelectedRow + RoundingModule.SharedLoopI - 1).Text = ""
+                    RoundingModule.SharedLoopI = 0
                 End If
             Loop While AngleBoxes(SelectedRow).Text <> ""
         End If
@@ -606,13 +606,13 @@ Partial Public Class ค่าพิกัดฉาก
                 MessageBox.Show("ไม่มีไฟล์นี้ในระบบ", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             Case DialogResult.OK
                 fire = New System.IO.StreamReader(MsgOF.FileName, System.Text.Encoding.Default)
-                For RoundingModule.IntSlotF = 1 To 60
-                    StationBoxes(RoundingModule.IntSlotF - 1).Text = ""
-                    AngleBoxes(RoundingModule.IntSlotF - 1).Text = ""
-                    DistanceBoxes(RoundingModule.IntSlotF - 1).Text = ""
+                For RoundingModule.SharedLoopI = 1 To 60
+                    StationBoxes(RoundingModule.SharedLoopI - 1).Text = ""
+                    AngleBoxes(RoundingModule.SharedLoopI - 1).Text = ""
+                    DistanceBoxes(RoundingModule.SharedLoopI - 1).Text = ""
                 Next
-                RoundingModule.IntSlotE = 0
-                While fire.EndOfStream = False And RoundingModule.IntSlotE < 60
+                RoundingModule.SharedLoopJ = 0
+                While fire.EndOfStream = False And RoundingModule.SharedLoopJ < 60
                     str = fire.ReadLine
                     position = 1
                     ch = ""
@@ -662,10 +662,10 @@ Partial Public Class ค่าพิกัดฉาก
                     End If
                     northText = rest.Substring(0, CInt(commaPosition - 1))
                     eastText = Mid(rest, CInt(commaPosition + 1), CInt(Len(rest) - commaPosition))
-                    StationBoxes(RoundingModule.IntSlotE).Text = stationName
-                    AngleBoxes(RoundingModule.IntSlotE).Text = northText
-                    DistanceBoxes(RoundingModule.IntSlotE).Text = eastText
-                    RoundingModule.IntSlotE = RoundingModule.IntSlotE + 1
+                    StationBoxes(RoundingModule.SharedLoopJ).Text = stationName
+                    AngleBoxes(RoundingModule.SharedLoopJ).Text = northText
+                    DistanceBoxes(RoundingModule.SharedLoopJ).Text = eastText
+                    RoundingModule.SharedLoopJ = RoundingModule.SharedLoopJ + 1
                 End While
                 fire.Close()
                 Label1.Font = SurveyCalculator.TahomaRegularTiny

@@ -263,7 +263,7 @@ Partial Public Class WalkForm
     End Sub
 
     Private Sub btncompute_click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComputeButton.Click
-        For RoundingModule.IntSlotF = 1 To 5
+        For RoundingModule.SharedLoopI = 1 To 5
             Beep()
         Next
         _pinCount = 0
@@ -292,35 +292,35 @@ Partial Public Class WalkForm
             sts = 0
         End If
 
-        For RoundingModule.IntSlotF = 1 To max
-            If szstart(RoundingModule.IntSlotF - 1).Text = "" Then
+        For RoundingModule.SharedLoopI = 1 To max
+            If szstart(RoundingModule.SharedLoopI - 1).Text = "" Then
                 z1 = 1
                 sz = 1
                 sts = 1
-                MessageBox.Show("กรุณาป้อนชื่อหมุด ลำดับที่ " & RoundingModule.IntSlotF, "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotF - 1) / 4))
-                szstart(RoundingModule.IntSlotF - 1).Focus()
+                MessageBox.Show("กรุณาป้อนชื่อหมุด ลำดับที่ " & RoundingModule.SharedLoopI, "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                PinScrollBar.Value = CInt(Fix((RoundingModule.SharedLoopI - 1) / 4))
+                szstart(RoundingModule.SharedLoopI - 1).Focus()
                 If Not InputPanel1.Enabled Then
                     InputPanel1.Enabled = True
                 End If
             End If
-            If szAngle(RoundingModule.IntSlotF - 1).Text = "" Then
+            If szAngle(RoundingModule.SharedLoopI - 1).Text = "" Then
                 z1 = 1
                 sz = 1
                 sts = 1
-                MessageBox.Show("กรุณาป้อนระยะเดินลำดับที่ " & RoundingModule.IntSlotF, "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotF - 1) / 4))
-                szAngle(RoundingModule.IntSlotF - 1).Focus()
+                MessageBox.Show("กรุณาป้อนระยะเดินลำดับที่ " & RoundingModule.SharedLoopI, "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                PinScrollBar.Value = CInt(Fix((RoundingModule.SharedLoopI - 1) / 4))
+                szAngle(RoundingModule.SharedLoopI - 1).Focus()
                 If Not InputPanel1.Enabled Then
                     InputPanel1.Enabled = True
                 End If
-            ElseIf Not IsNumeric(szAngle(RoundingModule.IntSlotF - 1).Text) Then
+            ElseIf Not IsNumeric(szAngle(RoundingModule.SharedLoopI - 1).Text) Then
                 z1 = 1
                 sz = 1
                 sts = 1
                 MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotF - 1) / 4))
-                szAngle(RoundingModule.IntSlotF - 1).Focus()
+                PinScrollBar.Value = CInt(Fix((RoundingModule.SharedLoopI - 1) / 4))
+                szAngle(RoundingModule.SharedLoopI - 1).Focus()
                 If Not InputPanel1.Enabled Then
                     InputPanel1.Enabled = True
                 End If
@@ -335,17 +335,17 @@ Partial Public Class WalkForm
         End If
 
         If z1 <> 1 Then
-            For RoundingModule.IntSlotF = 1 To max
-                SurveyCalculator.य(RoundingModule.IntSlotF - 1) = szstart(RoundingModule.IntSlotF - 1).Text
-                SurveyCalculator.र(RoundingModule.IntSlotF - 1) = CDbl(szAngle(RoundingModule.IntSlotF - 1).Text)
+            For RoundingModule.SharedLoopI = 1 To max
+                SurveyCalculator.य(RoundingModule.SharedLoopI - 1) = szstart(RoundingModule.SharedLoopI - 1).Text
+                SurveyCalculator.र(RoundingModule.SharedLoopI - 1) = CDbl(szAngle(RoundingModule.SharedLoopI - 1).Text)
             Next
 
-            For RoundingModule.IntSlotF = 1 To max
-                For RoundingModule.IntSlotE = RoundingModule.IntSlotF To max - 1
-                    If szstart(RoundingModule.IntSlotF - 1).Text = szstart(RoundingModule.IntSlotE).Text Then
+            For RoundingModule.SharedLoopI = 1 To max
+                For RoundingModule.SharedLoopJ = RoundingModule.SharedLoopI To max - 1
+                    If szstart(RoundingModule.SharedLoopI - 1).Text = szstart(RoundingModule.SharedLoopJ).Text Then
                         MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                        PinScrollBar.Value = CInt(Fix(RoundingModule.IntSlotE / 4))
-                        szstart(RoundingModule.IntSlotE).Focus()
+                        PinScrollBar.Value = CInt(Fix(RoundingModule.SharedLoopJ / 4))
+                        szstart(RoundingModule.SharedLoopJ).Focus()
                         If Not InputPanel1.Enabled Then
                             InputPanel1.Enabled = True
                         End If
@@ -355,15 +355,15 @@ Partial Public Class WalkForm
                 Next
             Next
 
-            For RoundingModule.IntSlotE = 1 To RoundingModule.IntSlotL
-                For RoundingModule.IntSlotF = 1 To RoundingModule.IndexVector(RoundingModule.IntSlotE)
-                    For RoundingModule.IntSlotC = 1 To max
-                        If RoundingModule.LabelGridB(RoundingModule.IntSlotF - 1, RoundingModule.IntSlotE) = SurveyCalculator.य(RoundingModule.IntSlotC - 1) Then
+            For RoundingModule.SharedLoopJ = 1 To RoundingModule.TieSetupCount
+                For RoundingModule.SharedLoopI = 1 To RoundingModule.TiesPerSetup(RoundingModule.SharedLoopJ)
+                    For RoundingModule.SharedLoopK = 1 To max
+                        If RoundingModule.MarkerNames(RoundingModule.SharedLoopI - 1, RoundingModule.SharedLoopJ) = SurveyCalculator.य(RoundingModule.SharedLoopK - 1) Then
                             MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                             sz = 1
                             sts = 1
-                            PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotC - 1) / 4))
-                            szstart(RoundingModule.IntSlotC - 1).Focus()
+                            PinScrollBar.Value = CInt(Fix((RoundingModule.SharedLoopK - 1) / 4))
+                            szstart(RoundingModule.SharedLoopK - 1).Focus()
                             If Not InputPanel1.Enabled Then
                                 InputPanel1.Enabled = True
                             End If
@@ -372,13 +372,13 @@ Partial Public Class WalkForm
                 Next
             Next
 
-            For RoundingModule.IntSlotC = 1 To max
-                If SurveyCalculator.ExistsLabelInGrid(51, RoundingModule.IntSlotC, SurveyCalculator.य(RoundingModule.IntSlotC - 1)) And SurveyCalculator.AllowDuplicateNames = 0 Then
+            For RoundingModule.SharedLoopK = 1 To max
+                If SurveyCalculator.ExistsLabelInGrid(51, RoundingModule.SharedLoopK, SurveyCalculator.य(RoundingModule.SharedLoopK - 1)) And SurveyCalculator.AllowDuplicateNames = 0 Then
                     MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                     sz = 1
                     sts = 1
-                    PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotC - 1) / 4))
-                    szstart(RoundingModule.IntSlotC - 1).Focus()
+                    PinScrollBar.Value = CInt(Fix((RoundingModule.SharedLoopK - 1) / 4))
+                    szstart(RoundingModule.SharedLoopK - 1).Focus()
                     If Not InputPanel1.Enabled Then
                         InputPanel1.Enabled = True
                     End If
@@ -387,8 +387,8 @@ Partial Public Class WalkForm
         End If
 
         If sz <> 1 Then
-            For RoundingModule.IntSlotF = 1 To max
-                SurveyCalculator.ब(RoundingModule.IntSlotF) = CDbl(szAngle(RoundingModule.IntSlotF - 1).Text)
+            For RoundingModule.SharedLoopI = 1 To max
+                SurveyCalculator.ब(RoundingModule.SharedLoopI) = CDbl(szAngle(RoundingModule.SharedLoopI - 1).Text)
             Next
             sts = 0
         End If
@@ -401,34 +401,34 @@ Partial Public Class WalkForm
 
         If Val(txtanglefinal.Text) <> SurveyCalculator.OnlineDistance Then
             SurveyCalculator.ब(0) = 0
-            For RoundingModule.IntSlotF = 1 To max
-                SurveyCalculator.ब(RoundingModule.IntSlotF) = SurveyCalculator.OnlineDistance / CDbl(txtanglefinal.Text) * Val(szDist(RoundingModule.IntSlotF - 1).Text) + SurveyCalculator.ब(RoundingModule.IntSlotF - 1)
+            For RoundingModule.SharedLoopI = 1 To max
+                SurveyCalculator.ब(RoundingModule.SharedLoopI) = SurveyCalculator.OnlineDistance / CDbl(txtanglefinal.Text) * Val(szDist(RoundingModule.SharedLoopI - 1).Text) + SurveyCalculator.ब(RoundingModule.SharedLoopI - 1)
             Next
         End If
 
         If max = 1 Then
-            RoundingModule.LabelGridB(SurveyCalculator.Column51Count, 51) = szstart(0).Text
+            RoundingModule.MarkerNames(SurveyCalculator.WalkPointCount, 51) = szstart(0).Text
             SurveyCalculator.भ = Math.Abs(SurveyCalculator.OnlineDistance - SurveyCalculator.ब(1))
             If Math.Sign(SurveyCalculator.OnlineDistance - SurveyCalculator.ब(1)) <> -1 Then
-                RoundingModule.MatrixK(SurveyCalculator.Column51Count, 51) = (SurveyCalculator.ब(1) * SurveyCalculator.OnlineN2 + SurveyCalculator.भ * SurveyCalculator.OnlineN1) / SurveyCalculator.OnlineDistance
-                RoundingModule.MatrixJ(SurveyCalculator.Column51Count, 51) = (SurveyCalculator.ब(1) * SurveyCalculator.OnlineE2 + SurveyCalculator.भ * SurveyCalculator.OnlineE1) / SurveyCalculator.OnlineDistance
+                RoundingModule.MarkerNorth(SurveyCalculator.WalkPointCount, 51) = (SurveyCalculator.ब(1) * SurveyCalculator.OnlineN2 + SurveyCalculator.भ * SurveyCalculator.OnlineN1) / SurveyCalculator.OnlineDistance
+                RoundingModule.MarkerEast(SurveyCalculator.WalkPointCount, 51) = (SurveyCalculator.ब(1) * SurveyCalculator.OnlineE2 + SurveyCalculator.भ * SurveyCalculator.OnlineE1) / SurveyCalculator.OnlineDistance
             Else
-                RoundingModule.MatrixK(SurveyCalculator.Column51Count, 51) = (SurveyCalculator.ब(1) * SurveyCalculator.OnlineN2 - SurveyCalculator.भ * SurveyCalculator.OnlineN1) / SurveyCalculator.OnlineDistance
-                RoundingModule.MatrixJ(SurveyCalculator.Column51Count, 51) = (SurveyCalculator.ब(1) * SurveyCalculator.OnlineE2 - SurveyCalculator.भ * SurveyCalculator.OnlineE1) / SurveyCalculator.OnlineDistance
+                RoundingModule.MarkerNorth(SurveyCalculator.WalkPointCount, 51) = (SurveyCalculator.ब(1) * SurveyCalculator.OnlineN2 - SurveyCalculator.भ * SurveyCalculator.OnlineN1) / SurveyCalculator.OnlineDistance
+                RoundingModule.MarkerEast(SurveyCalculator.WalkPointCount, 51) = (SurveyCalculator.ब(1) * SurveyCalculator.OnlineE2 - SurveyCalculator.भ * SurveyCalculator.OnlineE1) / SurveyCalculator.OnlineDistance
             End If
-            SurveyCalculator.Column51Count = SurveyCalculator.Column51Count + 1
+            SurveyCalculator.WalkPointCount = SurveyCalculator.WalkPointCount + 1
         Else
-            For RoundingModule.IntSlotF = 1 To max
-                RoundingModule.LabelGridB(SurveyCalculator.Column51Count, 51) = szstart(RoundingModule.IntSlotF - 1).Text
-                SurveyCalculator.भ = Math.Abs(SurveyCalculator.OnlineDistance - SurveyCalculator.ब(RoundingModule.IntSlotF))
-                If Math.Sign(SurveyCalculator.OnlineDistance - SurveyCalculator.ब(RoundingModule.IntSlotF)) <> -1 Then
-                    RoundingModule.MatrixK(SurveyCalculator.Column51Count, 51) = (SurveyCalculator.ब(RoundingModule.IntSlotF) * SurveyCalculator.OnlineN2 + SurveyCalculator.भ * SurveyCalculator.OnlineN1) / SurveyCalculator.OnlineDistance
-                    RoundingModule.MatrixJ(SurveyCalculator.Column51Count, 51) = (SurveyCalculator.ब(RoundingModule.IntSlotF) * SurveyCalculator.OnlineE2 + SurveyCalculator.भ * SurveyCalculator.OnlineE1) / SurveyCalculator.OnlineDistance
+            For RoundingModule.SharedLoopI = 1 To max
+                RoundingModule.MarkerNames(SurveyCalculator.WalkPointCount, 51) = szstart(RoundingModule.SharedLoopI - 1).Text
+                SurveyCalculator.भ = Math.Abs(SurveyCalculator.OnlineDistance - SurveyCalculator.ब(RoundingModule.SharedLoopI))
+                If Math.Sign(SurveyCalculator.OnlineDistance - SurveyCalculator.ब(RoundingModule.SharedLoopI)) <> -1 Then
+                    RoundingModule.MarkerNorth(SurveyCalculator.WalkPointCount, 51) = (SurveyCalculator.ब(RoundingModule.SharedLoopI) * SurveyCalculator.OnlineN2 + SurveyCalculator.भ * SurveyCalculator.OnlineN1) / SurveyCalculator.OnlineDistance
+                    RoundingModule.MarkerEast(SurveyCalculator.WalkPointCount, 51) = (SurveyCalculator.ब(RoundingModule.SharedLoopI) * SurveyCalculator.OnlineE2 + SurveyCalculator.भ * SurveyCalculator.OnlineE1) / SurveyCalculator.OnlineDistance
                 Else
-                    RoundingModule.MatrixK(SurveyCalculator.Column51Count, 51) = (SurveyCalculator.ब(RoundingModule.IntSlotF) * SurveyCalculator.OnlineN2 - SurveyCalculator.भ * SurveyCalculator.OnlineN1) / SurveyCalculator.OnlineDistance
-                    RoundingModule.MatrixJ(SurveyCalculator.Column51Count, 51) = (SurveyCalculator.ब(RoundingModule.IntSlotF) * SurveyCalculator.OnlineE2 - SurveyCalculator.भ * SurveyCalculator.OnlineE1) / SurveyCalculator.OnlineDistance
+                    RoundingModule.MarkerNorth(SurveyCalculator.WalkPointCount, 51) = (SurveyCalculator.ब(RoundingModule.SharedLoopI) * SurveyCalculator.OnlineN2 - SurveyCalculator.भ * SurveyCalculator.OnlineN1) / SurveyCalculator.OnlineDistance
+                    RoundingModule.MarkerEast(SurveyCalculator.WalkPointCount, 51) = (SurveyCalculator.ब(RoundingModule.SharedLoopI) * SurveyCalculator.OnlineE2 - SurveyCalculator.भ * SurveyCalculator.OnlineE1) / SurveyCalculator.OnlineDistance
                 End If
-                SurveyCalculator.Column51Count = SurveyCalculator.Column51Count + 1
+                SurveyCalculator.WalkPointCount = SurveyCalculator.WalkPointCount + 1
             Next
         End If
 
@@ -529,18 +529,18 @@ Partial Public Class WalkForm
 
     Private Sub InsertButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InsertButton.Click
         If _selectedRow <> -1 Then
-            RoundingModule.IntSlotF = 0
+            RoundingModule.SharedLoopI = 0
             Do
-                RoundingModule.IntSlotF = RoundingModule.IntSlotF + 1
-                If _selectedRow + RoundingModule.IntSlotF > 59 Then Exit Do ' no empty row below: nothing moves
-                If szAngle(_selectedRow + RoundingModule.IntSlotF).Text = "" Then
-                    szstart(_selectedRow + RoundingModule.IntSlotF).Text = szstart(_selectedRow + RoundingModule.IntSlotF - 1).Text
-                    szAngle(_selectedRow + RoundingModule.IntSlotF).Text = szAngle(_selectedRow + RoundingModule.IntSlotF - 1).Text
-                    szDist(_selectedRow + RoundingModule.IntSlotF).Text = szDist(_selectedRow + RoundingModule.IntSlotF - 1).Text
-                    szstart(_selectedRow + RoundingModule.IntSlotF - 1).Text = ""
-                    szAngle(_selectedRow + RoundingModule.IntSlotF - 1).Text = ""
-                    szDist(_selectedRow + RoundingModule.IntSlotF - 1).Text = ""
-                    RoundingModule.IntSlotF = 0
+                RoundingModule.SharedLoopI = RoundingModule.SharedLoopI + 1
+                If _selectedRow + RoundingModule.SharedLoopI > 59 Then Exit Do ' no empty row below: nothing moves
+                If szAngle(_selectedRow + RoundingModule.SharedLoopI).Text = "" Then
+                    szstart(_selectedRow + RoundingModule.SharedLoopI).Text = szstart(_selectedRow + RoundingModule.SharedLoopI - 1).Text
+                    szAngle(_selectedRow + RoundingModule.SharedLoopI).Text = szAngle(_selectedRow + RoundingModule.SharedLoopI - 1).Text
+                    szDist(_selectedRow + RoundingModule.SharedLoopI).Text = szDist(_selectedRow + RoundingModule.SharedLoopI - 1).Text
+                    szstart(_selectedRow + RoundingModule.SharedLoopI - 1).Text = ""
+                    szAngle(_selectedRow + RoundingModule.SharedLoopI - 1).Text = ""
+                    szDist(_selectedRow + RoundingModule.SharedLoopI - 1).Text = ""
+                    RoundingModule.SharedLoopI = 0
                 End If
             Loop While szAngle(_selectedRow).Text <> ""
         End If

@@ -40,11 +40,11 @@ Public Class closet
                     HeightBox.Visible = True
                     Label5.Visible = True
                     Label6.Visible = True
-                    If RoundingModule.TextKeyB <> "" Then
-                        KBox.Text = RoundingModule.TextKeyB
+                    If RoundingModule.KFactorText <> "" Then
+                        KBox.Text = RoundingModule.KFactorText
                     End If
-                    If RoundingModule.TextKeyA <> "" Then
-                        HeightBox.Text = RoundingModule.TextKeyA
+                    If RoundingModule.MeanHeightText <> "" Then
+                        HeightBox.Text = RoundingModule.MeanHeightText
                     End If
             End Select
             If SurveyCalculator.NewData = 1 Then
@@ -57,32 +57,32 @@ Public Class closet
                 EastingBox.Text = ""
                 QuadrantBox.Text = ""
                 NameBox.Text = ""
-            ElseIf RoundingModule.IntSlotP = 1 Or RoundingModule.IntSlotP = 0 Then
-                If RoundingModule.ScalarH <> 0 Then
-                    NorthingBox.Text = CStr(RoundingModule.ScalarH)
+            ElseIf RoundingModule.TraverseKind = 1 Or RoundingModule.TraverseKind = 0 Then
+                If RoundingModule.ClosedStartN <> 0 Then
+                    NorthingBox.Text = CStr(RoundingModule.ClosedStartN)
                 Else
                     NorthingBox.Text = ""
                 End If
-                If RoundingModule.ScalarF = 0 Then
+                If RoundingModule.ClosedStartE = 0 Then
                     EastingBox.Text = ""
                 Else
-                    EastingBox.Text = CStr(RoundingModule.ScalarF)
+                    EastingBox.Text = CStr(RoundingModule.ClosedStartE)
                 End If
-                If RoundingModule.ScalarB <> 0 Then
-                    QuadrantBox.Text = Format(RoundingModule.ScalarB, "0.0000")
+                If RoundingModule.ClosedStartAzimuth <> 0 Then
+                    QuadrantBox.Text = Format(RoundingModule.ClosedStartAzimuth, "0.0000")
                 Else
                     QuadrantBox.Text = ""
                 End If
-                If RoundingModule.LabelText <> "" Then
-                    NameBox.Text = RoundingModule.LabelText
+                If RoundingModule.ClosedBacksightName <> "" Then
+                    NameBox.Text = RoundingModule.ClosedBacksightName
                 Else
                     NameBox.Text = ""
                 End If
-                If RoundingModule.IntSlotG > 0 Then
-                    For ec = 1 To RoundingModule.IntSlotG
-                        Txtsta(ec - 1).Text = RoundingModule.LabelArray(ec - 1)
-                        txtangle(ec - 1).Text = Format(RoundingModule.SeriesN(ec - 1), "0.0000")
-                        txtDist(ec - 1).Text = Format(RoundingModule.SeriesE(ec - 1), SurveyCalculator.DisplayText)
+                If RoundingModule.TraverseCount > 0 Then
+                    For ec = 1 To RoundingModule.TraverseCount
+                        Txtsta(ec - 1).Text = RoundingModule.TraverseNames(ec - 1)
+                        txtangle(ec - 1).Text = Format(RoundingModule.TraverseAngles(ec - 1), "0.0000")
+                        txtDist(ec - 1).Text = Format(RoundingModule.TraverseDistances(ec - 1), SurveyCalculator.DisplayText)
                     Next
                 Else
                     For ec = 1 To 50
@@ -121,22 +121,22 @@ Public Class closet
                     HeightBox.Visible = True
                     Label5.Visible = True
                     Label6.Visible = True
-                    If RoundingModule.TextKeyB <> "" Then
-                        KBox.Text = RoundingModule.TextKeyB
+                    If RoundingModule.KFactorText <> "" Then
+                        KBox.Text = RoundingModule.KFactorText
                     End If
-                    If RoundingModule.TextKeyA <> "" Then
-                        HeightBox.Text = RoundingModule.TextKeyA
+                    If RoundingModule.MeanHeightText <> "" Then
+                        HeightBox.Text = RoundingModule.MeanHeightText
                     End If
             End Select
             Call BuildPinGrid()
             Panel(0).Visible = True
-            RoundingModule.IntSlotF = 0
+            RoundingModule.SharedLoopI = 0
             Do
-                Txtsta(RoundingModule.IntSlotF).Visible = True
-                txtangle(RoundingModule.IntSlotF).Visible = True
-                txtDist(RoundingModule.IntSlotF).Visible = True
-                RoundingModule.IntSlotF = RoundingModule.IntSlotF + 1
-            Loop While RoundingModule.IntSlotF <= 4
+                Txtsta(RoundingModule.SharedLoopI).Visible = True
+                txtangle(RoundingModule.SharedLoopI).Visible = True
+                txtDist(RoundingModule.SharedLoopI).Visible = True
+                RoundingModule.SharedLoopI = RoundingModule.SharedLoopI + 1
+            Loop While RoundingModule.SharedLoopI <= 4
             ComputeButton.Focus()
             SurveyCalculator.fac = 1
         Else
@@ -212,36 +212,36 @@ Public Class closet
         DistLabel.BringToFront()
         AngleLabel.BringToFront()
 
-        If RoundingModule.TextKeyA <> "" Then
-            HeightBox.Text = RoundingModule.TextKeyA
+        If RoundingModule.MeanHeightText <> "" Then
+            HeightBox.Text = RoundingModule.MeanHeightText
         End If
-        If RoundingModule.TextKeyB <> "" Then
-            KBox.Text = RoundingModule.TextKeyB
+        If RoundingModule.KFactorText <> "" Then
+            KBox.Text = RoundingModule.KFactorText
         End If
         If SurveyCalculator.NewData <> 1 Then
-            If RoundingModule.IntSlotP = 1 Then
-                If RoundingModule.ScalarH <> 0 Then
-                    NorthingBox.Text = CStr(RoundingModule.ScalarH)
+            If RoundingModule.TraverseKind = 1 Then
+                If RoundingModule.ClosedStartN <> 0 Then
+                    NorthingBox.Text = CStr(RoundingModule.ClosedStartN)
                 End If
-                If RoundingModule.ScalarF <> 0 Then
-                    EastingBox.Text = CStr(RoundingModule.ScalarF)
+                If RoundingModule.ClosedStartE <> 0 Then
+                    EastingBox.Text = CStr(RoundingModule.ClosedStartE)
                 End If
-                If RoundingModule.ScalarB <> 0 Then
-                    QuadrantBox.Text = Format(RoundingModule.ScalarB, "0.0000")
+                If RoundingModule.ClosedStartAzimuth <> 0 Then
+                    QuadrantBox.Text = Format(RoundingModule.ClosedStartAzimuth, "0.0000")
                 End If
-                If RoundingModule.LabelText <> "" Then
-                    NameBox.Text = RoundingModule.LabelText
+                If RoundingModule.ClosedBacksightName <> "" Then
+                    NameBox.Text = RoundingModule.ClosedBacksightName
                 End If
-                If RoundingModule.IntSlotG > 0 Then
-                    If RoundingModule.IntSlotG <= 5 Then
-                        count = RoundingModule.IntSlotG
+                If RoundingModule.TraverseCount > 0 Then
+                    If RoundingModule.TraverseCount <= 5 Then
+                        count = RoundingModule.TraverseCount
                     Else
                         count = 5
                     End If
                     For index = 1 To count
-                        Txtsta(index - 1).Text = RoundingModule.LabelArray(index - 1)
-                        txtangle(index - 1).Text = Format(RoundingModule.SeriesN(index - 1), "0.0000")
-                        txtDist(index - 1).Text = Format(RoundingModule.SeriesE(index - 1), SurveyCalculator.DisplayText)
+                        Txtsta(index - 1).Text = RoundingModule.TraverseNames(index - 1)
+                        txtangle(index - 1).Text = Format(RoundingModule.TraverseAngles(index - 1), "0.0000")
+                        txtDist(index - 1).Text = Format(RoundingModule.TraverseDistances(index - 1), SurveyCalculator.DisplayText)
                     Next
                 End If
             End If
@@ -330,12 +330,12 @@ Public Class closet
         AngleLabel.BringToFront()
         ProgressGauge.Value = 90
         PinScrollBar.Enabled = True
-        If RoundingModule.IntSlotP = 1 Then
-            If RoundingModule.IntSlotG > 5 Then
-                For index = 6 To RoundingModule.IntSlotG
-                    Txtsta(index - 1).Text = RoundingModule.LabelArray(index - 1)
-                    txtangle(index - 1).Text = Format(RoundingModule.SeriesN(index - 1), "0.0000")
-                    txtDist(index - 1).Text = Format(RoundingModule.SeriesE(index - 1), SurveyCalculator.DisplayText)
+        If RoundingModule.TraverseKind = 1 Then
+            If RoundingModule.TraverseCount > 5 Then
+                For index = 6 To RoundingModule.TraverseCount
+                    Txtsta(index - 1).Text = RoundingModule.TraverseNames(index - 1)
+                    txtangle(index - 1).Text = Format(RoundingModule.TraverseAngles(index - 1), "0.0000")
+                    txtDist(index - 1).Text = Format(RoundingModule.TraverseDistances(index - 1), SurveyCalculator.DisplayText)
                 Next
             End If
         End If
@@ -360,18 +360,18 @@ Public Class closet
 
     Private Sub InsertButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles InsertButton.Click
         If _selectedIndex <> -1 Then
-            RoundingModule.IntSlotF = 0
+            RoundingModule.SharedLoopI = 0
             Do
-                RoundingModule.IntSlotF = RoundingModule.IntSlotF + 1
-                If _selectedIndex + RoundingModule.IntSlotF > 49 Then Exit Do
-                If txtangle(_selectedIndex + RoundingModule.IntSlotF).Text = "" Then
-                    Txtsta(_selectedIndex + RoundingModule.IntSlotF).Text = Txtsta(_selectedIndex + RoundingModule.IntSlotF - 1).Text
-                    txtangle(_selectedIndex + RoundingModule.IntSlotF).Text = txtangle(_selectedIndex + RoundingModule.IntSlotF - 1).Text
-                    txtDist(_selectedIndex + RoundingModule.IntSlotF).Text = txtDist(_selectedIndex + RoundingModule.IntSlotF - 1).Text
-                    Txtsta(_selectedIndex + RoundingModule.IntSlotF - 1).Text = ""
-                    txtangle(_selectedIndex + RoundingModule.IntSlotF - 1).Text = ""
-                    txtDist(_selectedIndex + RoundingModule.IntSlotF - 1).Text = ""
-                    RoundingModule.IntSlotF = 0
+                RoundingModule.SharedLoopI = RoundingModule.SharedLoopI + 1
+                If _selectedIndex + RoundingModule.SharedLoopI > 49 Then Exit Do
+                If txtangle(_selectedIndex + RoundingModule.SharedLoopI).Text = "" Then
+                    Txtsta(_selectedIndex + RoundingModule.SharedLoopI).Text = Txtsta(_selectedIndex + RoundingModule.SharedLoopI - 1).Text
+                    txtangle(_selectedIndex + RoundingModule.SharedLoopI).Text = txtangle(_selectedIndex + RoundingModule.SharedLoopI - 1).Text
+                    txtDist(_selectedIndex + RoundingModule.SharedLoopI).Text = txtDist(_selectedIndex + RoundingModule.SharedLoopI - 1).Text
+                    Txtsta(_selectedIndex + RoundingModule.SharedLoopI - 1).Text = ""
+                    txtangle(_selectedIndex + RoundingModule.SharedLoopI - 1).Text = ""
+                    txtDist(_selectedIndex + RoundingModule.SharedLoopI - 1).Text = ""
+                    RoundingModule.SharedLoopI = 0
                 End If
             Loop While txtangle(_selectedIndex).Text <> ""
         End If
@@ -495,46 +495,46 @@ Public Class closet
         End If
         If _headerError = 1 Then Exit Sub
 
-        For RoundingModule.IntSlotF = 1 To count
-            If Txtsta(RoundingModule.IntSlotF - 1).Text = "" Then
+        For RoundingModule.SharedLoopI = 1 To count
+            If Txtsta(RoundingModule.SharedLoopI - 1).Text = "" Then
                 _rowError = 1
-                MessageBox.Show("กรุณาป้อนชื่อหมุด ลำดับที่ " & CStr(RoundingModule.IntSlotF), "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotF - 1) / 5))
-                Txtsta(RoundingModule.IntSlotF - 1).Focus()
+                MessageBox.Show("กรุณาป้อนชื่อหมุด ลำดับที่ " & CStr(RoundingModule.SharedLoopI), "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                PinScrollBar.Value = CInt(Fix((RoundingModule.SharedLoopI - 1) / 5))
+                Txtsta(RoundingModule.SharedLoopI - 1).Focus()
                 If Not InputPanel1.Enabled Then
                     InputPanel1.Enabled = True
                 End If
             End If
-            If txtangle(RoundingModule.IntSlotF - 1).Text = "" Then
+            If txtangle(RoundingModule.SharedLoopI - 1).Text = "" Then
                 _rowError = 1
-                MessageBox.Show("กรุณาป้อนค่ามุมราบ ลำดับที่ " & CStr(RoundingModule.IntSlotF), "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotF - 1) / 5))
-                txtangle(RoundingModule.IntSlotF - 1).Focus()
+                MessageBox.Show("กรุณาป้อนค่ามุมราบ ลำดับที่ " & CStr(RoundingModule.SharedLoopI), "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                PinScrollBar.Value = CInt(Fix((RoundingModule.SharedLoopI - 1) / 5))
+                txtangle(RoundingModule.SharedLoopI - 1).Focus()
                 If Not InputPanel1.Enabled Then
                     InputPanel1.Enabled = True
                 End If
-            ElseIf Not IsNumeric(txtangle(RoundingModule.IntSlotF - 1).Text) Then
+            ElseIf Not IsNumeric(txtangle(RoundingModule.SharedLoopI - 1).Text) Then
                 _rowError = 1
                 MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotF - 1) / 5))
-                txtangle(RoundingModule.IntSlotF - 1).Focus()
+                PinScrollBar.Value = CInt(Fix((RoundingModule.SharedLoopI - 1) / 5))
+                txtangle(RoundingModule.SharedLoopI - 1).Focus()
                 If Not InputPanel1.Enabled Then
                     InputPanel1.Enabled = True
                 End If
             End If
-            If txtDist(RoundingModule.IntSlotF - 1).Text = "" Then
+            If txtDist(RoundingModule.SharedLoopI - 1).Text = "" Then
                 _rowError = 1
-                MessageBox.Show("กรุณาป้อนระยะทาง ลำดับที่ " & CStr(RoundingModule.IntSlotF), "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotF - 1) / 5))
-                txtDist(RoundingModule.IntSlotF - 1).Focus()
+                MessageBox.Show("กรุณาป้อนระยะทาง ลำดับที่ " & CStr(RoundingModule.SharedLoopI), "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                PinScrollBar.Value = CInt(Fix((RoundingModule.SharedLoopI - 1) / 5))
+                txtDist(RoundingModule.SharedLoopI - 1).Focus()
                 If Not InputPanel1.Enabled Then
                     InputPanel1.Enabled = True
                 End If
-            ElseIf Not IsNumeric(txtDist(RoundingModule.IntSlotF - 1).Text) Then
+            ElseIf Not IsNumeric(txtDist(RoundingModule.SharedLoopI - 1).Text) Then
                 _rowError = 1
                 MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                PinScrollBar.Value = CInt(Fix((RoundingModule.IntSlotF - 1) / 5))
-                txtDist(RoundingModule.IntSlotF - 1).Focus()
+                PinScrollBar.Value = CInt(Fix((RoundingModule.SharedLoopI - 1) / 5))
+                txtDist(RoundingModule.SharedLoopI - 1).Focus()
                 If Not InputPanel1.Enabled Then
                     InputPanel1.Enabled = True
                 End If
@@ -542,12 +542,12 @@ Public Class closet
         Next
         If _rowError = 1 Then Exit Sub
 
-        For RoundingModule.IntSlotF = 1 To count - 1
-            For RoundingModule.IntSlotE = RoundingModule.IntSlotF To count - 1
-                If Txtsta(RoundingModule.IntSlotF - 1).Text = Txtsta(RoundingModule.IntSlotE).Text Then
+        For RoundingModule.SharedLoopI = 1 To count - 1
+            For RoundingModule.SharedLoopJ = RoundingModule.SharedLoopI To count - 1
+                If Txtsta(RoundingModule.SharedLoopI - 1).Text = Txtsta(RoundingModule.SharedLoopJ).Text Then
                     MessageBox.Show("ชื่อหมุดซ้ำ กรุณาเปลี่ยนชื่อใหม่", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                    PinScrollBar.Value = CInt(Fix(RoundingModule.IntSlotE / 5))
-                    Txtsta(RoundingModule.IntSlotE).Focus()
+                    PinScrollBar.Value = CInt(Fix(RoundingModule.SharedLoopJ / 5))
+                    Txtsta(RoundingModule.SharedLoopJ).Focus()
                     If Not InputPanel1.Enabled Then
                         InputPanel1.Enabled = True
                     End If
@@ -557,191 +557,191 @@ Public Class closet
         Next
         If _duplicateFlag = 1 Then Exit Sub
 
-        RoundingModule.IntSlotG = count
+        RoundingModule.TraverseCount = count
         If SurveyCalculator.Method = "" Then
-            RoundingModule.TextKeyB = KBox.Text
-            RoundingModule.TextKeyA = HeightBox.Text
+            RoundingModule.KFactorText = KBox.Text
+            RoundingModule.MeanHeightText = HeightBox.Text
         End If
-        RoundingModule.LabelText = NameBox.Text
-        RoundingModule.ScalarH = Val(NorthingBox.Text)
-        RoundingModule.ScalarF = Val(EastingBox.Text)
-        RoundingModule.ScalarE = Val(KBox.Text)
-        RoundingModule.ScalarI = Val(HeightBox.Text)
-        RoundingModule.ScalarB = Val(QuadrantBox.Text)
-        ReDim RoundingModule.LabelArray(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesN(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesE(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesO(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesC(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesA(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesB(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesD(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesF(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesG(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesM(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesJ(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesH(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesI(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesK(RoundingModule.IntSlotG)
-        ReDim RoundingModule.SeriesL(RoundingModule.IntSlotG)
-        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
-            RoundingModule.LabelArray(RoundingModule.IntSlotF - 1) = Txtsta(RoundingModule.IntSlotF - 1).Text
-            RoundingModule.SeriesN(RoundingModule.IntSlotF - 1) = CDbl(txtangle(RoundingModule.IntSlotF - 1).Text)
-            RoundingModule.SeriesE(RoundingModule.IntSlotF - 1) = CDbl(txtDist(RoundingModule.IntSlotF - 1).Text)
+        RoundingModule.ClosedBacksightName = NameBox.Text
+        RoundingModule.ClosedStartN = Val(NorthingBox.Text)
+        RoundingModule.ClosedStartE = Val(EastingBox.Text)
+        RoundingModule.ScaleFactorK = Val(KBox.Text)
+        RoundingModule.MeanHeight = Val(HeightBox.Text)
+        RoundingModule.ClosedStartAzimuth = Val(QuadrantBox.Text)
+        ReDim RoundingModule.TraverseNames(RoundingModule.TraverseCount)
+        ReDim RoundingModule.TraverseAngles(RoundingModule.TraverseCount)
+        ReDim RoundingModule.TraverseDistances(RoundingModule.TraverseCount)
+        ReDim RoundingModule.TraverseAnglesDec(RoundingModule.TraverseCount)
+        ReDim RoundingModule.TraverseCorrectedAngles(RoundingModule.TraverseCount)
+        ReDim RoundingModule.ClosedAngleCorrections(RoundingModule.TraverseCount)
+        ReDim RoundingModule.TraverseAzimuths(RoundingModule.TraverseCount)
+        ReDim RoundingModule.TraverseGridDistances(RoundingModule.TraverseCount)
+        ReDim RoundingModule.TraverseDeltaN(RoundingModule.TraverseCount)
+        ReDim RoundingModule.TraverseDeltaE(RoundingModule.TraverseCount)
+        ReDim RoundingModule.AdjustedDeltaN(RoundingModule.TraverseCount)
+        ReDim RoundingModule.AdjustedDeltaE(RoundingModule.TraverseCount)
+        ReDim RoundingModule.DeltaNCorrections(RoundingModule.TraverseCount)
+        ReDim RoundingModule.DeltaECorrections(RoundingModule.TraverseCount)
+        ReDim RoundingModule.TraverseNorth(RoundingModule.TraverseCount)
+        ReDim RoundingModule.TraverseEast(RoundingModule.TraverseCount)
+        For RoundingModule.SharedLoopI = 1 To RoundingModule.TraverseCount
+            RoundingModule.TraverseNames(RoundingModule.SharedLoopI - 1) = Txtsta(RoundingModule.SharedLoopI - 1).Text
+            RoundingModule.TraverseAngles(RoundingModule.SharedLoopI - 1) = CDbl(txtangle(RoundingModule.SharedLoopI - 1).Text)
+            RoundingModule.TraverseDistances(RoundingModule.SharedLoopI - 1) = CDbl(txtDist(RoundingModule.SharedLoopI - 1).Text)
         Next
 
-        RoundingModule.ScalarC = SurveyCalculator.DegreesMinutesToDecimal(RoundingModule.ScalarB)
-        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
-            RoundingModule.SeriesO(RoundingModule.IntSlotF - 1) = SurveyCalculator.DegreesMinutesToDecimal(RoundingModule.SeriesN(RoundingModule.IntSlotF - 1))
+        RoundingModule.ClosedStartAzimuthDeg = SurveyCalculator.DegreesMinutesToDecimal(RoundingModule.ClosedStartAzimuth)
+        For RoundingModule.SharedLoopI = 1 To RoundingModule.TraverseCount
+            RoundingModule.TraverseAnglesDec(RoundingModule.SharedLoopI - 1) = SurveyCalculator.DegreesMinutesToDecimal(RoundingModule.TraverseAngles(RoundingModule.SharedLoopI - 1))
         Next
-        RoundingModule.DoubleSlotH = (RoundingModule.IntSlotG - 2) * 180
-        RoundingModule.ScalarD = 0
-        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
-            RoundingModule.ScalarD = RoundingModule.ScalarD + RoundingModule.SeriesO(RoundingModule.IntSlotF - 1)
+        RoundingModule.TheoreticalAngleSum = (RoundingModule.TraverseCount - 2) * 180
+        RoundingModule.AngleSum = 0
+        For RoundingModule.SharedLoopI = 1 To RoundingModule.TraverseCount
+            RoundingModule.AngleSum = RoundingModule.AngleSum + RoundingModule.TraverseAnglesDec(RoundingModule.SharedLoopI - 1)
         Next
-        RoundingModule.ScalarG = (RoundingModule.DoubleSlotH - RoundingModule.ScalarD) / RoundingModule.IntSlotG
-        _remainder = CLng(RoundingModule.RoundToNearestWhole((RoundingModule.DoubleSlotH - RoundingModule.ScalarD) * 3600) Mod RoundingModule.IntSlotG)
-        If RoundingModule.ScalarG = 0 Then
-            For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
-                RoundingModule.SeriesC(RoundingModule.IntSlotF - 1) = RoundingModule.SeriesO(RoundingModule.IntSlotF - 1)
+        RoundingModule.AngleCorrectionEach = (RoundingModule.TheoreticalAngleSum - RoundingModule.AngleSum) / RoundingModule.TraverseCount
+        _remainder = CLng(RoundingModule.RoundToNearestWhole((RoundingModule.TheoreticalAngleSum - RoundingModule.AngleSum) * 3600) Mod RoundingModule.TraverseCount)
+        If RoundingModule.AngleCorrectionEach = 0 Then
+            For RoundingModule.SharedLoopI = 1 To RoundingModule.TraverseCount
+                RoundingModule.TraverseCorrectedAngles(RoundingModule.SharedLoopI - 1) = RoundingModule.TraverseAnglesDec(RoundingModule.SharedLoopI - 1)
             Next
-        ElseIf _remainder Mod RoundingModule.IntSlotG = 0 Then
-            For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
-                RoundingModule.SeriesA(RoundingModule.IntSlotF - 1) = RoundingModule.ScalarG
-                RoundingModule.SeriesC(RoundingModule.IntSlotF - 1) = RoundingModule.SeriesO(RoundingModule.IntSlotF - 1) + RoundingModule.SeriesA(RoundingModule.IntSlotF - 1)
+        ElseIf _remainder Mod RoundingModule.TraverseCount = 0 Then
+            For RoundingModule.SharedLoopI = 1 To RoundingModule.TraverseCount
+                RoundingModule.ClosedAngleCorrections(RoundingModule.SharedLoopI - 1) = RoundingModule.AngleCorrectionEach
+                RoundingModule.TraverseCorrectedAngles(RoundingModule.SharedLoopI - 1) = RoundingModule.TraverseAnglesDec(RoundingModule.SharedLoopI - 1) + RoundingModule.ClosedAngleCorrections(RoundingModule.SharedLoopI - 1)
             Next
         Else
-            For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
-                RoundingModule.SeriesA(RoundingModule.IntSlotF - 1) = Fix(RoundingModule.ScalarG * 3600) / 3600
+            For RoundingModule.SharedLoopI = 1 To RoundingModule.TraverseCount
+                RoundingModule.ClosedAngleCorrections(RoundingModule.SharedLoopI - 1) = Fix(RoundingModule.AngleCorrectionEach * 3600) / 3600
             Next
-            For RoundingModule.IntSlotF = 1 To CInt(Math.Abs(_remainder) Mod RoundingModule.IntSlotG)
+            For RoundingModule.SharedLoopI = 1 To CInt(Math.Abs(_remainder) Mod RoundingModule.TraverseCount)
                 If _remainder >= 0 Then
-                    RoundingModule.SeriesA(RoundingModule.IntSlotF - 1) = RoundingModule.SeriesA(RoundingModule.IntSlotF - 1) + 1 / 3600
+                    RoundingModule.ClosedAngleCorrections(RoundingModule.SharedLoopI - 1) = RoundingModule.ClosedAngleCorrections(RoundingModule.SharedLoopI - 1) + 1 / 3600
                 Else
-                    RoundingModule.SeriesA(RoundingModule.IntSlotF - 1) = RoundingModule.SeriesA(RoundingModule.IntSlotF - 1) - 1 / 3600
+                    RoundingModule.ClosedAngleCorrections(RoundingModule.SharedLoopI - 1) = RoundingModule.ClosedAngleCorrections(RoundingModule.SharedLoopI - 1) - 1 / 3600
                 End If
             Next
-            For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
-                RoundingModule.SeriesC(RoundingModule.IntSlotF - 1) = RoundingModule.SeriesO(RoundingModule.IntSlotF - 1) + RoundingModule.SeriesA(RoundingModule.IntSlotF - 1)
+            For RoundingModule.SharedLoopI = 1 To RoundingModule.TraverseCount
+                RoundingModule.TraverseCorrectedAngles(RoundingModule.SharedLoopI - 1) = RoundingModule.TraverseAnglesDec(RoundingModule.SharedLoopI - 1) + RoundingModule.ClosedAngleCorrections(RoundingModule.SharedLoopI - 1)
             Next
         End If
 
-        RoundingModule.SeriesB(0) = RoundingModule.ScalarC
-        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
-            RoundingModule.SeriesB(RoundingModule.IntSlotF) = RoundingModule.SeriesB(RoundingModule.IntSlotF - 1) + RoundingModule.SeriesC(RoundingModule.IntSlotF - 1) + 180
-            Do Until RoundingModule.SeriesB(RoundingModule.IntSlotF - 1) - 360 < 0
-                RoundingModule.SeriesB(RoundingModule.IntSlotF - 1) = RoundingModule.SeriesB(RoundingModule.IntSlotF - 1) - 360
+        RoundingModule.TraverseAzimuths(0) = RoundingModule.ClosedStartAzimuthDeg
+        For RoundingModule.SharedLoopI = 1 To RoundingModule.TraverseCount
+            RoundingModule.TraverseAzimuths(RoundingModule.SharedLoopI) = RoundingModule.TraverseAzimuths(RoundingModule.SharedLoopI - 1) + RoundingModule.TraverseCorrectedAngles(RoundingModule.SharedLoopI - 1) + 180
+            Do Until RoundingModule.TraverseAzimuths(RoundingModule.SharedLoopI - 1) - 360 < 0
+                RoundingModule.TraverseAzimuths(RoundingModule.SharedLoopI - 1) = RoundingModule.TraverseAzimuths(RoundingModule.SharedLoopI - 1) - 360
             Loop
         Next
         If SurveyCalculator.Method = "" Then
-            RoundingModule.ScalarA = 6358211.105 / (6358211.105 + RoundingModule.ScalarI)
-            RoundingModule.UnitValue = RoundingModule.ScalarA * RoundingModule.ScalarE
+            RoundingModule.HeightFactor = 6358211.105 / (6358211.105 + RoundingModule.MeanHeight)
+            RoundingModule.CombinedScaleFactor = RoundingModule.HeightFactor * RoundingModule.ScaleFactorK
         Else
-            RoundingModule.UnitValue = 1
+            RoundingModule.CombinedScaleFactor = 1
         End If
-        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
-            RoundingModule.SeriesD(RoundingModule.IntSlotF - 1) = RoundingModule.SeriesE(RoundingModule.IntSlotF - 1) * RoundingModule.UnitValue
+        For RoundingModule.SharedLoopI = 1 To RoundingModule.TraverseCount
+            RoundingModule.TraverseGridDistances(RoundingModule.SharedLoopI - 1) = RoundingModule.TraverseDistances(RoundingModule.SharedLoopI - 1) * RoundingModule.CombinedScaleFactor
         Next
-        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
-            RoundingModule.SeriesF(RoundingModule.IntSlotF - 1) = RoundingModule.SeriesD(RoundingModule.IntSlotF - 1) * Math.Cos(RoundingModule.SeriesB(RoundingModule.IntSlotF - 1) * 0.017453292519943278)
+        For RoundingModule.SharedLoopI = 1 To RoundingModule.TraverseCount
+            RoundingModule.TraverseDeltaN(RoundingModule.SharedLoopI - 1) = RoundingModule.TraverseGridDistances(RoundingModule.SharedLoopI - 1) * Math.Cos(RoundingModule.TraverseAzimuths(RoundingModule.SharedLoopI - 1) * 0.017453292519943278)
         Next
-        RoundingModule.ScalarJ = 0
-        RoundingModule.ScalarO = 0
-        RoundingModule.ScalarAm = 0
-        RoundingModule.ScalarAl = 0
-        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
-            If RoundingModule.SeriesF(RoundingModule.IntSlotF - 1) < 0 Then
-                RoundingModule.ScalarO = RoundingModule.ScalarO + RoundingModule.SeriesF(RoundingModule.IntSlotF - 1)
-                RoundingModule.ScalarAl = RoundingModule.ScalarAl + Math.Abs(RoundingModule.SeriesF(RoundingModule.IntSlotF - 1))
+        RoundingModule.PlusDeltaN = 0
+        RoundingModule.MinusDeltaN = 0
+        RoundingModule.AbsPlusDeltaN = 0
+        RoundingModule.AbsMinusDeltaN = 0
+        For RoundingModule.SharedLoopI = 1 To RoundingModule.TraverseCount
+            If RoundingModule.TraverseDeltaN(RoundingModule.SharedLoopI - 1) < 0 Then
+                RoundingModule.MinusDeltaN = RoundingModule.MinusDeltaN + RoundingModule.TraverseDeltaN(RoundingModule.SharedLoopI - 1)
+                RoundingModule.AbsMinusDeltaN = RoundingModule.AbsMinusDeltaN + Math.Abs(RoundingModule.TraverseDeltaN(RoundingModule.SharedLoopI - 1))
             Else
-                RoundingModule.ScalarJ = RoundingModule.ScalarJ + RoundingModule.SeriesF(RoundingModule.IntSlotF - 1)
-                RoundingModule.ScalarAm = RoundingModule.ScalarAm + Math.Abs(RoundingModule.SeriesF(RoundingModule.IntSlotF - 1))
+                RoundingModule.PlusDeltaN = RoundingModule.PlusDeltaN + RoundingModule.TraverseDeltaN(RoundingModule.SharedLoopI - 1)
+                RoundingModule.AbsPlusDeltaN = RoundingModule.AbsPlusDeltaN + Math.Abs(RoundingModule.TraverseDeltaN(RoundingModule.SharedLoopI - 1))
             End If
         Next
-        RoundingModule.ScalarP = RoundingModule.ScalarJ + RoundingModule.ScalarO
-        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
-            RoundingModule.SeriesG(RoundingModule.IntSlotF - 1) = RoundingModule.SeriesD(RoundingModule.IntSlotF - 1) * Math.Sin(RoundingModule.SeriesB(RoundingModule.IntSlotF - 1) * 0.017453292519943278)
+        RoundingModule.SumDeltaN = RoundingModule.PlusDeltaN + RoundingModule.MinusDeltaN
+        For RoundingModule.SharedLoopI = 1 To RoundingModule.TraverseCount
+            RoundingModule.TraverseDeltaE(RoundingModule.SharedLoopI - 1) = RoundingModule.TraverseGridDistances(RoundingModule.SharedLoopI - 1) * Math.Sin(RoundingModule.TraverseAzimuths(RoundingModule.SharedLoopI - 1) * 0.017453292519943278)
         Next
-        RoundingModule.ScalarN = 0
-        RoundingModule.ScalarQ = 0
-        RoundingModule.ScalarAo = 0
-        RoundingModule.ScalarAn = 0
-        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
-            If RoundingModule.SeriesG(RoundingModule.IntSlotF - 1) < 0 Then
-                RoundingModule.ScalarQ = RoundingModule.ScalarQ + RoundingModule.SeriesG(RoundingModule.IntSlotF - 1)
-                RoundingModule.ScalarAn = RoundingModule.ScalarAn + Math.Abs(RoundingModule.SeriesG(RoundingModule.IntSlotF - 1))
+        RoundingModule.PlusDeltaE = 0
+        RoundingModule.MinusDeltaE = 0
+        RoundingModule.AbsPlusDeltaE = 0
+        RoundingModule.AbsMinusDeltaE = 0
+        For RoundingModule.SharedLoopI = 1 To RoundingModule.TraverseCount
+            If RoundingModule.TraverseDeltaE(RoundingModule.SharedLoopI - 1) < 0 Then
+                RoundingModule.MinusDeltaE = RoundingModule.MinusDeltaE + RoundingModule.TraverseDeltaE(RoundingModule.SharedLoopI - 1)
+                RoundingModule.AbsMinusDeltaE = RoundingModule.AbsMinusDeltaE + Math.Abs(RoundingModule.TraverseDeltaE(RoundingModule.SharedLoopI - 1))
             Else
-                RoundingModule.ScalarN = RoundingModule.ScalarN + RoundingModule.SeriesG(RoundingModule.IntSlotF - 1)
-                RoundingModule.ScalarAo = RoundingModule.ScalarAo + Math.Abs(RoundingModule.SeriesG(RoundingModule.IntSlotF - 1))
+                RoundingModule.PlusDeltaE = RoundingModule.PlusDeltaE + RoundingModule.TraverseDeltaE(RoundingModule.SharedLoopI - 1)
+                RoundingModule.AbsPlusDeltaE = RoundingModule.AbsPlusDeltaE + Math.Abs(RoundingModule.TraverseDeltaE(RoundingModule.SharedLoopI - 1))
             End If
         Next
-        RoundingModule.ScalarT = RoundingModule.ScalarN + RoundingModule.ScalarQ
-        RoundingModule.ScalarR = 0 - RoundingModule.ScalarP
-        RoundingModule.ScalarM = 0 - RoundingModule.ScalarT
-        RoundingModule.ScalarS = 0
-        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
-            RoundingModule.ScalarS = RoundingModule.ScalarS + RoundingModule.SeriesE(RoundingModule.IntSlotF - 1)
+        RoundingModule.SumDeltaE = RoundingModule.PlusDeltaE + RoundingModule.MinusDeltaE
+        RoundingModule.TotalCorrectionN = 0 - RoundingModule.SumDeltaN
+        RoundingModule.TotalCorrectionE = 0 - RoundingModule.SumDeltaE
+        RoundingModule.TotalDistance = 0
+        For RoundingModule.SharedLoopI = 1 To RoundingModule.TraverseCount
+            RoundingModule.TotalDistance = RoundingModule.TotalDistance + RoundingModule.TraverseDistances(RoundingModule.SharedLoopI - 1)
         Next
         If SurveyCalculator.Method = "" Then
-            For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
-                RoundingModule.SeriesH(RoundingModule.IntSlotF - 1) = RoundingModule.SeriesE(RoundingModule.IntSlotF - 1) * RoundingModule.ScalarR / RoundingModule.ScalarS
+            For RoundingModule.SharedLoopI = 1 To RoundingModule.TraverseCount
+                RoundingModule.DeltaNCorrections(RoundingModule.SharedLoopI - 1) = RoundingModule.TraverseDistances(RoundingModule.SharedLoopI - 1) * RoundingModule.TotalCorrectionN / RoundingModule.TotalDistance
             Next
-            For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
-                RoundingModule.SeriesI(RoundingModule.IntSlotF - 1) = RoundingModule.SeriesE(RoundingModule.IntSlotF - 1) * RoundingModule.ScalarM / RoundingModule.ScalarS
+            For RoundingModule.SharedLoopI = 1 To RoundingModule.TraverseCount
+                RoundingModule.DeltaECorrections(RoundingModule.SharedLoopI - 1) = RoundingModule.TraverseDistances(RoundingModule.SharedLoopI - 1) * RoundingModule.TotalCorrectionE / RoundingModule.TotalDistance
             Next
         Else
-            For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
-                RoundingModule.SeriesH(RoundingModule.IntSlotF - 1) = Math.Abs(RoundingModule.SeriesF(RoundingModule.IntSlotF - 1)) * RoundingModule.ScalarR / (RoundingModule.ScalarAl + RoundingModule.ScalarAm)
+            For RoundingModule.SharedLoopI = 1 To RoundingModule.TraverseCount
+                RoundingModule.DeltaNCorrections(RoundingModule.SharedLoopI - 1) = Math.Abs(RoundingModule.TraverseDeltaN(RoundingModule.SharedLoopI - 1)) * RoundingModule.TotalCorrectionN / (RoundingModule.AbsMinusDeltaN + RoundingModule.AbsPlusDeltaN)
             Next
-            For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
-                RoundingModule.SeriesI(RoundingModule.IntSlotF - 1) = Math.Abs(RoundingModule.SeriesG(RoundingModule.IntSlotF - 1)) * RoundingModule.ScalarM / (RoundingModule.ScalarAn + RoundingModule.ScalarAo)
+            For RoundingModule.SharedLoopI = 1 To RoundingModule.TraverseCount
+                RoundingModule.DeltaECorrections(RoundingModule.SharedLoopI - 1) = Math.Abs(RoundingModule.TraverseDeltaE(RoundingModule.SharedLoopI - 1)) * RoundingModule.TotalCorrectionE / (RoundingModule.AbsMinusDeltaE + RoundingModule.AbsPlusDeltaE)
             Next
         End If
-        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
-            RoundingModule.SeriesM(RoundingModule.IntSlotF - 1) = RoundingModule.SeriesF(RoundingModule.IntSlotF - 1) + RoundingModule.SeriesH(RoundingModule.IntSlotF - 1)
+        For RoundingModule.SharedLoopI = 1 To RoundingModule.TraverseCount
+            RoundingModule.AdjustedDeltaN(RoundingModule.SharedLoopI - 1) = RoundingModule.TraverseDeltaN(RoundingModule.SharedLoopI - 1) + RoundingModule.DeltaNCorrections(RoundingModule.SharedLoopI - 1)
         Next
-        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
-            RoundingModule.SeriesJ(RoundingModule.IntSlotF - 1) = RoundingModule.SeriesG(RoundingModule.IntSlotF - 1) + RoundingModule.SeriesI(RoundingModule.IntSlotF - 1)
+        For RoundingModule.SharedLoopI = 1 To RoundingModule.TraverseCount
+            RoundingModule.AdjustedDeltaE(RoundingModule.SharedLoopI - 1) = RoundingModule.TraverseDeltaE(RoundingModule.SharedLoopI - 1) + RoundingModule.DeltaECorrections(RoundingModule.SharedLoopI - 1)
         Next
-        RoundingModule.SeriesK(0) = RoundingModule.ScalarH + RoundingModule.SeriesM(0)
-        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG - 1
-            RoundingModule.SeriesK(RoundingModule.IntSlotF) = RoundingModule.SeriesK(RoundingModule.IntSlotF - 1) + RoundingModule.SeriesM(RoundingModule.IntSlotF)
+        RoundingModule.TraverseNorth(0) = RoundingModule.ClosedStartN + RoundingModule.AdjustedDeltaN(0)
+        For RoundingModule.SharedLoopI = 1 To RoundingModule.TraverseCount - 1
+            RoundingModule.TraverseNorth(RoundingModule.SharedLoopI) = RoundingModule.TraverseNorth(RoundingModule.SharedLoopI - 1) + RoundingModule.AdjustedDeltaN(RoundingModule.SharedLoopI)
         Next
-        RoundingModule.SeriesL(0) = RoundingModule.ScalarF + RoundingModule.SeriesJ(0)
-        For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG - 1
-            RoundingModule.SeriesL(RoundingModule.IntSlotF) = RoundingModule.SeriesL(RoundingModule.IntSlotF - 1) + RoundingModule.SeriesJ(RoundingModule.IntSlotF)
+        RoundingModule.TraverseEast(0) = RoundingModule.ClosedStartE + RoundingModule.AdjustedDeltaE(0)
+        For RoundingModule.SharedLoopI = 1 To RoundingModule.TraverseCount - 1
+            RoundingModule.TraverseEast(RoundingModule.SharedLoopI) = RoundingModule.TraverseEast(RoundingModule.SharedLoopI - 1) + RoundingModule.AdjustedDeltaE(RoundingModule.SharedLoopI)
         Next
-        RoundingModule.ScalarK = 45 * Math.Sqrt(RoundingModule.IntSlotG)
-        RoundingModule.ScalarL = RoundingModule.RoundToNearestWhole((RoundingModule.DoubleSlotH - RoundingModule.ScalarD) * 3600)
-        RoundingModule.ScalarU = RoundingModule.RoundToNearestWhole(RoundingModule.ScalarS / RoundingModule.TruncateToTenMillionths(Math.Sqrt(RoundingModule.ScalarR ^ 2 + RoundingModule.ScalarM ^ 2)))
+        RoundingModule.AngleToleranceSec = 45 * Math.Sqrt(RoundingModule.TraverseCount)
+        RoundingModule.AngleCorrectionSec = RoundingModule.RoundToNearestWhole((RoundingModule.TheoreticalAngleSum - RoundingModule.AngleSum) * 3600)
+        RoundingModule.AccuracyRatio = RoundingModule.RoundToNearestWhole(RoundingModule.TotalDistance / RoundingModule.TruncateToTenMillionths(Math.Sqrt(RoundingModule.TotalCorrectionN ^ 2 + RoundingModule.TotalCorrectionE ^ 2)))
 
-        If RoundingModule.ScalarU >= 3000 And Math.Abs(RoundingModule.ScalarL) <= RoundingModule.ScalarK Then
-            MessageBox.Show("ACCURACY = 1: " & CStr(RoundingModule.ScalarU) &
-                vbCrLf & vbCrLf & "ค่าความคลาดเคลื่อนทางมุม " & vbCrLf & SurveyCalculator.FormatDmsString(RoundingModule.ScalarD - RoundingModule.DoubleSlotH) &
-                vbCrLf & "ค่าที่ยอมรับได้" & vbCrLf & SurveyCalculator.FormatDmsString(RoundingModule.ScalarK / 3600) &
-                vbCrLf & vbCrLf & "ผลรวมระยะฉากตั้ง  " & vbCrLf & Format(RoundingModule.ScalarP, SurveyCalculator.DisplayText) &
-                vbCrLf & "ผลรวมระยะฉากราบ " & vbCrLf & Format(RoundingModule.ScalarT, SurveyCalculator.DisplayText) &
-                vbCrLf & "ค่าความคลาดเคลื่อนบรรจบ " & vbCrLf & Format(RoundingModule.TruncateToTenMillionths(Math.Sqrt(RoundingModule.ScalarR ^ 2 + RoundingModule.ScalarM ^ 2)), SurveyCalculator.DisplayText),
+        If RoundingModule.AccuracyRatio >= 3000 And Math.Abs(RoundingModule.AngleCorrectionSec) <= RoundingModule.AngleToleranceSec Then
+            MessageBox.Show("ACCURACY = 1: " & CStr(RoundingModule.AccuracyRatio) &
+                vbCrLf & vbCrLf & "ค่าความคลาดเคลื่อนทางมุม " & vbCrLf & SurveyCalculator.FormatDmsString(RoundingModule.AngleSum - RoundingModule.TheoreticalAngleSum) &
+                vbCrLf & "ค่าที่ยอมรับได้" & vbCrLf & SurveyCalculator.FormatDmsString(RoundingModule.AngleToleranceSec / 3600) &
+                vbCrLf & vbCrLf & "ผลรวมระยะฉากตั้ง  " & vbCrLf & Format(RoundingModule.SumDeltaN, SurveyCalculator.DisplayText) &
+                vbCrLf & "ผลรวมระยะฉากราบ " & vbCrLf & Format(RoundingModule.SumDeltaE, SurveyCalculator.DisplayText) &
+                vbCrLf & "ค่าความคลาดเคลื่อนบรรจบ " & vbCrLf & Format(RoundingModule.TruncateToTenMillionths(Math.Sqrt(RoundingModule.TotalCorrectionN ^ 2 + RoundingModule.TotalCorrectionE ^ 2)), SurveyCalculator.DisplayText),
                 "ผ่านเกณฑ์", MessageBoxButtons.OK, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button1)
-        ElseIf Math.Abs(RoundingModule.ScalarL) > RoundingModule.ScalarK Then
-            MessageBox.Show("ACCURACY = 1: " & CStr(RoundingModule.ScalarU) &
-                vbCrLf & vbCrLf & "ค่าความคลาดเคลื่อนทางมุม  " & vbCrLf & SurveyCalculator.FormatDmsString(RoundingModule.ScalarD - RoundingModule.DoubleSlotH) &
-                vbCrLf & "ค่าที่ยอมรับได้" & vbCrLf & SurveyCalculator.FormatDmsString(RoundingModule.ScalarK / 3600) &
-                vbCrLf & "เกินเกณฑ์" & vbCrLf & SurveyCalculator.FormatDmsString(Math.Sign(RoundingModule.ScalarD - RoundingModule.DoubleSlotH) * (Math.Abs(RoundingModule.DoubleSlotH - RoundingModule.ScalarD) - RoundingModule.ScalarK / 3600)) &
-                vbCrLf & vbCrLf & "ผลรวมระยะฉากตั้ง" & vbCrLf & Format(RoundingModule.ScalarP, SurveyCalculator.DisplayText) &
-                vbCrLf & "ผลรวมระยะฉากราบ" & vbCrLf & Format(RoundingModule.ScalarT, SurveyCalculator.DisplayText) &
-                vbCrLf & "ค่าความคลาดเคลื่อนบรรจบ" & vbCrLf & Format(RoundingModule.TruncateToTenMillionths(Math.Sqrt(RoundingModule.ScalarR ^ 2 + RoundingModule.ScalarM ^ 2)), SurveyCalculator.DisplayText),
+        ElseIf Math.Abs(RoundingModule.AngleCorrectionSec) > RoundingModule.AngleToleranceSec Then
+            MessageBox.Show("ACCURACY = 1: " & CStr(RoundingModule.AccuracyRatio) &
+                vbCrLf & vbCrLf & "ค่าความคลาดเคลื่อนทางมุม  " & vbCrLf & SurveyCalculator.FormatDmsString(RoundingModule.AngleSum - RoundingModule.TheoreticalAngleSum) &
+                vbCrLf & "ค่าที่ยอมรับได้" & vbCrLf & SurveyCalculator.FormatDmsString(RoundingModule.AngleToleranceSec / 3600) &
+                vbCrLf & "เกินเกณฑ์" & vbCrLf & SurveyCalculator.FormatDmsString(Math.Sign(RoundingModule.AngleSum - RoundingModule.TheoreticalAngleSum) * (Math.Abs(RoundingModule.TheoreticalAngleSum - RoundingModule.AngleSum) - RoundingModule.AngleToleranceSec / 3600)) &
+                vbCrLf & vbCrLf & "ผลรวมระยะฉากตั้ง" & vbCrLf & Format(RoundingModule.SumDeltaN, SurveyCalculator.DisplayText) &
+                vbCrLf & "ผลรวมระยะฉากราบ" & vbCrLf & Format(RoundingModule.SumDeltaE, SurveyCalculator.DisplayText) &
+                vbCrLf & "ค่าความคลาดเคลื่อนบรรจบ" & vbCrLf & Format(RoundingModule.TruncateToTenMillionths(Math.Sqrt(RoundingModule.TotalCorrectionN ^ 2 + RoundingModule.TotalCorrectionE ^ 2)), SurveyCalculator.DisplayText),
                 "ไม่ผ่านเกณฑ์ !", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
         Else
-            MessageBox.Show("ACCURACY = 1: " & CStr(RoundingModule.ScalarU) &
-                vbCrLf & vbCrLf & "ค่าความคลาดเคลื่อนทางมุม  " & vbCrLf & SurveyCalculator.FormatDmsString(RoundingModule.ScalarD - RoundingModule.DoubleSlotH) &
-                vbCrLf & "ค่าที่ยอมรับได้" & vbCrLf & SurveyCalculator.FormatDmsString(RoundingModule.ScalarK / 3600) &
-                vbCrLf & vbCrLf & "ผลรวมระยะฉากตั้ง" & vbCrLf & Format(RoundingModule.ScalarP, SurveyCalculator.DisplayText) &
-                vbCrLf & "ผลรวมระยะฉากราบ" & vbCrLf & Format(RoundingModule.ScalarT, SurveyCalculator.DisplayText) &
-                vbCrLf & "ค่าความคลาดเคลื่อนบรรจบ" & vbCrLf & Format(RoundingModule.TruncateToTenMillionths(Math.Sqrt(RoundingModule.ScalarR ^ 2 + RoundingModule.ScalarM ^ 2)), SurveyCalculator.DisplayText),
+            MessageBox.Show("ACCURACY = 1: " & CStr(RoundingModule.AccuracyRatio) &
+                vbCrLf & vbCrLf & "ค่าความคลาดเคลื่อนทางมุม  " & vbCrLf & SurveyCalculator.FormatDmsString(RoundingModule.AngleSum - RoundingModule.TheoreticalAngleSum) &
+                vbCrLf & "ค่าที่ยอมรับได้" & vbCrLf & SurveyCalculator.FormatDmsString(RoundingModule.AngleToleranceSec / 3600) &
+                vbCrLf & vbCrLf & "ผลรวมระยะฉากตั้ง" & vbCrLf & Format(RoundingModule.SumDeltaN, SurveyCalculator.DisplayText) &
+                vbCrLf & "ผลรวมระยะฉากราบ" & vbCrLf & Format(RoundingModule.SumDeltaE, SurveyCalculator.DisplayText) &
+                vbCrLf & "ค่าความคลาดเคลื่อนบรรจบ" & vbCrLf & Format(RoundingModule.TruncateToTenMillionths(Math.Sqrt(RoundingModule.TotalCorrectionN ^ 2 + RoundingModule.TotalCorrectionE ^ 2)), SurveyCalculator.DisplayText),
                 "ไม่ผ่านเกณฑ์ !", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
         End If
-        RoundingModule.IntSlotP = 1
+        RoundingModule.TraverseKind = 1
         SurveyCalculator.NewData = 0
         My.Forms.MainForm.TraverseMenuItem.Checked = True
     End Sub

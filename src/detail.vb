@@ -40,38 +40,38 @@ Public Class detail
             backsightCombo(0).Text = "เลือก2"
             stationCombo(0).Text = "เลือก1"
             PointNumberLabel.Text = "1"
-            If LabelsD(1) <> "" Then
-                backsightCombo(0).Text = LabelsD(1)
+            If TieBacksightNames(1) <> "" Then
+                backsightCombo(0).Text = TieBacksightNames(1)
             Else
                 backsightCombo(0).Text = ""
             End If
-            If LabelsC(1) <> "" Then
-                stationCombo(0).Text = LabelsC(1)
+            If TieStationNames(1) <> "" Then
+                stationCombo(0).Text = TieStationNames(1)
             Else
                 stationCombo(0).Text = ""
             End If
-            If VectorE(1) <> 0 Then
-                eastText(0).Text = CStr(VectorE(1))
+            If TieStationEast(1) <> 0 Then
+                eastText(0).Text = CStr(TieStationEast(1))
             Else
                 eastText(0).Text = ""
             End If
-            If VectorF(1) <> 0 Then
-                northText(0).Text = CStr(VectorF(1))
+            If TieStationNorth(1) <> 0 Then
+                northText(0).Text = CStr(TieStationNorth(1))
             Else
                 northText(0).Text = ""
             End If
-            If VectorG(1) <> 0 Then
-                azimuthText(0).Text = Format(VectorG(1), "0.0000")
+            If TieBackAzimuths(1) <> 0 Then
+                azimuthText(0).Text = Format(TieBackAzimuths(1), "0.0000")
             Else
                 azimuthText(0).Text = ""
             End If
-            If IntSlotL > 0 Then
+            If TieSetupCount > 0 Then
                 sta = 1
-                If IndexVector(sta) > 0 Then
-                    For i = 1 To IndexVector(sta)
-                        pointText(i - 1).Text = LabelGridB(i - 1, sta)
-                        angleText(i - 1).Text = Format(MatrixO(i - 1, sta), "0.0000")
-                        distText(i - 1).Text = Format(MatrixP(i - 1, sta), SurveyCalculator.DisplayText)
+                If TiesPerSetup(sta) > 0 Then
+                    For i = 1 To TiesPerSetup(sta)
+                        pointText(i - 1).Text = MarkerNames(i - 1, sta)
+                        angleText(i - 1).Text = Format(TieAngles(i - 1, sta), "0.0000")
+                        distText(i - 1).Text = Format(TieDistances(i - 1, sta), SurveyCalculator.DisplayText)
                     Next
                 End If
                 AddStationButton.Visible = True
@@ -82,10 +82,10 @@ Public Class detail
                     distText(i - 1).Text = ""
                 Next
             End If
-            If IntSlotL <= 0 Then
-                StepY = 1
+            If TieSetupCount <= 0 Then
+                TieLastSetup = 1
             Else
-                StepY = IntSlotL
+                TieLastSetup = TieSetupCount
             End If
             SurveyCalculator.DetailResetFlag = 0
         End If
@@ -95,31 +95,31 @@ Public Class detail
         If SurveyCalculator.EnteredCode = SurveyCalculator.RegisteredCode Then
             RefreshPointGrid()
             pagePanels(0).Visible = True
-            For IntSlotF = 0 To 4
-                pointText(IntSlotF).Visible = True
-                angleText(IntSlotF).Visible = True
-                distText(IntSlotF).Visible = True
+            For SharedLoopI = 0 To 4
+                pointText(SharedLoopI).Visible = True
+                angleText(SharedLoopI).Visible = True
+                distText(SharedLoopI).Visible = True
             Next
             backsightCombo(0).Text = "เลือก2"
             stationCombo(0).Text = "เลือก1"
             ScaleButton.Focus()
-            If LabelsD(1) <> "" Then
-                backsightCombo(0).Text = LabelsD(1)
+            If TieBacksightNames(1) <> "" Then
+                backsightCombo(0).Text = TieBacksightNames(1)
             End If
-            If LabelsC(1) <> "" Then
-                stationCombo(0).Text = LabelsC(1)
+            If TieStationNames(1) <> "" Then
+                stationCombo(0).Text = TieStationNames(1)
             End If
-            If VectorE(1) <> 0 Then
-                eastText(0).Text = CStr(VectorE(1))
+            If TieStationEast(1) <> 0 Then
+                eastText(0).Text = CStr(TieStationEast(1))
             End If
-            If VectorF(1) <> 0 Then
-                northText(0).Text = CStr(VectorF(1))
+            If TieStationNorth(1) <> 0 Then
+                northText(0).Text = CStr(TieStationNorth(1))
             End If
-            If VectorG(1) <> 0 Then
-                azimuthText(0).Text = Format(VectorG(1), "0.0000")
+            If TieBackAzimuths(1) <> 0 Then
+                azimuthText(0).Text = Format(TieBackAzimuths(1), "0.0000")
             End If
-            If IntSlotL > 0 Then
-                StepY = IntSlotL
+            If TieSetupCount > 0 Then
+                TieLastSetup = TieSetupCount
             End If
             SurveyCalculator.ScaleFactor = 1
         Else
@@ -261,20 +261,20 @@ Public Class detail
         PinLabel.BringToFront()
         DistanceLabel.BringToFront()
         AngleLabel.BringToFront()
-        If IntSlotL <= 0 Then
+        If TieSetupCount <= 0 Then
             AddStationButton.Visible = False
         Else
             sta = 1
-            If IndexVector(sta) > 0 Then
-                If IndexVector(sta) <= 4 Then
-                    k = IndexVector(sta)
+            If TiesPerSetup(sta) > 0 Then
+                If TiesPerSetup(sta) <= 4 Then
+                    k = TiesPerSetup(sta)
                 Else
                     k = 4
                 End If
                 For n = 1 To k
-                    pointText(n - 1).Text = LabelGridB(n - 1, sta)
-                    angleText(n - 1).Text = Format(MatrixO(n - 1, sta), "0.0000")
-                    distText(n - 1).Text = Format(MatrixP(n - 1, sta), SurveyCalculator.DisplayText)
+                    pointText(n - 1).Text = MarkerNames(n - 1, sta)
+                    angleText(n - 1).Text = Format(TieAngles(n - 1, sta), "0.0000")
+                    distText(n - 1).Text = Format(TieDistances(n - 1, sta), SurveyCalculator.DisplayText)
                 Next
             End If
             AddStationButton.Visible = True
@@ -366,11 +366,11 @@ Public Class detail
         PointScrollBar.Enabled = True
         StatusProgress.Value = 90
         sta = 1
-        If IndexVector(sta) > 4 Then
-            For n = 5 To IndexVector(sta)
-                pointText(n - 1).Text = LabelGridB(n - 1, sta)
-                angleText(n - 1).Text = Format(MatrixO(n - 1, sta), "0.0000")
-                distText(n - 1).Text = Format(MatrixP(n - 1, sta), SurveyCalculator.DisplayText)
+        If TiesPerSetup(sta) > 4 Then
+            For n = 5 To TiesPerSetup(sta)
+                pointText(n - 1).Text = MarkerNames(n - 1, sta)
+                angleText(n - 1).Text = Format(TieAngles(n - 1, sta), "0.0000")
+                distText(n - 1).Text = Format(TieDistances(n - 1, sta), SurveyCalculator.DisplayText)
             Next
         End If
         StatusProgress.Value = 100
@@ -383,17 +383,17 @@ Public Class detail
         Dim cbo As ComboBox = CType(sender, ComboBox)
         cbo.Items.Clear()
         backsightCombo(0).Enabled = True
-        For i = 1 To IntSlotG
-            cbo.Items.Add(LabelArray(i - 1))
+        For i = 1 To TraverseCount
+            cbo.Items.Add(TraverseNames(i - 1))
         Next
-        If IntSlotO = 3 Then
+        If SideShotFlag = 3 Then
             rowCount = 0
             Do
                 rowCount = rowCount + 1
-            Loop While LabelGridA(0, rowCount) <> ""
+            Loop While SideShotNames(0, rowCount) <> ""
             For j = 1 To rowCount - 1
-                For i = 1 To IndexTable(j)
-                    cbo.Items.Add(LabelGridA(i - 1, j))
+                For i = 1 To ShotsPerStation(j)
+                    cbo.Items.Add(SideShotNames(i - 1, j))
                 Next
             Next
         End If
@@ -407,63 +407,63 @@ Public Class detail
         Dim i As Integer
         Dim j As Integer
         Dim cbo As ComboBox = CType(sender, ComboBox)
-        IntSlotJ = -1
+        SelectedStationIndex = -1
         backsightCombo(0).Text = "เลือก"
         If cbo.Items.Count > 0 Then
             If cbo.Text <> "" Then
-                For i = 1 To IntSlotG
-                    If stationCombo(0).Text = LabelArray(i - 1) Then
-                        IntSlotJ = i - 1
+                For i = 1 To TraverseCount
+                    If stationCombo(0).Text = TraverseNames(i - 1) Then
+                        SelectedStationIndex = i - 1
                     End If
                 Next
                 backsightCombo(0).Items.Clear()
-                If IntSlotJ = -1 Then
+                If SelectedStationIndex = -1 Then
                     foundColumn = 0
                     For j = 1 To rowCount - 1
-                        For i = 1 To IndexTable(j)
-                            If stationCombo(0).Text = LabelGridA(i - 1, j) Then
+                        For i = 1 To ShotsPerStation(j)
+                            If stationCombo(0).Text = SideShotNames(i - 1, j) Then
                                 foundRow = i - 1
                                 foundColumn = j
                             End If
                         Next
                     Next
                     If foundColumn <> 0 Then
-                        backsightCombo(0).Items.Add(LabelRowsB(foundColumn))
-                        backsightCombo(0).Text = LabelRowsB(foundColumn)
-                        azimuthText(0).Text = Fix(MatrixI(foundRow, foundColumn)) & "." & Format(Fix((MatrixI(foundRow, foundColumn) - Fix(MatrixI(foundRow, foundColumn))) * 60), "00") & Format(RoundToNearestWhole(((MatrixI(foundRow, foundColumn) - Fix(MatrixI(foundRow, foundColumn))) * 60 - Fix((MatrixI(foundRow, foundColumn) - Fix(MatrixI(foundRow, foundColumn))) * 60)) * 60), "00")
-                        northText(0).Text = Format(MatrixB(foundRow, foundColumn), SurveyCalculator.DisplayText)
-                        eastText(0).Text = Format(MatrixD(foundRow, foundColumn), SurveyCalculator.DisplayText)
+                        backsightCombo(0).Items.Add(SideShotStationNames(foundColumn))
+                        backsightCombo(0).Text = SideShotStationNames(foundColumn)
+                        azimuthText(0).Text = Fix(SideShotAzimuths(foundRow, foundColumn)) & "." & Format(Fix((SideShotAzimuths(foundRow, foundColumn) - Fix(SideShotAzimuths(foundRow, foundColumn))) * 60), "00") & Format(RoundToNearestWhole(((SideShotAzimuths(foundRow, foundColumn) - Fix(SideShotAzimuths(foundRow, foundColumn))) * 60 - Fix((SideShotAzimuths(foundRow, foundColumn) - Fix(SideShotAzimuths(foundRow, foundColumn))) * 60)) * 60), "00")
+                        northText(0).Text = Format(SideShotNorth(foundRow, foundColumn), SurveyCalculator.DisplayText)
+                        eastText(0).Text = Format(SideShotEast(foundRow, foundColumn), SurveyCalculator.DisplayText)
                     End If
-                ElseIf IntSlotP = 1 Then
-                    If IntSlotJ = 0 Then
-                        backsightCombo(0).Items.Add(LabelArray(IntSlotG - 1))
-                        backsightCombo(0).Items.Add(LabelArray(IntSlotJ + 1))
-                    ElseIf IntSlotJ = IntSlotG - 1 Then
-                        backsightCombo(0).Items.Add(LabelArray(IntSlotJ - 1))
-                        backsightCombo(0).Items.Add(LabelArray(0))
+                ElseIf TraverseKind = 1 Then
+                    If SelectedStationIndex = 0 Then
+                        backsightCombo(0).Items.Add(TraverseNames(TraverseCount - 1))
+                        backsightCombo(0).Items.Add(TraverseNames(SelectedStationIndex + 1))
+                    ElseIf SelectedStationIndex = TraverseCount - 1 Then
+                        backsightCombo(0).Items.Add(TraverseNames(SelectedStationIndex - 1))
+                        backsightCombo(0).Items.Add(TraverseNames(0))
                     Else
-                        backsightCombo(0).Items.Add(LabelArray(IntSlotJ - 1))
-                        backsightCombo(0).Items.Add(LabelArray(IntSlotJ + 1))
+                        backsightCombo(0).Items.Add(TraverseNames(SelectedStationIndex - 1))
+                        backsightCombo(0).Items.Add(TraverseNames(SelectedStationIndex + 1))
                     End If
-                    northText(0).Text = Format(SeriesK(IntSlotJ), SurveyCalculator.DisplayText)
-                    eastText(0).Text = Format(SeriesL(IntSlotJ), SurveyCalculator.DisplayText)
-                ElseIf IntSlotP = 2 Then
-                    If IntSlotJ = 0 Then
-                        backsightCombo(0).Items.Add(LabelArray(IntSlotJ + 1))
-                        If NameC <> "" Then
-                            backsightCombo(0).Items.Add(NameC)
+                    northText(0).Text = Format(TraverseNorth(SelectedStationIndex), SurveyCalculator.DisplayText)
+                    eastText(0).Text = Format(TraverseEast(SelectedStationIndex), SurveyCalculator.DisplayText)
+                ElseIf TraverseKind = 2 Then
+                    If SelectedStationIndex = 0 Then
+                        backsightCombo(0).Items.Add(TraverseNames(SelectedStationIndex + 1))
+                        If OpenBacksightName <> "" Then
+                            backsightCombo(0).Items.Add(OpenBacksightName)
                         End If
-                    ElseIf IntSlotJ = IntSlotG - 1 Then
-                        backsightCombo(0).Items.Add(LabelArray(IntSlotJ - 1))
-                        If NameA <> "" Then
-                            backsightCombo(0).Items.Add(NameA)
+                    ElseIf SelectedStationIndex = TraverseCount - 1 Then
+                        backsightCombo(0).Items.Add(TraverseNames(SelectedStationIndex - 1))
+                        If OpenForesightName <> "" Then
+                            backsightCombo(0).Items.Add(OpenForesightName)
                         End If
                     Else
-                        backsightCombo(0).Items.Add(LabelArray(IntSlotJ - 1))
-                        backsightCombo(0).Items.Add(LabelArray(IntSlotJ + 1))
+                        backsightCombo(0).Items.Add(TraverseNames(SelectedStationIndex - 1))
+                        backsightCombo(0).Items.Add(TraverseNames(SelectedStationIndex + 1))
                     End If
-                    northText(0).Text = Format(SeriesK(IntSlotJ), SurveyCalculator.DisplayText)
-                    eastText(0).Text = Format(SeriesL(IntSlotJ), SurveyCalculator.DisplayText)
+                    northText(0).Text = Format(TraverseNorth(SelectedStationIndex), SurveyCalculator.DisplayText)
+                    eastText(0).Text = Format(TraverseEast(SelectedStationIndex), SurveyCalculator.DisplayText)
                 End If
             Else
                 backsightCombo(0).Text = "เลือก"
@@ -486,7 +486,7 @@ Public Class detail
             MessageBox.Show("กรุณาเลือกจุดตั้งกล้องก่อน", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             Exit Sub
         End If
-        DoubleSlotB = 0
+        BacksightAzimuth = 0
         If cbo.Text = "เลือก2" Then
             Exit Sub
         End If
@@ -498,7 +498,7 @@ Public Class detail
             backsightCombo(0).Focus()
             Exit Sub
         End If
-        If IntSlotJ = -1 Then
+        If SelectedStationIndex = -1 Then
             Exit Sub
         End If
         If SurveyCalculator.LookupMode = 1 Then
@@ -513,83 +513,83 @@ Public Class detail
             azimuthText(0).Text = SurveyCalculator.FormatDegreesMinutes(bearing * 180 / 3.14159265358979)
             Exit Sub
         End If
-        If IntSlotP = 1 Then
-            If backsightCombo(0).Text = LabelArray(IntSlotJ + 1) Then
-                azimuthText(0).Text = CStr(SeriesB(IntSlotJ + 1))
-                azimuthText(0).Text = Fix(SeriesB(IntSlotJ + 1)) & "." & Format(Fix((SeriesB(IntSlotJ + 1) - Fix(SeriesB(IntSlotJ + 1))) * 60), "00") & Format(RoundToNearestWhole(((SeriesB(IntSlotJ + 1) - Fix(SeriesB(IntSlotJ + 1))) * 60 - Fix((SeriesB(IntSlotJ + 1) - Fix(SeriesB(IntSlotJ + 1))) * 60)) * 60), "00")
-                northText(0).Text = Format(SeriesK(IntSlotJ), SurveyCalculator.DisplayText)
-                eastText(0).Text = Format(SeriesL(IntSlotJ), SurveyCalculator.DisplayText)
-            ElseIf IntSlotJ <> 0 Then
-                If backsightCombo(0).Text = LabelArray(IntSlotJ - 1) Then
-                    If SeriesB(IntSlotJ) + 180 >= 360 Then
-                        DoubleSlotB = SeriesB(IntSlotJ) - 180
+        If TraverseKind = 1 Then
+            If backsightCombo(0).Text = TraverseNames(SelectedStationIndex + 1) Then
+                azimuthText(0).Text = CStr(TraverseAzimuths(SelectedStationIndex + 1))
+                azimuthText(0).Text = Fix(TraverseAzimuths(SelectedStationIndex + 1)) & "." & Format(Fix((TraverseAzimuths(SelectedStationIndex + 1) - Fix(TraverseAzimuths(SelectedStationIndex + 1))) * 60), "00") & Format(RoundToNearestWhole(((TraverseAzimuths(SelectedStationIndex + 1) - Fix(TraverseAzimuths(SelectedStationIndex + 1))) * 60 - Fix((TraverseAzimuths(SelectedStationIndex + 1) - Fix(TraverseAzimuths(SelectedStationIndex + 1))) * 60)) * 60), "00")
+                northText(0).Text = Format(TraverseNorth(SelectedStationIndex), SurveyCalculator.DisplayText)
+                eastText(0).Text = Format(TraverseEast(SelectedStationIndex), SurveyCalculator.DisplayText)
+            ElseIf SelectedStationIndex <> 0 Then
+                If backsightCombo(0).Text = TraverseNames(SelectedStationIndex - 1) Then
+                    If TraverseAzimuths(SelectedStationIndex) + 180 >= 360 Then
+                        BacksightAzimuth = TraverseAzimuths(SelectedStationIndex) - 180
                     Else
-                        DoubleSlotB = SeriesB(IntSlotJ) + 180
+                        BacksightAzimuth = TraverseAzimuths(SelectedStationIndex) + 180
                     End If
-                    azimuthText(0).Text = CStr(SeriesB(IntSlotJ))
-                    azimuthText(0).Text = Fix(DoubleSlotB) & "." & Format(Fix((DoubleSlotB - Fix(DoubleSlotB)) * 60), "00") & Format(RoundToNearestWhole(((DoubleSlotB - Fix(DoubleSlotB)) * 60 - Fix((DoubleSlotB - Fix(DoubleSlotB)) * 60)) * 60), "00")
-                    northText(0).Text = Format(SeriesK(IntSlotJ), SurveyCalculator.DisplayText)
-                    eastText(0).Text = Format(SeriesL(IntSlotJ), SurveyCalculator.DisplayText)
+                    azimuthText(0).Text = CStr(TraverseAzimuths(SelectedStationIndex))
+                    azimuthText(0).Text = Fix(BacksightAzimuth) & "." & Format(Fix((BacksightAzimuth - Fix(BacksightAzimuth)) * 60), "00") & Format(RoundToNearestWhole(((BacksightAzimuth - Fix(BacksightAzimuth)) * 60 - Fix((BacksightAzimuth - Fix(BacksightAzimuth)) * 60)) * 60), "00")
+                    northText(0).Text = Format(TraverseNorth(SelectedStationIndex), SurveyCalculator.DisplayText)
+                    eastText(0).Text = Format(TraverseEast(SelectedStationIndex), SurveyCalculator.DisplayText)
                 End If
             End If
-            If stationCombo(0).Text = LabelArray(0) Then
-                If backsightCombo(0).Text = LabelArray(IntSlotG - 1) Then
-                    If SeriesB(0) + 180 >= 360 Then
-                        DoubleSlotB = SeriesB(0) - 180
+            If stationCombo(0).Text = TraverseNames(0) Then
+                If backsightCombo(0).Text = TraverseNames(TraverseCount - 1) Then
+                    If TraverseAzimuths(0) + 180 >= 360 Then
+                        BacksightAzimuth = TraverseAzimuths(0) - 180
                     Else
-                        DoubleSlotB = SeriesB(0) + 180
+                        BacksightAzimuth = TraverseAzimuths(0) + 180
                     End If
-                    azimuthText(0).Text = CStr(SeriesB(0))
-                    azimuthText(0).Text = Fix(DoubleSlotB) & "." & Format(Fix((DoubleSlotB - Fix(DoubleSlotB)) * 60), "00") & Format(RoundToNearestWhole(((DoubleSlotB - Fix(DoubleSlotB)) * 60 - Fix((DoubleSlotB - Fix(DoubleSlotB)) * 60)) * 60), "00")
-                    northText(0).Text = Format(SeriesK(IntSlotJ), SurveyCalculator.DisplayText)
-                    eastText(0).Text = Format(SeriesL(IntSlotJ), SurveyCalculator.DisplayText)
+                    azimuthText(0).Text = CStr(TraverseAzimuths(0))
+                    azimuthText(0).Text = Fix(BacksightAzimuth) & "." & Format(Fix((BacksightAzimuth - Fix(BacksightAzimuth)) * 60), "00") & Format(RoundToNearestWhole(((BacksightAzimuth - Fix(BacksightAzimuth)) * 60 - Fix((BacksightAzimuth - Fix(BacksightAzimuth)) * 60)) * 60), "00")
+                    northText(0).Text = Format(TraverseNorth(SelectedStationIndex), SurveyCalculator.DisplayText)
+                    eastText(0).Text = Format(TraverseEast(SelectedStationIndex), SurveyCalculator.DisplayText)
                 End If
-            ElseIf stationCombo(0).Text = LabelArray(IntSlotG - 1) Then
-                If backsightCombo(0).Text = LabelArray(0) Then
-                    azimuthText(0).Text = CStr(SeriesB(0))
-                    azimuthText(0).Text = Fix(SeriesB(0)) & "." & Format(Fix((SeriesB(0) - Fix(SeriesB(0))) * 60), "00") & Format(RoundToNearestWhole(((SeriesB(0) - Fix(SeriesB(0))) * 60 - Fix((SeriesB(0) - Fix(SeriesB(0))) * 60)) * 60), "00")
-                    northText(0).Text = Format(SeriesK(IntSlotJ), SurveyCalculator.DisplayText)
-                    eastText(0).Text = Format(SeriesL(IntSlotJ), SurveyCalculator.DisplayText)
+            ElseIf stationCombo(0).Text = TraverseNames(TraverseCount - 1) Then
+                If backsightCombo(0).Text = TraverseNames(0) Then
+                    azimuthText(0).Text = CStr(TraverseAzimuths(0))
+                    azimuthText(0).Text = Fix(TraverseAzimuths(0)) & "." & Format(Fix((TraverseAzimuths(0) - Fix(TraverseAzimuths(0))) * 60), "00") & Format(RoundToNearestWhole(((TraverseAzimuths(0) - Fix(TraverseAzimuths(0))) * 60 - Fix((TraverseAzimuths(0) - Fix(TraverseAzimuths(0))) * 60)) * 60), "00")
+                    northText(0).Text = Format(TraverseNorth(SelectedStationIndex), SurveyCalculator.DisplayText)
+                    eastText(0).Text = Format(TraverseEast(SelectedStationIndex), SurveyCalculator.DisplayText)
                 End If
             End If
         End If
-        If IntSlotP = 2 Then
-            If backsightCombo(0).Text = LabelArray(IntSlotJ + 1) Then
-                azimuthText(0).Text = CStr(SeriesB(IntSlotJ))
-                azimuthText(0).Text = Fix(SeriesB(IntSlotJ)) & "." & Format(Fix((SeriesB(IntSlotJ) - Fix(SeriesB(IntSlotJ))) * 60), "00") & Format(RoundToNearestWhole(((SeriesB(IntSlotJ) - Fix(SeriesB(IntSlotJ))) * 60 - Fix((SeriesB(IntSlotJ) - Fix(SeriesB(IntSlotJ))) * 60)) * 60), "00")
-                northText(0).Text = Format(SeriesK(IntSlotJ), SurveyCalculator.DisplayText)
-                eastText(0).Text = Format(SeriesL(IntSlotJ), SurveyCalculator.DisplayText)
-            ElseIf IntSlotJ <> 0 Then
-                If backsightCombo(0).Text = LabelArray(IntSlotJ - 1) Then
-                    azimuthText(0).Text = CStr(SeriesB(IntSlotJ - 1) + 180)
+        If TraverseKind = 2 Then
+            If backsightCombo(0).Text = TraverseNames(SelectedStationIndex + 1) Then
+                azimuthText(0).Text = CStr(TraverseAzimuths(SelectedStationIndex))
+                azimuthText(0).Text = Fix(TraverseAzimuths(SelectedStationIndex)) & "." & Format(Fix((TraverseAzimuths(SelectedStationIndex) - Fix(TraverseAzimuths(SelectedStationIndex))) * 60), "00") & Format(RoundToNearestWhole(((TraverseAzimuths(SelectedStationIndex) - Fix(TraverseAzimuths(SelectedStationIndex))) * 60 - Fix((TraverseAzimuths(SelectedStationIndex) - Fix(TraverseAzimuths(SelectedStationIndex))) * 60)) * 60), "00")
+                northText(0).Text = Format(TraverseNorth(SelectedStationIndex), SurveyCalculator.DisplayText)
+                eastText(0).Text = Format(TraverseEast(SelectedStationIndex), SurveyCalculator.DisplayText)
+            ElseIf SelectedStationIndex <> 0 Then
+                If backsightCombo(0).Text = TraverseNames(SelectedStationIndex - 1) Then
+                    azimuthText(0).Text = CStr(TraverseAzimuths(SelectedStationIndex - 1) + 180)
                     If CDbl(azimuthText(0).Text) < 360 Then
-                        DoubleSlotB = CDbl(azimuthText(0).Text)
+                        BacksightAzimuth = CDbl(azimuthText(0).Text)
                     Else
-                        DoubleSlotB = CDbl(azimuthText(0).Text) - 360
+                        BacksightAzimuth = CDbl(azimuthText(0).Text) - 360
                     End If
-                    azimuthText(0).Text = Fix(DoubleSlotB) & "." & Format(Fix((DoubleSlotB - Fix(DoubleSlotB)) * 60), "00") & Format(RoundToNearestWhole(((DoubleSlotB - Fix(DoubleSlotB)) * 60 - Fix((DoubleSlotB - Fix(DoubleSlotB)) * 60)) * 60), "00")
-                    northText(0).Text = Format(SeriesK(IntSlotJ), SurveyCalculator.DisplayText)
-                    eastText(0).Text = Format(SeriesL(IntSlotJ), SurveyCalculator.DisplayText)
+                    azimuthText(0).Text = Fix(BacksightAzimuth) & "." & Format(Fix((BacksightAzimuth - Fix(BacksightAzimuth)) * 60), "00") & Format(RoundToNearestWhole(((BacksightAzimuth - Fix(BacksightAzimuth)) * 60 - Fix((BacksightAzimuth - Fix(BacksightAzimuth)) * 60)) * 60), "00")
+                    northText(0).Text = Format(TraverseNorth(SelectedStationIndex), SurveyCalculator.DisplayText)
+                    eastText(0).Text = Format(TraverseEast(SelectedStationIndex), SurveyCalculator.DisplayText)
                 End If
             End If
-            If stationCombo(0).Text = LabelArray(0) Then
-                If backsightCombo(0).Text = NameC Then
-                    DoubleSlotB = ScalarX
-                    azimuthText(0).Text = Format(DoubleSlotB, "0.0000")
-                    northText(0).Text = Format(SeriesK(IntSlotJ), SurveyCalculator.DisplayText)
-                    eastText(0).Text = Format(SeriesL(IntSlotJ), SurveyCalculator.DisplayText)
+            If stationCombo(0).Text = TraverseNames(0) Then
+                If backsightCombo(0).Text = OpenBacksightName Then
+                    BacksightAzimuth = OpenStartAzimuth
+                    azimuthText(0).Text = Format(BacksightAzimuth, "0.0000")
+                    northText(0).Text = Format(TraverseNorth(SelectedStationIndex), SurveyCalculator.DisplayText)
+                    eastText(0).Text = Format(TraverseEast(SelectedStationIndex), SurveyCalculator.DisplayText)
                     Exit Sub
                 End If
-            ElseIf stationCombo(0).Text = LabelArray(IntSlotG - 1) Then
-                If backsightCombo(0).Text = NameA Then
-                    If ScalarAb + 180 >= 360 Then
-                        DoubleSlotB = ScalarAb - 180
+            ElseIf stationCombo(0).Text = TraverseNames(TraverseCount - 1) Then
+                If backsightCombo(0).Text = OpenForesightName Then
+                    If OpenEndAzimuth + 180 >= 360 Then
+                        BacksightAzimuth = OpenEndAzimuth - 180
                     Else
-                        DoubleSlotB = ScalarAb + 180
+                        BacksightAzimuth = OpenEndAzimuth + 180
                     End If
-                    azimuthText(0).Text = Format(DoubleSlotB, "0.0000")
-                    northText(0).Text = Format(SeriesK(IntSlotJ), SurveyCalculator.DisplayText)
-                    eastText(0).Text = Format(SeriesL(IntSlotJ), SurveyCalculator.DisplayText)
+                    azimuthText(0).Text = Format(BacksightAzimuth, "0.0000")
+                    northText(0).Text = Format(TraverseNorth(SelectedStationIndex), SurveyCalculator.DisplayText)
+                    eastText(0).Text = Format(TraverseEast(SelectedStationIndex), SurveyCalculator.DisplayText)
                     Exit Sub
                 End If
             End If
@@ -608,8 +608,8 @@ Public Class detail
         Dim sta As Integer
         Dim st As Integer
         Beep()
-        If IntSlotL < CDbl(PointNumberLabel.Text) Then
-            IntSlotL = CInt(Val(PointNumberLabel.Text))
+        If TieSetupCount < CDbl(PointNumberLabel.Text) Then
+            TieSetupCount = CInt(Val(PointNumberLabel.Text))
         End If
         If SurveyCalculator.EnteredCode <> SurveyCalculator.RegisteredCode Then
             Me.Visible = False
@@ -638,19 +638,19 @@ Public Class detail
         Loop While distText(_lastIndex - 1).Text <> ""
         If _firstIndex < _secondIndex Then
             If _secondIndex < _lastIndex Then
-                IntSlotM = _lastIndex - 1
+                TieRowCount = _lastIndex - 1
             Else
-                IntSlotM = _secondIndex - 1
+                TieRowCount = _secondIndex - 1
             End If
         ElseIf _firstIndex < _lastIndex Then
-            IntSlotM = _lastIndex - 1
+            TieRowCount = _lastIndex - 1
         Else
-            IntSlotM = _firstIndex - 1
+            TieRowCount = _firstIndex - 1
         End If
         If SurveyCalculator.EnteredCode <> SurveyCalculator.RegisteredCode Then
             Me.Visible = False
         End If
-        If IntSlotM = 0 Then
+        If TieRowCount = 0 Then
             inputError = 1
             MessageBox.Show("กรุณาป้อนชื่อหมุด", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             pointText(0).Focus()
@@ -696,8 +696,8 @@ Public Class detail
             Me.Visible = False
         End If
         'ตรวจชื่อหมุดซ้ำในจุดตั้งนี้
-        For i = 1 To IntSlotM - 1
-            For j = i To IntSlotM - 1
+        For i = 1 To TieRowCount - 1
+            For j = i To TieRowCount - 1
                 If pointText(i - 1).Text = pointText(j).Text Then
                     MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                     PointScrollBar.Value = CInt(Fix(j / 5))
@@ -709,7 +709,7 @@ Public Class detail
                 End If
             Next
         Next
-        For i = 1 To IntSlotM
+        For i = 1 To TieRowCount
             If pointText(i - 1).Text = "" Then
                 inputError = 1
                 MessageBox.Show("กรุณาป้อนชื่อหมุด  ลำดับที่" & i, "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
@@ -755,21 +755,21 @@ Public Class detail
             End If
         Next
         If inputError <> 1 Then
-            IndexVector(CInt(PointNumberLabel.Text)) = IntSlotM
-            For i = 1 To IntSlotM
+            TiesPerSetup(CInt(PointNumberLabel.Text)) = TieRowCount
+            For i = 1 To TieRowCount
                 For sta = st To st
-                    LabelGridB(i - 1, sta) = pointText(i - 1).Text
-                    MatrixO(i - 1, sta) = CDbl(angleText(i - 1).Text)
-                    MatrixP(i - 1, sta) = CDbl(distText(i - 1).Text)
+                    MarkerNames(i - 1, sta) = pointText(i - 1).Text
+                    TieAngles(i - 1, sta) = CDbl(angleText(i - 1).Text)
+                    TieDistances(i - 1, sta) = CDbl(distText(i - 1).Text)
                 Next
             Next
             'ตรวจชื่อหมุดซ้ำกับจุดตั้งอื่น
             For sta = 1 To st
-                For i = 1 To IndexVector(sta)
+                For i = 1 To TiesPerSetup(sta)
                     For k = sta To st
-                        For j = 1 To IndexVector(k)
+                        For j = 1 To TiesPerSetup(k)
                             If k <> sta Then
-                                If LabelGridB(i - 1, sta) = LabelGridB(j - 1, k) Then
+                                If MarkerNames(i - 1, sta) = MarkerNames(j - 1, k) Then
                                     MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                                     duplicateFound = 1
                                     PointScrollBar.Value = CInt(Fix((j - 1) / 5))
@@ -784,48 +784,48 @@ Public Class detail
                 Next
             Next
             If duplicateFound <> 1 Then
-                VectorG(st) = CDbl(azimuthText(0).Text)
-                VectorH(st) = SurveyCalculator.DegreesMinutesToDecimal(VectorG(st))
-                VectorF(st) = CDbl(northText(0).Text)
-                VectorE(st) = CDbl(eastText(0).Text)
-                IndexVector(st) = IntSlotM
-                LabelsD(st) = backsightCombo(0).Text
-                LabelsC(st) = stationCombo(0).Text
-                For i = 1 To IntSlotM
+                TieBackAzimuths(st) = CDbl(azimuthText(0).Text)
+                TieBackAzimuthsDec(st) = SurveyCalculator.DegreesMinutesToDecimal(TieBackAzimuths(st))
+                TieStationNorth(st) = CDbl(northText(0).Text)
+                TieStationEast(st) = CDbl(eastText(0).Text)
+                TiesPerSetup(st) = TieRowCount
+                TieBacksightNames(st) = backsightCombo(0).Text
+                TieStationNames(st) = stationCombo(0).Text
+                For i = 1 To TieRowCount
                     For sta = st To st
-                        LabelGridB(i - 1, sta) = pointText(i - 1).Text
-                        MatrixO(i - 1, sta) = CDbl(angleText(i - 1).Text)
-                        MatrixP(i - 1, sta) = CDbl(distText(i - 1).Text)
+                        MarkerNames(i - 1, sta) = pointText(i - 1).Text
+                        TieAngles(i - 1, sta) = CDbl(angleText(i - 1).Text)
+                        TieDistances(i - 1, sta) = CDbl(distText(i - 1).Text)
                     Next
                 Next
-                For i = 1 To IntSlotM
+                For i = 1 To TieRowCount
                     For sta = st To st
-                        MatrixR(i - 1, sta) = SurveyCalculator.DegreesMinutesToDecimal(MatrixO(i - 1, sta))
+                        TieAnglesDec(i - 1, sta) = SurveyCalculator.DegreesMinutesToDecimal(TieAngles(i - 1, sta))
                     Next
                 Next
-                For i = 1 To IntSlotM
+                For i = 1 To TieRowCount
                     For sta = st To st
-                        MatrixQ(i - 1, sta) = VectorH(sta) + MatrixR(i - 1, sta) + 180
-                        Do Until MatrixQ(i - 1, sta) - 360 < 0
-                            MatrixQ(i - 1, sta) = MatrixQ(i - 1, sta) - 360
+                        TieAzimuths(i - 1, sta) = TieBackAzimuthsDec(sta) + TieAnglesDec(i - 1, sta) + 180
+                        Do Until TieAzimuths(i - 1, sta) - 360 < 0
+                            TieAzimuths(i - 1, sta) = TieAzimuths(i - 1, sta) - 360
                         Loop
                     Next
                 Next
-                For i = 1 To IntSlotM
+                For i = 1 To TieRowCount
                     For sta = st To st
-                        MatrixM(i - 1, sta) = UnitValue * MatrixP(i - 1, sta)
+                        TieGridDistances(i - 1, sta) = CombinedScaleFactor * TieDistances(i - 1, sta)
                     Next
                 Next
-                For i = 1 To IntSlotM
+                For i = 1 To TieRowCount
                     For sta = st To st
-                        MatrixN(i - 1, sta) = MatrixM(i - 1, sta) * Math.Cos(MatrixQ(i - 1, sta) * 3.14159265358979 / 180)
-                        MatrixL(i - 1, sta) = MatrixM(i - 1, sta) * Math.Sin(MatrixQ(i - 1, sta) * 3.14159265358979 / 180)
+                        TieDeltaN(i - 1, sta) = TieGridDistances(i - 1, sta) * Math.Cos(TieAzimuths(i - 1, sta) * 3.14159265358979 / 180)
+                        TieDeltaE(i - 1, sta) = TieGridDistances(i - 1, sta) * Math.Sin(TieAzimuths(i - 1, sta) * 3.14159265358979 / 180)
                     Next
                 Next
-                For i = 1 To IntSlotM
+                For i = 1 To TieRowCount
                     For sta = st To st
-                        MatrixK(i - 1, sta) = VectorF(sta) + MatrixN(i - 1, sta)
-                        MatrixJ(i - 1, sta) = VectorE(sta) + MatrixL(i - 1, sta)
+                        MarkerNorth(i - 1, sta) = TieStationNorth(sta) + TieDeltaN(i - 1, sta)
+                        MarkerEast(i - 1, sta) = TieStationEast(sta) + TieDeltaE(i - 1, sta)
                     Next
                 Next
                 computeCount = computeCount + 1
@@ -838,26 +838,26 @@ Public Class detail
     End Sub
 
     Private Sub ForwardButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ForwardButton.Click
-        If CDbl(PointNumberLabel.Text) < StepY Or CDbl(PointNumberLabel.Text) < IntSlotL Then
+        If CDbl(PointNumberLabel.Text) < TieLastSetup Or CDbl(PointNumberLabel.Text) < TieSetupCount Then
             PointNumberLabel.Text = CStr(CDbl(PointNumberLabel.Text) + 1)
-            stationCombo(0).Text = LabelsC(CInt(PointNumberLabel.Text))
-            backsightCombo(0).Text = LabelsD(CInt(PointNumberLabel.Text))
-            azimuthText(0).Text = CStr(VectorG(CInt(PointNumberLabel.Text)))
-            northText(0).Text = Format(VectorF(CInt(PointNumberLabel.Text)), SurveyCalculator.DisplayText)
+            stationCombo(0).Text = TieStationNames(CInt(PointNumberLabel.Text))
+            backsightCombo(0).Text = TieBacksightNames(CInt(PointNumberLabel.Text))
+            azimuthText(0).Text = CStr(TieBackAzimuths(CInt(PointNumberLabel.Text)))
+            northText(0).Text = Format(TieStationNorth(CInt(PointNumberLabel.Text)), SurveyCalculator.DisplayText)
             If northText(0).Text <> "" Then
-                eastText(0).Text = Format(VectorE(CInt(PointNumberLabel.Text)), SurveyCalculator.DisplayText)
+                eastText(0).Text = Format(TieStationEast(CInt(PointNumberLabel.Text)), SurveyCalculator.DisplayText)
             Else
                 eastText(0).Text = ""
             End If
-            For IntSlotF = 1 To 20
-                pointText(IntSlotF - 1).Text = ""
-                angleText(IntSlotF - 1).Text = ""
-                distText(IntSlotF - 1).Text = ""
+            For SharedLoopI = 1 To 20
+                pointText(SharedLoopI - 1).Text = ""
+                angleText(SharedLoopI - 1).Text = ""
+                distText(SharedLoopI - 1).Text = ""
             Next
-            For IntSlotF = 1 To IndexVector(CInt(PointNumberLabel.Text))
-                pointText(IntSlotF - 1).Text = LabelGridB(IntSlotF - 1, CInt(PointNumberLabel.Text))
-                angleText(IntSlotF - 1).Text = Format(MatrixO(IntSlotF - 1, CInt(PointNumberLabel.Text)), "0.0000")
-                distText(IntSlotF - 1).Text = Format(MatrixP(IntSlotF - 1, CInt(PointNumberLabel.Text)), SurveyCalculator.DisplayText)
+            For SharedLoopI = 1 To TiesPerSetup(CInt(PointNumberLabel.Text))
+                pointText(SharedLoopI - 1).Text = MarkerNames(SharedLoopI - 1, CInt(PointNumberLabel.Text))
+                angleText(SharedLoopI - 1).Text = Format(TieAngles(SharedLoopI - 1, CInt(PointNumberLabel.Text)), "0.0000")
+                distText(SharedLoopI - 1).Text = Format(TieDistances(SharedLoopI - 1, CInt(PointNumberLabel.Text)), SurveyCalculator.DisplayText)
             Next
         End If
     End Sub
@@ -865,44 +865,44 @@ Public Class detail
     Private Sub BackwardButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BackwardButton.Click
         If CDbl(PointNumberLabel.Text) > 1 Then
             PointNumberLabel.Text = CStr(CDbl(PointNumberLabel.Text) - 1)
-            stationCombo(0).Text = LabelsC(CInt(PointNumberLabel.Text))
-            backsightCombo(0).Text = LabelsD(CInt(PointNumberLabel.Text))
-            azimuthText(0).Text = CStr(VectorG(CInt(PointNumberLabel.Text)))
-            northText(0).Text = Format(VectorF(CInt(PointNumberLabel.Text)), SurveyCalculator.DisplayText)
-            eastText(0).Text = Format(VectorE(CInt(PointNumberLabel.Text)), SurveyCalculator.DisplayText)
-            For IntSlotF = 1 To 20
-                pointText(IntSlotF - 1).Text = ""
-                angleText(IntSlotF - 1).Text = ""
-                distText(IntSlotF - 1).Text = ""
+            stationCombo(0).Text = TieStationNames(CInt(PointNumberLabel.Text))
+            backsightCombo(0).Text = TieBacksightNames(CInt(PointNumberLabel.Text))
+            azimuthText(0).Text = CStr(TieBackAzimuths(CInt(PointNumberLabel.Text)))
+            northText(0).Text = Format(TieStationNorth(CInt(PointNumberLabel.Text)), SurveyCalculator.DisplayText)
+            eastText(0).Text = Format(TieStationEast(CInt(PointNumberLabel.Text)), SurveyCalculator.DisplayText)
+            For SharedLoopI = 1 To 20
+                pointText(SharedLoopI - 1).Text = ""
+                angleText(SharedLoopI - 1).Text = ""
+                distText(SharedLoopI - 1).Text = ""
             Next
-            For IntSlotF = 1 To IndexVector(CInt(PointNumberLabel.Text))
-                pointText(IntSlotF - 1).Text = LabelGridB(IntSlotF - 1, CInt(PointNumberLabel.Text))
-                angleText(IntSlotF - 1).Text = Format(MatrixO(IntSlotF - 1, CInt(PointNumberLabel.Text)), "0.0000")
-                distText(IntSlotF - 1).Text = Format(MatrixP(IntSlotF - 1, CInt(PointNumberLabel.Text)), SurveyCalculator.DisplayText)
+            For SharedLoopI = 1 To TiesPerSetup(CInt(PointNumberLabel.Text))
+                pointText(SharedLoopI - 1).Text = MarkerNames(SharedLoopI - 1, CInt(PointNumberLabel.Text))
+                angleText(SharedLoopI - 1).Text = Format(TieAngles(SharedLoopI - 1, CInt(PointNumberLabel.Text)), "0.0000")
+                distText(SharedLoopI - 1).Text = Format(TieDistances(SharedLoopI - 1, CInt(PointNumberLabel.Text)), SurveyCalculator.DisplayText)
             Next
         End If
     End Sub
 
     Private Sub AddStationButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddStationButton.Click
         Beep()
-        StepY = StepY + 1
-        PointNumberLabel.Text = CStr(StepY)
+        TieLastSetup = TieLastSetup + 1
+        PointNumberLabel.Text = CStr(TieLastSetup)
         AddStationButton.Visible = False
         stationCombo(0).Text = "เลือก1"
         backsightCombo(0).Text = "เลือก2"
         azimuthText(0).Text = ""
         northText(0).Text = ""
         eastText(0).Text = ""
-        For IntSlotF = 1 To 20
-            pointText(IntSlotF - 1).Text = ""
-            angleText(IntSlotF - 1).Text = ""
-            distText(IntSlotF - 1).Text = ""
+        For SharedLoopI = 1 To 20
+            pointText(SharedLoopI - 1).Text = ""
+            angleText(SharedLoopI - 1).Text = ""
+            distText(SharedLoopI - 1).Text = ""
         Next
         If SurveyCalculator.EnteredCode <> SurveyCalculator.RegisteredCode Then
             Me.Visible = False
         End If
-        If IntSlotA <> 0 Then
-            IntSlotK = IntSlotK + IntSlotM
+        If SideShotRowCount <> 0 Then
+            TieTotal = TieTotal + TieRowCount
         End If
     End Sub
 

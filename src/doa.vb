@@ -65,7 +65,7 @@ Public Class doa
         If SurveyCalculator.vary_scale = 1 Then
             Me.btn1.Text = "x1"
             SurveyCalculator.add_scale = 1
-            If RoundingModule.IntSlotG > 2 Then
+            If RoundingModule.TraverseCount > 2 Then
                 Me.cmbcode1(0).Text = "เลือก2"
                 Me.cmbpointty(0).Text = "เลือก1"
             Else
@@ -83,46 +83,46 @@ Public Class doa
                 Me.DataHAv.Visible = True
                 Me.Label5.Visible = True
                 Me.Label6.Visible = True
-                If RoundingModule.TextKeyB <> "" Then
-                    Me.DataK.Text = RoundingModule.TextKeyB
+                If RoundingModule.KFactorText <> "" Then
+                    Me.DataK.Text = RoundingModule.KFactorText
                 End If
-                If RoundingModule.TextKeyA <> "" Then
-                    Me.DataHAv.Text = RoundingModule.TextKeyA
+                If RoundingModule.MeanHeightText <> "" Then
+                    Me.DataHAv.Text = RoundingModule.MeanHeightText
                 End If
             End If
-            If RoundingModule.LabelRowsA(1) <> "" Then
-                cmbcode1(0).Text = RoundingModule.LabelRowsA(1)
+            If RoundingModule.SideShotBacksightNames(1) <> "" Then
+                cmbcode1(0).Text = RoundingModule.SideShotBacksightNames(1)
             Else
                 cmbcode1(0).Text = ""
             End If
-            If RoundingModule.LabelRowsB(1) <> "" Then
-                cmbpointty(0).Text = RoundingModule.LabelRowsB(1)
+            If RoundingModule.SideShotStationNames(1) <> "" Then
+                cmbpointty(0).Text = RoundingModule.SideShotStationNames(1)
             Else
                 cmbpointty(0).Text = ""
             End If
-            If RoundingModule.VectorA(1) <> 0 Then
-                txtndfb(0).Text = CStr(RoundingModule.VectorA(1))
+            If RoundingModule.SideShotStationEast(1) <> 0 Then
+                txtndfb(0).Text = CStr(RoundingModule.SideShotStationEast(1))
             Else
                 txtndfb(0).Text = ""
             End If
-            If RoundingModule.VectorD(1) <> 0 Then
-                txtchang(0).Text = CStr(RoundingModule.VectorD(1))
+            If RoundingModule.SideShotStationNorth(1) <> 0 Then
+                txtchang(0).Text = CStr(RoundingModule.SideShotStationNorth(1))
             Else
                 txtchang(0).Text = ""
             End If
-            If RoundingModule.VectorB(1) <> 0 Then
-                txtcode2(0).Text = Format(RoundingModule.VectorB(1), "0.0000")
+            If RoundingModule.SideShotBackAzimuths(1) <> 0 Then
+                txtcode2(0).Text = Format(RoundingModule.SideShotBackAzimuths(1), "0.0000")
             Else
                 txtcode2(0).Text = ""
             End If
-            If RoundingModule.IntSlotI > 0 Then
+            If RoundingModule.SideShotStationCount > 0 Then
                 i = 1
-                If RoundingModule.IndexTable(i) > 0 Then
-                    k = RoundingModule.IndexTable(i)
+                If RoundingModule.ShotsPerStation(i) > 0 Then
+                    k = RoundingModule.ShotsPerStation(i)
                     For j = 1 To k
-                        Me.txtstence(j - 1).Text = RoundingModule.LabelGridA(j - 1, i)
-                        Me.txtangle(j - 1).Text = Format(RoundingModule.MatrixG(j - 1, i), "0.0000")
-                        Me.txtdist(j - 1).Text = Format(RoundingModule.MatrixH(j - 1, i), SurveyCalculator.DisplayText)
+                        Me.txtstence(j - 1).Text = RoundingModule.SideShotNames(j - 1, i)
+                        Me.txtangle(j - 1).Text = Format(RoundingModule.SideShotAngles(j - 1, i), "0.0000")
+                        Me.txtdist(j - 1).Text = Format(RoundingModule.SideShotDistances(j - 1, i), SurveyCalculator.DisplayText)
                     Next
                 End If
             Else
@@ -133,10 +133,10 @@ Public Class doa
                 Next j
                 Me.btnaddsta.Visible = True
             End If
-            If RoundingModule.IntSlotI <= 0 Then
-                RoundingModule.StepX = 1
+            If RoundingModule.SideShotStationCount <= 0 Then
+                RoundingModule.SideShotLastStation = 1
             Else
-                RoundingModule.StepX = RoundingModule.IntSlotI
+                RoundingModule.SideShotLastStation = RoundingModule.SideShotStationCount
             End If
             SurveyCalculator.vary_scale = 0
         End If
@@ -155,16 +155,16 @@ Public Class doa
                     DataHAv.Visible = True
                     Me.Label5.Visible = True
                     Me.Label6.Visible = True
-                    If RoundingModule.TextKeyB <> "" Then
-                        Me.DataK.Text = RoundingModule.TextKeyB
+                    If RoundingModule.KFactorText <> "" Then
+                        Me.DataK.Text = RoundingModule.KFactorText
                     End If
-                    If RoundingModule.TextKeyA <> "" Then
-                        Me.DataHAv.Text = RoundingModule.TextKeyA
+                    If RoundingModule.MeanHeightText <> "" Then
+                        Me.DataHAv.Text = RoundingModule.MeanHeightText
                     End If
             End Select
             Call draw_panel()
-            If RoundingModule.IntSlotI > 0 Then
-                RoundingModule.StepX = RoundingModule.IntSlotI
+            If RoundingModule.SideShotStationCount > 0 Then
+                RoundingModule.SideShotLastStation = RoundingModule.SideShotStationCount
             End If
             SurveyCalculator.add_scale = 1
             Me.btncompute.Focus()
@@ -341,7 +341,7 @@ Public Class doa
             txtangle(i).Visible = True
             txtdist(i).Visible = True
         Next
-        If RoundingModule.IntSlotG > 2 Then
+        If RoundingModule.TraverseCount > 2 Then
             cmbcode1(0).Text = "เลือก2"
             cmbpointty(0).Text = "เลือก1"
         Else
@@ -349,47 +349,47 @@ Public Class doa
             cmbpointty(0).Text = " "
         End If
         btnaddsta.Visible = False
-        If RoundingModule.TextKeyB <> "" Then
-            Me.DataK.Text = RoundingModule.TextKeyB
+        If RoundingModule.KFactorText <> "" Then
+            Me.DataK.Text = RoundingModule.KFactorText
         End If
-        If RoundingModule.TextKeyA <> "" Then
-            Me.DataHAv.Text = RoundingModule.TextKeyA
+        If RoundingModule.MeanHeightText <> "" Then
+            Me.DataHAv.Text = RoundingModule.MeanHeightText
         End If
-        If RoundingModule.LabelRowsA(1) <> "" Then
-            cmbcode1(0).Text = RoundingModule.LabelRowsA(1)
+        If RoundingModule.SideShotBacksightNames(1) <> "" Then
+            cmbcode1(0).Text = RoundingModule.SideShotBacksightNames(1)
         End If
-        If RoundingModule.LabelRowsB(1) <> "" Then
-            cmbpointty(0).Text = RoundingModule.LabelRowsB(1)
+        If RoundingModule.SideShotStationNames(1) <> "" Then
+            cmbpointty(0).Text = RoundingModule.SideShotStationNames(1)
         End If
-        If RoundingModule.VectorA(1) <> 0 Then
-            txtndfb(0).Text = CStr(RoundingModule.VectorA(1))
+        If RoundingModule.SideShotStationEast(1) <> 0 Then
+            txtndfb(0).Text = CStr(RoundingModule.SideShotStationEast(1))
         End If
-        If RoundingModule.VectorD(1) <> 0 Then
-            txtchang(0).Text = CStr(RoundingModule.VectorD(1))
+        If RoundingModule.SideShotStationNorth(1) <> 0 Then
+            txtchang(0).Text = CStr(RoundingModule.SideShotStationNorth(1))
         End If
-        If RoundingModule.VectorB(1) <> 0 Then
-            txtcode2(0).Text = CStr(RoundingModule.VectorB(1))
+        If RoundingModule.SideShotBackAzimuths(1) <> 0 Then
+            txtcode2(0).Text = CStr(RoundingModule.SideShotBackAzimuths(1))
         End If
-        If RoundingModule.IntSlotI > 0 Then
+        If RoundingModule.SideShotStationCount > 0 Then
             j = 1
-            If RoundingModule.IndexTable(j) > 0 Then
-                If RoundingModule.IndexTable(j) > 4 Then
+            If RoundingModule.ShotsPerStation(j) > 0 Then
+                If RoundingModule.ShotsPerStation(j) > 4 Then
                     k = 4
                 Else
-                    k = CShort(RoundingModule.IndexTable(j))
+                    k = CShort(RoundingModule.ShotsPerStation(j))
                 End If
                 For i = 1 To k
-                    Me.txtstence(i - 1).Text = RoundingModule.LabelGridA(i - 1, j)
-                    Me.txtangle(i - 1).Text = Format(RoundingModule.MatrixG(i - 1, j), "0.0000")
-                    Me.txtdist(i - 1).Text = Format(RoundingModule.MatrixH(i - 1, j), SurveyCalculator.DisplayText)
+                    Me.txtstence(i - 1).Text = RoundingModule.SideShotNames(i - 1, j)
+                    Me.txtangle(i - 1).Text = Format(RoundingModule.SideShotAngles(i - 1, j), "0.0000")
+                    Me.txtdist(i - 1).Text = Format(RoundingModule.SideShotDistances(i - 1, j), SurveyCalculator.DisplayText)
                 Next
             End If
             btnaddsta.Visible = True
         Else
             btnaddsta.Visible = False
         End If
-        RoundingModule.IntSlotN = 0
-        RoundingModule.StepX = 1
+        RoundingModule.SideShotTotal = 0
+        RoundingModule.SideShotLastStation = 1
         const1 = 0
     End Sub
 
@@ -479,11 +479,11 @@ Public Class doa
         ProgressBar1.Value = 90
         VScrollBar1.Enabled = True
         j = 1
-        If RoundingModule.IndexTable(j) > 4 Then
-            For i = 5 To RoundingModule.IndexTable(j)
-                txtstence(i - 1).Text = RoundingModule.LabelGridA(i - 1, j)
-                txtangle(i - 1).Text = Format(RoundingModule.MatrixG(i - 1, j), "0.0000")
-                txtdist(i - 1).Text = Format(RoundingModule.MatrixH(i - 1, j), SurveyCalculator.DisplayText)
+        If RoundingModule.ShotsPerStation(j) > 4 Then
+            For i = 5 To RoundingModule.ShotsPerStation(j)
+                txtstence(i - 1).Text = RoundingModule.SideShotNames(i - 1, j)
+                txtangle(i - 1).Text = Format(RoundingModule.SideShotAngles(i - 1, j), "0.0000")
+                txtdist(i - 1).Text = Format(RoundingModule.SideShotDistances(i - 1, j), SurveyCalculator.DisplayText)
             Next
         End If
         ProgressBar1.Value = 100
@@ -493,10 +493,10 @@ Public Class doa
     Private Sub cmbpointty_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim cmb As ComboBox
         cmb = CType(sender, ComboBox)
-        If RoundingModule.IntSlotG >= 2 Then
+        If RoundingModule.TraverseCount >= 2 Then
             cmb.Items.Clear()
-            For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
-                cmb.Items.Add(RoundingModule.LabelArray(RoundingModule.IntSlotF - 1))
+            For RoundingModule.SharedLoopI = 1 To RoundingModule.TraverseCount
+                cmb.Items.Add(RoundingModule.TraverseNames(RoundingModule.SharedLoopI - 1))
             Next
             txtcode2(0).Text = ""
             txtchang(0).Text = ""
@@ -510,48 +510,48 @@ Public Class doa
         Dim cmb As ComboBox
         Dim not_found As Short
         cmb = CType(sender, ComboBox)
-        If RoundingModule.IntSlotG < 2 Then
+        If RoundingModule.TraverseCount < 2 Then
             Me.InputPanel1.Enabled = False
         Else
             If cmb.Text <> "" Then
                 not_found = 1
-                For RoundingModule.IntSlotF = 1 To RoundingModule.IntSlotG
-                    If cmb.Text = RoundingModule.LabelArray(RoundingModule.IntSlotF - 1) Then
-                        RoundingModule.IntSlotJ = RoundingModule.IntSlotF - 1
+                For RoundingModule.SharedLoopI = 1 To RoundingModule.TraverseCount
+                    If cmb.Text = RoundingModule.TraverseNames(RoundingModule.SharedLoopI - 1) Then
+                        RoundingModule.SelectedStationIndex = RoundingModule.SharedLoopI - 1
                         not_found = 0
                     End If
                 Next
                 cmbcode1(0).Items.Clear()
-                If RoundingModule.IntSlotP = 1 Then
-                    If RoundingModule.IntSlotJ = 0 Then
-                        cmbcode1(0).Items.Add(RoundingModule.LabelArray(RoundingModule.IntSlotG - 1))
-                        cmbcode1(0).Items.Add(RoundingModule.LabelArray(RoundingModule.IntSlotJ + 1))
-                    ElseIf RoundingModule.IntSlotJ = RoundingModule.IntSlotG - 1 Then
-                        cmbcode1(0).Items.Add(RoundingModule.LabelArray(RoundingModule.IntSlotJ - 1))
-                        cmbcode1(0).Items.Add(RoundingModule.LabelArray(0))
+                If RoundingModule.TraverseKind = 1 Then
+                    If RoundingModule.SelectedStationIndex = 0 Then
+                        cmbcode1(0).Items.Add(RoundingModule.TraverseNames(RoundingModule.TraverseCount - 1))
+                        cmbcode1(0).Items.Add(RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex + 1))
+                    ElseIf RoundingModule.SelectedStationIndex = RoundingModule.TraverseCount - 1 Then
+                        cmbcode1(0).Items.Add(RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex - 1))
+                        cmbcode1(0).Items.Add(RoundingModule.TraverseNames(0))
                     Else
-                        cmbcode1(0).Items.Add(RoundingModule.LabelArray(RoundingModule.IntSlotJ - 1))
-                        cmbcode1(0).Items.Add(RoundingModule.LabelArray(RoundingModule.IntSlotJ + 1))
+                        cmbcode1(0).Items.Add(RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex - 1))
+                        cmbcode1(0).Items.Add(RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex + 1))
                     End If
-                ElseIf RoundingModule.IntSlotP = 2 Then
-                    If RoundingModule.IntSlotJ = 0 Then
-                        cmbcode1(0).Items.Add(RoundingModule.LabelArray(RoundingModule.IntSlotJ + 1))
-                        If RoundingModule.NameC <> "" Then
-                            cmbcode1(0).Items.Add(RoundingModule.NameC)
+                ElseIf RoundingModule.TraverseKind = 2 Then
+                    If RoundingModule.SelectedStationIndex = 0 Then
+                        cmbcode1(0).Items.Add(RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex + 1))
+                        If RoundingModule.OpenBacksightName <> "" Then
+                            cmbcode1(0).Items.Add(RoundingModule.OpenBacksightName)
                         End If
-                    ElseIf RoundingModule.IntSlotJ = RoundingModule.IntSlotG - 1 Then
-                        cmbcode1(0).Items.Add(RoundingModule.LabelArray(RoundingModule.IntSlotJ - 1))
-                        If RoundingModule.NameA <> "" Then
-                            cmbcode1(0).Items.Add(RoundingModule.NameA)
+                    ElseIf RoundingModule.SelectedStationIndex = RoundingModule.TraverseCount - 1 Then
+                        cmbcode1(0).Items.Add(RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex - 1))
+                        If RoundingModule.OpenForesightName <> "" Then
+                            cmbcode1(0).Items.Add(RoundingModule.OpenForesightName)
                         End If
                     Else
-                        cmbcode1(0).Items.Add(RoundingModule.LabelArray(RoundingModule.IntSlotJ - 1))
-                        cmbcode1(0).Items.Add(RoundingModule.LabelArray(RoundingModule.IntSlotJ + 1))
+                        cmbcode1(0).Items.Add(RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex - 1))
+                        cmbcode1(0).Items.Add(RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex + 1))
                     End If
                 End If
                 If not_found = 0 Then
-                    txtchang(0).Text = Format(RoundingModule.SeriesK(RoundingModule.IntSlotJ), SurveyCalculator.DisplayText)
-                    txtndfb(0).Text = Format(RoundingModule.SeriesL(RoundingModule.IntSlotJ), SurveyCalculator.DisplayText)
+                    txtchang(0).Text = Format(RoundingModule.TraverseNorth(RoundingModule.SelectedStationIndex), SurveyCalculator.DisplayText)
+                    txtndfb(0).Text = Format(RoundingModule.TraverseEast(RoundingModule.SelectedStationIndex), SurveyCalculator.DisplayText)
                 End If
             End If
             cmbcode1(0).Text = "เลือก2"
@@ -562,7 +562,7 @@ Public Class doa
         Dim az As Double
         Dim cmb As ComboBox
         cmb = CType(sender, ComboBox)
-        RoundingModule.DoubleSlotB = 0
+        RoundingModule.BacksightAzimuth = 0
         If cmb.Text = "เลือก2" Then Exit Sub
         If cmb.Text = "" Then Exit Sub
         If cmbpointty(0).Text = cmb.Text Then
@@ -583,93 +583,93 @@ Public Class doa
             End If
             txtcode2(0).Text = SurveyCalculator.FormatDegreesMinutes(az * 180 / 3.14159265358979)
         Else
-            If RoundingModule.IntSlotP = 1 Then
-                If cmbcode1(0).Text = RoundingModule.LabelArray(RoundingModule.IntSlotJ + 1) Then
-                    txtcode2(0).Text = CStr(RoundingModule.SeriesB(RoundingModule.IntSlotJ + 1))
-                    txtcode2(0).Text = CStr(Fix(RoundingModule.SeriesB(RoundingModule.IntSlotJ + 1))) & "." & _
-                        Format(Fix((RoundingModule.SeriesB(RoundingModule.IntSlotJ + 1) - Fix(RoundingModule.SeriesB(RoundingModule.IntSlotJ + 1))) * 60), "00") & _
-                        Format(RoundingModule.RoundToNearestWhole(((RoundingModule.SeriesB(RoundingModule.IntSlotJ + 1) - Fix(RoundingModule.SeriesB(RoundingModule.IntSlotJ + 1))) * 60 - _
-                        Fix((RoundingModule.SeriesB(RoundingModule.IntSlotJ + 1) - Fix(RoundingModule.SeriesB(RoundingModule.IntSlotJ + 1))) * 60)) * 60), "00")
-                ElseIf RoundingModule.IntSlotJ <> 0 Then
-                    If cmbcode1(0).Text = RoundingModule.LabelArray(RoundingModule.IntSlotJ - 1) Then
-                        If RoundingModule.SeriesB(RoundingModule.IntSlotJ) + 180 < 360 Then
-                            RoundingModule.DoubleSlotB = RoundingModule.SeriesB(RoundingModule.IntSlotJ) + 180
+            If RoundingModule.TraverseKind = 1 Then
+                If cmbcode1(0).Text = RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex + 1) Then
+                    txtcode2(0).Text = CStr(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex + 1))
+                    txtcode2(0).Text = CStr(Fix(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex + 1))) & "." & _
+                        Format(Fix((RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex + 1) - Fix(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex + 1))) * 60), "00") & _
+                        Format(RoundingModule.RoundToNearestWhole(((RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex + 1) - Fix(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex + 1))) * 60 - _
+                        Fix((RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex + 1) - Fix(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex + 1))) * 60)) * 60), "00")
+                ElseIf RoundingModule.SelectedStationIndex <> 0 Then
+                    If cmbcode1(0).Text = RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex - 1) Then
+                        If RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex) + 180 < 360 Then
+                            RoundingModule.BacksightAzimuth = RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex) + 180
                         Else
-                            RoundingModule.DoubleSlotB = RoundingModule.SeriesB(RoundingModule.IntSlotJ) - 180
+                            RoundingModule.BacksightAzimuth = RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex) - 180
                         End If
-                        txtcode2(0).Text = CStr(RoundingModule.SeriesB(RoundingModule.IntSlotJ))
-                        txtcode2(0).Text = CStr(Fix(RoundingModule.DoubleSlotB)) & "." & _
-                            Format(Fix((RoundingModule.DoubleSlotB - Fix(RoundingModule.DoubleSlotB)) * 60), "00") & _
-                            Format(RoundingModule.RoundToNearestWhole(((RoundingModule.DoubleSlotB - Fix(RoundingModule.DoubleSlotB)) * 60 - _
-                            Fix((RoundingModule.DoubleSlotB - Fix(RoundingModule.DoubleSlotB)) * 60)) * 60), "00")
+                        txtcode2(0).Text = CStr(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex))
+                        txtcode2(0).Text = CStr(Fix(RoundingModule.BacksightAzimuth)) & "." & _
+                            Format(Fix((RoundingModule.BacksightAzimuth - Fix(RoundingModule.BacksightAzimuth)) * 60), "00") & _
+                            Format(RoundingModule.RoundToNearestWhole(((RoundingModule.BacksightAzimuth - Fix(RoundingModule.BacksightAzimuth)) * 60 - _
+                            Fix((RoundingModule.BacksightAzimuth - Fix(RoundingModule.BacksightAzimuth)) * 60)) * 60), "00")
                     End If
                 End If
-                If cmbpointty(0).Text = RoundingModule.LabelArray(0) Then
-                    If cmbcode1(0).Text = RoundingModule.LabelArray(RoundingModule.IntSlotG - 1) Then
-                        If RoundingModule.SeriesB(0) + 180 < 360 Then
-                            RoundingModule.DoubleSlotB = RoundingModule.SeriesB(0) + 180
+                If cmbpointty(0).Text = RoundingModule.TraverseNames(0) Then
+                    If cmbcode1(0).Text = RoundingModule.TraverseNames(RoundingModule.TraverseCount - 1) Then
+                        If RoundingModule.TraverseAzimuths(0) + 180 < 360 Then
+                            RoundingModule.BacksightAzimuth = RoundingModule.TraverseAzimuths(0) + 180
                         Else
-                            RoundingModule.DoubleSlotB = RoundingModule.SeriesB(0) - 180
+                            RoundingModule.BacksightAzimuth = RoundingModule.TraverseAzimuths(0) - 180
                         End If
-                        txtcode2(0).Text = CStr(RoundingModule.SeriesB(0))
-                        txtcode2(0).Text = CStr(Fix(RoundingModule.DoubleSlotB)) & "." & _
-                            Format(Fix((RoundingModule.DoubleSlotB - Fix(RoundingModule.DoubleSlotB)) * 60), "00") & _
-                            Format(RoundingModule.RoundToNearestWhole(((RoundingModule.DoubleSlotB - Fix(RoundingModule.DoubleSlotB)) * 60 - _
-                            Fix((RoundingModule.DoubleSlotB - Fix(RoundingModule.DoubleSlotB)) * 60)) * 60), "00")
-                        txtchang(0).Text = Format(RoundingModule.SeriesK(RoundingModule.IntSlotJ), SurveyCalculator.DisplayText)
-                        txtndfb(0).Text = Format(RoundingModule.SeriesL(RoundingModule.IntSlotJ), SurveyCalculator.DisplayText)
+                        txtcode2(0).Text = CStr(RoundingModule.TraverseAzimuths(0))
+                        txtcode2(0).Text = CStr(Fix(RoundingModule.BacksightAzimuth)) & "." & _
+                            Format(Fix((RoundingModule.BacksightAzimuth - Fix(RoundingModule.BacksightAzimuth)) * 60), "00") & _
+                            Format(RoundingModule.RoundToNearestWhole(((RoundingModule.BacksightAzimuth - Fix(RoundingModule.BacksightAzimuth)) * 60 - _
+                            Fix((RoundingModule.BacksightAzimuth - Fix(RoundingModule.BacksightAzimuth)) * 60)) * 60), "00")
+                        txtchang(0).Text = Format(RoundingModule.TraverseNorth(RoundingModule.SelectedStationIndex), SurveyCalculator.DisplayText)
+                        txtndfb(0).Text = Format(RoundingModule.TraverseEast(RoundingModule.SelectedStationIndex), SurveyCalculator.DisplayText)
                     End If
-                ElseIf cmbpointty(0).Text = RoundingModule.LabelArray(RoundingModule.IntSlotG - 1) Then
-                    If cmbcode1(0).Text = RoundingModule.LabelArray(0) Then
-                        txtcode2(0).Text = CStr(RoundingModule.SeriesB(0))
-                        txtcode2(0).Text = CStr(Fix(RoundingModule.SeriesB(0))) & "." & _
-                            Format(Fix((RoundingModule.SeriesB(0) - Fix(RoundingModule.SeriesB(0))) * 60), "00") & _
-                            Format(RoundingModule.RoundToNearestWhole(((RoundingModule.SeriesB(0) - Fix(RoundingModule.SeriesB(0))) * 60 - _
-                            Fix((RoundingModule.SeriesB(0) - Fix(RoundingModule.SeriesB(0))) * 60)) * 60), "00")
-                        txtchang(0).Text = Format(RoundingModule.SeriesK(RoundingModule.IntSlotJ), SurveyCalculator.DisplayText)
-                        txtndfb(0).Text = Format(RoundingModule.SeriesL(RoundingModule.IntSlotJ), SurveyCalculator.DisplayText)
+                ElseIf cmbpointty(0).Text = RoundingModule.TraverseNames(RoundingModule.TraverseCount - 1) Then
+                    If cmbcode1(0).Text = RoundingModule.TraverseNames(0) Then
+                        txtcode2(0).Text = CStr(RoundingModule.TraverseAzimuths(0))
+                        txtcode2(0).Text = CStr(Fix(RoundingModule.TraverseAzimuths(0))) & "." & _
+                            Format(Fix((RoundingModule.TraverseAzimuths(0) - Fix(RoundingModule.TraverseAzimuths(0))) * 60), "00") & _
+                            Format(RoundingModule.RoundToNearestWhole(((RoundingModule.TraverseAzimuths(0) - Fix(RoundingModule.TraverseAzimuths(0))) * 60 - _
+                            Fix((RoundingModule.TraverseAzimuths(0) - Fix(RoundingModule.TraverseAzimuths(0))) * 60)) * 60), "00")
+                        txtchang(0).Text = Format(RoundingModule.TraverseNorth(RoundingModule.SelectedStationIndex), SurveyCalculator.DisplayText)
+                        txtndfb(0).Text = Format(RoundingModule.TraverseEast(RoundingModule.SelectedStationIndex), SurveyCalculator.DisplayText)
                     End If
                 End If
             End If
-            If RoundingModule.IntSlotP = 2 Then
-                If cmbcode1(0).Text = RoundingModule.LabelArray(RoundingModule.IntSlotJ + 1) Then
-                    txtcode2(0).Text = CStr(RoundingModule.SeriesB(RoundingModule.IntSlotJ))
-                    txtcode2(0).Text = CStr(Fix(RoundingModule.SeriesB(RoundingModule.IntSlotJ))) & "." & _
-                        Format(Fix((RoundingModule.SeriesB(RoundingModule.IntSlotJ) - Fix(RoundingModule.SeriesB(RoundingModule.IntSlotJ))) * 60), "00") & _
-                        Format(RoundingModule.RoundToNearestWhole(((RoundingModule.SeriesB(RoundingModule.IntSlotJ) - Fix(RoundingModule.SeriesB(RoundingModule.IntSlotJ))) * 60 - _
-                        Fix((RoundingModule.SeriesB(RoundingModule.IntSlotJ) - Fix(RoundingModule.SeriesB(RoundingModule.IntSlotJ))) * 60)) * 60), "00")
-                ElseIf RoundingModule.IntSlotJ <> 0 Then
-                    If cmbcode1(0).Text = RoundingModule.LabelArray(RoundingModule.IntSlotJ - 1) Then
-                        txtcode2(0).Text = CStr(RoundingModule.SeriesB(RoundingModule.IntSlotJ - 1) + 180)
+            If RoundingModule.TraverseKind = 2 Then
+                If cmbcode1(0).Text = RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex + 1) Then
+                    txtcode2(0).Text = CStr(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex))
+                    txtcode2(0).Text = CStr(Fix(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex))) & "." & _
+                        Format(Fix((RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex) - Fix(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex))) * 60), "00") & _
+                        Format(RoundingModule.RoundToNearestWhole(((RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex) - Fix(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex))) * 60 - _
+                        Fix((RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex) - Fix(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex))) * 60)) * 60), "00")
+                ElseIf RoundingModule.SelectedStationIndex <> 0 Then
+                    If cmbcode1(0).Text = RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex - 1) Then
+                        txtcode2(0).Text = CStr(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex - 1) + 180)
                         If CDbl(txtcode2(0).Text) < 360 Then
-                            RoundingModule.DoubleSlotB = CDbl(txtcode2(0).Text)
+                            RoundingModule.BacksightAzimuth = CDbl(txtcode2(0).Text)
                         Else
-                            RoundingModule.DoubleSlotB = CDbl(txtcode2(0).Text) - 360
+                            RoundingModule.BacksightAzimuth = CDbl(txtcode2(0).Text) - 360
                         End If
-                        txtcode2(0).Text = CStr(Fix(RoundingModule.DoubleSlotB)) & "." & _
-                            Format(Fix((RoundingModule.DoubleSlotB - Fix(RoundingModule.DoubleSlotB)) * 60), "00") & _
-                            Format(RoundingModule.RoundToNearestWhole(((RoundingModule.DoubleSlotB - Fix(RoundingModule.DoubleSlotB)) * 60 - _
-                            Fix((RoundingModule.DoubleSlotB - Fix(RoundingModule.DoubleSlotB)) * 60)) * 60), "00")
+                        txtcode2(0).Text = CStr(Fix(RoundingModule.BacksightAzimuth)) & "." & _
+                            Format(Fix((RoundingModule.BacksightAzimuth - Fix(RoundingModule.BacksightAzimuth)) * 60), "00") & _
+                            Format(RoundingModule.RoundToNearestWhole(((RoundingModule.BacksightAzimuth - Fix(RoundingModule.BacksightAzimuth)) * 60 - _
+                            Fix((RoundingModule.BacksightAzimuth - Fix(RoundingModule.BacksightAzimuth)) * 60)) * 60), "00")
                     End If
                 End If
-                If cmbpointty(0).Text = RoundingModule.LabelArray(0) Then
-                    If cmbcode1(0).Text = RoundingModule.NameC Then
-                        RoundingModule.DoubleSlotB = RoundingModule.ScalarX
-                        txtcode2(0).Text = Format(RoundingModule.DoubleSlotB, "0.0000")
-                        txtchang(0).Text = Format(RoundingModule.SeriesK(0), SurveyCalculator.DisplayText)
-                        txtndfb(0).Text = Format(RoundingModule.SeriesL(0), SurveyCalculator.DisplayText)
+                If cmbpointty(0).Text = RoundingModule.TraverseNames(0) Then
+                    If cmbcode1(0).Text = RoundingModule.OpenBacksightName Then
+                        RoundingModule.BacksightAzimuth = RoundingModule.OpenStartAzimuth
+                        txtcode2(0).Text = Format(RoundingModule.BacksightAzimuth, "0.0000")
+                        txtchang(0).Text = Format(RoundingModule.TraverseNorth(0), SurveyCalculator.DisplayText)
+                        txtndfb(0).Text = Format(RoundingModule.TraverseEast(0), SurveyCalculator.DisplayText)
                         Exit Sub
                     End If
-                ElseIf cmbpointty(0).Text = RoundingModule.LabelArray(RoundingModule.IntSlotG - 1) Then
-                    If cmbcode1(0).Text = RoundingModule.NameA Then
-                        If RoundingModule.ScalarAb + 180 < 360 Then
-                            RoundingModule.DoubleSlotB = RoundingModule.ScalarAb + 180
+                ElseIf cmbpointty(0).Text = RoundingModule.TraverseNames(RoundingModule.TraverseCount - 1) Then
+                    If cmbcode1(0).Text = RoundingModule.OpenForesightName Then
+                        If RoundingModule.OpenEndAzimuth + 180 < 360 Then
+                            RoundingModule.BacksightAzimuth = RoundingModule.OpenEndAzimuth + 180
                         Else
-                            RoundingModule.DoubleSlotB = RoundingModule.ScalarAb - 180
+                            RoundingModule.BacksightAzimuth = RoundingModule.OpenEndAzimuth - 180
                         End If
-                        txtcode2(0).Text = Format(RoundingModule.DoubleSlotB, "0.0000")
-                        txtchang(0).Text = Format(RoundingModule.SeriesK(RoundingModule.IntSlotG - 1), SurveyCalculator.DisplayText)
-                        txtndfb(0).Text = Format(RoundingModule.SeriesL(RoundingModule.IntSlotG - 1), SurveyCalculator.DisplayText)
+                        txtcode2(0).Text = Format(RoundingModule.BacksightAzimuth, "0.0000")
+                        txtchang(0).Text = Format(RoundingModule.TraverseNorth(RoundingModule.TraverseCount - 1), SurveyCalculator.DisplayText)
+                        txtndfb(0).Text = Format(RoundingModule.TraverseEast(RoundingModule.TraverseCount - 1), SurveyCalculator.DisplayText)
                         Exit Sub
                     End If
                 End If
@@ -685,8 +685,8 @@ Public Class doa
     Private Sub btncompute_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btncompute.Click
         Dim i, j, k, m, sta_no As Integer
         Beep()
-        If RoundingModule.IntSlotI < CDbl(Me.DataNoStaD.Text) Then
-            RoundingModule.IntSlotI = CInt(Me.DataNoStaD.Text)
+        If RoundingModule.SideShotStationCount < CDbl(Me.DataNoStaD.Text) Then
+            RoundingModule.SideShotStationCount = CInt(Me.DataNoStaD.Text)
         End If
         sta_no = CInt(Me.DataNoStaD.Text)
         chk_sta = 0
@@ -711,17 +711,17 @@ Public Class doa
         Loop While txtdist(chk_dist - 1).Text <> ""
         If chk_sta < chk_angle Then
             If chk_angle < chk_dist Then
-                RoundingModule.IntSlotA = chk_dist - 1
+                RoundingModule.SideShotRowCount = chk_dist - 1
             Else
-                RoundingModule.IntSlotA = chk_angle - 1
+                RoundingModule.SideShotRowCount = chk_angle - 1
             End If
         ElseIf chk_sta >= chk_dist Then
-            RoundingModule.IntSlotA = chk_sta - 1
+            RoundingModule.SideShotRowCount = chk_sta - 1
         Else
-            RoundingModule.IntSlotA = chk_dist - 1
+            RoundingModule.SideShotRowCount = chk_dist - 1
         End If
-        RoundingModule.IndexTable(CInt(Me.DataNoStaD.Text)) = RoundingModule.IntSlotA
-        If RoundingModule.IntSlotA = 0 Then
+        RoundingModule.ShotsPerStation(CInt(Me.DataNoStaD.Text)) = RoundingModule.SideShotRowCount
+        If RoundingModule.SideShotRowCount = 0 Then
             chk_check = 1
             MessageBox.Show("กรุณาป้อนชื่อหมุด", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                 MessageBoxDefaultButton.Button1)
@@ -795,8 +795,8 @@ Public Class doa
                     DataHAv.Focus()
                 End If
             End If
-            For i = 1 To RoundingModule.IntSlotA - 1
-                For j = i To RoundingModule.IntSlotA - 1
+            For i = 1 To RoundingModule.SideShotRowCount - 1
+                For j = i To RoundingModule.SideShotRowCount - 1
                     If txtstence(i - 1).Text = txtstence(j).Text Then
                         MessageBox.Show("ชื่อหมุดซ้ำ กรุณาเปลี่ยนชื่อใหม่", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                             MessageBoxDefaultButton.Button1)
@@ -807,7 +807,7 @@ Public Class doa
                     End If
                 Next
             Next
-            For i = 1 To RoundingModule.IntSlotA
+            For i = 1 To RoundingModule.SideShotRowCount
                 If txtstence(i - 1).Text = "" Then
                     chk_check = 1
                     MessageBox.Show("กรุณาป้อนชื่อหมุด ลำดับที่" & CStr(i), "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
@@ -849,22 +849,22 @@ Public Class doa
             Next
             If chk_check <> 1 Then
                 If SurveyCalculator.form_no = "" Then
-                    RoundingModule.ScalarI = CDbl(DataHAv.Text)
-                    RoundingModule.ScalarE = CDbl(DataK.Text)
+                    RoundingModule.MeanHeight = CDbl(DataHAv.Text)
+                    RoundingModule.ScaleFactorK = CDbl(DataK.Text)
                 End If
-                For i = 1 To RoundingModule.IntSlotA
+                For i = 1 To RoundingModule.SideShotRowCount
                     For j = sta_no To sta_no
-                        RoundingModule.LabelGridA(i - 1, j) = txtstence(i - 1).Text
-                        RoundingModule.MatrixG(i - 1, j) = CDbl(txtangle(i - 1).Text)
-                        RoundingModule.MatrixH(i - 1, j) = CDbl(txtdist(i - 1).Text)
+                        RoundingModule.SideShotNames(i - 1, j) = txtstence(i - 1).Text
+                        RoundingModule.SideShotAngles(i - 1, j) = CDbl(txtangle(i - 1).Text)
+                        RoundingModule.SideShotDistances(i - 1, j) = CDbl(txtdist(i - 1).Text)
                     Next
                 Next
                 For j = 1 To sta_no
-                    For i = 1 To RoundingModule.IndexTable(j)
+                    For i = 1 To RoundingModule.ShotsPerStation(j)
                         For m = j To sta_no
-                            For k = 1 To RoundingModule.IndexTable(m)
+                            For k = 1 To RoundingModule.ShotsPerStation(m)
                                 If m <> j Then
-                                    If RoundingModule.LabelGridA(i - 1, j) = RoundingModule.LabelGridA(k - 1, m) Then
+                                    If RoundingModule.SideShotNames(i - 1, j) = RoundingModule.SideShotNames(k - 1, m) Then
                                         MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                                             MessageBoxDefaultButton.Button1)
                                         minus = 1
@@ -879,51 +879,51 @@ Public Class doa
                 Next
                 If minus <> 1 Then
                     For j = sta_no To sta_no
-                        RoundingModule.LabelRowsA(j) = cmbcode1(0).Text
-                        RoundingModule.LabelRowsB(j) = cmbpointty(0).Text
-                        RoundingModule.VectorB(j) = CDbl(txtcode2(0).Text)
-                        RoundingModule.VectorD(j) = CDbl(txtchang(0).Text)
-                        RoundingModule.VectorA(j) = CDbl(txtndfb(0).Text)
-                        RoundingModule.VectorC(j) = SurveyCalculator.DegreesMinutesToDecimal(RoundingModule.VectorB(j))
+                        RoundingModule.SideShotBacksightNames(j) = cmbcode1(0).Text
+                        RoundingModule.SideShotStationNames(j) = cmbpointty(0).Text
+                        RoundingModule.SideShotBackAzimuths(j) = CDbl(txtcode2(0).Text)
+                        RoundingModule.SideShotStationNorth(j) = CDbl(txtchang(0).Text)
+                        RoundingModule.SideShotStationEast(j) = CDbl(txtndfb(0).Text)
+                        RoundingModule.SideShotBackAzimuthsDec(j) = SurveyCalculator.DegreesMinutesToDecimal(RoundingModule.SideShotBackAzimuths(j))
                     Next
-                    For i = 1 To RoundingModule.IntSlotA
+                    For i = 1 To RoundingModule.SideShotRowCount
                         For j = sta_no To sta_no
-                            RoundingModule.MatrixF(i - 1, j) = SurveyCalculator.DegreesMinutesToDecimal(RoundingModule.MatrixG(i - 1, j))
+                            RoundingModule.SideShotAnglesDec(i - 1, j) = SurveyCalculator.DegreesMinutesToDecimal(RoundingModule.SideShotAngles(i - 1, j))
                         Next
                     Next
-                    For i = 1 To RoundingModule.IntSlotA
+                    For i = 1 To RoundingModule.SideShotRowCount
                         For j = sta_no To sta_no
-                            RoundingModule.MatrixI(i - 1, j) = RoundingModule.VectorC(j) + RoundingModule.MatrixF(i - 1, j) + 180
-                            Do While RoundingModule.MatrixI(i - 1, j) - 360 >= 0
-                                RoundingModule.MatrixI(i - 1, j) = RoundingModule.MatrixI(i - 1, j) - 360
+                            RoundingModule.SideShotAzimuths(i - 1, j) = RoundingModule.SideShotBackAzimuthsDec(j) + RoundingModule.SideShotAnglesDec(i - 1, j) + 180
+                            Do While RoundingModule.SideShotAzimuths(i - 1, j) - 360 >= 0
+                                RoundingModule.SideShotAzimuths(i - 1, j) = RoundingModule.SideShotAzimuths(i - 1, j) - 360
                             Loop
                         Next
                     Next
                     If SurveyCalculator.form_no = "" Then
-                        RoundingModule.ScalarA = 6358211.105 / (6358211.105 + RoundingModule.ScalarI)
-                        RoundingModule.UnitValue = RoundingModule.ScalarA * RoundingModule.ScalarE
+                        RoundingModule.HeightFactor = 6358211.105 / (6358211.105 + RoundingModule.MeanHeight)
+                        RoundingModule.CombinedScaleFactor = RoundingModule.HeightFactor * RoundingModule.ScaleFactorK
                     Else
-                        RoundingModule.UnitValue = 1
+                        RoundingModule.CombinedScaleFactor = 1
                     End If
-                    For i = 1 To RoundingModule.IntSlotA
+                    For i = 1 To RoundingModule.SideShotRowCount
                         For j = sta_no To sta_no
-                            RoundingModule.MatrixE(i - 1, j) = RoundingModule.UnitValue * RoundingModule.MatrixH(i - 1, j)
+                            RoundingModule.SideShotGridDistances(i - 1, j) = RoundingModule.CombinedScaleFactor * RoundingModule.SideShotDistances(i - 1, j)
                         Next
                     Next
-                    For i = 1 To RoundingModule.IntSlotA
+                    For i = 1 To RoundingModule.SideShotRowCount
                         For j = sta_no To sta_no
-                            RoundingModule.MatrixC(i - 1, j) = Math.Cos(RoundingModule.MatrixI(i - 1, j) * 3.14159265358979 / 180) * RoundingModule.MatrixE(i - 1, j)
-                            RoundingModule.MatrixA(i - 1, j) = Math.Sin(RoundingModule.MatrixI(i - 1, j) * 3.14159265358979 / 180) * RoundingModule.MatrixE(i - 1, j)
+                            RoundingModule.SideShotDeltaN(i - 1, j) = Math.Cos(RoundingModule.SideShotAzimuths(i - 1, j) * 3.14159265358979 / 180) * RoundingModule.SideShotGridDistances(i - 1, j)
+                            RoundingModule.SideShotDeltaE(i - 1, j) = Math.Sin(RoundingModule.SideShotAzimuths(i - 1, j) * 3.14159265358979 / 180) * RoundingModule.SideShotGridDistances(i - 1, j)
                         Next
                     Next
-                    For i = 1 To RoundingModule.IntSlotA
+                    For i = 1 To RoundingModule.SideShotRowCount
                         For j = sta_no To sta_no
-                            RoundingModule.MatrixB(i - 1, j) = RoundingModule.VectorD(j) + RoundingModule.MatrixC(i - 1, j)
-                            RoundingModule.MatrixD(i - 1, j) = RoundingModule.VectorA(j) + RoundingModule.MatrixA(i - 1, j)
+                            RoundingModule.SideShotNorth(i - 1, j) = RoundingModule.SideShotStationNorth(j) + RoundingModule.SideShotDeltaN(i - 1, j)
+                            RoundingModule.SideShotEast(i - 1, j) = RoundingModule.SideShotStationEast(j) + RoundingModule.SideShotDeltaE(i - 1, j)
                         Next
                     Next
                     btnaddsta.Visible = True
-                    RoundingModule.IntSlotO = 3
+                    RoundingModule.SideShotFlag = 3
                     My.Forms.MainForm.chkStep3.Checked = True
                 End If
             End If
@@ -936,28 +936,28 @@ Public Class doa
         Dim j As Integer
         Beep()
         If cancel = 1 Then
-            RoundingModule.IndexTable(CInt(DataNoStaD.Text)) = RoundingModule.IntSlotA
-            If CDbl(DataNoStaD.Text) < RoundingModule.StepX Then
+            RoundingModule.ShotsPerStation(CInt(DataNoStaD.Text)) = RoundingModule.SideShotRowCount
+            If CDbl(DataNoStaD.Text) < RoundingModule.SideShotLastStation Then
                 DataNoStaD.Text = CStr(CDbl(DataNoStaD.Text) + 1)
-                cmbpointty(0).Text = RoundingModule.LabelRowsB(CInt(DataNoStaD.Text))
-                cmbcode1(0).Text = RoundingModule.LabelRowsA(CInt(DataNoStaD.Text))
-                txtcode2(0).Text = CStr(RoundingModule.VectorB(CInt(DataNoStaD.Text)))
-                txtchang(0).Text = CStr(RoundingModule.VectorD(CInt(DataNoStaD.Text)))
-                txtndfb(0).Text = CStr(RoundingModule.VectorA(CInt(DataNoStaD.Text)))
-                For j = 1 To RoundingModule.IndexTable(CInt(CDbl(DataNoStaD.Text) - 1))
+                cmbpointty(0).Text = RoundingModule.SideShotStationNames(CInt(DataNoStaD.Text))
+                cmbcode1(0).Text = RoundingModule.SideShotBacksightNames(CInt(DataNoStaD.Text))
+                txtcode2(0).Text = CStr(RoundingModule.SideShotBackAzimuths(CInt(DataNoStaD.Text)))
+                txtchang(0).Text = CStr(RoundingModule.SideShotStationNorth(CInt(DataNoStaD.Text)))
+                txtndfb(0).Text = CStr(RoundingModule.SideShotStationEast(CInt(DataNoStaD.Text)))
+                For j = 1 To RoundingModule.ShotsPerStation(CInt(CDbl(DataNoStaD.Text) - 1))
                     txtstence(j - 1).Text = ""
                     txtangle(j - 1).Text = ""
                     txtdist(j - 1).Text = ""
                 Next
-                For j = 1 To RoundingModule.IndexTable(CInt(DataNoStaD.Text))
-                    txtstence(j - 1).Text = RoundingModule.LabelGridA(j - 1, CInt(DataNoStaD.Text))
-                    txtangle(j - 1).Text = CStr(RoundingModule.MatrixG(j - 1, CInt(DataNoStaD.Text)))
-                    txtdist(j - 1).Text = CStr(RoundingModule.MatrixH(j - 1, CInt(DataNoStaD.Text)))
+                For j = 1 To RoundingModule.ShotsPerStation(CInt(DataNoStaD.Text))
+                    txtstence(j - 1).Text = RoundingModule.SideShotNames(j - 1, CInt(DataNoStaD.Text))
+                    txtangle(j - 1).Text = CStr(RoundingModule.SideShotAngles(j - 1, CInt(DataNoStaD.Text)))
+                    txtdist(j - 1).Text = CStr(RoundingModule.SideShotDistances(j - 1, CInt(DataNoStaD.Text)))
                 Next
             End If
         Else
-            RoundingModule.StepX = RoundingModule.StepX + 1
-            DataNoStaD.Text = CStr(RoundingModule.StepX)
+            RoundingModule.SideShotLastStation = RoundingModule.SideShotLastStation + 1
+            DataNoStaD.Text = CStr(RoundingModule.SideShotLastStation)
             btnaddsta.Visible = False
             cmbpointty(0).Text = ""
             cmbcode1(0).Text = ""
@@ -974,12 +974,12 @@ Public Class doa
             End If
             cmbpointty(0).Focus()
         End If
-        If RoundingModule.IntSlotA <> 0 Then
-            RoundingModule.IntSlotN = RoundingModule.IntSlotN + RoundingModule.IntSlotA
+        If RoundingModule.SideShotRowCount <> 0 Then
+            RoundingModule.SideShotTotal = RoundingModule.SideShotTotal + RoundingModule.SideShotRowCount
         End If
         cancel = 0
         txtcode2(0).Text = ""
-        If RoundingModule.IntSlotG > 2 Then
+        If RoundingModule.TraverseCount > 2 Then
             cmbcode1(0).Text = "เลือก2"
             cmbpointty(0).Text = "เลือก1"
         Else
@@ -995,42 +995,42 @@ Public Class doa
         Dim j As Integer
         If CDbl(DataNoStaD.Text) > 1 Then
             DataNoStaD.Text = CStr(CDbl(DataNoStaD.Text) - 1)
-            cmbpointty(0).Text = RoundingModule.LabelRowsB(CInt(DataNoStaD.Text))
-            cmbcode1(0).Text = RoundingModule.LabelRowsA(CInt(DataNoStaD.Text))
-            txtcode2(0).Text = CStr(RoundingModule.VectorB(CInt(DataNoStaD.Text)))
-            txtchang(0).Text = Format(RoundingModule.VectorD(CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
-            txtndfb(0).Text = Format(RoundingModule.VectorA(CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
+            cmbpointty(0).Text = RoundingModule.SideShotStationNames(CInt(DataNoStaD.Text))
+            cmbcode1(0).Text = RoundingModule.SideShotBacksightNames(CInt(DataNoStaD.Text))
+            txtcode2(0).Text = CStr(RoundingModule.SideShotBackAzimuths(CInt(DataNoStaD.Text)))
+            txtchang(0).Text = Format(RoundingModule.SideShotStationNorth(CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
+            txtndfb(0).Text = Format(RoundingModule.SideShotStationEast(CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
             For j = 1 To 20
                 txtstence(j - 1).Text = ""
                 txtangle(j - 1).Text = ""
                 txtdist(j - 1).Text = ""
             Next
-            For j = 1 To RoundingModule.IndexTable(CInt(DataNoStaD.Text))
-                txtstence(j - 1).Text = RoundingModule.LabelGridA(j - 1, CInt(DataNoStaD.Text))
-                txtangle(j - 1).Text = Format(RoundingModule.MatrixG(j - 1, CInt(DataNoStaD.Text)), "0.0000")
-                txtdist(j - 1).Text = Format(RoundingModule.MatrixH(j - 1, CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
+            For j = 1 To RoundingModule.ShotsPerStation(CInt(DataNoStaD.Text))
+                txtstence(j - 1).Text = RoundingModule.SideShotNames(j - 1, CInt(DataNoStaD.Text))
+                txtangle(j - 1).Text = Format(RoundingModule.SideShotAngles(j - 1, CInt(DataNoStaD.Text)), "0.0000")
+                txtdist(j - 1).Text = Format(RoundingModule.SideShotDistances(j - 1, CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
             Next
         End If
     End Sub
 
     Private Sub btnforward_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnforward.Click
         Dim j As Integer
-        If CDbl(DataNoStaD.Text) < RoundingModule.StepX Or CDbl(DataNoStaD.Text) < RoundingModule.IntSlotI Then
+        If CDbl(DataNoStaD.Text) < RoundingModule.SideShotLastStation Or CDbl(DataNoStaD.Text) < RoundingModule.SideShotStationCount Then
             DataNoStaD.Text = CStr(CDbl(DataNoStaD.Text) + 1)
-            cmbpointty(0).Text = RoundingModule.LabelRowsB(CInt(DataNoStaD.Text))
-            cmbcode1(0).Text = RoundingModule.LabelRowsA(CInt(DataNoStaD.Text))
-            txtcode2(0).Text = CStr(RoundingModule.VectorB(CInt(DataNoStaD.Text)))
-            txtchang(0).Text = Format(RoundingModule.VectorD(CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
-            txtndfb(0).Text = Format(RoundingModule.VectorA(CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
+            cmbpointty(0).Text = RoundingModule.SideShotStationNames(CInt(DataNoStaD.Text))
+            cmbcode1(0).Text = RoundingModule.SideShotBacksightNames(CInt(DataNoStaD.Text))
+            txtcode2(0).Text = CStr(RoundingModule.SideShotBackAzimuths(CInt(DataNoStaD.Text)))
+            txtchang(0).Text = Format(RoundingModule.SideShotStationNorth(CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
+            txtndfb(0).Text = Format(RoundingModule.SideShotStationEast(CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
             For j = 1 To 20
                 txtstence(j - 1).Text = ""
                 txtangle(j - 1).Text = ""
                 txtdist(j - 1).Text = ""
             Next
-            For j = 1 To RoundingModule.IndexTable(CInt(DataNoStaD.Text))
-                txtstence(j - 1).Text = RoundingModule.LabelGridA(j - 1, CInt(DataNoStaD.Text))
-                txtangle(j - 1).Text = Format(RoundingModule.MatrixG(j - 1, CInt(DataNoStaD.Text)), "0.0000")
-                txtdist(j - 1).Text = Format(RoundingModule.MatrixH(j - 1, CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
+            For j = 1 To RoundingModule.ShotsPerStation(CInt(DataNoStaD.Text))
+                txtstence(j - 1).Text = RoundingModule.SideShotNames(j - 1, CInt(DataNoStaD.Text))
+                txtangle(j - 1).Text = Format(RoundingModule.SideShotAngles(j - 1, CInt(DataNoStaD.Text)), "0.0000")
+                txtdist(j - 1).Text = Format(RoundingModule.SideShotDistances(j - 1, CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
             Next
         End If
     End Sub
@@ -1242,7 +1242,7 @@ Public Class doa
     Public Sub cmbcode1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Dim cmb As ComboBox
         cmb = CType(sender, ComboBox)
-        If RoundingModule.IntSlotG < 3 Then
+        If RoundingModule.TraverseCount < 3 Then
             If e.KeyChar = Chr(13) Then
                 If cmb.Text = "" Then
                     MessageBox.Show("กรุณาป้อนชื่อหมุดธงหลัง", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
@@ -1258,7 +1258,7 @@ Public Class doa
     Public Sub cmbpointty_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Dim cmb As ComboBox
         cmb = CType(sender, ComboBox)
-        If RoundingModule.IntSlotG < 3 Then
+        If RoundingModule.TraverseCount < 3 Then
             If e.KeyChar = Chr(13) Then
                 If cmb.Text = "" Then
                     MessageBox.Show("กรุณาป้อนชื่อหมุดตั้งกล้อง", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
@@ -1274,7 +1274,7 @@ Public Class doa
     Public Sub txtcode2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Dim txt As TextBox
         txt = CType(sender, TextBox)
-        If RoundingModule.IntSlotG < 3 Then
+        If RoundingModule.TraverseCount < 3 Then
             If e.KeyChar = Chr(13) Then
                 If IsNumeric(txt.Text) Then
                     txtchang(0).Focus()
@@ -1291,7 +1291,7 @@ Public Class doa
     Public Sub txtchang_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Dim txt As TextBox
         txt = CType(sender, TextBox)
-        If RoundingModule.IntSlotG < 3 Then
+        If RoundingModule.TraverseCount < 3 Then
             If e.KeyChar = Chr(13) Then
                 If IsNumeric(txt.Text) Then
                     txtndfb(0).Focus()
@@ -1308,7 +1308,7 @@ Public Class doa
     Public Sub txtndfb_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Dim txt As TextBox
         txt = CType(sender, TextBox)
-        If RoundingModule.IntSlotG < 3 Then
+        If RoundingModule.TraverseCount < 3 Then
             If e.KeyChar = Chr(13) Then
                 If Not IsNumeric(txt.Text) Then
                     MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
@@ -1323,49 +1323,49 @@ Public Class doa
     End Sub
 
     Private Sub txtchang_LostFocusSip(ByVal sender As Object, ByVal e As System.EventArgs)
-        If RoundingModule.IntSlotG < 3 Then
+        If RoundingModule.TraverseCount < 3 Then
             Me.InputPanel1.Enabled = False
         End If
     End Sub
 
     Private Sub txtndfb_LostFocusSip(ByVal sender As Object, ByVal e As System.EventArgs)
-        If RoundingModule.IntSlotG < 3 Then
+        If RoundingModule.TraverseCount < 3 Then
             Me.InputPanel1.Enabled = False
         End If
     End Sub
 
     Private Sub txtcode2_LostFocusSip(ByVal sender As Object, ByVal e As System.EventArgs)
-        If RoundingModule.IntSlotG < 3 Then
+        If RoundingModule.TraverseCount < 3 Then
             Me.InputPanel1.Enabled = False
         End If
     End Sub
 
     Private Sub cmbcode1_LostFocusSip(ByVal sender As Object, ByVal e As System.EventArgs)
-        If RoundingModule.IntSlotG < 3 Then
+        If RoundingModule.TraverseCount < 3 Then
             Me.InputPanel1.Enabled = False
         End If
     End Sub
 
     Private Sub txtchang_GotFocusSip(ByVal sender As Object, ByVal e As System.EventArgs)
-        If RoundingModule.IntSlotG < 3 Then
+        If RoundingModule.TraverseCount < 3 Then
             Me.InputPanel1.Enabled = True
         End If
     End Sub
 
     Private Sub txtndfb_GotFocusSip(ByVal sender As Object, ByVal e As System.EventArgs)
-        If RoundingModule.IntSlotG < 3 Then
+        If RoundingModule.TraverseCount < 3 Then
             Me.InputPanel1.Enabled = True
         End If
     End Sub
 
     Private Sub txtcode2_GotFocusSip(ByVal sender As Object, ByVal e As System.EventArgs)
-        If RoundingModule.IntSlotG < 3 Then
+        If RoundingModule.TraverseCount < 3 Then
             Me.InputPanel1.Enabled = True
         End If
     End Sub
 
     Private Sub cmbcode1_GotFocusSip(ByVal sender As Object, ByVal e As System.EventArgs)
-        If RoundingModule.IntSlotG >= 3 Then
+        If RoundingModule.TraverseCount >= 3 Then
             If cmbpointty(0).Text = "เลือก1" Then
                 btn1.Focus()
                 MessageBox.Show("กรุณาเลือกจุดตั้งกล้องก่อน", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _

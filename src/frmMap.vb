@@ -245,17 +245,17 @@ Partial Public Class MainForm
         Me.Label2.Text = ""
         Me.btnCal.Visible = True
         If minus_type = "10000" Then
-            If auto_prename = 1 And IntSlotP = 0 And IntSlotO = 0 And edit_mode = 0 Then
+            If auto_prename = 1 And TraverseKind = 0 And SideShotFlag = 0 And edit_mode = 0 Then
                 Me.lblAutoNumber.Visible = True
-                If TextKeyB = "" Then
+                If KFactorText = "" Then
                     Me.InputTextBox.Text = ""
                 Else
-                    Me.InputTextBox.Text = TextKeyB
+                    Me.InputTextBox.Text = KFactorText
                 End If
-                If TextKeyA = "" Then
+                If MeanHeightText = "" Then
                     Me.txtField2.Text = ""
                 Else
-                    Me.txtField2.Text = TextKeyA
+                    Me.txtField2.Text = MeanHeightText
                 End If
 
                 Me.Label4.Text = ""
@@ -275,7 +275,7 @@ Partial Public Class MainForm
                 Me.txtY.Visible = False
             End If
         Else
-            UnitValue = 1.0
+            CombinedScaleFactor = 1.0
         End If
     End Sub
 
@@ -287,10 +287,10 @@ Partial Public Class MainForm
         Dim check_ch As String = ""
         Dim str_l As String
 
-        For IntSlotE = 1 To num_row
-            If MatrixJ(IntSlotE, link) <> -9999.99999 And MatrixK(IntSlotE, link) <> -9999.99999 Then
-                ScreenX1 = ދ * (CanvasPicture.Width / ࡉ * (MatrixJ(IntSlotE, link) - ޏ))
-                ScreenY1 = ދ * (CanvasPicture.Height - CanvasPicture.Height / ࡉ * (MatrixK(IntSlotE, link) - ސ))
+        For SharedLoopJ = 1 To num_row
+            If MarkerEast(SharedLoopJ, link) <> -9999.99999 And MarkerNorth(SharedLoopJ, link) <> -9999.99999 Then
+                ScreenX1 = ދ * (CanvasPicture.Width / ࡉ * (MarkerEast(SharedLoopJ, link) - ޏ))
+                ScreenY1 = ދ * (CanvasPicture.Height - CanvasPicture.Height / ࡉ * (MarkerNorth(SharedLoopJ, link) - ސ))
                 If check_detail_minute_tenthsecond = 1 Then
                     g.DrawEllipse(BlackPenThick, CInt(ScreenX1 - ډ * 3.0), CInt(ScreenY1 - ډ * 3.0), CInt(ډ * 7.0), CInt(ډ * 7.0))
                 End If
@@ -301,22 +301,22 @@ Partial Public Class MainForm
                     check_ch = ""
                     sr = False
                     Do
-                        check_ch = Mid(LabelGridB(IntSlotE, link), num_pos, 1)
+                        check_ch = Mid(MarkerNames(SharedLoopJ, link), num_pos, 1)
                         If check_ch = "-" Then
                             num_start = num_pos
                             sr = True
                             Exit Do
                         End If
-                        If num_pos > Len(LabelGridB(IntSlotE, link)) Then Exit Do
+                        If num_pos > Len(MarkerNames(SharedLoopJ, link)) Then Exit Do
                         num_pos = num_pos + 1
                     Loop
                     If sr = True Then
-                        str_l = LabelGridB(IntSlotE, link).Substring(0, num_start - 1)
-                        str_r = Mid(LabelGridB(IntSlotE, link), num_start + 1, Len(LabelGridB(IntSlotE, link)) - num_start)
-                        g.DrawString(str_l, TahomaRegularSmall, BlackBrush, CSng(ScreenX1 + ډ * lq(IntSlotE, link)), CSng(ScreenY1 + ډ * lr(IntSlotE, link)), CenterStringFormat)
-                        g.DrawString(str_r, TahomaRegularSmall, BlackBrush, CSng(ScreenX1 + ډ * lq(IntSlotE, link) - ډ * 1.0), CSng(ScreenY1 + ډ * lr(IntSlotE, link) + ډ * 10.0), CenterStringFormat)
+                        str_l = MarkerNames(SharedLoopJ, link).Substring(0, num_start - 1)
+                        str_r = Mid(MarkerNames(SharedLoopJ, link), num_start + 1, Len(MarkerNames(SharedLoopJ, link)) - num_start)
+                        g.DrawString(str_l, TahomaRegularSmall, BlackBrush, CSng(ScreenX1 + ډ * MarkerLabelDx(SharedLoopJ, link)), CSng(ScreenY1 + ډ * MarkerLabelDy(SharedLoopJ, link)), CenterStringFormat)
+                        g.DrawString(str_r, TahomaRegularSmall, BlackBrush, CSng(ScreenX1 + ډ * MarkerLabelDx(SharedLoopJ, link) - ډ * 1.0), CSng(ScreenY1 + ډ * MarkerLabelDy(SharedLoopJ, link) + ډ * 10.0), CenterStringFormat)
                     Else
-                        g.DrawString(LabelGridB(IntSlotE, link), TahomaRegularSmall, BlackBrush, CSng(ScreenX1 + ډ * lq(IntSlotE, link)), CSng(ScreenY1 + ډ * lr(IntSlotE, link)), CenterStringFormat)
+                        g.DrawString(MarkerNames(SharedLoopJ, link), TahomaRegularSmall, BlackBrush, CSng(ScreenX1 + ډ * MarkerLabelDx(SharedLoopJ, link)), CSng(ScreenY1 + ډ * MarkerLabelDy(SharedLoopJ, link)), CenterStringFormat)
                     End If
                 End If
             End If

@@ -89,15 +89,15 @@ Partial Public Class MainForm
         Dim i As Integer
 
         If SurveyCalculator.check_detail_minute_tenthsecond = 1 Then
-            If RoundingModule.IntSlotL > 0 Then
-                For k = 1 To RoundingModule.IntSlotL
-                    For i = 0 To RoundingModule.IndexVector(k) - 1
+            If RoundingModule.TieSetupCount > 0 Then
+                For k = 1 To RoundingModule.TieSetupCount
+                    For i = 0 To RoundingModule.TiesPerSetup(k) - 1
                         ' Rows whose Y value equals -9999.99999 are treated as empty and skipped,
                         ' so a blank slot never matches even if its label does.
-                        If RoundingModule.MatrixK(i, k) <> -9999.99999 Then
-                            If RoundingModule.LabelGridB(i, k) = pinName Then
-                                SurveyCalculator.TargetY = RoundingModule.MatrixK(i, k)
-                                SurveyCalculator.TargetX = RoundingModule.MatrixJ(i, k)
+                        If RoundingModule.MarkerNorth(i, k) <> -9999.99999 Then
+                            If RoundingModule.MarkerNames(i, k) = pinName Then
+                                SurveyCalculator.TargetY = RoundingModule.MarkerNorth(i, k)
+                                SurveyCalculator.TargetX = RoundingModule.MarkerEast(i, k)
                                 found = True
                                 Return found
                             End If
@@ -106,12 +106,12 @@ Partial Public Class MainForm
                 Next
             End If
 
-            If SurveyCalculator.Column59Count > 1 Then
-                For k = 1 To SurveyCalculator.Column59Count - 1
-                    If RoundingModule.MatrixK(k, 59) <> -9999.99999 Then
-                        If RoundingModule.LabelGridB(k, 59) = pinName Then
-                            SurveyCalculator.TargetY = RoundingModule.MatrixK(k, 59)
-                            SurveyCalculator.TargetX = RoundingModule.MatrixJ(k, 59)
+            If SurveyCalculator.PlacedPointCount > 1 Then
+                For k = 1 To SurveyCalculator.PlacedPointCount - 1
+                    If RoundingModule.MarkerNorth(k, 59) <> -9999.99999 Then
+                        If RoundingModule.MarkerNames(k, 59) = pinName Then
+                            SurveyCalculator.TargetY = RoundingModule.MarkerNorth(k, 59)
+                            SurveyCalculator.TargetX = RoundingModule.MarkerEast(k, 59)
                             found = True
                             Return found
                         End If
@@ -119,12 +119,12 @@ Partial Public Class MainForm
                 Next
             End If
 
-            If SurveyCalculator.Column58Count > 1 Then
-                For k = 1 To SurveyCalculator.Column58Count - 1
-                    If RoundingModule.MatrixK(k, 58) <> -9999.99999 Then
-                        If RoundingModule.LabelGridB(k, 58) = pinName Then
-                            SurveyCalculator.TargetY = RoundingModule.MatrixK(k, 58)
-                            SurveyCalculator.TargetX = RoundingModule.MatrixJ(k, 58)
+            If SurveyCalculator.PerpPointCount > 1 Then
+                For k = 1 To SurveyCalculator.PerpPointCount - 1
+                    If RoundingModule.MarkerNorth(k, 58) <> -9999.99999 Then
+                        If RoundingModule.MarkerNames(k, 58) = pinName Then
+                            SurveyCalculator.TargetY = RoundingModule.MarkerNorth(k, 58)
+                            SurveyCalculator.TargetX = RoundingModule.MarkerEast(k, 58)
                             found = True
                             Return found
                         End If
@@ -132,12 +132,12 @@ Partial Public Class MainForm
                 Next
             End If
 
-            If SurveyCalculator.Column57Count > 1 Then
-                For k = 1 To SurveyCalculator.Column57Count - 1
-                    If RoundingModule.MatrixK(k, 57) <> -9999.99999 Then
-                        If RoundingModule.LabelGridB(k, 57) = pinName Then
-                            SurveyCalculator.TargetY = RoundingModule.MatrixK(k, 57)
-                            SurveyCalculator.TargetX = RoundingModule.MatrixJ(k, 57)
+            If SurveyCalculator.AngDistPointCount > 1 Then
+                For k = 1 To SurveyCalculator.AngDistPointCount - 1
+                    If RoundingModule.MarkerNorth(k, 57) <> -9999.99999 Then
+                        If RoundingModule.MarkerNames(k, 57) = pinName Then
+                            SurveyCalculator.TargetY = RoundingModule.MarkerNorth(k, 57)
+                            SurveyCalculator.TargetX = RoundingModule.MarkerEast(k, 57)
                             found = True
                             Return found
                         End If
@@ -145,12 +145,12 @@ Partial Public Class MainForm
                 Next
             End If
 
-            If SurveyCalculator.Column56Count > 1 Then
-                For k = 1 To SurveyCalculator.Column56Count - 1
-                    If RoundingModule.MatrixK(k, 56) <> -9999.99999 Then
-                        If RoundingModule.LabelGridB(k, 56) = pinName Then
-                            SurveyCalculator.TargetY = RoundingModule.MatrixK(k, 56)
-                            SurveyCalculator.TargetX = RoundingModule.MatrixJ(k, 56)
+            If SurveyCalculator.AzDistPointCount > 1 Then
+                For k = 1 To SurveyCalculator.AzDistPointCount - 1
+                    If RoundingModule.MarkerNorth(k, 56) <> -9999.99999 Then
+                        If RoundingModule.MarkerNames(k, 56) = pinName Then
+                            SurveyCalculator.TargetY = RoundingModule.MarkerNorth(k, 56)
+                            SurveyCalculator.TargetX = RoundingModule.MarkerEast(k, 56)
                             found = True
                             Return found
                         End If
@@ -158,12 +158,12 @@ Partial Public Class MainForm
                 Next
             End If
 
-            If SurveyCalculator.Column55Count > 1 Then
-                For k = 1 To SurveyCalculator.Column55Count - 1
-                    If RoundingModule.MatrixK(k, 55) <> -9999.99999 Then
-                        If RoundingModule.LabelGridB(k, 55) = pinName Then
-                            SurveyCalculator.TargetY = RoundingModule.MatrixK(k, 55)
-                            SurveyCalculator.TargetX = RoundingModule.MatrixJ(k, 55)
+            If SurveyCalculator.DistDistPointCount > 1 Then
+                For k = 1 To SurveyCalculator.DistDistPointCount - 1
+                    If RoundingModule.MarkerNorth(k, 55) <> -9999.99999 Then
+                        If RoundingModule.MarkerNames(k, 55) = pinName Then
+                            SurveyCalculator.TargetY = RoundingModule.MarkerNorth(k, 55)
+                            SurveyCalculator.TargetX = RoundingModule.MarkerEast(k, 55)
                             found = True
                             Return found
                         End If
@@ -171,12 +171,12 @@ Partial Public Class MainForm
                 Next
             End If
 
-            If SurveyCalculator.Column54Count > 1 Then
-                For k = 1 To SurveyCalculator.Column54Count - 1
-                    If RoundingModule.MatrixK(k, 54) <> -9999.99999 Then
-                        If RoundingModule.LabelGridB(k, 54) = pinName Then
-                            SurveyCalculator.TargetY = RoundingModule.MatrixK(k, 54)
-                            SurveyCalculator.TargetX = RoundingModule.MatrixJ(k, 54)
+            If SurveyCalculator.SplitOnePointCount > 1 Then
+                For k = 1 To SurveyCalculator.SplitOnePointCount - 1
+                    If RoundingModule.MarkerNorth(k, 54) <> -9999.99999 Then
+                        If RoundingModule.MarkerNames(k, 54) = pinName Then
+                            SurveyCalculator.TargetY = RoundingModule.MarkerNorth(k, 54)
+                            SurveyCalculator.TargetX = RoundingModule.MarkerEast(k, 54)
                             found = True
                             Return found
                         End If
@@ -184,12 +184,12 @@ Partial Public Class MainForm
                 Next
             End If
 
-            If SurveyCalculator.Column53Count > 1 Then
-                For k = 1 To SurveyCalculator.Column53Count - 1
-                    If RoundingModule.MatrixK(k, 53) <> -9999.99999 Then
-                        If RoundingModule.LabelGridB(k, 53) = pinName Then
-                            SurveyCalculator.TargetY = RoundingModule.MatrixK(k, 53)
-                            SurveyCalculator.TargetX = RoundingModule.MatrixJ(k, 53)
+            If SurveyCalculator.SplitTwoPointCount > 1 Then
+                For k = 1 To SurveyCalculator.SplitTwoPointCount - 1
+                    If RoundingModule.MarkerNorth(k, 53) <> -9999.99999 Then
+                        If RoundingModule.MarkerNames(k, 53) = pinName Then
+                            SurveyCalculator.TargetY = RoundingModule.MarkerNorth(k, 53)
+                            SurveyCalculator.TargetX = RoundingModule.MarkerEast(k, 53)
                             found = True
                             Return found
                         End If
@@ -197,12 +197,12 @@ Partial Public Class MainForm
                 Next
             End If
 
-            If SurveyCalculator.Column52Count > 1 Then
-                For k = 1 To SurveyCalculator.Column52Count - 1
-                    If RoundingModule.MatrixK(k, 52) <> -9999.99999 Then
-                        If RoundingModule.LabelGridB(k, 52) = pinName Then
-                            SurveyCalculator.TargetY = RoundingModule.MatrixK(k, 52)
-                            SurveyCalculator.TargetX = RoundingModule.MatrixJ(k, 52)
+            If SurveyCalculator.IntervalPointCount > 1 Then
+                For k = 1 To SurveyCalculator.IntervalPointCount - 1
+                    If RoundingModule.MarkerNorth(k, 52) <> -9999.99999 Then
+                        If RoundingModule.MarkerNames(k, 52) = pinName Then
+                            SurveyCalculator.TargetY = RoundingModule.MarkerNorth(k, 52)
+                            SurveyCalculator.TargetX = RoundingModule.MarkerEast(k, 52)
                             found = True
                             Return found
                         End If
@@ -210,12 +210,12 @@ Partial Public Class MainForm
                 Next
             End If
 
-            If SurveyCalculator.Column51Count > 1 Then
-                For k = 1 To SurveyCalculator.Column51Count - 1
-                    If RoundingModule.MatrixK(k, 51) <> -9999.99999 Then
-                        If RoundingModule.LabelGridB(k, 51) = pinName Then
-                            SurveyCalculator.TargetY = RoundingModule.MatrixK(k, 51)
-                            SurveyCalculator.TargetX = RoundingModule.MatrixJ(k, 51)
+            If SurveyCalculator.WalkPointCount > 1 Then
+                For k = 1 To SurveyCalculator.WalkPointCount - 1
+                    If RoundingModule.MarkerNorth(k, 51) <> -9999.99999 Then
+                        If RoundingModule.MarkerNames(k, 51) = pinName Then
+                            SurveyCalculator.TargetY = RoundingModule.MarkerNorth(k, 51)
+                            SurveyCalculator.TargetX = RoundingModule.MarkerEast(k, 51)
                             found = True
                             Return found
                         End If
@@ -225,12 +225,12 @@ Partial Public Class MainForm
 
             ' Unlike columns 51 to 59, which scan rows 1 to count-1, column 50 scans rows 1 to
             ' count inclusive. Row 0 is never read in any of these columns.
-            If SurveyCalculator.Column50Count > 0 Then
-                For k = 1 To SurveyCalculator.Column50Count
-                    If RoundingModule.MatrixK(k, 50) <> -9999.99999 Then
-                        If RoundingModule.LabelGridB(k, 50) = pinName Then
-                            SurveyCalculator.TargetY = RoundingModule.MatrixK(k, 50)
-                            SurveyCalculator.TargetX = RoundingModule.MatrixJ(k, 50)
+            If SurveyCalculator.KnownPointCount > 0 Then
+                For k = 1 To SurveyCalculator.KnownPointCount
+                    If RoundingModule.MarkerNorth(k, 50) <> -9999.99999 Then
+                        If RoundingModule.MarkerNames(k, 50) = pinName Then
+                            SurveyCalculator.TargetY = RoundingModule.MarkerNorth(k, 50)
+                            SurveyCalculator.TargetX = RoundingModule.MarkerEast(k, 50)
                             found = True
                             Return found
                         End If
@@ -240,37 +240,37 @@ Partial Public Class MainForm
         End If
 
         If SurveyCalculator.check = 1 Then
-            ' The series, NameC and NameA checks run only when IntSlotG is above 1, so a single
-            ' series entry or a match on NameC or NameA is not found when IntSlotG is 1 or less.
-            If RoundingModule.IntSlotG > 1 Then
-                For k = 1 To RoundingModule.IntSlotG
-                    If RoundingModule.LabelArray(k - 1) = pinName Then
-                        SurveyCalculator.TargetY = RoundingModule.SeriesK(k - 1)
-                        SurveyCalculator.TargetX = RoundingModule.SeriesL(k - 1)
+            ' The series, OpenBacksightName and OpenForesightName checks run only when TraverseCount is above 1, so a single
+            ' series entry or a match on OpenBacksightName or OpenForesightName is not found when TraverseCount is 1 or less.
+            If RoundingModule.TraverseCount > 1 Then
+                For k = 1 To RoundingModule.TraverseCount
+                    If RoundingModule.TraverseNames(k - 1) = pinName Then
+                        SurveyCalculator.TargetY = RoundingModule.TraverseNorth(k - 1)
+                        SurveyCalculator.TargetX = RoundingModule.TraverseEast(k - 1)
                         found = True
                         Return found
                     End If
                 Next
-                If RoundingModule.NameC = pinName Then
-                    SurveyCalculator.TargetY = RoundingModule.ScalarAa
-                    SurveyCalculator.TargetX = RoundingModule.ScalarZ
+                If RoundingModule.OpenBacksightName = pinName Then
+                    SurveyCalculator.TargetY = RoundingModule.OpenStartN
+                    SurveyCalculator.TargetX = RoundingModule.OpenStartE
                     found = True
                     Return found
-                ElseIf RoundingModule.NameA = pinName Then
-                    SurveyCalculator.TargetY = RoundingModule.ScalarAd
-                    SurveyCalculator.TargetX = RoundingModule.ScalarAg
+                ElseIf RoundingModule.OpenForesightName = pinName Then
+                    SurveyCalculator.TargetY = RoundingModule.OpenForesightN
+                    SurveyCalculator.TargetX = RoundingModule.OpenForesightE
                     found = True
                     Return found
                 End If
             End If
 
-            If RoundingModule.IntSlotI > 0 Then
-                For k = 1 To RoundingModule.IntSlotI
+            If RoundingModule.SideShotStationCount > 0 Then
+                For k = 1 To RoundingModule.SideShotStationCount
                     ' These tables have no -9999.99999 check, so only the label decides a match.
-                    For i = 1 To RoundingModule.IndexTable(k)
-                        If RoundingModule.LabelGridA(i - 1, k) = pinName Then
-                            SurveyCalculator.TargetY = RoundingModule.MatrixB(i - 1, k)
-                            SurveyCalculator.TargetX = RoundingModule.MatrixD(i - 1, k)
+                    For i = 1 To RoundingModule.ShotsPerStation(k)
+                        If RoundingModule.SideShotNames(i - 1, k) = pinName Then
+                            SurveyCalculator.TargetY = RoundingModule.SideShotNorth(i - 1, k)
+                            SurveyCalculator.TargetX = RoundingModule.SideShotEast(i - 1, k)
                             found = True
                             Return found
                         End If

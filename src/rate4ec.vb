@@ -9,7 +9,7 @@ Partial Public Class MainForm
 
     ''' <summary>
     ''' Tests one tap position (x, y) against every plotted marker and stops at the first hit. It
-    ''' checks the slot groups 1 to IntSlotL first, then groups 59 down to 51, then group 50, so
+    ''' checks the slot groups 1 to TieSetupCount first, then groups 59 down to 51, then group 50, so
     ''' where markers overlap the earlier group wins. On a miss the ByRef outputs are left as the
     ''' caller passed them and False is returned. The flag argument is not read.
     ''' </summary>
@@ -23,18 +23,18 @@ Partial Public Class MainForm
         Dim boxBottom As Double
 
         ' Slot groups index their items from 0, unlike groups 50 to 59, which start at 1.
-        If RoundingModule.IntSlotL > 0 Then
-            For i = 1 To RoundingModule.IntSlotL
-                ' IndexVector(i) is the item count of slot i, so a count of 0 skips that slot.
-                For k = 0 To RoundingModule.IndexVector(i) - 1
-                    ' The drawing position is the point's MatrixJ/MatrixK value scaled across the
+        If RoundingModule.TieSetupCount > 0 Then
+            For i = 1 To RoundingModule.TieSetupCount
+                ' TiesPerSetup(i) is the item count of slot i, so a count of 0 skips that slot.
+                For k = 0 To RoundingModule.TiesPerSetup(i) - 1
+                    ' The drawing position is the point's MarkerEast/MarkerNorth value scaled across the
                     ' control size by ދ/ࡉ, plus a per-point nudge lq/lr scaled by ډ. The same
                     ' formula is repeated for every group, so a change here must be copied to all
                     ' of them.
-                    boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(k, i) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(k, i)
-                    ' The vertical term is taken from CanvasPicture.Height, so a larger MatrixK value gives a
+                    boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MarkerEast(k, i) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.MarkerLabelDx(k, i)
+                    ' The vertical term is taken from CanvasPicture.Height, so a larger MarkerNorth value gives a
                     ' smaller top, higher up the control.
-                    boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(k, i) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(k, i)
+                    boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MarkerNorth(k, i) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.MarkerLabelDy(k, i)
                     ' Shifting back by 6 and spanning 20 gives a tap area wider than the marker.
                     ' For example, with ډ = 1 and a point at (100, 50), the box runs from (94, 44)
                     ' to (114, 64).
@@ -51,11 +51,11 @@ Partial Public Class MainForm
                     ' it sits at the un-nudged position plus ډ.
                     If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
                         bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                        bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(k, i)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(k, i)), CInt(ډ * 9), CInt(ډ * 9))
+                        bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(k, i)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(k, i)), CInt(ډ * 9), CInt(ډ * 9))
                         found = True
                         itemIndex = k
                         groupIndex = i
-                        label = RoundingModule.LabelGridB(k, i)
+                        label = RoundingModule.MarkerNames(k, i)
                         ' The first match returns at once, so later groups are never tested and
                         ' never redrawn.
                         Return found
@@ -66,203 +66,203 @@ Partial Public Class MainForm
 
         ' Groups 51 to 59 test items 1 through count − 1 only. A count of 0 or 1 tests nothing,
         ' and item 0 is never tested.
-        If SurveyCalculator.Column59Count > 1 Then
-            For i = 1 To SurveyCalculator.Column59Count - 1
-                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 59) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 59)
-                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 59) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 59)
+        If SurveyCalculator.PlacedPointCount > 1 Then
+            For i = 1 To SurveyCalculator.PlacedPointCount - 1
+                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MarkerEast(i, 59) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.MarkerLabelDx(i, 59)
+                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MarkerNorth(i, 59) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.MarkerLabelDy(i, 59)
                 boxLeft -= ډ * 6
                 boxTop -= ډ * 6
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
                     bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 59)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 59)), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 59)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 59)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 59
-                    label = RoundingModule.LabelGridB(i, 59)
+                    label = RoundingModule.MarkerNames(i, 59)
                     Return found
                 End If
             Next
         End If
 
-        If SurveyCalculator.Column58Count > 1 Then
-            For i = 1 To SurveyCalculator.Column58Count - 1
-                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 58) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 58)
-                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 58) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 58)
+        If SurveyCalculator.PerpPointCount > 1 Then
+            For i = 1 To SurveyCalculator.PerpPointCount - 1
+                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MarkerEast(i, 58) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.MarkerLabelDx(i, 58)
+                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MarkerNorth(i, 58) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.MarkerLabelDy(i, 58)
                 boxLeft -= ډ * 6
                 boxTop -= ډ * 6
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
                     bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 58)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 58)), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 58)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 58)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 58
-                    label = RoundingModule.LabelGridB(i, 58)
+                    label = RoundingModule.MarkerNames(i, 58)
                     Return found
                 End If
             Next
         End If
 
-        If SurveyCalculator.Column57Count > 1 Then
-            For i = 1 To SurveyCalculator.Column57Count - 1
-                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 57) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 57)
-                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 57) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 57)
+        If SurveyCalculator.AngDistPointCount > 1 Then
+            For i = 1 To SurveyCalculator.AngDistPointCount - 1
+                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MarkerEast(i, 57) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.MarkerLabelDx(i, 57)
+                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MarkerNorth(i, 57) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.MarkerLabelDy(i, 57)
                 boxLeft -= ډ * 6
                 boxTop -= ډ * 6
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
                     bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 57)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 57)), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 57)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 57)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 57
-                    label = RoundingModule.LabelGridB(i, 57)
+                    label = RoundingModule.MarkerNames(i, 57)
                     Return found
                 End If
             Next
         End If
 
-        If SurveyCalculator.Column56Count > 1 Then
-            For i = 1 To SurveyCalculator.Column56Count - 1
-                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 56) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 56)
-                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 56) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 56)
+        If SurveyCalculator.AzDistPointCount > 1 Then
+            For i = 1 To SurveyCalculator.AzDistPointCount - 1
+                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MarkerEast(i, 56) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.MarkerLabelDx(i, 56)
+                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MarkerNorth(i, 56) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.MarkerLabelDy(i, 56)
                 boxLeft -= ډ * 6
                 boxTop -= ډ * 6
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
                     bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 56)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 56)), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 56)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 56)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 56
-                    label = RoundingModule.LabelGridB(i, 56)
+                    label = RoundingModule.MarkerNames(i, 56)
                     Return found
                 End If
             Next
         End If
 
-        If SurveyCalculator.Column55Count > 1 Then
-            For i = 1 To SurveyCalculator.Column55Count - 1
-                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 55) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 55)
-                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 55) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 55)
+        If SurveyCalculator.DistDistPointCount > 1 Then
+            For i = 1 To SurveyCalculator.DistDistPointCount - 1
+                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MarkerEast(i, 55) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.MarkerLabelDx(i, 55)
+                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MarkerNorth(i, 55) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.MarkerLabelDy(i, 55)
                 boxLeft -= ډ * 6
                 boxTop -= ډ * 6
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
                     bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 55)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 55)), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 55)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 55)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 55
-                    label = RoundingModule.LabelGridB(i, 55)
+                    label = RoundingModule.MarkerNames(i, 55)
                     Return found
                 End If
             Next
         End If
 
-        If SurveyCalculator.Column54Count > 1 Then
-            For i = 1 To SurveyCalculator.Column54Count - 1
-                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 54) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 54)
-                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 54) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 54)
+        If SurveyCalculator.SplitOnePointCount > 1 Then
+            For i = 1 To SurveyCalculator.SplitOnePointCount - 1
+                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MarkerEast(i, 54) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.MarkerLabelDx(i, 54)
+                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MarkerNorth(i, 54) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.MarkerLabelDy(i, 54)
                 boxLeft -= ډ * 6
                 boxTop -= ډ * 6
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
                     bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 54)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 54)), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 54)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 54)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 54
-                    label = RoundingModule.LabelGridB(i, 54)
+                    label = RoundingModule.MarkerNames(i, 54)
                     Return found
                 End If
             Next
         End If
 
-        If SurveyCalculator.Column53Count > 1 Then
-            For i = 1 To SurveyCalculator.Column53Count - 1
-                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 53) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 53)
-                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 53) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 53)
+        If SurveyCalculator.SplitTwoPointCount > 1 Then
+            For i = 1 To SurveyCalculator.SplitTwoPointCount - 1
+                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MarkerEast(i, 53) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.MarkerLabelDx(i, 53)
+                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MarkerNorth(i, 53) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.MarkerLabelDy(i, 53)
                 boxLeft -= ډ * 6
                 boxTop -= ډ * 6
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
                     bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 53)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 53)), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 53)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 53)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 53
-                    label = RoundingModule.LabelGridB(i, 53)
+                    label = RoundingModule.MarkerNames(i, 53)
                     Return found
                 End If
             Next
         End If
 
-        If SurveyCalculator.Column52Count > 1 Then
-            For i = 1 To SurveyCalculator.Column52Count - 1
-                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 52) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 52)
-                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 52) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 52)
+        If SurveyCalculator.IntervalPointCount > 1 Then
+            For i = 1 To SurveyCalculator.IntervalPointCount - 1
+                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MarkerEast(i, 52) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.MarkerLabelDx(i, 52)
+                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MarkerNorth(i, 52) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.MarkerLabelDy(i, 52)
                 boxLeft -= ډ * 6
                 boxTop -= ډ * 6
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
                     bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 52)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 52)), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 52)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 52)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 52
-                    label = RoundingModule.LabelGridB(i, 52)
+                    label = RoundingModule.MarkerNames(i, 52)
                     Return found
                 End If
             Next
         End If
 
-        If SurveyCalculator.Column51Count > 1 Then
-            For i = 1 To SurveyCalculator.Column51Count - 1
-                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 51) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 51)
-                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 51) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 51)
+        If SurveyCalculator.WalkPointCount > 1 Then
+            For i = 1 To SurveyCalculator.WalkPointCount - 1
+                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MarkerEast(i, 51) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.MarkerLabelDx(i, 51)
+                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MarkerNorth(i, 51) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.MarkerLabelDy(i, 51)
                 boxLeft -= ډ * 6
                 boxTop -= ډ * 6
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
                     bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 51)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 51)), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 51)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 51)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 51
-                    label = RoundingModule.LabelGridB(i, 51)
+                    label = RoundingModule.MarkerNames(i, 51)
                     Return found
                 End If
             Next
         End If
 
-        ' Group 50 differs from the others: it tests items 1 through Column50Count inclusive, so a count of 1
+        ' Group 50 differs from the others: it tests items 1 through KnownPointCount inclusive, so a count of 1
         ' already tests one item.
-        If SurveyCalculator.Column50Count > 0 Then
-            For i = 1 To SurveyCalculator.Column50Count
-                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MatrixJ(i, 50) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.lq(i, 50)
-                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MatrixK(i, 50) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.lr(i, 50)
+        If SurveyCalculator.KnownPointCount > 0 Then
+            For i = 1 To SurveyCalculator.KnownPointCount
+                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MarkerEast(i, 50) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.MarkerLabelDx(i, 50)
+                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MarkerNorth(i, 50) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.MarkerLabelDy(i, 50)
                 boxLeft -= ډ * 6
                 boxTop -= ډ * 6
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
                     bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.lq(i, 50)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.lr(i, 50)), CInt(ډ * 9), CInt(ډ * 9))
+                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 50)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 50)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 50
-                    label = RoundingModule.LabelGridB(i, 50)
+                    label = RoundingModule.MarkerNames(i, 50)
                     Return found
                 End If
             Next

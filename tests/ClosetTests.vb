@@ -49,13 +49,13 @@ Public Class ClosetTests
         For i = 0 To 3
             n += dN(i) - 0.03 * Distances(i) / 400.06
             e += dE(i) - 0.04 * Distances(i) / 400.06
-            Assert.Equal(Pins(i), RoundingModule.LabelArray(i))
-            Assert.Equal(n, RoundingModule.SeriesK(i), 6)
-            Assert.Equal(e, RoundingModule.SeriesL(i), 6)
+            Assert.Equal(Pins(i), RoundingModule.TraverseNames(i))
+            Assert.Equal(n, RoundingModule.TraverseNorth(i), 6)
+            Assert.Equal(e, RoundingModule.TraverseEast(i), 6)
         Next
-        Assert.Equal(1000.0, RoundingModule.SeriesK(3), 6)
-        Assert.Equal(1000.0, RoundingModule.SeriesL(3), 6)
-        Assert.Equal(1, RoundingModule.IntSlotP)
+        Assert.Equal(1000.0, RoundingModule.TraverseNorth(3), 6)
+        Assert.Equal(1000.0, RoundingModule.TraverseEast(3), 6)
+        Assert.Equal(1, RoundingModule.TraverseKind)
         Assert.True(lanrenix.My.Forms.MainForm.TraverseMenuItem.Checked)
     End Sub
 
@@ -80,11 +80,11 @@ Public Class ClosetTests
             Dim texts = FormDriver.Answering(Sub() form.ComputeButton.PerformClick())
 
             Assert.Equal({"กรุณาป้อนระยะทาง ลำดับที่ 5"}, texts)
-            Assert.Equal(4, RoundingModule.IntSlotG)
-            Assert.Equal("A", RoundingModule.LabelArray(3))
-            Assert.Equal(100.035, RoundingModule.SeriesE(3))
-            Assert.Equal(1000.0, RoundingModule.SeriesK(3), 6)
-            Assert.Equal(1000.0, RoundingModule.SeriesL(3), 6)
+            Assert.Equal(4, RoundingModule.TraverseCount)
+            Assert.Equal("A", RoundingModule.TraverseNames(3))
+            Assert.Equal(100.035, RoundingModule.TraverseDistances(3))
+            Assert.Equal(1000.0, RoundingModule.TraverseNorth(3), 6)
+            Assert.Equal(1000.0, RoundingModule.TraverseEast(3), 6)
         Finally
             form.Dispose()
         End Try

@@ -6,7 +6,7 @@ Public Class DetailTests
     Public Sub TiesFromASetupLandInTheMapTablesWithTheirCoordinates()
         Dim form As New detail()
         FormDriver.Showing(form)
-        RoundingModule.UnitValue = 1
+        RoundingModule.CombinedScaleFactor = 1
         JobFormRows.Row(Of ComboBox)(form, "stationCombo", 0).Text = "A"
         JobFormRows.Row(Of ComboBox)(form, "backsightCombo", 0).Text = "B"
         ' azimuth B -> A 45 degrees; A at N 2000, E 3000
@@ -24,7 +24,7 @@ Public Class DetailTests
         lanrenix.My.Forms.MainForm.DetailMenuItem.Checked = False
 
         Dim texts = FormDriver.Answering(Sub() form.ComputeButton.PerformClick())
-        ' a fourth tie named but not yet measured: asked for, and the station keeps its three ties
+        ' a fourth tie OpenEndName but not yet measured: asked for, and the station keeps its three ties
         JobFormRows.Row(Of TextBox)(form, "pointText", 3).Text = "T4"
         Dim unmeasured = FormDriver.Answering(Sub() form.ComputeButton.PerformClick())
         form.Dispose()
@@ -34,14 +34,14 @@ Public Class DetailTests
         ' forward azimuth = 45 + angle + 180: 0, 90 and 315.5 degrees
         Dim north() As Double = {2050, 2000, 2000 + 20 * Math.Cos(315.5 * Math.PI / 180)}
         Dim east() As Double = {3000, 3040, 3000 + 20 * Math.Sin(315.5 * Math.PI / 180)}
-        Assert.Equal(3, RoundingModule.IndexVector(1))
+        Assert.Equal(3, RoundingModule.TiesPerSetup(1))
         For i = 0 To 2
-            Assert.Equal(names(i), RoundingModule.LabelGridB(i, 1))
-            Assert.Equal(north(i), RoundingModule.MatrixK(i, 1), 6)
-            Assert.Equal(east(i), RoundingModule.MatrixJ(i, 1), 6)
+            Assert.Equal(names(i), RoundingModule.MarkerNames(i, 1))
+            Assert.Equal(north(i), RoundingModule.MarkerNorth(i, 1), 6)
+            Assert.Equal(east(i), RoundingModule.MarkerEast(i, 1), 6)
         Next
-        Assert.Equal("A", RoundingModule.LabelsC(1))
-        Assert.True(RoundingModule.IntSlotL >= 1)
+        Assert.Equal("A", RoundingModule.TieStationNames(1))
+        Assert.True(RoundingModule.TieSetupCount >= 1)
         Assert.True(lanrenix.My.Forms.MainForm.DetailMenuItem.Checked)
     End Sub
 
@@ -85,11 +85,11 @@ Public Class DetailTests
         Dim form As New detail()
         FormDriver.Showing(form)
         Dim station = JobFormRows.Row(Of ComboBox)(form, "stationCombo", 0)
-        Dim saved() As Object = {RoundingModule.IntSlotO, RoundingModule.IntSlotG, RoundingModule.LabelGridA(0, 1), RoundingModule.IndexTable(1), RoundingModule.LabelRowsB(1), RoundingModule.MatrixB(0, 1)}
+        Dim saved() As Object = {RoundingModule.SideShotFlag, RoundingModule.TraverseCount, RoundingModule.SideShotNames(0, 1), RoundingModule.ShotsPerStation(1), RoundingModule.SideShotStationNames(1), RoundingModule.SideShotNorth(0, 1)}
         ' a side shot S1 from station A, offered as a station
-        RoundingModule.IntSlotO = 3 : RoundingModule.IntSlotG = 0
-        RoundingModule.LabelGridA(0, 1) = "S1" : RoundingModule.IndexTable(1) = 1
-        RoundingModule.LabelRowsB(1) = "A" : RoundingModule.MatrixB(0, 1) = 2000
+        RoundingModule.SideShotFlag = 3 : RoundingModule.TraverseCount = 0
+        RoundingModule.SideShotNames(0, 1) = "S1" : RoundingModule.ShotsPerStation(1) = 1
+        RoundingModule.SideShotStationNames(1) = "A" : RoundingModule.SideShotNorth(0, 1) = 2000
         Try
             MapDriver.Raise(station, "OnGotFocus", EventArgs.Empty)
             station.Text = "S1"
@@ -104,8 +104,8 @@ Public Class DetailTests
             Assert.Equal("", JobFormRows.Row(Of TextBox)(form, "azimuthText", 0).Text)
         Finally
             form.Dispose()
-            RoundingModule.IntSlotO = saved(0) : RoundingModule.IntSlotG = saved(1) : RoundingModule.LabelGridA(0, 1) = saved(2)
-            RoundingModule.IndexTable(1) = saved(3) : RoundingModule.LabelRowsB(1) = saved(4) : RoundingModule.MatrixB(0, 1) = saved(5)
+            RoundingModule.SideShotFlag = saved(0) : RoundingModule.TraverseCount = saved(1) : RoundingModule.SideShotNames(0, 1) = saved(2)
+            RoundingModule.ShotsPerStation(1) = saved(3) : RoundingModule.SideShotStationNames(1) = saved(4) : RoundingModule.SideShotNorth(0, 1) = saved(5)
         End Try
     End Sub
 End Class

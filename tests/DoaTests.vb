@@ -31,14 +31,14 @@ Public Class DoaTests
         ' forward azimuth = 45 + angle + 180: 90 and 315.5 degrees; grid distance = 0.9996 x measured
         Dim north() As Double = {2000, 2000 + 20 * 0.9996 * Math.Cos(315.5 * Math.PI / 180)}
         Dim east() As Double = {3000 + 40 * 0.9996, 3000 + 20 * 0.9996 * Math.Sin(315.5 * Math.PI / 180)}
-        Assert.Equal(2, RoundingModule.IndexTable(1))
+        Assert.Equal(2, RoundingModule.ShotsPerStation(1))
         For i = 0 To 1
-            Assert.Equal(names(i), RoundingModule.LabelGridA(i, 1))
-            Assert.Equal(north(i), RoundingModule.MatrixB(i, 1), 6)
-            Assert.Equal(east(i), RoundingModule.MatrixD(i, 1), 6)
+            Assert.Equal(names(i), RoundingModule.SideShotNames(i, 1))
+            Assert.Equal(north(i), RoundingModule.SideShotNorth(i, 1), 6)
+            Assert.Equal(east(i), RoundingModule.SideShotEast(i, 1), 6)
         Next
-        Assert.Equal("A", RoundingModule.LabelRowsB(1))
-        Assert.Equal(3, RoundingModule.IntSlotO)
+        Assert.Equal("A", RoundingModule.SideShotStationNames(1))
+        Assert.Equal(3, RoundingModule.SideShotFlag)
         Assert.True(lanrenix.My.Forms.MainForm.chkStep3.Checked)
     End Sub
 
@@ -46,7 +46,7 @@ Public Class DoaTests
     Public Sub TheTwentiethRowTakesADistanceOnceAndRowEditsStopThere()
         Dim form As New doa()
         FormDriver.Showing(form)
-        Dim table = RoundingModule.IndexTable(1), stations = RoundingModule.IntSlotI
+        Dim table = RoundingModule.ShotsPerStation(1), stations = RoundingModule.SideShotStationCount
         Try
             For i = 0 To 19
                 JobFormRows.Row(Of TextBox)(form, "txtstence", i).Text = If(i = 2, "", "S" & (i + 1))
@@ -82,8 +82,8 @@ Public Class DoaTests
             Assert.Equal("", JobFormRows.Row(Of TextBox)(form, "txtangle", 19).Text)
         Finally
             form.Dispose()
-            RoundingModule.IndexTable(1) = table
-            RoundingModule.IntSlotI = stations
+            RoundingModule.ShotsPerStation(1) = table
+            RoundingModule.SideShotStationCount = stations
         End Try
     End Sub
 

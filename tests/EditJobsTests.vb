@@ -18,32 +18,32 @@ Public Class EditJobsTests
     Private ReadOnly panelShown As Boolean ' the input panel, which shows the registration on this machine
 
     Public Sub New()
-        kept = {RoundingModule.IntSlotG, RoundingModule.IntSlotI, SurveyCalculator.Column51Count, SurveyCalculator.Column52Count,
-                SurveyCalculator.Column53Count, SurveyCalculator.Column54Count, SurveyCalculator.Column55Count,
-                SurveyCalculator.Column56Count, SurveyCalculator.Column57Count, SurveyCalculator.Column58Count, SurveyCalculator.Column59Count}
+        kept = {RoundingModule.TraverseCount, RoundingModule.SideShotStationCount, SurveyCalculator.WalkPointCount, SurveyCalculator.IntervalPointCount,
+                SurveyCalculator.SplitTwoPointCount, SurveyCalculator.SplitOnePointCount, SurveyCalculator.DistDistPointCount,
+                SurveyCalculator.AzDistPointCount, SurveyCalculator.AngDistPointCount, SurveyCalculator.PerpPointCount, SurveyCalculator.PlacedPointCount}
         Counts(0, 0, 1)
         SurveyCalculator.MinEast = 0 : SurveyCalculator.MinNorth = 0 : SurveyCalculator.MaxEast = 0 : SurveyCalculator.MaxNorth = 0
         For i = 0 To 4
-            RoundingModule.LabelGridB(i + 1, 50) = Names(i)
-            RoundingModule.MatrixK(i + 1, 50) = North(i)
-            RoundingModule.MatrixJ(i + 1, 50) = East(i)
-            SurveyCalculator.lq(i + 1, 50) = 0
-            SurveyCalculator.lr(i + 1, 50) = 0
+            RoundingModule.MarkerNames(i + 1, 50) = Names(i)
+            RoundingModule.MarkerNorth(i + 1, 50) = North(i)
+            RoundingModule.MarkerEast(i + 1, 50) = East(i)
+            SurveyCalculator.MarkerLabelDx(i + 1, 50) = 0
+            SurveyCalculator.MarkerLabelDy(i + 1, 50) = 0
         Next
-        SurveyCalculator.Column50Count = 5
-        RoundingModule.IntSlotL = 1
-        RoundingModule.IndexVector(1) = 1
-        RoundingModule.LabelGridB(0, 1) = "T"
-        RoundingModule.VectorF(1) = 1000.5
-        RoundingModule.VectorE(1) = 999.8
-        RoundingModule.VectorG(1) = 180
-        RoundingModule.MatrixO(0, 1) = 90
-        RoundingModule.MatrixP(0, 1) = 0.1
-        RoundingModule.MatrixK(0, 1) = 1000.5
-        RoundingModule.MatrixJ(0, 1) = 999.9
-        SurveyCalculator.lq(0, 1) = 0
-        SurveyCalculator.lr(0, 1) = 0
-        RoundingModule.UnitValue = 1
+        SurveyCalculator.KnownPointCount = 5
+        RoundingModule.TieSetupCount = 1
+        RoundingModule.TiesPerSetup(1) = 1
+        RoundingModule.MarkerNames(0, 1) = "T"
+        RoundingModule.TieStationNorth(1) = 1000.5
+        RoundingModule.TieStationEast(1) = 999.8
+        RoundingModule.TieBackAzimuths(1) = 180
+        RoundingModule.TieAngles(0, 1) = 90
+        RoundingModule.TieDistances(0, 1) = 0.1
+        RoundingModule.MarkerNorth(0, 1) = 1000.5
+        RoundingModule.MarkerEast(0, 1) = 999.9
+        SurveyCalculator.MarkerLabelDx(0, 1) = 0
+        SurveyCalculator.MarkerLabelDy(0, 1) = 0
+        RoundingModule.CombinedScaleFactor = 1
         For slot = 1 To 3 ' the parcels' active flags, as Form3_Load sets them once the licence passes
             SurveyCalculator.iu(slot) = 1 : SurveyCalculator.it(slot) = 1 : SurveyCalculator.ࢠ(slot) = 1
         Next
@@ -58,8 +58,8 @@ Public Class EditJobsTests
     Public Sub Dispose() Implements IDisposable.Dispose
         If SurveyCalculator.CurrentCommand <> "" Then MapDriver.ClickOn(form.btnCal)
         form.pnlInput.Visible = panelShown
-        SurveyCalculator.Column50Count = 0
-        RoundingModule.IntSlotL = 0
+        SurveyCalculator.KnownPointCount = 0
+        RoundingModule.TieSetupCount = 0
         SurveyCalculator.ࡰ = 1 : SurveyCalculator.ࡿ = 1 : SurveyCalculator.ib = 1
         SurveyCalculator.TotalSumE = 0 : SurveyCalculator.TotalSumN = 0 : SurveyCalculator.TotalDoubleArea = 0
         SurveyCalculator.selectlang(1) = 1
@@ -71,11 +71,11 @@ Public Class EditJobsTests
     End Sub
 
     Private Shared Sub Counts(ByVal traverse As Integer, ByVal stations As Integer, ByVal ParamArray columns51to59() As Integer)
-        RoundingModule.IntSlotG = traverse : RoundingModule.IntSlotI = stations
+        RoundingModule.TraverseCount = traverse : RoundingModule.SideShotStationCount = stations
         Dim c = Function(i As Integer) columns51to59(Math.Min(i, columns51to59.Length - 1))
-        SurveyCalculator.Column51Count = c(0) : SurveyCalculator.Column52Count = c(1) : SurveyCalculator.Column53Count = c(2)
-        SurveyCalculator.Column54Count = c(3) : SurveyCalculator.Column55Count = c(4) : SurveyCalculator.Column56Count = c(5)
-        SurveyCalculator.Column57Count = c(6) : SurveyCalculator.Column58Count = c(7) : SurveyCalculator.Column59Count = c(8)
+        SurveyCalculator.WalkPointCount = c(0) : SurveyCalculator.IntervalPointCount = c(1) : SurveyCalculator.SplitTwoPointCount = c(2)
+        SurveyCalculator.SplitOnePointCount = c(3) : SurveyCalculator.DistDistPointCount = c(4) : SurveyCalculator.AzDistPointCount = c(5)
+        SurveyCalculator.AngDistPointCount = c(6) : SurveyCalculator.PerpPointCount = c(7) : SurveyCalculator.PlacedPointCount = c(8)
     End Sub
 
     Private Sub Tap(ByVal ParamArray points() As Integer)
@@ -123,14 +123,14 @@ Public Class EditJobsTests
         Tap(B)
         Assert.Equal("(เดิม  B)", form.lblField2.Text)
         Assert.Empty(Ok("B1"))
-        Assert.Equal("B1", RoundingModule.LabelGridB(2, 50))
-        Assert.Equal(1000, RoundingModule.MatrixK(2, 50))
-        Assert.Equal(1001, RoundingModule.MatrixJ(2, 50))
+        Assert.Equal("B1", RoundingModule.MarkerNames(2, 50))
+        Assert.Equal(1000, RoundingModule.MarkerNorth(2, 50))
+        Assert.Equal(1001, RoundingModule.MarkerEast(2, 50))
         Tap(C) ' the command goes on with the next point
         Assert.Equal("(เดิม  C)", form.lblField2.Text)
         Assert.Equal({"ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่"}, Ok("T")) ' the tie's name: checked against every table of points
         Assert.Equal({"กรุณาป้อนชื่อหมุดหลักเขต"}, Ok(""))
-        Assert.Equal("C", RoundingModule.LabelGridB(3, 50))
+        Assert.Equal("C", RoundingModule.MarkerNames(3, 50))
         Assert.True(form.pnlInput.Visible)
     End Sub
 
@@ -141,8 +141,8 @@ Public Class EditJobsTests
         Assert.Equal("เลือกตำแหน่งใหม่ของหมุด  B", form.label1.Text)
         Dim at = MapDriver.ScreenOf(form, East(B), North(B))
         MapDriver.TapAt(form, New System.Drawing.Point(at.X - 40, at.Y + 30))
-        Assert.InRange(SurveyCalculator.lq(2, 50), -41, -39)
-        Assert.InRange(SurveyCalculator.lr(2, 50), 29, 31)
+        Assert.InRange(SurveyCalculator.MarkerLabelDx(2, 50), -41, -39)
+        Assert.InRange(SurveyCalculator.MarkerLabelDy(2, 50), 29, 31)
         MapDriver.ClickOn(form.btnCal)
         ' a tap where the label now stands finds B; its old place finds nothing
         Assert.StartsWith("หมุด B |", Info(East(B) - 40 * SurveyCalculator.ࡉ / form.CanvasPicture.Width / SurveyCalculator.ދ, North(B) - 30 * SurveyCalculator.ࡉ / form.CanvasPicture.Height / SurveyCalculator.ދ))
@@ -153,7 +153,7 @@ Public Class EditJobsTests
             form.WriteSurveyFile()
             Dim lines = System.IO.File.ReadAllLines(file)
             Dim last = Array.IndexOf(lines, "E,1000.5,1000.5") ' column 50: names, then one "dy,dx" line a point
-            Assert.Equal(SurveyCalculator.lr(2, 50) & "," & SurveyCalculator.lq(2, 50), lines(last + 2))
+            Assert.Equal(SurveyCalculator.MarkerLabelDy(2, 50) & "," & SurveyCalculator.MarkerLabelDx(2, 50), lines(last + 2))
         Finally
             System.IO.File.Delete(file)
             SurveyCalculator.placename = ""
@@ -164,16 +164,16 @@ Public Class EditJobsTests
     Public Sub DeletedPointDisappearsAndUndoBringsItBackButATieIsDeletedOnlyInItsForm()
         form.deleteModeMenuItem.PerformClick()
         Tap(E)
-        Assert.Equal(-9999.99999, RoundingModule.MatrixK(5, 50))
-        Assert.Equal(-9999.99999, RoundingModule.MatrixJ(5, 50))
+        Assert.Equal(-9999.99999, RoundingModule.MarkerNorth(5, 50))
+        Assert.Equal(-9999.99999, RoundingModule.MarkerEast(5, 50))
         Assert.Equal({"หมุดโยงยึด ลบในฟอร์มโยงยึดหลักเขต "}, FormDriver.Answering(Sub() MapDriver.Tap(form, 999.9, 1000.5)))
-        Assert.Equal(1000.5, RoundingModule.MatrixK(0, 1))
+        Assert.Equal(1000.5, RoundingModule.MarkerNorth(0, 1))
         MapDriver.ClickOn(form.btnCal)
         Assert.Equal(" | ", Info(East(E), North(E)))
         MapDriver.ClickOn(form.undo_delete_button)
         Assert.Equal("ยกเลิกการลบหมุด  E", form.label1.Text)
-        Assert.Equal(1000.5, RoundingModule.MatrixK(5, 50))
-        Assert.Equal(1000.5, RoundingModule.MatrixJ(5, 50))
+        Assert.Equal(1000.5, RoundingModule.MarkerNorth(5, 50))
+        Assert.Equal(1000.5, RoundingModule.MarkerEast(5, 50))
         Assert.StartsWith("หมุด E |", Info(East(E), North(E)))
     End Sub
 
@@ -184,10 +184,10 @@ Public Class EditJobsTests
         Assert.Equal("มุม(เดิม90)", form.lblField1.Text)
         Assert.Equal("ระยะ(เดิม0.1)", form.lblField2.Text)
         Assert.Empty(Ok("270", "0.3")) ' azimuth 180 + 270 - 540 = -90: 0.3 west of the station
-        Assert.Equal(270, RoundingModule.MatrixO(0, 1))
-        Assert.Equal(0.3, RoundingModule.MatrixP(0, 1))
-        Assert.Equal(1000.5, RoundingModule.MatrixK(0, 1), 9)
-        Assert.Equal(999.5, RoundingModule.MatrixJ(0, 1), 9)
+        Assert.Equal(270, RoundingModule.TieAngles(0, 1))
+        Assert.Equal(0.3, RoundingModule.TieDistances(0, 1))
+        Assert.Equal(1000.5, RoundingModule.MarkerNorth(0, 1), 9)
+        Assert.Equal(999.5, RoundingModule.MarkerEast(0, 1), 9)
         ' the command goes on: a computed point is refused, the tie is edited again
         Assert.Equal({"หมุดหลักเขตที่ไม่ได้คำนวณ   โยงยึดแก้ไขไม่ได้"}, FormDriver.Answering(Sub() Tap(A)))
         Assert.Equal({"กรุณาป้อนค่าระยะราบ"}, FormDriver.Answering(Sub()
@@ -195,8 +195,8 @@ Public Class EditJobsTests
                                                                   Ok("90", "x")
                                                               End Sub))
         Assert.Empty(Ok("0", "0.1")) ' azimuth 180 + 0 = 180 turns back to 0: 0.1 north of the station
-        Assert.Equal(1000.6, RoundingModule.MatrixK(0, 1), 9)
-        Assert.Equal(999.8, RoundingModule.MatrixJ(0, 1), 9)
+        Assert.Equal(1000.6, RoundingModule.MarkerNorth(0, 1), 9)
+        Assert.Equal(999.8, RoundingModule.MarkerEast(0, 1), 9)
     End Sub
 
     <Fact>

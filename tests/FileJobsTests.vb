@@ -15,10 +15,10 @@ Public Class FileJobsTests
     Private Shared Sub MakeJob(ByVal map As MainForm)
         map.ResetGrid()
         ClosetTests.Compute("90.0001")
-        RoundingModule.LabelGridB(1, 59) = "X1" : RoundingModule.MatrixK(1, 59) = 1050.25 : RoundingModule.MatrixJ(1, 59) = 950.5
-        RoundingModule.LabelGridB(2, 59) = "X2" : RoundingModule.MatrixK(2, 59) = -9999.99999 : RoundingModule.MatrixJ(2, 59) = -9999.99999
-        RoundingModule.LabelGridB(3, 59) = "X3" : RoundingModule.MatrixK(3, 59) = 1020.125 : RoundingModule.MatrixJ(3, 59) = 1080.0626
-        SurveyCalculator.Column59Count = 4
+        RoundingModule.MarkerNames(1, 59) = "X1" : RoundingModule.MarkerNorth(1, 59) = 1050.25 : RoundingModule.MarkerEast(1, 59) = 950.5
+        RoundingModule.MarkerNames(2, 59) = "X2" : RoundingModule.MarkerNorth(2, 59) = -9999.99999 : RoundingModule.MarkerEast(2, 59) = -9999.99999
+        RoundingModule.MarkerNames(3, 59) = "X3" : RoundingModule.MarkerNorth(3, 59) = 1020.125 : RoundingModule.MarkerEast(3, 59) = 1080.0626
+        SurveyCalculator.PlacedPointCount = 4
         SurveyCalculator.ࡘ = 0
         map.Refresh()
     End Sub
@@ -27,17 +27,17 @@ Public Class FileJobsTests
     Private Shared Function JobFields() As List(Of Object)
         Dim f As New List(Of Object) From {
             SurveyCalculator.ࡉ, SurveyCalculator.ދ, SurveyCalculator.ޏ, SurveyCalculator.ސ, SurveyCalculator.ࡃ, SurveyCalculator.ࡄ,
-            RoundingModule.TextKeyB, RoundingModule.TextKeyA, RoundingModule.UnitValue,
-            RoundingModule.IntSlotP, RoundingModule.IntSlotO, SurveyCalculator.क़, RoundingModule.LabelText, RoundingModule.ScalarB,
-            RoundingModule.ScalarH, RoundingModule.ScalarF, RoundingModule.IntSlotG, RoundingModule.IntSlotI, RoundingModule.IntSlotL,
-            SurveyCalculator.Column59Count, SurveyCalculator.Column50Count, SurveyCalculator.ࡰ, SurveyCalculator.ࡿ, SurveyCalculator.ib}
-        For i = 0 To RoundingModule.IntSlotG - 1
-            f.AddRange({RoundingModule.LabelArray(i), RoundingModule.SeriesN(i), RoundingModule.SeriesE(i), RoundingModule.SeriesK(i),
-                        RoundingModule.SeriesL(i), RoundingModule.SeriesB(i), SurveyCalculator.lu(i), SurveyCalculator.lv(i)})
+            RoundingModule.KFactorText, RoundingModule.MeanHeightText, RoundingModule.CombinedScaleFactor,
+            RoundingModule.TraverseKind, RoundingModule.SideShotFlag, SurveyCalculator.क़, RoundingModule.ClosedBacksightName, RoundingModule.ClosedStartAzimuth,
+            RoundingModule.ClosedStartN, RoundingModule.ClosedStartE, RoundingModule.TraverseCount, RoundingModule.SideShotStationCount, RoundingModule.TieSetupCount,
+            SurveyCalculator.PlacedPointCount, SurveyCalculator.KnownPointCount, SurveyCalculator.ࡰ, SurveyCalculator.ࡿ, SurveyCalculator.ib}
+        For i = 0 To RoundingModule.TraverseCount - 1
+            f.AddRange({RoundingModule.TraverseNames(i), RoundingModule.TraverseAngles(i), RoundingModule.TraverseDistances(i), RoundingModule.TraverseNorth(i),
+                        RoundingModule.TraverseEast(i), RoundingModule.TraverseAzimuths(i), SurveyCalculator.TraverseLabelDx(i), SurveyCalculator.TraverseLabelDy(i)})
         Next
-        For i = 1 To SurveyCalculator.Column59Count - 1
-            f.AddRange({RoundingModule.LabelGridB(i, 59), RoundingModule.MatrixK(i, 59), RoundingModule.MatrixJ(i, 59),
-                        SurveyCalculator.lq(i, 59), SurveyCalculator.lr(i, 59)})
+        For i = 1 To SurveyCalculator.PlacedPointCount - 1
+            f.AddRange({RoundingModule.MarkerNames(i, 59), RoundingModule.MarkerNorth(i, 59), RoundingModule.MarkerEast(i, 59),
+                        SurveyCalculator.MarkerLabelDx(i, 59), SurveyCalculator.MarkerLabelDy(i, 59)})
         Next
         Return f
     End Function
@@ -83,9 +83,9 @@ Public Class FileJobsTests
             FormDriver.Answering(Sub() MapDriver.ClickOn(map.createButton))
 
             Assert.False(map.filePanel.Visible)
-            Assert.Equal(0, RoundingModule.IntSlotG)
-            Assert.Equal(0, RoundingModule.IntSlotP)
-            Assert.Equal(1, SurveyCalculator.Column59Count)
+            Assert.Equal(0, RoundingModule.TraverseCount)
+            Assert.Equal(0, RoundingModule.TraverseKind)
+            Assert.Equal(1, SurveyCalculator.PlacedPointCount)
             Assert.True(map.SaveMenuItem.Enabled)
             Assert.Equal(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\" & Path.GetFileName(file), SurveyCalculator.placename)
             ' The Windows CE "\My Documents\" is the user's documents folder; the save menu writes the job there.
@@ -110,7 +110,7 @@ Public Class FileJobsTests
             Dim before = Drawing(map)
             SurveyCalculator.levelOrder = 3 : SurveyCalculator.administratorOnly = 1
             map.SaveMenuItem.Enabled = False
-            ' Not named yet: the save button asks for a name first (save as).
+            ' Not OpenEndName yet: the save button asks for a name first (save as).
             Dim shown = FormDriver.ChoosingFile(file, Sub() MapDriver.ClickOn(map.button1))
             Assert.Equal({"กรุณาตั้งชื่อไฟล์ก่อน"}, shown)
             Assert.True(map.SaveMenuItem.Enabled)
@@ -133,7 +133,7 @@ Public Class FileJobsTests
             Assert.True(SameImage(before, Drawing(map)))
 
             ' K left empty (ค่าพิกัดฉาก asks for it only in its traverse topic): the K, H, unit line starts with a comma.
-            RoundingModule.TextKeyB = ""
+            RoundingModule.KFactorText = ""
             saved = JobFields()
             map.SaveMenuItem.PerformClick()
             map.ResetGrid()
@@ -238,8 +238,8 @@ Public Class FileJobsTests
             MakeJob(map)
             ' Two points 3 units apart east, 2 north: at 1:1000 a unit is 40 x 1 mm on paper (x40 unless the work is
             ' in "ซม."), at the image's ClickTolerance dpi.
-            RoundingModule.MatrixK(1, 59) = 1000 : RoundingModule.MatrixJ(1, 59) = 1000
-            RoundingModule.MatrixK(3, 59) = 1002 : RoundingModule.MatrixJ(3, 59) = 1003
+            RoundingModule.MarkerNorth(1, 59) = 1000 : RoundingModule.MarkerEast(1, 59) = 1000
+            RoundingModule.MarkerNorth(3, 59) = 1002 : RoundingModule.MarkerEast(3, 59) = 1003
             Dim shown = FormDriver.ChoosingFile(Nothing, Sub() map.scale1000Menu.PerformClick())
             Assert.Equal({"ยังไม่ได้บันทึก"}, shown)
             Assert.False(System.IO.File.Exists(file))

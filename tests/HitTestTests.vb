@@ -9,21 +9,22 @@ Public Class HitTestTests
     <InlineData("T1", 1100.0, 1000.0, True)>
     <InlineData("S1", 1050.0, 1050.0, False)>
     Public Sub ATapFindsThePointWhereItIsDrawnAndMissesBesideIt(ByVal name As String, ByVal east As Double, ByVal north As Double, ByVal atName As Boolean)
-        Dim saved() As Integer = {RoundingModule.IntSlotG, RoundingModule.IntSlotL, RoundingModule.IndexVector(1), RoundingModule.IntSlotI, RoundingModule.IndexTable(1)}
-        Dim savedSeries() As Object = {RoundingModule.SeriesL, RoundingModule.SeriesK, RoundingModule.LabelArray}
+        Dim saved() As Integer = {RoundingModule.TraverseCount, RoundingModule.TieSetupCount, RoundingModule.TiesPerSetup(1), RoundingModule.SideShotStationCount, RoundingModule.ShotsPerStation(1)}
+        Dim savedSeries() As Object = {RoundingModule.TraverseEast, RoundingModule.TraverseNorth, RoundingModule.TraverseNames}
         ' traverse points A, B; tie T1 in row 1 (its name 11 right and 9 down, as a new job sets it); side shot S1 from A
-        ReDim RoundingModule.SeriesL(1), RoundingModule.SeriesK(1), RoundingModule.LabelArray(1)
-        RoundingModule.LabelArray(0) = "A" : RoundingModule.SeriesL(0) = 1000 : RoundingModule.SeriesK(0) = 1000
-        RoundingModule.LabelArray(1) = "B" : RoundingModule.SeriesL(1) = 1100 : RoundingModule.SeriesK(1) = 1100
-        RoundingModule.IntSlotG = 2
-        RoundingModule.LabelGridB(0, 1) = "T1" : RoundingModule.MatrixJ(0, 1) = 1100 : RoundingModule.MatrixK(0, 1) = 1000
-        SurveyCalculator.lq(0, 1) = 11 : SurveyCalculator.lr(0, 1) = 9
-        RoundingModule.IntSlotL = 1 : RoundingModule.IndexVector(1) = 1
-        RoundingModule.LabelGridA(0, 1) = "S1" : RoundingModule.MatrixD(0, 1) = 1050 : RoundingModule.MatrixB(0, 1) = 1050
-        RoundingModule.VectorA(1) = 1000 : RoundingModule.VectorD(1) = 1000
-        RoundingModule.IntSlotI = 1 : RoundingModule.IndexTable(1) = 1
+        ReDim RoundingModule.TraverseEast(1), RoundingModule.TraverseNorth(1), RoundingModule.TraverseNames(1)
+        RoundingModule.TraverseNames(0) = "A" : RoundingModule.TraverseEast(0) = 1000 : RoundingModule.TraverseNorth(0) = 1000
+        RoundingModule.TraverseNames(1) = "B" : RoundingModule.TraverseEast(1) = 1100 : RoundingModule.TraverseNorth(1) = 1100
+        RoundingModule.TraverseCount = 2
+        RoundingModule.MarkerNames(0, 1) = "T1" : RoundingModule.MarkerEast(0, 1) = 1100 : RoundingModule.MarkerNorth(0, 1) = 1000
+        SurveyCalculator.MarkerLabelDx(0, 1) = 11 : SurveyCalculator.MarkerLabelDy(0, 1) = 9
+        RoundingModule.TieSetupCount = 1 : RoundingModule.TiesPerSetup(1) = 1
+        RoundingModule.SideShotNames(0, 1) = "S1" : RoundingModule.SideShotEast(0, 1) = 1050 : RoundingModule.SideShotNorth(0, 1) = 1050
+        RoundingModule.SideShotStationEast(1) = 1000 : RoundingModule.SideShotStationNorth(1) = 1000
+        RoundingModule.SideShotStationCount = 1 : RoundingModule.ShotsPerStation(1) = 1
         ' no marks of other jobs (columns 50-59) on the map meanwhile
-        Dim columns = Enumerable.Range(50, 10).Select(Function(c) GetType(SurveyCalculator).GetField("Column" & c & "Count")).ToList()
+        Dim columns = {"KnownPointCount", "WalkPointCount", "IntervalPointCount", "SplitTwoPointCount", "SplitOnePointCount", "DistDistPointCount",
+                       "AzDistPointCount", "AngDistPointCount", "PerpPointCount", "PlacedPointCount"}.Select(Function(c) GetType(SurveyCalculator).GetField(c)).ToList()
         Dim savedColumns = columns.Select(Function(f) f.GetValue(Nothing)).ToList()
         columns.ForEach(Sub(f) f.SetValue(Nothing, 0))
         SurveyCalculator.CurrentCommand = ""
@@ -43,9 +44,9 @@ Public Class HitTestTests
             MapDriver.TapAt(map, New System.Drawing.Point(p.X + 2, p.Y - 8))
             Assert.Equal("", map.label1.Text)
         Finally
-            RoundingModule.IntSlotG = saved(0) : RoundingModule.IntSlotL = saved(1) : RoundingModule.IndexVector(1) = saved(2)
-            RoundingModule.IntSlotI = saved(3) : RoundingModule.IndexTable(1) = saved(4)
-            RoundingModule.SeriesL = savedSeries(0) : RoundingModule.SeriesK = savedSeries(1) : RoundingModule.LabelArray = savedSeries(2)
+            RoundingModule.TraverseCount = saved(0) : RoundingModule.TieSetupCount = saved(1) : RoundingModule.TiesPerSetup(1) = saved(2)
+            RoundingModule.SideShotStationCount = saved(3) : RoundingModule.ShotsPerStation(1) = saved(4)
+            RoundingModule.TraverseEast = savedSeries(0) : RoundingModule.TraverseNorth = savedSeries(1) : RoundingModule.TraverseNames = savedSeries(2)
             For c = 0 To 9
                 columns(c).SetValue(Nothing, savedColumns(c))
             Next

@@ -12,18 +12,18 @@ Public Class KnownCoordinatesTests
     End Sub
 
     Private Shared Sub AssertColumn50(ByVal names As String(), ByVal norths As Double(), ByVal easts As Double())
-        Assert.Equal(names.Length, lanrenix.SurveyCalculator.Column50Count)
+        Assert.Equal(names.Length, lanrenix.SurveyCalculator.KnownPointCount)
         For i = 1 To names.Length
-            Assert.Equal(names(i - 1), lanrenix.RoundingModule.LabelGridB(i, 50))
-            Assert.Equal(norths(i - 1), lanrenix.RoundingModule.MatrixK(i, 50), 6)
-            Assert.Equal(easts(i - 1), lanrenix.RoundingModule.MatrixJ(i, 50), 6)
+            Assert.Equal(names(i - 1), lanrenix.RoundingModule.MarkerNames(i, 50))
+            Assert.Equal(norths(i - 1), lanrenix.RoundingModule.MarkerNorth(i, 50), 6)
+            Assert.Equal(easts(i - 1), lanrenix.RoundingModule.MarkerEast(i, 50), 6)
         Next
         Assert.True(lanrenix.My.Forms.MainForm.CompleteMenuItem.Checked)
     End Sub
 
     <Fact>
     Public Sub TypedRowsBecomeColumn50Points()
-        lanrenix.SurveyCalculator.Column50Count = 0 ' a new job: no known points yet
+        lanrenix.SurveyCalculator.KnownPointCount = 0 ' a new job: no known points yet
         Dim form As New lanrenix.ค่าพิกัดฉาก()
         Try
             FormDriver.Showing(form)
@@ -46,7 +46,7 @@ Public Class KnownCoordinatesTests
         Dim path = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "lanrenix-known-" & Guid.NewGuid().ToString("N") & ".txt")
         Dim numbers = Enumerable.Range(1, 61).ToArray() ' one line more than the form's sixty rows
         File.WriteAllLines(path, numbers.Select(Function(i) "หมุด" & i & "," & (1000.5 + i) & "," & (2000.25 + i)))
-        lanrenix.SurveyCalculator.Column50Count = 0 ' a new job: no known points yet
+        lanrenix.SurveyCalculator.KnownPointCount = 0 ' a new job: no known points yet
         Dim form As New lanrenix.ค่าพิกัดฉาก()
         Try
             FormDriver.Showing(form)

@@ -8,8 +8,8 @@ Public Class OpenTraverseTests
     Private ReadOnly form As OpenTraverseForm
 
     Public Sub New()
-        RoundingModule.IntSlotP = 0
-        RoundingModule.IntSlotG = 0
+        RoundingModule.TraverseKind = 0
+        RoundingModule.TraverseCount = 0
         SurveyCalculator.ClearFlag = 0
         SurveyCalculator.RefreshFlag = 0
         form = New OpenTraverseForm()
@@ -74,14 +74,14 @@ Public Class OpenTraverseTests
 
         Assert.Equal(1, shown.Count)
         Assert.StartsWith("ผ่านเกณฑ์|ACCURACY = 1: 19977", shown(0))
-        Assert.Equal(2, RoundingModule.IntSlotP)
-        Assert.Equal(3, RoundingModule.IntSlotG)
-        Assert.Equal({"A", "P1", "C"}, RoundingModule.LabelArray.Take(3).ToArray())
-        Assert.Equal(1000.0, RoundingModule.SeriesK(0), 6)
-        Assert.Equal(1000.0, RoundingModule.SeriesL(0), 6)
-        Assert.Equal(1000.0, RoundingModule.SeriesK(2), 6)
-        Assert.Equal(1200.0, RoundingModule.SeriesL(2), 6)
-        Assert.Equal(1100.0, RoundingModule.SeriesL(1), 2)
+        Assert.Equal(2, RoundingModule.TraverseKind)
+        Assert.Equal(3, RoundingModule.TraverseCount)
+        Assert.Equal({"A", "P1", "C"}, RoundingModule.TraverseNames.Take(3).ToArray())
+        Assert.Equal(1000.0, RoundingModule.TraverseNorth(0), 6)
+        Assert.Equal(1000.0, RoundingModule.TraverseEast(0), 6)
+        Assert.Equal(1000.0, RoundingModule.TraverseNorth(2), 6)
+        Assert.Equal(1200.0, RoundingModule.TraverseEast(2), 6)
+        Assert.Equal(1100.0, RoundingModule.TraverseEast(1), 2)
         Assert.True(lanrenix.My.Forms.MainForm.ResultOption.Checked)
         Assert.Equal(0, SurveyCalculator.ClearFlag)
     End Sub
@@ -92,7 +92,7 @@ Public Class OpenTraverseTests
 
         Compute()
 
-        Dim seconds = RoundingModule.SeriesP.Take(3).Select(Function(p) Math.Round(p * 3600, 6)).ToArray()
+        Dim seconds = RoundingModule.OpenAngleCorrections.Take(3).Select(Function(p) Math.Round(p * 3600, 6)).ToArray()
         Assert.Equal({-4.0, -3.0, -3.0}, seconds)
     End Sub
 
@@ -126,7 +126,7 @@ Public Class OpenTraverseTests
         Dim shown = Compute()
 
         Assert.Equal({"|กรุณาป้อนค่าภาคทิศเข้าบรรจบ"}, shown)
-        Assert.Equal(0, RoundingModule.IntSlotP)
+        Assert.Equal(0, RoundingModule.TraverseKind)
     End Sub
 
     <Fact>

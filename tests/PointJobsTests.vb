@@ -10,27 +10,27 @@ Public Class PointJobsTests
         restore = Snapshot(MapDriver.Map())
         For column As Integer = 50 To 59
             For row As Integer = 0 To 60
-                RoundingModule.MatrixJ(row, column) = 0
-                RoundingModule.MatrixK(row, column) = 0
-                RoundingModule.LabelGridB(row, column) = ""
-                SurveyCalculator.lq(row, column) = 0
-                SurveyCalculator.lr(row, column) = 0
+                RoundingModule.MarkerEast(row, column) = 0
+                RoundingModule.MarkerNorth(row, column) = 0
+                RoundingModule.MarkerNames(row, column) = ""
+                SurveyCalculator.MarkerLabelDx(row, column) = 0
+                SurveyCalculator.MarkerLabelDy(row, column) = 0
             Next
         Next
-        SurveyCalculator.Column58Count = 1 : SurveyCalculator.Column57Count = 1 : SurveyCalculator.Column56Count = 1
-        SurveyCalculator.Column55Count = 1 : SurveyCalculator.Column54Count = 1 : SurveyCalculator.Column53Count = 1
-        SurveyCalculator.Column52Count = 1 : SurveyCalculator.Column51Count = 1 : SurveyCalculator.Column59Count = 1
-        RoundingModule.IntSlotG = 0 : RoundingModule.IntSlotI = 0 : RoundingModule.IntSlotL = 0
-        RoundingModule.IntSlotP = 0 : RoundingModule.IntSlotO = 0
+        SurveyCalculator.PerpPointCount = 1 : SurveyCalculator.AngDistPointCount = 1 : SurveyCalculator.AzDistPointCount = 1
+        SurveyCalculator.DistDistPointCount = 1 : SurveyCalculator.SplitOnePointCount = 1 : SurveyCalculator.SplitTwoPointCount = 1
+        SurveyCalculator.IntervalPointCount = 1 : SurveyCalculator.WalkPointCount = 1 : SurveyCalculator.PlacedPointCount = 1
+        RoundingModule.TraverseCount = 0 : RoundingModule.SideShotStationCount = 0 : RoundingModule.TieSetupCount = 0
+        RoundingModule.TraverseKind = 0 : RoundingModule.SideShotFlag = 0
         SurveyCalculator.MinEast = 0 : SurveyCalculator.MinNorth = 0 : SurveyCalculator.MaxEast = 0 : SurveyCalculator.MaxNorth = 0 ' as at start: the paint seeds its bounds from column 50 only when they are 0
-        SurveyCalculator.Column50Count = 0
+        SurveyCalculator.KnownPointCount = 0
         For i As Integer = 0 To points.Length - 1 Step 3
-            SurveyCalculator.Column50Count += 1
-            RoundingModule.LabelGridB(SurveyCalculator.Column50Count, 50) = CStr(points(i))
-            RoundingModule.MatrixK(SurveyCalculator.Column50Count, 50) = CDbl(points(i + 1))
-            RoundingModule.MatrixJ(SurveyCalculator.Column50Count, 50) = CDbl(points(i + 2))
+            SurveyCalculator.KnownPointCount += 1
+            RoundingModule.MarkerNames(SurveyCalculator.KnownPointCount, 50) = CStr(points(i))
+            RoundingModule.MarkerNorth(SurveyCalculator.KnownPointCount, 50) = CDbl(points(i + 1))
+            RoundingModule.MarkerEast(SurveyCalculator.KnownPointCount, 50) = CDbl(points(i + 2))
         Next
-        RoundingModule.UnitValue = 1
+        RoundingModule.CombinedScaleFactor = 1
         SurveyCalculator.CurrentCommand = ""
         SurveyCalculator.AllowDuplicateNames = 0
         Dim form As MainForm = MapDriver.Map()
@@ -62,13 +62,13 @@ Public Class PointJobsTests
                                               End Sub
         If form.Menu IsNot Nothing Then collectItems(form.Menu)
         Dim savedItems = items.Select(Function(m) New Object() {m, m.Enabled, m.Checked}).ToList()
-        Dim arrays As Array() = {RoundingModule.MatrixJ, RoundingModule.MatrixK, RoundingModule.LabelGridB, SurveyCalculator.lq, SurveyCalculator.lr}
+        Dim arrays As Array() = {RoundingModule.MarkerEast, RoundingModule.MarkerNorth, RoundingModule.MarkerNames, SurveyCalculator.MarkerLabelDx, SurveyCalculator.MarkerLabelDy}
         Dim copies = arrays.Select(Function(a) CType(a.Clone(), Array)).ToList()
-        Dim counts As Integer() = {SurveyCalculator.Column59Count, SurveyCalculator.Column58Count, SurveyCalculator.Column57Count, SurveyCalculator.Column56Count,
-            SurveyCalculator.Column55Count, SurveyCalculator.Column54Count, SurveyCalculator.Column53Count, SurveyCalculator.Column52Count,
-            SurveyCalculator.Column51Count, SurveyCalculator.Column50Count}
-        Dim unit As Double = RoundingModule.UnitValue
-        Dim slots As Integer() = {RoundingModule.IntSlotG, RoundingModule.IntSlotI, RoundingModule.IntSlotL, RoundingModule.IntSlotP, RoundingModule.IntSlotO}
+        Dim counts As Integer() = {SurveyCalculator.PlacedPointCount, SurveyCalculator.PerpPointCount, SurveyCalculator.AngDistPointCount, SurveyCalculator.AzDistPointCount,
+            SurveyCalculator.DistDistPointCount, SurveyCalculator.SplitOnePointCount, SurveyCalculator.SplitTwoPointCount, SurveyCalculator.IntervalPointCount,
+            SurveyCalculator.WalkPointCount, SurveyCalculator.KnownPointCount}
+        Dim unit As Double = RoundingModule.CombinedScaleFactor
+        Dim slots As Integer() = {RoundingModule.TraverseCount, RoundingModule.SideShotStationCount, RoundingModule.TieSetupCount, RoundingModule.TraverseKind, RoundingModule.SideShotFlag}
         Dim bounds As Double() = {SurveyCalculator.MinEast, SurveyCalculator.MinNorth, SurveyCalculator.MaxEast, SurveyCalculator.MaxNorth}
         Return Sub()
                    For Each entry In saved
@@ -86,13 +86,13 @@ Public Class PointJobsTests
                    For k As Integer = 0 To arrays.Length - 1
                        Array.Copy(copies(k), arrays(k), arrays(k).Length)
                    Next
-                   SurveyCalculator.Column59Count = counts(0) : SurveyCalculator.Column58Count = counts(1) : SurveyCalculator.Column57Count = counts(2)
-                   SurveyCalculator.Column56Count = counts(3) : SurveyCalculator.Column55Count = counts(4) : SurveyCalculator.Column54Count = counts(5)
-                   SurveyCalculator.Column53Count = counts(6) : SurveyCalculator.Column52Count = counts(7) : SurveyCalculator.Column51Count = counts(8)
-                   SurveyCalculator.Column50Count = counts(9)
-                   RoundingModule.UnitValue = unit
-                   RoundingModule.IntSlotG = slots(0) : RoundingModule.IntSlotI = slots(1) : RoundingModule.IntSlotL = slots(2)
-                   RoundingModule.IntSlotP = slots(3) : RoundingModule.IntSlotO = slots(4)
+                   SurveyCalculator.PlacedPointCount = counts(0) : SurveyCalculator.PerpPointCount = counts(1) : SurveyCalculator.AngDistPointCount = counts(2)
+                   SurveyCalculator.AzDistPointCount = counts(3) : SurveyCalculator.DistDistPointCount = counts(4) : SurveyCalculator.SplitOnePointCount = counts(5)
+                   SurveyCalculator.SplitTwoPointCount = counts(6) : SurveyCalculator.IntervalPointCount = counts(7) : SurveyCalculator.WalkPointCount = counts(8)
+                   SurveyCalculator.KnownPointCount = counts(9)
+                   RoundingModule.CombinedScaleFactor = unit
+                   RoundingModule.TraverseCount = slots(0) : RoundingModule.SideShotStationCount = slots(1) : RoundingModule.TieSetupCount = slots(2)
+                   RoundingModule.TraverseKind = slots(3) : RoundingModule.SideShotFlag = slots(4)
                    SurveyCalculator.MinEast = bounds(0) : SurveyCalculator.MinNorth = bounds(1) : SurveyCalculator.MaxEast = bounds(2) : SurveyCalculator.MaxNorth = bounds(3)
                End Sub
     End Function
@@ -158,11 +158,11 @@ Public Class PointJobsTests
             Assert.Equal({"กรุณาป้อนชื่อหมุด"}, Ok(form, form.AddPointButton, ""))
             Assert.Equal({"ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่"}, Ok(form, form.AddPointButton, "A"))
             Assert.Empty(Ok(form, form.AddPointButton, "P"))
-            Assert.Equal(2, SurveyCalculator.Column59Count)
-            Assert.Equal("P", RoundingModule.LabelGridB(1, 59))
-            Assert.Equal(spot, MapDriver.ScreenOf(form, RoundingModule.MatrixJ(1, 59), RoundingModule.MatrixK(1, 59)))
-            Assert.Equal(1040, RoundingModule.MatrixK(1, 59), 1.0)
-            Assert.Equal(1050, RoundingModule.MatrixJ(1, 59), 1.0)
+            Assert.Equal(2, SurveyCalculator.PlacedPointCount)
+            Assert.Equal("P", RoundingModule.MarkerNames(1, 59))
+            Assert.Equal(spot, MapDriver.ScreenOf(form, RoundingModule.MarkerEast(1, 59), RoundingModule.MarkerNorth(1, 59)))
+            Assert.Equal(1040, RoundingModule.MarkerNorth(1, 59), 1.0)
+            Assert.Equal(1050, RoundingModule.MarkerEast(1, 59), 1.0)
         Finally
             Finish(form)
         End Try
@@ -177,7 +177,7 @@ Public Class PointJobsTests
             form.mnPen.PerformClick()
             Assert.Equal({"กรุณาป้อนค่าความสูงเฉลี่ย เป็นตัวเลขเท่านั้น"}, Ok(form, form.ActionButton, "0.9996", ""))
             Assert.Empty(Ok(form, form.ActionButton, "0.9996", "100"))
-            Assert.Equal(0.9996 * 6358211.105 / (6358211.105 + 100), RoundingModule.UnitValue, 12)
+            Assert.Equal(0.9996 * 6358211.105 / (6358211.105 + 100), RoundingModule.CombinedScaleFactor, 12)
         Finally
             Finish(form)
         End Try
@@ -196,10 +196,10 @@ Public Class PointJobsTests
             Assert.True(form.pnlInput.Visible)
             Assert.Equal({"ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่"}, Ok(form, form.ActionButton, "C"))
             Ok(form, form.ActionButton, "X") ' the perpendicular block's blanked "" (Form1.3.vb:400) then also asks for a name
-            Assert.Equal(2, SurveyCalculator.Column59Count)
-            Assert.Equal("X", RoundingModule.LabelGridB(1, 59))
-            Assert.Equal(1050, RoundingModule.MatrixK(1, 59), 6)
-            Assert.Equal(1050, RoundingModule.MatrixJ(1, 59), 6)
+            Assert.Equal(2, SurveyCalculator.PlacedPointCount)
+            Assert.Equal("X", RoundingModule.MarkerNames(1, 59))
+            Assert.Equal(1050, RoundingModule.MarkerNorth(1, 59), 6)
+            Assert.Equal(1050, RoundingModule.MarkerEast(1, 59), 6)
             Assert.Equal("", SurveyCalculator.CurrentCommand)
             ' a line along one north (A to C) crosses the line from D through X at C's place
             form.intersectionMenuItem.PerformClick()
@@ -208,9 +208,9 @@ Public Class PointJobsTests
             MapDriver.Tap(form, 1000, 1100)
             MapDriver.Tap(form, 1050, 1050)
             Ok(form, form.ActionButton, "Y")
-            Assert.Equal("Y", RoundingModule.LabelGridB(2, 59))
-            Assert.Equal(1000, RoundingModule.MatrixK(2, 59), 6)
-            Assert.Equal(1100, RoundingModule.MatrixJ(2, 59), 6)
+            Assert.Equal("Y", RoundingModule.MarkerNames(2, 59))
+            Assert.Equal(1000, RoundingModule.MarkerNorth(2, 59), 6)
+            Assert.Equal(1100, RoundingModule.MarkerEast(2, 59), 6)
         Finally
             Finish(form)
         End Try
@@ -227,10 +227,10 @@ Public Class PointJobsTests
             MapDriver.Tap(form, 1200, 1100)
             Assert.Equal({"กรุณาป้อนชื่อหมุด"}, Ok(form, form.ActionButton, ""))
             Assert.Empty(Ok(form, form.ActionButton, "F"))
-            Assert.Equal(2, SurveyCalculator.Column58Count)
-            Assert.Equal("F", RoundingModule.LabelGridB(1, 58))
-            Assert.Equal(1020, RoundingModule.MatrixK(1, 58), 6)
-            Assert.Equal(1040, RoundingModule.MatrixJ(1, 58), 6)
+            Assert.Equal(2, SurveyCalculator.PerpPointCount)
+            Assert.Equal("F", RoundingModule.MarkerNames(1, 58))
+            Assert.Equal(1020, RoundingModule.MarkerNorth(1, 58), 6)
+            Assert.Equal(1040, RoundingModule.MarkerEast(1, 58), 6)
         Finally
             Finish(form)
         End Try
@@ -247,10 +247,10 @@ Public Class PointJobsTests
             Assert.True(form.pnlInput.Visible)
             Assert.Equal({"กรุณาป้อนมุมราบ เป็นตัวเลขเท่านั้น"}, Ok(form, form.ActionButton, "a", "50", "Q"))
             Assert.Empty(Ok(form, form.ActionButton, "90.3000", "50", "Q"))
-            Assert.Equal(2, SurveyCalculator.Column57Count)
-            Assert.Equal("Q", RoundingModule.LabelGridB(1, 57))
-            Assert.Equal(1000 + 50 * Math.Cos(90.5 * Math.PI / 180), RoundingModule.MatrixK(1, 57), 6)
-            Assert.Equal(1000 + 50 * Math.Sin(90.5 * Math.PI / 180), RoundingModule.MatrixJ(1, 57), 6)
+            Assert.Equal(2, SurveyCalculator.AngDistPointCount)
+            Assert.Equal("Q", RoundingModule.MarkerNames(1, 57))
+            Assert.Equal(1000 + 50 * Math.Cos(90.5 * Math.PI / 180), RoundingModule.MarkerNorth(1, 57), 6)
+            Assert.Equal(1000 + 50 * Math.Sin(90.5 * Math.PI / 180), RoundingModule.MarkerEast(1, 57), 6)
         Finally
             Finish(form)
         End Try
@@ -266,10 +266,10 @@ Public Class PointJobsTests
             Assert.True(form.pnlInput.Visible)
             Assert.Equal({"กรุณาป้อนชื่อหมุด"}, Ok(form, form.ActionButton, "45.0000", "100", ""))
             Assert.Empty(Ok(form, form.ActionButton, "45.0000", "100", "P1"))
-            Assert.Equal(2, SurveyCalculator.Column56Count)
-            Assert.Equal("P1", RoundingModule.LabelGridB(1, 56))
-            Assert.Equal(1070.711, RoundingModule.MatrixK(1, 56), 3)
-            Assert.Equal(1070.711, RoundingModule.MatrixJ(1, 56), 3)
+            Assert.Equal(2, SurveyCalculator.AzDistPointCount)
+            Assert.Equal("P1", RoundingModule.MarkerNames(1, 56))
+            Assert.Equal(1070.711, RoundingModule.MarkerNorth(1, 56), 3)
+            Assert.Equal(1070.711, RoundingModule.MarkerEast(1, 56), 3)
         Finally
             Finish(form)
         End Try
@@ -286,10 +286,10 @@ Public Class PointJobsTests
             MapDriver.Tap(form, 1100, 1000)
             Assert.Empty(Ok(form, form.ActionButton, "80"))
             Assert.Empty(Ok(form, form.AddPointButton, "T"))
-            Assert.Equal(2, SurveyCalculator.Column55Count)
-            Assert.Equal("T", RoundingModule.LabelGridB(1, 55))
-            Assert.Equal(952, RoundingModule.MatrixK(1, 55), 6)
-            Assert.Equal(1036, RoundingModule.MatrixJ(1, 55), 6)
+            Assert.Equal(2, SurveyCalculator.DistDistPointCount)
+            Assert.Equal("T", RoundingModule.MarkerNames(1, 55))
+            Assert.Equal(952, RoundingModule.MarkerNorth(1, 55), 6)
+            Assert.Equal(1036, RoundingModule.MarkerEast(1, 55), 6)
             ' the next point from two distances may not take T's name
             form.triangleDistancesMenuItem.PerformClick()
             MapDriver.Tap(form, 1000, 1000)
@@ -297,7 +297,7 @@ Public Class PointJobsTests
             MapDriver.Tap(form, 1100, 1000)
             Ok(form, form.ActionButton, "80")
             Assert.Equal({"ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่"}, Ok(form, form.AddPointButton, "T"))
-            Assert.Equal(2, SurveyCalculator.Column55Count)
+            Assert.Equal(2, SurveyCalculator.DistDistPointCount)
         Finally
             Finish(form)
         End Try
@@ -314,7 +314,7 @@ Public Class PointJobsTests
             Assert.Empty(Ok(form, form.ActionButton, "10"))
             MapDriver.Tap(form, 1100, 1000)
             Assert.Equal({" ความยาวด้านไม่ถูกต้อง"}, Ok(form, form.ActionButton, "10"))
-            Assert.Equal(1, SurveyCalculator.Column55Count)
+            Assert.Equal(1, SurveyCalculator.DistDistPointCount)
             Assert.Equal("", SurveyCalculator.CurrentCommand)
             Assert.False(form.pnlInput.Visible)
         Finally
@@ -338,10 +338,10 @@ Public Class PointJobsTests
             Assert.Equal({"กรุณาป้อนเนื้อที่ เป็นตัวเลขเท่านั้น"}, Ok(form, form.ActionButton, "x"))
             Assert.Empty(Ok(form, form.ActionButton, "0.200"))
             Assert.Empty(Ok(form, form.AddPointButton, "N1"))
-            Assert.Equal(2, SurveyCalculator.Column54Count)
-            Assert.Equal("N1", RoundingModule.LabelGridB(1, 54))
-            Assert.Equal(1040, RoundingModule.MatrixK(1, 54), 3)
-            Assert.Equal(1020, RoundingModule.MatrixJ(1, 54), 3)
+            Assert.Equal(2, SurveyCalculator.SplitOnePointCount)
+            Assert.Equal("N1", RoundingModule.MarkerNames(1, 54))
+            Assert.Equal(1040, RoundingModule.MarkerNorth(1, 54), 3)
+            Assert.Equal(1020, RoundingModule.MarkerEast(1, 54), 3)
         Finally
             Finish(form)
         End Try
@@ -360,7 +360,7 @@ Public Class PointJobsTests
             MapDriver.Tap(form, 1040, 1040)
             MapDriver.Tap(form, 1000, 1040)
             Assert.Equal({"ค่าที่คำนวณได้ ไม่อยู่ในเส้นonline ที่กำหนด "}, Ok(form, form.ActionButton, "1.000"))
-            Assert.Equal(1, SurveyCalculator.Column54Count)
+            Assert.Equal(1, SurveyCalculator.SplitOnePointCount)
         Finally
             Finish(form)
         End Try
@@ -386,12 +386,12 @@ Public Class PointJobsTests
             Assert.Empty(Ok(form, form.AddPointButton, "X1"))
             Assert.Empty(Ok(form, form.btnNext, "X2"))
             Dim h As Double = (60 - Math.Sqrt(2600)) / 0.5
-            Assert.Equal(3, SurveyCalculator.Column53Count)
-            Assert.Equal(1000 + h, RoundingModule.MatrixK(1, 53), 3)
-            Assert.Equal(1000, RoundingModule.MatrixJ(1, 53), 3)
-            Assert.Equal(1000 + h, RoundingModule.MatrixK(2, 53), 3)
-            Assert.Equal(1060 - 0.5 * h, RoundingModule.MatrixJ(2, 53), 3)
-            Assert.Equal({"X1", "X2"}, {RoundingModule.LabelGridB(1, 53), RoundingModule.LabelGridB(2, 53)}.OrderBy(Function(n) n))
+            Assert.Equal(3, SurveyCalculator.SplitTwoPointCount)
+            Assert.Equal(1000 + h, RoundingModule.MarkerNorth(1, 53), 3)
+            Assert.Equal(1000, RoundingModule.MarkerEast(1, 53), 3)
+            Assert.Equal(1000 + h, RoundingModule.MarkerNorth(2, 53), 3)
+            Assert.Equal(1060 - 0.5 * h, RoundingModule.MarkerEast(2, 53), 3)
+            Assert.Equal({"X1", "X2"}, {RoundingModule.MarkerNames(1, 53), RoundingModule.MarkerNames(2, 53)}.OrderBy(Function(n) n))
         Finally
             Finish(form)
         End Try
@@ -414,9 +414,9 @@ Public Class PointJobsTests
             find("txtsta0").Text = "w1"
             find("txtangle0").Text = "50"
             Assert.Empty(FormDriver.Answering(Sub() walk.ComputeButton.PerformClick()))
-            Assert.Equal("w1", RoundingModule.LabelGridB(1, 51))
-            Assert.Equal(1030, RoundingModule.MatrixK(1, 51), 6)
-            Assert.Equal(1040, RoundingModule.MatrixJ(1, 51), 6)
+            Assert.Equal("w1", RoundingModule.MarkerNames(1, 51))
+            Assert.Equal(1030, RoundingModule.MarkerNorth(1, 51), 6)
+            Assert.Equal(1040, RoundingModule.MarkerEast(1, 51), 6)
         Finally
             walk.Visible = False
             Finish(form)
@@ -456,11 +456,11 @@ Public Class PointJobsTests
             form.idthry.Text = "80"
             form.height1.Text = "90.0000"
             Assert.Empty(FormDriver.Answering(Sub() MapDriver.ClickOn(form.btnfindstation)))
-            Assert.Equal(952, RoundingModule.MatrixK(1, 59), 6)
-            Assert.Equal(1036, RoundingModule.MatrixJ(1, 59), 6)
+            Assert.Equal(952, RoundingModule.MarkerNorth(1, 59), 6)
+            Assert.Equal(1036, RoundingModule.MarkerEast(1, 59), 6)
             Assert.Empty(Ok(form, form.AddPointButton, "S"))
-            Assert.Equal(2, SurveyCalculator.Column59Count)
-            Assert.Equal("S", RoundingModule.LabelGridB(1, 59))
+            Assert.Equal(2, SurveyCalculator.PlacedPointCount)
+            Assert.Equal("S", RoundingModule.MarkerNames(1, 59))
         Finally
             Finish(form)
         End Try
@@ -484,7 +484,7 @@ Public Class PointJobsTests
             form.idthry.Text = "50"
             form.height1.Text = "0.0000"
             Assert.Equal({" ความยาวด้านไม่ถูกต้อง"}, FormDriver.Answering(Sub() MapDriver.ClickOn(form.btnfindstation)))
-            Assert.Equal(0.0, RoundingModule.MatrixK(1, 59))
+            Assert.Equal(0.0, RoundingModule.MarkerNorth(1, 59))
             Assert.False(form.pnlInput.Visible)
             Assert.Equal("", SurveyCalculator.CurrentCommand)
         Finally
@@ -507,8 +507,8 @@ Public Class PointJobsTests
             form.height1.Text = "90.0000"
             MapDriver.ClickOn(form.EXS)
             Assert.Empty(FormDriver.Answering(Sub() MapDriver.ClickOn(form.btnfindstation)))
-            Assert.Equal(952, RoundingModule.MatrixK(1, 59), 6)
-            Assert.Equal(1036, RoundingModule.MatrixJ(1, 59), 6)
+            Assert.Equal(952, RoundingModule.MarkerNorth(1, 59), 6)
+            Assert.Equal(1036, RoundingModule.MarkerEast(1, 59), 6)
         Finally
             Finish(form)
         End Try

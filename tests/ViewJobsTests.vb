@@ -15,18 +15,18 @@ Public Class ViewJobsTests
     Public Sub New()
         form = MapDriver.Map()
         form.ResetGrid()
-        RoundingModule.IntSlotP = 1
-        RoundingModule.IntSlotG = 4
-        ReDim RoundingModule.LabelArray(4), RoundingModule.SeriesN(4), RoundingModule.SeriesE(4), RoundingModule.SeriesB(4), RoundingModule.SeriesK(4), RoundingModule.SeriesL(4)
+        RoundingModule.TraverseKind = 1
+        RoundingModule.TraverseCount = 4
+        ReDim RoundingModule.TraverseNames(4), RoundingModule.TraverseAngles(4), RoundingModule.TraverseDistances(4), RoundingModule.TraverseAzimuths(4), RoundingModule.TraverseNorth(4), RoundingModule.TraverseEast(4)
         For i As Integer = 0 To 3
-            RoundingModule.LabelArray(i) = Names(i)
-            RoundingModule.SeriesK(i) = North(i)
-            RoundingModule.SeriesL(i) = East(i)
+            RoundingModule.TraverseNames(i) = Names(i)
+            RoundingModule.TraverseNorth(i) = North(i)
+            RoundingModule.TraverseEast(i) = East(i)
         Next
-        SurveyCalculator.Column50Count = 1
-        RoundingModule.LabelGridB(1, 50) = "K1"
-        RoundingModule.MatrixK(1, 50) = 1050
-        RoundingModule.MatrixJ(1, 50) = 2050
+        SurveyCalculator.KnownPointCount = 1
+        RoundingModule.MarkerNames(1, 50) = "K1"
+        RoundingModule.MarkerNorth(1, 50) = 1050
+        RoundingModule.MarkerEast(1, 50) = 2050
         SurveyCalculator.CurrentCommand = ""
         SurveyCalculator.lastestsave = 1
         form.Refresh()
@@ -37,7 +37,7 @@ Public Class ViewJobsTests
         SurveyCalculator.ToolMode = ""
         MapDriver.ClickOn(form.MenuItem62)
         form.ResetGrid()
-        SurveyCalculator.Column50Count = 0
+        SurveyCalculator.KnownPointCount = 0
         form.Refresh()
     End Sub
 
@@ -88,10 +88,10 @@ Public Class ViewJobsTests
     <Fact>
     Public Sub J10_DetailPointsAloneAreFittedToTheirOwnExtent()
         form.ResetGrid() ' a job of side shots only, away from the square drawn before
-        SurveyCalculator.Column50Count = 0
-        RoundingModule.IntSlotL = 1 : RoundingModule.IndexVector(1) = 2
-        RoundingModule.LabelGridB(0, 1) = "D1" : RoundingModule.MatrixJ(0, 1) = 5000 : RoundingModule.MatrixK(0, 1) = 3000
-        RoundingModule.LabelGridB(1, 1) = "D2" : RoundingModule.MatrixJ(1, 1) = 5100 : RoundingModule.MatrixK(1, 1) = 3100
+        SurveyCalculator.KnownPointCount = 0
+        RoundingModule.TieSetupCount = 1 : RoundingModule.TiesPerSetup(1) = 2
+        RoundingModule.MarkerNames(0, 1) = "D1" : RoundingModule.MarkerEast(0, 1) = 5000 : RoundingModule.MarkerNorth(0, 1) = 3000
+        RoundingModule.MarkerNames(1, 1) = "D2" : RoundingModule.MarkerEast(1, 1) = 5100 : RoundingModule.MarkerNorth(1, 1) = 3100
         form.Refresh()
         Assert.Equal(100 * 5 / 3, SurveyCalculator.ࡉ, 6) ' the data's 100 m padded by a third on each side
         AssertNear(Centre(), MapDriver.ScreenOf(form, 5050, 3050))

@@ -9,7 +9,7 @@ Public Class WalkTests
         lanrenix.SurveyCalculator.OnlineN2 = 1060
         lanrenix.SurveyCalculator.OnlineE2 = 2080
         lanrenix.SurveyCalculator.OnlineDistance = 100
-        lanrenix.SurveyCalculator.Column51Count = 1
+        lanrenix.SurveyCalculator.WalkPointCount = 1
     End Sub
 
     <Fact>
@@ -35,15 +35,15 @@ Public Class WalkTests
             Dim shown = FormDriver.Answering(Sub() form.ComputeButton.PerformClick())
             Assert.Empty(shown)
 
-            Assert.Equal(4, lanrenix.SurveyCalculator.Column51Count)
-            Assert.Equal("w1", lanrenix.RoundingModule.LabelGridB(1, 51))
-            Assert.Equal(1015, lanrenix.RoundingModule.MatrixK(1, 51), 6)
-            Assert.Equal(2020, lanrenix.RoundingModule.MatrixJ(1, 51), 6)
-            Assert.Equal("w2", lanrenix.RoundingModule.LabelGridB(2, 51))
-            Assert.Equal(1036, lanrenix.RoundingModule.MatrixK(2, 51), 6)
-            Assert.Equal(2048, lanrenix.RoundingModule.MatrixJ(2, 51), 6)
-            Assert.Equal(1048, lanrenix.RoundingModule.MatrixK(3, 51), 6)
-            Assert.Equal(2064, lanrenix.RoundingModule.MatrixJ(3, 51), 6)
+            Assert.Equal(4, lanrenix.SurveyCalculator.WalkPointCount)
+            Assert.Equal("w1", lanrenix.RoundingModule.MarkerNames(1, 51))
+            Assert.Equal(1015, lanrenix.RoundingModule.MarkerNorth(1, 51), 6)
+            Assert.Equal(2020, lanrenix.RoundingModule.MarkerEast(1, 51), 6)
+            Assert.Equal("w2", lanrenix.RoundingModule.MarkerNames(2, 51))
+            Assert.Equal(1036, lanrenix.RoundingModule.MarkerNorth(2, 51), 6)
+            Assert.Equal(2048, lanrenix.RoundingModule.MarkerEast(2, 51), 6)
+            Assert.Equal(1048, lanrenix.RoundingModule.MarkerNorth(3, 51), 6)
+            Assert.Equal(2064, lanrenix.RoundingModule.MarkerEast(3, 51), 6)
             Dim map = lanrenix.My.Forms.MainForm
             Assert.True(map.Ԍ.Checked)
             Assert.True(map.Visible)
@@ -66,17 +66,17 @@ Public Class WalkTests
             Next
             form.txtanglefinal.Text = ""
             Assert.Equal({"กรุณาป้อนค่าตัวเลขเท่านั้น"}, FormDriver.Answering(Sub() form.ComputeButton.PerformClick()))
-            Assert.Equal(1, lanrenix.SurveyCalculator.Column51Count)
+            Assert.Equal(1, lanrenix.SurveyCalculator.WalkPointCount)
             form.txtanglefinal.Text = "200" ' measured twice the computed 100: every mark at half its chainage
             Assert.Empty(FormDriver.Answering(Sub() form.ComputeButton.PerformClick()))
 
-            Assert.Equal(61, lanrenix.SurveyCalculator.Column51Count)
-            Assert.Equal("wk2", lanrenix.RoundingModule.LabelGridB(2, 51))
-            Assert.Equal(1000.3, lanrenix.RoundingModule.MatrixK(2, 51), 6)
-            Assert.Equal(2000.4, lanrenix.RoundingModule.MatrixJ(2, 51), 6)
-            Assert.Equal("wk60", lanrenix.RoundingModule.LabelGridB(60, 51))
-            Assert.Equal(1017.7, lanrenix.RoundingModule.MatrixK(60, 51), 6)
-            Assert.Equal(2023.6, lanrenix.RoundingModule.MatrixJ(60, 51), 6)
+            Assert.Equal(61, lanrenix.SurveyCalculator.WalkPointCount)
+            Assert.Equal("wk2", lanrenix.RoundingModule.MarkerNames(2, 51))
+            Assert.Equal(1000.3, lanrenix.RoundingModule.MarkerNorth(2, 51), 6)
+            Assert.Equal(2000.4, lanrenix.RoundingModule.MarkerEast(2, 51), 6)
+            Assert.Equal("wk60", lanrenix.RoundingModule.MarkerNames(60, 51))
+            Assert.Equal(1017.7, lanrenix.RoundingModule.MarkerNorth(60, 51), 6)
+            Assert.Equal(2023.6, lanrenix.RoundingModule.MarkerEast(60, 51), 6)
         Finally
             form.Dispose()
             lanrenix.My.Forms.MainForm.Visible = False
