@@ -4,32 +4,32 @@ Partial Public Class OpenTraverseForm
 
     Private Sub OnCalculateClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btncompute.Click
         Beep()
-        SelectedIndex = 0
-        BLK3 = 0
-        PointCount = 0
+        FirstBlankStationRow = 0
+        FirstBlankAngleRow = 0
+        FirstBlankDistanceRow = 0
         Do
-            SelectedIndex = SelectedIndex + 1
-            If SelectedIndex = 61 And TB11(59).Text <> "" Then Exit Do
-        Loop While TB11(SelectedIndex - 1).Text <> ""
+            FirstBlankStationRow = FirstBlankStationRow + 1
+            If FirstBlankStationRow = 61 And StationTextBoxes(59).Text <> "" Then Exit Do
+        Loop While StationTextBoxes(FirstBlankStationRow - 1).Text <> ""
         Do
-            BLK3 = BLK3 + 1
-            If BLK3 = 61 And AngleTextBoxes(59).Text <> "" Then Exit Do
-        Loop While AngleTextBoxes(BLK3 - 1).Text <> ""
+            FirstBlankAngleRow = FirstBlankAngleRow + 1
+            If FirstBlankAngleRow = 61 And AngleTextBoxes(59).Text <> "" Then Exit Do
+        Loop While AngleTextBoxes(FirstBlankAngleRow - 1).Text <> ""
         Do
-            PointCount = PointCount + 1
-            If PointCount = 61 And DistanceTextBoxes(59).Text <> "" Then Exit Do
-        Loop While DistanceTextBoxes(PointCount - 1).Text <> ""
+            FirstBlankDistanceRow = FirstBlankDistanceRow + 1
+            If FirstBlankDistanceRow = 61 And DistanceTextBoxes(59).Text <> "" Then Exit Do
+        Loop While DistanceTextBoxes(FirstBlankDistanceRow - 1).Text <> ""
 
-        If SelectedIndex < BLK3 Then
-            If BLK3 >= PointCount Then
-                TraverseCount = BLK3 - 1
+        If FirstBlankStationRow < FirstBlankAngleRow Then
+            If FirstBlankAngleRow >= FirstBlankDistanceRow Then
+                TraverseCount = FirstBlankAngleRow - 1
             Else
-                TraverseCount = PointCount - 1
+                TraverseCount = FirstBlankDistanceRow - 1
             End If
-        ElseIf SelectedIndex < PointCount Then
-            TraverseCount = PointCount - 1
+        ElseIf FirstBlankStationRow < FirstBlankDistanceRow Then
+            TraverseCount = FirstBlankDistanceRow - 1
         Else
-            TraverseCount = SelectedIndex - 1
+            TraverseCount = FirstBlankStationRow - 1
         End If
         If SurveyCalculator.EnteredCode <> SurveyCalculator.ExpectedCode Then
             Me.Visible = False
@@ -39,9 +39,9 @@ Partial Public Class OpenTraverseForm
             Exit Sub
         End If
 
-        _savedStateB = 0
-        _savedStateA = 0
-        _savedStateC = 0
+        _headerInputError = 0
+        _duplicateNameError = 0
+        _rowInputError = 0
         KFactorText = DataK.Text
         MeanHeightText = DataHAv.Text
         OpenBacksightName = DataName1.Text
@@ -53,76 +53,76 @@ Partial Public Class OpenTraverseForm
         End If
 
         If DataName1.Text = "" Then
-            _savedStateB = 1
+            _headerInputError = 1
             MessageBox.Show("กรุณาป้อนชื่อหมุดธงหลัง", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1581175435), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataName1.Focus()
         End If
         If DataName2.Text = "" Then
-            _savedStateB = 1
+            _headerInputError = 1
             MessageBox.Show("กรุณาป้อนชื่อหมุดแรกออก", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 844715634), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataName2.Focus()
         End If
         If DataName3.Text = "" Then
-            _savedStateB = 1
+            _headerInputError = 1
             MessageBox.Show("กรุณาป้อนชื่อหมุดแรกเข้าบรรจบ", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 2057998221), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataName3.Focus()
         End If
         If DataName4.Text = "" Then
-            _savedStateB = 1
+            _headerInputError = 1
             MessageBox.Show("กรุณาป้อนชื่อหมุดธงหน้า", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 531442984), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataName4.Focus()
         End If
-        If ElevNOut.Text = "" Then
-            _savedStateB = 1
+        If DataAzimuthOut.Text = "" Then
+            _headerInputError = 1
             MessageBox.Show("กรุณาป้อนค่าภาคทิศแรกออก", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 622686804), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            ElevNOut.Focus()
-        ElseIf Not IsNumeric(ElevNOut.Text) Then
-            _savedStateB = 1
+            DataAzimuthOut.Focus()
+        ElseIf Not IsNumeric(DataAzimuthOut.Text) Then
+            _headerInputError = 1
             MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1124278534), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            ElevNOut.Focus()
+            DataAzimuthOut.Focus()
         End If
         If DataNOut.Text = "" Then
-            _savedStateB = 1
+            _headerInputError = 1
             MessageBox.Show("กรุณาป้อนค่าพิกัดทิศเหนือของหมุดแรกออก", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1700085687), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataNOut.Focus()
         ElseIf Not IsNumeric(DataNOut.Text) Then
-            _savedStateB = 1
+            _headerInputError = 1
             MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1429134379), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataNOut.Focus()
         End If
         If DataEOut.Text = "" Then
-            _savedStateB = 1
+            _headerInputError = 1
             MessageBox.Show("กรุณาป้อนค่าพิกัดทิศตะวันออกของหมุดแรกออก", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1208137392), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataEOut.Focus()
         ElseIf Not IsNumeric(DataEOut.Text) Then
-            _savedStateB = 1
+            _headerInputError = 1
             MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1769615596), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataEOut.Focus()
         End If
-        If ElevNIn.Text = "" Then
-            _savedStateB = 1
+        If DataAzimuthIn.Text = "" Then
+            _headerInputError = 1
             MessageBox.Show("กรุณาป้อนค่าภาคทิศเข้าบรรจบ", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1947478524), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            ElevNIn.Focus()
-        ElseIf Not IsNumeric(ElevNIn.Text) Then
-            _savedStateB = 1
+            DataAzimuthIn.Focus()
+        ElseIf Not IsNumeric(DataAzimuthIn.Text) Then
+            _headerInputError = 1
             MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 951459086), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            ElevNIn.Focus()
+            DataAzimuthIn.Focus()
         End If
         If DataK.Text = "" Then
-            _savedStateB = 1
+            _headerInputError = 1
             MessageBox.Show("กรุณาป้อนค่า K", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 977502125), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataK.Focus()
         ElseIf Not IsNumeric(DataK.Text) Then
-            _savedStateB = 1
+            _headerInputError = 1
             MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 142564321), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataK.Focus()
         End If
         If DataHAv.Text = "" Then
-            _savedStateB = 1
+            _headerInputError = 1
             MessageBox.Show("กรุณาป้อนค่าความสูงเฉลี่ย", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1149416279), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataHAv.Focus()
         ElseIf Not IsNumeric(DataHAv.Text) Then
-            _savedStateB = 1
+            _headerInputError = 1
             MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1762085686), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataHAv.Focus()
         End If
@@ -130,20 +130,20 @@ Partial Public Class OpenTraverseForm
             Me.Visible = False
         End If
         If DataNIn.Text = "" Then
-            _savedStateB = 1
+            _headerInputError = 1
             MessageBox.Show("กรุณาป้อนค่าพิกัดทิศเหนือของหมุดเข้าบรรจบ", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1419452829), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataNIn.Focus()
         ElseIf Not IsNumeric(DataNIn.Text) Then
-            _savedStateB = 1
+            _headerInputError = 1
             MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1490639320), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataNIn.Focus()
         End If
         If DataEIn.Text = "" Then
-            _savedStateB = 1
+            _headerInputError = 1
             MessageBox.Show("กรุณาป้อนค่าพิกัดทิศตะวันออกของหมุดเข้าบรรจบ", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1345930730), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataEIn.Focus()
         ElseIf Not IsNumeric(DataEIn.Text) Then
-            _savedStateB = 1
+            _headerInputError = 1
             MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 23395075), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataEIn.Focus()
         End If
@@ -151,9 +151,9 @@ Partial Public Class OpenTraverseForm
             Me.Visible = False
         End If
 
-        If _savedStateB <> 1 Then
-            OpenStartAzimuth = CDbl(ElevNOut.Text)
-            OpenEndAzimuth = CDbl(ElevNIn.Text)
+        If _headerInputError <> 1 Then
+            OpenStartAzimuth = CDbl(DataAzimuthOut.Text)
+            OpenEndAzimuth = CDbl(DataAzimuthIn.Text)
             ScaleFactorK = CDbl(DataK.Text)
             MeanHeight = CDbl(DataHAv.Text)
             OpenStartN = CDbl(DataNOut.Text)
@@ -179,8 +179,8 @@ Partial Public Class OpenTraverseForm
             ReDim TraverseEast(TraverseCount)
 
             For SharedLoopI = 1 To TraverseCount
-                If TB11(SharedLoopI - 1).Text = "" Then
-                    _savedStateC = 1
+                If StationTextBoxes(SharedLoopI - 1).Text = "" Then
+                    _rowInputError = 1
                     MessageBox.Show("กรุณาป้อนชื่อหมุด ลำดับที่ " & SharedLoopI, xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1380318059), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                     If Not InputPanel1.Enabled Then
                         InputPanel1.Enabled = True
@@ -188,7 +188,7 @@ Partial Public Class OpenTraverseForm
                 End If
                 If AngleTextBoxes(SharedLoopI - 1).Text <> "" Then
                     If Not IsNumeric(AngleTextBoxes(SharedLoopI - 1).Text) Then
-                        _savedStateC = 1
+                        _rowInputError = 1
                         MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 30794842), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                         VScrollBar1.Value = CInt(Fix((SharedLoopI - 1) / 4))
                         AngleTextBoxes(SharedLoopI - 1).Focus()
@@ -197,19 +197,19 @@ Partial Public Class OpenTraverseForm
                         End If
                     End If
                 Else
-                    _savedStateC = 1
+                    _rowInputError = 1
                     MessageBox.Show("กรุณาป้อนค่ามุมราบ ลำดับที่ " & SharedLoopI, xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1416436863), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 End If
             Next
             For SharedLoopI = 1 To TraverseCount
                 If DistanceTextBoxes(SharedLoopI - 1).Text = "" Then
-                    _savedStateC = 1
+                    _rowInputError = 1
                     MessageBox.Show("กรุณาป้อนระยะทาง ลำดับที่ " & SharedLoopI, xb9d8bb5e6df032aa.ResourceStrings.GetText("", 192789061), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                     If Not InputPanel1.Enabled Then
                         InputPanel1.Enabled = True
                     End If
                 ElseIf Not IsNumeric(DistanceTextBoxes(SharedLoopI - 1).Text) Then
-                    _savedStateC = 1
+                    _rowInputError = 1
                     MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1952121052), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                     VScrollBar1.Value = CInt(Fix((SharedLoopI - 1) / 4))
                     DistanceTextBoxes(SharedLoopI - 1).Focus()
@@ -219,9 +219,9 @@ Partial Public Class OpenTraverseForm
                 End If
             Next
 
-            If _savedStateC <> 1 Then
+            If _rowInputError <> 1 Then
                 For SharedLoopI = 1 To TraverseCount
-                    TraverseNames(SharedLoopI - 1) = TB11(SharedLoopI - 1).Text
+                    TraverseNames(SharedLoopI - 1) = StationTextBoxes(SharedLoopI - 1).Text
                     TraverseAngles(SharedLoopI - 1) = CDbl(AngleTextBoxes(SharedLoopI - 1).Text)
                     TraverseDistances(SharedLoopI - 1) = CDbl(DistanceTextBoxes(SharedLoopI - 1).Text)
                 Next
@@ -229,26 +229,26 @@ Partial Public Class OpenTraverseForm
                     For SharedLoopJ = SharedLoopI To TraverseCount - 1
                         If TraverseNames(SharedLoopI - 1) = TraverseNames(SharedLoopJ) Then
                             If TraverseNames(SharedLoopJ) <> TraverseNames(TraverseCount - 1) Then
-                                _savedStateA = 2
+                                _duplicateNameError = 2
                                 MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อหมุดใหม่", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 837405601), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                                 VScrollBar1.Value = CInt(Fix(SharedLoopJ / 4))
-                                TB11(SharedLoopJ).Focus()
+                                StationTextBoxes(SharedLoopJ).Focus()
                                 If Not InputPanel1.Enabled Then
                                     InputPanel1.Enabled = True
                                 End If
                             ElseIf TraverseNames(SharedLoopI - 1) = TraverseNames(0) Then
-                                _savedStateA = 2
+                                _duplicateNameError = 2
                                 MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อหมุดใหม่", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 684741001), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                                 VScrollBar1.Value = CInt(Fix((TraverseCount - 1) / 4))
-                                TB11(TraverseCount - 1).Focus()
+                                StationTextBoxes(TraverseCount - 1).Focus()
                                 If Not InputPanel1.Enabled Then
                                     InputPanel1.Enabled = True
                                 End If
                             Else
-                                _savedStateA = 2
+                                _duplicateNameError = 2
                                 MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อหมุดใหม่", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 360004855), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                                 VScrollBar1.Value = CInt(Fix((SharedLoopI - 1) / 4))
-                                TB11(SharedLoopI - 1).Focus()
+                                StationTextBoxes(SharedLoopI - 1).Focus()
                                 If Not InputPanel1.Enabled Then
                                     InputPanel1.Enabled = True
                                 End If
@@ -257,7 +257,7 @@ Partial Public Class OpenTraverseForm
                     Next
                 Next
 
-                If _savedStateA <> 2 Then
+                If _duplicateNameError <> 2 Then
                     OpenStartAzimuthDeg = SurveyCalculator.DegreesMinutesToDecimal(OpenStartAzimuth)
                     OpenEndAzimuthDeg = SurveyCalculator.DegreesMinutesToDecimal(OpenEndAzimuth)
                     For SharedLoopI = 1 To TraverseCount
@@ -389,7 +389,7 @@ Partial Public Class OpenTraverseForm
                         TraverseEast(SharedLoopI) = TraverseEast(SharedLoopI - 1) + AdjustedDeltaE(SharedLoopI)
                     Next
 
-                    If TB11(TraverseCount - 1).Text = DataName3.Text Then
+                    If StationTextBoxes(TraverseCount - 1).Text = DataName3.Text Then
                         AngleToleranceSec = 45 * Math.Sqrt(TraverseCount)
                         AngleCorrectionSec = RoundToNearestWhole(TotalAngleCorrection * 3600)
                         AccuracyRatio = Fix(TotalDistance / TruncateToTenMillionths(Math.Sqrt(TotalCorrectionN ^ 2 + TotalCorrectionE ^ 2)))
@@ -440,7 +440,7 @@ Partial Public Class OpenTraverseForm
                         My.Forms.MainForm.ResultOption.Checked = True
                     Else
                         MessageBox.Show("กรุณาป้อนชื่อหมุดเข้าบรรจบใหม่", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1517816811), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                        TB11(TraverseCount - 1).Focus()
+                        StationTextBoxes(TraverseCount - 1).Focus()
                     End If
                 End If
             End If

@@ -29,7 +29,7 @@ Partial Public Class OpenTraverseForm
 
             If SurveyCalculator.ClearFlag = 1 Then
                 For i = 1 To 60
-                    TB11(i - 1).Text = ""
+                    StationTextBoxes(i - 1).Text = ""
                     AngleTextBoxes(i - 1).Text = ""
                     DistanceTextBoxes(i - 1).Text = ""
                 Next i
@@ -37,8 +37,8 @@ Partial Public Class OpenTraverseForm
                 DataName2.Text = ""
                 DataName3.Text = ""
                 DataName4.Text = ""
-                ElevNOut.Text = ""
-                ElevNIn.Text = ""
+                DataAzimuthOut.Text = ""
+                DataAzimuthIn.Text = ""
                 DataNIn.Text = ""
                 DataEIn.Text = ""
                 DataNOut.Text = ""
@@ -66,14 +66,14 @@ Partial Public Class OpenTraverseForm
                     DataEOut.Text = CStr(RoundingModule.OpenStartE)
                 End If
                 If RoundingModule.OpenEndAzimuth = 0 Then
-                    ElevNIn.Text = ""
+                    DataAzimuthIn.Text = ""
                 Else
-                    ElevNIn.Text = Format(RoundingModule.OpenEndAzimuth, "0.0000")
+                    DataAzimuthIn.Text = Format(RoundingModule.OpenEndAzimuth, "0.0000")
                 End If
                 If RoundingModule.OpenStartAzimuth = 0 Then
-                    ElevNOut.Text = ""
+                    DataAzimuthOut.Text = ""
                 Else
-                    ElevNOut.Text = Format(RoundingModule.OpenStartAzimuth, "0.0000")
+                    DataAzimuthOut.Text = Format(RoundingModule.OpenStartAzimuth, "0.0000")
                 End If
                 If RoundingModule.OpenBacksightName = "" Then
                     DataName1.Text = ""
@@ -97,20 +97,20 @@ Partial Public Class OpenTraverseForm
                 End If
                 If RoundingModule.TraverseCount > 0 Then
                     For i = 1 To RoundingModule.TraverseCount
-                        TB11(i - 1).Text = RoundingModule.TraverseNames(i - 1)
+                        StationTextBoxes(i - 1).Text = RoundingModule.TraverseNames(i - 1)
                         AngleTextBoxes(i - 1).Text = Format(RoundingModule.TraverseAngles(i - 1), "0.0000")
                         DistanceTextBoxes(i - 1).Text = Format(RoundingModule.TraverseDistances(i - 1), SurveyCalculator.DisplayText)
                     Next i
                 Else
                     For i = 1 To 60
-                        TB11(i - 1).Text = ""
+                        StationTextBoxes(i - 1).Text = ""
                         AngleTextBoxes(i - 1).Text = ""
                         DistanceTextBoxes(i - 1).Text = ""
                     Next i
                 End If
             Else
                 For i = 1 To 60
-                    TB11(i - 1).Text = ""
+                    StationTextBoxes(i - 1).Text = ""
                     AngleTextBoxes(i - 1).Text = ""
                     DistanceTextBoxes(i - 1).Text = ""
                 Next i
@@ -118,8 +118,8 @@ Partial Public Class OpenTraverseForm
                 DataName2.Text = ""
                 DataName3.Text = ""
                 DataName4.Text = ""
-                ElevNOut.Text = ""
-                ElevNIn.Text = ""
+                DataAzimuthOut.Text = ""
+                DataAzimuthIn.Text = ""
                 DataNIn.Text = ""
                 DataEIn.Text = ""
                 DataNOut.Text = ""
@@ -130,11 +130,11 @@ Partial Public Class OpenTraverseForm
         End If
     End Sub
 
-    Private Sub UpdateRowVisibility(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub OpenTraverseForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Dim i As Short
         Dim mode As String
         If SurveyCalculator.CurrentSystem = SurveyCalculator.LastSystem Then
-            BuildRowControls()
+            BuildFirstTraversePage()
             mode = SurveyCalculator.DisplayMode
             If mode = "ModeA" Then
                 DataK.Visible = False
@@ -155,7 +155,7 @@ Partial Public Class OpenTraverseForm
             End If
             RowPanels(0).Visible = True
             For i = 0 To 3
-                TB11(i).Visible = True
+                StationTextBoxes(i).Visible = True
                 AngleTextBoxes(i).Visible = True
                 DistanceTextBoxes(i).Visible = True
             Next i
@@ -166,7 +166,7 @@ Partial Public Class OpenTraverseForm
         End If
     End Sub
 
-    Public Sub BuildRowControls()
+    Public Sub BuildFirstTraversePage()
         Dim panelIndex As Short
         Dim row As Short
         Dim slot As Short
@@ -186,19 +186,19 @@ Partial Public Class OpenTraverseForm
         For row = 0 To 3
             slot = panelIndex * 4 + row
             RowLabels(slot) = New Label
-            TB11(slot) = New TextBox
+            StationTextBoxes(slot) = New TextBox
             AngleTextBoxes(slot) = New TextBox
             DistanceTextBoxes(slot) = New TextBox
             RowPanels(panelIndex).Controls.Add(RowLabels(slot))
-            RowPanels(panelIndex).Controls.Add(TB11(slot))
+            RowPanels(panelIndex).Controls.Add(StationTextBoxes(slot))
             RowPanels(panelIndex).Controls.Add(AngleTextBoxes(slot))
             RowPanels(panelIndex).Controls.Add(DistanceTextBoxes(slot))
-            AddHandler TB11(slot).GotFocus, AddressOf OnBoxEntered
+            AddHandler StationTextBoxes(slot).GotFocus, AddressOf OnBoxEntered
             AddHandler AngleTextBoxes(slot).GotFocus, AddressOf OnBoxEntered
             AddHandler DistanceTextBoxes(slot).GotFocus, AddressOf OnBoxEntered
-            AddHandler TB11(slot).KeyPress, AddressOf OnPinNameKeyPress
-            AddHandler AngleTextBoxes(slot).KeyPress, AddressOf OnNumberKeyPress
-            AddHandler DistanceTextBoxes(slot).KeyPress, AddressOf OnValueKeyPress
+            AddHandler StationTextBoxes(slot).KeyPress, AddressOf OnPinNameKeyPress
+            AddHandler AngleTextBoxes(slot).KeyPress, AddressOf OnRowAngleKeyPress
+            AddHandler DistanceTextBoxes(slot).KeyPress, AddressOf OnRowDistanceKeyPress
             RowLabels(slot).BackColor = SystemColors.Control
             RowLabels(slot).ForeColor = SystemColors.WindowText
             RowLabels(slot).Location = New Point(0, 32 + row * 24)
@@ -206,13 +206,13 @@ Partial Public Class OpenTraverseForm
             RowLabels(slot).Size = New Size(23, 21)
             RowLabels(slot).Text = CStr(slot + 1)
             RowLabels(slot).TextAlign = ContentAlignment.TopCenter
-            TB11(slot).AcceptsReturn = True
-            TB11(slot).Location = New Point(24, 32 + row * 24)
-            TB11(slot).MaxLength = 0
-            TB11(slot).Name = "txtsta" & CStr(slot)
-            TB11(slot).Size = New Size(57, 21)
-            TB11(slot).TabIndex = 7 + slot + (2 * slot + 1)
-            TB11(slot).Visible = False
+            StationTextBoxes(slot).AcceptsReturn = True
+            StationTextBoxes(slot).Location = New Point(24, 32 + row * 24)
+            StationTextBoxes(slot).MaxLength = 0
+            StationTextBoxes(slot).Name = "txtsta" & CStr(slot)
+            StationTextBoxes(slot).Size = New Size(57, 21)
+            StationTextBoxes(slot).TabIndex = 7 + slot + (2 * slot + 1)
+            StationTextBoxes(slot).Visible = False
             DistanceTextBoxes(slot).AcceptsReturn = True
             DistanceTextBoxes(slot).Location = New Point(144, 32 + row * 24)
             DistanceTextBoxes(slot).MaxLength = 0
@@ -249,7 +249,7 @@ Partial Public Class OpenTraverseForm
                     DataEIn.Text = CStr(RoundingModule.OpenEndE)
                 End If
                 If RoundingModule.OpenEndAzimuth <> 0 Then
-                    ElevNIn.Text = Format(RoundingModule.OpenEndAzimuth, "0.0000")
+                    DataAzimuthIn.Text = Format(RoundingModule.OpenEndAzimuth, "0.0000")
                 End If
                 If RoundingModule.OpenStartN <> 0 Then
                     DataNOut.Text = CStr(RoundingModule.OpenStartN)
@@ -258,7 +258,7 @@ Partial Public Class OpenTraverseForm
                     DataEOut.Text = CStr(RoundingModule.OpenStartE)
                 End If
                 If RoundingModule.OpenStartAzimuth <> 0 Then
-                    ElevNOut.Text = Format(RoundingModule.OpenStartAzimuth, "0.0000")
+                    DataAzimuthOut.Text = Format(RoundingModule.OpenStartAzimuth, "0.0000")
                 End If
                 If RoundingModule.OpenBacksightName <> "" Then
                     DataName1.Text = RoundingModule.OpenBacksightName
@@ -279,7 +279,7 @@ Partial Public Class OpenTraverseForm
                         rowCount = 4
                     End If
                     For i = 1 To rowCount
-                        TB11(i - 1).Text = RoundingModule.TraverseNames(i - 1)
+                        StationTextBoxes(i - 1).Text = RoundingModule.TraverseNames(i - 1)
                         AngleTextBoxes(i - 1).Text = Format(RoundingModule.TraverseAngles(i - 1), "0.0000")
                         DistanceTextBoxes(i - 1).Text = Format(RoundingModule.TraverseDistances(i - 1), SurveyCalculator.DisplayText)
                     Next i

@@ -11,7 +11,7 @@ Partial Public Class OpenTraverseForm
         Me.DataName2 = New System.Windows.Forms.TextBox
         Me.DataName1 = New System.Windows.Forms.TextBox
         Me.DataK = New System.Windows.Forms.TextBox
-        Me.ElevNOut = New System.Windows.Forms.TextBox
+        Me.DataAzimuthOut = New System.Windows.Forms.TextBox
         Me.DataEOut = New System.Windows.Forms.TextBox
         Me.DataNOut = New System.Windows.Forms.TextBox
         Me.Label1 = New System.Windows.Forms.Label
@@ -25,7 +25,7 @@ Partial Public Class OpenTraverseForm
         Me.DataName3 = New System.Windows.Forms.TextBox
         Me.DataNIn = New System.Windows.Forms.TextBox
         Me.DataEIn = New System.Windows.Forms.TextBox
-        Me.ElevNIn = New System.Windows.Forms.TextBox
+        Me.DataAzimuthIn = New System.Windows.Forms.TextBox
         Me.DataName4 = New System.Windows.Forms.TextBox
         Me.Label21 = New System.Windows.Forms.Label
         Me.Label20 = New System.Windows.Forms.Label
@@ -121,15 +121,15 @@ Partial Public Class OpenTraverseForm
         '
         'ElevNOut
         '
-        Me.ElevNOut.AcceptsReturn = True
-        Me.ElevNOut.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.ElevNOut.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.ElevNOut.ForeColor = System.Drawing.Color.Black
-        Me.ElevNOut.Location = New System.Drawing.Point(147, 24)
-        Me.ElevNOut.MaxLength = 8
-        Me.ElevNOut.Name = "ElevNOut"
-        Me.ElevNOut.Size = New System.Drawing.Size(90, 19)
-        Me.ElevNOut.TabIndex = 23
+        Me.DataAzimuthOut.AcceptsReturn = True
+        Me.DataAzimuthOut.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.DataAzimuthOut.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.DataAzimuthOut.ForeColor = System.Drawing.Color.Black
+        Me.DataAzimuthOut.Location = New System.Drawing.Point(147, 24)
+        Me.DataAzimuthOut.MaxLength = 8
+        Me.DataAzimuthOut.Name = "ElevNOut"
+        Me.DataAzimuthOut.Size = New System.Drawing.Size(90, 19)
+        Me.DataAzimuthOut.TabIndex = 23
         '
         'DataEOut
         '
@@ -258,15 +258,15 @@ Partial Public Class OpenTraverseForm
         '
         'ElevNIn
         '
-        Me.ElevNIn.AcceptsReturn = True
-        Me.ElevNIn.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.ElevNIn.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.ElevNIn.ForeColor = System.Drawing.Color.Navy
-        Me.ElevNIn.Location = New System.Drawing.Point(165, 220)
-        Me.ElevNIn.MaxLength = 8
-        Me.ElevNIn.Name = "ElevNIn"
-        Me.ElevNIn.Size = New System.Drawing.Size(72, 19)
-        Me.ElevNIn.TabIndex = 46
+        Me.DataAzimuthIn.AcceptsReturn = True
+        Me.DataAzimuthIn.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.DataAzimuthIn.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.DataAzimuthIn.ForeColor = System.Drawing.Color.Navy
+        Me.DataAzimuthIn.Location = New System.Drawing.Point(165, 220)
+        Me.DataAzimuthIn.MaxLength = 8
+        Me.DataAzimuthIn.Name = "ElevNIn"
+        Me.DataAzimuthIn.Size = New System.Drawing.Size(72, 19)
+        Me.DataAzimuthIn.TabIndex = 46
         '
         'DataName4
         '
@@ -437,7 +437,7 @@ Partial Public Class OpenTraverseForm
         Me.Controls.Add(Me.DataName3)
         Me.Controls.Add(Me.DataNIn)
         Me.Controls.Add(Me.DataEIn)
-        Me.Controls.Add(Me.ElevNIn)
+        Me.Controls.Add(Me.DataAzimuthIn)
         Me.Controls.Add(Me.DataName4)
         Me.Controls.Add(Me.Label21)
         Me.Controls.Add(Me.Label20)
@@ -449,7 +449,7 @@ Partial Public Class OpenTraverseForm
         Me.Controls.Add(Me.DataName2)
         Me.Controls.Add(Me.DataName1)
         Me.Controls.Add(Me.DataK)
-        Me.Controls.Add(Me.ElevNOut)
+        Me.Controls.Add(Me.DataAzimuthOut)
         Me.Controls.Add(Me.DataEOut)
         Me.Controls.Add(Me.DataNOut)
         Me.Controls.Add(Me.Label1)

@@ -4,10 +4,10 @@ Partial Public Class OpenTraverseForm
     Public Sub OnBoxEntered(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim found As Boolean
         Dim i As Integer
-        Dim di_h As TextBox
+        Dim enteredBox As TextBox
 
-        di_h = CType(sender, TextBox)
-        di_h.Focus()
+        enteredBox = CType(sender, TextBox)
+        enteredBox.Focus()
 
         found = False
         i = 0
@@ -20,41 +20,41 @@ Partial Public Class OpenTraverseForm
         Loop Until found
     End Sub
 
-    Private Sub SelectRow(ByVal rowIndex As Integer)
-        Dim k As Boolean
-        Dim l As Boolean
-        Dim ish As Boolean
+    Private Sub SelectRow(ByVal pageIndex As Integer)
+        Dim angleBoxFocused As Boolean
+        Dim staBoxFocused As Boolean
+        Dim distBoxFocused As Boolean
         Dim found As Boolean
         Dim i As Integer
-        Dim intControlReference As Integer
+        Dim probeIndex As Integer
 
         found = False
         i = 0
-        intControlReference = 4 * rowIndex ' หา id ของ textbox ใน array
+        probeIndex = 4 * pageIndex ' หา id ของ textbox ใน array
 
         Do ' สร้าง loop ให้จับครบทุก textbox ใน Panel
-            k = AngleTextBoxes(intControlReference).Focused
-            l = TB11(intControlReference).Focused
-            ish = DistanceTextBoxes(intControlReference).Focused
-            If k Then
-                CurrentIndex = intControlReference
+            angleBoxFocused = AngleTextBoxes(probeIndex).Focused
+            staBoxFocused = StationTextBoxes(probeIndex).Focused
+            distBoxFocused = DistanceTextBoxes(probeIndex).Focused
+            If angleBoxFocused Then
+                CurrentIndex = probeIndex
                 found = True
-            ElseIf l Then
-                CurrentIndex = intControlReference
-                Do While TB11(intControlReference).Text = ""
-                    TB11(intControlReference).Text = NameLine.Text
+            ElseIf staBoxFocused Then
+                CurrentIndex = probeIndex
+                Do While StationTextBoxes(probeIndex).Text = ""
+                    StationTextBoxes(probeIndex).Text = NameLine.Text
                     Exit Do
                 Loop
                 found = True
-            ElseIf ish Then
-                CurrentIndex = intControlReference
+            ElseIf distBoxFocused Then
+                CurrentIndex = probeIndex
                 found = True
             End If
             i += 1
-            intControlReference += 1
+            probeIndex += 1
         Loop Until found Or i > 4
 
-        If CurrentIndex Mod 4 = 0 And l And Not InputPanel1.Enabled Then
+        If CurrentIndex Mod 4 = 0 And staBoxFocused And Not InputPanel1.Enabled Then
             InputPanel1.Enabled = True
         End If
     End Sub
@@ -70,12 +70,12 @@ Partial Public Class OpenTraverseForm
             If CurrentIndex + RoundingModule.SharedLoopI > 59 Then Exit Do ' all 60 rows full: no row may be pushed out
             If AngleTextBoxes(CurrentIndex + RoundingModule.SharedLoopI).Text = "" Then
                 'shift text to the next row
-                TB11(CurrentIndex + RoundingModule.SharedLoopI).Text = TB11(CurrentIndex + RoundingModule.SharedLoopI - 1).Text
+                StationTextBoxes(CurrentIndex + RoundingModule.SharedLoopI).Text = StationTextBoxes(CurrentIndex + RoundingModule.SharedLoopI - 1).Text
                 AngleTextBoxes(CurrentIndex + RoundingModule.SharedLoopI).Text = AngleTextBoxes(CurrentIndex + RoundingModule.SharedLoopI - 1).Text
                 DistanceTextBoxes(CurrentIndex + RoundingModule.SharedLoopI).Text = DistanceTextBoxes(CurrentIndex + RoundingModule.SharedLoopI - 1).Text
 
                 ' clear last text
-                TB11(CurrentIndex + RoundingModule.SharedLoopI - 1).Text = ""
+                StationTextBoxes(CurrentIndex + RoundingModule.SharedLoopI - 1).Text = ""
                 AngleTextBoxes(CurrentIndex + RoundingModule.SharedLoopI - 1).Text = ""
                 DistanceTextBoxes(CurrentIndex + RoundingModule.SharedLoopI - 1).Text = ""
                 RoundingModule.SharedLoopI = 0
@@ -93,7 +93,7 @@ Partial Public Class OpenTraverseForm
         End If
 
         ' Clear current row
-        TB11(CurrentIndex).Text = ""
+        StationTextBoxes(CurrentIndex).Text = ""
         AngleTextBoxes(CurrentIndex).Text = ""
         DistanceTextBoxes(CurrentIndex).Text = ""
 
@@ -101,7 +101,7 @@ Partial Public Class OpenTraverseForm
         i = 0
         Do
             i = i + 1
-            TB11(CurrentIndex + i - 1).Text = TB11(CurrentIndex + i).Text
+            StationTextBoxes(CurrentIndex + i - 1).Text = StationTextBoxes(CurrentIndex + i).Text
             AngleTextBoxes(CurrentIndex + i - 1).Text = AngleTextBoxes(CurrentIndex + i).Text
             DistanceTextBoxes(CurrentIndex + i - 1).Text = DistanceTextBoxes(CurrentIndex + i).Text
         Loop Until AngleTextBoxes(CurrentIndex + i).Text = ""
@@ -116,15 +116,15 @@ Partial Public Class OpenTraverseForm
         Me.Visible = False
     End Sub
 
-    Private Sub ShowInstructions(ByVal sender As Object, ByVal e As System.EventArgs) Handles CalculatorMenuItem.Click
+    Private Sub CalculatorMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CalculatorMenuItem.Click
         My.Forms.Calculator.Visible = True
     End Sub
 
-    Private Sub ResetEntries(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        Call BuildControls()
+    Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+        Call BuildOtherTraversePages()
     End Sub
 
-    Private Sub MaximizeWhenFilled(ByVal sender As Object, ByVal e As System.EventArgs) Handles InputPanel1.EnabledChanged
+    Private Sub InputPanel1_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles InputPanel1.EnabledChanged
         Dim i As Int16
         Dim j As Int16
 
@@ -134,7 +134,7 @@ Partial Public Class OpenTraverseForm
                 For i = 0 To 14
                     If RowPanels(i).Visible = True Then
                         For j = 0 To 3
-                            If TB11(4 * i + j).Focused = True Then
+                            If StationTextBoxes(4 * i + j).Focused = True Then
                                 WindowState = FormWindowState.Maximized
                                 Exit Sub
                             End If
@@ -170,17 +170,17 @@ Partial Public Class OpenTraverseForm
         Dim box As TextBox = CType(sender, TextBox)
 
         If e.KeyChar = ControlChars.Cr Then ' If Enter Pressed
-            If TB11(CurrentIndex).Text <> "" Then
+            If StationTextBoxes(CurrentIndex).Text <> "" Then
                 AngleTextBoxes(CurrentIndex).Focus()
             Else
                 MessageBox.Show("กรุณาป้อนชื่อหมุด", xb9d8bb5e6df032aa.StringTable.GetString("", 1455975007), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                TB11(CurrentIndex).Text = ""
-                TB11(CurrentIndex).Focus()
+                StationTextBoxes(CurrentIndex).Text = ""
+                StationTextBoxes(CurrentIndex).Focus()
             End If
         End If
     End Sub
 
-    Public Sub OnNumberKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Public Sub OnRowAngleKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Dim box As TextBox = CType(sender, TextBox)
 
         If e.KeyChar = ControlChars.Cr Then ' If Enter Pressed
@@ -192,19 +192,19 @@ Partial Public Class OpenTraverseForm
                 DistanceTextBoxes(CurrentIndex).Focus()
             Else
                 DistanceTextBoxes(0).Text = CStr(0)
-                TB11(1).Focus()
+                StationTextBoxes(1).Focus()
             End If
         End If
     End Sub
 
-    Public Sub OnValueKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
-        Dim shortCurrentRDNo As Short
+    Public Sub OnRowDistanceKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        Dim currentPage As Short
         Dim box As TextBox = CType(sender, TextBox)
 
         If e.KeyChar = ControlChars.Cr Then ' If Enter Pressed
             If CurrentIndex = 0 Then
                 DistanceTextBoxes(0).Text = CStr(0)
-                TB11(1).Focus()
+                StationTextBoxes(1).Focus()
                 Exit Sub
             End If
 
@@ -227,18 +227,18 @@ Partial Public Class OpenTraverseForm
             ' Checking the last row in the array
             If CurrentIndex <> 59 Then
                 If (CurrentIndex + 1) Mod 4 <> 0 Then
-                    TB11(CurrentIndex + 1).Focus()
+                    StationTextBoxes(CurrentIndex + 1).Focus()
                 Else ' first row of the next panel
-                    shortCurrentRDNo = CShort((CurrentIndex + 1) / 4 - 1) ' No of current suite
-                    VScrollBar1.Value = shortCurrentRDNo + 1
+                    currentPage = CShort((CurrentIndex + 1) / 4 - 1) ' No of current suite
+                    VScrollBar1.Value = currentPage + 1
 
-                    TB11(CurrentIndex + 1).Focus()
+                    StationTextBoxes(CurrentIndex + 1).Focus()
                 End If
             End If
         End If
     End Sub
 
-    Private Sub EnableTimerOnEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataName1.GotFocus
+    Private Sub DataName1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataName1.GotFocus
         InputPanel1.Enabled = True
     End Sub
 
@@ -254,27 +254,27 @@ Partial Public Class OpenTraverseForm
         End If
     End Sub
 
-    Private Sub EnableTimerOnRearFlag(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataName2.GotFocus
+    Private Sub DataName2_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataName2.GotFocus
         InputPanel1.Enabled = True
     End Sub
 
-    Private Sub OnFirstFlagKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataName2.KeyPress
+    Private Sub DataName2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataName2.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
             If DataName2.Text = "" Then
                 MessageBox.Show("กรุณาป้อนชื่อหมุดแรกออก", xb9d8bb5e6df032aa.StringTable.GetString("", 378863628), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 DataName2.Text = ""
                 DataName2.Focus()
             Else
-                ElevNOut.Focus()
+                DataAzimuthOut.Focus()
             End If
         End If
     End Sub
 
-    Private Sub EnableTimerOnFirstFlag(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataNOut.GotFocus
+    Private Sub DataNOut_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataNOut.GotFocus
         InputPanel1.Enabled = True
     End Sub
 
-    Private Sub OnRowCountKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataNOut.KeyPress
+    Private Sub DataNOut_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataNOut.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
             If IsNumeric(DataNOut.Text) Then
                 DataEOut.Focus()
@@ -286,11 +286,11 @@ Partial Public Class OpenTraverseForm
         End If
     End Sub
 
-    Private Sub EnableTimerOnRowCount(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataEOut.GotFocus
+    Private Sub DataEOut_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataEOut.GotFocus
         InputPanel1.Enabled = True
     End Sub
 
-    Private Sub OnTargetKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataEOut.KeyPress
+    Private Sub DataEOut_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataEOut.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
             Do Until IsNumeric(DataEOut.Text)
                 MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.StringTable.GetString("", 1678562654), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
@@ -298,33 +298,33 @@ Partial Public Class OpenTraverseForm
                 DataEOut.Focus()
                 Exit Sub
             Loop
-            TB11(0).Text = DataName2.Text
+            StationTextBoxes(0).Text = DataName2.Text
             DistanceTextBoxes(0).Text = CStr(0)
             DataName3.Focus()
         End If
     End Sub
 
-    Private Sub EnableTimerOnTarget(ByVal sender As Object, ByVal e As System.EventArgs) Handles ElevNOut.GotFocus
+    Private Sub DataAzimuthOut_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataAzimuthOut.GotFocus
         InputPanel1.Enabled = True
     End Sub
 
-    Private Sub OnEntryKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ElevNOut.KeyPress
+    Private Sub DataAzimuthOut_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataAzimuthOut.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
-            Do While IsNumeric(ElevNOut.Text)
+            Do While IsNumeric(DataAzimuthOut.Text)
                 DataNOut.Focus()
                 Exit Sub
             Loop
             MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.StringTable.GetString("", 1892692977), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            ElevNOut.Text = ""
-            ElevNOut.Focus()
+            DataAzimuthOut.Text = ""
+            DataAzimuthOut.Focus()
         End If
     End Sub
 
-    Private Sub EnableTimerOnEntry(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataK.GotFocus
+    Private Sub DataK_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataK.GotFocus
         InputPanel1.Enabled = True
     End Sub
 
-    Private Sub OnItemKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataK.KeyPress
+    Private Sub DataK_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataK.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
             Do Until IsNumeric(DataK.Text)
                 MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.StringTable.GetString("", 1075242140), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
@@ -336,11 +336,11 @@ Partial Public Class OpenTraverseForm
         End If
     End Sub
 
-    Private Sub EnableTimerOnItem(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataHAv.GotFocus
+    Private Sub DataHAv_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataHAv.GotFocus
         InputPanel1.Enabled = True
     End Sub
 
-    Private Sub OnScoreKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataHAv.KeyPress
+    Private Sub DataHAv_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataHAv.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
             If Not IsNumeric(DataHAv.Text) Then
                 MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.StringTable.GetString("", 1151283932), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
@@ -352,11 +352,11 @@ Partial Public Class OpenTraverseForm
         End If
     End Sub
 
-    Private Sub EnableTimerOnScore(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataName3.GotFocus
+    Private Sub DataName3_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataName3.GotFocus
         InputPanel1.Enabled = True
     End Sub
 
-    Private Sub OnFrontFlagKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataName3.KeyPress
+    Private Sub DataName3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataName3.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
             Do While DataName3.Text = ""
                 MessageBox.Show("กรุณาป้อนชื่อหมุดเข้าบรรจบ", xb9d8bb5e6df032aa.StringTable.GetString("", 1148394302), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
@@ -368,11 +368,11 @@ Partial Public Class OpenTraverseForm
         End If
     End Sub
 
-    Private Sub EnableTimerOnFrontFlag(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataName4.GotFocus
+    Private Sub DataName4_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataName4.GotFocus
         InputPanel1.Enabled = True
     End Sub
 
-    Private Sub OnFinishKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataName4.KeyPress
+    Private Sub DataName4_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataName4.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
             Do While DataName4.Text <> ""
                 InputPanel1.Enabled = False
@@ -385,11 +385,11 @@ Partial Public Class OpenTraverseForm
         End If
     End Sub
 
-    Private Sub EnableTimerOnFinish(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataNIn.GotFocus
+    Private Sub DataNIn_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataNIn.GotFocus
         InputPanel1.Enabled = True
     End Sub
 
-    Private Sub OnTotalKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataNIn.KeyPress
+    Private Sub DataNIn_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataNIn.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
             If Not IsNumeric(DataNIn.Text) Then
                 MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.StringTable.GetString("", 1011221960), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
@@ -401,11 +401,11 @@ Partial Public Class OpenTraverseForm
         End If
     End Sub
 
-    Private Sub EnableTimerOnLevel(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataEIn.GotFocus
+    Private Sub DataEIn_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataEIn.GotFocus
         InputPanel1.Enabled = True
     End Sub
 
-    Private Sub OnLevelKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataEIn.KeyPress
+    Private Sub DataEIn_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataEIn.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
             If Not IsNumeric(DataEIn.Text) Then
                 MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.StringTable.GetString("", 793118476), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
@@ -417,15 +417,15 @@ Partial Public Class OpenTraverseForm
         End If
     End Sub
 
-    Private Sub EnableTimerOnBonus(ByVal sender As Object, ByVal e As System.EventArgs) Handles ElevNIn.GotFocus
+    Private Sub DataAzimuthIn_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataAzimuthIn.GotFocus
         InputPanel1.Enabled = True
     End Sub
 
-    Private Sub OnLastKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ElevNIn.KeyPress
+    Private Sub DataAzimuthIn_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataAzimuthIn.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
-            Do Until IsNumeric(ElevNIn.Text)
+            Do Until IsNumeric(DataAzimuthIn.Text)
                 MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.StringTable.GetString("", 352776655), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                ElevNIn.Text = ""
+                DataAzimuthIn.Text = ""
                 btn1.Focus()
                 InputPanel1.Enabled = False
                 Exit Sub
@@ -434,51 +434,51 @@ Partial Public Class OpenTraverseForm
         End If
     End Sub
 
-    Private Sub DisableTimerOnLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataName1.LostFocus
+    Private Sub DataName1_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataName1.LostFocus
         InputPanel1.Enabled = False
     End Sub
 
-    Private Sub DisableTimerOnPaint(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataName2.LostFocus
+    Private Sub DataName2_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataName2.LostFocus
         InputPanel1.Enabled = False
     End Sub
 
-    Private Sub DisableTimerOnResize(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataNOut.LostFocus
+    Private Sub DataNOut_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataNOut.LostFocus
         InputPanel1.Enabled = False
     End Sub
 
-    Private Sub DisableTimerOnMove(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataEOut.LostFocus
+    Private Sub DataEOut_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataEOut.LostFocus
         InputPanel1.Enabled = False
     End Sub
 
-    Private Sub DisableTimerOnActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles ElevNOut.LostFocus
+    Private Sub DataAzimuthOut_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataAzimuthOut.LostFocus
         InputPanel1.Enabled = False
     End Sub
 
-    Private Sub DisableTimerOnDeactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataK.LostFocus
+    Private Sub DataK_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataK.LostFocus
         InputPanel1.Enabled = False
     End Sub
 
-    Private Sub DisableTimerOnClose(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataName4.LostFocus
+    Private Sub DataName4_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataName4.LostFocus
         InputPanel1.Enabled = False
     End Sub
 
-    Private Sub DisableTimerOnShown(ByVal sender As Object, ByVal e As System.EventArgs) Handles ElevNIn.LostFocus
+    Private Sub DataAzimuthIn_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataAzimuthIn.LostFocus
         InputPanel1.Enabled = False
     End Sub
 
-    Private Sub DisableTimerOnGotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataNIn.LostFocus
+    Private Sub DataNIn_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataNIn.LostFocus
         InputPanel1.Enabled = False
     End Sub
 
-    Private Sub DisableTimerOnLostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataEIn.LostFocus
+    Private Sub DataEIn_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataEIn.LostFocus
         InputPanel1.Enabled = False
     End Sub
 
-    Private Sub EnableTimerOnClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles NameLine.GotFocus
+    Private Sub NameLine_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles NameLine.GotFocus
         InputPanel1.Enabled = True
     End Sub
 
-    Private Sub DisableTimerOnKeyDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles NameLine.LostFocus
+    Private Sub NameLine_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles NameLine.LostFocus
         InputPanel1.Enabled = False
     End Sub
 

@@ -9,7 +9,7 @@ Partial Public Class OpenTraverseForm
     Friend WithEvents DataName2 As System.Windows.Forms.TextBox
     Friend WithEvents DataName1 As System.Windows.Forms.TextBox
     Friend WithEvents DataK As System.Windows.Forms.TextBox
-    Friend WithEvents ElevNOut As System.Windows.Forms.TextBox
+    Friend WithEvents DataAzimuthOut As System.Windows.Forms.TextBox
     Friend WithEvents DataEOut As System.Windows.Forms.TextBox
     Friend WithEvents DataNOut As System.Windows.Forms.TextBox
     Friend WithEvents Label1 As System.Windows.Forms.Label
@@ -23,7 +23,7 @@ Partial Public Class OpenTraverseForm
     Friend WithEvents DataName3 As System.Windows.Forms.TextBox
     Friend WithEvents DataNIn As System.Windows.Forms.TextBox
     Friend WithEvents DataEIn As System.Windows.Forms.TextBox
-    Friend WithEvents ElevNIn As System.Windows.Forms.TextBox
+    Friend WithEvents DataAzimuthIn As System.Windows.Forms.TextBox
     Friend WithEvents DataName4 As System.Windows.Forms.TextBox
     Friend WithEvents Label21 As System.Windows.Forms.Label
     Friend WithEvents Label20 As System.Windows.Forms.Label
@@ -36,7 +36,7 @@ Partial Public Class OpenTraverseForm
     ''' below each hold 61 entries (0 to 60).
     ''' </summary>
     Dim RowPanels(15) As System.Windows.Forms.Panel
-    Dim TB11(60) As System.Windows.Forms.TextBox
+    Dim StationTextBoxes(60) As System.Windows.Forms.TextBox
     Dim AngleTextBoxes(60) As System.Windows.Forms.TextBox
     Dim DistanceTextBoxes(60) As System.Windows.Forms.TextBox
     Dim RowLabels(60) As System.Windows.Forms.Label
@@ -49,10 +49,10 @@ Partial Public Class OpenTraverseForm
     ''' <summary>
     ''' All four start at 0 and, being Public, can be changed from outside the form.
     ''' </summary>
-    Public CurrentIndex, SelectedIndex, BLK3, PointCount As Integer
-    Dim _savedStateA, _savedStateB As Object
+    Public CurrentIndex, FirstBlankStationRow, FirstBlankAngleRow, FirstBlankDistanceRow As Integer
+    Dim _duplicateNameError, _headerInputError As Object
     Dim _timestampTicks As Long
-    Dim _savedStateC As Object
+    Dim _rowInputError As Object
     Friend WithEvents Button1 As System.Windows.Forms.Button
     Friend WithEvents InputPanel1 As Microsoft.WindowsCE.Forms.InputPanel
     Friend WithEvents OpenTraverseMenuItem As System.Windows.Forms.MenuItem

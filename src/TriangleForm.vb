@@ -54,7 +54,7 @@ Partial Public Class TriangleForm
     Private Sub CalculateButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CalculateButton.Click
 
         Dim side1 As Double, side2 As Double, side3 As Double
-        Dim sm As Double
+        Dim halfPerimeter As Double
         Beep()
 
         If IsNumeric(Me.SideOneTextBox.Text) And IsNumeric(Me.SideTwoTextBox.Text) And IsNumeric(Me.SideThreeTextBox.Text) Then
@@ -62,8 +62,8 @@ Partial Public Class TriangleForm
             side1 = CDbl(Me.SideOneTextBox.Text)
             side2 = CDbl(Me.SideTwoTextBox.Text)
             side3 = CDbl(Me.SideThreeTextBox.Text)
-            sm = (side1 + side2 + side3) / 2
-            If side1 < 0 Or side2 < 0 Or side3 < 0 Or sm * (sm - side1) * (sm - side2) * (sm - side3) < 0 Then
+            halfPerimeter = (side1 + side2 + side3) / 2
+            If side1 < 0 Or side2 < 0 Or side3 < 0 Or halfPerimeter * (halfPerimeter - side1) * (halfPerimeter - side2) * (halfPerimeter - side3) < 0 Then
                 MessageBox.Show("ความยาวด้านไม่ถูกต้อง", "Strings.Left", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Warning, System.Windows.Forms.MessageBoxDefaultButton.Button1)
                 Me.SideOneTextBox.Focus()
                 Exit Sub
@@ -77,7 +77,7 @@ Partial Public Class TriangleForm
                 ReDim Preserve _entryKeys(itemIndex)
             End If
 
-            Me._areas(itemIndex) = Sqrt(Abs(sm * (sm - side1) * (sm - side2) * (sm - side3)))
+            Me._areas(itemIndex) = Sqrt(Abs(halfPerimeter * (halfPerimeter - side1) * (halfPerimeter - side2) * (halfPerimeter - side3)))
             Me.AreaValueLabel.Text = Me.FormatArea(Me._areas(itemIndex))
 
             Me._entryKeys(itemIndex) = Me.FormatArea(Me._areas(itemIndex))
@@ -139,10 +139,10 @@ Partial Public Class TriangleForm
     End Sub
 
     Public Function FormatArea(ByVal area As Double) As String
-        Dim num As Long = CLng(Fix(area / 1600))
-        Dim ngan As Long = CLng(Fix((area / 1600 - num) * 4))
-        Dim wah As Double = ((area / 1600 - num) * 4 - ngan) * 100
-        FormatArea = Format(num, "0") & "-" & Format(ngan, "0") & "-" & Format(wah, "00.0")
+        Dim wholeRai As Long = CLng(Fix(area / 1600))
+        Dim ngan As Long = CLng(Fix((area / 1600 - wholeRai) * 4))
+        Dim wah As Double = ((area / 1600 - wholeRai) * 4 - ngan) * 100
+        FormatArea = Format(wholeRai, "0") & "-" & Format(ngan, "0") & "-" & Format(wah, "00.0")
     End Function
 
     Private Sub AddButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddButton.Click
@@ -159,21 +159,21 @@ Partial Public Class TriangleForm
     Private Sub ResultListBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResultListBox.SelectedIndexChanged
 
         Dim k As Integer
-        Dim y As Double
-        y = 0
+        Dim listedAreaSum As Double
+        listedAreaSum = 0
         If ResultListBox.Items.Count <> 0 Then
             For k = 0 To Me.ResultListBox.Items.Count - 1
 
                 entryText = Me.ResultListBox.Items.Item(k).ToString
                 Me.SplitEntry(entryText, entrySides, entryAreaText)
                 If Me.FindEntryIndex(entryAreaText, Me.foundIndex) = True Then
-                    y = y + Me._areas(Me.foundIndex)
+                    listedAreaSum = listedAreaSum + Me._areas(Me.foundIndex)
                 End If
 
             Next
 
-            Me.AreaSumLabel.Text = Me.FormatArea(y)
-            Me._totalArea = y
+            Me.AreaSumLabel.Text = Me.FormatArea(listedAreaSum)
+            Me._totalArea = listedAreaSum
             Exit Sub
         End If
 
@@ -223,12 +223,12 @@ Partial Public Class TriangleForm
     Public Sub SplitEntry(ByVal entry As String, ByRef sides As String, ByRef areaText As String)
         Dim position As Long
         Dim i As Long = 1
-        Dim S As String = ""
+        Dim scanChar As String = ""
         sides = ""
         areaText = ""
-        While S <> "="
-            S = Mid(entry, CInt(i), 1)
-            If S = "=" Then
+        While scanChar <> "="
+            scanChar = Mid(entry, CInt(i), 1)
+            If scanChar = "=" Then
                 position = i
             Else
                 i = i + 1

@@ -33,16 +33,16 @@ Partial Class ค่าพิกัดฉาก
         Me.InsertButton = New System.Windows.Forms.Button
         Me.PinScrollBar = New System.Windows.Forms.VScrollBar
         Me.PinLabel = New System.Windows.Forms.Label
-        Me.AngleLabel = New System.Windows.Forms.Label
-        Me.DistanceLabel = New System.Windows.Forms.Label
+        Me.NorthLabel = New System.Windows.Forms.Label
+        Me.EastLabel = New System.Windows.Forms.Label
         Me.InputPanel1 = New Microsoft.WindowsCE.Forms.InputPanel
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog
         Me.ReadFileButton = New System.Windows.Forms.Button
         Me.Label1 = New System.Windows.Forms.Label
         Me.Timer1 = New System.Windows.Forms.Timer
-        Me.CalculationProgressBar = New System.Windows.Forms.ProgressBar
+        Me.RowBuildProgressBar = New System.Windows.Forms.ProgressBar
         Me.CloseButton = New System.Windows.Forms.Button
-        Me.ZoneNameBox = New System.Windows.Forms.TextBox
+        Me.MarkerGroupBox = New System.Windows.Forms.TextBox
         Me.Label2 = New System.Windows.Forms.Label
         Me.AverageHeightBox = New System.Windows.Forms.TextBox
         Me.SuspendLayout()
@@ -140,25 +140,25 @@ Partial Class ค่าพิกัดฉาก
         '
         'AngleLabel
         '
-        Me.AngleLabel.BackColor = System.Drawing.SystemColors.Control
-        Me.AngleLabel.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Bold)
-        Me.AngleLabel.ForeColor = System.Drawing.Color.Black
-        Me.AngleLabel.Location = New System.Drawing.Point(87, 36)
-        Me.AngleLabel.Name = "lblangle"
-        Me.AngleLabel.Size = New System.Drawing.Size(65, 20)
-        Me.AngleLabel.Text = "N"
-        Me.AngleLabel.TextAlign = System.Drawing.ContentAlignment.TopCenter
+        Me.NorthLabel.BackColor = System.Drawing.SystemColors.Control
+        Me.NorthLabel.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Bold)
+        Me.NorthLabel.ForeColor = System.Drawing.Color.Black
+        Me.NorthLabel.Location = New System.Drawing.Point(87, 36)
+        Me.NorthLabel.Name = "lblangle"
+        Me.NorthLabel.Size = New System.Drawing.Size(65, 20)
+        Me.NorthLabel.Text = "N"
+        Me.NorthLabel.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'DistanceLabel
         '
-        Me.DistanceLabel.BackColor = System.Drawing.SystemColors.Control
-        Me.DistanceLabel.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Bold)
-        Me.DistanceLabel.ForeColor = System.Drawing.Color.Black
-        Me.DistanceLabel.Location = New System.Drawing.Point(151, 36)
-        Me.DistanceLabel.Name = "lbldist"
-        Me.DistanceLabel.Size = New System.Drawing.Size(69, 20)
-        Me.DistanceLabel.Text = "E"
-        Me.DistanceLabel.TextAlign = System.Drawing.ContentAlignment.TopCenter
+        Me.EastLabel.BackColor = System.Drawing.SystemColors.Control
+        Me.EastLabel.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Bold)
+        Me.EastLabel.ForeColor = System.Drawing.Color.Black
+        Me.EastLabel.Location = New System.Drawing.Point(151, 36)
+        Me.EastLabel.Name = "lbldist"
+        Me.EastLabel.Size = New System.Drawing.Size(69, 20)
+        Me.EastLabel.Text = "E"
+        Me.EastLabel.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'OpenFileDialog1
         '
@@ -188,9 +188,9 @@ Partial Class ค่าพิกัดฉาก
         '
         'CalculationProgressBar
         '
-        Me.CalculationProgressBar.Location = New System.Drawing.Point(3, 3)
-        Me.CalculationProgressBar.Name = "ProgressBar1"
-        Me.CalculationProgressBar.Size = New System.Drawing.Size(232, 24)
+        Me.RowBuildProgressBar.Location = New System.Drawing.Point(3, 3)
+        Me.RowBuildProgressBar.Name = "ProgressBar1"
+        Me.RowBuildProgressBar.Size = New System.Drawing.Size(232, 24)
         '
         'CloseButton
         '
@@ -204,15 +204,15 @@ Partial Class ค่าพิกัดฉาก
         '
         'ZoneNameBox
         '
-        Me.ZoneNameBox.AcceptsReturn = True
-        Me.ZoneNameBox.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.ZoneNameBox.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.ZoneNameBox.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(128, Byte), Integer))
-        Me.ZoneNameBox.Location = New System.Drawing.Point(200, 4)
-        Me.ZoneNameBox.MaxLength = 8
-        Me.ZoneNameBox.Name = "NameLine"
-        Me.ZoneNameBox.Size = New System.Drawing.Size(36, 19)
-        Me.ZoneNameBox.TabIndex = 352
+        Me.MarkerGroupBox.AcceptsReturn = True
+        Me.MarkerGroupBox.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.MarkerGroupBox.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.MarkerGroupBox.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.MarkerGroupBox.Location = New System.Drawing.Point(200, 4)
+        Me.MarkerGroupBox.MaxLength = 8
+        Me.MarkerGroupBox.Name = "NameLine"
+        Me.MarkerGroupBox.Size = New System.Drawing.Size(36, 19)
+        Me.MarkerGroupBox.TabIndex = 352
         '
         'Label2
         '
@@ -243,8 +243,8 @@ Partial Class ค่าพิกัดฉาก
         Me.AutoScroll = True
         Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.ClientSize = New System.Drawing.Size(240, 268)
-        Me.Controls.Add(Me.CalculationProgressBar)
-        Me.Controls.Add(Me.ZoneNameBox)
+        Me.Controls.Add(Me.RowBuildProgressBar)
+        Me.Controls.Add(Me.MarkerGroupBox)
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.CloseButton)
         Me.Controls.Add(Me.Label1)
@@ -254,8 +254,8 @@ Partial Class ค่าพิกัดฉาก
         Me.Controls.Add(Me.InsertButton)
         Me.Controls.Add(Me.PinScrollBar)
         Me.Controls.Add(Me.PinLabel)
-        Me.Controls.Add(Me.AngleLabel)
-        Me.Controls.Add(Me.DistanceLabel)
+        Me.Controls.Add(Me.NorthLabel)
+        Me.Controls.Add(Me.EastLabel)
         Me.Controls.Add(Me.AverageHeightBox)
         Me.Controls.Add(Me.KValueBox)
         Me.Controls.Add(Me.Label5)
@@ -279,17 +279,17 @@ Partial Class ค่าพิกัดฉาก
     Friend WithEvents InsertButton As System.Windows.Forms.Button
     Friend WithEvents PinScrollBar As System.Windows.Forms.VScrollBar
     Public WithEvents PinLabel As System.Windows.Forms.Label
-    Public WithEvents AngleLabel As System.Windows.Forms.Label
-    Public WithEvents DistanceLabel As System.Windows.Forms.Label
+    Public WithEvents NorthLabel As System.Windows.Forms.Label
+    Public WithEvents EastLabel As System.Windows.Forms.Label
     Friend WithEvents InputPanel1 As Microsoft.WindowsCE.Forms.InputPanel
     Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
     Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
     Friend WithEvents ReadFileButton As System.Windows.Forms.Button
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents Timer1 As System.Windows.Forms.Timer
-    Friend WithEvents CalculationProgressBar As System.Windows.Forms.ProgressBar
+    Friend WithEvents RowBuildProgressBar As System.Windows.Forms.ProgressBar
     Friend WithEvents CloseButton As System.Windows.Forms.Button
-    Public WithEvents ZoneNameBox As System.Windows.Forms.TextBox
+    Public WithEvents MarkerGroupBox As System.Windows.Forms.TextBox
     Public WithEvents Label2 As System.Windows.Forms.Label
     Public WithEvents AverageHeightBox As System.Windows.Forms.TextBox
 

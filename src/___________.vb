@@ -2,8 +2,8 @@ Partial Public Class ค่าพิกัดฉาก
 
     Private RowPanels(10) As Panel
     Private StationBoxes(60) As TextBox
-    Private AngleBoxes(60) As TextBox
-    Private DistanceBoxes(60) As TextBox
+    Private NorthBoxes(60) As TextBox
+    Private EastBoxes(60) As TextBox
     Private RowNumberLabels(60) As Label
     Public SelectedRow, FirstBlankRow, FilledRowCount, LastFilledRow As Integer
     Dim DuplicateNameFlag, HeaderErrorFlag, RowErrorFlag As Object
@@ -18,15 +18,15 @@ Partial Public Class ค่าพิกัดฉาก
 
     Private Sub ค่าพิกัดฉาก_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         InsertButton.Focus()
-        Dim y As String
+        Dim topicName As String
         If SurveyCalculator.EntryMode = 1 Then
-            y = SurveyCalculator.SelectedTopic
-            If y = "เดินรอบ" Then
+            topicName = SurveyCalculator.SelectedTopic
+            If topicName = "เดินรอบ" Then
                 KValueBox.Visible = False
                 AverageHeightBox.Visible = False
                 Label5.Visible = False
                 Label6.Visible = False
-            ElseIf y = "เดินรอบ(พิกัดฉากสมบูรณ์)" Then
+            ElseIf topicName = "เดินรอบ(พิกัดฉากสมบูรณ์)" Then
                 KValueBox.Visible = True
                 AverageHeightBox.Visible = True
                 Label5.Visible = True
@@ -41,27 +41,27 @@ Partial Public Class ค่าพิกัดฉาก
             If SurveyCalculator.KnownPointCount > 0 Then
                 For RoundingModule.SharedLoopI = 1 To 60
                     StationBoxes(RoundingModule.SharedLoopI - 1).Text = ""
-                    AngleBoxes(RoundingModule.SharedLoopI - 1).Text = ""
-                    DistanceBoxes(RoundingModule.SharedLoopI - 1).Text = ""
+                    NorthBoxes(RoundingModule.SharedLoopI - 1).Text = ""
+                    EastBoxes(RoundingModule.SharedLoopI - 1).Text = ""
                 Next
                 For RoundingModule.SharedLoopI = 1 To SurveyCalculator.KnownPointCount
                     If RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, 50) <> -9999.99999 Then
                         StationBoxes(RoundingModule.SharedLoopI - 1).Text = RoundingModule.MarkerNames(RoundingModule.SharedLoopI, 50)
                     End If
                     If RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, 50) <> -9999.99999 Then
-                        AngleBoxes(RoundingModule.SharedLoopI - 1).Text = CStr(RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, 50))
+                        NorthBoxes(RoundingModule.SharedLoopI - 1).Text = CStr(RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, 50))
                     End If
                     If RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, 50) <> -9999.99999 Then
-                        DistanceBoxes(RoundingModule.SharedLoopI - 1).Text = CStr(RoundingModule.MarkerEast(RoundingModule.SharedLoopI, 50))
+                        EastBoxes(RoundingModule.SharedLoopI - 1).Text = CStr(RoundingModule.MarkerEast(RoundingModule.SharedLoopI, 50))
                     End If
                 Next
             Else
                 For RoundingModule.SharedLoopI = 1 To 60
                     StationBoxes(RoundingModule.SharedLoopI - 1).Text = ""
-                    AngleBoxes(RoundingModule.SharedLoopI - 1).Text = ""
-                    DistanceBoxes(RoundingModule.SharedLoopI - 1).Text = ""
+                    NorthBoxes(RoundingModule.SharedLoopI - 1).Text = ""
+                    EastBoxes(RoundingModule.SharedLoopI - 1).Text = ""
                 Next
-                ZoneNameBox.Text = ""
+                MarkerGroupBox.Text = ""
                 Label1.Font = SurveyCalculator.TahomaRegularSmall
                 Label1.Text = "รูปแบบ     ชื่อหมุด,N,E"
             End If
@@ -94,18 +94,18 @@ Partial Public Class ค่าพิกัดฉาก
                 AverageHeightBox.Text = RoundingModule.MeanHeightText
             End If
         End If
-        RebuildRows()
+        BuildFirstCoordinatePage()
         RowPanels(0).Visible = True
         For i = 0 To 5
             StationBoxes(i).Visible = True
-            AngleBoxes(i).Visible = True
-            DistanceBoxes(i).Visible = True
+            NorthBoxes(i).Visible = True
+            EastBoxes(i).Visible = True
         Next
         Label1.Text = "รูปแบบ     ชื่อหมุด,N,E"
         InsertButton.Focus()
     End Sub
 
-    Public Sub RebuildRows()
+    Public Sub BuildFirstCoordinatePage()
         Dim panelIndex, rowIndex, boxIndex, i As Int16
         PinScrollBar.Visible = True
         panelIndex = 0
@@ -122,18 +122,18 @@ Partial Public Class ค่าพิกัดฉาก
             boxIndex = panelIndex * 6 + rowIndex
             RowNumberLabels(boxIndex) = New Label
             StationBoxes(boxIndex) = New TextBox
-            AngleBoxes(boxIndex) = New TextBox
-            DistanceBoxes(boxIndex) = New TextBox
+            NorthBoxes(boxIndex) = New TextBox
+            EastBoxes(boxIndex) = New TextBox
             RowPanels(panelIndex).Controls.Add(RowNumberLabels(boxIndex))
             RowPanels(panelIndex).Controls.Add(StationBoxes(boxIndex))
-            RowPanels(panelIndex).Controls.Add(AngleBoxes(boxIndex))
-            RowPanels(panelIndex).Controls.Add(DistanceBoxes(boxIndex))
+            RowPanels(panelIndex).Controls.Add(NorthBoxes(boxIndex))
+            RowPanels(panelIndex).Controls.Add(EastBoxes(boxIndex))
             AddHandler StationBoxes(boxIndex).GotFocus, AddressOf OnCellGotFocus
-            AddHandler AngleBoxes(boxIndex).GotFocus, AddressOf OnCellGotFocus
-            AddHandler DistanceBoxes(boxIndex).GotFocus, AddressOf OnCellGotFocus
-            AddHandler StationBoxes(boxIndex).KeyPress, AddressOf OnRowEnterKey
-            AddHandler AngleBoxes(boxIndex).KeyPress, AddressOf OnAngleKeyPress
-            AddHandler DistanceBoxes(boxIndex).KeyPress, AddressOf OnDistanceKeyPress
+            AddHandler NorthBoxes(boxIndex).GotFocus, AddressOf OnCellGotFocus
+            AddHandler EastBoxes(boxIndex).GotFocus, AddressOf OnCellGotFocus
+            AddHandler StationBoxes(boxIndex).KeyPress, AddressOf OnStationNameKeyPress
+            AddHandler NorthBoxes(boxIndex).KeyPress, AddressOf OnNorthKeyPress
+            AddHandler EastBoxes(boxIndex).KeyPress, AddressOf OnEastKeyPress
             RowNumberLabels(boxIndex).BackColor = SystemColors.Control
             RowNumberLabels(boxIndex).ForeColor = SystemColors.WindowText
             RowNumberLabels(boxIndex).Location = New Point(0, 32 + rowIndex * 24)
@@ -149,22 +149,22 @@ Partial Public Class ค่าพิกัดฉาก
             StationBoxes(boxIndex).Size = New System.Drawing.Size(55, 21)
             StationBoxes(boxIndex).TabIndex = 7 + boxIndex + (2 * boxIndex + 1)
             StationBoxes(boxIndex).Visible = False
-            DistanceBoxes(boxIndex).AcceptsReturn = True
-            DistanceBoxes(boxIndex).Location = New Point(147, 32 + rowIndex * 24)
-            DistanceBoxes(boxIndex).Font = New System.Drawing.Font("Tahoma", 8.0!, FontStyle.Regular)
-            DistanceBoxes(boxIndex).MaxLength = 12
-            DistanceBoxes(boxIndex).Name = "txtdist" & CStr(boxIndex)
-            DistanceBoxes(boxIndex).Size = New System.Drawing.Size(67, 21)
-            DistanceBoxes(boxIndex).TabIndex = 7 + boxIndex + (2 * boxIndex + 1) + 2
-            DistanceBoxes(boxIndex).Visible = False
-            AngleBoxes(boxIndex).AcceptsReturn = True
-            AngleBoxes(boxIndex).Location = New Point(78, 32 + rowIndex * 24)
-            AngleBoxes(boxIndex).Font = New System.Drawing.Font("Tahoma", 8.0!, FontStyle.Regular)
-            AngleBoxes(boxIndex).MaxLength = 12
-            AngleBoxes(boxIndex).Name = "txtangle" & CStr(boxIndex)
-            AngleBoxes(boxIndex).Size = New System.Drawing.Size(70, 21)
-            AngleBoxes(boxIndex).TabIndex = 7 + boxIndex + (2 * boxIndex + 1) + 1
-            AngleBoxes(boxIndex).Visible = False
+            EastBoxes(boxIndex).AcceptsReturn = True
+            EastBoxes(boxIndex).Location = New Point(147, 32 + rowIndex * 24)
+            EastBoxes(boxIndex).Font = New System.Drawing.Font("Tahoma", 8.0!, FontStyle.Regular)
+            EastBoxes(boxIndex).MaxLength = 12
+            EastBoxes(boxIndex).Name = "txtdist" & CStr(boxIndex)
+            EastBoxes(boxIndex).Size = New System.Drawing.Size(67, 21)
+            EastBoxes(boxIndex).TabIndex = 7 + boxIndex + (2 * boxIndex + 1) + 2
+            EastBoxes(boxIndex).Visible = False
+            NorthBoxes(boxIndex).AcceptsReturn = True
+            NorthBoxes(boxIndex).Location = New Point(78, 32 + rowIndex * 24)
+            NorthBoxes(boxIndex).Font = New System.Drawing.Font("Tahoma", 8.0!, FontStyle.Regular)
+            NorthBoxes(boxIndex).MaxLength = 12
+            NorthBoxes(boxIndex).Name = "txtangle" & CStr(boxIndex)
+            NorthBoxes(boxIndex).Size = New System.Drawing.Size(70, 21)
+            NorthBoxes(boxIndex).TabIndex = 7 + boxIndex + (2 * boxIndex + 1) + 1
+            NorthBoxes(boxIndex).Visible = False
         Next
         Me.AutoScaleDimensions = New SizeF(96.0!, 96.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
@@ -172,38 +172,38 @@ Partial Public Class ค่าพิกัดฉาก
             If SurveyCalculator.KnownPointCount > 6 Then
                 For i = 1 To 6
                     StationBoxes(i - 1).Text = RoundingModule.MarkerNames(i, 50)
-                    AngleBoxes(i - 1).Text = CStr(RoundingModule.MarkerNorth(i, 50))
-                    DistanceBoxes(i - 1).Text = CStr(RoundingModule.MarkerEast(i, 50))
+                    NorthBoxes(i - 1).Text = CStr(RoundingModule.MarkerNorth(i, 50))
+                    EastBoxes(i - 1).Text = CStr(RoundingModule.MarkerEast(i, 50))
                 Next
             Else
                 For i = 1 To SurveyCalculator.KnownPointCount
                     StationBoxes(i - 1).Text = RoundingModule.MarkerNames(i, 50)
-                    AngleBoxes(i - 1).Text = CStr(RoundingModule.MarkerNorth(i, 50))
-                    DistanceBoxes(i - 1).Text = CStr(RoundingModule.MarkerEast(i, 50))
+                    NorthBoxes(i - 1).Text = CStr(RoundingModule.MarkerNorth(i, 50))
+                    EastBoxes(i - 1).Text = CStr(RoundingModule.MarkerEast(i, 50))
                 Next
             End If
         End If
         RowPanels(0).BringToFront()
         PinLabel.BringToFront()
-        DistanceLabel.BringToFront()
-        AngleLabel.BringToFront()
+        EastLabel.BringToFront()
+        NorthLabel.BringToFront()
     End Sub
 
-    Public Sub BuildRowsAnimated()
+    Public Sub BuildOtherCoordinatePages()
         Dim panelIndex, rowIndex, boxIndex, i As Int16
         Timer1.Dispose()
         PinScrollBar.Visible = True
-        CalculationProgressBar.Value = 10
+        RowBuildProgressBar.Value = 10
         For panelIndex = 1 To 9
             Select Case panelIndex
                 Case 2
-                    CalculationProgressBar.Value = 20
+                    RowBuildProgressBar.Value = 20
                 Case 4
-                    CalculationProgressBar.Value = 40
+                    RowBuildProgressBar.Value = 40
                 Case 6
-                    CalculationProgressBar.Value = 60
+                    RowBuildProgressBar.Value = 60
                 Case 8
-                    CalculationProgressBar.Value = 80
+                    RowBuildProgressBar.Value = 80
             End Select
             RowPanels(panelIndex) = New Panel
             Me.Controls.Add(RowPanels(panelIndex))
@@ -218,18 +218,18 @@ Partial Public Class ค่าพิกัดฉาก
                 boxIndex = panelIndex * 6 + rowIndex
                 RowNumberLabels(boxIndex) = New Label
                 StationBoxes(boxIndex) = New TextBox
-                AngleBoxes(boxIndex) = New TextBox
-                DistanceBoxes(boxIndex) = New TextBox
+                NorthBoxes(boxIndex) = New TextBox
+                EastBoxes(boxIndex) = New TextBox
                 RowPanels(panelIndex).Controls.Add(RowNumberLabels(boxIndex))
                 RowPanels(panelIndex).Controls.Add(StationBoxes(boxIndex))
-                RowPanels(panelIndex).Controls.Add(AngleBoxes(boxIndex))
-                RowPanels(panelIndex).Controls.Add(DistanceBoxes(boxIndex))
+                RowPanels(panelIndex).Controls.Add(NorthBoxes(boxIndex))
+                RowPanels(panelIndex).Controls.Add(EastBoxes(boxIndex))
                 AddHandler StationBoxes(boxIndex).GotFocus, AddressOf OnCellGotFocus
-                AddHandler AngleBoxes(boxIndex).GotFocus, AddressOf OnCellGotFocus
-                AddHandler DistanceBoxes(boxIndex).GotFocus, AddressOf OnCellGotFocus
-                AddHandler StationBoxes(boxIndex).KeyPress, AddressOf OnRowEnterKey
-                AddHandler AngleBoxes(boxIndex).KeyPress, AddressOf OnAngleKeyPress
-                AddHandler DistanceBoxes(boxIndex).KeyPress, AddressOf OnDistanceKeyPress
+                AddHandler NorthBoxes(boxIndex).GotFocus, AddressOf OnCellGotFocus
+                AddHandler EastBoxes(boxIndex).GotFocus, AddressOf OnCellGotFocus
+                AddHandler StationBoxes(boxIndex).KeyPress, AddressOf OnStationNameKeyPress
+                AddHandler NorthBoxes(boxIndex).KeyPress, AddressOf OnNorthKeyPress
+                AddHandler EastBoxes(boxIndex).KeyPress, AddressOf OnEastKeyPress
                 RowNumberLabels(boxIndex).BackColor = SystemColors.Control
                 RowNumberLabels(boxIndex).ForeColor = SystemColors.WindowText
                 RowNumberLabels(boxIndex).Location = New Point(0, 32 + rowIndex * 24)
@@ -245,22 +245,22 @@ Partial Public Class ค่าพิกัดฉาก
                 StationBoxes(boxIndex).Size = New System.Drawing.Size(55, 21)
                 StationBoxes(boxIndex).TabIndex = 7 + boxIndex + (2 * boxIndex + 1)
                 StationBoxes(boxIndex).Visible = False
-                DistanceBoxes(boxIndex).AcceptsReturn = True
-                DistanceBoxes(boxIndex).Location = New Point(147, 32 + rowIndex * 24)
-                DistanceBoxes(boxIndex).Font = New System.Drawing.Font("Tahoma", 8.0!, FontStyle.Regular)
-                DistanceBoxes(boxIndex).MaxLength = 12
-                DistanceBoxes(boxIndex).Name = "txtdist" & CStr(boxIndex)
-                DistanceBoxes(boxIndex).Size = New System.Drawing.Size(67, 21)
-                DistanceBoxes(boxIndex).TabIndex = 7 + boxIndex + (2 * boxIndex + 1) + 2
-                DistanceBoxes(boxIndex).Visible = False
-                AngleBoxes(boxIndex).AcceptsReturn = True
-                AngleBoxes(boxIndex).Location = New Point(78, 32 + rowIndex * 24)
-                AngleBoxes(boxIndex).Font = New System.Drawing.Font("Tahoma", 8.0!, FontStyle.Regular)
-                AngleBoxes(boxIndex).MaxLength = 12
-                AngleBoxes(boxIndex).Name = "txtangle" & CStr(boxIndex)
-                AngleBoxes(boxIndex).Size = New System.Drawing.Size(70, 21)
-                AngleBoxes(boxIndex).TabIndex = 7 + boxIndex + (2 * boxIndex + 1) + 1
-                AngleBoxes(boxIndex).Visible = False
+                EastBoxes(boxIndex).AcceptsReturn = True
+                EastBoxes(boxIndex).Location = New Point(147, 32 + rowIndex * 24)
+                EastBoxes(boxIndex).Font = New System.Drawing.Font("Tahoma", 8.0!, FontStyle.Regular)
+                EastBoxes(boxIndex).MaxLength = 12
+                EastBoxes(boxIndex).Name = "txtdist" & CStr(boxIndex)
+                EastBoxes(boxIndex).Size = New System.Drawing.Size(67, 21)
+                EastBoxes(boxIndex).TabIndex = 7 + boxIndex + (2 * boxIndex + 1) + 2
+                EastBoxes(boxIndex).Visible = False
+                NorthBoxes(boxIndex).AcceptsReturn = True
+                NorthBoxes(boxIndex).Location = New Point(78, 32 + rowIndex * 24)
+                NorthBoxes(boxIndex).Font = New System.Drawing.Font("Tahoma", 8.0!, FontStyle.Regular)
+                NorthBoxes(boxIndex).MaxLength = 12
+                NorthBoxes(boxIndex).Name = "txtangle" & CStr(boxIndex)
+                NorthBoxes(boxIndex).Size = New System.Drawing.Size(70, 21)
+                NorthBoxes(boxIndex).TabIndex = 7 + boxIndex + (2 * boxIndex + 1) + 1
+                NorthBoxes(boxIndex).Visible = False
             Next
         Next
         Me.AutoScaleDimensions = New SizeF(96.0!, 96.0!)
@@ -268,18 +268,18 @@ Partial Public Class ค่าพิกัดฉาก
         If SurveyCalculator.KnownPointCount > 6 Then
             For i = 7 To SurveyCalculator.KnownPointCount
                 StationBoxes(i - 1).Text = RoundingModule.MarkerNames(i, 50)
-                AngleBoxes(i - 1).Text = CStr(RoundingModule.MarkerNorth(i, 50))
-                DistanceBoxes(i - 1).Text = CStr(RoundingModule.MarkerEast(i, 50))
+                NorthBoxes(i - 1).Text = CStr(RoundingModule.MarkerNorth(i, 50))
+                EastBoxes(i - 1).Text = CStr(RoundingModule.MarkerEast(i, 50))
             Next
         End If
-        CalculationProgressBar.Value = 90
+        RowBuildProgressBar.Value = 90
         PinScrollBar.Enabled = True
-        CalculationProgressBar.Value = 100
-        CalculationProgressBar.Visible = False
+        RowBuildProgressBar.Value = 100
+        RowBuildProgressBar.Visible = False
         RowPanels(0).BringToFront()
         PinLabel.BringToFront()
-        DistanceLabel.BringToFront()
-        AngleLabel.BringToFront()
+        EastLabel.BringToFront()
+        NorthLabel.BringToFront()
     End Sub
 
     Private Sub ConfirmButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ConfirmButton.Click
@@ -297,16 +297,16 @@ Partial Public Class ค่าพิกัดฉาก
         Loop Until StationBoxes(FirstBlankRow - 1).Text = ""
         Do
             FilledRowCount = FilledRowCount + 1
-            If FilledRowCount = 61 And AngleBoxes(59).Text <> "" Then
+            If FilledRowCount = 61 And NorthBoxes(59).Text <> "" Then
                 Exit Do
             End If
-        Loop Until AngleBoxes(FilledRowCount - 1).Text = ""
+        Loop Until NorthBoxes(FilledRowCount - 1).Text = ""
         Do
             LastFilledRow = LastFilledRow + 1
-            If LastFilledRow = 61 And DistanceBoxes(59).Text <> "" Then
+            If LastFilledRow = 61 And EastBoxes(59).Text <> "" Then
                 Exit Do
             End If
-        Loop Until DistanceBoxes(LastFilledRow - 1).Text = "" Or LastFilledRow > 60
+        Loop Until EastBoxes(LastFilledRow - 1).Text = "" Or LastFilledRow > 60
         If FirstBlankRow < FilledRowCount Then
             If FilledRowCount < LastFilledRow Then
                 SurveyCalculator.KnownPointCount = LastFilledRow - 1
@@ -364,36 +364,36 @@ Partial Public Class ค่าพิกัดฉาก
                         InputPanel1.Enabled = True
                     End If
                 End If
-                If AngleBoxes(RoundingModule.SharedLoopI - 1).Text = "" Then
+                If NorthBoxes(RoundingModule.SharedLoopI - 1).Text = "" Then
                     RowErrorFlag = 1
                     MessageBox.Show("กรุณาป้อนค่า N ลำดับที่ " & CStr(RoundingModule.SharedLoopI), "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                     PinScrollBar.Value = CInt(Fix((RoundingModule.SharedLoopI - 1) / 6))
-                    AngleBoxes(RoundingModule.SharedLoopI - 1).Focus()
+                    NorthBoxes(RoundingModule.SharedLoopI - 1).Focus()
                     If Not InputPanel1.Enabled Then
                         InputPanel1.Enabled = True
                     End If
-                ElseIf Not IsNumeric(AngleBoxes(RoundingModule.SharedLoopI - 1).Text) Then
+                ElseIf Not IsNumeric(NorthBoxes(RoundingModule.SharedLoopI - 1).Text) Then
                     RowErrorFlag = 1
                     MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                     PinScrollBar.Value = CInt(Fix((RoundingModule.SharedLoopI - 1) / 6))
-                    AngleBoxes(RoundingModule.SharedLoopI - 1).Focus()
+                    NorthBoxes(RoundingModule.SharedLoopI - 1).Focus()
                     If Not InputPanel1.Enabled Then
                         InputPanel1.Enabled = True
                     End If
                 End If
-                If DistanceBoxes(RoundingModule.SharedLoopI - 1).Text = "" Then
+                If EastBoxes(RoundingModule.SharedLoopI - 1).Text = "" Then
                     RowErrorFlag = 1
                     MessageBox.Show("กรุณาป้อนค่า E ลำดับที่ " & CStr(RoundingModule.SharedLoopI), "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                     PinScrollBar.Value = CInt(Fix((RoundingModule.SharedLoopI - 1) / 6))
-                    DistanceBoxes(RoundingModule.SharedLoopI - 1).Focus()
+                    EastBoxes(RoundingModule.SharedLoopI - 1).Focus()
                     If Not InputPanel1.Enabled Then
                         InputPanel1.Enabled = True
                     End If
-                ElseIf Not IsNumeric(DistanceBoxes(RoundingModule.SharedLoopI - 1).Text) Then
+                ElseIf Not IsNumeric(EastBoxes(RoundingModule.SharedLoopI - 1).Text) Then
                     RowErrorFlag = 1
                     MessageBox.Show("กรุณาค่าตัวเลขเท่านั้น", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                     PinScrollBar.Value = CInt(Fix((RoundingModule.SharedLoopI - 1) / 6))
-                    DistanceBoxes(RoundingModule.SharedLoopI - 1).Focus()
+                    EastBoxes(RoundingModule.SharedLoopI - 1).Focus()
                     If Not InputPanel1.Enabled Then
                         InputPanel1.Enabled = True
                     End If
@@ -405,8 +405,8 @@ Partial Public Class ค่าพิกัดฉาก
             If RowErrorFlag <> 1 Then
                 For RoundingModule.SharedLoopI = 1 To SurveyCalculator.KnownPointCount
                     SurveyCalculator.PointNames(RoundingModule.SharedLoopI - 1) = StationBoxes(RoundingModule.SharedLoopI - 1).Text
-                    SurveyCalculator.PointNorths(RoundingModule.SharedLoopI - 1) = CDbl(AngleBoxes(RoundingModule.SharedLoopI - 1).Text)
-                    SurveyCalculator.PointEasts(RoundingModule.SharedLoopI - 1) = CDbl(DistanceBoxes(RoundingModule.SharedLoopI - 1).Text)
+                    SurveyCalculator.PointNorths(RoundingModule.SharedLoopI - 1) = CDbl(NorthBoxes(RoundingModule.SharedLoopI - 1).Text)
+                    SurveyCalculator.PointEasts(RoundingModule.SharedLoopI - 1) = CDbl(EastBoxes(RoundingModule.SharedLoopI - 1).Text)
                 Next
                 For RoundingModule.SharedLoopI = 1 To SurveyCalculator.KnownPointCount - 1
                     For RoundingModule.SharedLoopJ = RoundingModule.SharedLoopI To SurveyCalculator.KnownPointCount - 1
@@ -451,8 +451,8 @@ Partial Public Class ค่าพิกัดฉาก
                 End If
                 For RoundingModule.SharedLoopI = 1 To SurveyCalculator.KnownPointCount
                     RoundingModule.MarkerNames(RoundingModule.SharedLoopI, 50) = StationBoxes(RoundingModule.SharedLoopI - 1).Text
-                    RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, 50) = Val(AngleBoxes(RoundingModule.SharedLoopI - 1).Text)
-                    RoundingModule.MarkerEast(RoundingModule.SharedLoopI, 50) = Val(DistanceBoxes(RoundingModule.SharedLoopI - 1).Text)
+                    RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, 50) = Val(NorthBoxes(RoundingModule.SharedLoopI - 1).Text)
+                    RoundingModule.MarkerEast(RoundingModule.SharedLoopI, 50) = Val(EastBoxes(RoundingModule.SharedLoopI - 1).Text)
                 Next
                 My.Forms.MainForm.CompleteMenuItem.Checked = True
             End If
@@ -465,16 +465,16 @@ Partial Public Class ค่าพิกัดฉาก
             Do
                 RoundingModule.SharedLoopI = RoundingModule.SharedLoopI + 1
                 If SelectedRow + RoundingModule.SharedLoopI > 59 Then Exit Do ' no empty row below: nothing moves
-                If AngleBoxes(SelectedRow + RoundingModule.SharedLoopI).Text = "" Then
+                If NorthBoxes(SelectedRow + RoundingModule.SharedLoopI).Text = "" Then
                     StationBoxes(SelectedRow + RoundingModule.SharedLoopI).Text = StationBoxes(SelectedRow + RoundingModule.SharedLoopI - 1).Text
-                    AngleBoxes(SelectedRow + RoundingModule.SharedLoopI).Text = AngleBoxes(SelectedRow + RoundingModule.SharedLoopI - 1).Text
-                    DistanceBoxes(SelectedRow + RoundingModule.SharedLoopI).Text = DistanceBoxes(SelectedRow + RoundingModule.SharedLoopI - 1).Text
+                    NorthBoxes(SelectedRow + RoundingModule.SharedLoopI).Text = NorthBoxes(SelectedRow + RoundingModule.SharedLoopI - 1).Text
+                    EastBoxes(SelectedRow + RoundingModule.SharedLoopI).Text = EastBoxes(SelectedRow + RoundingModule.SharedLoopI - 1).Text
                     StationBoxes(SelectedRow + RoundingModule.SharedLoopI - 1).Text = ""
-                    AngleBoxes(SelectedRow + RoundingModule.SharedLoopI - 1).Text = ""
-                    DistanceBoxes(SelectedRow + RoundingModule.SharedLoopI - 1).Text = ""
+                    NorthBoxes(SelectedRow + RoundingModule.SharedLoopI - 1).Text = ""
+                    EastBoxes(SelectedRow + RoundingModule.SharedLoopI - 1).Text = ""
                     RoundingModule.SharedLoopI = 0
                 End If
-            Loop While AngleBoxes(SelectedRow).Text <> ""
+            Loop While NorthBoxes(SelectedRow).Text <> ""
         End If
         SelectedRow = -1
     End Sub
@@ -483,41 +483,41 @@ Partial Public Class ค่าพิกัดฉาก
         Dim k As Integer
         If SelectedRow <> -1 Then
             StationBoxes(SelectedRow).Text = ""
-            AngleBoxes(SelectedRow).Text = ""
-            DistanceBoxes(SelectedRow).Text = ""
+            NorthBoxes(SelectedRow).Text = ""
+            EastBoxes(SelectedRow).Text = ""
             k = 0
             Do
                 k = k + 1
                 StationBoxes(SelectedRow + k - 1).Text = If(SelectedRow + k < 60, StationBoxes(SelectedRow + k).Text, "")
-                AngleBoxes(SelectedRow + k - 1).Text = If(SelectedRow + k < 60, AngleBoxes(SelectedRow + k).Text, "")
-                DistanceBoxes(SelectedRow + k - 1).Text = If(SelectedRow + k < 60, DistanceBoxes(SelectedRow + k).Text, "")
-            Loop While SelectedRow + k < 60 AndAlso AngleBoxes(SelectedRow + k).Text <> ""
+                NorthBoxes(SelectedRow + k - 1).Text = If(SelectedRow + k < 60, NorthBoxes(SelectedRow + k).Text, "")
+                EastBoxes(SelectedRow + k - 1).Text = If(SelectedRow + k < 60, EastBoxes(SelectedRow + k).Text, "")
+            Loop While SelectedRow + k < 60 AndAlso NorthBoxes(SelectedRow + k).Text <> ""
         End If
         SelectedRow = -1
     End Sub
 
     Private Sub FindFocusedRow(ByVal panelIndex As Integer)
-        Dim angleFocused, stationFocused As Boolean
+        Dim northFocused, stationFocused As Boolean
         Dim found As Boolean = False
-        Dim distanceFocused As Boolean
+        Dim eastFocused As Boolean
         Dim count As Integer
         Dim boxIndex As Integer
         count = 0
         boxIndex = 6 * panelIndex
         Do
-            angleFocused = AngleBoxes(boxIndex).Focused
+            northFocused = NorthBoxes(boxIndex).Focused
             stationFocused = StationBoxes(boxIndex).Focused
-            distanceFocused = DistanceBoxes(boxIndex).Focused
-            If angleFocused Then
+            eastFocused = EastBoxes(boxIndex).Focused
+            If northFocused Then
                 SelectedRow = boxIndex
                 found = True
             ElseIf stationFocused Then
                 SelectedRow = boxIndex
                 If StationBoxes(boxIndex).Text = "" Then
-                    StationBoxes(boxIndex).Text = ZoneNameBox.Text
+                    StationBoxes(boxIndex).Text = MarkerGroupBox.Text
                 End If
                 found = True
-            ElseIf distanceFocused Then
+            ElseIf eastFocused Then
                 SelectedRow = boxIndex
                 found = True
             End If
@@ -541,11 +541,11 @@ Partial Public Class ค่าพิกัดฉาก
                             Me.WindowState = FormWindowState.Maximized
                             Exit Sub
                         End If
-                        If AngleBoxes(6 * panelIndex + rowIndex).Focused Then
+                        If NorthBoxes(6 * panelIndex + rowIndex).Focused Then
                             Me.WindowState = FormWindowState.Maximized
                             Exit Sub
                         End If
-                        If DistanceBoxes(6 * panelIndex + rowIndex).Focused Then
+                        If EastBoxes(6 * panelIndex + rowIndex).Focused Then
                             Me.WindowState = FormWindowState.Maximized
                             Exit Sub
                         End If
@@ -579,8 +579,8 @@ Partial Public Class ค่าพิกัดฉาก
         For i = PinScrollBar.Value * 6 To PinScrollBar.Value * 6 + 5
             RowPanels(PinScrollBar.Value).Visible = True
             StationBoxes(i).Visible = True
-            AngleBoxes(i).Visible = True
-            DistanceBoxes(i).Visible = True
+            NorthBoxes(i).Visible = True
+            EastBoxes(i).Visible = True
         Next
         PinScrollBar.Focus()
     End Sub
@@ -590,53 +590,53 @@ Partial Public Class ค่าพิกัดฉาก
     End Sub
 
     Private Sub ReadFileButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReadFileButton.Click
-        Dim str, stationName, northText, rest, eastText As String
+        Dim fileLine, stationName, northText, rest, eastText As String
         Dim position As Long
-        Dim MsgOF As System.Windows.Forms.OpenFileDialog
+        Dim coordFileDialog As System.Windows.Forms.OpenFileDialog
         Dim commaPosition As Long
         Dim ch As String
-        Dim fire As System.IO.StreamReader
+        Dim lineReader As System.IO.StreamReader
         Dim formatError As Int16 = 0
         Dim result As DialogResult
-        MsgOF = New System.Windows.Forms.OpenFileDialog
-        MsgOF.Filter = "txt files (*.txt)|*.txt"
-        result = MsgOF.ShowDialog
+        coordFileDialog = New System.Windows.Forms.OpenFileDialog
+        coordFileDialog.Filter = "txt files (*.txt)|*.txt"
+        result = coordFileDialog.ShowDialog
         Select Case result
             Case DialogResult.Cancel
                 MessageBox.Show("ไม่มีไฟล์นี้ในระบบ", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             Case DialogResult.OK
-                fire = New System.IO.StreamReader(MsgOF.FileName, System.Text.Encoding.Default)
+                lineReader = New System.IO.StreamReader(coordFileDialog.FileName, System.Text.Encoding.Default)
                 For RoundingModule.SharedLoopI = 1 To 60
                     StationBoxes(RoundingModule.SharedLoopI - 1).Text = ""
-                    AngleBoxes(RoundingModule.SharedLoopI - 1).Text = ""
-                    DistanceBoxes(RoundingModule.SharedLoopI - 1).Text = ""
+                    NorthBoxes(RoundingModule.SharedLoopI - 1).Text = ""
+                    EastBoxes(RoundingModule.SharedLoopI - 1).Text = ""
                 Next
                 RoundingModule.SharedLoopJ = 0
-                While fire.EndOfStream = False And RoundingModule.SharedLoopJ < 60
-                    str = fire.ReadLine
+                While lineReader.EndOfStream = False And RoundingModule.SharedLoopJ < 60
+                    fileLine = lineReader.ReadLine
                     position = 1
                     ch = ""
                     northText = ""
                     eastText = ""
                     Do While ch <> ","
-                        ch = Mid(str, CInt(position), 1)
+                        ch = Mid(fileLine, CInt(position), 1)
                         If ch = "," Then
                             commaPosition = position
                         Else
                             position = position + 1
-                            If position > Len(str) Then
+                            If position > Len(fileLine) Then
                                 formatError = 1
                                 Exit Do
                             End If
                         End If
                     Loop
                     If formatError = 1 Then
-                        MessageBox.Show("รูปแบบข้อมูลในไฟล์" & MsgOF.FileName & " ไม่ถูกต้อง", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                        fire.Close()
+                        MessageBox.Show("รูปแบบข้อมูลในไฟล์" & coordFileDialog.FileName & " ไม่ถูกต้อง", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                        lineReader.Close()
                         Exit Sub
                     End If
-                    stationName = str.Substring(0, CInt(commaPosition - 1))
-                    rest = Mid(str, CInt(commaPosition + 1), CInt(Len(str) - commaPosition))
+                    stationName = fileLine.Substring(0, CInt(commaPosition - 1))
+                    rest = Mid(fileLine, CInt(commaPosition + 1), CInt(Len(fileLine) - commaPosition))
                     position = 1
                     ch = ""
                     Do While ch <> ","
@@ -652,25 +652,25 @@ Partial Public Class ค่าพิกัดฉาก
                         End If
                     Loop
                     If formatError = 1 Then
-                        MessageBox.Show("รูปแบบข้อมูลในไฟล์" & MsgOF.FileName & " ไม่ถูกต้อง", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                        fire.Close()
+                        MessageBox.Show("รูปแบบข้อมูลในไฟล์" & coordFileDialog.FileName & " ไม่ถูกต้อง", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                        lineReader.Close()
                         Exit Sub
                     End If
                     If stationName = "" And northText = "" And eastText = "" Then
-                        fire.Close()
+                        lineReader.Close()
                         Exit Sub
                     End If
                     northText = rest.Substring(0, CInt(commaPosition - 1))
                     eastText = Mid(rest, CInt(commaPosition + 1), CInt(Len(rest) - commaPosition))
                     StationBoxes(RoundingModule.SharedLoopJ).Text = stationName
-                    AngleBoxes(RoundingModule.SharedLoopJ).Text = northText
-                    DistanceBoxes(RoundingModule.SharedLoopJ).Text = eastText
+                    NorthBoxes(RoundingModule.SharedLoopJ).Text = northText
+                    EastBoxes(RoundingModule.SharedLoopJ).Text = eastText
                     RoundingModule.SharedLoopJ = RoundingModule.SharedLoopJ + 1
                 End While
-                fire.Close()
+                lineReader.Close()
                 Label1.Font = SurveyCalculator.TahomaRegularTiny
-                Label1.Text = MsgOF.FileName
-                MsgOF.Dispose()
+                Label1.Text = coordFileDialog.FileName
+                coordFileDialog.Dispose()
         End Select
     End Sub
 
@@ -679,37 +679,37 @@ Partial Public Class ค่าพิกัดฉาก
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        BuildRowsAnimated()
+        BuildOtherCoordinatePages()
     End Sub
 
-    Public Sub OnRowEnterKey(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
-        Dim W As TextBox
-        W = CType(sender, TextBox)
+    Public Sub OnStationNameKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        Dim cellBox As TextBox
+        cellBox = CType(sender, TextBox)
         If e.KeyChar = ChrW(13) Then
-            AngleBoxes(SelectedRow).Focus()
+            NorthBoxes(SelectedRow).Focus()
         End If
     End Sub
 
-    Public Sub OnAngleKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
-        Dim W As TextBox
-        W = CType(sender, TextBox)
+    Public Sub OnNorthKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        Dim cellBox As TextBox
+        cellBox = CType(sender, TextBox)
         If e.KeyChar = ChrW(13) Then
-            If IsNumeric(W.Text) Then
-                DistanceBoxes(SelectedRow).Focus()
+            If IsNumeric(cellBox.Text) Then
+                EastBoxes(SelectedRow).Focus()
             Else
                 MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                W.Text = ""
-                W.Focus()
+                cellBox.Text = ""
+                cellBox.Focus()
             End If
         End If
     End Sub
 
-    Public Sub OnDistanceKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Public Sub OnEastKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Dim page As Int16
-        Dim C As TextBox
-        C = CType(sender, TextBox)
+        Dim eastCell As TextBox
+        eastCell = CType(sender, TextBox)
         If e.KeyChar = ChrW(13) Then
-            If IsNumeric(C.Text) Then
+            If IsNumeric(eastCell.Text) Then
                 If SelectedRow <> 59 Then
                     If (SelectedRow + 1) Mod 6 <> 0 Then
                         StationBoxes(SelectedRow + 1).Focus()
@@ -721,8 +721,8 @@ Partial Public Class ค่าพิกัดฉาก
                 End If
             Else
                 MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "แจ้งเตือน", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                C.Text = ""
-                C.Focus()
+                eastCell.Text = ""
+                eastCell.Focus()
             End If
         End If
     End Sub
@@ -777,15 +777,15 @@ Partial Public Class ค่าพิกัดฉาก
         Me.Visible = False
     End Sub
 
-    Private Sub ZoneNameBox_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles ZoneNameBox.GotFocus
+    Private Sub MarkerGroupBox_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MarkerGroupBox.GotFocus
         InputPanel1.Enabled = True
     End Sub
 
-    Private Sub ZoneNameBox_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles ZoneNameBox.LostFocus
+    Private Sub MarkerGroupBox_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MarkerGroupBox.LostFocus
         InputPanel1.Enabled = False
     End Sub
 
-    Private Sub ZoneNameBox_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ZoneNameBox.TextChanged
+    Private Sub MarkerGroupBox_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MarkerGroupBox.TextChanged
 
     End Sub
 

@@ -47,9 +47,9 @@ Partial Class WalkForm
         Me.Label10 = New System.Windows.Forms.Label
         Me.Timer1 = New System.Windows.Forms.Timer
         Me.ProgressBar = New System.Windows.Forms.ProgressBar
-        Me.txtstafinal = New System.Windows.Forms.TextBox
-        Me.FinalDistanceTextBox = New System.Windows.Forms.TextBox
-        Me.txtanglefinal = New System.Windows.Forms.TextBox
+        Me.FinalSegmentCaption = New System.Windows.Forms.TextBox
+        Me.FinalSegmentTextBox = New System.Windows.Forms.TextBox
+        Me.EndChainageTextBox = New System.Windows.Forms.TextBox
         Me.SuspendLayout()
         '
         'MainMenu1
@@ -283,32 +283,32 @@ Partial Class WalkForm
         '
         'txtstafinal
         '
-        Me.txtstafinal.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.txtstafinal.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Bold)
-        Me.txtstafinal.ForeColor = System.Drawing.Color.Black
-        Me.txtstafinal.Location = New System.Drawing.Point(9, 182)
-        Me.txtstafinal.Name = "txtstafinal"
-        Me.txtstafinal.Size = New System.Drawing.Size(79, 19)
-        Me.txtstafinal.TabIndex = 389
-        Me.txtstafinal.Text = "ระยะสุดท้าย"
+        Me.FinalSegmentCaption.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.FinalSegmentCaption.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Bold)
+        Me.FinalSegmentCaption.ForeColor = System.Drawing.Color.Black
+        Me.FinalSegmentCaption.Location = New System.Drawing.Point(9, 182)
+        Me.FinalSegmentCaption.Name = "txtstafinal"
+        Me.FinalSegmentCaption.Size = New System.Drawing.Size(79, 19)
+        Me.FinalSegmentCaption.TabIndex = 389
+        Me.FinalSegmentCaption.Text = "ระยะสุดท้าย"
         '
         'FinalDistanceTextBox
         '
-        Me.FinalDistanceTextBox.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Bold)
-        Me.FinalDistanceTextBox.ForeColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
-        Me.FinalDistanceTextBox.Location = New System.Drawing.Point(88, 182)
-        Me.FinalDistanceTextBox.Name = "txtdistfinal"
-        Me.FinalDistanceTextBox.Size = New System.Drawing.Size(64, 19)
-        Me.FinalDistanceTextBox.TabIndex = 390
+        Me.FinalSegmentTextBox.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Bold)
+        Me.FinalSegmentTextBox.ForeColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
+        Me.FinalSegmentTextBox.Location = New System.Drawing.Point(88, 182)
+        Me.FinalSegmentTextBox.Name = "txtdistfinal"
+        Me.FinalSegmentTextBox.Size = New System.Drawing.Size(64, 19)
+        Me.FinalSegmentTextBox.TabIndex = 390
         '
         'txtanglefinal
         '
-        Me.txtanglefinal.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Bold)
-        Me.txtanglefinal.ForeColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
-        Me.txtanglefinal.Location = New System.Drawing.Point(152, 182)
-        Me.txtanglefinal.Name = "txtanglefinal"
-        Me.txtanglefinal.Size = New System.Drawing.Size(57, 19)
-        Me.txtanglefinal.TabIndex = 391
+        Me.EndChainageTextBox.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Bold)
+        Me.EndChainageTextBox.ForeColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
+        Me.EndChainageTextBox.Location = New System.Drawing.Point(152, 182)
+        Me.EndChainageTextBox.Name = "txtanglefinal"
+        Me.EndChainageTextBox.Size = New System.Drawing.Size(57, 19)
+        Me.EndChainageTextBox.TabIndex = 391
         '
         'walk
         '
@@ -318,9 +318,9 @@ Partial Class WalkForm
         Me.AutoValidate = System.Windows.Forms.AutoValidate.EnableAllowFocusChange
         Me.ClientSize = New System.Drawing.Size(240, 268)
         Me.Controls.Add(Me.ProgressBar)
-        Me.Controls.Add(Me.txtanglefinal)
-        Me.Controls.Add(Me.FinalDistanceTextBox)
-        Me.Controls.Add(Me.txtstafinal)
+        Me.Controls.Add(Me.EndChainageTextBox)
+        Me.Controls.Add(Me.FinalSegmentTextBox)
+        Me.Controls.Add(Me.FinalSegmentCaption)
         Me.Controls.Add(Me.StartEastingLabel)
         Me.Controls.Add(Me.EndNorthingLabel)
         Me.Controls.Add(Me.PinHeaderLabel)
@@ -374,7 +374,7 @@ Partial Class WalkForm
     Friend WithEvents MenuItem3 As System.Windows.Forms.MenuItem
     Friend WithEvents Timer1 As System.Windows.Forms.Timer
     Friend WithEvents ProgressBar As System.Windows.Forms.ProgressBar
-    Friend WithEvents txtstafinal As System.Windows.Forms.TextBox
-    Friend WithEvents FinalDistanceTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents txtanglefinal As System.Windows.Forms.TextBox
+    Friend WithEvents FinalSegmentCaption As System.Windows.Forms.TextBox
+    Friend WithEvents FinalSegmentTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents EndChainageTextBox As System.Windows.Forms.TextBox
 End Class

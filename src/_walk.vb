@@ -1,22 +1,22 @@
 Partial Public Class WalkForm
     Inherits System.Windows.Forms.Form
 
-    Private szlb(15) As System.Windows.Forms.Panel
-    Private szstart(60) As System.Windows.Forms.TextBox
-    Private szAngle(60) As System.Windows.Forms.TextBox
-    Private szDist(60) As System.Windows.Forms.TextBox
-    Private szLbl(60) As System.Windows.Forms.Label
+    Private walkPagePanels(15) As System.Windows.Forms.Panel
+    Private walkPinBoxes(60) As System.Windows.Forms.TextBox
+    Private chainageBoxes(60) As System.Windows.Forms.TextBox
+    Private segmentBoxes(60) As System.Windows.Forms.TextBox
+    Private walkRowLabels(60) As System.Windows.Forms.Label
     Public _selectedRow As Integer
     Public _pinCount As Integer
     Public _stepCount As Integer
     Public _dataRowCount As Integer
-    Dim sz As Short
+    Dim entryRejected As Short
     Dim backspace As Object
     Dim tempdist As Long
-    Dim z1 As Short
-    Dim max As Integer
-    Dim sts As Short
-    Dim dists As Boolean
+    Dim entryMissing As Short
+    Dim markCount As Integer
+    Dim computeBlocked As Short
+    Dim updatingSegments As Boolean
     Dim flag As Boolean = False
     Dim z As Short = 0
 
@@ -33,13 +33,7 @@ Partial Public Class WalkForm
     End Sub
 
 #End Region
-    Private Sub szresultclick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-    End Sub
-
 #Region "การแสดงผลหน้าจอ"
-
-    Private Sub szdistfinalfocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
-    End Sub
 
     Private Sub Walk_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         Dim ss As Integer
@@ -50,11 +44,11 @@ Partial Public Class WalkForm
             EndPinLabel.Text = SurveyCalculator.OnlineName2
             EndNorthingLabel.Text = Format(SurveyCalculator.OnlineN2, SurveyCalculator.DisplayText)
             EndEastingLabel.Text = Format(SurveyCalculator.OnlineE2, SurveyCalculator.DisplayText)
-            txtanglefinal.Text = Format(SurveyCalculator.OnlineDistance, SurveyCalculator.DisplayText)
+            EndChainageTextBox.Text = Format(SurveyCalculator.OnlineDistance, SurveyCalculator.DisplayText)
             For ss = 1 To 60
-                szstart(ss - 1).Text = ""
-                szAngle(ss - 1).Text = ""
-                szDist(ss - 1).Text = ""
+                walkPinBoxes(ss - 1).Text = ""
+                chainageBoxes(ss - 1).Text = ""
+                segmentBoxes(ss - 1).Text = ""
             Next
             SurveyCalculator.ॠ = 0
         End If
@@ -66,12 +60,12 @@ Partial Public Class WalkForm
             Me.Visible = False
             Exit Sub
         End If
-        BuildSegmentRows()
-        szlb(0).Visible = True
+        BuildFirstWalkPage()
+        walkPagePanels(0).Visible = True
         For i = 0 To 3
-            szstart(i).Visible = True
-            szAngle(i).Visible = True
-            szDist(i).Visible = True
+            walkPinBoxes(i).Visible = True
+            chainageBoxes(i).Visible = True
+            segmentBoxes(i).Visible = True
         Next
         StartPinLabel.Text = SurveyCalculator.OnlineName1
         StartNorthingLabel.Text = Format(SurveyCalculator.OnlineN1, SurveyCalculator.DisplayText)
@@ -79,80 +73,80 @@ Partial Public Class WalkForm
         EndPinLabel.Text = SurveyCalculator.OnlineName2
         EndNorthingLabel.Text = Format(SurveyCalculator.OnlineN2, SurveyCalculator.DisplayText)
         EndEastingLabel.Text = Format(SurveyCalculator.OnlineE2, SurveyCalculator.DisplayText)
-        txtanglefinal.Text = Format(SurveyCalculator.OnlineDistance, SurveyCalculator.DisplayText)
-        FinalDistanceTextBox.Text = Format(SurveyCalculator.OnlineDistance, SurveyCalculator.DisplayText)
+        EndChainageTextBox.Text = Format(SurveyCalculator.OnlineDistance, SurveyCalculator.DisplayText)
+        FinalSegmentTextBox.Text = Format(SurveyCalculator.OnlineDistance, SurveyCalculator.DisplayText)
     End Sub
 #End Region
 #Region "การตั้งข้อความกรอก"
-    Public Sub BuildSegmentRows()
+    Public Sub BuildFirstWalkPage()
         Dim i As Short
         Dim j As Short
         Dim k As Short
         PinScrollBar.Visible = True
         i = 0
-        szlb(i) = New System.Windows.Forms.Panel
-        Me.Controls.Add(szlb(i))
-        szlb(i).BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
-        szlb(i).Location = New System.Drawing.Point(7, 47)
-        szlb(i).Name = "vsz1(" & i & ")"
-        szlb(i).Size = New System.Drawing.Size(216, 130)
-        szlb(i).Visible = False
+        walkPagePanels(i) = New System.Windows.Forms.Panel
+        Me.Controls.Add(walkPagePanels(i))
+        walkPagePanels(i).BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
+        walkPagePanels(i).Location = New System.Drawing.Point(7, 47)
+        walkPagePanels(i).Name = "vsz1(" & i & ")"
+        walkPagePanels(i).Size = New System.Drawing.Size(216, 130)
+        walkPagePanels(i).Visible = False
         Me.AutoScaleDimensions = New SizeF(96.0!, 96.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
         For j = 0 To 3
             k = CShort(i * 4 + j)
-            szLbl(k) = New System.Windows.Forms.Label
-            szstart(k) = New System.Windows.Forms.TextBox
-            szAngle(k) = New System.Windows.Forms.TextBox
-            szDist(k) = New System.Windows.Forms.TextBox
-            szlb(i).Controls.Add(szLbl(k))
-            szlb(i).Controls.Add(szstart(k))
-            szlb(i).Controls.Add(szAngle(k))
-            szlb(i).Controls.Add(szDist(k))
-            AddHandler szstart(k).GotFocus, AddressOf FocusNextVisibleRow
-            AddHandler szAngle(k).GotFocus, AddressOf FocusNextVisibleRow
-            AddHandler szAngle(k).TextChanged, AddressOf OnAngleTextChanged
-            AddHandler szDist(k).TextChanged, AddressOf OnDistanceTextChanged
-            AddHandler szstart(k).KeyPress, AddressOf OnStartPinKeyPress
-            AddHandler szAngle(k).KeyPress, AddressOf OnAngleKeyPress
-            AddHandler szDist(k).KeyPress, AddressOf OnDistanceKeyPress
-            szLbl(k).BackColor = System.Drawing.SystemColors.Control
-            szLbl(k).ForeColor = System.Drawing.SystemColors.WindowText
-            szLbl(k).Location = New Point(0, 32 + j * 24)
-            szLbl(k).Name = "lblCommU" & k
-            szLbl(k).Size = New System.Drawing.Size(23, 21)
-            szLbl(k).Text = CStr(k + 1)
-            szLbl(k).TextAlign = System.Drawing.ContentAlignment.TopCenter
-            szstart(k).AcceptsReturn = True
-            szstart(k).Location = New Point(24, 32 + j * 24)
-            szstart(k).MaxLength = 0
-            szstart(k).Name = "txtsta" & k
-            szstart(k).Size = New System.Drawing.Size(57, 21)
-            szstart(k).TabIndex = 7 + k + (2 * k + 1)
-            szstart(k).Visible = False
-            szAngle(k).AcceptsReturn = False
-            szAngle(k).Location = New Point(144, 32 + j * 24)
-            szAngle(k).MaxLength = 0
-            szAngle(k).Name = "txtangle" & k
-            szAngle(k).Size = New System.Drawing.Size(57, 21)
-            szAngle(k).TabIndex = 7 + k + (2 * k + 1) + 1
-            szAngle(k).Visible = False
-            szDist(k).AcceptsReturn = True
-            szDist(k).Location = New Point(80, 32 + j * 24)
-            szDist(k).MaxLength = 0
-            szDist(k).Name = "txtdist" & k
-            szDist(k).Size = New System.Drawing.Size(65, 21)
-            szDist(k).Visible = False
+            walkRowLabels(k) = New System.Windows.Forms.Label
+            walkPinBoxes(k) = New System.Windows.Forms.TextBox
+            chainageBoxes(k) = New System.Windows.Forms.TextBox
+            segmentBoxes(k) = New System.Windows.Forms.TextBox
+            walkPagePanels(i).Controls.Add(walkRowLabels(k))
+            walkPagePanels(i).Controls.Add(walkPinBoxes(k))
+            walkPagePanels(i).Controls.Add(chainageBoxes(k))
+            walkPagePanels(i).Controls.Add(segmentBoxes(k))
+            AddHandler walkPinBoxes(k).GotFocus, AddressOf OnWalkBoxGotFocus
+            AddHandler chainageBoxes(k).GotFocus, AddressOf OnWalkBoxGotFocus
+            AddHandler chainageBoxes(k).TextChanged, AddressOf OnChainageTextChanged
+            AddHandler segmentBoxes(k).TextChanged, AddressOf OnSegmentTextChanged
+            AddHandler walkPinBoxes(k).KeyPress, AddressOf OnWalkPinKeyPress
+            AddHandler chainageBoxes(k).KeyPress, AddressOf OnChainageKeyPress
+            AddHandler segmentBoxes(k).KeyPress, AddressOf OnSegmentKeyPress
+            walkRowLabels(k).BackColor = System.Drawing.SystemColors.Control
+            walkRowLabels(k).ForeColor = System.Drawing.SystemColors.WindowText
+            walkRowLabels(k).Location = New Point(0, 32 + j * 24)
+            walkRowLabels(k).Name = "lblCommU" & k
+            walkRowLabels(k).Size = New System.Drawing.Size(23, 21)
+            walkRowLabels(k).Text = CStr(k + 1)
+            walkRowLabels(k).TextAlign = System.Drawing.ContentAlignment.TopCenter
+            walkPinBoxes(k).AcceptsReturn = True
+            walkPinBoxes(k).Location = New Point(24, 32 + j * 24)
+            walkPinBoxes(k).MaxLength = 0
+            walkPinBoxes(k).Name = "txtsta" & k
+            walkPinBoxes(k).Size = New System.Drawing.Size(57, 21)
+            walkPinBoxes(k).TabIndex = 7 + k + (2 * k + 1)
+            walkPinBoxes(k).Visible = False
+            chainageBoxes(k).AcceptsReturn = False
+            chainageBoxes(k).Location = New Point(144, 32 + j * 24)
+            chainageBoxes(k).MaxLength = 0
+            chainageBoxes(k).Name = "txtangle" & k
+            chainageBoxes(k).Size = New System.Drawing.Size(57, 21)
+            chainageBoxes(k).TabIndex = 7 + k + (2 * k + 1) + 1
+            chainageBoxes(k).Visible = False
+            segmentBoxes(k).AcceptsReturn = True
+            segmentBoxes(k).Location = New Point(80, 32 + j * 24)
+            segmentBoxes(k).MaxLength = 0
+            segmentBoxes(k).Name = "txtdist" & k
+            segmentBoxes(k).Size = New System.Drawing.Size(65, 21)
+            segmentBoxes(k).Visible = False
         Next
         Me.AutoScaleDimensions = New SizeF(96.0!, 96.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
-        szlb(0).BringToFront()
+        walkPagePanels(0).BringToFront()
         PinHeaderLabel.BringToFront()
         DistanceHeaderLabel.BringToFront()
         SegmentHeaderLabel.BringToFront()
     End Sub
 
-    Public Sub RebuildLayout()
+    Public Sub BuildOtherWalkPages()
         Dim i As Short
         Dim j As Short
         Dim k As Short
@@ -170,59 +164,59 @@ Partial Public Class WalkForm
                 Case 12
                     ProgressBar.Value = 80
             End Select
-            szlb(i) = New System.Windows.Forms.Panel
-            Me.Controls.Add(szlb(i))
-            szlb(i).BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
-            szlb(i).Location = New System.Drawing.Point(7, 47)
-            szlb(i).Name = "vsz1(" & i & ")"
-            szlb(i).Size = New System.Drawing.Size(216, 130)
-            szlb(i).Visible = False
+            walkPagePanels(i) = New System.Windows.Forms.Panel
+            Me.Controls.Add(walkPagePanels(i))
+            walkPagePanels(i).BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
+            walkPagePanels(i).Location = New System.Drawing.Point(7, 47)
+            walkPagePanels(i).Name = "vsz1(" & i & ")"
+            walkPagePanels(i).Size = New System.Drawing.Size(216, 130)
+            walkPagePanels(i).Visible = False
             Me.AutoScaleDimensions = New SizeF(96.0!, 96.0!)
             Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
             For j = 0 To 3
                 k = CShort(i * 4 + j)
-                szLbl(k) = New System.Windows.Forms.Label
-                szstart(k) = New System.Windows.Forms.TextBox
-                szAngle(k) = New System.Windows.Forms.TextBox
-                szDist(k) = New System.Windows.Forms.TextBox
-                szlb(i).Controls.Add(szLbl(k))
-                szlb(i).Controls.Add(szstart(k))
-                szlb(i).Controls.Add(szAngle(k))
-                szlb(i).Controls.Add(szDist(k))
-                AddHandler szstart(k).GotFocus, AddressOf FocusNextVisibleRow
-                AddHandler szAngle(k).GotFocus, AddressOf FocusNextVisibleRow
-                AddHandler szAngle(k).TextChanged, AddressOf OnAngleTextChanged
-                AddHandler szDist(k).TextChanged, AddressOf OnDistanceTextChanged
-                AddHandler szstart(k).KeyPress, AddressOf OnStartPinKeyPress
-                AddHandler szAngle(k).KeyPress, AddressOf OnAngleKeyPress
-                AddHandler szDist(k).KeyPress, AddressOf OnDistanceKeyPress
-                szLbl(k).BackColor = System.Drawing.SystemColors.Control
-                szLbl(k).ForeColor = System.Drawing.SystemColors.WindowText
-                szLbl(k).Location = New Point(0, 32 + j * 24)
-                szLbl(k).Name = "lblCommU" & k
-                szLbl(k).Size = New System.Drawing.Size(23, 21)
-                szLbl(k).Text = CStr(k + 1)
-                szLbl(k).TextAlign = System.Drawing.ContentAlignment.TopCenter
-                szstart(k).AcceptsReturn = True
-                szstart(k).Location = New Point(24, 32 + j * 24)
-                szstart(k).MaxLength = 0
-                szstart(k).Name = "txtsta" & k
-                szstart(k).Size = New System.Drawing.Size(57, 21)
-                szstart(k).TabIndex = 7 + k + (2 * k + 1)
-                szstart(k).Visible = False
-                szAngle(k).AcceptsReturn = False
-                szAngle(k).Location = New Point(144, 32 + j * 24)
-                szAngle(k).MaxLength = 0
-                szAngle(k).Name = "txtangle" & k
-                szAngle(k).Size = New System.Drawing.Size(57, 21)
-                szAngle(k).TabIndex = 7 + k + (2 * k + 1) + 1
-                szAngle(k).Visible = False
-                szDist(k).AcceptsReturn = True
-                szDist(k).Location = New Point(80, 32 + j * 24)
-                szDist(k).MaxLength = 0
-                szDist(k).Name = "txtdist" & k
-                szDist(k).Size = New System.Drawing.Size(65, 21)
-                szDist(k).Visible = False
+                walkRowLabels(k) = New System.Windows.Forms.Label
+                walkPinBoxes(k) = New System.Windows.Forms.TextBox
+                chainageBoxes(k) = New System.Windows.Forms.TextBox
+                segmentBoxes(k) = New System.Windows.Forms.TextBox
+                walkPagePanels(i).Controls.Add(walkRowLabels(k))
+                walkPagePanels(i).Controls.Add(walkPinBoxes(k))
+                walkPagePanels(i).Controls.Add(chainageBoxes(k))
+                walkPagePanels(i).Controls.Add(segmentBoxes(k))
+                AddHandler walkPinBoxes(k).GotFocus, AddressOf OnWalkBoxGotFocus
+                AddHandler chainageBoxes(k).GotFocus, AddressOf OnWalkBoxGotFocus
+                AddHandler chainageBoxes(k).TextChanged, AddressOf OnChainageTextChanged
+                AddHandler segmentBoxes(k).TextChanged, AddressOf OnSegmentTextChanged
+                AddHandler walkPinBoxes(k).KeyPress, AddressOf OnWalkPinKeyPress
+                AddHandler chainageBoxes(k).KeyPress, AddressOf OnChainageKeyPress
+                AddHandler segmentBoxes(k).KeyPress, AddressOf OnSegmentKeyPress
+                walkRowLabels(k).BackColor = System.Drawing.SystemColors.Control
+                walkRowLabels(k).ForeColor = System.Drawing.SystemColors.WindowText
+                walkRowLabels(k).Location = New Point(0, 32 + j * 24)
+                walkRowLabels(k).Name = "lblCommU" & k
+                walkRowLabels(k).Size = New System.Drawing.Size(23, 21)
+                walkRowLabels(k).Text = CStr(k + 1)
+                walkRowLabels(k).TextAlign = System.Drawing.ContentAlignment.TopCenter
+                walkPinBoxes(k).AcceptsReturn = True
+                walkPinBoxes(k).Location = New Point(24, 32 + j * 24)
+                walkPinBoxes(k).MaxLength = 0
+                walkPinBoxes(k).Name = "txtsta" & k
+                walkPinBoxes(k).Size = New System.Drawing.Size(57, 21)
+                walkPinBoxes(k).TabIndex = 7 + k + (2 * k + 1)
+                walkPinBoxes(k).Visible = False
+                chainageBoxes(k).AcceptsReturn = False
+                chainageBoxes(k).Location = New Point(144, 32 + j * 24)
+                chainageBoxes(k).MaxLength = 0
+                chainageBoxes(k).Name = "txtangle" & k
+                chainageBoxes(k).Size = New System.Drawing.Size(57, 21)
+                chainageBoxes(k).TabIndex = 7 + k + (2 * k + 1) + 1
+                chainageBoxes(k).Visible = False
+                segmentBoxes(k).AcceptsReturn = True
+                segmentBoxes(k).Location = New Point(80, 32 + j * 24)
+                segmentBoxes(k).MaxLength = 0
+                segmentBoxes(k).Name = "txtdist" & k
+                segmentBoxes(k).Size = New System.Drawing.Size(65, 21)
+                segmentBoxes(k).Visible = False
             Next
         Next
         Me.AutoScaleDimensions = New SizeF(96.0!, 96.0!)
@@ -231,13 +225,13 @@ Partial Public Class WalkForm
         PinScrollBar.Enabled = True
         ProgressBar.Value = 100
         ProgressBar.Visible = False
-        szlb(0).BringToFront()
+        walkPagePanels(0).BringToFront()
         PinHeaderLabel.BringToFront()
         DistanceHeaderLabel.BringToFront()
         SegmentHeaderLabel.BringToFront()
     End Sub
 
-    Public Sub FocusNextVisibleRow(ByVal sender As Object, ByVal e As System.EventArgs)
+    Public Sub OnWalkBoxGotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim txt As System.Windows.Forms.TextBox
         Dim found As Boolean
         Dim i As Integer
@@ -246,7 +240,7 @@ Partial Public Class WalkForm
         found = False
         i = 0
         Do
-            If szlb(i).Visible Then
+            If walkPagePanels(i).Visible Then
                 SelectFocusedRow(i)
                 found = True
             End If
@@ -254,15 +248,7 @@ Partial Public Class WalkForm
         Loop Until found Or i > 15
     End Sub
 
-    Private Sub btnpin_click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-
-    End Sub
-
-    Private Sub btnexit_click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-
-    End Sub
-
-    Private Sub btncompute_click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComputeButton.Click
+    Private Sub ComputeButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComputeButton.Click
         For RoundingModule.SharedLoopI = 1 To 5
             Beep()
         Next
@@ -271,99 +257,99 @@ Partial Public Class WalkForm
         _dataRowCount = 0
         Do
             _pinCount = _pinCount + 1
-            If _pinCount = 61 And Not (szstart(59).Text = "") Then
+            If _pinCount = 61 And Not (walkPinBoxes(59).Text = "") Then
                 Exit Do
             End If
-        Loop While szstart(_pinCount - 1).Text <> ""
-        max = _pinCount - 1
+        Loop While walkPinBoxes(_pinCount - 1).Text <> ""
+        markCount = _pinCount - 1
         If SurveyCalculator.mp <> SurveyCalculator.mo Then
             Me.Visible = False
         End If
-        If max <= 0 Then
+        If markCount <= 0 Then
             MessageBox.Show("กรุณาป้อนค่าตั้งแต่ 1 ค่าขึ้นไป", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             backspace = 1
-            sz = 1
-            z1 = 1
-            sts = 1
+            entryRejected = 1
+            entryMissing = 1
+            computeBlocked = 1
         Else
             backspace = 0
-            sz = 0
-            z1 = 0
-            sts = 0
+            entryRejected = 0
+            entryMissing = 0
+            computeBlocked = 0
         End If
 
-        For RoundingModule.SharedLoopI = 1 To max
-            If szstart(RoundingModule.SharedLoopI - 1).Text = "" Then
-                z1 = 1
-                sz = 1
-                sts = 1
+        For RoundingModule.SharedLoopI = 1 To markCount
+            If walkPinBoxes(RoundingModule.SharedLoopI - 1).Text = "" Then
+                entryMissing = 1
+                entryRejected = 1
+                computeBlocked = 1
                 MessageBox.Show("กรุณาป้อนชื่อหมุด ลำดับที่ " & RoundingModule.SharedLoopI, "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 PinScrollBar.Value = CInt(Fix((RoundingModule.SharedLoopI - 1) / 4))
-                szstart(RoundingModule.SharedLoopI - 1).Focus()
+                walkPinBoxes(RoundingModule.SharedLoopI - 1).Focus()
                 If Not InputPanel1.Enabled Then
                     InputPanel1.Enabled = True
                 End If
             End If
-            If szAngle(RoundingModule.SharedLoopI - 1).Text = "" Then
-                z1 = 1
-                sz = 1
-                sts = 1
+            If chainageBoxes(RoundingModule.SharedLoopI - 1).Text = "" Then
+                entryMissing = 1
+                entryRejected = 1
+                computeBlocked = 1
                 MessageBox.Show("กรุณาป้อนระยะเดินลำดับที่ " & RoundingModule.SharedLoopI, "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 PinScrollBar.Value = CInt(Fix((RoundingModule.SharedLoopI - 1) / 4))
-                szAngle(RoundingModule.SharedLoopI - 1).Focus()
+                chainageBoxes(RoundingModule.SharedLoopI - 1).Focus()
                 If Not InputPanel1.Enabled Then
                     InputPanel1.Enabled = True
                 End If
-            ElseIf Not IsNumeric(szAngle(RoundingModule.SharedLoopI - 1).Text) Then
-                z1 = 1
-                sz = 1
-                sts = 1
+            ElseIf Not IsNumeric(chainageBoxes(RoundingModule.SharedLoopI - 1).Text) Then
+                entryMissing = 1
+                entryRejected = 1
+                computeBlocked = 1
                 MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 PinScrollBar.Value = CInt(Fix((RoundingModule.SharedLoopI - 1) / 4))
-                szAngle(RoundingModule.SharedLoopI - 1).Focus()
+                chainageBoxes(RoundingModule.SharedLoopI - 1).Focus()
                 If Not InputPanel1.Enabled Then
                     InputPanel1.Enabled = True
                 End If
             End If
         Next
-        If Not IsNumeric(txtanglefinal.Text) Then
-            z1 = 1
-            sz = 1
-            sts = 1
+        If Not IsNumeric(EndChainageTextBox.Text) Then
+            entryMissing = 1
+            entryRejected = 1
+            computeBlocked = 1
             MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            txtanglefinal.Focus()
+            EndChainageTextBox.Focus()
         End If
 
-        If z1 <> 1 Then
-            For RoundingModule.SharedLoopI = 1 To max
-                SurveyCalculator.य(RoundingModule.SharedLoopI - 1) = szstart(RoundingModule.SharedLoopI - 1).Text
-                SurveyCalculator.र(RoundingModule.SharedLoopI - 1) = CDbl(szAngle(RoundingModule.SharedLoopI - 1).Text)
+        If entryMissing <> 1 Then
+            For RoundingModule.SharedLoopI = 1 To markCount
+                SurveyCalculator.य(RoundingModule.SharedLoopI - 1) = walkPinBoxes(RoundingModule.SharedLoopI - 1).Text
+                SurveyCalculator.र(RoundingModule.SharedLoopI - 1) = CDbl(chainageBoxes(RoundingModule.SharedLoopI - 1).Text)
             Next
 
-            For RoundingModule.SharedLoopI = 1 To max
-                For RoundingModule.SharedLoopJ = RoundingModule.SharedLoopI To max - 1
-                    If szstart(RoundingModule.SharedLoopI - 1).Text = szstart(RoundingModule.SharedLoopJ).Text Then
+            For RoundingModule.SharedLoopI = 1 To markCount
+                For RoundingModule.SharedLoopJ = RoundingModule.SharedLoopI To markCount - 1
+                    If walkPinBoxes(RoundingModule.SharedLoopI - 1).Text = walkPinBoxes(RoundingModule.SharedLoopJ).Text Then
                         MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                         PinScrollBar.Value = CInt(Fix(RoundingModule.SharedLoopJ / 4))
-                        szstart(RoundingModule.SharedLoopJ).Focus()
+                        walkPinBoxes(RoundingModule.SharedLoopJ).Focus()
                         If Not InputPanel1.Enabled Then
                             InputPanel1.Enabled = True
                         End If
-                        sz = 1
-                        sts = 1
+                        entryRejected = 1
+                        computeBlocked = 1
                     End If
                 Next
             Next
 
             For RoundingModule.SharedLoopJ = 1 To RoundingModule.TieSetupCount
                 For RoundingModule.SharedLoopI = 1 To RoundingModule.TiesPerSetup(RoundingModule.SharedLoopJ)
-                    For RoundingModule.SharedLoopK = 1 To max
+                    For RoundingModule.SharedLoopK = 1 To markCount
                         If RoundingModule.MarkerNames(RoundingModule.SharedLoopI - 1, RoundingModule.SharedLoopJ) = SurveyCalculator.य(RoundingModule.SharedLoopK - 1) Then
                             MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                            sz = 1
-                            sts = 1
+                            entryRejected = 1
+                            computeBlocked = 1
                             PinScrollBar.Value = CInt(Fix((RoundingModule.SharedLoopK - 1) / 4))
-                            szstart(RoundingModule.SharedLoopK - 1).Focus()
+                            walkPinBoxes(RoundingModule.SharedLoopK - 1).Focus()
                             If Not InputPanel1.Enabled Then
                                 InputPanel1.Enabled = True
                             End If
@@ -372,13 +358,13 @@ Partial Public Class WalkForm
                 Next
             Next
 
-            For RoundingModule.SharedLoopK = 1 To max
+            For RoundingModule.SharedLoopK = 1 To markCount
                 If SurveyCalculator.ExistsLabelInGrid(51, RoundingModule.SharedLoopK, SurveyCalculator.य(RoundingModule.SharedLoopK - 1)) And SurveyCalculator.AllowDuplicateNames = 0 Then
                     MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                    sz = 1
-                    sts = 1
+                    entryRejected = 1
+                    computeBlocked = 1
                     PinScrollBar.Value = CInt(Fix((RoundingModule.SharedLoopK - 1) / 4))
-                    szstart(RoundingModule.SharedLoopK - 1).Focus()
+                    walkPinBoxes(RoundingModule.SharedLoopK - 1).Focus()
                     If Not InputPanel1.Enabled Then
                         InputPanel1.Enabled = True
                     End If
@@ -386,28 +372,28 @@ Partial Public Class WalkForm
             Next
         End If
 
-        If sz <> 1 Then
-            For RoundingModule.SharedLoopI = 1 To max
-                SurveyCalculator.ब(RoundingModule.SharedLoopI) = CDbl(szAngle(RoundingModule.SharedLoopI - 1).Text)
+        If entryRejected <> 1 Then
+            For RoundingModule.SharedLoopI = 1 To markCount
+                SurveyCalculator.ब(RoundingModule.SharedLoopI) = CDbl(chainageBoxes(RoundingModule.SharedLoopI - 1).Text)
             Next
-            sts = 0
+            computeBlocked = 0
         End If
         If SurveyCalculator.mp <> SurveyCalculator.mo Then
             Me.Visible = False
         End If
-        If sts = 1 Then
+        If computeBlocked = 1 Then
             Exit Sub
         End If
 
-        If Val(txtanglefinal.Text) <> SurveyCalculator.OnlineDistance Then
+        If Val(EndChainageTextBox.Text) <> SurveyCalculator.OnlineDistance Then
             SurveyCalculator.ब(0) = 0
-            For RoundingModule.SharedLoopI = 1 To max
-                SurveyCalculator.ब(RoundingModule.SharedLoopI) = SurveyCalculator.OnlineDistance / CDbl(txtanglefinal.Text) * Val(szDist(RoundingModule.SharedLoopI - 1).Text) + SurveyCalculator.ब(RoundingModule.SharedLoopI - 1)
+            For RoundingModule.SharedLoopI = 1 To markCount
+                SurveyCalculator.ब(RoundingModule.SharedLoopI) = SurveyCalculator.OnlineDistance / CDbl(EndChainageTextBox.Text) * Val(segmentBoxes(RoundingModule.SharedLoopI - 1).Text) + SurveyCalculator.ब(RoundingModule.SharedLoopI - 1)
             Next
         End If
 
-        If max = 1 Then
-            RoundingModule.MarkerNames(SurveyCalculator.WalkPointCount, 51) = szstart(0).Text
+        If markCount = 1 Then
+            RoundingModule.MarkerNames(SurveyCalculator.WalkPointCount, 51) = walkPinBoxes(0).Text
             SurveyCalculator.भ = Math.Abs(SurveyCalculator.OnlineDistance - SurveyCalculator.ब(1))
             If Math.Sign(SurveyCalculator.OnlineDistance - SurveyCalculator.ब(1)) <> -1 Then
                 RoundingModule.MarkerNorth(SurveyCalculator.WalkPointCount, 51) = (SurveyCalculator.ब(1) * SurveyCalculator.OnlineN2 + SurveyCalculator.भ * SurveyCalculator.OnlineN1) / SurveyCalculator.OnlineDistance
@@ -418,8 +404,8 @@ Partial Public Class WalkForm
             End If
             SurveyCalculator.WalkPointCount = SurveyCalculator.WalkPointCount + 1
         Else
-            For RoundingModule.SharedLoopI = 1 To max
-                RoundingModule.MarkerNames(SurveyCalculator.WalkPointCount, 51) = szstart(RoundingModule.SharedLoopI - 1).Text
+            For RoundingModule.SharedLoopI = 1 To markCount
+                RoundingModule.MarkerNames(SurveyCalculator.WalkPointCount, 51) = walkPinBoxes(RoundingModule.SharedLoopI - 1).Text
                 SurveyCalculator.भ = Math.Abs(SurveyCalculator.OnlineDistance - SurveyCalculator.ब(RoundingModule.SharedLoopI))
                 If Math.Sign(SurveyCalculator.OnlineDistance - SurveyCalculator.ब(RoundingModule.SharedLoopI)) <> -1 Then
                     RoundingModule.MarkerNorth(SurveyCalculator.WalkPointCount, 51) = (SurveyCalculator.ब(RoundingModule.SharedLoopI) * SurveyCalculator.OnlineN2 + SurveyCalculator.भ * SurveyCalculator.OnlineN1) / SurveyCalculator.OnlineDistance
@@ -444,7 +430,7 @@ Partial Public Class WalkForm
 
 #End Region
 
-    Private Sub btncancel_click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CloseButton.Click
+    Private Sub CloseButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CloseButton.Click
         SurveyCalculator.CurrentCommand = ""
         My.Forms.MainForm.btnCal.Visible = False
         SurveyCalculator.ॠ = 1
@@ -453,45 +439,45 @@ Partial Public Class WalkForm
         Me.Visible = False
     End Sub
 
-    Public Sub OnAngleTextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Public Sub OnChainageTextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim i As Integer
         Dim txt As System.Windows.Forms.TextBox
         txt = CType(sender, System.Windows.Forms.TextBox)
-        dists = True
-        szDist(0).Text = szAngle(0).Text
-        SurveyCalculator.ब(0) = Val(szAngle(0).Text)
+        updatingSegments = True
+        segmentBoxes(0).Text = chainageBoxes(0).Text
+        SurveyCalculator.ब(0) = Val(chainageBoxes(0).Text)
         i = 1
-        Do While i < 60 AndAlso szstart(i).Text <> ""
-            SurveyCalculator.ब(i) = Val(szAngle(i).Text) - Val(szAngle(i - 1).Text)
+        Do While i < 60 AndAlso walkPinBoxes(i).Text <> ""
+            SurveyCalculator.ब(i) = Val(chainageBoxes(i).Text) - Val(chainageBoxes(i - 1).Text)
             If SurveyCalculator.ब(i) = 0 Then
-                szDist(i).Text = ""
+                segmentBoxes(i).Text = ""
             Else
-                szDist(i).Text = CStr(SurveyCalculator.ब(i))
+                segmentBoxes(i).Text = CStr(SurveyCalculator.ब(i))
             End If
             i = i + 1
         Loop
-        dists = False
-        FinalDistanceTextBox.Text = Format(SurveyCalculator.OnlineDistance - Val(szAngle(i - 1).Text), SurveyCalculator.DisplayText)
+        updatingSegments = False
+        FinalSegmentTextBox.Text = Format(SurveyCalculator.OnlineDistance - Val(chainageBoxes(i - 1).Text), SurveyCalculator.DisplayText)
     End Sub
 
-    Public Sub OnDistanceTextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Public Sub OnSegmentTextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim k As Integer
         Dim txt As System.Windows.Forms.TextBox
         txt = CType(sender, System.Windows.Forms.TextBox)
-        If dists Then Exit Sub
-        szDist(0).Text = szAngle(0).Text
-        SurveyCalculator.ब(0) = Val(szAngle(0).Text)
+        If updatingSegments Then Exit Sub
+        segmentBoxes(0).Text = chainageBoxes(0).Text
+        SurveyCalculator.ब(0) = Val(chainageBoxes(0).Text)
         k = 1
-        Do While k < 60 AndAlso szstart(k).Text <> ""
-            SurveyCalculator.ब(k) = Val(szDist(k).Text)
+        Do While k < 60 AndAlso walkPinBoxes(k).Text <> ""
+            SurveyCalculator.ब(k) = Val(segmentBoxes(k).Text)
             If SurveyCalculator.ब(k) = 0 Then
-                szAngle(k).Text = ""
+                chainageBoxes(k).Text = ""
             Else
-                szAngle(k).Text = CStr(Val(szAngle(k - 1).Text) + SurveyCalculator.ब(k))
+                chainageBoxes(k).Text = CStr(Val(chainageBoxes(k - 1).Text) + SurveyCalculator.ब(k))
             End If
             k = k + 1
         Loop
-        FinalDistanceTextBox.Text = Format(SurveyCalculator.OnlineDistance - Val(szAngle(k - 1).Text), SurveyCalculator.DisplayText)
+        FinalSegmentTextBox.Text = Format(SurveyCalculator.OnlineDistance - Val(chainageBoxes(k - 1).Text), SurveyCalculator.DisplayText)
     End Sub
 
     Private Sub SelectFocusedRow(ByVal page As Integer)
@@ -504,9 +490,9 @@ Partial Public Class WalkForm
         row = 0
         idx = 4 * page
         Do
-            angleFocused = szAngle(idx).Focused
-            staFocused = szstart(idx).Focused
-            distFocused = szDist(idx).Focused
+            angleFocused = chainageBoxes(idx).Focused
+            staFocused = walkPinBoxes(idx).Focused
+            distFocused = segmentBoxes(idx).Focused
             If angleFocused Then
                 _selectedRow = idx
                 found = True
@@ -533,33 +519,33 @@ Partial Public Class WalkForm
             Do
                 RoundingModule.SharedLoopI = RoundingModule.SharedLoopI + 1
                 If _selectedRow + RoundingModule.SharedLoopI > 59 Then Exit Do ' no empty row below: nothing moves
-                If szAngle(_selectedRow + RoundingModule.SharedLoopI).Text = "" Then
-                    szstart(_selectedRow + RoundingModule.SharedLoopI).Text = szstart(_selectedRow + RoundingModule.SharedLoopI - 1).Text
-                    szAngle(_selectedRow + RoundingModule.SharedLoopI).Text = szAngle(_selectedRow + RoundingModule.SharedLoopI - 1).Text
-                    szDist(_selectedRow + RoundingModule.SharedLoopI).Text = szDist(_selectedRow + RoundingModule.SharedLoopI - 1).Text
-                    szstart(_selectedRow + RoundingModule.SharedLoopI - 1).Text = ""
-                    szAngle(_selectedRow + RoundingModule.SharedLoopI - 1).Text = ""
-                    szDist(_selectedRow + RoundingModule.SharedLoopI - 1).Text = ""
+                If chainageBoxes(_selectedRow + RoundingModule.SharedLoopI).Text = "" Then
+                    walkPinBoxes(_selectedRow + RoundingModule.SharedLoopI).Text = walkPinBoxes(_selectedRow + RoundingModule.SharedLoopI - 1).Text
+                    chainageBoxes(_selectedRow + RoundingModule.SharedLoopI).Text = chainageBoxes(_selectedRow + RoundingModule.SharedLoopI - 1).Text
+                    segmentBoxes(_selectedRow + RoundingModule.SharedLoopI).Text = segmentBoxes(_selectedRow + RoundingModule.SharedLoopI - 1).Text
+                    walkPinBoxes(_selectedRow + RoundingModule.SharedLoopI - 1).Text = ""
+                    chainageBoxes(_selectedRow + RoundingModule.SharedLoopI - 1).Text = ""
+                    segmentBoxes(_selectedRow + RoundingModule.SharedLoopI - 1).Text = ""
                     RoundingModule.SharedLoopI = 0
                 End If
-            Loop While szAngle(_selectedRow).Text <> ""
+            Loop While chainageBoxes(_selectedRow).Text <> ""
         End If
         _selectedRow = -1
     End Sub
 
-    Private Sub btndel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteButton.Click
+    Private Sub DeleteButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteButton.Click
         Dim i As Integer
         If _selectedRow <> -1 Then
-            szstart(_selectedRow).Text = ""
-            szAngle(_selectedRow).Text = ""
-            szDist(_selectedRow).Text = ""
+            walkPinBoxes(_selectedRow).Text = ""
+            chainageBoxes(_selectedRow).Text = ""
+            segmentBoxes(_selectedRow).Text = ""
             i = 0
             Do
                 i = i + 1
-                szstart(_selectedRow + i - 1).Text = If(_selectedRow + i < 60, szstart(_selectedRow + i).Text, "")
-                szAngle(_selectedRow + i - 1).Text = If(_selectedRow + i < 60, szAngle(_selectedRow + i).Text, "")
-                szDist(_selectedRow + i - 1).Text = If(_selectedRow + i < 60, szDist(_selectedRow + i).Text, "")
-            Loop While _selectedRow + i < 60 AndAlso szAngle(_selectedRow + i).Text <> ""
+                walkPinBoxes(_selectedRow + i - 1).Text = If(_selectedRow + i < 60, walkPinBoxes(_selectedRow + i).Text, "")
+                chainageBoxes(_selectedRow + i - 1).Text = If(_selectedRow + i < 60, chainageBoxes(_selectedRow + i).Text, "")
+                segmentBoxes(_selectedRow + i - 1).Text = If(_selectedRow + i < 60, segmentBoxes(_selectedRow + i).Text, "")
+            Loop While _selectedRow + i < 60 AndAlso chainageBoxes(_selectedRow + i).Text <> ""
         End If
         _selectedRow = -1
     End Sub
@@ -571,13 +557,13 @@ Partial Public Class WalkForm
     Private Sub Scroller(ByVal sender As System.Object, ByVal e As EventArgs) Handles PinScrollBar.ValueChanged
         Dim i As Integer
         For i = 0 To 14
-            szlb(i).Visible = False
+            walkPagePanels(i).Visible = False
         Next
         For i = PinScrollBar.Value * 4 To PinScrollBar.Value * 4 + 3
-            szlb(PinScrollBar.Value).Visible = True
-            szstart(i).Visible = True
-            szAngle(i).Visible = True
-            szDist(i).Visible = True
+            walkPagePanels(PinScrollBar.Value).Visible = True
+            walkPinBoxes(i).Visible = True
+            chainageBoxes(i).Visible = True
+            segmentBoxes(i).Visible = True
         Next
         PinScrollBar.Focus()
     End Sub
@@ -588,7 +574,7 @@ Partial Public Class WalkForm
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        RebuildLayout()
+        BuildOtherWalkPages()
     End Sub
 
     Private Sub InputPanel1_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles InputPanel1.EnabledChanged
@@ -596,17 +582,17 @@ Partial Public Class WalkForm
         If InputPanel1.Enabled Then
             If PinScrollBar.Enabled Then
                 For i = 0 To 14
-                    If szlb(i).Visible Then
+                    If walkPagePanels(i).Visible Then
                         For j = 0 To 3
-                            If szstart(4 * i + j).Focused Then
+                            If walkPinBoxes(4 * i + j).Focused Then
                                 WindowState = FormWindowState.Maximized
                                 Exit Sub
                             End If
-                            If szAngle(4 * i + j).Focused Then
+                            If chainageBoxes(4 * i + j).Focused Then
                                 WindowState = FormWindowState.Maximized
                                 Exit Sub
                             End If
-                            If szDist(4 * i + j).Focused Then
+                            If segmentBoxes(4 * i + j).Focused Then
                                 WindowState = FormWindowState.Maximized
                                 Exit Sub
                             End If
@@ -614,10 +600,10 @@ Partial Public Class WalkForm
                     End If
                 Next
             End If
-            If txtanglefinal.Focused Then
+            If EndChainageTextBox.Focused Then
                 WindowState = FormWindowState.Maximized
             End If
-            If FinalDistanceTextBox.Focused Then
+            If FinalSegmentTextBox.Focused Then
                 WindowState = FormWindowState.Maximized
             End If
         Else
@@ -625,15 +611,15 @@ Partial Public Class WalkForm
         End If
     End Sub
 
-    Public Sub OnStartPinKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Public Sub OnWalkPinKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Dim txt As System.Windows.Forms.TextBox
         txt = CType(sender, System.Windows.Forms.TextBox)
         If e.KeyChar = Chr(13) Then ' is enter key
-            szAngle(_selectedRow).Focus()
+            chainageBoxes(_selectedRow).Focus()
         End If
     End Sub
 
-    Public Sub OnAngleKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Public Sub OnChainageKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Dim page As Short
         Dim txt As System.Windows.Forms.TextBox
         txt = CType(sender, System.Windows.Forms.TextBox)
@@ -646,15 +632,15 @@ Partial Public Class WalkForm
                 If (_selectedRow + 1) Mod 4 = 0 Then
                     page = CShort((_selectedRow + 1) / 4 - 1)
                     PinScrollBar.Value = page + 1
-                    szstart(_selectedRow + 1).Focus()
+                    walkPinBoxes(_selectedRow + 1).Focus()
                 Else
-                    szstart(_selectedRow + 1).Focus()
+                    walkPinBoxes(_selectedRow + 1).Focus()
                 End If
             End If
         End If
     End Sub
 
-    Public Sub OnDistanceKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Public Sub OnSegmentKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Dim page As Short
         'create a variable to refer to the text box
         Dim txt As System.Windows.Forms.TextBox
@@ -670,19 +656,19 @@ Partial Public Class WalkForm
                 If (_selectedRow + 1) Mod 4 = 0 Then
                     page = CShort((_selectedRow + 1) / 4 - 1)
                     PinScrollBar.Value = page + 1
-                    szstart(_selectedRow + 1).Focus()
+                    walkPinBoxes(_selectedRow + 1).Focus()
                 Else
-                    szstart(_selectedRow + 1).Focus()
+                    walkPinBoxes(_selectedRow + 1).Focus()
                 End If
             End If
         End If
     End Sub
 
-    Private Sub FinalDistanceTextBox_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FinalDistanceTextBox.GotFocus
+    Private Sub FinalSegmentTextBox_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FinalSegmentTextBox.GotFocus
         InputPanel1.Enabled = True
     End Sub
 
-    Private Sub FinalDistanceTextBox_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles FinalDistanceTextBox.KeyPress
+    Private Sub FinalSegmentTextBox_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles FinalSegmentTextBox.KeyPress
         Dim i As Integer
         Dim txt As System.Windows.Forms.TextBox
         txt = CType(sender, System.Windows.Forms.TextBox)
@@ -693,20 +679,20 @@ Partial Public Class WalkForm
                 txt.Focus()
             Else
                 i = 1
-                Do While i < 60 AndAlso szstart(i).Text <> ""
+                Do While i < 60 AndAlso walkPinBoxes(i).Text <> ""
                     i = i + 1
                 Loop
-                txtanglefinal.Text = Format(Val(FinalDistanceTextBox.Text) + Val(szAngle(i - 1).Text), SurveyCalculator.DisplayText)
+                EndChainageTextBox.Text = Format(Val(FinalSegmentTextBox.Text) + Val(chainageBoxes(i - 1).Text), SurveyCalculator.DisplayText)
                 ShowResultMessage()
             End If
         End If
     End Sub
 
-    Private Sub txtanglefinal_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtanglefinal.GotFocus
+    Private Sub EndChainageTextBox_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EndChainageTextBox.GotFocus
         InputPanel1.Enabled = True
     End Sub
 
-    Private Sub txtanglefinal_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtanglefinal.KeyPress
+    Private Sub EndChainageTextBox_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles EndChainageTextBox.KeyPress
         Dim i As Integer
         Dim txt As System.Windows.Forms.TextBox
         txt = CType(sender, System.Windows.Forms.TextBox)
@@ -717,10 +703,10 @@ Partial Public Class WalkForm
                 txt.Focus()
             Else
                 i = 1
-                Do While i < 60 AndAlso szstart(i).Text <> ""
+                Do While i < 60 AndAlso walkPinBoxes(i).Text <> ""
                     i = i + 1
                 Loop
-                FinalDistanceTextBox.Text = Format(Val(txtanglefinal.Text) - Val(szAngle(i - 1).Text), SurveyCalculator.DisplayText)
+                FinalSegmentTextBox.Text = Format(Val(EndChainageTextBox.Text) - Val(chainageBoxes(i - 1).Text), SurveyCalculator.DisplayText)
                 ShowResultMessage()
             End If
         End If
@@ -733,10 +719,10 @@ Partial Public Class WalkForm
         Dim expected As Double
         Dim measured As Double
         If SurveyCalculator.mr <> "" Then
-            measured = CDbl(txtanglefinal.Text) / 40
+            measured = CDbl(EndChainageTextBox.Text) / 40
             expected = SurveyCalculator.OnlineDistance / 40
         Else
-            measured = CDbl(txtanglefinal.Text)
+            measured = CDbl(EndChainageTextBox.Text)
             expected = SurveyCalculator.OnlineDistance
         End If
         tolerance = 0.0013 * Math.Sqrt(measured) + 0.0003 * measured + 0.00125
@@ -756,7 +742,7 @@ Partial Public Class WalkForm
                     Format(40 * (expected - tolerance), SurveyCalculator.DisplayText) & " เมตร" & vbCrLf & "    ถึง " & _
                     Format(40 * (expected + tolerance), SurveyCalculator.DisplayText) & " เมตร", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             End If
-            txtanglefinal.Focus()
+            EndChainageTextBox.Focus()
         End If
     End Sub
 

@@ -24,12 +24,12 @@ Partial Class closet
         Me.NorthingBox = New System.Windows.Forms.TextBox
         Me.HeightBox = New System.Windows.Forms.TextBox
         Me.KBox = New System.Windows.Forms.TextBox
-        Me.NameBox = New System.Windows.Forms.TextBox
-        Me.QuadrantBox = New System.Windows.Forms.TextBox
+        Me.BacksightBox = New System.Windows.Forms.TextBox
+        Me.AzimuthBox = New System.Windows.Forms.TextBox
         Me.EastingBox = New System.Windows.Forms.TextBox
         Me.Label10 = New System.Windows.Forms.Label
         Me.Label9 = New System.Windows.Forms.Label
-        Me.NameLabel = New System.Windows.Forms.Label
+        Me.BacksightLabel = New System.Windows.Forms.Label
         Me.Label7 = New System.Windows.Forms.Label
         Me.Label6 = New System.Windows.Forms.Label
         Me.Label5 = New System.Windows.Forms.Label
@@ -86,25 +86,25 @@ Partial Class closet
         '
         'NameBox
         '
-        Me.NameBox.AcceptsReturn = True
-        Me.NameBox.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me.NameBox.ForeColor = System.Drawing.Color.Black
-        Me.NameBox.Location = New System.Drawing.Point(36, 3)
-        Me.NameBox.MaxLength = 0
-        Me.NameBox.Name = "DataNameB"
-        Me.NameBox.Size = New System.Drawing.Size(65, 21)
-        Me.NameBox.TabIndex = 1
+        Me.BacksightBox.AcceptsReturn = True
+        Me.BacksightBox.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.BacksightBox.ForeColor = System.Drawing.Color.Black
+        Me.BacksightBox.Location = New System.Drawing.Point(36, 3)
+        Me.BacksightBox.MaxLength = 0
+        Me.BacksightBox.Name = "DataNameB"
+        Me.BacksightBox.Size = New System.Drawing.Size(65, 21)
+        Me.BacksightBox.TabIndex = 1
         '
         'QuadrantBox
         '
-        Me.QuadrantBox.AcceptsReturn = True
-        Me.QuadrantBox.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
-        Me.QuadrantBox.ForeColor = System.Drawing.Color.Navy
-        Me.QuadrantBox.Location = New System.Drawing.Point(156, 27)
-        Me.QuadrantBox.MaxLength = 8
-        Me.QuadrantBox.Name = "DataAz0"
-        Me.QuadrantBox.Size = New System.Drawing.Size(82, 21)
-        Me.QuadrantBox.TabIndex = 5
+        Me.AzimuthBox.AcceptsReturn = True
+        Me.AzimuthBox.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.AzimuthBox.ForeColor = System.Drawing.Color.Navy
+        Me.AzimuthBox.Location = New System.Drawing.Point(156, 27)
+        Me.AzimuthBox.MaxLength = 8
+        Me.AzimuthBox.Name = "DataAz0"
+        Me.AzimuthBox.Size = New System.Drawing.Size(82, 21)
+        Me.AzimuthBox.TabIndex = 5
         '
         'EastingBox
         '
@@ -136,11 +136,11 @@ Partial Class closet
         '
         'NameLabel
         '
-        Me.NameLabel.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Bold)
-        Me.NameLabel.Location = New System.Drawing.Point(0, 5)
-        Me.NameLabel.Name = "Label8"
-        Me.NameLabel.Size = New System.Drawing.Size(40, 20)
-        Me.NameLabel.Text = "ธงหลัง"
+        Me.BacksightLabel.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Bold)
+        Me.BacksightLabel.Location = New System.Drawing.Point(0, 5)
+        Me.BacksightLabel.Name = "Label8"
+        Me.BacksightLabel.Size = New System.Drawing.Size(40, 20)
+        Me.BacksightLabel.Text = "ธงหลัง"
         '
         'Label7
         '
@@ -296,14 +296,14 @@ Partial Class closet
         Me.Controls.Add(Me.NorthingBox)
         Me.Controls.Add(Me.HeightBox)
         Me.Controls.Add(Me.KBox)
-        Me.Controls.Add(Me.NameBox)
-        Me.Controls.Add(Me.QuadrantBox)
+        Me.Controls.Add(Me.BacksightBox)
+        Me.Controls.Add(Me.AzimuthBox)
         Me.Controls.Add(Me.EastingBox)
         Me.Controls.Add(Me.Label9)
         Me.Controls.Add(Me.Label6)
         Me.Controls.Add(Me.Label5)
         Me.Controls.Add(Me.Label10)
-        Me.Controls.Add(Me.NameLabel)
+        Me.Controls.Add(Me.BacksightLabel)
         Me.Controls.Add(Me.DistLabel)
         Me.Controls.Add(Me.ScaleButton)
         Me.Controls.Add(Me.Label7)
@@ -316,12 +316,12 @@ Partial Class closet
     Public WithEvents NorthingBox As System.Windows.Forms.TextBox
     Public WithEvents HeightBox As System.Windows.Forms.TextBox
     Public WithEvents KBox As System.Windows.Forms.TextBox
-    Public WithEvents NameBox As System.Windows.Forms.TextBox
-    Public WithEvents QuadrantBox As System.Windows.Forms.TextBox
+    Public WithEvents BacksightBox As System.Windows.Forms.TextBox
+    Public WithEvents AzimuthBox As System.Windows.Forms.TextBox
     Public WithEvents EastingBox As System.Windows.Forms.TextBox
     Public WithEvents Label10 As System.Windows.Forms.Label
     Public WithEvents Label9 As System.Windows.Forms.Label
-    Public WithEvents NameLabel As System.Windows.Forms.Label
+    Public WithEvents BacksightLabel As System.Windows.Forms.Label
     Public WithEvents Label7 As System.Windows.Forms.Label
     Public WithEvents Label6 As System.Windows.Forms.Label
     Public WithEvents Label5 As System.Windows.Forms.Label

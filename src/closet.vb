@@ -1,9 +1,9 @@
 Public Class closet
-    Private Panel() As System.Windows.Forms.Panel
+    Private PinPagePanels() As System.Windows.Forms.Panel
     Private Txtsta() As TextBox
     Private txtangle() As TextBox
     Private txtDist() As TextBox
-    Private Label1() As System.Windows.Forms.Label
+    Private PinRowLabels() As System.Windows.Forms.Label
     Public _selectedIndex As Integer
     Public _staCount As Integer
     Public _angleCount As Integer
@@ -14,17 +14,17 @@ Public Class closet
     Private _rowError As Object
 
     Sub New()
-        ReDim Panel(10)
+        ReDim PinPagePanels(10)
         ReDim Txtsta(50)
         ReDim txtangle(50)
         ReDim txtDist(50)
-        ReDim Label1(50)
+        ReDim PinRowLabels(50)
         Call InitializeComponent()
 
     End Sub
 
     Private Sub closet_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
-        Dim ec As Integer
+        Dim rowNo As Integer
         ComputeButton.Focus()
         If SurveyCalculator.choice = 1 Then
             ScaleButton.Text = "x1"
@@ -48,15 +48,15 @@ Public Class closet
                     End If
             End Select
             If SurveyCalculator.NewData = 1 Then
-                For ec = 1 To 50
-                    Txtsta(ec - 1).Text = ""
-                    txtangle(ec - 1).Text = ""
-                    txtDist(ec - 1).Text = ""
+                For rowNo = 1 To 50
+                    Txtsta(rowNo - 1).Text = ""
+                    txtangle(rowNo - 1).Text = ""
+                    txtDist(rowNo - 1).Text = ""
                 Next
                 NorthingBox.Text = ""
                 EastingBox.Text = ""
-                QuadrantBox.Text = ""
-                NameBox.Text = ""
+                AzimuthBox.Text = ""
+                BacksightBox.Text = ""
             ElseIf RoundingModule.TraverseKind = 1 Or RoundingModule.TraverseKind = 0 Then
                 If RoundingModule.ClosedStartN <> 0 Then
                     NorthingBox.Text = CStr(RoundingModule.ClosedStartN)
@@ -69,38 +69,38 @@ Public Class closet
                     EastingBox.Text = CStr(RoundingModule.ClosedStartE)
                 End If
                 If RoundingModule.ClosedStartAzimuth <> 0 Then
-                    QuadrantBox.Text = Format(RoundingModule.ClosedStartAzimuth, "0.0000")
+                    AzimuthBox.Text = Format(RoundingModule.ClosedStartAzimuth, "0.0000")
                 Else
-                    QuadrantBox.Text = ""
+                    AzimuthBox.Text = ""
                 End If
                 If RoundingModule.ClosedBacksightName <> "" Then
-                    NameBox.Text = RoundingModule.ClosedBacksightName
+                    BacksightBox.Text = RoundingModule.ClosedBacksightName
                 Else
-                    NameBox.Text = ""
+                    BacksightBox.Text = ""
                 End If
                 If RoundingModule.TraverseCount > 0 Then
-                    For ec = 1 To RoundingModule.TraverseCount
-                        Txtsta(ec - 1).Text = RoundingModule.TraverseNames(ec - 1)
-                        txtangle(ec - 1).Text = Format(RoundingModule.TraverseAngles(ec - 1), "0.0000")
-                        txtDist(ec - 1).Text = Format(RoundingModule.TraverseDistances(ec - 1), SurveyCalculator.DisplayText)
+                    For rowNo = 1 To RoundingModule.TraverseCount
+                        Txtsta(rowNo - 1).Text = RoundingModule.TraverseNames(rowNo - 1)
+                        txtangle(rowNo - 1).Text = Format(RoundingModule.TraverseAngles(rowNo - 1), "0.0000")
+                        txtDist(rowNo - 1).Text = Format(RoundingModule.TraverseDistances(rowNo - 1), SurveyCalculator.DisplayText)
                     Next
                 Else
-                    For ec = 1 To 50
-                        Txtsta(ec - 1).Text = ""
-                        txtangle(ec - 1).Text = ""
-                        txtDist(ec - 1).Text = ""
+                    For rowNo = 1 To 50
+                        Txtsta(rowNo - 1).Text = ""
+                        txtangle(rowNo - 1).Text = ""
+                        txtDist(rowNo - 1).Text = ""
                     Next
                 End If
             Else
-                For ec = 1 To 50
-                    Txtsta(ec - 1).Text = ""
-                    txtangle(ec - 1).Text = ""
-                    txtDist(ec - 1).Text = ""
+                For rowNo = 1 To 50
+                    Txtsta(rowNo - 1).Text = ""
+                    txtangle(rowNo - 1).Text = ""
+                    txtDist(rowNo - 1).Text = ""
                 Next
                 NorthingBox.Text = ""
                 EastingBox.Text = ""
-                QuadrantBox.Text = ""
-                NameBox.Text = ""
+                AzimuthBox.Text = ""
+                BacksightBox.Text = ""
             End If
             SurveyCalculator.choice = 0
         End If
@@ -128,8 +128,8 @@ Public Class closet
                         HeightBox.Text = RoundingModule.MeanHeightText
                     End If
             End Select
-            Call BuildPinGrid()
-            Panel(0).Visible = True
+            Call BuildFirstPinPage()
+            PinPagePanels(0).Visible = True
             RoundingModule.SharedLoopI = 0
             Do
                 Txtsta(RoundingModule.SharedLoopI).Visible = True
@@ -145,44 +145,44 @@ Public Class closet
 
     End Sub
 
-    Public Sub BuildPinGrid()
+    Public Sub BuildFirstPinPage()
         Dim count, index, row, slot As Short
         PinScrollBar.Visible = True
         index = 0
-        Panel(index) = New System.Windows.Forms.Panel()
-        Me.Controls.Add(Panel(index))
-        Panel(index).BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
-        Panel(index).Location = New System.Drawing.Point(11, 75)
-        Panel(index).Name = "" & CStr(index) & ")"
-        Panel(index).Size = New System.Drawing.Size(209, 169)
-        Panel(index).Visible = False
+        PinPagePanels(index) = New System.Windows.Forms.Panel()
+        Me.Controls.Add(PinPagePanels(index))
+        PinPagePanels(index).BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
+        PinPagePanels(index).Location = New System.Drawing.Point(11, 75)
+        PinPagePanels(index).Name = "" & CStr(index) & ")"
+        PinPagePanels(index).Size = New System.Drawing.Size(209, 169)
+        PinPagePanels(index).Visible = False
         Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
 
         '< label and textbox>
         For row = 0 To 4
             slot = index * 5 + row
-            Label1(slot) = New System.Windows.Forms.Label()
+            PinRowLabels(slot) = New System.Windows.Forms.Label()
             Txtsta(slot) = New System.Windows.Forms.TextBox()
             txtangle(slot) = New System.Windows.Forms.TextBox()
             txtDist(slot) = New System.Windows.Forms.TextBox()
-            Panel(index).Controls.Add(Label1(slot))
-            Panel(index).Controls.Add(Txtsta(slot))
-            Panel(index).Controls.Add(txtangle(slot))
-            Panel(index).Controls.Add(txtDist(slot))
+            PinPagePanels(index).Controls.Add(PinRowLabels(slot))
+            PinPagePanels(index).Controls.Add(Txtsta(slot))
+            PinPagePanels(index).Controls.Add(txtangle(slot))
+            PinPagePanels(index).Controls.Add(txtDist(slot))
             AddHandler Txtsta(slot).GotFocus, AddressOf OnPinBoxGotFocus
             AddHandler Txtsta(slot).KeyPress, AddressOf OnStaBoxKeyPress
             AddHandler txtangle(slot).KeyPress, AddressOf OnAngleBoxKeyPress
             AddHandler txtDist(slot).KeyPress, AddressOf OnDistBoxKeyPress
             AddHandler txtangle(slot).GotFocus, AddressOf OnPinBoxGotFocus
             AddHandler txtDist(slot).GotFocus, AddressOf OnPinBoxGotFocus
-            Label1(slot).BackColor = System.Drawing.SystemColors.Control
-            Label1(slot).ForeColor = System.Drawing.SystemColors.WindowText
-            Label1(slot).Location = New System.Drawing.Point(0, 32 + row * 24)
-            Label1(slot).Name = "" & CStr(slot)
-            Label1(slot).Size = New System.Drawing.Size(23, 21)
-            Label1(slot).Text = CStr(slot + 1)
-            Label1(slot).TextAlign = System.Drawing.ContentAlignment.TopCenter
+            PinRowLabels(slot).BackColor = System.Drawing.SystemColors.Control
+            PinRowLabels(slot).ForeColor = System.Drawing.SystemColors.WindowText
+            PinRowLabels(slot).Location = New System.Drawing.Point(0, 32 + row * 24)
+            PinRowLabels(slot).Name = "" & CStr(slot)
+            PinRowLabels(slot).Size = New System.Drawing.Size(23, 21)
+            PinRowLabels(slot).Text = CStr(slot + 1)
+            PinRowLabels(slot).TextAlign = System.Drawing.ContentAlignment.TopCenter
             Txtsta(slot).AcceptsReturn = True
             Txtsta(slot).Location = New System.Drawing.Point(24, 32 + row * 24)
             Txtsta(slot).MaxLength = 0
@@ -207,7 +207,7 @@ Public Class closet
         Next
         Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
-        Panel(0).BringToFront()
+        PinPagePanels(0).BringToFront()
         PinLabel.BringToFront()
         DistLabel.BringToFront()
         AngleLabel.BringToFront()
@@ -227,10 +227,10 @@ Public Class closet
                     EastingBox.Text = CStr(RoundingModule.ClosedStartE)
                 End If
                 If RoundingModule.ClosedStartAzimuth <> 0 Then
-                    QuadrantBox.Text = Format(RoundingModule.ClosedStartAzimuth, "0.0000")
+                    AzimuthBox.Text = Format(RoundingModule.ClosedStartAzimuth, "0.0000")
                 End If
                 If RoundingModule.ClosedBacksightName <> "" Then
-                    NameBox.Text = RoundingModule.ClosedBacksightName
+                    BacksightBox.Text = RoundingModule.ClosedBacksightName
                 End If
                 If RoundingModule.TraverseCount > 0 Then
                     If RoundingModule.TraverseCount <= 5 Then
@@ -248,7 +248,7 @@ Public Class closet
         End If
     End Sub
 
-    Public Sub RefreshPinGrid()
+    Public Sub BuildOtherPinPages()
         Dim index, row, slot As Short
         PinScrollBar.Enabled = False
         PinScrollBar.Visible = True
@@ -265,40 +265,40 @@ Public Class closet
                 Case 3
                     ProgressGauge.Value = 30
             End Select
-            Panel(index) = New System.Windows.Forms.Panel()
-            Me.Controls.Add(Panel(index))
-            Panel(index).BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
-            Panel(index).Location = New System.Drawing.Point(11, 75)
-            Panel(index).Name = "" & CStr(index) & ")"
-            Panel(index).Size = New System.Drawing.Size(209, 169)
-            Panel(index).Visible = False
+            PinPagePanels(index) = New System.Windows.Forms.Panel()
+            Me.Controls.Add(PinPagePanels(index))
+            PinPagePanels(index).BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
+            PinPagePanels(index).Location = New System.Drawing.Point(11, 75)
+            PinPagePanels(index).Name = "" & CStr(index) & ")"
+            PinPagePanels(index).Size = New System.Drawing.Size(209, 169)
+            PinPagePanels(index).Visible = False
             Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
             Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
 
             '< label and textbox>
             For row = 0 To 4
                 slot = index * 5 + row
-                Label1(slot) = New System.Windows.Forms.Label()
+                PinRowLabels(slot) = New System.Windows.Forms.Label()
                 Txtsta(slot) = New System.Windows.Forms.TextBox()
                 txtangle(slot) = New System.Windows.Forms.TextBox()
                 txtDist(slot) = New System.Windows.Forms.TextBox()
-                Panel(index).Controls.Add(Label1(slot))
-                Panel(index).Controls.Add(Txtsta(slot))
-                Panel(index).Controls.Add(txtangle(slot))
-                Panel(index).Controls.Add(txtDist(slot))
+                PinPagePanels(index).Controls.Add(PinRowLabels(slot))
+                PinPagePanels(index).Controls.Add(Txtsta(slot))
+                PinPagePanels(index).Controls.Add(txtangle(slot))
+                PinPagePanels(index).Controls.Add(txtDist(slot))
                 AddHandler Txtsta(slot).GotFocus, AddressOf OnPinBoxGotFocus
                 AddHandler txtangle(slot).GotFocus, AddressOf OnPinBoxGotFocus
                 AddHandler txtDist(slot).GotFocus, AddressOf OnPinBoxGotFocus
                 AddHandler Txtsta(slot).KeyPress, AddressOf OnStaBoxKeyPress
                 AddHandler txtangle(slot).KeyPress, AddressOf OnAngleBoxKeyPress
                 AddHandler txtDist(slot).KeyPress, AddressOf OnDistBoxKeyPress
-                Label1(slot).BackColor = System.Drawing.SystemColors.Control
-                Label1(slot).ForeColor = System.Drawing.SystemColors.WindowText
-                Label1(slot).Location = New System.Drawing.Point(0, 32 + row * 24)
-                Label1(slot).Name = "" & CStr(slot)
-                Label1(slot).Size = New System.Drawing.Size(23, 21)
-                Label1(slot).Text = CStr(slot + 1)
-                Label1(slot).TextAlign = System.Drawing.ContentAlignment.TopCenter
+                PinRowLabels(slot).BackColor = System.Drawing.SystemColors.Control
+                PinRowLabels(slot).ForeColor = System.Drawing.SystemColors.WindowText
+                PinRowLabels(slot).Location = New System.Drawing.Point(0, 32 + row * 24)
+                PinRowLabels(slot).Name = "" & CStr(slot)
+                PinRowLabels(slot).Size = New System.Drawing.Size(23, 21)
+                PinRowLabels(slot).Text = CStr(slot + 1)
+                PinRowLabels(slot).TextAlign = System.Drawing.ContentAlignment.TopCenter
                 Txtsta(slot).AcceptsReturn = True
                 Txtsta(slot).Location = New System.Drawing.Point(24, 32 + row * 24)
                 Txtsta(slot).MaxLength = 0
@@ -324,7 +324,7 @@ Public Class closet
         Next
         Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
-        Panel(0).BringToFront()
+        PinPagePanels(0).BringToFront()
         PinLabel.BringToFront()
         DistLabel.BringToFront()
         AngleLabel.BringToFront()
@@ -347,10 +347,10 @@ Public Class closet
         Dim p As Integer
 
         For p = 0 To 9
-            Panel(p).Visible = False
+            PinPagePanels(p).Visible = False
         Next
         For p = PinScrollBar.Value * 5 To PinScrollBar.Value * 5 + 4
-            Panel(PinScrollBar.Value).Visible = True
+            PinPagePanels(PinScrollBar.Value).Visible = True
             Txtsta(p).Visible = True
             txtangle(p).Visible = True
             txtDist(p).Visible = True
@@ -379,24 +379,24 @@ Public Class closet
     End Sub
 
     Private Sub DeleteButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DeleteButton.Click
-        Dim o As Integer
+        Dim rowShift As Integer
         If _selectedIndex <> -1 Then
             Txtsta(_selectedIndex).Text = ""
             txtangle(_selectedIndex).Text = ""
             txtDist(_selectedIndex).Text = ""
-            o = 0
+            rowShift = 0
             Do
-                o = o + 1
-                If _selectedIndex + o > 49 Then
+                rowShift = rowShift + 1
+                If _selectedIndex + rowShift > 49 Then
                     Txtsta(49).Text = ""
                     txtangle(49).Text = ""
                     txtDist(49).Text = ""
                     Exit Do
                 End If
-                Txtsta(_selectedIndex + o - 1).Text = Txtsta(_selectedIndex + o).Text
-                txtangle(_selectedIndex + o - 1).Text = txtangle(_selectedIndex + o).Text
-                txtDist(_selectedIndex + o - 1).Text = txtDist(_selectedIndex + o).Text
-            Loop While txtangle(_selectedIndex + o).Text <> ""
+                Txtsta(_selectedIndex + rowShift - 1).Text = Txtsta(_selectedIndex + rowShift).Text
+                txtangle(_selectedIndex + rowShift - 1).Text = txtangle(_selectedIndex + rowShift).Text
+                txtDist(_selectedIndex + rowShift - 1).Text = txtDist(_selectedIndex + rowShift).Text
+            Loop While txtangle(_selectedIndex + rowShift).Text <> ""
         End If
         _selectedIndex = -1
     End Sub
@@ -461,19 +461,19 @@ Public Class closet
                 HeightBox.Focus()
             End If
         End If
-        If NameBox.Text = "" Then
+        If BacksightBox.Text = "" Then
             _headerError = 1
             MessageBox.Show("กรุณาป้อนชื่อหมุดธงหลัง", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            NameBox.Focus()
+            BacksightBox.Focus()
         End If
-        If QuadrantBox.Text = "" Then
+        If AzimuthBox.Text = "" Then
             _headerError = 1
             MessageBox.Show("กรุณาป้อนค่าภาคทิศ", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            QuadrantBox.Focus()
-        ElseIf Not IsNumeric(QuadrantBox.Text) Then
+            AzimuthBox.Focus()
+        ElseIf Not IsNumeric(AzimuthBox.Text) Then
             _headerError = 1
             MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            QuadrantBox.Focus()
+            AzimuthBox.Focus()
         End If
         If NorthingBox.Text = "" Then
             _headerError = 1
@@ -562,12 +562,12 @@ Public Class closet
             RoundingModule.KFactorText = KBox.Text
             RoundingModule.MeanHeightText = HeightBox.Text
         End If
-        RoundingModule.ClosedBacksightName = NameBox.Text
+        RoundingModule.ClosedBacksightName = BacksightBox.Text
         RoundingModule.ClosedStartN = Val(NorthingBox.Text)
         RoundingModule.ClosedStartE = Val(EastingBox.Text)
         RoundingModule.ScaleFactorK = Val(KBox.Text)
         RoundingModule.MeanHeight = Val(HeightBox.Text)
-        RoundingModule.ClosedStartAzimuth = Val(QuadrantBox.Text)
+        RoundingModule.ClosedStartAzimuth = Val(AzimuthBox.Text)
         ReDim RoundingModule.TraverseNames(RoundingModule.TraverseCount)
         ReDim RoundingModule.TraverseAngles(RoundingModule.TraverseCount)
         ReDim RoundingModule.TraverseDistances(RoundingModule.TraverseCount)
@@ -746,18 +746,18 @@ Public Class closet
         My.Forms.MainForm.TraverseMenuItem.Checked = True
     End Sub
 
-    Private Sub NameBox_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles NameBox.GotFocus
+    Private Sub BacksightBox_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles BacksightBox.GotFocus
         InputPanel1.Enabled = True
     End Sub
 
-    Private Sub NameBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles NameBox.KeyPress
+    Private Sub BacksightBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles BacksightBox.KeyPress
         If Asc(e.KeyChar) = 13 Then
-            If NameBox.Text <> "" Then
+            If BacksightBox.Text <> "" Then
                 NorthingBox.Focus()
             Else
                 MessageBox.Show("กรุณาป้อนชื่อหมุดธงหลัง", "Warning!!!", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                NameBox.Text = ""
-                NameBox.Focus()
+                BacksightBox.Text = ""
+                BacksightBox.Focus()
             End If
         End If
     End Sub
@@ -766,7 +766,7 @@ Public Class closet
         InputPanel1.Enabled = True
     End Sub
 
-    Private Sub NameBox_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles NameBox.LostFocus
+    Private Sub BacksightBox_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles BacksightBox.LostFocus
         InputPanel1.Enabled = False
     End Sub
 
@@ -820,7 +820,7 @@ Public Class closet
                 EastingBox.Text = ""
                 EastingBox.Focus()
             Else
-                QuadrantBox.Focus()
+                AzimuthBox.Focus()
             End If
 
         End If
@@ -831,23 +831,23 @@ Public Class closet
 
     End Sub
 
-    Private Sub QuadrantBox_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles QuadrantBox.GotFocus
+    Private Sub AzimuthBox_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles AzimuthBox.GotFocus
         InputPanel1.Enabled = True
     End Sub
 
-    Private Sub QuadrantBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles QuadrantBox.KeyPress
+    Private Sub AzimuthBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles AzimuthBox.KeyPress
         If Asc(e.KeyChar) = 13 Then
-            If Not IsNumeric(QuadrantBox.Text) Then
+            If Not IsNumeric(AzimuthBox.Text) Then
                 MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                QuadrantBox.Text = ""
-                QuadrantBox.Focus()
+                AzimuthBox.Text = ""
+                AzimuthBox.Focus()
             Else
                 Txtsta(0).Focus()
             End If
         End If
     End Sub
 
-    Private Sub QuadrantBox_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles QuadrantBox.LostFocus
+    Private Sub AzimuthBox_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles AzimuthBox.LostFocus
         InputPanel1.Enabled = False
     End Sub
 
@@ -881,7 +881,7 @@ Public Class closet
         found = False
         index = 0
         Do
-            If Panel(index).Visible Then
+            If PinPagePanels(index).Visible Then
                 LocateFocusedRow(index)
                 found = True
             End If
@@ -890,7 +890,7 @@ Public Class closet
     End Sub
 
     Public Sub OnStaBoxKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
-        Dim TxtOne As TextBox = CType(sender, TextBox)
+        Dim pinBox As TextBox = CType(sender, TextBox)
         If e.KeyChar = Chr(13) Then
             If Txtsta(_selectedIndex).Text = "" Then
                 MessageBox.Show("กรุณาป้อนชื่อหมุด", "Warning!!!!", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
@@ -903,12 +903,12 @@ Public Class closet
     End Sub
 
     Public Sub OnAngleBoxKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
-        Dim TxtOne As TextBox = CType(sender, TextBox)
+        Dim pinBox As TextBox = CType(sender, TextBox)
         If e.KeyChar = Chr(13) Then
-            If Not IsNumeric(TxtOne.Text) Then
+            If Not IsNumeric(pinBox.Text) Then
                 MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                TxtOne.Text = ""
-                TxtOne.Focus()
+                pinBox.Text = ""
+                pinBox.Focus()
             Else
                 txtDist(_selectedIndex).Focus()
             End If
@@ -917,20 +917,20 @@ Public Class closet
 
     Public Sub OnDistBoxKeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Dim page As Short
-        Dim TxtOne As TextBox = CType(sender, TextBox)
+        Dim pinBox As TextBox = CType(sender, TextBox)
         If e.KeyChar = Chr(13) Then
-            If Not IsNumeric(TxtOne.Text) Then
+            If Not IsNumeric(pinBox.Text) Then
                 MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                TxtOne.Text = ""
-                TxtOne.Focus()
+                pinBox.Text = ""
+                pinBox.Focus()
             Else
-                If TxtOne.Modified Then
+                If pinBox.Modified Then
                     If SurveyCalculator.Method = "" Then
-                        TxtOne.Text = CStr(SurveyCalculator.fac * CDbl(TxtOne.Text))
+                        pinBox.Text = CStr(SurveyCalculator.fac * CDbl(pinBox.Text))
                     Else
-                        TxtOne.Text = CStr(CDbl(TxtOne.Text) / SurveyCalculator.fac)
+                        pinBox.Text = CStr(CDbl(pinBox.Text) / SurveyCalculator.fac)
                     End If
-                    TxtOne.Modified = False
+                    pinBox.Modified = False
                 End If
                 If _selectedIndex <> 49 Then
                     If (_selectedIndex + 1) Mod 5 = 0 Then
@@ -990,7 +990,7 @@ Public Class closet
         If InputPanel1.Enabled = True Then
             If PinScrollBar.Enabled = True Then
                 For i = 0 To 9
-                    If Panel(i).Visible = True Then
+                    If PinPagePanels(i).Visible = True Then
                         For j = 0 To 4
                             If Txtsta(5 * i + j).Focused Then
                                 Me.WindowState = FormWindowState.Maximized
@@ -1017,7 +1017,7 @@ Public Class closet
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        RefreshPinGrid()
+        BuildOtherPinPages()
 
     End Sub
 

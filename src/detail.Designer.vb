@@ -20,7 +20,7 @@ Partial Class detail
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
-        Me.PointNumberLabel = New System.Windows.Forms.Label
+        Me.SetupNumberLabel = New System.Windows.Forms.Label
         Me.Label81 = New System.Windows.Forms.Label
         Me.Label10 = New System.Windows.Forms.Label
         Me.Label9 = New System.Windows.Forms.Label
@@ -49,14 +49,14 @@ Partial Class detail
         '
         'PointNumberLabel
         '
-        Me.PointNumberLabel.BackColor = System.Drawing.SystemColors.Highlight
-        Me.PointNumberLabel.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.PointNumberLabel.ForeColor = System.Drawing.Color.White
-        Me.PointNumberLabel.Location = New System.Drawing.Point(190, 2)
-        Me.PointNumberLabel.Name = ""
-        Me.PointNumberLabel.Size = New System.Drawing.Size(19, 19)
-        Me.PointNumberLabel.Text = "1"
-        Me.PointNumberLabel.TextAlign = System.Drawing.ContentAlignment.TopCenter
+        Me.SetupNumberLabel.BackColor = System.Drawing.SystemColors.Highlight
+        Me.SetupNumberLabel.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.SetupNumberLabel.ForeColor = System.Drawing.Color.White
+        Me.SetupNumberLabel.Location = New System.Drawing.Point(190, 2)
+        Me.SetupNumberLabel.Name = ""
+        Me.SetupNumberLabel.Size = New System.Drawing.Size(19, 19)
+        Me.SetupNumberLabel.Text = "1"
+        Me.SetupNumberLabel.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'Label81
         '
@@ -267,7 +267,7 @@ Partial Class detail
         Me.Controls.Add(Me.AngleLabel)
         Me.Controls.Add(Me.DistanceLabel)
         Me.Controls.Add(Me.Label11)
-        Me.Controls.Add(Me.PointNumberLabel)
+        Me.Controls.Add(Me.SetupNumberLabel)
         Me.Controls.Add(Me.Label81)
         Me.Controls.Add(Me.Label10)
         Me.Controls.Add(Me.Label9)
@@ -280,7 +280,7 @@ Partial Class detail
         Me.ResumeLayout(False)
 
     End Sub
-    Public WithEvents PointNumberLabel As System.Windows.Forms.Label
+    Public WithEvents SetupNumberLabel As System.Windows.Forms.Label
     Public WithEvents Label81 As System.Windows.Forms.Label
     Public WithEvents Label10 As System.Windows.Forms.Label
     Public WithEvents Label9 As System.Windows.Forms.Label

@@ -10,15 +10,15 @@ Public Class detail
     Private eastText() As TextBox
     Private northText() As TextBox
     Public _activeRow As Integer
-    Public _firstIndex As Integer
-    Public _secondIndex As Integer
-    Public _lastIndex As Integer
+    Public _blankPointRow As Integer
+    Public _blankAngleRow As Integer
+    Public _blankDistRow As Integer
     Dim duplicateFound As Object
     Dim inputError As Object
     Dim fl As Long
     Dim spareValue As Object
     Dim computeCount As Integer
-    Dim rowCount As Integer
+    Dim firstEmptyShotStation As Integer
     Dim foundRow As Integer
     Dim foundColumn As Integer
 
@@ -39,7 +39,7 @@ Public Class detail
             SurveyCalculator.ScaleFactor = 1
             backsightCombo(0).Text = "เลือก2"
             stationCombo(0).Text = "เลือก1"
-            PointNumberLabel.Text = "1"
+            SetupNumberLabel.Text = "1"
             If TieBacksightNames(1) <> "" Then
                 backsightCombo(0).Text = TieBacksightNames(1)
             Else
@@ -93,7 +93,7 @@ Public Class detail
 
     Private Sub detail_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If SurveyCalculator.EnteredCode = SurveyCalculator.RegisteredCode Then
-            RefreshPointGrid()
+            BuildFirstTiePage()
             pagePanels(0).Visible = True
             For SharedLoopI = 0 To 4
                 pointText(SharedLoopI).Visible = True
@@ -127,7 +127,7 @@ Public Class detail
         End If
     End Sub
 
-    Public Sub RefreshPointGrid()
+    Public Sub BuildFirstTiePage()
         Dim n As Short
         Dim sta As Short
         Dim k As Short
@@ -285,7 +285,7 @@ Public Class detail
 
     End Sub
 
-    Public Sub RefreshDisplay()
+    Public Sub BuildOtherTiePages()
         Dim n As Short
         Dim sta As Short
         Dim k As Short
@@ -387,11 +387,11 @@ Public Class detail
             cbo.Items.Add(TraverseNames(i - 1))
         Next
         If SideShotFlag = 3 Then
-            rowCount = 0
+            firstEmptyShotStation = 0
             Do
-                rowCount = rowCount + 1
-            Loop While SideShotNames(0, rowCount) <> ""
-            For j = 1 To rowCount - 1
+                firstEmptyShotStation = firstEmptyShotStation + 1
+            Loop While SideShotNames(0, firstEmptyShotStation) <> ""
+            For j = 1 To firstEmptyShotStation - 1
                 For i = 1 To ShotsPerStation(j)
                     cbo.Items.Add(SideShotNames(i - 1, j))
                 Next
@@ -419,7 +419,7 @@ Public Class detail
                 backsightCombo(0).Items.Clear()
                 If SelectedStationIndex = -1 Then
                     foundColumn = 0
-                    For j = 1 To rowCount - 1
+                    For j = 1 To firstEmptyShotStation - 1
                         For i = 1 To ShotsPerStation(j)
                             If stationCombo(0).Text = SideShotNames(i - 1, j) Then
                                 foundRow = i - 1
@@ -606,46 +606,46 @@ Public Class detail
         Dim j As Integer
         Dim k As Integer
         Dim sta As Integer
-        Dim st As Integer
+        Dim currentSetup As Integer
         Beep()
-        If TieSetupCount < CDbl(PointNumberLabel.Text) Then
-            TieSetupCount = CInt(Val(PointNumberLabel.Text))
+        If TieSetupCount < CDbl(SetupNumberLabel.Text) Then
+            TieSetupCount = CInt(Val(SetupNumberLabel.Text))
         End If
         If SurveyCalculator.EnteredCode <> SurveyCalculator.RegisteredCode Then
             Me.Visible = False
         End If
-        st = CInt(Val(PointNumberLabel.Text))
+        currentSetup = CInt(Val(SetupNumberLabel.Text))
         backsightCombo(0).Enabled = True
-        _firstIndex = 0
-        _secondIndex = 0
-        _lastIndex = 0
+        _blankPointRow = 0
+        _blankAngleRow = 0
+        _blankDistRow = 0
         inputError = 0
         duplicateFound = 0
         If SurveyCalculator.EnteredCode <> SurveyCalculator.RegisteredCode Then
             Me.Visible = False
         End If
         Do
-            _firstIndex = _firstIndex + 1
-            If _firstIndex = 21 And Not pointText(19).Text = "" Then Exit Do
-        Loop While pointText(_firstIndex - 1).Text <> ""
+            _blankPointRow = _blankPointRow + 1
+            If _blankPointRow = 21 And Not pointText(19).Text = "" Then Exit Do
+        Loop While pointText(_blankPointRow - 1).Text <> ""
         Do
-            _secondIndex = _secondIndex + 1
-            If _secondIndex = 21 And Not angleText(19).Text = "" Then Exit Do
-        Loop While angleText(_secondIndex - 1).Text <> ""
+            _blankAngleRow = _blankAngleRow + 1
+            If _blankAngleRow = 21 And Not angleText(19).Text = "" Then Exit Do
+        Loop While angleText(_blankAngleRow - 1).Text <> ""
         Do
-            _lastIndex = _lastIndex + 1
-            If _lastIndex = 21 And Not distText(19).Text = "" Then Exit Do
-        Loop While distText(_lastIndex - 1).Text <> ""
-        If _firstIndex < _secondIndex Then
-            If _secondIndex < _lastIndex Then
-                TieRowCount = _lastIndex - 1
+            _blankDistRow = _blankDistRow + 1
+            If _blankDistRow = 21 And Not distText(19).Text = "" Then Exit Do
+        Loop While distText(_blankDistRow - 1).Text <> ""
+        If _blankPointRow < _blankAngleRow Then
+            If _blankAngleRow < _blankDistRow Then
+                TieRowCount = _blankDistRow - 1
             Else
-                TieRowCount = _secondIndex - 1
+                TieRowCount = _blankAngleRow - 1
             End If
-        ElseIf _firstIndex < _lastIndex Then
-            TieRowCount = _lastIndex - 1
+        ElseIf _blankPointRow < _blankDistRow Then
+            TieRowCount = _blankDistRow - 1
         Else
-            TieRowCount = _firstIndex - 1
+            TieRowCount = _blankPointRow - 1
         End If
         If SurveyCalculator.EnteredCode <> SurveyCalculator.RegisteredCode Then
             Me.Visible = False
@@ -755,18 +755,18 @@ Public Class detail
             End If
         Next
         If inputError <> 1 Then
-            TiesPerSetup(CInt(PointNumberLabel.Text)) = TieRowCount
+            TiesPerSetup(CInt(SetupNumberLabel.Text)) = TieRowCount
             For i = 1 To TieRowCount
-                For sta = st To st
+                For sta = currentSetup To currentSetup
                     MarkerNames(i - 1, sta) = pointText(i - 1).Text
                     TieAngles(i - 1, sta) = CDbl(angleText(i - 1).Text)
                     TieDistances(i - 1, sta) = CDbl(distText(i - 1).Text)
                 Next
             Next
             'ตรวจชื่อหมุดซ้ำกับจุดตั้งอื่น
-            For sta = 1 To st
+            For sta = 1 To currentSetup
                 For i = 1 To TiesPerSetup(sta)
-                    For k = sta To st
+                    For k = sta To currentSetup
                         For j = 1 To TiesPerSetup(k)
                             If k <> sta Then
                                 If MarkerNames(i - 1, sta) = MarkerNames(j - 1, k) Then
@@ -784,27 +784,27 @@ Public Class detail
                 Next
             Next
             If duplicateFound <> 1 Then
-                TieBackAzimuths(st) = CDbl(azimuthText(0).Text)
-                TieBackAzimuthsDec(st) = SurveyCalculator.DegreesMinutesToDecimal(TieBackAzimuths(st))
-                TieStationNorth(st) = CDbl(northText(0).Text)
-                TieStationEast(st) = CDbl(eastText(0).Text)
-                TiesPerSetup(st) = TieRowCount
-                TieBacksightNames(st) = backsightCombo(0).Text
-                TieStationNames(st) = stationCombo(0).Text
+                TieBackAzimuths(currentSetup) = CDbl(azimuthText(0).Text)
+                TieBackAzimuthsDec(currentSetup) = SurveyCalculator.DegreesMinutesToDecimal(TieBackAzimuths(currentSetup))
+                TieStationNorth(currentSetup) = CDbl(northText(0).Text)
+                TieStationEast(currentSetup) = CDbl(eastText(0).Text)
+                TiesPerSetup(currentSetup) = TieRowCount
+                TieBacksightNames(currentSetup) = backsightCombo(0).Text
+                TieStationNames(currentSetup) = stationCombo(0).Text
                 For i = 1 To TieRowCount
-                    For sta = st To st
+                    For sta = currentSetup To currentSetup
                         MarkerNames(i - 1, sta) = pointText(i - 1).Text
                         TieAngles(i - 1, sta) = CDbl(angleText(i - 1).Text)
                         TieDistances(i - 1, sta) = CDbl(distText(i - 1).Text)
                     Next
                 Next
                 For i = 1 To TieRowCount
-                    For sta = st To st
+                    For sta = currentSetup To currentSetup
                         TieAnglesDec(i - 1, sta) = SurveyCalculator.DegreesMinutesToDecimal(TieAngles(i - 1, sta))
                     Next
                 Next
                 For i = 1 To TieRowCount
-                    For sta = st To st
+                    For sta = currentSetup To currentSetup
                         TieAzimuths(i - 1, sta) = TieBackAzimuthsDec(sta) + TieAnglesDec(i - 1, sta) + 180
                         Do Until TieAzimuths(i - 1, sta) - 360 < 0
                             TieAzimuths(i - 1, sta) = TieAzimuths(i - 1, sta) - 360
@@ -812,18 +812,18 @@ Public Class detail
                     Next
                 Next
                 For i = 1 To TieRowCount
-                    For sta = st To st
+                    For sta = currentSetup To currentSetup
                         TieGridDistances(i - 1, sta) = CombinedScaleFactor * TieDistances(i - 1, sta)
                     Next
                 Next
                 For i = 1 To TieRowCount
-                    For sta = st To st
+                    For sta = currentSetup To currentSetup
                         TieDeltaN(i - 1, sta) = TieGridDistances(i - 1, sta) * Math.Cos(TieAzimuths(i - 1, sta) * 3.14159265358979 / 180)
                         TieDeltaE(i - 1, sta) = TieGridDistances(i - 1, sta) * Math.Sin(TieAzimuths(i - 1, sta) * 3.14159265358979 / 180)
                     Next
                 Next
                 For i = 1 To TieRowCount
-                    For sta = st To st
+                    For sta = currentSetup To currentSetup
                         MarkerNorth(i - 1, sta) = TieStationNorth(sta) + TieDeltaN(i - 1, sta)
                         MarkerEast(i - 1, sta) = TieStationEast(sta) + TieDeltaE(i - 1, sta)
                     Next
@@ -838,14 +838,14 @@ Public Class detail
     End Sub
 
     Private Sub ForwardButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ForwardButton.Click
-        If CDbl(PointNumberLabel.Text) < TieLastSetup Or CDbl(PointNumberLabel.Text) < TieSetupCount Then
-            PointNumberLabel.Text = CStr(CDbl(PointNumberLabel.Text) + 1)
-            stationCombo(0).Text = TieStationNames(CInt(PointNumberLabel.Text))
-            backsightCombo(0).Text = TieBacksightNames(CInt(PointNumberLabel.Text))
-            azimuthText(0).Text = CStr(TieBackAzimuths(CInt(PointNumberLabel.Text)))
-            northText(0).Text = Format(TieStationNorth(CInt(PointNumberLabel.Text)), SurveyCalculator.DisplayText)
+        If CDbl(SetupNumberLabel.Text) < TieLastSetup Or CDbl(SetupNumberLabel.Text) < TieSetupCount Then
+            SetupNumberLabel.Text = CStr(CDbl(SetupNumberLabel.Text) + 1)
+            stationCombo(0).Text = TieStationNames(CInt(SetupNumberLabel.Text))
+            backsightCombo(0).Text = TieBacksightNames(CInt(SetupNumberLabel.Text))
+            azimuthText(0).Text = CStr(TieBackAzimuths(CInt(SetupNumberLabel.Text)))
+            northText(0).Text = Format(TieStationNorth(CInt(SetupNumberLabel.Text)), SurveyCalculator.DisplayText)
             If northText(0).Text <> "" Then
-                eastText(0).Text = Format(TieStationEast(CInt(PointNumberLabel.Text)), SurveyCalculator.DisplayText)
+                eastText(0).Text = Format(TieStationEast(CInt(SetupNumberLabel.Text)), SurveyCalculator.DisplayText)
             Else
                 eastText(0).Text = ""
             End If
@@ -854,31 +854,31 @@ Public Class detail
                 angleText(SharedLoopI - 1).Text = ""
                 distText(SharedLoopI - 1).Text = ""
             Next
-            For SharedLoopI = 1 To TiesPerSetup(CInt(PointNumberLabel.Text))
-                pointText(SharedLoopI - 1).Text = MarkerNames(SharedLoopI - 1, CInt(PointNumberLabel.Text))
-                angleText(SharedLoopI - 1).Text = Format(TieAngles(SharedLoopI - 1, CInt(PointNumberLabel.Text)), "0.0000")
-                distText(SharedLoopI - 1).Text = Format(TieDistances(SharedLoopI - 1, CInt(PointNumberLabel.Text)), SurveyCalculator.DisplayText)
+            For SharedLoopI = 1 To TiesPerSetup(CInt(SetupNumberLabel.Text))
+                pointText(SharedLoopI - 1).Text = MarkerNames(SharedLoopI - 1, CInt(SetupNumberLabel.Text))
+                angleText(SharedLoopI - 1).Text = Format(TieAngles(SharedLoopI - 1, CInt(SetupNumberLabel.Text)), "0.0000")
+                distText(SharedLoopI - 1).Text = Format(TieDistances(SharedLoopI - 1, CInt(SetupNumberLabel.Text)), SurveyCalculator.DisplayText)
             Next
         End If
     End Sub
 
     Private Sub BackwardButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BackwardButton.Click
-        If CDbl(PointNumberLabel.Text) > 1 Then
-            PointNumberLabel.Text = CStr(CDbl(PointNumberLabel.Text) - 1)
-            stationCombo(0).Text = TieStationNames(CInt(PointNumberLabel.Text))
-            backsightCombo(0).Text = TieBacksightNames(CInt(PointNumberLabel.Text))
-            azimuthText(0).Text = CStr(TieBackAzimuths(CInt(PointNumberLabel.Text)))
-            northText(0).Text = Format(TieStationNorth(CInt(PointNumberLabel.Text)), SurveyCalculator.DisplayText)
-            eastText(0).Text = Format(TieStationEast(CInt(PointNumberLabel.Text)), SurveyCalculator.DisplayText)
+        If CDbl(SetupNumberLabel.Text) > 1 Then
+            SetupNumberLabel.Text = CStr(CDbl(SetupNumberLabel.Text) - 1)
+            stationCombo(0).Text = TieStationNames(CInt(SetupNumberLabel.Text))
+            backsightCombo(0).Text = TieBacksightNames(CInt(SetupNumberLabel.Text))
+            azimuthText(0).Text = CStr(TieBackAzimuths(CInt(SetupNumberLabel.Text)))
+            northText(0).Text = Format(TieStationNorth(CInt(SetupNumberLabel.Text)), SurveyCalculator.DisplayText)
+            eastText(0).Text = Format(TieStationEast(CInt(SetupNumberLabel.Text)), SurveyCalculator.DisplayText)
             For SharedLoopI = 1 To 20
                 pointText(SharedLoopI - 1).Text = ""
                 angleText(SharedLoopI - 1).Text = ""
                 distText(SharedLoopI - 1).Text = ""
             Next
-            For SharedLoopI = 1 To TiesPerSetup(CInt(PointNumberLabel.Text))
-                pointText(SharedLoopI - 1).Text = MarkerNames(SharedLoopI - 1, CInt(PointNumberLabel.Text))
-                angleText(SharedLoopI - 1).Text = Format(TieAngles(SharedLoopI - 1, CInt(PointNumberLabel.Text)), "0.0000")
-                distText(SharedLoopI - 1).Text = Format(TieDistances(SharedLoopI - 1, CInt(PointNumberLabel.Text)), SurveyCalculator.DisplayText)
+            For SharedLoopI = 1 To TiesPerSetup(CInt(SetupNumberLabel.Text))
+                pointText(SharedLoopI - 1).Text = MarkerNames(SharedLoopI - 1, CInt(SetupNumberLabel.Text))
+                angleText(SharedLoopI - 1).Text = Format(TieAngles(SharedLoopI - 1, CInt(SetupNumberLabel.Text)), "0.0000")
+                distText(SharedLoopI - 1).Text = Format(TieDistances(SharedLoopI - 1, CInt(SetupNumberLabel.Text)), SurveyCalculator.DisplayText)
             Next
         End If
     End Sub
@@ -886,7 +886,7 @@ Public Class detail
     Private Sub AddStationButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddStationButton.Click
         Beep()
         TieLastSetup = TieLastSetup + 1
-        PointNumberLabel.Text = CStr(TieLastSetup)
+        SetupNumberLabel.Text = CStr(TieLastSetup)
         AddStationButton.Visible = False
         stationCombo(0).Text = "เลือก1"
         backsightCombo(0).Text = "เลือก2"
@@ -1005,7 +1005,7 @@ Public Class detail
         _activeRow = -1
     End Sub
 
-    Private Sub VScrollBar1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles PointScrollBar.ValueChanged
+    Private Sub PointScrollBar_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles PointScrollBar.ValueChanged
         Dim n As Integer
         For n = 0 To 3
             pagePanels(n).Visible = False
@@ -1067,7 +1067,7 @@ Public Class detail
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        RefreshDisplay()
+        BuildOtherTiePages()
     End Sub
 
     Public Sub OnStaKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)

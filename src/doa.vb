@@ -1,84 +1,48 @@
 Public Class doa
     Dim pnl(4) As Panel
-    Dim txtstence() As TextBox
+    Dim txtShotName() As TextBox
     Dim txtangle() As TextBox
     Dim txtdist() As TextBox
     Dim lblno(20) As Label
-    Dim cmbpointty() As ComboBox
-    Dim cmbcode1() As ComboBox
-    Dim txtcode2() As TextBox
-    Dim txtndfb() As TextBox
-    Dim txtchang() As TextBox
+    Dim cmbStation() As ComboBox
+    Dim cmbBacksight() As ComboBox
+    Dim txtAzimuth() As TextBox
+    Dim txtEast() As TextBox
+    Dim txtNorth() As TextBox
     Public act_row As Integer
-    Public chk_sta As Integer
-    Public chk_angle As Integer
-    Public chk_dist As Integer
+    Public blankShotNameRow As Integer
+    Public blankShotAngleRow As Integer
+    Public blankShotDistRow As Integer
     Dim Form5 As Object
     Dim page_no As Long
     Dim Form15 As Object
     Dim no_points As Integer
-    Dim chk_check As Integer
+    Dim shotInputError As Integer
     Dim cancel As Integer
-    Dim minus As Integer
+    Dim duplicateShotName As Integer
     Dim const1 As Integer
-
-    Private Sub txtcode2_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
-    End Sub
-
-    Private Sub txtcode2_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
-    End Sub
-
-    Private Sub txtcode2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
-    End Sub
-
-    Private Sub lblsta4_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
-    End Sub
-
-    Private Sub lblsta4_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
-    End Sub
-
-    Private Sub txtcode2_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
-    End Sub
-
-    Private Sub txtnfb_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
-    End Sub
-
-    Private Sub txtnfb_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
-    End Sub
-
-    Private Sub cmbcode1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
-    End Sub
-
-    Private Sub cmbcode1_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
-    End Sub
-
-    Private Sub panel1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
-    End Sub
-
-    Private Sub panel1_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
-    End Sub
 
     Private Sub doa_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         Dim j, i, k As Integer
-        Dim name_point As String
+        Dim formMode As String
         Me.btncompute.Focus()
         If SurveyCalculator.vary_scale = 1 Then
             Me.btn1.Text = "x1"
             SurveyCalculator.add_scale = 1
             If RoundingModule.TraverseCount > 2 Then
-                Me.cmbcode1(0).Text = "เลือก2"
-                Me.cmbpointty(0).Text = "เลือก1"
+                Me.cmbBacksight(0).Text = "เลือก2"
+                Me.cmbStation(0).Text = "เลือก1"
             Else
-                cmbcode1(0).Text = " "
-                Me.cmbpointty(0).Text = " "
+                cmbBacksight(0).Text = " "
+                Me.cmbStation(0).Text = " "
             End If
-            name_point = SurveyCalculator.form_no
-            If name_point = "เลือกพิกัด" Then
+            formMode = SurveyCalculator.form_no
+            If formMode = "เลือกพิกัด" Then
                 Me.DataK.Visible = False
                 Me.DataHAv.Visible = False
                 Me.Label5.Visible = False
                 Me.Label6.Visible = False
-            ElseIf name_point = "" Then
+            ElseIf formMode = "" Then
                 Me.DataK.Visible = True
                 Me.DataHAv.Visible = True
                 Me.Label5.Visible = True
@@ -91,43 +55,43 @@ Public Class doa
                 End If
             End If
             If RoundingModule.SideShotBacksightNames(1) <> "" Then
-                cmbcode1(0).Text = RoundingModule.SideShotBacksightNames(1)
+                cmbBacksight(0).Text = RoundingModule.SideShotBacksightNames(1)
             Else
-                cmbcode1(0).Text = ""
+                cmbBacksight(0).Text = ""
             End If
             If RoundingModule.SideShotStationNames(1) <> "" Then
-                cmbpointty(0).Text = RoundingModule.SideShotStationNames(1)
+                cmbStation(0).Text = RoundingModule.SideShotStationNames(1)
             Else
-                cmbpointty(0).Text = ""
+                cmbStation(0).Text = ""
             End If
             If RoundingModule.SideShotStationEast(1) <> 0 Then
-                txtndfb(0).Text = CStr(RoundingModule.SideShotStationEast(1))
+                txtEast(0).Text = CStr(RoundingModule.SideShotStationEast(1))
             Else
-                txtndfb(0).Text = ""
+                txtEast(0).Text = ""
             End If
             If RoundingModule.SideShotStationNorth(1) <> 0 Then
-                txtchang(0).Text = CStr(RoundingModule.SideShotStationNorth(1))
+                txtNorth(0).Text = CStr(RoundingModule.SideShotStationNorth(1))
             Else
-                txtchang(0).Text = ""
+                txtNorth(0).Text = ""
             End If
             If RoundingModule.SideShotBackAzimuths(1) <> 0 Then
-                txtcode2(0).Text = Format(RoundingModule.SideShotBackAzimuths(1), "0.0000")
+                txtAzimuth(0).Text = Format(RoundingModule.SideShotBackAzimuths(1), "0.0000")
             Else
-                txtcode2(0).Text = ""
+                txtAzimuth(0).Text = ""
             End If
             If RoundingModule.SideShotStationCount > 0 Then
                 i = 1
                 If RoundingModule.ShotsPerStation(i) > 0 Then
                     k = RoundingModule.ShotsPerStation(i)
                     For j = 1 To k
-                        Me.txtstence(j - 1).Text = RoundingModule.SideShotNames(j - 1, i)
+                        Me.txtShotName(j - 1).Text = RoundingModule.SideShotNames(j - 1, i)
                         Me.txtangle(j - 1).Text = Format(RoundingModule.SideShotAngles(j - 1, i), "0.0000")
                         Me.txtdist(j - 1).Text = Format(RoundingModule.SideShotDistances(j - 1, i), SurveyCalculator.DisplayText)
                     Next
                 End If
             Else
                 For j = 1 To 20
-                    Me.txtstence(j - 1).Text = ""
+                    Me.txtShotName(j - 1).Text = ""
                     Me.txtangle(j - 1).Text = ""
                     Me.txtdist(j - 1).Text = ""
                 Next j
@@ -162,7 +126,7 @@ Public Class doa
                         Me.DataHAv.Text = RoundingModule.MeanHeightText
                     End If
             End Select
-            Call draw_panel()
+            Call BuildFirstShotPage()
             If RoundingModule.SideShotStationCount > 0 Then
                 RoundingModule.SideShotLastStation = RoundingModule.SideShotStationCount
             End If
@@ -174,46 +138,46 @@ Public Class doa
         End If
     End Sub
 
-    Public Sub draw_panel()
+    Public Sub BuildFirstShotPage()
         Dim i, j, k As Short
         Me.VScrollBar1.Visible = True
-        ReDim txtstence(20)
+        ReDim txtShotName(20)
         ReDim txtangle(20)
         ReDim txtdist(20)
-        ReDim cmbpointty(1)
-        ReDim cmbcode1(1)
-        ReDim txtcode2(1)
-        ReDim txtndfb(1)
-        ReDim txtchang(1)
-        cmbpointty(0) = New ComboBox
-        cmbcode1(0) = New ComboBox
-        txtcode2(0) = New TextBox
-        txtndfb(0) = New TextBox
-        txtchang(0) = New TextBox
-        Me.Controls.Add(cmbpointty(0))
-        Me.Controls.Add(cmbcode1(0))
-        Me.Controls.Add(txtcode2(0))
-        Me.Controls.Add(txtndfb(0))
-        Me.Controls.Add(txtchang(0))
+        ReDim cmbStation(1)
+        ReDim cmbBacksight(1)
+        ReDim txtAzimuth(1)
+        ReDim txtEast(1)
+        ReDim txtNorth(1)
+        cmbStation(0) = New ComboBox
+        cmbBacksight(0) = New ComboBox
+        txtAzimuth(0) = New TextBox
+        txtEast(0) = New TextBox
+        txtNorth(0) = New TextBox
+        Me.Controls.Add(cmbStation(0))
+        Me.Controls.Add(cmbBacksight(0))
+        Me.Controls.Add(txtAzimuth(0))
+        Me.Controls.Add(txtEast(0))
+        Me.Controls.Add(txtNorth(0))
 
-        AddHandler cmbpointty(0).GotFocus, AddressOf cmbpointty_GotFocus
-        AddHandler cmbcode1(0).SelectedIndexChanged, AddressOf cmbcode1_SelectedIndexChanged
-        AddHandler txtcode2(0).GotFocus, AddressOf txtcode2_GotFocusSip
-        AddHandler cmbcode1(0).GotFocus, AddressOf cmbcode1_GotFocusSip
-        AddHandler txtndfb(0).GotFocus, AddressOf txtndfb_GotFocusSip
-        AddHandler txtchang(0).GotFocus, AddressOf txtchang_GotFocusSip
-        AddHandler cmbpointty(0).LostFocus, AddressOf cmbpointty_LostFocus
-        AddHandler cmbcode1(0).LostFocus, AddressOf cmbcode1_LostFocusSip
-        AddHandler txtcode2(0).LostFocus, AddressOf txtcode2_LostFocusSip
-        AddHandler txtndfb(0).LostFocus, AddressOf txtndfb_LostFocusSip
-        AddHandler txtchang(0).LostFocus, AddressOf txtchang_LostFocusSip
-        AddHandler cmbpointty(0).KeyPress, AddressOf cmbpointty_KeyPress
-        AddHandler cmbcode1(0).KeyPress, AddressOf cmbcode1_KeyPress
-        AddHandler txtcode2(0).KeyPress, AddressOf txtcode2_KeyPress
-        AddHandler txtndfb(0).KeyPress, AddressOf txtndfb_KeyPress
-        AddHandler txtchang(0).KeyPress, AddressOf txtchang_KeyPress
+        AddHandler cmbStation(0).GotFocus, AddressOf cmbStation_GotFocus
+        AddHandler cmbBacksight(0).SelectedIndexChanged, AddressOf cmbBacksight_SelectedIndexChanged
+        AddHandler txtAzimuth(0).GotFocus, AddressOf txtAzimuth_GotFocus
+        AddHandler cmbBacksight(0).GotFocus, AddressOf cmbBacksight_GotFocus
+        AddHandler txtEast(0).GotFocus, AddressOf txtEast_GotFocus
+        AddHandler txtNorth(0).GotFocus, AddressOf txtNorth_GotFocus
+        AddHandler cmbStation(0).LostFocus, AddressOf cmbStation_LostFocus
+        AddHandler cmbBacksight(0).LostFocus, AddressOf cmbBacksight_LostFocus
+        AddHandler txtAzimuth(0).LostFocus, AddressOf txtAzimuth_LostFocus
+        AddHandler txtEast(0).LostFocus, AddressOf txtEast_LostFocus
+        AddHandler txtNorth(0).LostFocus, AddressOf txtNorth_LostFocus
+        AddHandler cmbStation(0).KeyPress, AddressOf cmbStation_KeyPress
+        AddHandler cmbBacksight(0).KeyPress, AddressOf cmbBacksight_KeyPress
+        AddHandler txtAzimuth(0).KeyPress, AddressOf txtAzimuth_KeyPress
+        AddHandler txtEast(0).KeyPress, AddressOf txtEast_KeyPress
+        AddHandler txtNorth(0).KeyPress, AddressOf txtNorth_KeyPress
 
-        With txtndfb(0)
+        With txtEast(0)
             .AcceptsReturn = True
             .BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(255, Byte), Integer))
             .ForeColor = System.Drawing.Color.Navy
@@ -224,7 +188,7 @@ Public Class doa
             .Size = New System.Drawing.Size(91, 21)
             .TabIndex = 296
         End With
-        With txtchang(0)
+        With txtNorth(0)
             .AcceptsReturn = True
             .BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(255, Byte), Integer))
             .ForeColor = System.Drawing.Color.Navy
@@ -235,16 +199,16 @@ Public Class doa
             .Size = New System.Drawing.Size(97, 21)
             .TabIndex = 295
         End With
-        txtcode2(0).AcceptsReturn = True
-        txtcode2(0).BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
-        txtcode2(0).ForeColor = System.Drawing.Color.Navy
-        txtcode2(0).Location = New System.Drawing.Point(47, 47)
-        cmbpointty(0).Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        txtcode2(0).MaxLength = 9
-        txtcode2(0).Name = "txtcode2"
-        txtcode2(0).Size = New System.Drawing.Size(74, 21)
-        txtcode2(0).TabIndex = 294
-        With cmbcode1(0)
+        txtAzimuth(0).AcceptsReturn = True
+        txtAzimuth(0).BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
+        txtAzimuth(0).ForeColor = System.Drawing.Color.Navy
+        txtAzimuth(0).Location = New System.Drawing.Point(47, 47)
+        cmbStation(0).Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        txtAzimuth(0).MaxLength = 9
+        txtAzimuth(0).Name = "txtcode2"
+        txtAzimuth(0).Size = New System.Drawing.Size(74, 21)
+        txtAzimuth(0).TabIndex = 294
+        With cmbBacksight(0)
             .BackColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
             .Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
             .Location = New System.Drawing.Point(47, 3)
@@ -253,7 +217,7 @@ Public Class doa
             .TabIndex = 293
             .DropDownStyle = ComboBoxStyle.DropDown
         End With
-        With cmbpointty(0)
+        With cmbStation(0)
             .BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(255, Byte), Integer))
             .Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
             .Location = New System.Drawing.Point(47, 25)
@@ -279,17 +243,17 @@ Public Class doa
         For j = 0 To 3
             k = CShort(i * 4 + j)
             lblno(k) = New Label
-            txtstence(k) = New TextBox
+            txtShotName(k) = New TextBox
             txtangle(k) = New TextBox
             txtdist(k) = New TextBox
-            AddHandler txtstence(k).GotFocus, AddressOf navi
-            AddHandler txtangle(k).GotFocus, AddressOf navi
-            AddHandler txtdist(k).GotFocus, AddressOf navi
-            AddHandler txtstence(k).KeyPress, AddressOf txtstence_KeyPress
+            AddHandler txtShotName(k).GotFocus, AddressOf OnShotBoxGotFocus
+            AddHandler txtangle(k).GotFocus, AddressOf OnShotBoxGotFocus
+            AddHandler txtdist(k).GotFocus, AddressOf OnShotBoxGotFocus
+            AddHandler txtShotName(k).KeyPress, AddressOf txtShotName_KeyPress
             AddHandler txtangle(k).KeyPress, AddressOf txtangle_KeyPress
             AddHandler txtdist(k).KeyPress, AddressOf txtdist_KeyPress
             pnl(i).Controls.Add(lblno(k))
-            pnl(i).Controls.Add(txtstence(k))
+            pnl(i).Controls.Add(txtShotName(k))
             pnl(i).Controls.Add(txtangle(k))
             pnl(i).Controls.Add(txtdist(k))
             With lblno(k)
@@ -301,7 +265,7 @@ Public Class doa
                 .Text = CStr(k + 1)
                 .TextAlign = System.Drawing.ContentAlignment.TopCenter
             End With
-            With txtstence(k)
+            With txtShotName(k)
                 .AcceptsReturn = True
                 .Location = New System.Drawing.Point(24, 32 + j * 24)
                 .MaxLength = 0
@@ -337,16 +301,16 @@ Public Class doa
         lblangle.BringToFront()
         pnl(0).Visible = True
         For i = 0 To 3
-            txtstence(i).Visible = True
+            txtShotName(i).Visible = True
             txtangle(i).Visible = True
             txtdist(i).Visible = True
         Next
         If RoundingModule.TraverseCount > 2 Then
-            cmbcode1(0).Text = "เลือก2"
-            cmbpointty(0).Text = "เลือก1"
+            cmbBacksight(0).Text = "เลือก2"
+            cmbStation(0).Text = "เลือก1"
         Else
-            cmbcode1(0).Text = " "
-            cmbpointty(0).Text = " "
+            cmbBacksight(0).Text = " "
+            cmbStation(0).Text = " "
         End If
         btnaddsta.Visible = False
         If RoundingModule.KFactorText <> "" Then
@@ -356,19 +320,19 @@ Public Class doa
             Me.DataHAv.Text = RoundingModule.MeanHeightText
         End If
         If RoundingModule.SideShotBacksightNames(1) <> "" Then
-            cmbcode1(0).Text = RoundingModule.SideShotBacksightNames(1)
+            cmbBacksight(0).Text = RoundingModule.SideShotBacksightNames(1)
         End If
         If RoundingModule.SideShotStationNames(1) <> "" Then
-            cmbpointty(0).Text = RoundingModule.SideShotStationNames(1)
+            cmbStation(0).Text = RoundingModule.SideShotStationNames(1)
         End If
         If RoundingModule.SideShotStationEast(1) <> 0 Then
-            txtndfb(0).Text = CStr(RoundingModule.SideShotStationEast(1))
+            txtEast(0).Text = CStr(RoundingModule.SideShotStationEast(1))
         End If
         If RoundingModule.SideShotStationNorth(1) <> 0 Then
-            txtchang(0).Text = CStr(RoundingModule.SideShotStationNorth(1))
+            txtNorth(0).Text = CStr(RoundingModule.SideShotStationNorth(1))
         End If
         If RoundingModule.SideShotBackAzimuths(1) <> 0 Then
-            txtcode2(0).Text = CStr(RoundingModule.SideShotBackAzimuths(1))
+            txtAzimuth(0).Text = CStr(RoundingModule.SideShotBackAzimuths(1))
         End If
         If RoundingModule.SideShotStationCount > 0 Then
             j = 1
@@ -379,7 +343,7 @@ Public Class doa
                     k = CShort(RoundingModule.ShotsPerStation(j))
                 End If
                 For i = 1 To k
-                    Me.txtstence(i - 1).Text = RoundingModule.SideShotNames(i - 1, j)
+                    Me.txtShotName(i - 1).Text = RoundingModule.SideShotNames(i - 1, j)
                     Me.txtangle(i - 1).Text = Format(RoundingModule.SideShotAngles(i - 1, j), "0.0000")
                     Me.txtdist(i - 1).Text = Format(RoundingModule.SideShotDistances(i - 1, j), SurveyCalculator.DisplayText)
                 Next
@@ -393,7 +357,7 @@ Public Class doa
         const1 = 0
     End Sub
 
-    Public Sub progress_bar()
+    Public Sub BuildOtherShotPages()
         Dim i, j, k As Short
         Timer1.Dispose()
         VScrollBar1.Visible = True
@@ -419,17 +383,17 @@ Public Class doa
             For j = 0 To 3
                 k = CShort(i * 4 + j)
                 lblno(k) = New Label
-                txtstence(k) = New TextBox
+                txtShotName(k) = New TextBox
                 txtangle(k) = New TextBox
                 txtdist(k) = New TextBox
-                AddHandler txtstence(k).GotFocus, AddressOf navi
-                AddHandler txtangle(k).GotFocus, AddressOf navi
-                AddHandler txtdist(k).GotFocus, AddressOf navi
-                AddHandler txtstence(k).KeyPress, AddressOf txtstence_KeyPress
+                AddHandler txtShotName(k).GotFocus, AddressOf OnShotBoxGotFocus
+                AddHandler txtangle(k).GotFocus, AddressOf OnShotBoxGotFocus
+                AddHandler txtdist(k).GotFocus, AddressOf OnShotBoxGotFocus
+                AddHandler txtShotName(k).KeyPress, AddressOf txtShotName_KeyPress
                 AddHandler txtangle(k).KeyPress, AddressOf txtangle_KeyPress
                 AddHandler txtdist(k).KeyPress, AddressOf txtdist_KeyPress
                 pnl(i).Controls.Add(lblno(k))
-                pnl(i).Controls.Add(txtstence(k))
+                pnl(i).Controls.Add(txtShotName(k))
                 pnl(i).Controls.Add(txtangle(k))
                 pnl(i).Controls.Add(txtdist(k))
                 With lblno(k)
@@ -441,7 +405,7 @@ Public Class doa
                     .Text = CStr(k + 1)
                     .TextAlign = System.Drawing.ContentAlignment.TopCenter
                 End With
-                With txtstence(k)
+                With txtShotName(k)
                     .AcceptsReturn = True
                     .Location = New System.Drawing.Point(24, 32 + j * 24)
                     .MaxLength = 0
@@ -481,7 +445,7 @@ Public Class doa
         j = 1
         If RoundingModule.ShotsPerStation(j) > 4 Then
             For i = 5 To RoundingModule.ShotsPerStation(j)
-                txtstence(i - 1).Text = RoundingModule.SideShotNames(i - 1, j)
+                txtShotName(i - 1).Text = RoundingModule.SideShotNames(i - 1, j)
                 txtangle(i - 1).Text = Format(RoundingModule.SideShotAngles(i - 1, j), "0.0000")
                 txtdist(i - 1).Text = Format(RoundingModule.SideShotDistances(i - 1, j), SurveyCalculator.DisplayText)
             Next
@@ -490,7 +454,7 @@ Public Class doa
         ProgressBar1.Visible = False
     End Sub
 
-    Private Sub cmbpointty_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmbStation_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim cmb As ComboBox
         cmb = CType(sender, ComboBox)
         If RoundingModule.TraverseCount >= 2 Then
@@ -498,15 +462,15 @@ Public Class doa
             For RoundingModule.SharedLoopI = 1 To RoundingModule.TraverseCount
                 cmb.Items.Add(RoundingModule.TraverseNames(RoundingModule.SharedLoopI - 1))
             Next
-            txtcode2(0).Text = ""
-            txtchang(0).Text = ""
-            txtndfb(0).Text = ""
+            txtAzimuth(0).Text = ""
+            txtNorth(0).Text = ""
+            txtEast(0).Text = ""
         Else
             Me.InputPanel1.Enabled = True
         End If
     End Sub
 
-    Private Sub cmbpointty_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmbStation_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim cmb As ComboBox
         Dim not_found As Short
         cmb = CType(sender, ComboBox)
@@ -521,164 +485,164 @@ Public Class doa
                         not_found = 0
                     End If
                 Next
-                cmbcode1(0).Items.Clear()
+                cmbBacksight(0).Items.Clear()
                 If RoundingModule.TraverseKind = 1 Then
                     If RoundingModule.SelectedStationIndex = 0 Then
-                        cmbcode1(0).Items.Add(RoundingModule.TraverseNames(RoundingModule.TraverseCount - 1))
-                        cmbcode1(0).Items.Add(RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex + 1))
+                        cmbBacksight(0).Items.Add(RoundingModule.TraverseNames(RoundingModule.TraverseCount - 1))
+                        cmbBacksight(0).Items.Add(RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex + 1))
                     ElseIf RoundingModule.SelectedStationIndex = RoundingModule.TraverseCount - 1 Then
-                        cmbcode1(0).Items.Add(RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex - 1))
-                        cmbcode1(0).Items.Add(RoundingModule.TraverseNames(0))
+                        cmbBacksight(0).Items.Add(RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex - 1))
+                        cmbBacksight(0).Items.Add(RoundingModule.TraverseNames(0))
                     Else
-                        cmbcode1(0).Items.Add(RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex - 1))
-                        cmbcode1(0).Items.Add(RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex + 1))
+                        cmbBacksight(0).Items.Add(RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex - 1))
+                        cmbBacksight(0).Items.Add(RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex + 1))
                     End If
                 ElseIf RoundingModule.TraverseKind = 2 Then
                     If RoundingModule.SelectedStationIndex = 0 Then
-                        cmbcode1(0).Items.Add(RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex + 1))
+                        cmbBacksight(0).Items.Add(RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex + 1))
                         If RoundingModule.OpenBacksightName <> "" Then
-                            cmbcode1(0).Items.Add(RoundingModule.OpenBacksightName)
+                            cmbBacksight(0).Items.Add(RoundingModule.OpenBacksightName)
                         End If
                     ElseIf RoundingModule.SelectedStationIndex = RoundingModule.TraverseCount - 1 Then
-                        cmbcode1(0).Items.Add(RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex - 1))
+                        cmbBacksight(0).Items.Add(RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex - 1))
                         If RoundingModule.OpenForesightName <> "" Then
-                            cmbcode1(0).Items.Add(RoundingModule.OpenForesightName)
+                            cmbBacksight(0).Items.Add(RoundingModule.OpenForesightName)
                         End If
                     Else
-                        cmbcode1(0).Items.Add(RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex - 1))
-                        cmbcode1(0).Items.Add(RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex + 1))
+                        cmbBacksight(0).Items.Add(RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex - 1))
+                        cmbBacksight(0).Items.Add(RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex + 1))
                     End If
                 End If
                 If not_found = 0 Then
-                    txtchang(0).Text = Format(RoundingModule.TraverseNorth(RoundingModule.SelectedStationIndex), SurveyCalculator.DisplayText)
-                    txtndfb(0).Text = Format(RoundingModule.TraverseEast(RoundingModule.SelectedStationIndex), SurveyCalculator.DisplayText)
+                    txtNorth(0).Text = Format(RoundingModule.TraverseNorth(RoundingModule.SelectedStationIndex), SurveyCalculator.DisplayText)
+                    txtEast(0).Text = Format(RoundingModule.TraverseEast(RoundingModule.SelectedStationIndex), SurveyCalculator.DisplayText)
                 End If
             End If
-            cmbcode1(0).Text = "เลือก2"
+            cmbBacksight(0).Text = "เลือก2"
         End If
     End Sub
 
-    Private Sub cmbcode1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmbBacksight_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim az As Double
         Dim cmb As ComboBox
         cmb = CType(sender, ComboBox)
         RoundingModule.BacksightAzimuth = 0
         If cmb.Text = "เลือก2" Then Exit Sub
         If cmb.Text = "" Then Exit Sub
-        If cmbpointty(0).Text = cmb.Text Then
+        If cmbStation(0).Text = cmb.Text Then
             MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                 MessageBoxDefaultButton.Button1)
-            cmbcode1(0).Focus()
+            cmbBacksight(0).Focus()
             Exit Sub
         End If
         If SurveyCalculator.LookupMode = 1 Then
-            If SurveyCalculator.LookupEntry(cmbcode1(0).Text, SurveyCalculator.LookupIndex, SurveyCalculator.LookupNorth, SurveyCalculator.LookupEast) Then
-                az = SurveyCalculator.CalculateBearing(CDbl(txtndfb(0).Text), CDbl(txtchang(0).Text), SurveyCalculator.LookupEast, SurveyCalculator.LookupNorth)
+            If SurveyCalculator.LookupEntry(cmbBacksight(0).Text, SurveyCalculator.LookupIndex, SurveyCalculator.LookupNorth, SurveyCalculator.LookupEast) Then
+                az = SurveyCalculator.CalculateBearing(CDbl(txtEast(0).Text), CDbl(txtNorth(0).Text), SurveyCalculator.LookupEast, SurveyCalculator.LookupNorth)
             Else
                 MessageBox.Show("กรุณาป้อนชื่อหมุดธงหลัง", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                     MessageBoxDefaultButton.Button1)
-                txtcode2(0).Text = ""
-                cmbcode1(0).Focus()
+                txtAzimuth(0).Text = ""
+                cmbBacksight(0).Focus()
                 Exit Sub
             End If
-            txtcode2(0).Text = SurveyCalculator.FormatDegreesMinutes(az * 180 / 3.14159265358979)
+            txtAzimuth(0).Text = SurveyCalculator.FormatDegreesMinutes(az * 180 / 3.14159265358979)
         Else
             If RoundingModule.TraverseKind = 1 Then
-                If cmbcode1(0).Text = RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex + 1) Then
-                    txtcode2(0).Text = CStr(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex + 1))
-                    txtcode2(0).Text = CStr(Fix(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex + 1))) & "." & _
+                If cmbBacksight(0).Text = RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex + 1) Then
+                    txtAzimuth(0).Text = CStr(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex + 1))
+                    txtAzimuth(0).Text = CStr(Fix(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex + 1))) & "." & _
                         Format(Fix((RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex + 1) - Fix(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex + 1))) * 60), "00") & _
                         Format(RoundingModule.RoundToNearestWhole(((RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex + 1) - Fix(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex + 1))) * 60 - _
                         Fix((RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex + 1) - Fix(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex + 1))) * 60)) * 60), "00")
                 ElseIf RoundingModule.SelectedStationIndex <> 0 Then
-                    If cmbcode1(0).Text = RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex - 1) Then
+                    If cmbBacksight(0).Text = RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex - 1) Then
                         If RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex) + 180 < 360 Then
                             RoundingModule.BacksightAzimuth = RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex) + 180
                         Else
                             RoundingModule.BacksightAzimuth = RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex) - 180
                         End If
-                        txtcode2(0).Text = CStr(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex))
-                        txtcode2(0).Text = CStr(Fix(RoundingModule.BacksightAzimuth)) & "." & _
+                        txtAzimuth(0).Text = CStr(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex))
+                        txtAzimuth(0).Text = CStr(Fix(RoundingModule.BacksightAzimuth)) & "." & _
                             Format(Fix((RoundingModule.BacksightAzimuth - Fix(RoundingModule.BacksightAzimuth)) * 60), "00") & _
                             Format(RoundingModule.RoundToNearestWhole(((RoundingModule.BacksightAzimuth - Fix(RoundingModule.BacksightAzimuth)) * 60 - _
                             Fix((RoundingModule.BacksightAzimuth - Fix(RoundingModule.BacksightAzimuth)) * 60)) * 60), "00")
                     End If
                 End If
-                If cmbpointty(0).Text = RoundingModule.TraverseNames(0) Then
-                    If cmbcode1(0).Text = RoundingModule.TraverseNames(RoundingModule.TraverseCount - 1) Then
+                If cmbStation(0).Text = RoundingModule.TraverseNames(0) Then
+                    If cmbBacksight(0).Text = RoundingModule.TraverseNames(RoundingModule.TraverseCount - 1) Then
                         If RoundingModule.TraverseAzimuths(0) + 180 < 360 Then
                             RoundingModule.BacksightAzimuth = RoundingModule.TraverseAzimuths(0) + 180
                         Else
                             RoundingModule.BacksightAzimuth = RoundingModule.TraverseAzimuths(0) - 180
                         End If
-                        txtcode2(0).Text = CStr(RoundingModule.TraverseAzimuths(0))
-                        txtcode2(0).Text = CStr(Fix(RoundingModule.BacksightAzimuth)) & "." & _
+                        txtAzimuth(0).Text = CStr(RoundingModule.TraverseAzimuths(0))
+                        txtAzimuth(0).Text = CStr(Fix(RoundingModule.BacksightAzimuth)) & "." & _
                             Format(Fix((RoundingModule.BacksightAzimuth - Fix(RoundingModule.BacksightAzimuth)) * 60), "00") & _
                             Format(RoundingModule.RoundToNearestWhole(((RoundingModule.BacksightAzimuth - Fix(RoundingModule.BacksightAzimuth)) * 60 - _
                             Fix((RoundingModule.BacksightAzimuth - Fix(RoundingModule.BacksightAzimuth)) * 60)) * 60), "00")
-                        txtchang(0).Text = Format(RoundingModule.TraverseNorth(RoundingModule.SelectedStationIndex), SurveyCalculator.DisplayText)
-                        txtndfb(0).Text = Format(RoundingModule.TraverseEast(RoundingModule.SelectedStationIndex), SurveyCalculator.DisplayText)
+                        txtNorth(0).Text = Format(RoundingModule.TraverseNorth(RoundingModule.SelectedStationIndex), SurveyCalculator.DisplayText)
+                        txtEast(0).Text = Format(RoundingModule.TraverseEast(RoundingModule.SelectedStationIndex), SurveyCalculator.DisplayText)
                     End If
-                ElseIf cmbpointty(0).Text = RoundingModule.TraverseNames(RoundingModule.TraverseCount - 1) Then
-                    If cmbcode1(0).Text = RoundingModule.TraverseNames(0) Then
-                        txtcode2(0).Text = CStr(RoundingModule.TraverseAzimuths(0))
-                        txtcode2(0).Text = CStr(Fix(RoundingModule.TraverseAzimuths(0))) & "." & _
+                ElseIf cmbStation(0).Text = RoundingModule.TraverseNames(RoundingModule.TraverseCount - 1) Then
+                    If cmbBacksight(0).Text = RoundingModule.TraverseNames(0) Then
+                        txtAzimuth(0).Text = CStr(RoundingModule.TraverseAzimuths(0))
+                        txtAzimuth(0).Text = CStr(Fix(RoundingModule.TraverseAzimuths(0))) & "." & _
                             Format(Fix((RoundingModule.TraverseAzimuths(0) - Fix(RoundingModule.TraverseAzimuths(0))) * 60), "00") & _
                             Format(RoundingModule.RoundToNearestWhole(((RoundingModule.TraverseAzimuths(0) - Fix(RoundingModule.TraverseAzimuths(0))) * 60 - _
                             Fix((RoundingModule.TraverseAzimuths(0) - Fix(RoundingModule.TraverseAzimuths(0))) * 60)) * 60), "00")
-                        txtchang(0).Text = Format(RoundingModule.TraverseNorth(RoundingModule.SelectedStationIndex), SurveyCalculator.DisplayText)
-                        txtndfb(0).Text = Format(RoundingModule.TraverseEast(RoundingModule.SelectedStationIndex), SurveyCalculator.DisplayText)
+                        txtNorth(0).Text = Format(RoundingModule.TraverseNorth(RoundingModule.SelectedStationIndex), SurveyCalculator.DisplayText)
+                        txtEast(0).Text = Format(RoundingModule.TraverseEast(RoundingModule.SelectedStationIndex), SurveyCalculator.DisplayText)
                     End If
                 End If
             End If
             If RoundingModule.TraverseKind = 2 Then
-                If cmbcode1(0).Text = RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex + 1) Then
-                    txtcode2(0).Text = CStr(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex))
-                    txtcode2(0).Text = CStr(Fix(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex))) & "." & _
+                If cmbBacksight(0).Text = RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex + 1) Then
+                    txtAzimuth(0).Text = CStr(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex))
+                    txtAzimuth(0).Text = CStr(Fix(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex))) & "." & _
                         Format(Fix((RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex) - Fix(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex))) * 60), "00") & _
                         Format(RoundingModule.RoundToNearestWhole(((RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex) - Fix(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex))) * 60 - _
                         Fix((RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex) - Fix(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex))) * 60)) * 60), "00")
                 ElseIf RoundingModule.SelectedStationIndex <> 0 Then
-                    If cmbcode1(0).Text = RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex - 1) Then
-                        txtcode2(0).Text = CStr(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex - 1) + 180)
-                        If CDbl(txtcode2(0).Text) < 360 Then
-                            RoundingModule.BacksightAzimuth = CDbl(txtcode2(0).Text)
+                    If cmbBacksight(0).Text = RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex - 1) Then
+                        txtAzimuth(0).Text = CStr(RoundingModule.TraverseAzimuths(RoundingModule.SelectedStationIndex - 1) + 180)
+                        If CDbl(txtAzimuth(0).Text) < 360 Then
+                            RoundingModule.BacksightAzimuth = CDbl(txtAzimuth(0).Text)
                         Else
-                            RoundingModule.BacksightAzimuth = CDbl(txtcode2(0).Text) - 360
+                            RoundingModule.BacksightAzimuth = CDbl(txtAzimuth(0).Text) - 360
                         End If
-                        txtcode2(0).Text = CStr(Fix(RoundingModule.BacksightAzimuth)) & "." & _
+                        txtAzimuth(0).Text = CStr(Fix(RoundingModule.BacksightAzimuth)) & "." & _
                             Format(Fix((RoundingModule.BacksightAzimuth - Fix(RoundingModule.BacksightAzimuth)) * 60), "00") & _
                             Format(RoundingModule.RoundToNearestWhole(((RoundingModule.BacksightAzimuth - Fix(RoundingModule.BacksightAzimuth)) * 60 - _
                             Fix((RoundingModule.BacksightAzimuth - Fix(RoundingModule.BacksightAzimuth)) * 60)) * 60), "00")
                     End If
                 End If
-                If cmbpointty(0).Text = RoundingModule.TraverseNames(0) Then
-                    If cmbcode1(0).Text = RoundingModule.OpenBacksightName Then
+                If cmbStation(0).Text = RoundingModule.TraverseNames(0) Then
+                    If cmbBacksight(0).Text = RoundingModule.OpenBacksightName Then
                         RoundingModule.BacksightAzimuth = RoundingModule.OpenStartAzimuth
-                        txtcode2(0).Text = Format(RoundingModule.BacksightAzimuth, "0.0000")
-                        txtchang(0).Text = Format(RoundingModule.TraverseNorth(0), SurveyCalculator.DisplayText)
-                        txtndfb(0).Text = Format(RoundingModule.TraverseEast(0), SurveyCalculator.DisplayText)
+                        txtAzimuth(0).Text = Format(RoundingModule.BacksightAzimuth, "0.0000")
+                        txtNorth(0).Text = Format(RoundingModule.TraverseNorth(0), SurveyCalculator.DisplayText)
+                        txtEast(0).Text = Format(RoundingModule.TraverseEast(0), SurveyCalculator.DisplayText)
                         Exit Sub
                     End If
-                ElseIf cmbpointty(0).Text = RoundingModule.TraverseNames(RoundingModule.TraverseCount - 1) Then
-                    If cmbcode1(0).Text = RoundingModule.OpenForesightName Then
+                ElseIf cmbStation(0).Text = RoundingModule.TraverseNames(RoundingModule.TraverseCount - 1) Then
+                    If cmbBacksight(0).Text = RoundingModule.OpenForesightName Then
                         If RoundingModule.OpenEndAzimuth + 180 < 360 Then
                             RoundingModule.BacksightAzimuth = RoundingModule.OpenEndAzimuth + 180
                         Else
                             RoundingModule.BacksightAzimuth = RoundingModule.OpenEndAzimuth - 180
                         End If
-                        txtcode2(0).Text = Format(RoundingModule.BacksightAzimuth, "0.0000")
-                        txtchang(0).Text = Format(RoundingModule.TraverseNorth(RoundingModule.TraverseCount - 1), SurveyCalculator.DisplayText)
-                        txtndfb(0).Text = Format(RoundingModule.TraverseEast(RoundingModule.TraverseCount - 1), SurveyCalculator.DisplayText)
+                        txtAzimuth(0).Text = Format(RoundingModule.BacksightAzimuth, "0.0000")
+                        txtNorth(0).Text = Format(RoundingModule.TraverseNorth(RoundingModule.TraverseCount - 1), SurveyCalculator.DisplayText)
+                        txtEast(0).Text = Format(RoundingModule.TraverseEast(RoundingModule.TraverseCount - 1), SurveyCalculator.DisplayText)
                         Exit Sub
                     End If
                 End If
             End If
         End If
-        If CDbl(txtcode2(0).Text) + 180 >= 360 Then
-            txtcode2(0).Text = Format(CDbl(txtcode2(0).Text) - 180, "0.0000")
+        If CDbl(txtAzimuth(0).Text) + 180 >= 360 Then
+            txtAzimuth(0).Text = Format(CDbl(txtAzimuth(0).Text) - 180, "0.0000")
         Else
-            txtcode2(0).Text = Format(CDbl(txtcode2(0).Text) + 180, "0.0000")
+            txtAzimuth(0).Text = Format(CDbl(txtAzimuth(0).Text) + 180, "0.0000")
         End If
     End Sub
 
@@ -689,107 +653,107 @@ Public Class doa
             RoundingModule.SideShotStationCount = CInt(Me.DataNoStaD.Text)
         End If
         sta_no = CInt(Me.DataNoStaD.Text)
-        chk_sta = 0
-        chk_angle = 0
-        chk_dist = 0
-        chk_check = 0
-        minus = 0
+        blankShotNameRow = 0
+        blankShotAngleRow = 0
+        blankShotDistRow = 0
+        shotInputError = 0
+        duplicateShotName = 0
         If SurveyCalculator.form_no_f <> SurveyCalculator.form_no_f0 Then
             Me.Visible = False
         End If
         Do
-            chk_sta = chk_sta + 1
-            If chk_sta = 21 And Not (txtstence(19).Text = "") Then Exit Do
-        Loop While txtstence(chk_sta - 1).Text <> ""
+            blankShotNameRow = blankShotNameRow + 1
+            If blankShotNameRow = 21 And Not (txtShotName(19).Text = "") Then Exit Do
+        Loop While txtShotName(blankShotNameRow - 1).Text <> ""
         Do
-            chk_angle = chk_angle + 1
-            If chk_angle = 21 And Not (txtangle(19).Text = "") Then Exit Do
-        Loop While txtangle(chk_angle - 1).Text <> ""
+            blankShotAngleRow = blankShotAngleRow + 1
+            If blankShotAngleRow = 21 And Not (txtangle(19).Text = "") Then Exit Do
+        Loop While txtangle(blankShotAngleRow - 1).Text <> ""
         Do
-            chk_dist = chk_dist + 1
-            If chk_dist = 21 And Not (txtdist(19).Text = "") Then Exit Do
-        Loop While txtdist(chk_dist - 1).Text <> ""
-        If chk_sta < chk_angle Then
-            If chk_angle < chk_dist Then
-                RoundingModule.SideShotRowCount = chk_dist - 1
+            blankShotDistRow = blankShotDistRow + 1
+            If blankShotDistRow = 21 And Not (txtdist(19).Text = "") Then Exit Do
+        Loop While txtdist(blankShotDistRow - 1).Text <> ""
+        If blankShotNameRow < blankShotAngleRow Then
+            If blankShotAngleRow < blankShotDistRow Then
+                RoundingModule.SideShotRowCount = blankShotDistRow - 1
             Else
-                RoundingModule.SideShotRowCount = chk_angle - 1
+                RoundingModule.SideShotRowCount = blankShotAngleRow - 1
             End If
-        ElseIf chk_sta >= chk_dist Then
-            RoundingModule.SideShotRowCount = chk_sta - 1
+        ElseIf blankShotNameRow >= blankShotDistRow Then
+            RoundingModule.SideShotRowCount = blankShotNameRow - 1
         Else
-            RoundingModule.SideShotRowCount = chk_dist - 1
+            RoundingModule.SideShotRowCount = blankShotDistRow - 1
         End If
         RoundingModule.ShotsPerStation(CInt(Me.DataNoStaD.Text)) = RoundingModule.SideShotRowCount
         If RoundingModule.SideShotRowCount = 0 Then
-            chk_check = 1
+            shotInputError = 1
             MessageBox.Show("กรุณาป้อนชื่อหมุด", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                 MessageBoxDefaultButton.Button1)
-            txtstence(0).Focus()
+            txtShotName(0).Focus()
         Else
-            If cmbcode1(0).Text = "" Then
-                chk_check = 1
+            If cmbBacksight(0).Text = "" Then
+                shotInputError = 1
                 MessageBox.Show("กรุณาป้อนชื่อหมุดธงหลัง", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                     MessageBoxDefaultButton.Button1)
-                cmbcode1(0).Focus()
+                cmbBacksight(0).Focus()
             End If
-            If cmbpointty(0).Text = "" Then
-                chk_check = 1
+            If cmbStation(0).Text = "" Then
+                shotInputError = 1
                 MessageBox.Show("กรุณาป้อนชื่อหมุดธงหน้า", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                     MessageBoxDefaultButton.Button1)
             End If
-            If txtcode2(0).Text = "" Then
-                chk_check = 1
+            If txtAzimuth(0).Text = "" Then
+                shotInputError = 1
                 MessageBox.Show("กรุณาป้อนค่าภาคทิศ", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                     MessageBoxDefaultButton.Button1)
-                txtcode2(0).Focus()
-            ElseIf Not IsNumeric(txtcode2(0).Text) Then
-                chk_check = 1
+                txtAzimuth(0).Focus()
+            ElseIf Not IsNumeric(txtAzimuth(0).Text) Then
+                shotInputError = 1
                 MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                     MessageBoxDefaultButton.Button1)
-                txtcode2(0).Focus()
+                txtAzimuth(0).Focus()
             End If
-            If txtchang(0).Text = "" Then
-                chk_check = 1
+            If txtNorth(0).Text = "" Then
+                shotInputError = 1
                 MessageBox.Show("กรุณาป้อนค่าพิกัดเหนือ", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                     MessageBoxDefaultButton.Button1)
-                txtchang(0).Focus()
-            ElseIf Not IsNumeric(txtchang(0).Text) Then
-                chk_check = 1
+                txtNorth(0).Focus()
+            ElseIf Not IsNumeric(txtNorth(0).Text) Then
+                shotInputError = 1
                 MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                     MessageBoxDefaultButton.Button1)
-                txtchang(0).Focus()
+                txtNorth(0).Focus()
             End If
-            If txtndfb(0).Text = "" Then
-                chk_check = 1
+            If txtEast(0).Text = "" Then
+                shotInputError = 1
                 MessageBox.Show("กรุณาป้อนค่าพิกัดตะวันออก", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                     MessageBoxDefaultButton.Button1)
-                txtndfb(0).Focus()
-            ElseIf Not IsNumeric(txtndfb(0).Text) Then
-                chk_check = 1
+                txtEast(0).Focus()
+            ElseIf Not IsNumeric(txtEast(0).Text) Then
+                shotInputError = 1
                 MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                     MessageBoxDefaultButton.Button1)
-                txtndfb(0).Focus()
+                txtEast(0).Focus()
             End If
             If SurveyCalculator.form_no = "" Then
                 If DataK.Text = "" Then
-                    chk_check = 1
+                    shotInputError = 1
                     MessageBox.Show("กรุณาป้อนค่า K", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                         MessageBoxDefaultButton.Button1)
                     DataK.Focus()
                 ElseIf Not IsNumeric(DataK.Text) Then
-                    chk_check = 1
+                    shotInputError = 1
                     MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                         MessageBoxDefaultButton.Button1)
                     DataK.Focus()
                 End If
                 If DataHAv.Text = "" Then
-                    chk_check = 1
+                    shotInputError = 1
                     MessageBox.Show("กรุณาป้อนค่าความสูงเฉลี่ย", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                         MessageBoxDefaultButton.Button1)
                     DataHAv.Focus()
                 ElseIf Not IsNumeric(DataHAv.Text) Then
-                    chk_check = 1
+                    shotInputError = 1
                     MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                         MessageBoxDefaultButton.Button1)
                     DataHAv.Focus()
@@ -797,34 +761,34 @@ Public Class doa
             End If
             For i = 1 To RoundingModule.SideShotRowCount - 1
                 For j = i To RoundingModule.SideShotRowCount - 1
-                    If txtstence(i - 1).Text = txtstence(j).Text Then
+                    If txtShotName(i - 1).Text = txtShotName(j).Text Then
                         MessageBox.Show("ชื่อหมุดซ้ำ กรุณาเปลี่ยนชื่อใหม่", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                             MessageBoxDefaultButton.Button1)
-                        chk_check = 1
+                        shotInputError = 1
                         VScrollBar1.Value = CInt(Fix(j / 4))
-                        txtstence(j).Focus()
+                        txtShotName(j).Focus()
                         InputPanel1.Enabled = True
                     End If
                 Next
             Next
             For i = 1 To RoundingModule.SideShotRowCount
-                If txtstence(i - 1).Text = "" Then
-                    chk_check = 1
+                If txtShotName(i - 1).Text = "" Then
+                    shotInputError = 1
                     MessageBox.Show("กรุณาป้อนชื่อหมุด ลำดับที่" & CStr(i), "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                         MessageBoxDefaultButton.Button1)
                     VScrollBar1.Value = CInt(Fix((i - 1) / 4))
-                    txtstence(i - 1).Focus()
+                    txtShotName(i - 1).Focus()
                     InputPanel1.Enabled = True
                 End If
                 If txtangle(i - 1).Text = "" Then
-                    chk_check = 1
+                    shotInputError = 1
                     MessageBox.Show("กรุณาป้อนค่ามุมราบ  ลำดับที่" & CStr(i), "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                         MessageBoxDefaultButton.Button1)
                     VScrollBar1.Value = CInt(Fix((i - 1) / 4))
                     txtangle(i - 1).Focus()
                     InputPanel1.Enabled = True
                 ElseIf Not IsNumeric(txtangle(i - 1).Text) Then
-                    chk_check = 1
+                    shotInputError = 1
                     MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                         MessageBoxDefaultButton.Button1)
                     VScrollBar1.Value = CInt(Fix((i - 1) / 4))
@@ -832,14 +796,14 @@ Public Class doa
                     InputPanel1.Enabled = True
                 End If
                 If txtdist(i - 1).Text = "" Then
-                    chk_check = 1
+                    shotInputError = 1
                     MessageBox.Show("กรุณาป้อนค่าระยะทาง ลำดับที่" & CStr(i), "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                         MessageBoxDefaultButton.Button1)
                     VScrollBar1.Value = CInt(Fix((i - 1) / 4))
                     txtdist(i - 1).Focus()
                     InputPanel1.Enabled = True
                 ElseIf Not IsNumeric(txtdist(i - 1).Text) Then
-                    chk_check = 1
+                    shotInputError = 1
                     MessageBox.Show("กรุณาค่าตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                         MessageBoxDefaultButton.Button1)
                     VScrollBar1.Value = CInt(Fix((i - 1) / 4))
@@ -847,14 +811,14 @@ Public Class doa
                     InputPanel1.Enabled = True
                 End If
             Next
-            If chk_check <> 1 Then
+            If shotInputError <> 1 Then
                 If SurveyCalculator.form_no = "" Then
                     RoundingModule.MeanHeight = CDbl(DataHAv.Text)
                     RoundingModule.ScaleFactorK = CDbl(DataK.Text)
                 End If
                 For i = 1 To RoundingModule.SideShotRowCount
                     For j = sta_no To sta_no
-                        RoundingModule.SideShotNames(i - 1, j) = txtstence(i - 1).Text
+                        RoundingModule.SideShotNames(i - 1, j) = txtShotName(i - 1).Text
                         RoundingModule.SideShotAngles(i - 1, j) = CDbl(txtangle(i - 1).Text)
                         RoundingModule.SideShotDistances(i - 1, j) = CDbl(txtdist(i - 1).Text)
                     Next
@@ -867,9 +831,9 @@ Public Class doa
                                     If RoundingModule.SideShotNames(i - 1, j) = RoundingModule.SideShotNames(k - 1, m) Then
                                         MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                                             MessageBoxDefaultButton.Button1)
-                                        minus = 1
+                                        duplicateShotName = 1
                                         VScrollBar1.Value = CInt(Fix((k - 1) / 4))
-                                        txtstence(k - 1).Focus()
+                                        txtShotName(k - 1).Focus()
                                         InputPanel1.Enabled = True
                                     End If
                                 End If
@@ -877,13 +841,13 @@ Public Class doa
                         Next
                     Next
                 Next
-                If minus <> 1 Then
+                If duplicateShotName <> 1 Then
                     For j = sta_no To sta_no
-                        RoundingModule.SideShotBacksightNames(j) = cmbcode1(0).Text
-                        RoundingModule.SideShotStationNames(j) = cmbpointty(0).Text
-                        RoundingModule.SideShotBackAzimuths(j) = CDbl(txtcode2(0).Text)
-                        RoundingModule.SideShotStationNorth(j) = CDbl(txtchang(0).Text)
-                        RoundingModule.SideShotStationEast(j) = CDbl(txtndfb(0).Text)
+                        RoundingModule.SideShotBacksightNames(j) = cmbBacksight(0).Text
+                        RoundingModule.SideShotStationNames(j) = cmbStation(0).Text
+                        RoundingModule.SideShotBackAzimuths(j) = CDbl(txtAzimuth(0).Text)
+                        RoundingModule.SideShotStationNorth(j) = CDbl(txtNorth(0).Text)
+                        RoundingModule.SideShotStationEast(j) = CDbl(txtEast(0).Text)
                         RoundingModule.SideShotBackAzimuthsDec(j) = SurveyCalculator.DegreesMinutesToDecimal(RoundingModule.SideShotBackAzimuths(j))
                     Next
                     For i = 1 To RoundingModule.SideShotRowCount
@@ -928,8 +892,8 @@ Public Class doa
                 End If
             End If
         End If
-        chk_check = 0
-        minus = 0
+        shotInputError = 0
+        duplicateShotName = 0
     End Sub
 
     Private Sub btnaddsta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnaddsta.Click
@@ -939,18 +903,18 @@ Public Class doa
             RoundingModule.ShotsPerStation(CInt(DataNoStaD.Text)) = RoundingModule.SideShotRowCount
             If CDbl(DataNoStaD.Text) < RoundingModule.SideShotLastStation Then
                 DataNoStaD.Text = CStr(CDbl(DataNoStaD.Text) + 1)
-                cmbpointty(0).Text = RoundingModule.SideShotStationNames(CInt(DataNoStaD.Text))
-                cmbcode1(0).Text = RoundingModule.SideShotBacksightNames(CInt(DataNoStaD.Text))
-                txtcode2(0).Text = CStr(RoundingModule.SideShotBackAzimuths(CInt(DataNoStaD.Text)))
-                txtchang(0).Text = CStr(RoundingModule.SideShotStationNorth(CInt(DataNoStaD.Text)))
-                txtndfb(0).Text = CStr(RoundingModule.SideShotStationEast(CInt(DataNoStaD.Text)))
+                cmbStation(0).Text = RoundingModule.SideShotStationNames(CInt(DataNoStaD.Text))
+                cmbBacksight(0).Text = RoundingModule.SideShotBacksightNames(CInt(DataNoStaD.Text))
+                txtAzimuth(0).Text = CStr(RoundingModule.SideShotBackAzimuths(CInt(DataNoStaD.Text)))
+                txtNorth(0).Text = CStr(RoundingModule.SideShotStationNorth(CInt(DataNoStaD.Text)))
+                txtEast(0).Text = CStr(RoundingModule.SideShotStationEast(CInt(DataNoStaD.Text)))
                 For j = 1 To RoundingModule.ShotsPerStation(CInt(CDbl(DataNoStaD.Text) - 1))
-                    txtstence(j - 1).Text = ""
+                    txtShotName(j - 1).Text = ""
                     txtangle(j - 1).Text = ""
                     txtdist(j - 1).Text = ""
                 Next
                 For j = 1 To RoundingModule.ShotsPerStation(CInt(DataNoStaD.Text))
-                    txtstence(j - 1).Text = RoundingModule.SideShotNames(j - 1, CInt(DataNoStaD.Text))
+                    txtShotName(j - 1).Text = RoundingModule.SideShotNames(j - 1, CInt(DataNoStaD.Text))
                     txtangle(j - 1).Text = CStr(RoundingModule.SideShotAngles(j - 1, CInt(DataNoStaD.Text)))
                     txtdist(j - 1).Text = CStr(RoundingModule.SideShotDistances(j - 1, CInt(DataNoStaD.Text)))
                 Next
@@ -959,54 +923,54 @@ Public Class doa
             RoundingModule.SideShotLastStation = RoundingModule.SideShotLastStation + 1
             DataNoStaD.Text = CStr(RoundingModule.SideShotLastStation)
             btnaddsta.Visible = False
-            cmbpointty(0).Text = ""
-            cmbcode1(0).Text = ""
-            txtcode2(0).Text = ""
-            txtchang(0).Text = ""
-            txtndfb(0).Text = ""
+            cmbStation(0).Text = ""
+            cmbBacksight(0).Text = ""
+            txtAzimuth(0).Text = ""
+            txtNorth(0).Text = ""
+            txtEast(0).Text = ""
             For j = 1 To 20
-                txtstence(j - 1).Text = ""
+                txtShotName(j - 1).Text = ""
                 txtangle(j - 1).Text = ""
                 txtdist(j - 1).Text = ""
             Next
             If SurveyCalculator.form_no_f <> SurveyCalculator.form_no_f0 Then
                 Me.Visible = False
             End If
-            cmbpointty(0).Focus()
+            cmbStation(0).Focus()
         End If
         If RoundingModule.SideShotRowCount <> 0 Then
             RoundingModule.SideShotTotal = RoundingModule.SideShotTotal + RoundingModule.SideShotRowCount
         End If
         cancel = 0
-        txtcode2(0).Text = ""
+        txtAzimuth(0).Text = ""
         If RoundingModule.TraverseCount > 2 Then
-            cmbcode1(0).Text = "เลือก2"
-            cmbpointty(0).Text = "เลือก1"
+            cmbBacksight(0).Text = "เลือก2"
+            cmbStation(0).Text = "เลือก1"
         Else
-            cmbcode1(0).Text = " "
-            cmbpointty(0).Text = " "
+            cmbBacksight(0).Text = " "
+            cmbStation(0).Text = " "
             btncompute.Focus()
         End If
-        txtndfb(0).Text = ""
-        txtchang(0).Text = ""
+        txtEast(0).Text = ""
+        txtNorth(0).Text = ""
     End Sub
 
     Private Sub btnbackward_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnbackward.Click
         Dim j As Integer
         If CDbl(DataNoStaD.Text) > 1 Then
             DataNoStaD.Text = CStr(CDbl(DataNoStaD.Text) - 1)
-            cmbpointty(0).Text = RoundingModule.SideShotStationNames(CInt(DataNoStaD.Text))
-            cmbcode1(0).Text = RoundingModule.SideShotBacksightNames(CInt(DataNoStaD.Text))
-            txtcode2(0).Text = CStr(RoundingModule.SideShotBackAzimuths(CInt(DataNoStaD.Text)))
-            txtchang(0).Text = Format(RoundingModule.SideShotStationNorth(CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
-            txtndfb(0).Text = Format(RoundingModule.SideShotStationEast(CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
+            cmbStation(0).Text = RoundingModule.SideShotStationNames(CInt(DataNoStaD.Text))
+            cmbBacksight(0).Text = RoundingModule.SideShotBacksightNames(CInt(DataNoStaD.Text))
+            txtAzimuth(0).Text = CStr(RoundingModule.SideShotBackAzimuths(CInt(DataNoStaD.Text)))
+            txtNorth(0).Text = Format(RoundingModule.SideShotStationNorth(CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
+            txtEast(0).Text = Format(RoundingModule.SideShotStationEast(CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
             For j = 1 To 20
-                txtstence(j - 1).Text = ""
+                txtShotName(j - 1).Text = ""
                 txtangle(j - 1).Text = ""
                 txtdist(j - 1).Text = ""
             Next
             For j = 1 To RoundingModule.ShotsPerStation(CInt(DataNoStaD.Text))
-                txtstence(j - 1).Text = RoundingModule.SideShotNames(j - 1, CInt(DataNoStaD.Text))
+                txtShotName(j - 1).Text = RoundingModule.SideShotNames(j - 1, CInt(DataNoStaD.Text))
                 txtangle(j - 1).Text = Format(RoundingModule.SideShotAngles(j - 1, CInt(DataNoStaD.Text)), "0.0000")
                 txtdist(j - 1).Text = Format(RoundingModule.SideShotDistances(j - 1, CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
             Next
@@ -1017,18 +981,18 @@ Public Class doa
         Dim j As Integer
         If CDbl(DataNoStaD.Text) < RoundingModule.SideShotLastStation Or CDbl(DataNoStaD.Text) < RoundingModule.SideShotStationCount Then
             DataNoStaD.Text = CStr(CDbl(DataNoStaD.Text) + 1)
-            cmbpointty(0).Text = RoundingModule.SideShotStationNames(CInt(DataNoStaD.Text))
-            cmbcode1(0).Text = RoundingModule.SideShotBacksightNames(CInt(DataNoStaD.Text))
-            txtcode2(0).Text = CStr(RoundingModule.SideShotBackAzimuths(CInt(DataNoStaD.Text)))
-            txtchang(0).Text = Format(RoundingModule.SideShotStationNorth(CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
-            txtndfb(0).Text = Format(RoundingModule.SideShotStationEast(CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
+            cmbStation(0).Text = RoundingModule.SideShotStationNames(CInt(DataNoStaD.Text))
+            cmbBacksight(0).Text = RoundingModule.SideShotBacksightNames(CInt(DataNoStaD.Text))
+            txtAzimuth(0).Text = CStr(RoundingModule.SideShotBackAzimuths(CInt(DataNoStaD.Text)))
+            txtNorth(0).Text = Format(RoundingModule.SideShotStationNorth(CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
+            txtEast(0).Text = Format(RoundingModule.SideShotStationEast(CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
             For j = 1 To 20
-                txtstence(j - 1).Text = ""
+                txtShotName(j - 1).Text = ""
                 txtangle(j - 1).Text = ""
                 txtdist(j - 1).Text = ""
             Next
             For j = 1 To RoundingModule.ShotsPerStation(CInt(DataNoStaD.Text))
-                txtstence(j - 1).Text = RoundingModule.SideShotNames(j - 1, CInt(DataNoStaD.Text))
+                txtShotName(j - 1).Text = RoundingModule.SideShotNames(j - 1, CInt(DataNoStaD.Text))
                 txtangle(j - 1).Text = Format(RoundingModule.SideShotAngles(j - 1, CInt(DataNoStaD.Text)), "0.0000")
                 txtdist(j - 1).Text = Format(RoundingModule.SideShotDistances(j - 1, CInt(DataNoStaD.Text)), SurveyCalculator.DisplayText)
             Next
@@ -1040,11 +1004,11 @@ Public Class doa
         For k = 0 To 4
             pnl(k).Visible = False
         Next
-        Dim j1 As Integer = VScrollBar1.Value * 4
-        Dim j2 As Integer = (VScrollBar1.Value * 4) + 3
-        For k = j1 To j2
+        Dim firstShotRow As Integer = VScrollBar1.Value * 4
+        Dim lastShotRow As Integer = (VScrollBar1.Value * 4) + 3
+        For k = firstShotRow To lastShotRow
             pnl(VScrollBar1.Value).Visible = True
-            txtstence(k).Visible = True
+            txtShotName(k).Visible = True
             txtangle(k).Visible = True
             txtdist(k).Visible = True
         Next
@@ -1066,10 +1030,10 @@ Public Class doa
                 k = k + 1
                 If act_row + k > 19 Then Exit Do
                 If txtangle(act_row + k).Text = "" Then
-                    txtstence(act_row + k).Text = txtstence(act_row + k - 1).Text
+                    txtShotName(act_row + k).Text = txtShotName(act_row + k - 1).Text
                     txtangle(act_row + k).Text = txtangle(act_row + k - 1).Text
                     txtdist(act_row + k).Text = txtdist(act_row + k - 1).Text
-                    txtstence(act_row + k - 1).Text = ""
+                    txtShotName(act_row + k - 1).Text = ""
                     txtangle(act_row + k - 1).Text = ""
                     txtdist(act_row + k - 1).Text = ""
                     k = 0
@@ -1082,19 +1046,19 @@ Public Class doa
     Private Sub btndel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btndel.Click
         Dim k As Integer
         If act_row <> -1 Then
-            txtstence(act_row).Text = ""
+            txtShotName(act_row).Text = ""
             txtangle(act_row).Text = ""
             txtdist(act_row).Text = ""
             k = 0
             Do
                 k = k + 1
                 If act_row + k > 19 Then
-                    txtstence(19).Text = ""
+                    txtShotName(19).Text = ""
                     txtangle(19).Text = ""
                     txtdist(19).Text = ""
                     Exit Do
                 End If
-                txtstence(act_row + k - 1).Text = txtstence(act_row + k).Text
+                txtShotName(act_row + k - 1).Text = txtShotName(act_row + k).Text
                 txtangle(act_row + k - 1).Text = txtangle(act_row + k).Text
                 txtdist(act_row + k - 1).Text = txtdist(act_row + k).Text
             Loop While txtangle(act_row + k).Text <> ""
@@ -1102,47 +1066,47 @@ Public Class doa
         act_row = -1
     End Sub
 
-    Public Sub navi(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim value As Integer
-        Dim sec As Boolean
+    Public Sub OnShotBoxGotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Dim panelNo As Integer
+        Dim panelFound As Boolean
         Dim txt As TextBox
         txt = CType(sender, TextBox)
         txt.Focus()
-        sec = False
-        value = 0
+        panelFound = False
+        panelNo = 0
         Do
-            If pnl(value).Visible Then
-                act_point(value)
-                sec = True
+            If pnl(panelNo).Visible Then
+                FindActiveShotRow(panelNo)
+                panelFound = True
             End If
-            value = value + 1
-        Loop Until sec Or value > 14
+            panelNo = panelNo + 1
+        Loop Until panelFound Or panelNo > 14
     End Sub
 
-    Private Sub act_point(ByVal panel_no As Integer)
+    Private Sub FindActiveShotRow(ByVal panel_no As Integer)
         Dim on_angle, on_sta, on_dist As Boolean
         Dim row As Integer
-        Dim chk_nav As Boolean = False
-        Dim valu As Integer
-        valu = 0
+        Dim shotRowFound As Boolean = False
+        Dim probeCount As Integer
+        probeCount = 0
         row = 4 * panel_no
         Do
             on_angle = txtangle(row).Focused
-            on_sta = txtstence(row).Focused
+            on_sta = txtShotName(row).Focused
             on_dist = txtdist(row).Focused
             If on_angle Then
                 act_row = row
-                chk_nav = True
+                shotRowFound = True
             ElseIf on_sta Then
                 act_row = row
-                chk_nav = True
+                shotRowFound = True
             ElseIf on_dist Then
                 act_row = row
-                chk_nav = True
+                shotRowFound = True
             End If
-            valu = valu + 1
+            probeCount = probeCount + 1
             row = row + 1
-        Loop Until chk_nav Or valu > 5
+        Loop Until shotRowFound Or probeCount > 5
         If act_row Mod 4 = 0 And on_sta And Not Me.InputPanel1.Enabled Then
             Me.InputPanel1.Enabled = True
         End If
@@ -1155,7 +1119,7 @@ Public Class doa
                 For i = 0 To 4
                     If pnl(i).Visible Then
                         For j = 0 To 3
-                            If Me.txtstence(4 * i + j).Focused Then
+                            If Me.txtShotName(4 * i + j).Focused Then
                                 Me.WindowState = FormWindowState.Maximized
                                 Exit Sub
                             ElseIf Me.txtangle(4 * i + j).Focused Then
@@ -1179,12 +1143,12 @@ Public Class doa
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        Call progress_bar()
+        Call BuildOtherShotPages()
     End Sub
 
-    Public Sub txtstence_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
-        Dim txtdist_keypress As TextBox
-        txtdist_keypress = CType(sender, TextBox)
+    Public Sub txtShotName_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        Dim shotBox As TextBox
+        shotBox = CType(sender, TextBox)
         Do While e.KeyChar = Chr(13)
             txtangle(act_row).Focus()
             Exit Do
@@ -1192,14 +1156,14 @@ Public Class doa
     End Sub
 
     Public Sub txtangle_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
-        Dim txtdist_keypress As TextBox
-        txtdist_keypress = CType(sender, TextBox)
+        Dim shotBox As TextBox
+        shotBox = CType(sender, TextBox)
         If e.KeyChar = Chr(13) Then
-            If Not IsNumeric(txtdist_keypress.Text) Then
+            If Not IsNumeric(shotBox.Text) Then
                 MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                     MessageBoxDefaultButton.Button1)
-                txtdist_keypress.Text = ""
-                txtdist_keypress.Focus()
+                shotBox.Text = ""
+                shotBox.Focus()
             Else
                 txtdist(act_row).Focus()
             End If
@@ -1207,39 +1171,39 @@ Public Class doa
     End Sub
 
     Public Sub txtdist_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
-        Dim txtdist_keypress As TextBox
+        Dim shotBox As TextBox
         Dim page As Short
-        txtdist_keypress = CType(sender, TextBox)
+        shotBox = CType(sender, TextBox)
         If e.KeyChar = Chr(13) Then
-            If IsNumeric(txtdist_keypress.Text) Then
+            If IsNumeric(shotBox.Text) Then
                 ' only a distance typed since the last Enter is scaled, not one already scaled
-                If txtdist_keypress.Modified Then
+                If shotBox.Modified Then
                     If SurveyCalculator.form_no = "" Then
-                        txtdist_keypress.Text = CStr(SurveyCalculator.add_scale * CDbl(txtdist_keypress.Text))
+                        shotBox.Text = CStr(SurveyCalculator.add_scale * CDbl(shotBox.Text))
                     Else
-                        txtdist_keypress.Text = CStr(CDbl(txtdist_keypress.Text) / SurveyCalculator.add_scale)
+                        shotBox.Text = CStr(CDbl(shotBox.Text) / SurveyCalculator.add_scale)
                     End If
-                    txtdist_keypress.Modified = False
+                    shotBox.Modified = False
                 End If
                 If act_row <> 19 Then
                     If (act_row + 1) Mod 4 = 0 Then
                         page = CShort((act_row + 1) / 4 - 1)
                         VScrollBar1.Value = page + 1
-                        txtstence(act_row + 1).Focus()
+                        txtShotName(act_row + 1).Focus()
                     Else
-                        txtstence(act_row + 1).Focus()
+                        txtShotName(act_row + 1).Focus()
                     End If
                 End If
             Else
                 MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                     MessageBoxDefaultButton.Button1)
-                txtdist_keypress.Text = ""
-                txtdist_keypress.Focus()
+                shotBox.Text = ""
+                shotBox.Focus()
             End If
         End If
     End Sub
 
-    Public Sub cmbcode1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Public Sub cmbBacksight_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Dim cmb As ComboBox
         cmb = CType(sender, ComboBox)
         If RoundingModule.TraverseCount < 3 Then
@@ -1247,15 +1211,15 @@ Public Class doa
                 If cmb.Text = "" Then
                     MessageBox.Show("กรุณาป้อนชื่อหมุดธงหลัง", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                         MessageBoxDefaultButton.Button1)
-                    cmbcode1(0).Focus()
+                    cmbBacksight(0).Focus()
                 Else
-                    cmbpointty(0).Focus()
+                    cmbStation(0).Focus()
                 End If
             End If
         End If
     End Sub
 
-    Public Sub cmbpointty_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Public Sub cmbStation_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Dim cmb As ComboBox
         cmb = CType(sender, ComboBox)
         If RoundingModule.TraverseCount < 3 Then
@@ -1263,49 +1227,49 @@ Public Class doa
                 If cmb.Text = "" Then
                     MessageBox.Show("กรุณาป้อนชื่อหมุดตั้งกล้อง", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                         MessageBoxDefaultButton.Button1)
-                    cmbpointty(0).Focus()
+                    cmbStation(0).Focus()
                 Else
-                    txtcode2(0).Focus()
+                    txtAzimuth(0).Focus()
                 End If
             End If
         End If
     End Sub
 
-    Public Sub txtcode2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Public Sub txtAzimuth_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Dim txt As TextBox
         txt = CType(sender, TextBox)
         If RoundingModule.TraverseCount < 3 Then
             If e.KeyChar = Chr(13) Then
                 If IsNumeric(txt.Text) Then
-                    txtchang(0).Focus()
+                    txtNorth(0).Focus()
                 Else
                     MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                         MessageBoxDefaultButton.Button1)
-                    txtcode2(0).Text = ""
-                    txtcode2(0).Focus()
+                    txtAzimuth(0).Text = ""
+                    txtAzimuth(0).Focus()
                 End If
             End If
         End If
     End Sub
 
-    Public Sub txtchang_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Public Sub txtNorth_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Dim txt As TextBox
         txt = CType(sender, TextBox)
         If RoundingModule.TraverseCount < 3 Then
             If e.KeyChar = Chr(13) Then
                 If IsNumeric(txt.Text) Then
-                    txtndfb(0).Focus()
+                    txtEast(0).Focus()
                 Else
                     MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                         MessageBoxDefaultButton.Button1)
-                    txtchang(0).Text = ""
-                    txtchang(0).Focus()
+                    txtNorth(0).Text = ""
+                    txtNorth(0).Focus()
                 End If
             End If
         End If
     End Sub
 
-    Public Sub txtndfb_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Public Sub txtEast_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Dim txt As TextBox
         txt = CType(sender, TextBox)
         If RoundingModule.TraverseCount < 3 Then
@@ -1313,60 +1277,60 @@ Public Class doa
                 If Not IsNumeric(txt.Text) Then
                     MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                         MessageBoxDefaultButton.Button1)
-                    txtndfb(0).Text = ""
-                    txtndfb(0).Focus()
+                    txtEast(0).Text = ""
+                    txtEast(0).Focus()
                 Else
-                    txtstence(0).Focus()
+                    txtShotName(0).Focus()
                 End If
             End If
         End If
     End Sub
 
-    Private Sub txtchang_LostFocusSip(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtNorth_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
         If RoundingModule.TraverseCount < 3 Then
             Me.InputPanel1.Enabled = False
         End If
     End Sub
 
-    Private Sub txtndfb_LostFocusSip(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtEast_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
         If RoundingModule.TraverseCount < 3 Then
             Me.InputPanel1.Enabled = False
         End If
     End Sub
 
-    Private Sub txtcode2_LostFocusSip(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtAzimuth_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
         If RoundingModule.TraverseCount < 3 Then
             Me.InputPanel1.Enabled = False
         End If
     End Sub
 
-    Private Sub cmbcode1_LostFocusSip(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmbBacksight_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
         If RoundingModule.TraverseCount < 3 Then
             Me.InputPanel1.Enabled = False
         End If
     End Sub
 
-    Private Sub txtchang_GotFocusSip(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtNorth_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
         If RoundingModule.TraverseCount < 3 Then
             Me.InputPanel1.Enabled = True
         End If
     End Sub
 
-    Private Sub txtndfb_GotFocusSip(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtEast_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
         If RoundingModule.TraverseCount < 3 Then
             Me.InputPanel1.Enabled = True
         End If
     End Sub
 
-    Private Sub txtcode2_GotFocusSip(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtAzimuth_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
         If RoundingModule.TraverseCount < 3 Then
             Me.InputPanel1.Enabled = True
         End If
     End Sub
 
-    Private Sub cmbcode1_GotFocusSip(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmbBacksight_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
         If RoundingModule.TraverseCount >= 3 Then
-            If cmbpointty(0).Text = "เลือก1" Then
+            If cmbStation(0).Text = "เลือก1" Then
                 btn1.Focus()
                 MessageBox.Show("กรุณาเลือกจุดตั้งกล้องก่อน", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
                     MessageBoxDefaultButton.Button1)

@@ -115,7 +115,7 @@ Partial Public Class sincos
             If solutionValid <> 0 Then
                 txtangb.Text = SurveyCalculator.FormatDegreesMinutes(computedAngle)
                 txtangc.Text = SurveyCalculator.FormatDegreesMinutes(180 - SurveyCalculator.DegreesMinutesToDecimal(CDbl(txtanga.Text)) - SurveyCalculator.DegreesMinutesToDecimal(CDbl(txtangb.Text)))
-                UpdateSolution()
+                ShowTriangleAreas()
             End If
 
         ElseIf hasSideA = 1 And hasSideB = 1 And hasAngleC = 1 Then
@@ -126,7 +126,7 @@ Partial Public Class sincos
             If solutionValid <> 0 Then
                 txtanga.Text = SurveyCalculator.FormatDegreesMinutes(computedAngle)
                 txtangb.Text = SurveyCalculator.FormatDegreesMinutes(180 - angleC - SurveyCalculator.DegreesMinutesToDecimal(CDbl(SurveyCalculator.FormatDegreesMinutes(computedAngle))))
-                UpdateSolution()
+                ShowTriangleAreas()
             End If
 
         ElseIf hasSideB = 1 And hasSideC = 1 And hasAngleA = 1 Then
@@ -137,7 +137,7 @@ Partial Public Class sincos
             If solutionValid = 0 Then Exit Sub
             txtangc.Text = SurveyCalculator.FormatDegreesMinutes(computedAngle)
             txtangb.Text = SurveyCalculator.FormatDegreesMinutes(180 - angleA - SurveyCalculator.DegreesMinutesToDecimal(CDbl(SurveyCalculator.FormatDegreesMinutes(computedAngle))))
-            UpdateSolution()
+            ShowTriangleAreas()
 
         ElseIf hasSideA = 1 And hasSideC = 1 And hasAngleB = 1 Then
             ComputeThirdSide(sideA, sideC, angleB, computedSide)
@@ -147,7 +147,7 @@ Partial Public Class sincos
             If solutionValid = 0 Then Exit Sub
             txtangc.Text = SurveyCalculator.FormatDegreesMinutes(computedAngle)
             txtanga.Text = SurveyCalculator.FormatDegreesMinutes(180 - angleB - SurveyCalculator.DegreesMinutesToDecimal(CDbl(SurveyCalculator.FormatDegreesMinutes(computedAngle))))
-            UpdateSolution()
+            ShowTriangleAreas()
 
         ElseIf hasAngleA = 1 And hasAngleB = 1 And hasSideC = 1 Then
             txtangc.Text = SurveyCalculator.FormatDegreesMinutes(180 - angleA - angleB)
@@ -155,7 +155,7 @@ Partial Public Class sincos
             txtdista.Text = Format(resultSide, "0.000")
             ComputeSideFromTwoAngles(sideC, angleB, angleA, resultSide)
             DistanceB.Text = Format(resultSide, "0.000")
-            UpdateSolution()
+            ShowTriangleAreas()
 
         ElseIf hasAngleB = 1 And hasAngleC = 1 And hasSideA = 1 Then
             txtanga.Text = SurveyCalculator.FormatDegreesMinutes(180 - angleB - angleC)
@@ -163,7 +163,7 @@ Partial Public Class sincos
             DistanceB.Text = Format(resultSide, "0.000")
             ComputeSideFromTwoAngles(sideA, angleC, angleB, resultSide)
             DistanceC.Text = Format(resultSide, "0.000")
-            UpdateSolution()
+            ShowTriangleAreas()
 
         ElseIf hasAngleA = 1 And hasAngleC = 1 And hasSideB = 1 Then
             txtangb.Text = SurveyCalculator.FormatDegreesMinutes(180 - angleA - angleC)
@@ -171,7 +171,7 @@ Partial Public Class sincos
             txtdista.Text = Format(resultSide, "0.000")
             ComputeSideFromTwoAngles(sideB, angleC, angleA, resultSide)
             DistanceC.Text = Format(resultSide, "0.000")
-            UpdateSolution()
+            ShowTriangleAreas()
 
         ElseIf hasAngleA = 1 And hasAngleB = 1 And hasSideA = 1 Then
             txtangc.Text = SurveyCalculator.FormatDegreesMinutes(180 - angleA - angleB)
@@ -180,7 +180,7 @@ Partial Public Class sincos
             DistanceC.Text = Format(resultSide, "0.000")
             ComputeSideByLawOfSines(sideA, angleA, angleB, resultSide)
             DistanceB.Text = Format(resultSide, "0.000")
-            UpdateSolution()
+            ShowTriangleAreas()
 
         ElseIf hasAngleA = 1 And hasAngleB = 1 And hasSideB = 1 Then
             txtangc.Text = SurveyCalculator.FormatDegreesMinutes(180 - angleA - angleB)
@@ -189,7 +189,7 @@ Partial Public Class sincos
             DistanceC.Text = Format(resultSide, "0.000")
             ComputeSideByLawOfSines(sideB, angleB, angleA, resultSide)
             txtdista.Text = Format(resultSide, "0.000")
-            UpdateSolution()
+            ShowTriangleAreas()
 
         ElseIf hasAngleA = 1 And hasAngleC = 1 And hasSideA = 1 Then
             txtangb.Text = SurveyCalculator.FormatDegreesMinutes(180 - angleA - angleC)
@@ -198,7 +198,7 @@ Partial Public Class sincos
             DistanceC.Text = Format(resultSide, "0.000")
             ComputeSideByLawOfSines(sideA, angleA, angleB, resultSide)
             DistanceB.Text = Format(resultSide, "0.000")
-            UpdateSolution()
+            ShowTriangleAreas()
 
         ElseIf hasAngleA = 1 And hasAngleC = 1 And hasSideC = 1 Then
             txtangb.Text = SurveyCalculator.FormatDegreesMinutes(180 - angleA - angleC)
@@ -207,7 +207,7 @@ Partial Public Class sincos
             txtdista.Text = Format(resultSide, "0.000")
             ComputeSideByLawOfSines(sideC, angleC, angleB, resultSide)
             DistanceB.Text = Format(resultSide, "0.000")
-            UpdateSolution()
+            ShowTriangleAreas()
 
         ElseIf hasAngleB = 1 And hasAngleC = 1 And hasSideB = 1 Then
             txtanga.Text = SurveyCalculator.FormatDegreesMinutes(180 - angleB - angleC)
@@ -216,7 +216,7 @@ Partial Public Class sincos
             DistanceC.Text = Format(resultSide, "0.000")
             ComputeSideByLawOfSines(sideB, angleB, angleA, resultSide)
             txtdista.Text = Format(resultSide, "0.000")
-            UpdateSolution()
+            ShowTriangleAreas()
 
         ElseIf hasAngleB = 1 And hasAngleC = 1 And hasSideC = 1 Then
             txtanga.Text = SurveyCalculator.FormatDegreesMinutes(180 - angleB - angleC)
@@ -225,7 +225,7 @@ Partial Public Class sincos
             txtdista.Text = Format(resultSide, "0.000")
             ComputeSideByLawOfSines(sideC, angleC, angleB, resultSide)
             DistanceB.Text = Format(resultSide, "0.000")
-            UpdateSolution()
+            ShowTriangleAreas()
 
         ElseIf hasSideA = 1 And hasSideB = 1 And hasAngleA = 1 Then
             ComputeAmbiguousAngles(angleA, sideA, sideB, firstAngle, secondAngle, solutionValid)
@@ -237,7 +237,7 @@ Partial Public Class sincos
                 txtangc.Text = SurveyCalculator.FormatDegreesMinutes(angleC)
                 ComputeSideByLawOfSines(sideA, angleA, angleC, resultSide)
                 DistanceC.Text = Format(resultSide, "0.000")
-                UpdateSolution()
+                ShowTriangleAreas()
             Else
                 angleB = firstAngle
                 txtangb.Text = SurveyCalculator.FormatDegreesMinutes(angleB)
@@ -245,7 +245,7 @@ Partial Public Class sincos
                 txtangc.Text = SurveyCalculator.FormatDegreesMinutes(angleC)
                 ComputeSideByLawOfSines(sideA, angleA, angleC, resultSide)
                 DistanceC.Text = Format(resultSide, "0.000")
-                UpdateSolution()
+                ShowTriangleAreas()
                 angleB = secondAngle
                 If angleB + angleA <= 180 Then
                     angleC = 180 - angleA - SurveyCalculator.DegreesMinutesToDecimal(CDbl(SurveyCalculator.FormatDegreesMinutes(angleB)))
@@ -259,7 +259,7 @@ Partial Public Class sincos
                     txtdistc2.Visible = True
                     txtdistc2.Text = Format(resultSide, "0.000")
                     TwoShapesLabel.Visible = True
-                    UpdateSolution()
+                    ShowTriangleAreas()
                 End If
             End If
 
@@ -273,7 +273,7 @@ Partial Public Class sincos
                 txtangc.Text = SurveyCalculator.FormatDegreesMinutes(angleC)
                 ComputeSideByLawOfSines(sideA, angleA, angleC, resultSide)
                 DistanceC.Text = Format(resultSide, "0.000")
-                UpdateSolution()
+                ShowTriangleAreas()
             Else
                 angleA = firstAngle
                 txtanga.Text = SurveyCalculator.FormatDegreesMinutes(angleA)
@@ -281,7 +281,7 @@ Partial Public Class sincos
                 txtangc.Text = SurveyCalculator.FormatDegreesMinutes(angleC)
                 ComputeSideByLawOfSines(sideA, angleA, angleC, resultSide)
                 DistanceC.Text = Format(resultSide, "0.000")
-                UpdateSolution()
+                ShowTriangleAreas()
                 angleA = secondAngle
                 If angleB + angleA <= 180 Then
                     angleC = 180 - SurveyCalculator.DegreesMinutesToDecimal(CDbl(SurveyCalculator.FormatDegreesMinutes(angleA))) - angleB
@@ -295,7 +295,7 @@ Partial Public Class sincos
                         txtdistc2.Visible = True
                         txtdistc2.Text = Format(resultSide, "0.000")
                         TwoShapesLabel.Visible = True
-                        UpdateSolution()
+                        ShowTriangleAreas()
                     End If
                 End If
             End If
@@ -310,7 +310,7 @@ Partial Public Class sincos
                     txtangb.Text = SurveyCalculator.FormatDegreesMinutes(angleB)
                     ComputeSideByLawOfSines(sideA, angleA, angleB, resultSide)
                     DistanceB.Text = Format(resultSide, "0.000")
-                    UpdateSolution()
+                    ShowTriangleAreas()
                 Else
                     angleC = firstAngle
                     txtangc.Text = SurveyCalculator.FormatDegreesMinutes(angleC)
@@ -318,7 +318,7 @@ Partial Public Class sincos
                     txtangb.Text = SurveyCalculator.FormatDegreesMinutes(angleB)
                     ComputeSideByLawOfSines(sideA, angleA, angleB, resultSide)
                     DistanceB.Text = Format(resultSide, "0.000")
-                    UpdateSolution()
+                    ShowTriangleAreas()
                     angleC = secondAngle
                     If angleC + angleA <= 180 Then
                         angleB = 180 - angleA - SurveyCalculator.DegreesMinutesToDecimal(CDbl(SurveyCalculator.FormatDegreesMinutes(angleC)))
@@ -332,7 +332,7 @@ Partial Public Class sincos
                             txtdistb2.Visible = True
                             txtdistb2.Text = Format(resultSide, "0.000")
                             TwoShapesLabel.Visible = True
-                            UpdateSolution()
+                            ShowTriangleAreas()
                         End If
                     End If
                 End If
@@ -348,7 +348,7 @@ Partial Public Class sincos
                 txtangb.Text = SurveyCalculator.FormatDegreesMinutes(angleB)
                 ComputeSideByLawOfSines(sideA, angleA, angleB, resultSide)
                 DistanceB.Text = Format(resultSide, "0.000")
-                UpdateSolution()
+                ShowTriangleAreas()
             Else
                 angleA = firstAngle
                 txtanga.Text = SurveyCalculator.FormatDegreesMinutes(angleA)
@@ -356,7 +356,7 @@ Partial Public Class sincos
                 txtangb.Text = SurveyCalculator.FormatDegreesMinutes(angleB)
                 ComputeSideByLawOfSines(sideA, angleA, angleB, resultSide)
                 DistanceB.Text = Format(resultSide, "0.000")
-                UpdateSolution()
+                ShowTriangleAreas()
                 angleA = secondAngle
                 If angleC + angleA <= 180 Then
                     angleB = 180 - SurveyCalculator.DegreesMinutesToDecimal(CDbl(SurveyCalculator.FormatDegreesMinutes(angleA))) - angleC
@@ -370,7 +370,7 @@ Partial Public Class sincos
                         txtdistb2.Visible = True
                         txtdistb2.Text = Format(resultSide, "0.000")
                         TwoShapesLabel.Visible = True
-                        UpdateSolution()
+                        ShowTriangleAreas()
                     End If
                 End If
             End If
@@ -385,7 +385,7 @@ Partial Public Class sincos
                     txtanga.Text = SurveyCalculator.FormatDegreesMinutes(angleA)
                     ComputeSideByLawOfSines(sideB, angleB, angleA, resultSide)
                     txtdista.Text = Format(resultSide, "0.000")
-                    UpdateSolution()
+                    ShowTriangleAreas()
                 Else
                     angleC = firstAngle
                     txtangc.Text = SurveyCalculator.FormatDegreesMinutes(angleC)
@@ -393,7 +393,7 @@ Partial Public Class sincos
                     txtanga.Text = SurveyCalculator.FormatDegreesMinutes(angleA)
                     ComputeSideByLawOfSines(sideB, angleB, angleA, resultSide)
                     txtdista.Text = Format(resultSide, "0.000")
-                    UpdateSolution()
+                    ShowTriangleAreas()
                     angleC = secondAngle
                     If angleC + angleB <= 180 Then
                         angleA = 180 - SurveyCalculator.DegreesMinutesToDecimal(CDbl(SurveyCalculator.FormatDegreesMinutes(angleC))) - angleB
@@ -407,7 +407,7 @@ Partial Public Class sincos
                             DistanceA2TextBox.Visible = True
                             DistanceA2TextBox.Text = Format(resultSide, "0.000")
                             TwoShapesLabel.Visible = True
-                            UpdateSolution()
+                            ShowTriangleAreas()
                         End If
                     End If
                 End If
@@ -423,7 +423,7 @@ Partial Public Class sincos
                 txtanga.Text = SurveyCalculator.FormatDegreesMinutes(angleA)
                 ComputeSideByLawOfSines(sideC, angleC, angleA, resultSide)
                 txtdista.Text = Format(resultSide, "0.000")
-                UpdateSolution()
+                ShowTriangleAreas()
             Else
                 angleB = firstAngle
                 txtangb.Text = SurveyCalculator.FormatDegreesMinutes(angleB)
@@ -431,7 +431,7 @@ Partial Public Class sincos
                 txtanga.Text = SurveyCalculator.FormatDegreesMinutes(angleA)
                 ComputeSideByLawOfSines(sideC, angleC, angleA, resultSide)
                 txtdista.Text = Format(resultSide, "0.000")
-                UpdateSolution()
+                ShowTriangleAreas()
                 angleB = secondAngle
                 If angleC + angleB <= 180 Then
                     angleA = 180 - angleC - SurveyCalculator.DegreesMinutesToDecimal(CDbl(SurveyCalculator.FormatDegreesMinutes(angleB)))
@@ -445,7 +445,7 @@ Partial Public Class sincos
                     DistanceA2TextBox.Visible = True
                     DistanceA2TextBox.Text = Format(resultSide, "0.000")
                     TwoShapesLabel.Visible = True
-                    UpdateSolution()
+                    ShowTriangleAreas()
                 End If
             End If
         End If
@@ -555,13 +555,13 @@ Partial Public Class sincos
         txtanga.Focus()
     End Sub
 
-    Private Sub Form1_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub sincos_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub sincos_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
     End Sub
 
-    Private Sub Form1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
+    Private Sub sincos_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         SurveyCalculator.dcfs = CreateGraphics()
 
         Dim scaleFactor As Double = e.Graphics.DpiX / 96
@@ -675,7 +675,7 @@ Partial Public Class sincos
         InputPanel1.Enabled = False
     End Sub
 
-    Public Sub UpdateSolution()
+    Public Sub ShowTriangleAreas()
         Dim lengthA As Double
         Dim lengthB As Double
         Dim lengthC As Double
@@ -743,7 +743,7 @@ Partial Public Class sincos
         LineButton.BackColor = Color.White
         MeterButton.Font = New Font("Tahoma", 8, FontStyle.Bold)
         LineButton.Font = New Font("Tahoma", 9, FontStyle.Bold)
-        UpdateSolution()
+        ShowTriangleAreas()
     End Sub
 
     Private Sub LineButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LineButton.Click
@@ -751,7 +751,7 @@ Partial Public Class sincos
         LineButton.BackColor = Color.Yellow
         MeterButton.Font = New Font("Tahoma", 9, FontStyle.Bold)
         LineButton.Font = New Font("Tahoma", 7, FontStyle.Bold)
-        UpdateSolution()
+        ShowTriangleAreas()
     End Sub
 
 End Class

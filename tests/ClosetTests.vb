@@ -20,10 +20,10 @@ Public Class ClosetTests
     Private Shared Function Filled(ByVal angle As String) As closet
         Dim form As New closet()
         FormDriver.Showing(form)
-        form.NameBox.Text = "A"
+        form.BacksightBox.Text = "A"
         form.NorthingBox.Text = "1000"
         form.EastingBox.Text = "1000"
-        form.QuadrantBox.Text = "0"
+        form.AzimuthBox.Text = "0"
         form.KBox.Text = "1"
         form.HeightBox.Text = "0"
         For i = 0 To 3

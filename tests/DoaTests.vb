@@ -6,19 +6,19 @@ Public Class DoaTests
     Public Sub SideShotsFromAStationLandInTheMapTablesWithTheirCoordinates()
         Dim form As New doa()
         FormDriver.Showing(form)
-        JobFormRows.Row(Of ComboBox)(form, "cmbpointty", 0).Text = "A"
-        JobFormRows.Row(Of ComboBox)(form, "cmbcode1", 0).Text = "B"
+        JobFormRows.Row(Of ComboBox)(form, "cmbStation", 0).Text = "A"
+        JobFormRows.Row(Of ComboBox)(form, "cmbBacksight", 0).Text = "B"
         ' azimuth B -> A 45 degrees; A at N 2000, E 3000; grid scale K 0.9996 at height 0
-        JobFormRows.Row(Of TextBox)(form, "txtcode2", 0).Text = "45.0000"
-        JobFormRows.Row(Of TextBox)(form, "txtchang", 0).Text = "2000"
-        JobFormRows.Row(Of TextBox)(form, "txtndfb", 0).Text = "3000"
+        JobFormRows.Row(Of TextBox)(form, "txtAzimuth", 0).Text = "45.0000"
+        JobFormRows.Row(Of TextBox)(form, "txtNorth", 0).Text = "2000"
+        JobFormRows.Row(Of TextBox)(form, "txtEast", 0).Text = "3000"
         form.DataK.Text = "0.9996"
         form.DataHAv.Text = "0"
         Dim names() As String = {"S1", "S2"}
         Dim angles() As String = {"225.0000", "90.3000"}
         Dim distances() As String = {"40", "20"}
         For i = 0 To 1
-            JobFormRows.Row(Of TextBox)(form, "txtstence", i).Text = names(i)
+            JobFormRows.Row(Of TextBox)(form, "txtShotName", i).Text = names(i)
             JobFormRows.Row(Of TextBox)(form, "txtangle", i).Text = angles(i)
             JobFormRows.Row(Of TextBox)(form, "txtdist", i).Text = distances(i)
         Next
@@ -49,7 +49,7 @@ Public Class DoaTests
         Dim table = RoundingModule.ShotsPerStation(1), stations = RoundingModule.SideShotStationCount
         Try
             For i = 0 To 19
-                JobFormRows.Row(Of TextBox)(form, "txtstence", i).Text = If(i = 2, "", "S" & (i + 1))
+                JobFormRows.Row(Of TextBox)(form, "txtShotName", i).Text = If(i = 2, "", "S" & (i + 1))
                 JobFormRows.Row(Of TextBox)(form, "txtangle", i).Text = "90.0000"
                 JobFormRows.Row(Of TextBox)(form, "txtdist", i).Text = "10"
             Next
@@ -70,15 +70,15 @@ Public Class DoaTests
             Assert.Contains("กรุณาป้อนชื่อหมุด ลำดับที่3", texts)
 
             ' insert with no free row below: nothing moves; delete: the rows below move up, the last is emptied
-            JobFormRows.Row(Of TextBox)(form, "txtstence", 2).Text = "S3"
+            JobFormRows.Row(Of TextBox)(form, "txtShotName", 2).Text = "S3"
             form.act_row = 5
             form.btninsert.PerformClick()
-            Assert.Equal("S6", JobFormRows.Row(Of TextBox)(form, "txtstence", 5).Text)
-            Assert.Equal("S20", JobFormRows.Row(Of TextBox)(form, "txtstence", 19).Text)
+            Assert.Equal("S6", JobFormRows.Row(Of TextBox)(form, "txtShotName", 5).Text)
+            Assert.Equal("S20", JobFormRows.Row(Of TextBox)(form, "txtShotName", 19).Text)
             form.act_row = 5
             form.btndel.PerformClick()
-            Assert.Equal("S7", JobFormRows.Row(Of TextBox)(form, "txtstence", 5).Text)
-            Assert.Equal("S20", JobFormRows.Row(Of TextBox)(form, "txtstence", 18).Text)
+            Assert.Equal("S7", JobFormRows.Row(Of TextBox)(form, "txtShotName", 5).Text)
+            Assert.Equal("S20", JobFormRows.Row(Of TextBox)(form, "txtShotName", 18).Text)
             Assert.Equal("", JobFormRows.Row(Of TextBox)(form, "txtangle", 19).Text)
         Finally
             form.Dispose()
@@ -93,16 +93,16 @@ Public Class DoaTests
         FormDriver.Showing(form)
         SurveyCalculator.LookupMode = 1
         Try
-            JobFormRows.Row(Of ComboBox)(form, "cmbpointty", 0).Text = "A"
-            JobFormRows.Row(Of TextBox)(form, "txtchang", 0).Text = "2000"
-            JobFormRows.Row(Of TextBox)(form, "txtndfb", 0).Text = "3000"
-            Dim backsight = JobFormRows.Row(Of ComboBox)(form, "cmbcode1", 0)
+            JobFormRows.Row(Of ComboBox)(form, "cmbStation", 0).Text = "A"
+            JobFormRows.Row(Of TextBox)(form, "txtNorth", 0).Text = "2000"
+            JobFormRows.Row(Of TextBox)(form, "txtEast", 0).Text = "3000"
+            Dim backsight = JobFormRows.Row(Of ComboBox)(form, "cmbBacksight", 0)
             backsight.Items.Add("B")
 
             Dim texts = FormDriver.Answering(Sub() backsight.SelectedIndex = 0)
 
             Assert.Equal({"กรุณาป้อนชื่อหมุดธงหลัง"}, texts)
-            Assert.Equal("", JobFormRows.Row(Of TextBox)(form, "txtcode2", 0).Text)
+            Assert.Equal("", JobFormRows.Row(Of TextBox)(form, "txtAzimuth", 0).Text)
         Finally
             SurveyCalculator.LookupMode = 0
             form.Dispose()

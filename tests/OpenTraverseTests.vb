@@ -34,7 +34,7 @@ Public Class OpenTraverseTests
     Private Sub EnterLinkTraverse(ByVal angleAtP1 As String, ByVal lastDistance As String)
         form.DataName1.Text = "B"
         form.DataName2.Text = "A"
-        form.ElevNOut.Text = "180.0000"
+        form.DataAzimuthOut.Text = "180.0000"
         form.DataNOut.Text = "1000"
         form.DataEOut.Text = "1000"
         form.DataK.Text = "1"
@@ -43,14 +43,14 @@ Public Class OpenTraverseTests
         form.DataNIn.Text = "1000"
         form.DataEIn.Text = "1200"
         form.DataName4.Text = "F"
-        form.ElevNIn.Text = "45.0000"
+        form.DataAzimuthIn.Text = "45.0000"
         Row(0, "A", "90.0000", "0")
         Row(1, "P1", angleAtP1, "100")
         Row(2, "C", "135.0000", lastDistance)
     End Sub
 
     Private Sub Row(ByVal index As Integer, ByVal name As String, ByVal angle As String, ByVal distance As String)
-        Box("TB11", index).Text = name
+        Box("StationTextBoxes", index).Text = name
         Box("AngleTextBoxes", index).Text = angle
         Box("DistanceTextBoxes", index).Text = distance
     End Sub
@@ -121,7 +121,7 @@ Public Class OpenTraverseTests
     <Fact>
     Public Sub AMissingClosingAzimuthIsRefusedWithItsMessage()
         EnterLinkTraverse("180.0010", "100.01")
-        form.ElevNIn.Text = ""
+        form.DataAzimuthIn.Text = ""
 
         Dim shown = Compute()
 
@@ -160,14 +160,14 @@ Public Class OpenTraverseTests
         form.CurrentIndex = 1
         form.btninsert.PerformClick()
 
-        Assert.Equal({"A", "", "P1", "C", ""}, Enumerable.Range(0, 5).Select(Function(i) Box("TB11", i).Text).ToArray())
+        Assert.Equal({"A", "", "P1", "C", ""}, Enumerable.Range(0, 5).Select(Function(i) Box("StationTextBoxes", i).Text).ToArray())
         Assert.Equal("180.0000", Box("AngleTextBoxes", 2).Text)
         Assert.Equal(-1, form.CurrentIndex)
 
         form.CurrentIndex = 1
         form.btndel.PerformClick()
 
-        Assert.Equal({"A", "P1", "C", ""}, Enumerable.Range(0, 4).Select(Function(i) Box("TB11", i).Text).ToArray())
+        Assert.Equal({"A", "P1", "C", ""}, Enumerable.Range(0, 4).Select(Function(i) Box("StationTextBoxes", i).Text).ToArray())
         Assert.Equal("100", Box("DistanceTextBoxes", 2).Text)
     End Sub
 
@@ -178,17 +178,17 @@ Public Class OpenTraverseTests
         Next
         form.VScrollBar1.Value = 14
         ' A box the last page cannot focus: the row probe runs past row 59 into slot 60.
-        form.OnBoxEntered(Box("TB11", 0), EventArgs.Empty)
+        form.OnBoxEntered(Box("StationTextBoxes", 0), EventArgs.Empty)
 
         form.CurrentIndex = 58
         form.btninsert.PerformClick()
 
-        Assert.Equal(Enumerable.Range(0, 60).Select(Function(i) "S" & i).ToArray(), Enumerable.Range(0, 60).Select(Function(i) Box("TB11", i).Text).ToArray())
+        Assert.Equal(Enumerable.Range(0, 60).Select(Function(i) "S" & i).ToArray(), Enumerable.Range(0, 60).Select(Function(i) Box("StationTextBoxes", i).Text).ToArray())
 
         form.CurrentIndex = 58
         form.btndel.PerformClick()
 
-        Assert.Equal("S59", Box("TB11", 58).Text)
-        Assert.Equal({"", "", ""}, {Box("TB11", 59).Text, Box("AngleTextBoxes", 59).Text, Box("DistanceTextBoxes", 59).Text})
+        Assert.Equal("S59", Box("StationTextBoxes", 58).Text)
+        Assert.Equal({"", "", ""}, {Box("StationTextBoxes", 59).Text, Box("AngleTextBoxes", 59).Text, Box("DistanceTextBoxes", 59).Text})
     End Sub
 End Class

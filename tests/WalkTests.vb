@@ -64,10 +64,10 @@ Public Class WalkTests
                 CType(form.Controls.Find("txtsta" & i, True)(0), TextBox).Text = "wk" & (i + 1)
                 CType(form.Controls.Find("txtangle" & i, True)(0), TextBox).Text = CStr(Math.Max(i, 1))
             Next
-            form.txtanglefinal.Text = ""
+            form.EndChainageTextBox.Text = ""
             Assert.Equal({"กรุณาป้อนค่าตัวเลขเท่านั้น"}, FormDriver.Answering(Sub() form.ComputeButton.PerformClick()))
             Assert.Equal(1, lanrenix.SurveyCalculator.WalkPointCount)
-            form.txtanglefinal.Text = "200" ' measured twice the computed 100: every mark at half its chainage
+            form.EndChainageTextBox.Text = "200" ' measured twice the computed 100: every mark at half its chainage
             Assert.Empty(FormDriver.Answering(Sub() form.ComputeButton.PerformClick()))
 
             Assert.Equal(61, lanrenix.SurveyCalculator.WalkPointCount)
