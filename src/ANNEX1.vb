@@ -8,7 +8,7 @@ Imports System.Drawing.Color
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
-	Public fpoint As String
+	Public ExportFileName As String
 
 Private Sub OnAskAngleMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles askangle.MouseDown
 askangle.Visible = False
@@ -21,12 +21,12 @@ askangle.Visible = True
 Panel4.Visible = False
 End Sub
 
-Private Sub OnMovePointMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnlabel.MouseDown
+Private Sub btnlabel_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnlabel.MouseDown
 btnlabel.Visible = False
 Panel3.Visible = True
 End Sub
 
-Private Sub OnMovePointMouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnlabel.MouseUp
+Private Sub btnlabel_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnlabel.MouseUp
 btnlabel.Visible = True
 Panel3.Visible = False
 
@@ -79,7 +79,7 @@ End Sub
 
 Private Sub OnDeleteFileClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteMenuItem.Click
 Dim dlgOpen As New System.Windows.Forms.OpenFileDialog()
-Dim numl As DialogResult
+Dim openResult As DialogResult
 
 Dim filename As String
 filename = ""
@@ -88,8 +88,8 @@ If SurveyCalculator.ptype <> "text" Then
 Else
     dlgOpen.Filter = "text files (*.txt)|*.txt"
 End If
-numl = dlgOpen.ShowDialog()
-Select Case (numl)
+openResult = dlgOpen.ShowDialog()
+Select Case (openResult)
 Case DialogResult.Cancel
 MessageBox.Show("กรุณาเลือกไฟล์ที่ต้องการลบ", "คำเตือน", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
 Case DialogResult.OK
@@ -125,132 +125,132 @@ Panel4.Visible = False
 End If
 End Sub
 
-Private Sub OnSaveClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportMenuItem.Click
-Dim fdia As New SaveFileDialog()
-Dim res As System.Windows.Forms.DialogResult
-fdia.Filter = "txt files (*.txt)|*.txt"
-fdia.FileName = SurveyCalculator.thaititle
-res = fdia.ShowDialog()
-Select Case (res)
+Private Sub ExportMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportMenuItem.Click
+Dim saveDialog As New SaveFileDialog()
+Dim saveResult As System.Windows.Forms.DialogResult
+saveDialog.Filter = "txt files (*.txt)|*.txt"
+saveDialog.FileName = SurveyCalculator.thaititle
+saveResult = saveDialog.ShowDialog()
+Select Case (saveResult)
 Case DialogResult.Cancel
 MessageBox.Show("ยังไม่ได้บันทึก", "คำเตือน", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
 
 
 Case DialogResult.OK
-fpoint = fdia.FileName
-SavePoints()
+ExportFileName = saveDialog.FileName
+ExportPoints()
 
 End Select
-fdia.Dispose()
+saveDialog.Dispose()
 End Sub
 
-Public Sub SavePoints()
-Dim chki, chky As Integer
-Dim fo As StreamWriter
+Public Sub ExportPoints()
+Dim rowIndex, columnIndex As Integer
+Dim writer As StreamWriter
 LoadProgressBar.Visible = True
 LoadProgressBar.Value = 0
-fo = New StreamWriter(fpoint, False, Encoding.Default)
+writer = New StreamWriter(ExportFileName, False, Encoding.Default)
 
 If RoundingModule.TieSetupCount > 0 Then
-For chky = 1 To RoundingModule.TieSetupCount
-If RoundingModule.TiesPerSetup(chky) > 0 Then
-For chki = 1 To RoundingModule.TiesPerSetup(chky)
-fo.WriteLine(RoundingModule.MarkerNames(chki - 1, chky) & "," & Format(RoundingModule.MarkerNorth(chki - 1, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(chki - 1, chky), SurveyCalculator.DisplayText))
+For columnIndex = 1 To RoundingModule.TieSetupCount
+If RoundingModule.TiesPerSetup(columnIndex) > 0 Then
+For rowIndex = 1 To RoundingModule.TiesPerSetup(columnIndex)
+writer.WriteLine(RoundingModule.MarkerNames(rowIndex - 1, columnIndex) & "," & Format(RoundingModule.MarkerNorth(rowIndex - 1, columnIndex), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(rowIndex - 1, columnIndex), SurveyCalculator.DisplayText))
 Next
 End If
 Next
 End If
 
 LoadProgressBar.Value = 25
-chky = 59
+columnIndex = 59
 If SurveyCalculator.PlacedPointCount > 1 Then
-For chki = 1 To SurveyCalculator.PlacedPointCount - 1
-If RoundingModule.MarkerNorth(chki, chky) <> -9999.99999 Then
-fo.WriteLine(RoundingModule.MarkerNames(chki, chky) & "," & Format(RoundingModule.MarkerNorth(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(chki, chky), SurveyCalculator.DisplayText))
+For rowIndex = 1 To SurveyCalculator.PlacedPointCount - 1
+If RoundingModule.MarkerNorth(rowIndex, columnIndex) <> -9999.99999 Then
+writer.WriteLine(RoundingModule.MarkerNames(rowIndex, columnIndex) & "," & Format(RoundingModule.MarkerNorth(rowIndex, columnIndex), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(rowIndex, columnIndex), SurveyCalculator.DisplayText))
 End If
 Next
 End If
 
-chky = 58
+columnIndex = 58
 If SurveyCalculator.PerpPointCount > 1 Then
-For chki = 1 To SurveyCalculator.PerpPointCount - 1
-If RoundingModule.MarkerNorth(chki, chky) <> -9999.99999 Then
-fo.WriteLine(RoundingModule.MarkerNames(chki, chky) & "," & Format(RoundingModule.MarkerNorth(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(chki, chky), SurveyCalculator.DisplayText))
+For rowIndex = 1 To SurveyCalculator.PerpPointCount - 1
+If RoundingModule.MarkerNorth(rowIndex, columnIndex) <> -9999.99999 Then
+writer.WriteLine(RoundingModule.MarkerNames(rowIndex, columnIndex) & "," & Format(RoundingModule.MarkerNorth(rowIndex, columnIndex), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(rowIndex, columnIndex), SurveyCalculator.DisplayText))
 End If
 Next
 End If
 
 LoadProgressBar.Value = 50
-chky = 57
+columnIndex = 57
 If SurveyCalculator.AngDistPointCount > 1 Then
-For chki = 1 To SurveyCalculator.AngDistPointCount - 1
-If RoundingModule.MarkerNorth(chki, chky) <> -9999.99999 Then
-fo.WriteLine(RoundingModule.MarkerNames(chki, chky) & "," & Format(RoundingModule.MarkerNorth(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(chki, chky), SurveyCalculator.DisplayText))
+For rowIndex = 1 To SurveyCalculator.AngDistPointCount - 1
+If RoundingModule.MarkerNorth(rowIndex, columnIndex) <> -9999.99999 Then
+writer.WriteLine(RoundingModule.MarkerNames(rowIndex, columnIndex) & "," & Format(RoundingModule.MarkerNorth(rowIndex, columnIndex), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(rowIndex, columnIndex), SurveyCalculator.DisplayText))
 End If
 Next
 End If
 
-chky = 56
+columnIndex = 56
 If SurveyCalculator.AzDistPointCount > 1 Then
-For chki = 1 To SurveyCalculator.AzDistPointCount - 1
-If RoundingModule.MarkerNorth(chki, chky) <> -9999.99999 Then
-fo.WriteLine(RoundingModule.MarkerNames(chki, chky) & "," & Format(RoundingModule.MarkerNorth(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(chki, chky), SurveyCalculator.DisplayText))
+For rowIndex = 1 To SurveyCalculator.AzDistPointCount - 1
+If RoundingModule.MarkerNorth(rowIndex, columnIndex) <> -9999.99999 Then
+writer.WriteLine(RoundingModule.MarkerNames(rowIndex, columnIndex) & "," & Format(RoundingModule.MarkerNorth(rowIndex, columnIndex), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(rowIndex, columnIndex), SurveyCalculator.DisplayText))
 End If
 Next
 End If
 
-chky = 55
+columnIndex = 55
 If SurveyCalculator.DistDistPointCount > 1 Then
-chky = 55
-For chki = 1 To SurveyCalculator.DistDistPointCount - 1
-If RoundingModule.MarkerNorth(chki, chky) <> -9999.99999 Then
-fo.WriteLine(RoundingModule.MarkerNames(chki, chky) & "," & Format(RoundingModule.MarkerNorth(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(chki, chky), SurveyCalculator.DisplayText))
+columnIndex = 55
+For rowIndex = 1 To SurveyCalculator.DistDistPointCount - 1
+If RoundingModule.MarkerNorth(rowIndex, columnIndex) <> -9999.99999 Then
+writer.WriteLine(RoundingModule.MarkerNames(rowIndex, columnIndex) & "," & Format(RoundingModule.MarkerNorth(rowIndex, columnIndex), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(rowIndex, columnIndex), SurveyCalculator.DisplayText))
 End If
 Next
 End If
 
-chky = 54
+columnIndex = 54
 If SurveyCalculator.SplitOnePointCount > 1 Then
-For chki = 1 To SurveyCalculator.SplitOnePointCount - 1
-If RoundingModule.MarkerNorth(chki, chky) <> -9999.99999 Then
-fo.WriteLine(RoundingModule.MarkerNames(chki, chky) & "," & Format(RoundingModule.MarkerNorth(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(chki, chky), SurveyCalculator.DisplayText))
+For rowIndex = 1 To SurveyCalculator.SplitOnePointCount - 1
+If RoundingModule.MarkerNorth(rowIndex, columnIndex) <> -9999.99999 Then
+writer.WriteLine(RoundingModule.MarkerNames(rowIndex, columnIndex) & "," & Format(RoundingModule.MarkerNorth(rowIndex, columnIndex), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(rowIndex, columnIndex), SurveyCalculator.DisplayText))
 End If
 Next
 End If
 
-chky = 53
+columnIndex = 53
 If SurveyCalculator.SplitTwoPointCount > 1 Then
-For chki = 1 To SurveyCalculator.SplitTwoPointCount - 1
-If RoundingModule.MarkerNorth(chki, chky) <> -9999.99999 Then
-fo.WriteLine(RoundingModule.MarkerNames(chki, chky) & "," & Format(RoundingModule.MarkerNorth(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(chki, chky), SurveyCalculator.DisplayText))
+For rowIndex = 1 To SurveyCalculator.SplitTwoPointCount - 1
+If RoundingModule.MarkerNorth(rowIndex, columnIndex) <> -9999.99999 Then
+writer.WriteLine(RoundingModule.MarkerNames(rowIndex, columnIndex) & "," & Format(RoundingModule.MarkerNorth(rowIndex, columnIndex), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(rowIndex, columnIndex), SurveyCalculator.DisplayText))
 End If
 Next
 End If
 
 LoadProgressBar.Value = 75
-chky = 52
+columnIndex = 52
 If SurveyCalculator.IntervalPointCount > 1 Then
-For chki = 1 To SurveyCalculator.IntervalPointCount - 1
-If RoundingModule.MarkerNorth(chki, chky) <> -9999.99999 Then
-fo.WriteLine(RoundingModule.MarkerNames(chki, chky) & "," & Format(RoundingModule.MarkerNorth(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(chki, chky), SurveyCalculator.DisplayText))
+For rowIndex = 1 To SurveyCalculator.IntervalPointCount - 1
+If RoundingModule.MarkerNorth(rowIndex, columnIndex) <> -9999.99999 Then
+writer.WriteLine(RoundingModule.MarkerNames(rowIndex, columnIndex) & "," & Format(RoundingModule.MarkerNorth(rowIndex, columnIndex), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(rowIndex, columnIndex), SurveyCalculator.DisplayText))
 End If
 Next
 End If
 
-chky = 51
+columnIndex = 51
 If SurveyCalculator.WalkPointCount > 1 Then
-For chki = 1 To SurveyCalculator.WalkPointCount - 1
-If RoundingModule.MarkerNorth(chki, chky) <> -9999.99999 Then
-fo.WriteLine(RoundingModule.MarkerNames(chki, chky) & "," & Format(RoundingModule.MarkerNorth(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(chki, chky), SurveyCalculator.DisplayText))
+For rowIndex = 1 To SurveyCalculator.WalkPointCount - 1
+If RoundingModule.MarkerNorth(rowIndex, columnIndex) <> -9999.99999 Then
+writer.WriteLine(RoundingModule.MarkerNames(rowIndex, columnIndex) & "," & Format(RoundingModule.MarkerNorth(rowIndex, columnIndex), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(rowIndex, columnIndex), SurveyCalculator.DisplayText))
 End If
 Next
 End If
 
-chky = 50
+columnIndex = 50
 If SurveyCalculator.KnownPointCount > 0 Then
-For chki = 1 To SurveyCalculator.KnownPointCount
-If RoundingModule.MarkerNorth(chki, chky) <> -9999.99999 Then
-fo.WriteLine(RoundingModule.MarkerNames(chki, chky) & "," & Format(RoundingModule.MarkerNorth(chki, chky), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(chki, chky), SurveyCalculator.DisplayText))
+For rowIndex = 1 To SurveyCalculator.KnownPointCount
+If RoundingModule.MarkerNorth(rowIndex, columnIndex) <> -9999.99999 Then
+writer.WriteLine(RoundingModule.MarkerNames(rowIndex, columnIndex) & "," & Format(RoundingModule.MarkerNorth(rowIndex, columnIndex), SurveyCalculator.DisplayText) & "," & Format(RoundingModule.MarkerEast(rowIndex, columnIndex), SurveyCalculator.DisplayText))
 End If
 Next
 End If
@@ -258,106 +258,106 @@ End If
 LoadProgressBar.Value = 100
 LoadProgressBar.Visible = False
 label1.Text = "บันทึกไฟล์ "
-label2.Text = fpoint
-fo.Close()
+label2.Text = ExportFileName
+writer.Close()
 End Sub
 
-Private Sub OnScaleOneLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles scaleOneButton.Leave
+Private Sub OnScaleOneLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles scaleOneTextBox.Leave
 
-If scaleOneButton.Text <> "" Then
+If scaleOneTextBox.Text <> "" Then
 If SurveyCalculator.ptype = "ซม." Then
-scaleOneButton.Text = Format(scaleOneButton.Text * 40, "0.000")
+scaleOneTextBox.Text = Format(scaleOneTextBox.Text * 40, "0.000")
 Else
-scaleOneButton.Text = Format(scaleOneButton.Text / 40, "0.0000")
+scaleOneTextBox.Text = Format(scaleOneTextBox.Text / 40, "0.0000")
 End If
 Else
-scaleOneButton.Focus()
+scaleOneTextBox.Focus()
 End If
 
 End Sub
 
-Private Sub OnScaleTwoLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles scaleTwoButton.Leave
+Private Sub OnScaleTwoLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles scaleTwoTextBox.Leave
 
-If scaleTwoButton.Text <> "" Then
+If scaleTwoTextBox.Text <> "" Then
 If SurveyCalculator.ptype <> "ซม." Then
-scaleTwoButton.Text = Format(scaleTwoButton.Text / 40, "0.0000")
+scaleTwoTextBox.Text = Format(scaleTwoTextBox.Text / 40, "0.0000")
 Else
-scaleTwoButton.Text = Format(scaleTwoButton.Text * 40, "0.000")
+scaleTwoTextBox.Text = Format(scaleTwoTextBox.Text * 40, "0.000")
 End If
 Else
-scaleTwoButton.Focus()
-End If
-
-End Sub
-
-
-Private Sub OnScaleThreeLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles scaleThreeButton.Leave
-
-If scaleThreeButton.Text <> "" Then
-If SurveyCalculator.ptype = "ซม." Then
-scaleThreeButton.Text = Format(scaleThreeButton.Text * 40, "0.000")
-Else
-scaleThreeButton.Text = Format(scaleThreeButton.Text / 40, "0.0000")
-End If
-Else
-scaleThreeButton.Focus()
+scaleTwoTextBox.Focus()
 End If
 
 End Sub
 
-Private Sub OnScaleFourLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles scaleFourButton.Leave
 
-If scaleFourButton.Text <> "" Then
+Private Sub OnScaleThreeLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles scaleThreeTextBox.Leave
+
+If scaleThreeTextBox.Text <> "" Then
 If SurveyCalculator.ptype = "ซม." Then
-scaleFourButton.Text = Format(scaleFourButton.Text * 40, "0.000")
+scaleThreeTextBox.Text = Format(scaleThreeTextBox.Text * 40, "0.000")
 Else
-scaleFourButton.Text = Format(scaleFourButton.Text / 40, "0.0000")
+scaleThreeTextBox.Text = Format(scaleThreeTextBox.Text / 40, "0.0000")
 End If
 Else
-scaleFourButton.Focus()
+scaleThreeTextBox.Focus()
+End If
+
+End Sub
+
+Private Sub OnScaleFourLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles scaleFourTextBox.Leave
+
+If scaleFourTextBox.Text <> "" Then
+If SurveyCalculator.ptype = "ซม." Then
+scaleFourTextBox.Text = Format(scaleFourTextBox.Text * 40, "0.000")
+Else
+scaleFourTextBox.Text = Format(scaleFourTextBox.Text / 40, "0.0000")
+End If
+Else
+scaleFourTextBox.Focus()
 End If
 
 End Sub
 
 
 Private Sub OnScale500Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles scale500Menu.Click
-Dim LoadMap As Double
+Dim pixelsPerUnit As Double
 If SurveyCalculator.ptype = "ซม." Then
-LoadMap = 0.03937007874015748 * ClickTolerance * 2
+pixelsPerUnit = 0.03937007874015748 * ImageDpi * 2
 Else
-LoadMap = 0.03937007874015748 * ClickTolerance * 40 * 2
+pixelsPerUnit = 0.03937007874015748 * ImageDpi * 40 * 2
 End If
-SaveImage(LoadMap, "1:500")
+SaveImage(pixelsPerUnit, "1:500")
 End Sub
 
 Private Sub OnScale1000Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles scale1000Menu.Click
-Dim LoadMap As Double
+Dim pixelsPerUnit As Double
 If SurveyCalculator.ptype = "ซม." Then
-LoadMap = 0.03937007874015748 * ClickTolerance
+pixelsPerUnit = 0.03937007874015748 * ImageDpi
 Else
-LoadMap = 0.03937007874015748 * ClickTolerance * 40
+pixelsPerUnit = 0.03937007874015748 * ImageDpi * 40
 End If
-SaveImage(LoadMap, "1:1000")
+SaveImage(pixelsPerUnit, "1:1000")
 End Sub
 
 Private Sub OnScale2000Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles scale2000Menu.Click
-Dim LoadMap As Double
+Dim pixelsPerUnit As Double
 If SurveyCalculator.ptype = "ซม." Then
-LoadMap = 0.03937007874015748 * ClickTolerance / 2
+pixelsPerUnit = 0.03937007874015748 * ImageDpi / 2
 Else
-LoadMap = 0.03937007874015748 * ClickTolerance * 40 / 2
+pixelsPerUnit = 0.03937007874015748 * ImageDpi * 40 / 2
 End If
-SaveImage(LoadMap, "1:2000")
+SaveImage(pixelsPerUnit, "1:2000")
 End Sub
 
 Private Sub OnScale4000Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles scale4000Menu.Click
-Dim LoadMap As Double
+Dim pixelsPerUnit As Double
 If SurveyCalculator.ptype = "ซม." Then
-LoadMap = 0.00984251968503937 * ClickTolerance
+pixelsPerUnit = 0.00984251968503937 * ImageDpi
 Else
-LoadMap = 0.03937007874015748 * ClickTolerance / 4 * 40
+pixelsPerUnit = 0.03937007874015748 * ImageDpi / 4 * 40
 End If
-SaveImage(LoadMap, "1:4000")
+SaveImage(pixelsPerUnit, "1:4000")
 End Sub
 
 End Class

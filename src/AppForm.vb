@@ -53,7 +53,7 @@ Partial Public Class MainForm
     Friend WithEvents renameMenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents moveModeMenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents menuItem26 As System.Windows.Forms.MenuItem
-    Friend WithEvents rotate90MenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents rightAngleOffsetMenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents intersectionMenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents menuItem27 As System.Windows.Forms.MenuItem
     Friend WithEvents oneDotLimitMenuItem As System.Windows.Forms.MenuItem
@@ -67,7 +67,7 @@ Partial Public Class MainForm
     Friend WithEvents label3 As System.Windows.Forms.Label
     Friend WithEvents label4 As System.Windows.Forms.Label
     Friend WithEvents label5 As System.Windows.Forms.Label
-    Friend WithEvents modeButton As System.Windows.Forms.Button
+    Friend WithEvents restartButton As System.Windows.Forms.Button
 
 #End Region
 

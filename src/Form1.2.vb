@@ -8,7 +8,7 @@ Partial Public Class MainForm
     ''' ToolMode (an overlay such as zoom). Most modes act only on even step values and move them
     ''' to the next odd one; steps not listed are left unchanged.
     ''' </summary>
-    Private Sub Form1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
+    Private Sub MainForm_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
 
         ' The generic hover-style hit tests are skipped while moving, renaming or setting xy, and
         ' while the move2p overlay is active. This keeps those modes from having their own picks
@@ -16,7 +16,7 @@ Partial Public Class MainForm
         If SurveyCalculator.CurrentCommand <> "move" And SurveyCalculator.CurrentCommand <> "rename" And SurveyCalculator.CurrentCommand <> "xy" And SurveyCalculator.ToolMode <> "move2p" Then
 
             If SurveyCalculator.CurrentCommand = "" Or SurveyCalculator.CurrentCommand = "ask" Or SurveyCalculator.CurrentCommand = "askdistaz" Or SurveyCalculator.CurrentCommand = "rename" Then
-                If HitTestBenchmark(e.X, e.Y, SurveyCalculator.BenchmarkIndex, SurveyCalculator.BenchmarkName, True) Then
+                If HitTestTraversePoint(e.X, e.Y, SurveyCalculator.BenchmarkIndex, SurveyCalculator.BenchmarkName, True) Then
                     SurveyCalculator.SelectionGraphics.Dispose()
                     ' In ask and askdistaz modes no repaint happens here, because their own blocks
                     ' below repaint after updating the labels. In total, seperate and remain modes
@@ -36,7 +36,7 @@ Partial Public Class MainForm
             ' modes are excluded so that a tap on a corner does not repaint over the parcel
             ' selection.
             If SurveyCalculator.CurrentCommand <> "xy" And SurveyCalculator.CurrentCommand <> "renameplang" And SurveyCalculator.CurrentCommand <> "delplang" And SurveyCalculator.CurrentCommand <> "changenoplang" Then
-                If HitTestCell(e.X, e.Y, SurveyCalculator.PointGroup, SurveyCalculator.PointIndex, SurveyCalculator.PointName, True) Then
+                If HitTestMarkerLabel(e.X, e.Y, SurveyCalculator.PointGroup, SurveyCalculator.PointIndex, SurveyCalculator.PointName, True) Then
                     SurveyCalculator.SelectionGraphics.Dispose()
                     If SurveyCalculator.CurrentCommand <> "total" And SurveyCalculator.CurrentCommand <> "seperate" And SurveyCalculator.CurrentCommand <> "remain" And SurveyCalculator.CurrentCommand <> "ask" And SurveyCalculator.CurrentCommand <> "askdistaz" Then
                         Me.Refresh()
@@ -49,7 +49,7 @@ Partial Public Class MainForm
             End If
 
             If SurveyCalculator.CurrentCommand = "" Or SurveyCalculator.CurrentCommand = "ask" Or SurveyCalculator.CurrentCommand = "askdistaz" Or SurveyCalculator.CurrentCommand = "rename" Then
-                If HitTestStation(e.X, e.Y, SurveyCalculator.StationGroup, SurveyCalculator.StationIndex, SurveyCalculator.StationName, True) Then
+                If HitTestSideShot(e.X, e.Y, SurveyCalculator.StationGroup, SurveyCalculator.StationIndex, SurveyCalculator.StationName, True) Then
                     SurveyCalculator.SelectionGraphics.Dispose()
                     If SurveyCalculator.CurrentCommand <> "total" And SurveyCalculator.CurrentCommand <> "seperate" And SurveyCalculator.CurrentCommand <> "remain" And SurveyCalculator.CurrentCommand <> "ask" And SurveyCalculator.CurrentCommand <> "askdistaz" Then
                         Me.Refresh()
@@ -146,7 +146,7 @@ Partial Public Class MainForm
         ' corner in the counterclockwise order the prompt asks for, and step 4 closes the shape on
         ' the first corner.
         If SurveyCalculator.CurrentCommand = "total" Then
-            If HitTestCell(e.X, e.Y, SurveyCalculator.PointGroup, SurveyCalculator.PointIndex, SurveyCalculator.PointName, True) Then
+            If HitTestMarkerLabel(e.X, e.Y, SurveyCalculator.PointGroup, SurveyCalculator.PointIndex, SurveyCalculator.PointName, True) Then
                 ' ShowMarkers is set on any boundary hit, even one that PointHit does not accept
                 ' as a corner.
                 SurveyCalculator.ShowMarkers = 1
@@ -192,7 +192,7 @@ Partial Public Class MainForm
         End If
 
         If SurveyCalculator.CurrentCommand = "seperate" Then
-            If HitTestCell(e.X, e.Y, SurveyCalculator.PointGroup, SurveyCalculator.PointIndex, SurveyCalculator.PointName, True) Then
+            If HitTestMarkerLabel(e.X, e.Y, SurveyCalculator.PointGroup, SurveyCalculator.PointIndex, SurveyCalculator.PointName, True) Then
                 SurveyCalculator.ShowMarkers = 1
                 Select Case SurveyCalculator.ParcelStep
                     Case 2
@@ -246,7 +246,7 @@ Partial Public Class MainForm
         End If
 
         If SurveyCalculator.CurrentCommand = "remain" Then
-            If HitTestCell(e.X, e.Y, SurveyCalculator.PointGroup, SurveyCalculator.PointIndex, SurveyCalculator.PointName, True) Then
+            If HitTestMarkerLabel(e.X, e.Y, SurveyCalculator.PointGroup, SurveyCalculator.PointIndex, SurveyCalculator.PointName, True) Then
                 SurveyCalculator.ShowMarkers = 1
                 Select Case SurveyCalculator.ParcelStep
                     Case 2
@@ -338,7 +338,7 @@ Partial Public Class MainForm
                 Case 4
                     label1.Text = ""
                     label2.Text = ""
-                    visidetailly.Visible = True
+                    findStationPanel.Visible = True
                     ' The x40 or /40 labels follow the decoded ScaleUnit value, in the same way as
                     ' the distance conversion in the ask modes.
                     If SurveyCalculator.ScaleUnit = xb9d8bb5e6df032aa.StringDecoder.Decode("cjdh", 1221751589) Then
@@ -348,7 +348,7 @@ Partial Public Class MainForm
                         lblScaleFind2.Text = "/40"
                         lblScaleFind1.Text = "/40"
                     End If
-                    wideinst.Focus()
+                    findDist1TextBox.Focus()
             End Select
         End If
 
@@ -619,7 +619,7 @@ Partial Public Class MainForm
         If SurveyCalculator.CurrentCommand = "1p" Then
             Select Case SurveyCalculator.OnePointStep
                 Case 2
-                    If HitTestCell(e.X, e.Y, SurveyCalculator.PointGroup, SurveyCalculator.PointIndex, SurveyCalculator.PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, SurveyCalculator.PointGroup, SurveyCalculator.PointIndex, SurveyCalculator.PointName, True) Then
                         label1.Text = "เลือกหมุดต่อไป วนทวนเข็มนาฬิกา"
                         label2.Text = ""
                         SurveyCalculator.OnePointSlot += 1
@@ -655,7 +655,7 @@ Partial Public Class MainForm
         If SurveyCalculator.CurrentCommand = "2p" Then
             Select Case SurveyCalculator.TwoPointStep
                 Case 2
-                    If HitTestCell(e.X, e.Y, SurveyCalculator.PointGroup, SurveyCalculator.PointIndex, SurveyCalculator.PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, SurveyCalculator.PointGroup, SurveyCalculator.PointIndex, SurveyCalculator.PointName, True) Then
                         label1.Text = "เลือกหมุดต่อไป วนทวนเข็มนาฬิกา "
                         label2.Text = ""
                         SurveyCalculator.TwoPointSlot += 1
@@ -827,7 +827,7 @@ Partial Public Class MainForm
         If SurveyCalculator.CurrentCommand = "rename" Then
             Select Case SurveyCalculator.RenameStep
                 Case 2
-                    If HitTestCell(e.X, e.Y, SurveyCalculator.PointGroup, SurveyCalculator.PointIndex, SurveyCalculator.PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, SurveyCalculator.PointGroup, SurveyCalculator.PointIndex, SurveyCalculator.PointName, True) Then
                         Me.Refresh()
                         pnlInput.Visible = True
                         TitleLabel.Text = "กรุณาป้อนชื่อหมุดหลักเขต"
@@ -846,7 +846,7 @@ Partial Public Class MainForm
                         btnNext.Visible = False
                         InputTextBox.Focus()
                         SurveyCalculator.RenameTarget = 1
-                    ElseIf HitTestBenchmark(e.X, e.Y, SurveyCalculator.BenchmarkIndex, SurveyCalculator.BenchmarkName, True) Then
+                    ElseIf HitTestTraversePoint(e.X, e.Y, SurveyCalculator.BenchmarkIndex, SurveyCalculator.BenchmarkName, True) Then
                         Me.Refresh()
                         pnlInput.Visible = True
                         TitleLabel.Text = "กรุณาป้อนชื่อหมุดวงรอบ"
@@ -862,7 +862,7 @@ Partial Public Class MainForm
                         btnNext.Visible = False
                         InputTextBox.Focus()
                         SurveyCalculator.RenameTarget = 2
-                    ElseIf HitTestStation(e.X, e.Y, SurveyCalculator.StationGroup, SurveyCalculator.StationIndex, SurveyCalculator.StationName, True) Then
+                    ElseIf HitTestSideShot(e.X, e.Y, SurveyCalculator.StationGroup, SurveyCalculator.StationIndex, SurveyCalculator.StationName, True) Then
                         Me.Refresh()
                         pnlInput.Visible = True
                         TitleLabel.Text = "กรุณาป้อนชื่อหมุดโด่"

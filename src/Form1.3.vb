@@ -13,7 +13,7 @@ Partial Public Class MainForm
                 Me.Refresh()
                 label1.Text = "เลือกแปลงแยกต่อไป"
                 label2.Text = ""
-                btnCal.Visible = True
+                btnCancelCommand.Visible = True
                 SurveyCalculator.DrawMode = 2
                 pnlInput.Visible = False
                 InputTextBox.Text = ""
@@ -192,7 +192,7 @@ Partial Public Class MainForm
                 AddPointButton.Visible = False
                 ActionButton.Visible = True
                 btnNext.Visible = False
-                ResetGrid()
+                ClearJobData()
                 SaveMenuItem.Enabled = True
                 SurveyCalculator.FileCommand = ""
                 Me.Refresh()
@@ -316,8 +316,8 @@ Partial Public Class MainForm
                 SurveyCalculator.ParcelStep = 0
                 SurveyCalculator.IsDrawing = False
                 SurveyCalculator.IsModified = 1
-                btnCal.Visible = False
-                btnYesPlang.Visible = False
+                btnCancelCommand.Visible = False
+                btnRestartParcel.Visible = False
                 EnableEditControls()
                 pnlInput.Visible = False
                 btnCancel.Visible = True
@@ -376,14 +376,14 @@ Partial Public Class MainForm
                     MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                     MessageBoxDefaultButton.Button1)
                 InputTextBox.Focus()
-            ElseIf Not SurveyCalculator.ExistsLabelInGrid(59, SurveyCalculator.PlacedPointCount, InputTextBox.Text) Or _
+            ElseIf Not SurveyCalculator.MarkerNameExists(59, SurveyCalculator.PlacedPointCount, InputTextBox.Text) Or _
                 SurveyCalculator.AllowDuplicateNames = 1 Then
                 RoundingModule.MarkerNames(SurveyCalculator.PlacedPointCount, 59) = InputTextBox.Text
                 pnlInput.Visible = False
                 InputTextBox.Text = ""
                 SurveyCalculator.PlacedPointCount = SurveyCalculator.PlacedPointCount + 1
                 SurveyCalculator.IsModified = 1
-                btnCal.Visible = False
+                btnCancelCommand.Visible = False
                 EnableEditControls()
                 Me.Refresh()
                 SurveyCalculator.CurrentCommand = ""
@@ -403,14 +403,14 @@ Partial Public Class MainForm
                     MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                     MessageBoxDefaultButton.Button1)
                 InputTextBox.Focus()
-            ElseIf Not SurveyCalculator.ExistsLabelInGrid(58, SurveyCalculator.PerpPointCount, InputTextBox.Text) Or _
+            ElseIf Not SurveyCalculator.MarkerNameExists(58, SurveyCalculator.PerpPointCount, InputTextBox.Text) Or _
                 SurveyCalculator.AllowDuplicateNames = 1 Then
                 RoundingModule.MarkerNames(SurveyCalculator.PerpPointCount, 58) = InputTextBox.Text
                 pnlInput.Visible = False
                 InputTextBox.Text = ""
                 SurveyCalculator.PerpPointCount = SurveyCalculator.PerpPointCount + 1
                 SurveyCalculator.IsModified = 1
-                btnCal.Visible = False
+                btnCancelCommand.Visible = False
                 EnableEditControls()
                 Me.Refresh()
                 SurveyCalculator.CurrentCommand = ""
@@ -427,7 +427,7 @@ Partial Public Class MainForm
         ' มุมราบ + ระยะทาง
         If SurveyCalculator.CurrentCommand = "angdist" Then
             If IsNumeric(InputTextBox.Text) And IsNumeric(txtField2.Text) And Not SecondInputTextBox.Text = "" Then
-                If Not SurveyCalculator.ExistsLabelInGrid(57, SurveyCalculator.AngDistPointCount, SecondInputTextBox.Text) Or _
+                If Not SurveyCalculator.MarkerNameExists(57, SurveyCalculator.AngDistPointCount, SecondInputTextBox.Text) Or _
                     SurveyCalculator.AllowDuplicateNames = 1 Then
                     RoundingModule.MarkerNames(SurveyCalculator.AngDistPointCount, 57) = SecondInputTextBox.Text
                     SurveyCalculator.InputAngle = CDbl(InputTextBox.Text)
@@ -480,7 +480,7 @@ Partial Public Class MainForm
         ' ภาคทิศ + ระยะทาง
         If SurveyCalculator.CurrentCommand = "azdist" Then
             If IsNumeric(InputTextBox.Text) And IsNumeric(txtField2.Text) And Not SecondInputTextBox.Text = "" Then
-                If Not SurveyCalculator.ExistsLabelInGrid(56, SurveyCalculator.AzDistPointCount, SecondInputTextBox.Text) Or _
+                If Not SurveyCalculator.MarkerNameExists(56, SurveyCalculator.AzDistPointCount, SecondInputTextBox.Text) Or _
                     SurveyCalculator.AllowDuplicateNames = 1 Then
                     RoundingModule.MarkerNames(SurveyCalculator.AzDistPointCount, 56) = SecondInputTextBox.Text
                     SurveyCalculator.InputAngle = CDbl(InputTextBox.Text)
@@ -536,7 +536,7 @@ Partial Public Class MainForm
                     label2.Text = ""
                     SurveyCalculator.DistStep = 3
                     pnlInput.Visible = False
-                    btnCal.Visible = False
+                    btnCancelCommand.Visible = False
                     EnableEditControls()
                     InputTextBox.Text = ""
                 End If
@@ -636,7 +636,7 @@ Partial Public Class MainForm
                 Me.Refresh()
                 label1.Text = "เลือกหมุดหลักเขตที่ต้องการต่อไป "
                 label2.Text = ""
-                btnCal.Visible = True
+                btnCancelCommand.Visible = True
                 SurveyCalculator.DrawMode = 2
                 pnlInput.Visible = False
                 InputTextBox.Text = ""
@@ -665,9 +665,9 @@ Partial Public Class MainForm
         If SurveyCalculator.CurrentCommand = "1p" Then
             If IsNumeric(InputTextBox.Text) Then
                 If SurveyCalculator.mr = "" Then
-                    SurveyCalculator.TargetArea = SurveyCalculator.ConvertFromSingleCode(CSng(InputTextBox.Text)) * RoundingModule.CombinedScaleFactor ^ 2
+                    SurveyCalculator.TargetArea = SurveyCalculator.RaiNganWaCodeToSquareMetres(CSng(InputTextBox.Text)) * RoundingModule.CombinedScaleFactor ^ 2
                 Else
-                    SurveyCalculator.TargetArea = SurveyCalculator.ConvertFromCompactCode(CDbl(InputTextBox.Text))
+                    SurveyCalculator.TargetArea = SurveyCalculator.RaiNganWaCodeToRai(CDbl(InputTextBox.Text))
                 End If
                 SurveyCalculator.TargetArea -= SurveyCalculator.AreaOffset
                 SurveyCalculator.LineSlope = (SurveyCalculator.LineE2 - SurveyCalculator.LineE1) / (SurveyCalculator.LineN2 - SurveyCalculator.LineN1)
@@ -763,9 +763,9 @@ Partial Public Class MainForm
         If SurveyCalculator.CurrentCommand = "2p" Then
             If IsNumeric(InputTextBox.Text) And IsNumeric(txtField2.Text) Then
                 If SurveyCalculator.mr = "" Then
-                    SurveyCalculator.SplitArea = SurveyCalculator.ConvertFromSingleCode(CSng(txtField2.Text)) * RoundingModule.CombinedScaleFactor ^ 2
+                    SurveyCalculator.SplitArea = SurveyCalculator.RaiNganWaCodeToSquareMetres(CSng(txtField2.Text)) * RoundingModule.CombinedScaleFactor ^ 2
                 Else
-                    SurveyCalculator.SplitArea = SurveyCalculator.ConvertFromCompactCode(CDbl(txtField2.Text))
+                    SurveyCalculator.SplitArea = SurveyCalculator.RaiNganWaCodeToRai(CDbl(txtField2.Text))
                 End If
                 SurveyCalculator.SplitAzimuth = SurveyCalculator.DegreesMinutesToDecimal(CDbl(InputTextBox.Text))
                 SurveyCalculator.SplitArea -= SurveyCalculator.SplitAreaOffset
@@ -927,13 +927,13 @@ Partial Public Class MainForm
                             MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                             MessageBoxDefaultButton.Button1)
                         InputTextBox.Focus()
-                    ElseIf Not SurveyCalculator.ExistsLabelInGrid(SurveyCalculator.MoveIndex, SurveyCalculator.MoveIndex, _
+                    ElseIf Not SurveyCalculator.MarkerNameExists(SurveyCalculator.MoveIndex, SurveyCalculator.MoveIndex, _
                         InputTextBox.Text) Or SurveyCalculator.AllowDuplicateNames = 1 Then
                         RoundingModule.MarkerNames(SurveyCalculator.MoveGroup, SurveyCalculator.MoveIndex) = InputTextBox.Text
                         Me.Refresh()
                         label1.Text = "เลือกหมุด ที่ต้องการเปลี่ยนชื่อต่อไป"
                         label2.Text = ""
-                        btnCal.Visible = True
+                        btnCancelCommand.Visible = True
                         SurveyCalculator.DrawMode = 2
                         pnlInput.Visible = False
                         InputTextBox.Text = ""
@@ -955,7 +955,7 @@ Partial Public Class MainForm
                             MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                             MessageBoxDefaultButton.Button1)
                         InputTextBox.Focus()
-                    ElseIf ContainsName(InputTextBox.Text) Then
+                    ElseIf ContainsTraverseName(InputTextBox.Text) Then
                         MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "ERR", _
                             MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                             MessageBoxDefaultButton.Button1)
@@ -965,7 +965,7 @@ Partial Public Class MainForm
                         Me.Refresh()
                         label1.Text = "เลือกหมุด ที่ต้องการเปลี่ยนชื่อต่อไป"
                         label2.Text = ""
-                        btnCal.Visible = True
+                        btnCancelCommand.Visible = True
                         SurveyCalculator.DrawMode = 2
                         pnlInput.Visible = False
                         InputTextBox.Text = ""
@@ -982,7 +982,7 @@ Partial Public Class MainForm
                             MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                             MessageBoxDefaultButton.Button1)
                         InputTextBox.Focus()
-                    ElseIf ContainsNameInGrid(InputTextBox.Text) Then
+                    ElseIf ContainsSideShotName(InputTextBox.Text) Then
                         MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "ERR", _
                             MessageBoxButtons.OK, MessageBoxIcon.Warning, _
                             MessageBoxDefaultButton.Button1)
@@ -992,7 +992,7 @@ Partial Public Class MainForm
                         Me.Refresh()
                         label1.Text = "เลือกหมุด ที่ต้องการเปลี่ยนชื่อต่อไป"
                         label2.Text = ""
-                        btnCal.Visible = True
+                        btnCancelCommand.Visible = True
                         SurveyCalculator.DrawMode = 2
                         pnlInput.Visible = False
                         InputTextBox.Text = ""
@@ -1019,7 +1019,7 @@ Partial Public Class MainForm
                 Me.Refresh()
                 label1.Text = "เลือกแปลงที่ดิน ต่อไป"
                 label2.Text = ""
-                btnCal.Visible = True
+                btnCancelCommand.Visible = True
                 SurveyCalculator.DrawMode = 2
                 pnlInput.Visible = False
                 InputTextBox.Text = ""

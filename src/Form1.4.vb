@@ -6,7 +6,7 @@ Imports Microsoft.VisualBasic
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub HandleModeOrImport(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles modeButton.Click
+    Private Sub restartButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles restartButton.Click
         Dim dlgResult As Windows.Forms.DialogResult
         If CurrentCommand <> "ChoiceImage" Then
             PanelABD.Visible = False
@@ -75,7 +75,7 @@ Partial Public Class MainForm
                 LimitedArea = 0
                 TwoPointArea = 0
                 ࡘ = 1
-                btnCal.Visible = True
+                btnCancelCommand.Visible = True
                 If (PerpendicularMode = 0) Then
                     Label1.Text = "จำกัดเนื้อที่ 2 จุด"
 
@@ -97,7 +97,7 @@ Partial Public Class MainForm
                 LimitedArea = 0
                 OnePointArea = 0
                 ࡘ = 1
-                btnCal.Visible = True
+                btnCancelCommand.Visible = True
                 Label1.Text = "จำกัดเนื้อที่1จุด"
                 label2.Text = "เลือกหมุดเเรก"
                 cpic = False
@@ -159,7 +159,7 @@ Partial Public Class MainForm
                 im(ib) = 0
                 RemainSumE = 0
                 RemainSumN = 0
-                btnCal.Visible = True
+                btnCancelCommand.Visible = True
                 Me.Refresh()
 
             Case "seperate"
@@ -174,8 +174,8 @@ Partial Public Class MainForm
                 ࢋ(ࡿ) = 0
                 SeparateSumE = 0
                 SeparateSumN = 0
-                btnCal.Visible = True
-                btnYesPlang.Visible = True
+                btnCancelCommand.Visible = True
+                btnRestartParcel.Visible = True
                 Me.Refresh()
 
             Case "open"
@@ -211,7 +211,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub EnableCommandOnReset(ByVal sender As Object, ByVal e As System.EventArgs) Handles PTName.GotFocus
+    Private Sub PTName_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles PTName.GotFocus
         btadd.Enabled = True
 
     End Sub
@@ -263,16 +263,16 @@ Partial Public Class MainForm
         zoomdir = 0
     End Sub
 
-    Private Sub StartCoordinateView(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFreeMode.Click, coordinateViewMenuItem.Click
+    Private Sub StartCoordinateView(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnScreenCoordinates.Click, coordinateViewMenuItem.Click
         CurrentCommand = "xy"
         ࡘ = 1
         Call DisableEditControls()
         Label1.Text = "ดูพิกัดหน้าจอ เลือกจุดที่ต้องการ "
         label2.Text = ""
-        btnCal.Visible = True
+        btnCancelCommand.Visible = True
     End Sub
 
-    Private Sub StartIntersection(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn2p.Click, intersectionMenuItem.Click
+    Private Sub StartIntersection(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnIntersection.Click, intersectionMenuItem.Click
         CurrentCommand = "inter"
         Call DisableEditControls()
         InterStep = 1
@@ -283,10 +283,10 @@ Partial Public Class MainForm
 
         cpic = False
         ZoomDone = False
-        btnCal.Visible = True
+        btnCancelCommand.Visible = True
     End Sub
 
-    Private Sub StartPerpendicular(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BotReCMben.Click, perpendicularMenuItem.Click
+    Private Sub StartPerpendicular(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPerpendicular.Click, perpendicularMenuItem.Click
         CurrentCommand = "Ask"
         Call DisableEditControls()
         PerpStep = 1
@@ -295,11 +295,11 @@ Partial Public Class MainForm
         label2.Text = "เลือกจุดตั้งกล้อง"
         cpic = False
         ZoomDone = False
-        btnCal.Visible = True
+        btnCancelCommand.Visible = True
 
     End Sub
 
-    Private Sub StartRotate90Survey(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRecMben.Click, rotate90MenuItem.Click
+    Private Sub StartRightAngleOffset(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRightAngleOffset.Click, rightAngleOffsetMenuItem.Click
         CurrentCommand = "re90"
         Right90Step = 1
         Call DisableEditControls()
@@ -309,11 +309,11 @@ Partial Public Class MainForm
         ࡘ = 1
         cpic = False
         ZoomDone = False
-        btnCal.Visible = True
+        btnCancelCommand.Visible = True
 
     End Sub
 
-    Private Sub StartAngleDistance(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAngDlg.Click
+    Private Sub StartAngleDistance(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAngleDistance.Click
         CurrentCommand = "angdist"
         Call DisableEditControls()
         AngStep = 1
@@ -322,7 +322,7 @@ Partial Public Class MainForm
         label2.Text = "เลือกจุดตั้งกล้อง"
         cpic = False
         ZoomDone = False
-        btnCal.Visible = True
+        btnCancelCommand.Visible = True
     End Sub
 
     Private Sub StartAzimuthDistance(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAzDist.Click, azimuthDistanceMenuItem.Click
@@ -334,7 +334,7 @@ Partial Public Class MainForm
         label2.Text = "เลือกจุดตั้งกล้อง"
         cpic = False
         ZoomDone = False
-        btnCal.Visible = True
+        btnCancelCommand.Visible = True
 
     End Sub
 
@@ -348,7 +348,7 @@ Partial Public Class MainForm
         label2.Text = "เลือกหมุด (ด้านซ้าย)"
         cpic = False
         ZoomDone = False
-        btnCal.Visible = True
+        btnCancelCommand.Visible = True
     End Sub
 
 End Class

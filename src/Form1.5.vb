@@ -10,7 +10,7 @@ Partial Public Class MainForm
             If (InputTextBox.Text = "") Then
                 MessageBox.Show("กรุณาป้อนชื่อหมุด", "lanrenix", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 InputTextBox.Focus()
-            ElseIf (Not ExistsLabelInGrid(59, PlacedPointCount, InputTextBox.Text) Or AllowDuplicateNames = 1) Then
+            ElseIf (Not MarkerNameExists(59, PlacedPointCount, InputTextBox.Text) Or AllowDuplicateNames = 1) Then
                 MarkerNames(PlacedPointCount, 59) = InputTextBox.Text
                 pnlInput.Visible = False
                 InputTextBox.Text = ""
@@ -27,7 +27,7 @@ Partial Public Class MainForm
                 PlacedPointCount = PlacedPointCount + 1
                 Me.Refresh()
                 If CurrentCommand = "findsta" Then
-                    btnCal.Visible = False
+                    btnCancelCommand.Visible = False
                     EnableEditControls()
                     label1.Text = ""
                     label2.Text = ""
@@ -46,7 +46,7 @@ Partial Public Class MainForm
             If (InputTextBox.Text = "") Then
                 MessageBox.Show("กรุณาป้อนชื่อหมุด", "lanrenix", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 InputTextBox.Focus()
-            ElseIf (Not ExistsLabelInGrid(55, DistDistPointCount, InputTextBox.Text) Or AllowDuplicateNames = 1) Then
+            ElseIf (Not MarkerNameExists(55, DistDistPointCount, InputTextBox.Text) Or AllowDuplicateNames = 1) Then
                 PictureBox1.Enabled = False
                 MarkerNames(DistDistPointCount, 55) = InputTextBox.Text
                 DistDistPointCount = DistDistPointCount + 1
@@ -66,7 +66,7 @@ Partial Public Class MainForm
                 Me.AutoScaleDimensions = New SizeF(96.0F, 96.0F)
                 Me.AutoScaleMode = AutoScaleMode.Dpi
                 lblScaleField1.Visible = False
-                btnCal.Visible = False
+                btnCancelCommand.Visible = False
                 EnableEditControls()
                 label1.Text = ""
                 label2.Text = ""
@@ -81,7 +81,7 @@ Partial Public Class MainForm
             If (InputTextBox.Text = "") Then
                 MessageBox.Show("กรุณาป้อนชื่อหมุด", "lanrenix", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 InputTextBox.Focus()
-            ElseIf (Not ExistsLabelInGrid(54, SplitOnePointCount, InputTextBox.Text) Or AllowDuplicateNames = 1) Then
+            ElseIf (Not MarkerNameExists(54, SplitOnePointCount, InputTextBox.Text) Or AllowDuplicateNames = 1) Then
                 PictureBox1.Enabled = False
                 MarkerNames(SplitOnePointCount, 54) = InputTextBox.Text
                 CurrentCommand = ""
@@ -95,7 +95,7 @@ Partial Public Class MainForm
                 SecondInputTextBox.Visible = False
                 AddPointButton.Visible = False
                 ActionButton.Visible = True
-                btnCal.Visible = False
+                btnCancelCommand.Visible = False
                 EnableEditControls()
                 OnePointStep = 1
                 For i = 1 To OnePointSlot
@@ -117,7 +117,7 @@ Partial Public Class MainForm
             If (InputTextBox.Text = "") Then
                 MessageBox.Show("กรุณาป้อนชื่อหมุด", "lanrenix", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 InputTextBox.Focus()
-            ElseIf (Not ExistsLabelInGrid(53, SplitTwoPointCount, InputTextBox.Text) Or AllowDuplicateNames = 1) Then
+            ElseIf (Not MarkerNameExists(53, SplitTwoPointCount, InputTextBox.Text) Or AllowDuplicateNames = 1) Then
                 MarkerNames(SplitTwoPointCount, 53) = InputTextBox.Text
                 SplitTwoPointCount = SplitTwoPointCount + 1
                 Me.Refresh()
@@ -156,7 +156,7 @@ Partial Public Class MainForm
         label1.Text = "แก้ไขมุมระยะโยงยึด"
         label2.Text = "เลือกหมุดโยงยึด"
 
-        btnCal.Visible = True
+        btnCancelCommand.Visible = True
     End Sub
 
     Private Sub OnAskClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ask_button.Click, askMenuItem.Click, askangle.Click
@@ -173,7 +173,7 @@ Partial Public Class MainForm
         End If
         lblScale.Text = "x 1"
 
-        btnCal.Visible = True
+        btnCancelCommand.Visible = True
         lblScale.Visible = True
 
         label1.Text = "ถามมุมกับระยะ"
@@ -267,7 +267,7 @@ Partial Public Class MainForm
         LimitedArea = 0
         TwoPointArea = 0
         ࡘ = 1
-        btnCal.Visible = True
+        btnCancelCommand.Visible = True
         label1.Text = "จำกัดเนื้อที่ 2 จุด"
         label2.Text = "เลือกหมุดเเรก"
         invbri = 0
@@ -286,13 +286,13 @@ Partial Public Class MainForm
         If (InputTextBox.Text = "") Then
             MessageBox.Show("กรุณาป้อนชื่อหมุด", "lanrenix", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             InputTextBox.Focus()
-        ElseIf (Not ExistsLabelInGrid(53, SplitTwoPointCount, InputTextBox.Text) Or AllowDuplicateNames = 1) Then
+        ElseIf (Not MarkerNameExists(53, SplitTwoPointCount, InputTextBox.Text) Or AllowDuplicateNames = 1) Then
             MarkerNames(SplitTwoPointCount, 53) = InputTextBox.Text
             temp = MarkerNames(SplitTwoPointCount, 53)
             MarkerNames(SplitTwoPointCount, 53) = MarkerNames(SplitTwoPointCount - 1, 53)
             MarkerNames(SplitTwoPointCount - 1, 53) = temp
             PictureBox1.Enabled = False
-            btnCal.Visible = False
+            btnCancelCommand.Visible = False
             EnableEditControls()
             pnlInput.Visible = False
             btnNext.Visible = False
@@ -335,7 +335,7 @@ Partial Public Class MainForm
         OnlineStep = 1
         ࡘ = 1
 
-        btnCal.Visible = True
+        btnCancelCommand.Visible = True
         label1.Text = "Online ระยะช่วง"
         label2.Text = "เลือกหมุดเเรก"
         disable_down_bri = False
@@ -350,7 +350,7 @@ Partial Public Class MainForm
         OnlineStep = 1
         ࡘ = 1
 
-        btnCal.Visible = True
+        btnCancelCommand.Visible = True
         label1.Text = "Online ระยะเดิน"
         label2.Text = "เลือกหมุดเเรก"
         disable_down_bri = False
@@ -363,7 +363,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub OnIdleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles idle_button.ParentChanged
+    Private Sub idle_button_ParentChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles idle_button.ParentChanged
 
     End Sub
 
@@ -380,7 +380,7 @@ Partial Public Class MainForm
 
         ࡘ = 1
 
-        btnCal.Visible = True
+        btnCancelCommand.Visible = True
         label1.Text = "ลบหมุดหลักเขต"
         label2.Text = "เลือกหมุดที่ต้องการ"
         disable_down_bri = False
@@ -415,6 +415,6 @@ Partial Public Class MainForm
         disable_down_bri = False
         disable_up_bri = False
         ࡘ = 1
-        btnCal.Visible = True
+        btnCancelCommand.Visible = True
     End Sub
 End Class

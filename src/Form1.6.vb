@@ -7,18 +7,18 @@ Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
 
-    Public Function seekelevation(ByVal x As Integer, ByVal y As Integer, ByRef h As Integer, ByRef v As Integer, ByRef elevation As String, ByVal msmodify As Boolean) As Boolean
-        Dim seekelevati As Boolean
-        Dim es, cs As Integer
+    Public Function HitTestSideShotLabel(ByVal x As Integer, ByVal y As Integer, ByRef shotRow As Integer, ByRef shotStation As Integer, ByRef hitName As String, ByVal flag As Boolean) As Boolean
+        Dim found As Boolean
+        Dim station, row As Integer
         Dim e, c, f, g As Double
 
-        For es = 1 To RoundingModule.SideShotStationCount
-            For cs = 0 To RoundingModule.ShotsPerStation(es) - 1
+        For station = 1 To RoundingModule.SideShotStationCount
+            For row = 0 To RoundingModule.ShotsPerStation(station) - 1
 
                 'ตรวจสอบตำแหน่ง x
-                e = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.SideShotEast(cs, es) - SurveyCalculator.ޏ)) + (ډ * SurveyCalculator.SideShotLabelDx(cs, es))
+                e = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.SideShotEast(row, station) - SurveyCalculator.ޏ)) + (ډ * SurveyCalculator.SideShotLabelDx(row, station))
                 'ตรวจสอบตำแหน่ง y
-                f = SurveyCalculator.ދ * (Me.CanvasPicture.Height - (Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.SideShotNorth(cs, es) - SurveyCalculator.ސ))) + (ډ * SurveyCalculator.SideShotLabelDy(cs, es))
+                f = SurveyCalculator.ދ * (Me.CanvasPicture.Height - (Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.SideShotNorth(row, station) - SurveyCalculator.ސ))) + (ډ * SurveyCalculator.SideShotLabelDy(row, station))
                 e -= ډ * 6
                 f -= ډ * 6
                 c = e + (ډ * 20)
@@ -26,12 +26,12 @@ Partial Public Class MainForm
                 If ((x > e And x < c) Or (x < e And x > c)) And ((y > f And y < g) Or (y < f And y > g)) Then
                     If SurveyCalculator.CurrentCommand = "total" Or SurveyCalculator.CurrentCommand = "seperate" Or SurveyCalculator.CurrentCommand = "remain" Then
                         If SurveyCalculator.ShowMarkers Then
-                            bitmaps2(CInt(e + ډ * 1 - ډ * SurveyCalculator.SideShotLabelDx(cs, es)), CInt(f + ډ * 1 - ډ * SurveyCalculator.SideShotLabelDy(cs, es)), CInt(ډ * 9), CInt(ډ * 9))
-                            bitmaps(CInt(e), CInt(f), CInt(ډ * 9), CInt(ډ * 9))
+                            DrawWideHighlightCircle(CInt(e + ډ * 1 - ډ * SurveyCalculator.SideShotLabelDx(row, station)), CInt(f + ډ * 1 - ډ * SurveyCalculator.SideShotLabelDy(row, station)), CInt(ډ * 9), CInt(ډ * 9))
+                            DrawHighlightCircle(CInt(e), CInt(f), CInt(ډ * 9), CInt(ډ * 9))
                         End If
                     Else
-                        bitmaps(CInt(e), CInt(f), CInt(ډ * 9), CInt(ډ * 9))
-                        bitmaps2(CInt(e + ډ * 1 - ډ * SurveyCalculator.SideShotLabelDx(cs, es)), CInt(f + ډ * 1 - ډ * SurveyCalculator.SideShotLabelDy(cs, es)), CInt(ډ * 9), CInt(ډ * 9))
+                        DrawHighlightCircle(CInt(e), CInt(f), CInt(ډ * 9), CInt(ډ * 9))
+                        DrawWideHighlightCircle(CInt(e + ډ * 1 - ډ * SurveyCalculator.SideShotLabelDx(row, station)), CInt(f + ډ * 1 - ډ * SurveyCalculator.SideShotLabelDy(row, station)), CInt(ډ * 9), CInt(ډ * 9))
                     End If
                     GoTo exits
                 End If
@@ -39,15 +39,15 @@ Partial Public Class MainForm
         Next
         GoTo ends
 exits:
-        seekelevati = True
-        h = cs
-        v = es
-        elevation = RoundingModule.SideShotNames(cs, es)
+        found = True
+        shotRow = row
+        shotStation = station
+        hitName = RoundingModule.SideShotNames(row, station)
 ends:
-        seekelevation = seekelevati
+        HitTestSideShotLabel = found
     End Function
 
-    Public Function HitTestName(ByVal x As Integer, ByVal y As Integer, ByRef h As Integer, ByRef elevation As String, ByVal msmodify As Boolean) As Boolean
+    Public Function HitTestTraverseLabel(ByVal x As Integer, ByVal y As Integer, ByRef h As Integer, ByRef hitName As String, ByVal flag As Boolean) As Boolean
         Dim cs As Integer
         Dim e, c, f, g As Double
         For cs = 0 To RoundingModule.TraverseCount - 1
@@ -62,21 +62,21 @@ ends:
             If ((x > e And x < c) Or (x < e And x > c)) And ((y > f And y < g) Or (y < f And y > g)) Then
                 If SurveyCalculator.CurrentCommand = "total" Or SurveyCalculator.CurrentCommand = "seperate" Or SurveyCalculator.CurrentCommand = "remain" Then
                     If SurveyCalculator.ShowMarkers Then
-                        bitmaps(CInt(e), CInt(f), CInt(ډ * 9), CInt(ډ * 9))
-                        bitmaps2(CInt(e + ډ * 1 - ډ * SurveyCalculator.TraverseLabelDx(cs)), CInt(f + ډ * 1 - ډ * SurveyCalculator.TraverseLabelDy(cs)), CInt(ډ * 9), CInt(ډ * 9))
+                        DrawHighlightCircle(CInt(e), CInt(f), CInt(ډ * 9), CInt(ډ * 9))
+                        DrawWideHighlightCircle(CInt(e + ډ * 1 - ډ * SurveyCalculator.TraverseLabelDx(cs)), CInt(f + ډ * 1 - ډ * SurveyCalculator.TraverseLabelDy(cs)), CInt(ډ * 9), CInt(ډ * 9))
                     End If
                 Else
-                    bitmaps(CInt(e), CInt(f), CInt(ډ * 9), CInt(ډ * 9))
-                    bitmaps2(CInt(e + ډ * 1 - ډ * SurveyCalculator.TraverseLabelDx(cs)), CInt(f + ډ * 1 - ډ * SurveyCalculator.TraverseLabelDy(cs)), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawHighlightCircle(CInt(e), CInt(f), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawWideHighlightCircle(CInt(e + ډ * 1 - ډ * SurveyCalculator.TraverseLabelDx(cs)), CInt(f + ډ * 1 - ډ * SurveyCalculator.TraverseLabelDy(cs)), CInt(ډ * 9), CInt(ډ * 9))
                 End If
                 GoTo exits
             End If
         Next
         GoTo ends
 exits:
-        HitTestName = True
+        HitTestTraverseLabel = True
         h = cs
-        elevation = RoundingModule.TraverseNames(cs)
+        hitName = RoundingModule.TraverseNames(cs)
 ends:
     End Function
 
@@ -89,10 +89,10 @@ ends:
         SurveyCalculator.RenameStep = 1
         SurveyCalculator.cpic = False
         SurveyCalculator.ZoomDone = False
-        btnCal.Visible = True
+        btnCancelCommand.Visible = True
     End Sub
 
-    Private Sub OnPrimaryCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem47.CheckedChanged
+    Private Sub MenuItem47_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem47.CheckedChanged
         If MenuItem47.Checked Then
             SurveyCalculator.check = 1
             MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -102,7 +102,7 @@ ends:
             MenuItem62.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
         End If
     End Sub
-    Private Sub OnSecondaryCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem48.CheckedChanged
+    Private Sub MenuItem48_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem48.CheckedChanged
         If MenuItem48.Checked Then
             SurveyCalculator.check2 = 1
             MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -112,7 +112,7 @@ ends:
             MenuItem62.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
         End If
     End Sub
-    Private Sub OnTertiaryCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem49.CheckedChanged
+    Private Sub MenuItem49_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem49.CheckedChanged
         If MenuItem49.Checked Then
             SurveyCalculator.check3 = 1
             MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -122,7 +122,7 @@ ends:
             MenuItem62.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
         End If
     End Sub
-    Private Sub OnQuaternaryCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem50.CheckedChanged
+    Private Sub MenuItem50_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem50.CheckedChanged
         If MenuItem50.Checked Then
             SurveyCalculator.check_detail_minute_tenthsecond = 1
             MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -132,7 +132,7 @@ ends:
             MenuItem61.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
         End If
     End Sub
-    Private Sub OnQuinaryCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem53.CheckedChanged
+    Private Sub MenuItem53_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem53.CheckedChanged
         If MenuItem53.Checked Then
             SurveyCalculator.check_tenthsecond = 1
             MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -142,7 +142,7 @@ ends:
             MenuItem61.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
         End If
     End Sub
-    Private Sub OnSenaryCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem52.CheckedChanged
+    Private Sub MenuItem52_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem52.CheckedChanged
         If MenuItem52.Checked Then
             SurveyCalculator.check_detail_second_tenthsecond = 1
             MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -153,7 +153,7 @@ ends:
         End If
     End Sub
 
-    Private Sub ApplyNumericInput(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem60.Click
+    Private Sub MenuItem60_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem60.Click
         Panel_alpha.Visible = False
         Panel_alpha.SendToBack()
         If IsNumeric(TextBox_alpha.Text) AndAlso System.Math.Abs(CDbl(TextBox_alpha.Text)) < Integer.MaxValue Then
@@ -164,7 +164,7 @@ ends:
         Me.Refresh()
     End Sub
 
-    Private Sub SelectTotalMode(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem61.Click
+    Private Sub MenuItem61_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem61.Click
         MenuItem47.Checked = False
         MenuItem48.Checked = False
         MenuItem49.Checked = False
@@ -175,7 +175,7 @@ ends:
         MenuItem62.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
         MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
     End Sub
-    Private Sub SelectSeperateMode(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem62.Click
+    Private Sub MenuItem62_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem62.Click
         MenuItem47.Checked = True
         MenuItem48.Checked = True
         MenuItem49.Checked = True
@@ -187,7 +187,7 @@ ends:
         MenuItem61.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
         MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
     End Sub
-    Private Sub SelectRemainMode(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem63.Click
+    Private Sub MenuItem63_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem63.Click
         MenuItem47.Checked = False
         MenuItem48.Checked = False
         MenuItem49.Checked = False
@@ -213,11 +213,11 @@ ends:
 
     End Sub
 
-    Private Sub ShowCycleListPanel(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ShowClosetForm(ByVal sender As System.Object, ByVal e As System.EventArgs)
         My.Forms.closet.Visible = True
     End Sub
 
-    Private Sub ShowResultPanel(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ShowOpenTraverseForm(ByVal sender As Object, ByVal e As System.EventArgs)
         My.Forms.OpenTraverseForm.Visible = True
 
     End Sub

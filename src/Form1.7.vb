@@ -6,13 +6,13 @@ Partial Public Class MainForm
     ''' count is read as a loop bound before it is reset. Resetting a count first would leave
     ''' the old entries in place.
     ''' </summary>
-    Public Sub ResetGrid()
+    Public Sub ClearJobData()
         SurveyCalculator.ࡘ = 0
         SurveyCalculator.cpic = False
         SurveyCalculator.ZoomDone = False
         pinList.Visible = False
         pinList.Items.Clear()
-        itemList.Items.Clear()
+        allPinsList.Items.Clear()
         pinSearchTextBox.Focus()
         SurveyCalculator.ދ = 1
         CombinedScaleFactor = 1

@@ -2,7 +2,7 @@ Imports System.Reflection
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub ToggleButtons(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btngro.Click
+    Private Sub ToggleButtons(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnToggleAllButtons.Click
         If btnup.Visible = True Then
             btnup.Visible = False
             btndown.Visible = False
@@ -17,16 +17,16 @@ Partial Public Class MainForm
             Me.btncacculator.Visible = False
             Me.btnlabel.Visible = False
             Me.backview3.Visible = False
-            Me.btngro.Text = "เปิดทุกปุ่ม"
+            Me.btnToggleAllButtons.Text = "เปิดทุกปุ่ม"
             Me.mnuToggleAskButtons.Text = "เปิดปุ่มถามมุม ระยะ ภาคทิศ ย้ายชื่อหมุด"
-            Me.also.Visible = False
-            Me.also2.Visible = False
-            Me.also3.Visible = False
-            Me.also4.Visible = False
-            Me.also5.Visible = False
-            Me.also6.Visible = False
-            Me.also7.Visible = False
-            Me.also8.Visible = False
+            Me.toolbarPanel1.Visible = False
+            Me.toolbarPanel2.Visible = False
+            Me.toolbarPanel3.Visible = False
+            Me.toolbarPanel4.Visible = False
+            Me.toolbarPanel5.Visible = False
+            Me.toolbarPanel6.Visible = False
+            Me.toolbarPanel7.Visible = False
+            Me.toolbarPanel8.Visible = False
             Me.Label6.Visible = False
             Me.Label7.Visible = False
             Me.Label8.Visible = False
@@ -48,16 +48,16 @@ Partial Public Class MainForm
             Me.backview3.Visible = True
             Me.btncacculator.Visible = True
             Me.btnlabel.Visible = True
-            Me.btngro.Text = "ปิดทุกปุ่ม"
+            Me.btnToggleAllButtons.Text = "ปิดทุกปุ่ม"
             Me.mnuToggleAskButtons.Text = "ปิดปุ่มถามมุม ระยะ ภาคทิศ ย้ายชื่อหมุด"
-            Me.also.Visible = True
-            Me.also2.Visible = True
-            Me.also3.Visible = True
-            Me.also4.Visible = True
-            Me.also5.Visible = True
-            Me.also6.Visible = True
-            Me.also7.Visible = True
-            Me.also8.Visible = True
+            Me.toolbarPanel1.Visible = True
+            Me.toolbarPanel2.Visible = True
+            Me.toolbarPanel3.Visible = True
+            Me.toolbarPanel4.Visible = True
+            Me.toolbarPanel5.Visible = True
+            Me.toolbarPanel6.Visible = True
+            Me.toolbarPanel7.Visible = True
+            Me.toolbarPanel8.Visible = True
             Me.Label6.Visible = False
             Me.Label7.Visible = False
             Me.Label8.Visible = False
@@ -68,7 +68,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub UpdateMeasureLabel(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblScale.Click
+    Private Sub lblScale_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblScale.Click
         If Me.lblScale.Text = "x 1" Then
             If SurveyCalculator.ScaleUnit = "/40" Then
                 Me.lblScale.ForeColor = Color.OrangeRed
@@ -124,65 +124,65 @@ Partial Public Class MainForm
         Me.askdist.Image = New Bitmap(System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream("lanrenix.askdist.jpg"))
         Me.btnlabel.Image = New Bitmap(System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream("lanrenix.label.jpg"))
         Me.backview3.Image = New Bitmap(System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream("lanrenix.backview3.jpg"))
-        also.BackColor = SystemColors.Control
-        also2.BackColor = SystemColors.Control
-        also3.BackColor = SystemColors.Control
-        also4.BackColor = SystemColors.Control
-        also5.BackColor = SystemColors.Control
-        also6.BackColor = SystemColors.Control
-        also7.BackColor = SystemColors.Control
-        also8.BackColor = SystemColors.Control
+        toolbarPanel1.BackColor = SystemColors.Control
+        toolbarPanel2.BackColor = SystemColors.Control
+        toolbarPanel3.BackColor = SystemColors.Control
+        toolbarPanel4.BackColor = SystemColors.Control
+        toolbarPanel5.BackColor = SystemColors.Control
+        toolbarPanel6.BackColor = SystemColors.Control
+        toolbarPanel7.BackColor = SystemColors.Control
+        toolbarPanel8.BackColor = SystemColors.Control
     End Sub
 
-    Private Sub BackviewMouseEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnbackview.MouseDown
+    Private Sub btnbackview_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnbackview.MouseDown
         Me.btnbackview.Visible = False
     End Sub
-    Private Sub BackviewMouseLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnbackview.MouseUp
+    Private Sub btnbackview_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnbackview.MouseUp
         Me.btnbackview.Visible = True
     End Sub
-    Private Sub InMouseEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnin.MouseDown
+    Private Sub btnin_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnin.MouseDown
         Me.btnin.Visible = False
     End Sub
-    Private Sub InMouseLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnin.MouseUp
+    Private Sub btnin_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnin.MouseUp
         Me.btnin.Visible = True
     End Sub
-    Private Sub OutMouseEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnout.MouseDown
+    Private Sub btnout_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnout.MouseDown
         Me.btnout.Visible = False
     End Sub
-    Private Sub OutMouseLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnout.MouseUp
+    Private Sub btnout_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnout.MouseUp
         Me.btnout.Visible = True
     End Sub
-    Private Sub MoveMouseEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnmove.MouseDown
+    Private Sub btnmove_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnmove.MouseDown
         Me.btnmove.Visible = False
     End Sub
-    Private Sub LeftMouseEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnleft.MouseDown
+    Private Sub btnleft_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnleft.MouseDown
         Me.btnleft.Visible = False
     End Sub
-    Private Sub LeftMouseLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnleft.MouseUp
+    Private Sub btnleft_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnleft.MouseUp
         Me.btnleft.Visible = True
     End Sub
-    Private Sub RightMouseEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnright.MouseDown
+    Private Sub btnright_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnright.MouseDown
         Me.btnright.Visible = False
     End Sub
-    Private Sub RightMouseLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnright.MouseUp
+    Private Sub btnright_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnright.MouseUp
         Me.btnright.Visible = True
     End Sub
-    Private Sub DownMouseEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btndown.MouseDown
+    Private Sub btndown_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btndown.MouseDown
         Me.btndown.Visible = False
     End Sub
-    Private Sub DownMouseLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btndown.MouseUp
+    Private Sub btndown_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btndown.MouseUp
         Me.btndown.Visible = True
     End Sub
-    Private Sub UpMouseEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnup.MouseDown
+    Private Sub btnup_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnup.MouseDown
         Me.btnup.Visible = False
     End Sub
-    Private Sub UpMouseLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnup.MouseUp
+    Private Sub btnup_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnup.MouseUp
         Me.btnup.Visible = True
     End Sub
-    Private Sub BoxMouseEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnbox.MouseDown
+    Private Sub btnbox_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnbox.MouseDown
         Me.btnbox.Visible = False
     End Sub
-    Private Sub BoxMouseLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnbox.MouseUp
+    Private Sub btnbox_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnbox.MouseUp
         Me.btnbox.Visible = True
     End Sub
 
@@ -197,7 +197,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub inch(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub StartPerpendicularTwoPoint(ByVal sender As System.Object, ByVal e As System.EventArgs)
         SurveyCalculator.CurrentCommand = "2p"
         SurveyCalculator.PerpendicularMode = 1
         SurveyCalculator.subset2p = 1
@@ -209,14 +209,14 @@ Partial Public Class MainForm
         SurveyCalculator.LimitedArea = 0
         SurveyCalculator.TwoPointArea = 0
         SurveyCalculator.ࡘ = 1
-        Me.btnCal.Visible = True
+        Me.btnCancelCommand.Visible = True
         Me.label1.Text = "จำกัดเนื้อที่ 2 จุดแบบตั้งฉาก"
         Me.label2.Text = "เลือกหมุดเเรก"
         SurveyCalculator.cpic = False
         SurveyCalculator.ZoomDone = False
     End Sub
 
-    Private Sub roundR1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles r1.Click
+    Private Sub r1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles r1.Click
         SurveyCalculator.subset2p = 1
         Me.txtField2.Focus()
         Me.r1.BackColor = Color.Yellow
@@ -228,7 +228,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub roundR2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles r2.Click
+    Private Sub r2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles r2.Click
         SurveyCalculator.subset2p = 2
         Me.txtField2.Focus()
         Me.r2.BackColor = Color.Yellow
@@ -240,7 +240,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub getangleA(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InputTextBox.TextChanged
+    Private Sub InputTextBox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InputTextBox.TextChanged
         If SurveyCalculator.CurrentCommand = "2p" And SurveyCalculator.PerpendicularMode = 0 And SurveyCalculator.TwoPointSlot = 2 And Me.txtField2.Visible Then
             If (Me.InputTextBox.Text <> SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.CalculateBearing(SurveyCalculator.SlotE(1), SurveyCalculator.SlotN(1), SurveyCalculator.SlotE(2), SurveyCalculator.SlotN(2)) * 180 / 3.14159265358979)) Then
                 Me.lblField1.Text = "  ภาคทิศ"
@@ -250,12 +250,12 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub Findstarton(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnfindstart.Click
+    Private Sub btnfindstart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnfindstart.Click
         SurveyCalculator.CurrentCommand = "findsta"
         DisableEditControls()
         SurveyCalculator.FindStep = 1
         SurveyCalculator.ࡘ = 1
-        Me.btnCal.Visible = True
+        Me.btnCancelCommand.Visible = True
         Me.label1.Text = "หาพิกัดจุดตั้งกล้อง"
         Me.label2.Text = "เลือกหมุดธงหลัง (ด้านซ้าย)"
         SurveyCalculator.sub3 = 0
@@ -263,69 +263,69 @@ Partial Public Class MainForm
         SurveyCalculator.ZoomDone = False
     End Sub
 
-    Private Sub getstationEK(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnfindstation.Click
-        Dim su2, b As Double
-        Dim angleDeg, se As Double
-        If Not IsNumeric(Me.wideinst.Text) Or Not IsNumeric(Me.idthry.Text) Or Not IsNumeric(Me.height1.Text) Then
+    Private Sub btnfindstation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnfindstation.Click
+        Dim knownAngle, bearing As Double
+        Dim angleDeg, knownAngleCos As Double
+        If Not IsNumeric(Me.findDist1TextBox.Text) Or Not IsNumeric(Me.findDist2TextBox.Text) Or Not IsNumeric(Me.findAngleTextBox.Text) Then
             MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             Exit Sub
         End If
-        Dim dis1stadAK As Double = CDbl(Me.wideinst.Text)
-        Dim dis2stadAK As Double = CDbl(Me.idthry.Text)
-        angleDeg = SurveyCalculator.DegreesMinutesToDecimal(CDbl(Me.height1.Text))
+        Dim distance1 As Double = CDbl(Me.findDist1TextBox.Text)
+        Dim distance2 As Double = CDbl(Me.findDist2TextBox.Text)
+        angleDeg = SurveyCalculator.DegreesMinutesToDecimal(CDbl(Me.findAngleTextBox.Text))
 
-        Dim dis3stadAK As Double = Math.Sqrt((dis1stadAK ^ 2) + (dis2stadAK ^ 2) - (2 * dis2stadAK * dis1stadAK * Math.Cos(angleDeg * 3.14159265358979 / 180)))
+        Dim baseDistance As Double = Math.Sqrt((distance1 ^ 2) + (distance2 ^ 2) - (2 * distance2 * distance1 * Math.Cos(angleDeg * 3.14159265358979 / 180)))
         If SurveyCalculator.sub3 <> 0 Then
-            se = (dis2stadAK ^ 2 - dis1stadAK ^ 2 + dis3stadAK ^ 2) / (2 * dis2stadAK * dis3stadAK)
+            knownAngleCos = (distance2 ^ 2 - distance1 ^ 2 + baseDistance ^ 2) / (2 * distance2 * baseDistance)
         Else
-            se = (dis1stadAK ^ 2 - dis2stadAK ^ 2 + dis3stadAK ^ 2) / (2 * dis1stadAK * dis3stadAK)
+            knownAngleCos = (distance1 ^ 2 - distance2 ^ 2 + baseDistance ^ 2) / (2 * distance1 * baseDistance)
         End If
 
-        If se > 1 Or se < -1 Then
+        If knownAngleCos > 1 Or knownAngleCos < -1 Then
             MessageBox.Show(" ความยาวด้านไม่ถูกต้อง", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-            Me.visidetailly.Visible = False
-            Me.wideinst.Text = ""
-            Me.idthry.Text = ""
-            Me.height1.Text = ""
+            Me.findStationPanel.Visible = False
+            Me.findDist1TextBox.Text = ""
+            Me.findDist2TextBox.Text = ""
+            Me.findAngleTextBox.Text = ""
             SurveyCalculator.sub3 = 0
-            Me.KAllSave.BackColor = Color.Yellow
-            Me.EXS.BackColor = Color.White
+            Me.findLeftButton.BackColor = Color.Yellow
+            Me.findRightButton.BackColor = Color.White
             SurveyCalculator.FindStep = 1
             SurveyCalculator.CurrentCommand = ""
             Exit Sub
-        ElseIf se > 0 Then
-            su2 = Math.Atan(Math.Sqrt(1 - (se ^ 2)) / se)
-        ElseIf se <> 0 Then
-            su2 = 3.14159265358979 - Math.Atan(Math.Sqrt(1 - (se ^ 2)) / Math.Abs(se))
+        ElseIf knownAngleCos > 0 Then
+            knownAngle = Math.Atan(Math.Sqrt(1 - (knownAngleCos ^ 2)) / knownAngleCos)
+        ElseIf knownAngleCos <> 0 Then
+            knownAngle = 3.14159265358979 - Math.Atan(Math.Sqrt(1 - (knownAngleCos ^ 2)) / Math.Abs(knownAngleCos))
         Else
-            su2 = (90 * 3.14159265358979) / 180
+            knownAngle = (90 * 3.14159265358979) / 180
         End If
 
         If SurveyCalculator.sub3 = 0 Then
-            b = SurveyCalculator.CalculateBearing(SurveyCalculator.FindE1, SurveyCalculator.FindN1, SurveyCalculator.FindE2, SurveyCalculator.FindN2)
-            b += su2
-            RoundingModule.MarkerEast(SurveyCalculator.PlacedPointCount, 59) = SurveyCalculator.FindE1 + dis1stadAK * RoundingModule.CombinedScaleFactor * Math.Sin(b)
-            RoundingModule.MarkerNorth(SurveyCalculator.PlacedPointCount, 59) = SurveyCalculator.FindN1 + dis1stadAK * RoundingModule.CombinedScaleFactor * Math.Cos(b)
+            bearing = SurveyCalculator.CalculateBearing(SurveyCalculator.FindE1, SurveyCalculator.FindN1, SurveyCalculator.FindE2, SurveyCalculator.FindN2)
+            bearing += knownAngle
+            RoundingModule.MarkerEast(SurveyCalculator.PlacedPointCount, 59) = SurveyCalculator.FindE1 + distance1 * RoundingModule.CombinedScaleFactor * Math.Sin(bearing)
+            RoundingModule.MarkerNorth(SurveyCalculator.PlacedPointCount, 59) = SurveyCalculator.FindN1 + distance1 * RoundingModule.CombinedScaleFactor * Math.Cos(bearing)
         Else
-            b = SurveyCalculator.CalculateBearing(SurveyCalculator.FindE2, SurveyCalculator.FindN2, SurveyCalculator.FindE1, SurveyCalculator.FindN1)
-            b = b + 6.28318530717958 - su2
-            RoundingModule.MarkerEast(SurveyCalculator.PlacedPointCount, 59) = SurveyCalculator.FindE2 + dis2stadAK * RoundingModule.CombinedScaleFactor * Math.Sin(b)
-            RoundingModule.MarkerNorth(SurveyCalculator.PlacedPointCount, 59) = SurveyCalculator.FindN2 + dis2stadAK * RoundingModule.CombinedScaleFactor * Math.Cos(b)
+            bearing = SurveyCalculator.CalculateBearing(SurveyCalculator.FindE2, SurveyCalculator.FindN2, SurveyCalculator.FindE1, SurveyCalculator.FindN1)
+            bearing = bearing + 6.28318530717958 - knownAngle
+            RoundingModule.MarkerEast(SurveyCalculator.PlacedPointCount, 59) = SurveyCalculator.FindE2 + distance2 * RoundingModule.CombinedScaleFactor * Math.Sin(bearing)
+            RoundingModule.MarkerNorth(SurveyCalculator.PlacedPointCount, 59) = SurveyCalculator.FindN2 + distance2 * RoundingModule.CombinedScaleFactor * Math.Cos(bearing)
         End If
 
         If Not Me.pnlInput.Visible Then
-            Me.visidetailly.Visible = False
-            Me.wideinst.Text = ""
-            Me.idthry.Text = ""
-            Me.height1.Text = ""
+            Me.findStationPanel.Visible = False
+            Me.findDist1TextBox.Text = ""
+            Me.findDist2TextBox.Text = ""
+            Me.findAngleTextBox.Text = ""
             SurveyCalculator.sub3 = 0
-            Me.KAllSave.BackColor = Color.Yellow
-            Me.EXS.BackColor = Color.White
+            Me.findLeftButton.BackColor = Color.Yellow
+            Me.findRightButton.BackColor = Color.White
             SurveyCalculator.FindStep = 1
             Me.pnlInput.Visible = True
             Me.TitleLabel.Text = "กรุณาป้อนชื่อหมุดหลักเขต"
             Me.lblField1.Text = "ชื่อหมุด"
-            Me.askydetail.Visible = False
+            Me.findStationLabel.Visible = False
             Me.txtField2.Visible = False
             Me.lblField2.Visible = False
             Me.AddPointButton.Visible = True
@@ -334,73 +334,73 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub selectLeft_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles KAllSave.Click
+    Private Sub findLeftButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles findLeftButton.Click
         SurveyCalculator.sub3 = 0
-        Me.KAllSave.BackColor = Color.Yellow
-        Me.EXS.BackColor = Color.White
+        Me.findLeftButton.BackColor = Color.Yellow
+        Me.findRightButton.BackColor = Color.White
     End Sub
 
-    Private Sub selectRight_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EXS.Click
+    Private Sub findRightButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles findRightButton.Click
         SurveyCalculator.sub3 = 1
-        Me.KAllSave.BackColor = Color.White
-        Me.EXS.BackColor = Color.Yellow
+        Me.findLeftButton.BackColor = Color.White
+        Me.findRightButton.BackColor = Color.Yellow
     End Sub
 
-    Private Sub resetStation(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Me.visidetailly.Visible = False
-        Me.wideinst.Text = ""
-        Me.idthry.Text = ""
-        Me.height1.Text = ""
+    Private Sub ResetFindStation(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Me.findStationPanel.Visible = False
+        Me.findDist1TextBox.Text = ""
+        Me.findDist2TextBox.Text = ""
+        Me.findAngleTextBox.Text = ""
         SurveyCalculator.sub3 = 0
-        Me.KAllSave.BackColor = Color.Yellow
-        Me.EXS.BackColor = Color.White
+        Me.findLeftButton.BackColor = Color.Yellow
+        Me.findRightButton.BackColor = Color.White
         SurveyCalculator.FindStep = 1
         Me.label1.Text = "หาพิกัดจุดตั้งกล้อง"
         Me.label2.Text = "เลือกหมุดธงหลัง (ด้านซ้าย)"
         Me.btnfindok.Enabled = False
     End Sub
 
-    Private Sub EnableFindOk1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles wideinst.TextChanged
+    Private Sub findDist1TextBox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles findDist1TextBox.TextChanged
         Me.btnfindok.Enabled = True
     End Sub
 
-    Private Sub EnableFindOk2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles idthry.TextChanged
+    Private Sub findDist2TextBox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles findDist2TextBox.TextChanged
         Me.btnfindok.Enabled = True
     End Sub
 
-    Private Sub EnableFindOk3(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles height1.TextChanged
+    Private Sub findAngleTextBox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles findAngleTextBox.TextChanged
         Me.btnfindok.Enabled = True
     End Sub
 
-    Private Sub rispg1(ByVal sender As Object, ByVal str As KeyPressEventArgs) Handles wideinst.KeyPress
-        If (Asc(str.KeyChar) = 13) Then
-            If IsNumeric(wideinst.Text) Then
-                idthry.Focus()
+    Private Sub findDist1TextBox_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles findDist1TextBox.KeyPress
+        If (Asc(e.KeyChar) = 13) Then
+            If IsNumeric(findDist1TextBox.Text) Then
+                findDist2TextBox.Focus()
             Else
                 MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                wideinst.Focus()
+                findDist1TextBox.Focus()
             End If
         End If
     End Sub
 
-    Private Sub rispg2(ByVal sender As Object, ByVal str As KeyPressEventArgs) Handles idthry.KeyPress
-        If (Asc(str.KeyChar) = 13) Then
-            If IsNumeric(idthry.Text) Then
-                height1.Focus()
+    Private Sub findDist2TextBox_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles findDist2TextBox.KeyPress
+        If (Asc(e.KeyChar) = 13) Then
+            If IsNumeric(findDist2TextBox.Text) Then
+                findAngleTextBox.Focus()
             Else
                 MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                idthry.Focus()
+                findDist2TextBox.Focus()
             End If
         End If
     End Sub
 
-    Private Sub rispg3(ByVal sender As Object, ByVal str As KeyPressEventArgs) Handles height1.KeyPress
-        If (Asc(str.KeyChar) = 13) Then
-            If Not (IsNumeric(height1.Text)) Then
+    Private Sub findAngleTextBox_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles findAngleTextBox.KeyPress
+        If (Asc(e.KeyChar) = 13) Then
+            If Not (IsNumeric(findAngleTextBox.Text)) Then
                 MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
-                height1.Focus()
+                findAngleTextBox.Focus()
             Else
-                KAllSave.Focus()
+                findLeftButton.Focus()
             End If
         End If
     End Sub
@@ -409,7 +409,7 @@ Partial Public Class MainForm
         Panel_alpha.Visible = True
     End Sub
 
-    Private Sub opencenter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ShowPinSearchBox(ByVal sender As System.Object, ByVal e As System.EventArgs)
         pinSearchTextBox.Visible = True
     End Sub
 

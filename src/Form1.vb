@@ -3,7 +3,7 @@ Option Explicit On
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub Form1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
+    Private Sub MainForm_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
         MouseX = e.X
         MouseY = e.Y
 
@@ -31,21 +31,21 @@ Partial Public Class MainForm
         End If
 
         If CurrentCommand = "" Or CurrentCommand = "ask" Or CurrentCommand = "askdistaz" Or CurrentCommand = "rename" Or CurrentCommand = "move" Then
-            If HitTestBenchmark(e.X, e.Y, BenchmarkIndex, BenchmarkName, True) Then
+            If HitTestTraversePoint(e.X, e.Y, BenchmarkIndex, BenchmarkName, True) Then
                 label1.Text = "หมุด " & TraverseNames(BenchmarkIndex)
                 label2.Text = "N= " & Format(TraverseNorth(BenchmarkIndex), DisplayText) & "  E= " & Format(TraverseEast(BenchmarkIndex), DisplayText)
             End If
         End If
 
         If Not CurrentCommand = "xy" And Not CurrentCommand = "renameplang" And Not CurrentCommand = "delplang" And Not CurrentCommand = "changenoplang" Then
-            If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+            If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                 label1.Text = "หมุด " & MarkerNames(PointGroup, PointIndex)
                 label2.Text = "N= " & Format(MarkerNorth(PointGroup, PointIndex), DisplayText) & "  E= " & Format(MarkerEast(PointGroup, PointIndex), DisplayText)
             End If
         End If
 
         If CurrentCommand = "" Or CurrentCommand = "ask" Or CurrentCommand = "askdistaz" Or CurrentCommand = "rename" Or CurrentCommand = "move" Then
-            If HitTestStation(e.X, e.Y, StationGroup, StationIndex, StationName, True) Then
+            If HitTestSideShot(e.X, e.Y, StationGroup, StationIndex, StationName, True) Then
                 label1.Text = "หมุด " & SideShotNames(StationGroup, StationIndex)
                 label2.Text = "N= " & Format(SideShotNorth(StationGroup, StationIndex), DisplayText) & "  E= " & Format(SideShotEast(StationGroup, StationIndex), DisplayText)
             End If
@@ -54,7 +54,7 @@ Partial Public Class MainForm
         If CurrentCommand = "askdistaz" Then
             Select Case AskStep
                 Case 1
-                    If HitTestBenchmark(e.X, e.Y, BenchmarkIndex, BenchmarkName, True) Then
+                    If HitTestTraversePoint(e.X, e.Y, BenchmarkIndex, BenchmarkName, True) Then
                         Beep()
                         AskFromE = TraverseEast(BenchmarkIndex)
                         AskFromN = TraverseNorth(BenchmarkIndex)
@@ -62,7 +62,7 @@ Partial Public Class MainForm
                         AskToN = -9999.999999
                         AskFromName = BenchmarkName
                         AskStep = 2
-                    ElseIf HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    ElseIf HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         AskFromE = MarkerEast(PointGroup, PointIndex)
                         AskFromN = MarkerNorth(PointGroup, PointIndex)
@@ -70,7 +70,7 @@ Partial Public Class MainForm
                         AskToN = -9999.999999
                         AskFromName = PointName
                         AskStep = 2
-                    ElseIf HitTestStation(e.X, e.Y, StationGroup, StationIndex, StationName, True) Then
+                    ElseIf HitTestSideShot(e.X, e.Y, StationGroup, StationIndex, StationName, True) Then
                         Beep()
                         AskFromE = SideShotEast(StationGroup, StationIndex)
                         AskFromN = SideShotNorth(StationGroup, StationIndex)
@@ -80,7 +80,7 @@ Partial Public Class MainForm
                         AskStep = 2
                     End If
                 Case 2
-                    If HitTestBenchmark(e.X, e.Y, BenchmarkIndex, BenchmarkName, True) Then
+                    If HitTestTraversePoint(e.X, e.Y, BenchmarkIndex, BenchmarkName, True) Then
                         Beep()
                         If Not AskToE = -9999.999999 And Not AskToN = -9999.999999 Then
                             AskFromE = AskToE
@@ -95,7 +95,7 @@ Partial Public Class MainForm
                             AskDistance = Math.Sqrt((AskToE - AskFromE) ^ 2 + (AskToN - AskFromN) ^ 2) / CombinedScaleFactor
                         End If
                         AskStep = 3
-                    ElseIf HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    ElseIf HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         If Not AskToE = -9999.999999 And Not AskToN = -9999.999999 Then
                             AskFromE = AskToE
@@ -110,7 +110,7 @@ Partial Public Class MainForm
                             AskDistance = Math.Sqrt((AskToE - AskFromE) ^ 2 + (AskToN - AskFromN) ^ 2) / CombinedScaleFactor
                         End If
                         AskStep = 3
-                    ElseIf HitTestStation(e.X, e.Y, StationGroup, StationIndex, StationName, True) Then
+                    ElseIf HitTestSideShot(e.X, e.Y, StationGroup, StationIndex, StationName, True) Then
                         If Not AskToE = -9999.999999 And Not AskToN = -9999.999999 Then
                             AskFromE = AskToE
                             AskFromN = AskToN
@@ -160,7 +160,7 @@ Partial Public Class MainForm
             Select Case ParcelStep
                 Case 1
                     If Not PointHit Then
-                        If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                        If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                             Beep()
                             ࡴ(ࡰ, ࡱ(ࡰ)) = MarkerEast(PointGroup, PointIndex)
                             ࡳ(ࡰ, ࡱ(ࡰ)) = MarkerNorth(PointGroup, PointIndex)
@@ -175,7 +175,7 @@ Partial Public Class MainForm
                     End If
                 Case 3
                     If Not PointHit Then
-                        If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                        If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                             Beep()
                             If PointGroup = FirstGroup And PointIndex = FirstIndex Then
                                 ࡴ(ࡰ, ࡱ(ࡰ)) = MarkerEast(PointGroup, PointIndex)
@@ -206,7 +206,7 @@ Partial Public Class MainForm
                                     ࡾ(ࡰ) = 0
                                     TotalSumE = 0
                                     TotalSumN = 0
-                                    btnCal.Visible = True
+                                    btnCancelCommand.Visible = True
                                     Me.Refresh()
                                 Else
                                     ParcelStep = 4
@@ -235,7 +235,7 @@ Partial Public Class MainForm
             Select Case ParcelStep
                 Case 1
                     If Not PointHit Then
-                        If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                        If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                             Beep()
                             ࢂ(ࡿ, ࢀ(ࡿ)) = MarkerEast(PointGroup, PointIndex)
                             ࢁ(ࡿ, ࢀ(ࡿ)) = MarkerNorth(PointGroup, PointIndex)
@@ -250,7 +250,7 @@ Partial Public Class MainForm
                     End If
                 Case 3
                     If Not PointHit Then
-                        If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                        If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                             Beep()
                             If PointGroup = FirstGroup And PointIndex = FirstIndex Then
                                 ࢂ(ࡿ, ࢀ(ࡿ)) = MarkerEast(PointGroup, PointIndex)
@@ -281,8 +281,8 @@ Partial Public Class MainForm
                                     ࢋ(ࡿ) = 0
                                     SeparateSumE = 0
                                     SeparateSumN = 0
-                                    btnCal.Visible = True
-                                    btnYesPlang.Visible = True
+                                    btnCancelCommand.Visible = True
+                                    btnRestartParcel.Visible = True
                                     Me.Refresh()
                                 Else
                                     ParcelStep = 4
@@ -311,7 +311,7 @@ Partial Public Class MainForm
             Select Case ParcelStep
                 Case 1
                     If Not PointHit Then
-                        If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                        If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                             Beep()
                             ie(ib, ic(ib)) = MarkerEast(PointGroup, PointIndex)
                             id(ib, ic(ib)) = MarkerNorth(PointGroup, PointIndex)
@@ -327,7 +327,7 @@ Partial Public Class MainForm
                 Case 2
                 Case 3
                     If Not PointHit Then
-                        If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                        If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                             Beep()
                             If PointGroup = FirstGroup And PointIndex = FirstIndex Then
                                 ie(ib, ic(ib)) = MarkerEast(PointGroup, PointIndex)
@@ -358,7 +358,7 @@ Partial Public Class MainForm
                                     im(ib) = 0
                                     RemainSumE = 0
                                     RemainSumN = 0
-                                    btnCal.Visible = True
+                                    btnCancelCommand.Visible = True
                                     Me.Refresh()
                                 Else
                                     ParcelStep = 4
@@ -426,14 +426,14 @@ Partial Public Class MainForm
         If CurrentCommand = "findsta" Then
             Select Case FindStep
                 Case 1
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         FindE1 = MarkerEast(PointGroup, PointIndex)
                         FindN1 = MarkerNorth(PointGroup, PointIndex)
                         FindStep = 2
                     End If
                 Case 3
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         FindE2 = MarkerEast(PointGroup, PointIndex)
                         FindN2 = MarkerNorth(PointGroup, PointIndex)
@@ -445,28 +445,28 @@ Partial Public Class MainForm
         If CurrentCommand = "inter" Then
             Select Case InterStep
                 Case 1
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         LineE1 = MarkerEast(PointGroup, PointIndex)
                         LineN1 = MarkerNorth(PointGroup, PointIndex)
                         InterStep = 2
                     End If
                 Case 3
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         LineE2 = MarkerEast(PointGroup, PointIndex)
                         LineN2 = MarkerNorth(PointGroup, PointIndex)
                         InterStep = 4
                     End If
                 Case 5
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         LineE3 = MarkerEast(PointGroup, PointIndex)
                         LineN3 = MarkerNorth(PointGroup, PointIndex)
                         InterStep = 6
                     End If
                 Case 7
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         LineE4 = MarkerEast(PointGroup, PointIndex)
                         LineN4 = MarkerNorth(PointGroup, PointIndex)
@@ -490,28 +490,28 @@ Partial Public Class MainForm
         If CurrentCommand = "" Then
             Select Case PerpStep
                 Case 1
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         LineE1 = MarkerEast(PointGroup, PointIndex)
                         LineN1 = MarkerNorth(PointGroup, PointIndex)
                         PerpStep = 2
                     End If
                 Case 3
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         LineE2 = MarkerEast(PointGroup, PointIndex)
                         LineN2 = MarkerNorth(PointGroup, PointIndex)
                         PerpStep = 4
                     End If
                 Case 5
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         LineE3 = MarkerEast(PointGroup, PointIndex)
                         LineN3 = MarkerNorth(PointGroup, PointIndex)
                         PerpStep = 6
                     End If
                 Case 7
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         LineE4 = MarkerEast(PointGroup, PointIndex)
                         LineN4 = MarkerNorth(PointGroup, PointIndex)
@@ -535,21 +535,21 @@ Partial Public Class MainForm
         If CurrentCommand = "re90" Then
             Select Case Right90Step
                 Case 1
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         BaseE = MarkerEast(PointGroup, PointIndex)
                         BaseN = MarkerNorth(PointGroup, PointIndex)
                         Right90Step = 2
                     End If
                 Case 3
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         FromE = MarkerEast(PointGroup, PointIndex)
                         FromN = MarkerNorth(PointGroup, PointIndex)
                         Right90Step = 4
                     End If
                 Case 5
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         ToE = MarkerEast(PointGroup, PointIndex)
                         ToN = MarkerNorth(PointGroup, PointIndex)
@@ -565,7 +565,7 @@ Partial Public Class MainForm
         If CurrentCommand = "angdist" Then
             Select Case AngStep
                 Case 1
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         AngE1 = MarkerEast(PointGroup, PointIndex)
                         AngN1 = MarkerNorth(PointGroup, PointIndex)
@@ -573,7 +573,7 @@ Partial Public Class MainForm
                     End If
                 Case 2
                 Case 3
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         AngE2 = MarkerEast(PointGroup, PointIndex)
                         AngN2 = MarkerNorth(PointGroup, PointIndex)
@@ -585,7 +585,7 @@ Partial Public Class MainForm
         If CurrentCommand = "azdist" Then
             Select Case AzStep
                 Case 1
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         AzE = MarkerEast(PointGroup, PointIndex)
                         AzN = MarkerNorth(PointGroup, PointIndex)
@@ -597,14 +597,14 @@ Partial Public Class MainForm
         If CurrentCommand = "distdist" Then
             Select Case DistStep
                 Case 1
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         DistE1 = MarkerEast(PointGroup, PointIndex)
                         DistN1 = MarkerNorth(PointGroup, PointIndex)
                         DistStep = 2
                     End If
                 Case 3
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         DistE2 = MarkerEast(PointGroup, PointIndex)
                         DistN2 = MarkerNorth(PointGroup, PointIndex)
@@ -614,10 +614,10 @@ Partial Public Class MainForm
         End If
 
         If CurrentCommand = "editde" Then
-            btnCal.Visible = True
+            btnCancelCommand.Visible = True
             Select Case EditStep
                 Case 2
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         If PointIndex >= 0 And PointIndex < 50 Then
                             EditStep = 3
@@ -635,21 +635,21 @@ Partial Public Class MainForm
         If CurrentCommand = "ask" Then
             Select Case AngleStep
                 Case 1
-                    If HitTestBenchmark(e.X, e.Y, BenchmarkIndex, BenchmarkName, True) Then
+                    If HitTestTraversePoint(e.X, e.Y, BenchmarkIndex, BenchmarkName, True) Then
                         Beep()
                         AngleSign0 = CShort(Math.Sign(TraverseLabelDx(BenchmarkIndex)))
                         AngleE0 = TraverseEast(BenchmarkIndex)
                         AngleN0 = TraverseNorth(BenchmarkIndex)
                         AngleName0 = BenchmarkName
                         AngleStep = 2
-                    ElseIf HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    ElseIf HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         AngleSign0 = CShort(Math.Sign(MarkerLabelDx(PointGroup, PointIndex)))
                         AngleE0 = MarkerEast(PointGroup, PointIndex)
                         AngleN0 = MarkerNorth(PointGroup, PointIndex)
                         AngleName0 = PointName
                         AngleStep = 2
-                    ElseIf HitTestStation(e.X, e.Y, StationGroup, StationIndex, StationName, True) Then
+                    ElseIf HitTestSideShot(e.X, e.Y, StationGroup, StationIndex, StationName, True) Then
                         Beep()
                         AngleSign0 = CShort(Math.Sign(SideShotLabelDx(StationGroup, StationIndex)))
                         AngleE0 = SideShotEast(StationGroup, StationIndex)
@@ -658,21 +658,21 @@ Partial Public Class MainForm
                         AngleStep = 2
                     End If
                 Case 3
-                    If HitTestBenchmark(e.X, e.Y, BenchmarkIndex, BenchmarkName, True) Then
+                    If HitTestTraversePoint(e.X, e.Y, BenchmarkIndex, BenchmarkName, True) Then
                         Beep()
                         AngleSign1 = CShort(Math.Sign(TraverseLabelDx(BenchmarkIndex)))
                         AngleE1 = TraverseEast(BenchmarkIndex)
                         AngleN1 = TraverseNorth(BenchmarkIndex)
                         AngleName1 = BenchmarkName
                         AngleStep = 4
-                    ElseIf HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    ElseIf HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         AngleSign1 = CShort(Math.Sign(MarkerLabelDx(PointGroup, PointIndex)))
                         AngleE1 = MarkerEast(PointGroup, PointIndex)
                         AngleN1 = MarkerNorth(PointGroup, PointIndex)
                         AngleName1 = PointName
                         AngleStep = 4
-                    ElseIf HitTestStation(e.X, e.Y, StationGroup, StationIndex, StationName, True) Then
+                    ElseIf HitTestSideShot(e.X, e.Y, StationGroup, StationIndex, StationName, True) Then
                         Beep()
                         AngleSign1 = CShort(Math.Sign(SideShotLabelDx(StationGroup, StationIndex)))
                         AngleE1 = SideShotEast(StationGroup, StationIndex)
@@ -681,7 +681,7 @@ Partial Public Class MainForm
                         AngleStep = 4
                     End If
                 Case 5
-                    If HitTestBenchmark(e.X, e.Y, BenchmarkIndex, BenchmarkName, True) Then
+                    If HitTestTraversePoint(e.X, e.Y, BenchmarkIndex, BenchmarkName, True) Then
                         Beep()
                         AngleSign2 = CShort(Math.Sign(TraverseLabelDx(BenchmarkIndex)))
                         AngleE2 = TraverseEast(BenchmarkIndex)
@@ -693,7 +693,7 @@ Partial Public Class MainForm
                             AngleDistance = Math.Sqrt((AngleE2 - AngleE0) ^ 2 + (AngleN2 - AngleN0) ^ 2) / CombinedScaleFactor
                         End If
                         AngleStep = 6
-                    ElseIf HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    ElseIf HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         AngleSign2 = CShort(Math.Sign(MarkerLabelDx(PointGroup, PointIndex)))
                         AngleE2 = MarkerEast(PointGroup, PointIndex)
@@ -705,7 +705,7 @@ Partial Public Class MainForm
                             AngleDistance = Math.Sqrt((AngleE2 - AngleE0) ^ 2 + (AngleN2 - AngleN0) ^ 2) / CombinedScaleFactor
                         End If
                         AngleStep = 6
-                    ElseIf HitTestStation(e.X, e.Y, StationGroup, StationIndex, StationName, True) Then
+                    ElseIf HitTestSideShot(e.X, e.Y, StationGroup, StationIndex, StationName, True) Then
                         Beep()
                         AngleSign2 = CShort(Math.Sign(SideShotLabelDx(StationGroup, StationIndex)))
                         AngleE2 = SideShotEast(StationGroup, StationIndex)
@@ -745,27 +745,27 @@ Partial Public Class MainForm
         If CurrentCommand = "1p" Then
             Select Case OnePointStep
                 Case 1
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         SlotE(OnePointSlot) = MarkerEast(PointGroup, PointIndex)
                         SlotN(OnePointSlot) = MarkerNorth(PointGroup, PointIndex)
                         OnePointStep = 2
                     End If
                 Case 2
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         SlotE(OnePointSlot) = MarkerEast(PointGroup, PointIndex)
                         SlotN(OnePointSlot) = MarkerNorth(PointGroup, PointIndex)
                     End If
                 Case 3
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         LineE1 = MarkerEast(PointGroup, PointIndex)
                         LineN1 = MarkerNorth(PointGroup, PointIndex)
                         OnePointStep = 4
                     End If
                 Case 5
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         LineE2 = MarkerEast(PointGroup, PointIndex)
                         LineN2 = MarkerNorth(PointGroup, PointIndex)
@@ -777,41 +777,41 @@ Partial Public Class MainForm
         If CurrentCommand = "2p" Then
             Select Case TwoPointStep
                 Case 1
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         SlotE(TwoPointSlot) = MarkerEast(PointGroup, PointIndex)
                         SlotN(TwoPointSlot) = MarkerNorth(PointGroup, PointIndex)
                         TwoPointStep = 2
                     End If
                 Case 2
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         SlotE(TwoPointSlot) = MarkerEast(PointGroup, PointIndex)
                         SlotN(TwoPointSlot) = MarkerNorth(PointGroup, PointIndex)
                     End If
                 Case 3
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         LineE3 = MarkerEast(PointGroup, PointIndex)
                         LineN3 = MarkerNorth(PointGroup, PointIndex)
                         TwoPointStep = 4
                     End If
                 Case 5
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         LineE4 = MarkerEast(PointGroup, PointIndex)
                         LineN4 = MarkerNorth(PointGroup, PointIndex)
                         TwoPointStep = 6
                     End If
                 Case 7
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         LineE1 = MarkerEast(PointGroup, PointIndex)
                         LineN1 = MarkerNorth(PointGroup, PointIndex)
                         TwoPointStep = 8
                     End If
                 Case 9
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         LineE2 = MarkerEast(PointGroup, PointIndex)
                         LineN2 = MarkerNorth(PointGroup, PointIndex)
@@ -823,7 +823,7 @@ Partial Public Class MainForm
         If CurrentCommand = "online" Then
             Select Case OnlineStep
                 Case 1
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         OnlineE1 = MarkerEast(PointGroup, PointIndex)
                         OnlineN1 = MarkerNorth(PointGroup, PointIndex)
@@ -831,7 +831,7 @@ Partial Public Class MainForm
                         OnlineStep = 2
                     End If
                 Case 3
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         OnlineE2 = MarkerEast(PointGroup, PointIndex)
                         OnlineN2 = MarkerNorth(PointGroup, PointIndex)
@@ -845,7 +845,7 @@ Partial Public Class MainForm
         If CurrentCommand = "delete" Then
             Select Case DeleteStep
                 Case 1
-                    If HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         If PointIndex >= 50 And PointIndex <= 59 Then
                             SelectedRow = CStr(PointGroup)
@@ -863,20 +863,20 @@ Partial Public Class MainForm
         If CurrentCommand = "move" Then
             Select Case MoveStep
                 Case 1
-                    If HitTestCell(e.X, e.Y, MoveCellGroup, MoveCellIndex, MoveCellName, True) Then
+                    If HitTestMarkerLabel(e.X, e.Y, MoveCellGroup, MoveCellIndex, MoveCellName, True) Then
                         Beep()
                         MoveLabel = MoveCellName
                         MoveGroup = MoveCellGroup
                         MoveIndex = MoveCellIndex
                         PickKind = 0
                         MoveStep = 2
-                    ElseIf HitTestName(e.X, e.Y, MoveNameIndex, MoveNameText, True) Then
+                    ElseIf HitTestTraverseLabel(e.X, e.Y, MoveNameIndex, MoveNameText, True) Then
                         Beep()
                         MoveLabel = MoveNameText
                         MoveBenchmark = MoveNameIndex
                         PickKind = 1
                         MoveStep = 2
-                    ElseIf seekelevation(e.X, e.Y, MoveMarkerGroup, MoveMarkerIndex, MoveMarkerName, True) Then
+                    ElseIf HitTestSideShotLabel(e.X, e.Y, MoveMarkerGroup, MoveMarkerIndex, MoveMarkerName, True) Then
                         Beep()
                         MoveLabel = MoveMarkerName
                         MoveStationGroup = MoveMarkerGroup
@@ -905,16 +905,16 @@ Partial Public Class MainForm
         If CurrentCommand = "rename" Then
             Select Case RenameStep
                 Case 1
-                    If HitTestBenchmark(e.X, e.Y, BenchmarkIndex, BenchmarkName, True) Then
+                    If HitTestTraversePoint(e.X, e.Y, BenchmarkIndex, BenchmarkName, True) Then
                         Beep()
                         PickKind = CShort(BenchmarkIndex)
                         RenameStep = 2
-                    ElseIf HitTestCell(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
+                    ElseIf HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
                         MoveGroup = PointGroup
                         MoveIndex = PointIndex
                         RenameStep = 2
-                    ElseIf HitTestStation(e.X, e.Y, StationGroup, StationIndex, StationName, True) Then
+                    ElseIf HitTestSideShot(e.X, e.Y, StationGroup, StationIndex, StationName, True) Then
                         Beep()
                         MoveStationGroup = CInt(StationGroup)
                         MoveStationIndex = CInt(StationIndex)

@@ -437,7 +437,7 @@ Partial Public Class OpenTraverseForm
                         End If
                         TraverseKind = 2
                         SurveyCalculator.ClearFlag = 0
-                        My.Forms.MainForm.ResultOption.Checked = True
+                        My.Forms.MainForm.OpenTraverseJobMenuItem.Checked = True
                     Else
                         MessageBox.Show("กรุณาป้อนชื่อหมุดเข้าบรรจบใหม่", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1517816811), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                         StationTextBoxes(TraverseCount - 1).Focus()

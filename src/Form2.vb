@@ -9,67 +9,67 @@ Partial Public Class MainForm
     ''' x2 is the column x7, y2 is the row y7 and result is the point's name. On a miss it returns
     ''' False and leaves x2, y2 and result unchanged.
     ''' </summary>
-    Public Function HitTestStation(ByVal x1 As Integer, ByVal y1 As Integer, ByRef x2 As Integer, ByRef y2 As Integer, ByRef result As String, ByVal result2 As Boolean) As Boolean
+    Public Function HitTestSideShot(ByVal tapX As Integer, ByVal tapY As Integer, ByRef shotRow As Integer, ByRef shotStation As Integer, ByRef hitName As String, ByVal flag As Boolean) As Boolean
 
-        Dim test1 As Boolean
-        Dim y7 As Integer
-        Dim x7 As Integer
-        Dim y8 As Double
-        Dim x8 As Double
-        Dim y9 As Double
+        Dim found As Boolean
+        Dim station As Integer
+        Dim row As Integer
+        Dim boxRight As Double
+        Dim boxLeft As Double
+        Dim boxTop As Double
         If SurveyCalculator.holelast = 1 Or SurveyCalculator.holeselect1 = 1 Or SurveyCalculator.holeselect2 = 1 Then
 
-            For y7 = 1 To RoundingModule.SideShotStationCount
-                For x7 = 0 To RoundingModule.ShotsPerStation(y7) - 1
+            For station = 1 To RoundingModule.SideShotStationCount
+                For row = 0 To RoundingModule.ShotsPerStation(station) - 1
                     ' Map x to screen. Example: Width 400, ࡉ 100, ޏ 0, ދ 1, map x 25
                     ' gives 100.
-                    x8 = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.SideShotEast(x7, y7) - SurveyCalculator.ޏ))
+                    boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.SideShotEast(row, station) - SurveyCalculator.ޏ))
                     ' Screen y is flipped so larger map y is higher on screen. Example: Height
                     ' 400, ࡉ 100, ސ 0, ދ 1, map y 25 gives 400 - 100 = 300.
-                    y9 = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.SideShotNorth(x7, y7) - SurveyCalculator.ސ))
+                    boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.SideShotNorth(row, station) - SurveyCalculator.ސ))
                     ' The hit box spans 20 * ډ and starts 6 * ډ left of and above
                     ' the point. Example: ډ 1, point (100, 50) gives x 94..114 and y
                     ' 44..64.
-                    x8 = x8 - ډ * 6
-                    y9 = y9 - ډ * 6
-                    y8 = x8 + ډ * 20
+                    boxLeft = boxLeft - ډ * 6
+                    boxTop = boxTop - ډ * 6
+                    boxRight = boxLeft + ډ * 20
 
                     ' Edges are excluded. The reversed comparisons still match when ډ is
                     ' negative and the box bounds swap.
-                    If ((x1 > x8 And x1 < y8) Or (x1 < x8 And x1 > y8)) And ((y1 > y9 And y1 < y9 + ډ * 20) Or (y1 < y9 And y1 > y9 + ډ * 20)) Then
+                    If ((tapX > boxLeft And tapX < boxRight) Or (tapX < boxLeft And tapX > boxRight)) And ((tapY > boxTop And tapY < boxTop + ډ * 20) Or (tapY < boxTop And tapY > boxTop + ډ * 20)) Then
                         ' Outside the plot-building modes every hit is ringed except in "move";
                         ' inside them, only once ShowMarkers is set.
                         If SurveyCalculator.CurrentCommand <> "total" And SurveyCalculator.CurrentCommand <> "seperate" And SurveyCalculator.CurrentCommand <> "remain" Then
                             If SurveyCalculator.CurrentCommand <> "move" Then
                                 ' The wide circle spans 9 * ډ, starting 5 * ډ left
                                 ' of and above the point.
-                                bitmaps2(CInt(x8 + ډ * 1), CInt(y9 + ډ * 1), CInt(ډ * 9), CInt(ډ * 9))
+                                DrawWideHighlightCircle(CInt(boxLeft + ډ * 1), CInt(boxTop + ډ * 1), CInt(ډ * 9), CInt(ډ * 9))
                             End If
                         Else
                             If SurveyCalculator.ShowMarkers Then
-                                bitmaps2(CInt(x8 + ډ * 1), CInt(y9 + ډ * 1), CInt(ډ * 9), CInt(ډ * 9))
+                                DrawWideHighlightCircle(CInt(boxLeft + ډ * 1), CInt(boxTop + ډ * 1), CInt(ډ * 9), CInt(ډ * 9))
                             End If
                         End If
-                        test1 = True
-                        x2 = x7
-                        y2 = y7
-                        result = RoundingModule.SideShotNames(x7, y7)
+                        found = True
+                        shotRow = row
+                        shotStation = station
+                        hitName = RoundingModule.SideShotNames(row, station)
                         ' Jump straight to the return so an earlier hit is never replaced by a
                         ' later one.
                         GoTo 16
                     End If
 
-                Next x7
-            Next y7
+                Next row
+            Next station
 
         End If
 
 16:
 
-        Return test1
+        Return found
 
     End Function
-    Public Sub drawline1(ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer)
+    Public Sub DrawRedHighlightLine(ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer)
 
 
         ' Drawing goes to a fresh Graphics for the form surface and is not kept, so the next
@@ -79,19 +79,19 @@ Partial Public Class MainForm
         SurveyCalculator.SelectionGraphics.DrawLine(SurveyCalculator.IndianRedPen, x1, y1, x2, y2)
 
     End Sub
-    Public Sub drawline2(ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer)
+    Public Sub DrawHighlightLine(ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer)
         If SurveyCalculator.SelectionGraphics IsNot Nothing Then SurveyCalculator.SelectionGraphics.Dispose()
         SurveyCalculator.SelectionGraphics = Me.CreateGraphics
         SurveyCalculator.SelectionGraphics.DrawLine(SurveyCalculator.MagentaPen, x1, y1, x2, y2)
     End Sub
-    Public Sub bitmaps(ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer)
+    Public Sub DrawHighlightCircle(ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer)
 
         If SurveyCalculator.SelectionGraphics IsNot Nothing Then SurveyCalculator.SelectionGraphics.Dispose()
         SurveyCalculator.SelectionGraphics = Me.CreateGraphics
         SurveyCalculator.SelectionGraphics.DrawEllipse(SurveyCalculator.MagentaPen, x1, y1, x2, y2)
 
     End Sub
-    Public Sub bitmaps2(ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer)
+    Public Sub DrawWideHighlightCircle(ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer)
         If SurveyCalculator.SelectionGraphics IsNot Nothing Then SurveyCalculator.SelectionGraphics.Dispose()
         SurveyCalculator.SelectionGraphics = Me.CreateGraphics
         SurveyCalculator.SelectionGraphics.DrawEllipse(SurveyCalculator.MagentaPenWide, x1, y1, x2, y2)
@@ -131,203 +131,203 @@ Partial Public Class MainForm
     ''' area, 1 for a plot, 2 for a hole) and x2 its index. On a miss it returns False and leaves x2
     ''' and y2 unchanged.
     ''' </summary>
-    Function HitTestParcel(ByVal x1 As Integer, ByVal y1 As Integer, ByRef x2 As Integer, ByRef y2 As Integer, ByVal result2 As Boolean) As Boolean
+    Function HitTestParcel(ByVal tapX As Integer, ByVal tapY As Integer, ByRef x2 As Integer, ByRef y2 As Integer, ByVal flag As Boolean) As Boolean
         '------------------------------------------------------------
-        Dim x As Integer
-        Dim y As Integer
+        Dim parcel As Integer
+        Dim vertex As Integer
         Dim result As Boolean
-        Dim x3 As Double
-        Dim x4 As Double
-        Dim x5 As Double
-        Dim y3 As Double
-        Dim y4 As Double
-        Dim y5 As Double
+        Dim boxLeft As Double
+        Dim vertexX As Double
+        Dim boxRight As Double
+        Dim boxTop As Double
+        Dim vertexY As Double
+        Dim boxBottom As Double
 
-        For x = 1 To SurveyCalculator.ib 'check เลือกพื้นทั้งหมดแล้วกดลบ
-            x3 = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ik(x) - SurveyCalculator.ޏ))
-            y3 = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ij(x) - SurveyCalculator.ސ))
-            ' Unlike HitTestStation, this box is a fixed 20 pixels and is not scaled by ډ.
-            x3 = x3 - 6
-            y3 = y3 - 6
-            x5 = x3 + 20
-            y5 = y3 + 20
+        For parcel = 1 To SurveyCalculator.ib 'check เลือกพื้นทั้งหมดแล้วกดลบ
+            boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ik(parcel) - SurveyCalculator.ޏ))
+            boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ij(parcel) - SurveyCalculator.ސ))
+            ' Unlike HitTestSideShot, this box is a fixed 20 pixels and is not scaled by ډ.
+            boxLeft = boxLeft - 6
+            boxTop = boxTop - 6
+            boxRight = boxLeft + 20
+            boxBottom = boxTop + 20
 
-            If ((x1 > x3 And x1 < x5) Or (x1 < x3 And x1 > x5)) And ((y1 > y3 And y1 < y5) Or (y1 < y3 And y1 > y5)) Then
+            If ((tapX > boxLeft And tapX < boxRight) Or (tapX < boxLeft And tapX > boxRight)) And ((tapY > boxTop And tapY < boxBottom) Or (tapY < boxTop And tapY > boxBottom)) Then
                 ' Outside the plot-building modes, the start marker and its lines are drawn for
                 ' any active hit. Inside them, drawing waits until ShowMarkers is set and the mode is not
                 ' "move".
                 If SurveyCalculator.CurrentCommand <> "total" And SurveyCalculator.CurrentCommand <> "seperate" And SurveyCalculator.CurrentCommand <> "remain" Then
-                    If SurveyCalculator.ࢠ(x) <> 0 Then
-                        bitmaps(CInt(x3 + 1), CInt(y3 + 1), 9, 9)
+                    If SurveyCalculator.ࢠ(parcel) <> 0 Then
+                        DrawHighlightCircle(CInt(boxLeft + 1), CInt(boxTop + 1), 9, 9)
                     End If
-                    For y = 1 To SurveyCalculator.ic(x)
-                        x4 = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ie(x, y) - SurveyCalculator.ޏ))
-                        y4 = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.id(x, y) - SurveyCalculator.ސ))
+                    For vertex = 1 To SurveyCalculator.ic(parcel)
+                        vertexX = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ie(parcel, vertex) - SurveyCalculator.ޏ))
+                        vertexY = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.id(parcel, vertex) - SurveyCalculator.ސ))
                         ' Boundary lines use the IndianRed pen in "delplang" mode and the magenta
                         ' pen otherwise.
                         If SurveyCalculator.CurrentCommand = "delplang" Then
-                            If SurveyCalculator.ࢠ(x) <> 0 Then
+                            If SurveyCalculator.ࢠ(parcel) <> 0 Then
                                 ' Lines run from the marker's screen point, since x3 + 6 undoes
                                 ' the box offset.
-                                drawline1(CInt(x3 + 6), CInt(y3 + 6), CInt(x4), CInt(y4))
+                                DrawRedHighlightLine(CInt(boxLeft + 6), CInt(boxTop + 6), CInt(vertexX), CInt(vertexY))
                             End If
                         Else
-                            If SurveyCalculator.ࢠ(x) <> 0 Then
-                                drawline2(CInt(x3 + 6), CInt(y3 + 6), CInt(x4), CInt(y4))
+                            If SurveyCalculator.ࢠ(parcel) <> 0 Then
+                                DrawHighlightLine(CInt(boxLeft + 6), CInt(boxTop + 6), CInt(vertexX), CInt(vertexY))
                             End If
                         End If
-                    Next y
+                    Next vertex
                 Else
                     If SurveyCalculator.ShowMarkers Then
                         If SurveyCalculator.CurrentCommand <> "move" Then
-                            If SurveyCalculator.ࢠ(x) <> 0 And SurveyCalculator.areaselect(x) <> 0 Then
-                                bitmaps(CInt(x3 + 1), CInt(y3 + 1), 9, 9)
+                            If SurveyCalculator.ࢠ(parcel) <> 0 And SurveyCalculator.areaselect(parcel) <> 0 Then
+                                DrawHighlightCircle(CInt(boxLeft + 1), CInt(boxTop + 1), 9, 9)
                             End If
-                            For y = 1 To SurveyCalculator.ic(x)
-                                x4 = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ie(x, y) - SurveyCalculator.ޏ))
-                                y4 = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.id(x, y) - SurveyCalculator.ސ))
+                            For vertex = 1 To SurveyCalculator.ic(parcel)
+                                vertexX = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ie(parcel, vertex) - SurveyCalculator.ޏ))
+                                vertexY = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.id(parcel, vertex) - SurveyCalculator.ސ))
                                 If SurveyCalculator.CurrentCommand = "delplang" Then
-                                    If SurveyCalculator.ࢠ(x) <> 0 Then
-                                        drawline1(CInt(x3 + 6), CInt(y3 + 6), CInt(x4), CInt(y4))
+                                    If SurveyCalculator.ࢠ(parcel) <> 0 Then
+                                        DrawRedHighlightLine(CInt(boxLeft + 6), CInt(boxTop + 6), CInt(vertexX), CInt(vertexY))
                                     End If
                                 Else
-                                    If SurveyCalculator.ࢠ(x) <> 0 Then
-                                        drawline2(CInt(x3 + 6), CInt(y3 + 6), CInt(x4), CInt(y4))
+                                    If SurveyCalculator.ࢠ(parcel) <> 0 Then
+                                        DrawHighlightLine(CInt(boxLeft + 6), CInt(boxTop + 6), CInt(vertexX), CInt(vertexY))
                                     End If
                                 End If
-                            Next y
+                            Next vertex
                         End If
                     End If
                 End If
 
                 ' An area that is hit but not both active and selected still gets its highlight
                 ' drawn, yet the scan goes on to later areas, plots and holes.
-                If SurveyCalculator.ࢠ(x) <> 0 And SurveyCalculator.areaselect(x) <> 0 Then
+                If SurveyCalculator.ࢠ(parcel) <> 0 And SurveyCalculator.areaselect(parcel) <> 0 Then
                     result = True
                     y2 = 3
-                    x2 = x
+                    x2 = parcel
                     GoTo 27
                 End If
             End If
-        Next x
+        Next parcel
 
-        For x = 1 To SurveyCalculator.ࡰ
-            x3 = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࡻ(x) - SurveyCalculator.ޏ))
-            y3 = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࡺ(x) - SurveyCalculator.ސ))
-            x3 = x3 - 6
-            y3 = y3 - 6
-            x5 = x3 + 20
-            y5 = y3 + 20
+        For parcel = 1 To SurveyCalculator.ࡰ
+            boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࡻ(parcel) - SurveyCalculator.ޏ))
+            boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࡺ(parcel) - SurveyCalculator.ސ))
+            boxLeft = boxLeft - 6
+            boxTop = boxTop - 6
+            boxRight = boxLeft + 20
+            boxBottom = boxTop + 20
 
-            If ((x1 > x3 And x1 < x5) Or (x1 < x3 And x1 > x5)) And ((y1 > y3 And y1 < y5) Or (y1 < y3 And y1 > y5)) Then
+            If ((tapX > boxLeft And tapX < boxRight) Or (tapX < boxLeft And tapX > boxRight)) And ((tapY > boxTop And tapY < boxBottom) Or (tapY < boxTop And tapY > boxBottom)) Then
                 If SurveyCalculator.CurrentCommand <> "total" And SurveyCalculator.CurrentCommand <> "seperate" And SurveyCalculator.CurrentCommand <> "remain" Then
-                    If SurveyCalculator.iu(x) <> 0 Then
-                        bitmaps(CInt(x3 + 1), CInt(y3 + 1), 9, 9)
+                    If SurveyCalculator.iu(parcel) <> 0 Then
+                        DrawHighlightCircle(CInt(boxLeft + 1), CInt(boxTop + 1), 9, 9)
                     End If
-                    For y = 1 To SurveyCalculator.ࡱ(x)
-                        x4 = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࡴ(x, y) - SurveyCalculator.ޏ))
-                        y4 = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࡳ(x, y) - SurveyCalculator.ސ))
+                    For vertex = 1 To SurveyCalculator.ࡱ(parcel)
+                        vertexX = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࡴ(parcel, vertex) - SurveyCalculator.ޏ))
+                        vertexY = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࡳ(parcel, vertex) - SurveyCalculator.ސ))
                         If SurveyCalculator.CurrentCommand = "delplang" Then
-                            If SurveyCalculator.iu(x) <> 0 Then
-                                drawline1(CInt(x3 + 6), CInt(y3 + 6), CInt(x4), CInt(y4))
+                            If SurveyCalculator.iu(parcel) <> 0 Then
+                                DrawRedHighlightLine(CInt(boxLeft + 6), CInt(boxTop + 6), CInt(vertexX), CInt(vertexY))
                             End If
                         Else
-                            If SurveyCalculator.iu(x) <> 0 Then
-                                drawline2(CInt(x3 + 6), CInt(y3 + 6), CInt(x4), CInt(y4))
+                            If SurveyCalculator.iu(parcel) <> 0 Then
+                                DrawHighlightLine(CInt(boxLeft + 6), CInt(boxTop + 6), CInt(vertexX), CInt(vertexY))
                             End If
                         End If
-                    Next y
+                    Next vertex
                 Else
                     If SurveyCalculator.ShowMarkers Then
                         If SurveyCalculator.CurrentCommand <> "move" Then
-                            If SurveyCalculator.iu(x) <> 0 And SurveyCalculator.selectlang(x) <> 0 Then
-                                bitmaps(CInt(x3 + 1), CInt(y3 + 1), 9, 9)
+                            If SurveyCalculator.iu(parcel) <> 0 And SurveyCalculator.selectlang(parcel) <> 0 Then
+                                DrawHighlightCircle(CInt(boxLeft + 1), CInt(boxTop + 1), 9, 9)
                             End If
-                            For y = 1 To SurveyCalculator.ࡱ(x)
-                                x4 = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࡴ(x, y) - SurveyCalculator.ޏ))
-                                y4 = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࡳ(x, y) - SurveyCalculator.ސ))
+                            For vertex = 1 To SurveyCalculator.ࡱ(parcel)
+                                vertexX = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࡴ(parcel, vertex) - SurveyCalculator.ޏ))
+                                vertexY = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࡳ(parcel, vertex) - SurveyCalculator.ސ))
                                 If SurveyCalculator.CurrentCommand = "delplang" Then
-                                    If SurveyCalculator.iu(x) <> 0 Then
-                                        drawline1(CInt(x3 + 6), CInt(y3 + 6), CInt(x4), CInt(y4))
+                                    If SurveyCalculator.iu(parcel) <> 0 Then
+                                        DrawRedHighlightLine(CInt(boxLeft + 6), CInt(boxTop + 6), CInt(vertexX), CInt(vertexY))
                                     End If
                                 Else
-                                    If SurveyCalculator.iu(x) <> 0 Then
-                                        drawline2(CInt(x3 + 6), CInt(y3 + 6), CInt(x4), CInt(y4))
+                                    If SurveyCalculator.iu(parcel) <> 0 Then
+                                        DrawHighlightLine(CInt(boxLeft + 6), CInt(boxTop + 6), CInt(vertexX), CInt(vertexY))
                                     End If
                                 End If
-                            Next y
+                            Next vertex
                         End If
                     End If
                 End If
 
                 ' A plot counts as a hit only when it is both active and selected.
-                If SurveyCalculator.iu(x) <> 0 And SurveyCalculator.selectlang(x) <> 0 Then
+                If SurveyCalculator.iu(parcel) <> 0 And SurveyCalculator.selectlang(parcel) <> 0 Then
                     result = True
                     y2 = 1
-                    x2 = x
+                    x2 = parcel
                     GoTo 27
                 End If
             End If
-        Next x
+        Next parcel
 
-        For x = 1 To SurveyCalculator.ࡿ
-            x3 = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࢉ(x) - SurveyCalculator.ޏ))
-            y3 = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ia(x) - SurveyCalculator.ސ))
-            x3 = x3 - 6
-            y3 = y3 - 6
-            x5 = x3 + 20
-            y5 = y3 + 20
+        For parcel = 1 To SurveyCalculator.ࡿ
+            boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࢉ(parcel) - SurveyCalculator.ޏ))
+            boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ia(parcel) - SurveyCalculator.ސ))
+            boxLeft = boxLeft - 6
+            boxTop = boxTop - 6
+            boxRight = boxLeft + 20
+            boxBottom = boxTop + 20
 
-            If ((x1 > x3 And x1 < x5) Or (x1 < x3 And x1 > x5)) And ((y1 > y3 And y1 < y5) Or (y1 < y3 And y1 > y5)) Then
+            If ((tapX > boxLeft And tapX < boxRight) Or (tapX < boxLeft And tapX > boxRight)) And ((tapY > boxTop And tapY < boxBottom) Or (tapY < boxTop And tapY > boxBottom)) Then
                 If SurveyCalculator.CurrentCommand <> "total" And SurveyCalculator.CurrentCommand <> "seperate" And SurveyCalculator.CurrentCommand <> "remain" Then
-                    If SurveyCalculator.it(x) <> 0 And SurveyCalculator.ࢄ(x) <> 0 Then
-                        bitmaps(CInt(x3 + 1), CInt(y3 + 1), 9, 9)
+                    If SurveyCalculator.it(parcel) <> 0 And SurveyCalculator.ࢄ(parcel) <> 0 Then
+                        DrawHighlightCircle(CInt(boxLeft + 1), CInt(boxTop + 1), 9, 9)
                     End If
-                    For y = 1 To SurveyCalculator.ࢀ(x)
-                        x4 = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࢂ(x, y) - SurveyCalculator.ޏ))
-                        y4 = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࢁ(x, y) - SurveyCalculator.ސ))
+                    For vertex = 1 To SurveyCalculator.ࢀ(parcel)
+                        vertexX = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࢂ(parcel, vertex) - SurveyCalculator.ޏ))
+                        vertexY = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࢁ(parcel, vertex) - SurveyCalculator.ސ))
                         If SurveyCalculator.CurrentCommand = "delplang" Then
-                            If SurveyCalculator.it(x) <> 0 Then
-                                drawline1(CInt(x3 + 6), CInt(y3 + 6), CInt(x4), CInt(y4))
+                            If SurveyCalculator.it(parcel) <> 0 Then
+                                DrawRedHighlightLine(CInt(boxLeft + 6), CInt(boxTop + 6), CInt(vertexX), CInt(vertexY))
                             End If
                         Else
-                            If SurveyCalculator.it(x) <> 0 Then
-                                drawline2(CInt(x3 + 6), CInt(y3 + 6), CInt(x4), CInt(y4))
+                            If SurveyCalculator.it(parcel) <> 0 Then
+                                DrawHighlightLine(CInt(boxLeft + 6), CInt(boxTop + 6), CInt(vertexX), CInt(vertexY))
                             End If
                         End If
-                    Next y
+                    Next vertex
                 Else
                     If SurveyCalculator.ShowMarkers Then
                         If SurveyCalculator.CurrentCommand <> "move" Then
-                            If SurveyCalculator.it(x) <> 0 And SurveyCalculator.ࢄ(x) <> 0 Then
-                                bitmaps(CInt(x3 + 1), CInt(y3 + 1), 9, 9)
+                            If SurveyCalculator.it(parcel) <> 0 And SurveyCalculator.ࢄ(parcel) <> 0 Then
+                                DrawHighlightCircle(CInt(boxLeft + 1), CInt(boxTop + 1), 9, 9)
                             End If
-                            For y = 1 To SurveyCalculator.ࢀ(x)
-                                x4 = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࢂ(x, y) - SurveyCalculator.ޏ))
-                                y4 = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࢁ(x, y) - SurveyCalculator.ސ))
+                            For vertex = 1 To SurveyCalculator.ࢀ(parcel)
+                                vertexX = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࢂ(parcel, vertex) - SurveyCalculator.ޏ))
+                                vertexY = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࢁ(parcel, vertex) - SurveyCalculator.ސ))
                                 If SurveyCalculator.CurrentCommand = "delplang" Then
-                                    If SurveyCalculator.it(x) <> 0 Then
-                                        drawline1(CInt(x3 + 6), CInt(y3 + 6), CInt(x4), CInt(y4))
+                                    If SurveyCalculator.it(parcel) <> 0 Then
+                                        DrawRedHighlightLine(CInt(boxLeft + 6), CInt(boxTop + 6), CInt(vertexX), CInt(vertexY))
                                     End If
                                 Else
-                                    If SurveyCalculator.it(x) <> 0 Then
-                                        drawline2(CInt(x3 + 6), CInt(y3 + 6), CInt(x4), CInt(y4))
+                                    If SurveyCalculator.it(parcel) <> 0 Then
+                                        DrawHighlightLine(CInt(boxLeft + 6), CInt(boxTop + 6), CInt(vertexX), CInt(vertexY))
                                     End If
                                 End If
-                            Next y
+                            Next vertex
                         End If
                     End If
                 End If
 
                 ' A hole counts only when it is set and has a nonzero pendstart.
-                If SurveyCalculator.it(x) <> 0 AndAlso SurveyCalculator.ࢄ(x) <> 0 Then
+                If SurveyCalculator.it(parcel) <> 0 AndAlso SurveyCalculator.ࢄ(parcel) <> 0 Then
                     result = True
                     y2 = 2
-                    x2 = x
+                    x2 = parcel
                     GoTo 27
                 End If
             End If
-        Next x
+        Next parcel
 
 
 27:

@@ -68,31 +68,31 @@ Partial Public Class MainForm
             Me.Label1.Text = ""
             Me.Label2.Text = ""
 
-            Dim bm11 As New Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("lanrenix.psta.gif"))
-            Me.picAskStep1.Image = bm11
-            Dim bm12 As New Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("lanrenix.pback.gif"))
-            Me.picAskStep2.Image = bm12
-            Dim bm13 As New Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("lanrenix.pfore.gif"))
-            Me.picAskStep3.Image = bm13
-            Dim bm14 As New Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("lanrenix.rensarel.jpg"))
-            Me.PictureBox41.Image = bm14
-            Dim bm15 As New Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("lanrenix.north.jpg"))
-            Me.PictureBox42.Image = bm15
-            Dim bm16 As New Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("lanrenix.move.jpg"))
-            Me.PictureBox43.Image = bm16
-            Dim bm17 As New Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("lanrenix.locked.jpg"))
-            Me.PictureBox44.Image = bm17
+            Dim stationImage As New Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("lanrenix.psta.gif"))
+            Me.picAskStep1.Image = stationImage
+            Dim backsightImage As New Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("lanrenix.pback.gif"))
+            Me.picAskStep2.Image = backsightImage
+            Dim foresightImage As New Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("lanrenix.pfore.gif"))
+            Me.picAskStep3.Image = foresightImage
+            Dim rensarelImage As New Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("lanrenix.rensarel.jpg"))
+            Me.PictureBox41.Image = rensarelImage
+            Dim northImage As New Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("lanrenix.north.jpg"))
+            Me.PictureBox42.Image = northImage
+            Dim moveImage As New Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("lanrenix.move.jpg"))
+            Me.PictureBox43.Image = moveImage
+            Dim lockedImage As New Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("lanrenix.locked.jpg"))
+            Me.PictureBox44.Image = lockedImage
 
             If System.Environment.OSVersion.Version.Major >= 5 Then
                 Button9.Enabled = True
             End If
 
-            getstatus()
+            LoadLevelOrder()
             If SurveyCalculator.levelOrder = 0 Then
                 SurveyCalculator.levelOrder = 2
             End If
 
-            getAdmin()
+            LoadAdministratorOnly()
             If SurveyCalculator.administratorOnly <> 0 Then
                 MenuItem7.Checked = False
             Else
@@ -137,7 +137,7 @@ Partial Public Class MainForm
             SurveyCalculator.counter5 = 0
             SurveyCalculator.counter6 = 0
 
-            seteZ()
+            LoadKAndHText()
 
             SurveyCalculator.setting18 = 1
             PanelPenColor.BackColor = Color.Orange
@@ -257,7 +257,7 @@ Partial Public Class MainForm
         addKey.SetValue("EZ", outCmd)
     End Sub
 
-    Public Sub getstatus()
+    Public Sub LoadLevelOrder()
         key = Microsoft.Win32.Registry.CurrentUser
         addKey = key.CreateSubKey("Software\Minnesota\first IDst121")
         SurveyCalculator.levelOrder = CInt(addKey.GetValue("statur121"))
@@ -265,7 +265,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Public Sub setstatus()
+    Public Sub SaveLevelOrder()
 
         key = Microsoft.Win32.Registry.CurrentUser
         addKey = key.CreateSubKey("Software\Minnesota\first IDst121")
@@ -274,7 +274,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Public Sub getAdmin()
+    Public Sub LoadAdministratorOnly()
         key = Microsoft.Win32.Registry.CurrentUser
         addKey = key.CreateSubKey("Software\Minnesota\first IDadmin111")
         SurveyCalculator.administratorOnly = CShort(addKey.GetValue("administrator111"))
@@ -282,7 +282,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Public Sub setAdmin()
+    Public Sub SaveAdministratorOnly()
 
         key = Microsoft.Win32.Registry.CurrentUser
         addKey = key.CreateSubKey("Software\Minnesota\first IDadmin111")
@@ -291,7 +291,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Public Sub seteZ()
+    Public Sub LoadKAndHText()
         key = Microsoft.Win32.Registry.CurrentUser
         addKey = key.CreateSubKey("Software\Minnesota\EZ converted video3")
         RoundingModule.KFactorText = CStr(addKey.GetValue("C1"))
@@ -299,7 +299,7 @@ Partial Public Class MainForm
         addKey.Close()
     End Sub
 
-    Public Sub saveeZ()
+    Public Sub SaveKAndHText()
         key = Microsoft.Win32.Registry.CurrentUser
         addKey = key.CreateSubKey("")
         addKey.SetValue("", RoundingModule.KFactorText)

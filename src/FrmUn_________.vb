@@ -8,7 +8,7 @@ Partial Public Class MainForm
 	''' This method applies any pending fit, zoom, or pan to the shared view fields and records the
 	''' view in history. It then draws each enabled layer in order, with later layers drawn on top.
 	''' </summary>
-	Private Sub OnCanvasPaint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
+	Private Sub MainForm_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
 		Dim found As Boolean
 		Dim firstPart As String, secondPart As String
 		Dim charIndex As Integer, dashPos As Integer
@@ -541,7 +541,7 @@ Partial Public Class MainForm
 										' two fields.
 										SurveyCalculator.InsideFlag = 0
 										SurveyCalculator.BoundaryFlag = 0
-										TestPointInside(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.InsideFlag)
+										TestTotalParcelEdge(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.InsideFlag)
 										' When InsideFlag is 1, only the green offset line is drawn, with
 										' the alternate signs. Otherwise the black base line is
 										' drawn first.
@@ -549,7 +549,7 @@ Partial Public Class MainForm
 											GetQuadrantSignsAlt(SurveyCalculator.CalculateBearing(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
 										Else
 											gr.DrawLine(SurveyCalculator.BlackPenHeavy, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.ScreenX2, SurveyCalculator.ScreenY2)
-											TestPointOnBoundary(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), CShort(RoundingModule.SharedLoopI), SurveyCalculator.BoundaryFlag)
+											TestSeparateParcelEdge(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), CShort(RoundingModule.SharedLoopI), SurveyCalculator.BoundaryFlag)
 											' For BoundaryFlag other than 0 or 1, OffsetX and OffsetY keep the values
 											' left by the previous call.
 											If SurveyCalculator.BoundaryFlag = 0 Then

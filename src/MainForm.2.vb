@@ -95,9 +95,9 @@ Partial Public Class MainForm
     ''' fields around it.
     ''' </summary>
     Dim ScaleFactor As Double = 2
-    Public GridWidth As Integer = 1650
-    Public GridHeight As Integer = 1200
-    Public ClickTolerance As Integer = 150    'How close your're buzzer can click on a dot
+    Public ImageWidth As Integer = 1650
+    Public ImageHeight As Integer = 1200
+    Public ImageDpi As Integer = 150
     'shows the room for error that you're buzzer has in clicking on dots
 
 #End Region

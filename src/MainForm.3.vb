@@ -18,15 +18,15 @@ Partial Public Class MainForm
 
         Select Case result
             Case DialogResult.OK
-                ResetGrid()
+                ClearJobData()
                 menuTotal.Checked = False
                 mnBuatPlangSeparate.Checked = False
                 mnBuatPlangRamim.Checked = False
                 seriesCheck.Checked = False
-                ResultOption.Checked = False
-                CompleteMenuItem.Checked = False
-                TraverseMenuItem.Checked = False
-                chkStep3.Checked = False
+                OpenTraverseJobMenuItem.Checked = False
+                KnownCoordinatesMenuItem.Checked = False
+                ClosedTraverseMenuItem.Checked = False
+                SideShotMenuItem.Checked = False
                 DetailMenuItem.Checked = False
                 table52Check.Checked = False
                 Ԍ.Checked = False
@@ -74,14 +74,14 @@ Partial Public Class MainForm
                 RoundingModule.TraverseKind = CInt(part1)
                 RoundingModule.SideShotFlag = CInt(part2)
                 If RoundingModule.SideShotFlag = 3 Then
-                    chkStep3.Checked = True
+                    SideShotMenuItem.Checked = True
                 End If
                 SurveyCalculator.क़ = CInt(part3)
                 If RoundingModule.TraverseKind = 1 And SurveyCalculator.क़ = 0 Then
-                    TraverseMenuItem.Checked = True
+                    ClosedTraverseMenuItem.Checked = True
                 End If
                 If RoundingModule.TraverseKind = 2 And SurveyCalculator.क़ = 0 Then
-                    ResultOption.Checked = True
+                    OpenTraverseJobMenuItem.Checked = True
                 End If
 
                 If RoundingModule.TraverseKind = 1 Then
@@ -166,7 +166,7 @@ Partial Public Class MainForm
                 line = reader.ReadLine
                 RoundingModule.SideShotStationCount = CInt(line)
                 If RoundingModule.SideShotStationCount > 0 Then
-                    chkStep3.Checked = True
+                    SideShotMenuItem.Checked = True
                     For RoundingModule.SharedLoopJ = 1 To RoundingModule.SideShotStationCount
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
@@ -410,7 +410,7 @@ Partial Public Class MainForm
                 SurveyCalculator.KnownPointCount = CInt(line)
                 RoundingModule.SharedLoopJ = 50
                 If SurveyCalculator.KnownPointCount > 0 Then
-                    CompleteMenuItem.Checked = True
+                    KnownCoordinatesMenuItem.Checked = True
                     For i = 1 To SurveyCalculator.KnownPointCount
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)

@@ -74,19 +74,19 @@ Partial Public Class MainForm
 
     ' Each job form marks its result on one of these items and shows the map again when it closes;
     ' the item opens the form and hides the map.
-    Private Sub TraverseMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TraverseMenuItem.Click
+    Private Sub ClosedTraverseMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClosedTraverseMenuItem.Click
         My.Forms.closet.Visible = True
         Me.Visible = False
         SurveyCalculator.ࡘ = 0
     End Sub
 
-    Private Sub ResultOption_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResultOption.Click
+    Private Sub OpenTraverseJobMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenTraverseJobMenuItem.Click
         My.Forms.OpenTraverseForm.Visible = True
         Me.Visible = False
         SurveyCalculator.ࡘ = 0
     End Sub
 
-    Private Sub chkStep3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkStep3.Click
+    Private Sub SideShotMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SideShotMenuItem.Click
         My.Forms.doa.Visible = True
         Me.Visible = False
         SurveyCalculator.ࡘ = 0
@@ -98,7 +98,7 @@ Partial Public Class MainForm
         SurveyCalculator.ࡘ = 0
     End Sub
 
-    Private Sub CompleteMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CompleteMenuItem.Click
+    Private Sub KnownCoordinatesMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles KnownCoordinatesMenuItem.Click
         My.Forms.ค่าพิกัดฉาก.Visible = True
         Me.Visible = False
         SurveyCalculator.ࡘ = 0

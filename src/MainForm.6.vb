@@ -3,10 +3,10 @@ Partial Public Class MainForm
 
     'Menu
 
-    Public Function HitTestBenchmark(ByVal pointX As Integer, ByVal pointY As Integer, ByRef hitIndex As Integer, ByRef hitLabel As String, ByVal unusedFlag As Boolean) As Boolean
+    Public Function HitTestTraversePoint(ByVal pointX As Integer, ByVal pointY As Integer, ByRef hitIndex As Integer, ByRef hitLabel As String, ByVal unusedFlag As Boolean) As Boolean
         ' Stays False, and hitIndex and hitLabel keep their values, when no layer is on or nothing
         ' is hit.
-        HitTestBenchmark = False
+        HitTestTraversePoint = False
         Dim markRight, markBottom As Double
 
         If SurveyCalculator.PointLayerA = 1 Or SurveyCalculator.PointLayerB = 1 Or SurveyCalculator.PointLayerC = 1 Then
@@ -27,12 +27,12 @@ Partial Public Class MainForm
                 If ((pointX > markLeft And pointX < markRight) Or (pointX < markLeft And pointX > markRight)) And ((pointY > markTop And pointY < markBottom) Or (pointY < markTop And pointY > markBottom)) Then
                     If SurveyCalculator.CurrentCommand = "total" Or SurveyCalculator.CurrentCommand = "seperate" Or SurveyCalculator.CurrentCommand = "remain" Then
                         If SurveyCalculator.ShowMarkers Then
-                            bitmaps2(CInt(markLeft + ډ * 1), CInt(markTop + ډ * 1), CInt(ډ * 9), CInt(ډ * 9))
+                            DrawWideHighlightCircle(CInt(markLeft + ډ * 1), CInt(markTop + ډ * 1), CInt(ډ * 9), CInt(ډ * 9))
                         End If
                     ElseIf SurveyCalculator.CurrentCommand <> "move" Then
-                        bitmaps2(CInt(markLeft + ډ * 1), CInt(markTop + ډ * 1), CInt(ډ * 9), CInt(ډ * 9))
+                        DrawWideHighlightCircle(CInt(markLeft + ډ * 1), CInt(markTop + ډ * 1), CInt(ډ * 9), CInt(ډ * 9))
                     End If
-                    HitTestBenchmark = True
+                    HitTestTraversePoint = True
                     hitIndex = i
                     hitLabel = RoundingModule.TraverseNames(i)
                     ' When boxes overlap, the lowest index wins.

@@ -2,63 +2,63 @@ Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
 
-    Public Sub ComputeExtremes(ByVal intx As Integer, ByVal inting As Integer)
+    Public Sub ComputeExtremes(ByVal rowCount As Integer, ByVal column As Integer)
         Dim firstRow As Integer = 1
 
         ' Unset bounds (0) are seeded from the first point of the column not deleted.
-        Do While firstRow < intx And RoundingModule.MarkerEast(firstRow, inting) = -9999.99999
+        Do While firstRow < rowCount And RoundingModule.MarkerEast(firstRow, column) = -9999.99999
             firstRow += 1
         Loop
-        If RoundingModule.MarkerEast(firstRow, inting) <> -9999.99999 Then
+        If RoundingModule.MarkerEast(firstRow, column) <> -9999.99999 Then
             If SurveyCalculator.MinEast = 0 Then
-                SurveyCalculator.MinEast = RoundingModule.MarkerEast(firstRow, inting)
+                SurveyCalculator.MinEast = RoundingModule.MarkerEast(firstRow, column)
             End If
             If SurveyCalculator.MinNorth = 0 Then
-                SurveyCalculator.MinNorth = RoundingModule.MarkerNorth(firstRow, inting)
+                SurveyCalculator.MinNorth = RoundingModule.MarkerNorth(firstRow, column)
             End If
             If SurveyCalculator.MaxEast = 0 Then
-                SurveyCalculator.MaxEast = RoundingModule.MarkerEast(firstRow, inting)
+                SurveyCalculator.MaxEast = RoundingModule.MarkerEast(firstRow, column)
             End If
             If SurveyCalculator.MaxNorth = 0 Then
-                SurveyCalculator.MaxNorth = RoundingModule.MarkerNorth(firstRow, inting)
+                SurveyCalculator.MaxNorth = RoundingModule.MarkerNorth(firstRow, column)
             End If
         End If
-        For RoundingModule.SharedLoopJ = 1 To intx
-            If RoundingModule.MarkerEast(RoundingModule.SharedLoopJ, inting) <> -9999.99999 Then
-                If RoundingModule.MarkerEast(RoundingModule.SharedLoopJ, inting) >= SurveyCalculator.MaxEast Then
-                    SurveyCalculator.MaxEast = RoundingModule.MarkerEast(RoundingModule.SharedLoopJ, inting)
+        For RoundingModule.SharedLoopJ = 1 To rowCount
+            If RoundingModule.MarkerEast(RoundingModule.SharedLoopJ, column) <> -9999.99999 Then
+                If RoundingModule.MarkerEast(RoundingModule.SharedLoopJ, column) >= SurveyCalculator.MaxEast Then
+                    SurveyCalculator.MaxEast = RoundingModule.MarkerEast(RoundingModule.SharedLoopJ, column)
                 End If
-                If RoundingModule.MarkerEast(RoundingModule.SharedLoopJ, inting) <= SurveyCalculator.MinEast Then
-                    SurveyCalculator.MinEast = RoundingModule.MarkerEast(RoundingModule.SharedLoopJ, inting)
+                If RoundingModule.MarkerEast(RoundingModule.SharedLoopJ, column) <= SurveyCalculator.MinEast Then
+                    SurveyCalculator.MinEast = RoundingModule.MarkerEast(RoundingModule.SharedLoopJ, column)
                 End If
-                If RoundingModule.MarkerNorth(RoundingModule.SharedLoopJ, inting) >= SurveyCalculator.MaxNorth Then
-                    SurveyCalculator.MaxNorth = RoundingModule.MarkerNorth(RoundingModule.SharedLoopJ, inting)
+                If RoundingModule.MarkerNorth(RoundingModule.SharedLoopJ, column) >= SurveyCalculator.MaxNorth Then
+                    SurveyCalculator.MaxNorth = RoundingModule.MarkerNorth(RoundingModule.SharedLoopJ, column)
                 End If
-                If RoundingModule.MarkerNorth(RoundingModule.SharedLoopJ, inting) <= SurveyCalculator.MinNorth Then
-                    SurveyCalculator.MinNorth = RoundingModule.MarkerNorth(RoundingModule.SharedLoopJ, inting)
+                If RoundingModule.MarkerNorth(RoundingModule.SharedLoopJ, column) <= SurveyCalculator.MinNorth Then
+                    SurveyCalculator.MinNorth = RoundingModule.MarkerNorth(RoundingModule.SharedLoopJ, column)
                 End If
             End If
         Next
     End Sub
 
-    Public Sub DrawPoints(ByVal scaleFactor As Double, ByVal offsetX As Double, ByVal offsetY As Double, ByVal dep As System.Drawing.Bitmap, ByVal g As System.Drawing.Graphics, ByVal arg As Integer, ByVal Arg2 As Integer)
+    Public Sub DrawExportPoints(ByVal scaleFactor As Double, ByVal originEast As Double, ByVal originNorth As Double, ByVal image As System.Drawing.Bitmap, ByVal g As System.Drawing.Graphics, ByVal rowCount As Integer, ByVal column As Integer)
         Dim labelFont As System.Drawing.Font
         Dim dotPen As System.Drawing.Pen
-        Dim m As Single
+        Dim sizeScale As Single
         Dim hasDash As Boolean
         Dim charPos As Integer
         Dim dashPos As Integer
         Dim firstPart As String
         Dim secondPart As String
         Dim ch As String
-        m = ClickTolerance / 96
-        labelFont = New System.Drawing.Font("tahoma", 8 * m, System.Drawing.FontStyle.Regular)
-        dotPen = New System.Drawing.Pen(Color.Black, 1 * m)
-        For RoundingModule.SharedLoopJ = 1 To arg
-            If RoundingModule.MarkerEast(RoundingModule.SharedLoopJ, Arg2) <> -9999.99999 And RoundingModule.MarkerNorth(RoundingModule.SharedLoopJ, Arg2) <> -9999.99999 Then
-                SurveyCalculator.ScreenX1 = scaleFactor * (RoundingModule.MarkerEast(RoundingModule.SharedLoopJ, Arg2) - offsetX)
-                SurveyCalculator.ScreenY1 = GridHeight - scaleFactor * (RoundingModule.MarkerNorth(RoundingModule.SharedLoopJ, Arg2) - offsetY)
-                g.DrawEllipse(dotPen, CInt(SurveyCalculator.ScreenX1 - 0.03937007874015748 * ClickTolerance), CInt(SurveyCalculator.ScreenY1 - 0.03937007874015748 * ClickTolerance), CInt(0.07874015748031496 * ClickTolerance), CInt(0.07874015748031496 * ClickTolerance))
+        sizeScale = ImageDpi / 96
+        labelFont = New System.Drawing.Font("tahoma", 8 * sizeScale, System.Drawing.FontStyle.Regular)
+        dotPen = New System.Drawing.Pen(Color.Black, 1 * sizeScale)
+        For RoundingModule.SharedLoopJ = 1 To rowCount
+            If RoundingModule.MarkerEast(RoundingModule.SharedLoopJ, column) <> -9999.99999 And RoundingModule.MarkerNorth(RoundingModule.SharedLoopJ, column) <> -9999.99999 Then
+                SurveyCalculator.ScreenX1 = scaleFactor * (RoundingModule.MarkerEast(RoundingModule.SharedLoopJ, column) - originEast)
+                SurveyCalculator.ScreenY1 = ImageHeight - scaleFactor * (RoundingModule.MarkerNorth(RoundingModule.SharedLoopJ, column) - originNorth)
+                g.DrawEllipse(dotPen, CInt(SurveyCalculator.ScreenX1 - 0.03937007874015748 * ImageDpi), CInt(SurveyCalculator.ScreenY1 - 0.03937007874015748 * ImageDpi), CInt(0.07874015748031496 * ImageDpi), CInt(0.07874015748031496 * ImageDpi))
                 g.DrawEllipse(dotPen, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), 1, 1)
                 charPos = 1
                 firstPart = ""
@@ -66,23 +66,23 @@ Partial Public Class MainForm
                 ch = ""
                 hasDash = False
                 Do While ch <> "-"
-                    ch = Mid(RoundingModule.MarkerNames(RoundingModule.SharedLoopJ, Arg2), charPos, 1)
+                    ch = Mid(RoundingModule.MarkerNames(RoundingModule.SharedLoopJ, column), charPos, 1)
                     If ch = "-" Then
                         dashPos = charPos
                         hasDash = True
-                    ElseIf charPos <= Len(RoundingModule.MarkerNames(RoundingModule.SharedLoopJ, Arg2)) Then
+                    ElseIf charPos <= Len(RoundingModule.MarkerNames(RoundingModule.SharedLoopJ, column)) Then
                         charPos = charPos + 1
                     Else
                         Exit Do
                     End If
                 Loop
                 If hasDash Then
-                    firstPart = RoundingModule.MarkerNames(RoundingModule.SharedLoopJ, Arg2).Substring(0, dashPos - 1)
-                    secondPart = Mid(RoundingModule.MarkerNames(RoundingModule.SharedLoopJ, Arg2), dashPos + 1, Len(RoundingModule.MarkerNames(RoundingModule.SharedLoopJ, Arg2)) - dashPos)
-                    g.DrawString(firstPart, labelFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + SurveyCalculator.MarkerLabelDx(RoundingModule.SharedLoopJ, Arg2) * m, SurveyCalculator.ScreenY1 + SurveyCalculator.MarkerLabelDy(RoundingModule.SharedLoopJ, Arg2) * m, SurveyCalculator.CenterStringFormat)
-                    g.DrawString(secondPart, labelFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + SurveyCalculator.MarkerLabelDx(RoundingModule.SharedLoopJ, Arg2) * m - 1 * m, SurveyCalculator.ScreenY1 + SurveyCalculator.MarkerLabelDy(RoundingModule.SharedLoopJ, Arg2) * m + 10 * m, SurveyCalculator.CenterStringFormat)
+                    firstPart = RoundingModule.MarkerNames(RoundingModule.SharedLoopJ, column).Substring(0, dashPos - 1)
+                    secondPart = Mid(RoundingModule.MarkerNames(RoundingModule.SharedLoopJ, column), dashPos + 1, Len(RoundingModule.MarkerNames(RoundingModule.SharedLoopJ, column)) - dashPos)
+                    g.DrawString(firstPart, labelFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + SurveyCalculator.MarkerLabelDx(RoundingModule.SharedLoopJ, column) * sizeScale, SurveyCalculator.ScreenY1 + SurveyCalculator.MarkerLabelDy(RoundingModule.SharedLoopJ, column) * sizeScale, SurveyCalculator.CenterStringFormat)
+                    g.DrawString(secondPart, labelFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + SurveyCalculator.MarkerLabelDx(RoundingModule.SharedLoopJ, column) * sizeScale - 1 * sizeScale, SurveyCalculator.ScreenY1 + SurveyCalculator.MarkerLabelDy(RoundingModule.SharedLoopJ, column) * sizeScale + 10 * sizeScale, SurveyCalculator.CenterStringFormat)
                 Else
-                    g.DrawString(RoundingModule.MarkerNames(RoundingModule.SharedLoopJ, Arg2), labelFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + SurveyCalculator.MarkerLabelDx(RoundingModule.SharedLoopJ, Arg2) * m, SurveyCalculator.ScreenY1 + SurveyCalculator.MarkerLabelDy(RoundingModule.SharedLoopJ, Arg2) * m, SurveyCalculator.CenterStringFormat)
+                    g.DrawString(RoundingModule.MarkerNames(RoundingModule.SharedLoopJ, column), labelFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1 + SurveyCalculator.MarkerLabelDx(RoundingModule.SharedLoopJ, column) * sizeScale, SurveyCalculator.ScreenY1 + SurveyCalculator.MarkerLabelDy(RoundingModule.SharedLoopJ, column) * sizeScale, SurveyCalculator.CenterStringFormat)
                 End If
             End If
         Next
@@ -90,17 +90,17 @@ Partial Public Class MainForm
         dotPen.Dispose()
     End Sub
 
-    Public Function ToThaiDigits(ByVal aa As String) As Object
-        Dim og, th As Long
-        Dim da As String = ""
-        th = Len(aa)
-        For og = 1 To th
-            Dim oc As String
-            oc = Mid(aa, og, 1)
-            oc = ToThaiDigit(oc)
-            da += oc
+    Public Function ToThaiDigits(ByVal source As String) As Object
+        Dim charIndex, textLength As Long
+        Dim result As String = ""
+        textLength = Len(source)
+        For charIndex = 1 To textLength
+            Dim ch As String
+            ch = Mid(source, charIndex, 1)
+            ch = ToThaiDigit(ch)
+            result += ch
         Next
-        Return da
+        Return result
     End Function
 
     Public Function ToThaiDigit(ByVal aa As String) As Object
@@ -131,48 +131,6 @@ Partial Public Class MainForm
     End Function
 
     Protected Overrides Sub OnPaintBackground(ByVal pevent As System.Windows.Forms.PaintEventArgs)
-    End Sub
-
-    Private Sub ReservedHandler01(ByVal sender As Object, ByVal e As System.EventArgs)
-    End Sub
-
-    Private Sub ReservedHandler02(ByVal sender As Object, ByVal e As System.EventArgs)
-    End Sub
-
-    Private Sub ReservedHandler03(ByVal sender As Object, ByVal e As System.EventArgs)
-    End Sub
-
-    Private Sub ReservedHandler04(ByVal sender As Object, ByVal e As System.EventArgs)
-    End Sub
-
-    Private Sub ReservedHandler05(ByVal sender As Object, ByVal e As System.EventArgs)
-    End Sub
-
-    Private Sub ReservedHandler06(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
-    End Sub
-
-    Private Sub ReservedHandler07(ByVal sender As Object, ByVal e As System.EventArgs)
-    End Sub
-
-    Private Sub ReservedHandler08(ByVal sender As Object, ByVal e As System.EventArgs)
-    End Sub
-
-    Private Sub ReservedHandler09(ByVal sender As Object, ByVal e As System.EventArgs)
-    End Sub
-
-    Private Sub ReservedHandler10(ByVal sender As Object, ByVal e As System.EventArgs)
-    End Sub
-
-    Private Sub ReservedHandler11(ByVal sender As Object, ByVal e As System.EventArgs)
-    End Sub
-
-    Private Sub ReservedHandler12(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
-    End Sub
-
-    Private Sub ReservedHandler13(ByVal sender As Object, ByVal e As System.EventArgs)
-    End Sub
-
-    Private Sub ReservedHandler14(ByVal sender As Object, ByVal e As System.EventArgs)
     End Sub
 
     Private Sub HighlightInputOnEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles UnitComboBox.GotFocus
@@ -212,7 +170,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub RefreshItemList(ByVal sender As Object, ByVal e As System.EventArgs) Handles pinSearchTextBox.GotFocus
+    Private Sub pinSearchTextBox_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles pinSearchTextBox.GotFocus
         Dim i As Integer
         Dim col As Integer
         SoftInputPanel.Enabled = True
@@ -220,8 +178,8 @@ Partial Public Class MainForm
 
         If RoundingModule.TraverseCount > 1 Then
             For i = 1 To RoundingModule.TraverseCount
-                If Not itemList.Items.Contains(RoundingModule.TraverseNames(i - 1)) Then
-                    itemList.Items.Add(RoundingModule.TraverseNames(i - 1))
+                If Not allPinsList.Items.Contains(RoundingModule.TraverseNames(i - 1)) Then
+                    allPinsList.Items.Add(RoundingModule.TraverseNames(i - 1))
                 End If
             Next
         End If
@@ -230,8 +188,8 @@ Partial Public Class MainForm
             For col = 1 To RoundingModule.SideShotStationCount
                 If RoundingModule.ShotsPerStation(col) > 0 Then
                     For i = 1 To RoundingModule.ShotsPerStation(col)
-                        If Not itemList.Items.Contains(RoundingModule.SideShotNames(i - 1, col)) Then
-                            itemList.Items.Add(RoundingModule.SideShotNames(i - 1, col))
+                        If Not allPinsList.Items.Contains(RoundingModule.SideShotNames(i - 1, col)) Then
+                            allPinsList.Items.Add(RoundingModule.SideShotNames(i - 1, col))
                         End If
                     Next
                 End If
@@ -242,8 +200,8 @@ Partial Public Class MainForm
             For col = 1 To RoundingModule.TieSetupCount
                 If RoundingModule.TiesPerSetup(col) > 0 Then
                     For i = 1 To RoundingModule.TiesPerSetup(col)
-                        If Not itemList.Items.Contains(RoundingModule.MarkerNames(i - 1, col)) Then
-                            itemList.Items.Add(RoundingModule.MarkerNames(i - 1, col))
+                        If Not allPinsList.Items.Contains(RoundingModule.MarkerNames(i - 1, col)) Then
+                            allPinsList.Items.Add(RoundingModule.MarkerNames(i - 1, col))
                         End If
                     Next
                 End If
@@ -254,8 +212,8 @@ Partial Public Class MainForm
         If SurveyCalculator.PlacedPointCount > 1 Then
             For i = 1 To SurveyCalculator.PlacedPointCount - 1
                 If RoundingModule.MarkerNorth(i, col) <> -9999.99999 Then
-                    If Not itemList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
-                        itemList.Items.Add(RoundingModule.MarkerNames(i, col))
+                    If Not allPinsList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
+                        allPinsList.Items.Add(RoundingModule.MarkerNames(i, col))
                     End If
                 End If
             Next
@@ -265,8 +223,8 @@ Partial Public Class MainForm
         If SurveyCalculator.PerpPointCount > 1 Then
             For i = 1 To SurveyCalculator.PerpPointCount - 1
                 If RoundingModule.MarkerNorth(i, col) <> -9999.99999 Then
-                    If Not itemList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
-                        itemList.Items.Add(RoundingModule.MarkerNames(i, col))
+                    If Not allPinsList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
+                        allPinsList.Items.Add(RoundingModule.MarkerNames(i, col))
                     End If
                 End If
             Next
@@ -276,8 +234,8 @@ Partial Public Class MainForm
         If SurveyCalculator.IntervalPointCount > 1 Then
             For i = 1 To SurveyCalculator.IntervalPointCount - 1
                 If RoundingModule.MarkerNorth(i, col) <> -9999.99999 Then
-                    If Not itemList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
-                        itemList.Items.Add(RoundingModule.MarkerNames(i, col))
+                    If Not allPinsList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
+                        allPinsList.Items.Add(RoundingModule.MarkerNames(i, col))
                     End If
                 End If
             Next
@@ -287,8 +245,8 @@ Partial Public Class MainForm
         If SurveyCalculator.WalkPointCount > 1 Then
             For i = 1 To SurveyCalculator.WalkPointCount - 1
                 If RoundingModule.MarkerNorth(i, col) <> -9999.99999 Then
-                    If Not itemList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
-                        itemList.Items.Add(RoundingModule.MarkerNames(i, col))
+                    If Not allPinsList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
+                        allPinsList.Items.Add(RoundingModule.MarkerNames(i, col))
                     End If
                 End If
             Next
@@ -298,8 +256,8 @@ Partial Public Class MainForm
         If SurveyCalculator.AngDistPointCount > 1 Then
             For i = 1 To SurveyCalculator.AngDistPointCount - 1
                 If RoundingModule.MarkerNorth(i, col) <> -9999.99999 Then
-                    If Not itemList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
-                        itemList.Items.Add(RoundingModule.MarkerNames(i, col))
+                    If Not allPinsList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
+                        allPinsList.Items.Add(RoundingModule.MarkerNames(i, col))
                     End If
                 End If
             Next
@@ -309,8 +267,8 @@ Partial Public Class MainForm
         If SurveyCalculator.AzDistPointCount > 1 Then
             For i = 1 To SurveyCalculator.AzDistPointCount - 1
                 If RoundingModule.MarkerNorth(i, col) <> -9999.99999 Then
-                    If Not itemList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
-                        itemList.Items.Add(RoundingModule.MarkerNames(i, col))
+                    If Not allPinsList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
+                        allPinsList.Items.Add(RoundingModule.MarkerNames(i, col))
                     End If
                 End If
             Next
@@ -321,8 +279,8 @@ Partial Public Class MainForm
             col = 55
             For i = 1 To SurveyCalculator.DistDistPointCount - 1
                 If RoundingModule.MarkerNorth(i, col) <> -9999.99999 Then
-                    If Not itemList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
-                        itemList.Items.Add(RoundingModule.MarkerNames(i, col))
+                    If Not allPinsList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
+                        allPinsList.Items.Add(RoundingModule.MarkerNames(i, col))
                     End If
                 End If
             Next
@@ -332,8 +290,8 @@ Partial Public Class MainForm
         If SurveyCalculator.SplitOnePointCount > 1 Then
             For i = 1 To SurveyCalculator.SplitOnePointCount - 1
                 If RoundingModule.MarkerNorth(i, col) <> -9999.99999 Then
-                    If Not itemList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
-                        itemList.Items.Add(RoundingModule.MarkerNames(i, col))
+                    If Not allPinsList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
+                        allPinsList.Items.Add(RoundingModule.MarkerNames(i, col))
                     End If
                 End If
             Next
@@ -343,8 +301,8 @@ Partial Public Class MainForm
         If SurveyCalculator.SplitTwoPointCount > 1 Then
             For i = 1 To SurveyCalculator.SplitTwoPointCount - 1
                 If RoundingModule.MarkerNorth(i, col) <> -9999.99999 Then
-                    If Not itemList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
-                        itemList.Items.Add(RoundingModule.MarkerNames(i, col))
+                    If Not allPinsList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
+                        allPinsList.Items.Add(RoundingModule.MarkerNames(i, col))
                     End If
                 End If
             Next
@@ -353,8 +311,8 @@ Partial Public Class MainForm
         col = 50
         If SurveyCalculator.KnownPointCount > 0 Then
             For i = 1 To SurveyCalculator.KnownPointCount
-                If RoundingModule.MarkerNorth(i, col) <> -9999.99999 AndAlso Not itemList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
-                    itemList.Items.Add(RoundingModule.MarkerNames(i, col))
+                If RoundingModule.MarkerNorth(i, col) <> -9999.99999 AndAlso Not allPinsList.Items.Contains(RoundingModule.MarkerNames(i, col)) Then
+                    allPinsList.Items.Add(RoundingModule.MarkerNames(i, col))
                 End If
             Next
         End If
@@ -363,14 +321,14 @@ Partial Public Class MainForm
         pinSearchTextBox.ForeColor = Color.FromArgb(255, 0, 0)
         pinSearchTextBox.BackColor = Color.FromArgb(255, 255, 192)
         pinList.Items.Clear()
-        SortPinList(itemList.Items.Count - 1)
-        For i = 0 To itemList.Items.Count - 1
-            pinList.Items.Add(itemList.Items(i))
+        SortPinList(allPinsList.Items.Count - 1)
+        For i = 0 To allPinsList.Items.Count - 1
+            pinList.Items.Add(allPinsList.Items(i))
         Next
         If pinList.Items.Count > 0 Then pinList.Visible = True
     End Sub
 
-    Private Sub CommitOnEnterKey(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles pinSearchTextBox.KeyPress
+    Private Sub pinSearchTextBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles pinSearchTextBox.KeyPress
         If Asc(e.KeyChar) = Keys.Enter Then
             SearchPin()
             pinSearchTextBox.BackColor = Color.White
@@ -378,7 +336,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub ResetOutputOnLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles pinSearchTextBox.LostFocus
+    Private Sub pinSearchTextBox_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles pinSearchTextBox.LostFocus
         SoftInputPanel.Enabled = False
         pinSearchTextBox.BackColor = Color.White
 

@@ -29,80 +29,80 @@ Module RoundingModule
     Public SideShotLastStation As Integer = 1, TieLastSetup As Integer = 1, AbsMinusDeltaN#, AbsPlusDeltaN#, AbsMinusDeltaE#, AbsPlusDeltaE#
     Public SideShotFlag As Integer = 0, TraverseKind As Integer = 0
 
-    Public Function RoundHalfUpToThousandth(ByVal in1 As Double) As Double
+    Public Function RoundHalfUpToThousandth(ByVal value As Double) As Double
         Dim pointPos As Object
         Dim digitText As String
         Dim digit As Double
         ' Rounds to seven decimals and converts back to Double, which drops trailing zeros before
         ' the digits are read by position from CStr below.
-        in1 = Format(in1, "0.0000000")
+        value = Format(value, "0.0000000")
         ' The culture's decimal separator is searched for; when none is found the value is
         ' returned unchanged at the end.
-        pointPos = InStr(1, CStr(in1), System.Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator, CompareMethod.Text)
+        pointPos = InStr(1, CStr(value), System.Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator, CompareMethod.Text)
         If pointPos >= 1 Then
             ' With no fourth decimal digit the value already has at most three decimals and is
             ' returned as is.
-            If Mid(CStr(in1), pointPos + 4, 1) = "" Then
-                If Mid(CStr(in1), pointPos + 3, 1) = "" Then
-                    If Mid(CStr(in1), pointPos + 2, 1) = "" Then
-                        If Mid(CStr(in1), pointPos + 1, 1) = "" Then
-                            If in1 < 0 Then
-                                digitText = Mid(CStr(in1), pointPos + 4, 1)
+            If Mid(CStr(value), pointPos + 4, 1) = "" Then
+                If Mid(CStr(value), pointPos + 3, 1) = "" Then
+                    If Mid(CStr(value), pointPos + 2, 1) = "" Then
+                        If Mid(CStr(value), pointPos + 1, 1) = "" Then
+                            If value < 0 Then
+                                digitText = Mid(CStr(value), pointPos + 4, 1)
                                 digit = Val(digitText)
                                 Select Case digit
                                     Case 0 To 4
-                                        RoundHalfUpToThousandth = Fix(in1 * 1000) / 1000
+                                        RoundHalfUpToThousandth = Fix(value * 1000) / 1000
                                     Case 5 To 9
-                                        RoundHalfUpToThousandth = Fix(in1) - Val(Mid(CStr(in1), pointPos + 1.0F, 3)) / 1000 - 0.001F
+                                        RoundHalfUpToThousandth = Fix(value) - Val(Mid(CStr(value), pointPos + 1.0F, 3)) / 1000 - 0.001F
                                 End Select
                             Else
-                                digitText = Mid(CStr(in1), pointPos + 4, 1)
+                                digitText = Mid(CStr(value), pointPos + 4, 1)
                                 digit = Val(digitText)
                                 Select Case digit
                                     Case 0 To 4
-                                        RoundHalfUpToThousandth = Fix(in1 * 1000) / 1000
+                                        RoundHalfUpToThousandth = Fix(value * 1000) / 1000
                                     Case 5 To 9
-                                        RoundHalfUpToThousandth = Fix(in1) + Val(Mid(CStr(in1), pointPos + 1.0F, 3)) / 1000 + 0.001F
+                                        RoundHalfUpToThousandth = Fix(value) + Val(Mid(CStr(value), pointPos + 1.0F, 3)) / 1000 + 0.001F
                                 End Select
                             End If
                         Else
-                            RoundHalfUpToThousandth = in1
+                            RoundHalfUpToThousandth = value
                         End If
                     Else
-                        RoundHalfUpToThousandth = in1
+                        RoundHalfUpToThousandth = value
                     End If
                 Else
-                    RoundHalfUpToThousandth = in1
+                    RoundHalfUpToThousandth = value
                 End If
             Else
                 ' With a fourth decimal present, that digit decides: 0 to 4 truncates toward zero,
                 ' 5 to 9 moves one thousandth away from zero.
-                If in1 < 0 Then
-                    digitText = Mid(CStr(in1), pointPos + 4, 1)
+                If value < 0 Then
+                    digitText = Mid(CStr(value), pointPos + 4, 1)
                     digit = Val(digitText)
                     Select Case digit
                         Case 0 To 4
-                            RoundHalfUpToThousandth = Fix(in1 * 1000) / 1000
+                            RoundHalfUpToThousandth = Fix(value * 1000) / 1000
                         Case 5 To 9
                             ' Rebuilt from the integer part and the first three decimals, e.g.
                             ' -2.34567 gives -2 - 0.345 - 0.001 = -2.346.
-                            RoundHalfUpToThousandth = Fix(in1) - Val(Mid(CStr(in1), pointPos + 1, 3)) / 1000 - 0.001
+                            RoundHalfUpToThousandth = Fix(value) - Val(Mid(CStr(value), pointPos + 1, 3)) / 1000 - 0.001
                     End Select
                 Else
-                    digitText = Mid(CStr(in1), pointPos + 4, 1)
+                    digitText = Mid(CStr(value), pointPos + 4, 1)
                     digit = Val(digitText)
                     Select Case digit
                         Case 0 To 4
-                            RoundHalfUpToThousandth = Fix(in1 * 1000) / 1000
+                            RoundHalfUpToThousandth = Fix(value * 1000) / 1000
                         Case 5 To 9
                             ' e.g. 2.34567 gives 2 + 0.345 + 0.001 = 2.346, while 2.3454 truncates
                             ' to 2.345.
-                            RoundHalfUpToThousandth = Fix(in1) + Val(Mid(CStr(in1), pointPos + 1, 3)) / 1000 + 0.001
+                            RoundHalfUpToThousandth = Fix(value) + Val(Mid(CStr(value), pointPos + 1, 3)) / 1000 + 0.001
                     End Select
                 End If
             End If
         Else
-            RoundHalfUpToThousandth = in1
+            RoundHalfUpToThousandth = value
         End If
     End Function
 
@@ -110,19 +110,19 @@ Module RoundingModule
     ''' Fix truncates toward zero, so both branches give the same result: 1.23456789 becomes
     ''' 1.2345678 and -1.23456789 becomes -1.2345678.
     ''' </summary>
-    Public Function TruncateToTenMillionths(ByVal in1 As Double) As Double
-        If in1 >= 0 Then TruncateToTenMillionths = Fix(in1 * 10000000.0) / 10000000.0 Else TruncateToTenMillionths = Fix(in1 * 10000000.0) / 10000000.0
+    Public Function TruncateToTenMillionths(ByVal value As Double) As Double
+        If value >= 0 Then TruncateToTenMillionths = Fix(value * 10000000.0) / 10000000.0 Else TruncateToTenMillionths = Fix(value * 10000000.0) / 10000000.0
     End Function
 
-    Public Function RoundToNearestWhole(ByVal in1 As Double) As Double
-        If in1 >= 0 Then
+    Public Function RoundToNearestWhole(ByVal value As Double) As Double
+        If value >= 0 Then
             ' Compares ten times the fractional part with 5, so halves round up: 2.5 gives 3, 2.49
             ' gives 2.
-            If in1 * 10 - Fix(in1 * 1) * 10 < 5 Then RoundToNearestWhole = Fix(in1 * 1) Else RoundToNearestWhole = Fix(in1 * 1) + 1
+            If value * 10 - Fix(value * 1) * 10 < 5 Then RoundToNearestWhole = Fix(value * 1) Else RoundToNearestWhole = Fix(value * 1) + 1
         Else
             ' Only the first decimal counts here, and halves round away from zero: -2.5 gives -3,
             ' -2.45 gives -2.
-            If System.Math.Abs(Fix(in1 * 10) - Fix(in1 * 1) * 10) < 5 Then RoundToNearestWhole = Fix(in1 * 1) Else RoundToNearestWhole = Fix(in1 * 1) - 1
+            If System.Math.Abs(Fix(value * 10) - Fix(value * 1) * 10) < 5 Then RoundToNearestWhole = Fix(value * 1) Else RoundToNearestWhole = Fix(value * 1) - 1
         End If
     End Function
 End Module

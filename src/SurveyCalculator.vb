@@ -45,15 +45,15 @@ Friend Module SurveyCalculator
     Public Const ErrorNotSupported As Integer = 50
     Public Const ErrorInsufficientBuffer As Integer = 122
 
-    Public Function LookupEntry(ByVal key As String, ByRef index As Integer, ByRef valueK As Double, ByRef valueL As Double) As Boolean
+    Public Function FindTraversePoint(ByVal key As String, ByRef index As Integer, ByRef north As Double, ByRef east As Double) As Boolean
         Dim position As Integer
         For position = 1 To RoundingModule.TraverseCount
             If RoundingModule.TraverseNames(position - 1) = key Then Exit For
         Next
         If position <= RoundingModule.TraverseCount Then
             index = position - 1 'มีคืนจ้า
-            valueK = RoundingModule.TraverseNorth(index)
-            valueL = RoundingModule.TraverseEast(index) : Return True
+            north = RoundingModule.TraverseNorth(index)
+            east = RoundingModule.TraverseEast(index) : Return True
         Else
             Return False 'ไม่มีจ้า
         End If
@@ -303,21 +303,21 @@ Friend Module SurveyCalculator
         Return result
     End Function
 
-    Public Function FormatAngleQuarter(ByVal value As Double) As String
-        Dim degrees As Integer, quarters As Integer, remainder As Double
-        degrees = Fix(value)
-        quarters = Fix((value - degrees) * 4)
-        remainder = ((value - degrees) * 4 - quarters) * 100
-        If remainder = 100 Then
-            remainder = 0 : quarters = quarters + 1
+    Public Function FormatRaiNganWaCode(ByVal value As Double) As String
+        Dim rai As Integer, ngan As Integer, squareWa As Double
+        rai = Fix(value)
+        ngan = Fix((value - rai) * 4)
+        squareWa = ((value - rai) * 4 - ngan) * 100
+        If squareWa = 100 Then
+            squareWa = 0 : ngan = ngan + 1
         End If
-        If quarters = 4 Then
-            quarters = 0 : degrees = degrees + 1
+        If ngan = 4 Then
+            ngan = 0 : rai = rai + 1
         End If
-        Return Format(degrees, "0") & "." & Format(quarters, "0") & Format(remainder, "00")
+        Return Format(rai, "0") & "." & Format(ngan, "0") & Format(squareWa, "00")
     End Function
 
-    Public Function ExistsLabelInGrid(ByVal rowIndex As Integer, ByVal columnIndex As Integer, ByVal label As String) As Boolean
+    Public Function MarkerNameExists(ByVal rowIndex As Integer, ByVal columnIndex As Integer, ByVal label As String) As Boolean
         Dim i As Integer, j As Integer
 
         If RoundingModule.TieSetupCount > 0 Then
@@ -400,18 +400,18 @@ Friend Module SurveyCalculator
         Return False
     End Function
 
-    Public Function ConvertFromCompactCode(ByVal value As Double) As Double
-        Dim whole As Long, tenths As Long, rest As Double
-        whole = Fix(value) : tenths = Fix((value - whole) * 10)
-        rest = (value * 1000 - whole * 1000) - tenths * 100
-        Return whole + tenths / 4 + rest / 400
+    Public Function RaiNganWaCodeToRai(ByVal value As Double) As Double
+        Dim rai As Long, ngan As Long, squareWa As Double
+        rai = Fix(value) : ngan = Fix((value - rai) * 10)
+        squareWa = (value * 1000 - rai * 1000) - ngan * 100
+        Return rai + ngan / 4 + squareWa / 400
     End Function
 
-    Public Function ConvertFromSingleCode(ByVal value As Single) As Double
-        Dim whole As Integer, tenths As Integer, rest As Single
-        whole = Fix(value) : tenths = Fix((value - whole) * 10)
-        rest = value * 1000 - whole * 1000 - tenths * 100
-        Return (whole * 400 + tenths * 100 + rest) * 4
+    Public Function RaiNganWaCodeToSquareMetres(ByVal value As Single) As Double
+        Dim rai As Integer, ngan As Integer, squareWa As Single
+        rai = Fix(value) : ngan = Fix((value - rai) * 10)
+        squareWa = value * 1000 - rai * 1000 - ngan * 100
+        Return (rai * 400 + ngan * 100 + squareWa) * 4
     End Function
 
     Public Function FormatDmsString(ByVal value As Double) As String
@@ -507,9 +507,9 @@ Friend Module SurveyCalculator
     ' deleted points (undo stack; its base is 1: Form1.5's undo refuses below 2, the start no file sets)
     Public DeletedCount As Integer = 1, DeletedEast(100) As Double, DeletedNorth(100) As Double, DeletedRows(100) As Integer, DeletedColumns(100) As Integer
     Public RenameTarget As Integer
-    ' Graphics of the hit-test highlight (Form2 bitmaps/bitmaps2/drawline1/2 create it; pen-up disposes it)
+    ' Graphics of the hit-test highlight (DrawHighlightCircle, DrawWideHighlightCircle, DrawRedHighlightLine and DrawHighlightLine create it; pen-up disposes it)
     Public SelectionGraphics As System.Drawing.Graphics
-    ' HitTestParcel / HitTestStation / HitTestBenchmark gates: set by no file, so they start where a tap can hit
+    ' HitTestParcel / HitTestSideShot / HitTestTraversePoint gates: set by no file, so they start where a tap can hit
     ' (a total/remaining parcel is selectable unless its build has just started: menuTotal_Click clears its slot)
     Public selectlang() As Integer = System.Linq.Enumerable.ToArray(System.Linq.Enumerable.Repeat(1, 61))
     Public areaselect() As Integer = System.Linq.Enumerable.ToArray(System.Linq.Enumerable.Repeat(1, 61))
@@ -584,7 +584,7 @@ Friend Module SurveyCalculator
     Public क़ As Integer
     ' parcel labels shown (chk27/chk28)
     Public initpllab As Integer
-    ' default name of the point export (ANNEX1 OnSaveClick)
+    ' default name of the point export (ANNEX1 ExportMenuItem_Click)
     Public thaititle As String = ""
     ' Form7 new-file panel message
     Public ExistingFileMessage As String = ""
@@ -627,7 +627,7 @@ Friend Module SurveyCalculator
     Public form_no As String
     Public add_scale As Double = 1
     Public vary_scale As Integer
-    ' detail and doa: backsight looked up by name (LookupEntry) when LookupMode is 1
+    ' detail and doa: backsight looked up by name (FindTraversePoint) when LookupMode is 1
     Public LookupMode As Integer
     Public LookupIndex As Integer
     Public LookupNorth As Double

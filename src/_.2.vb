@@ -3,16 +3,16 @@ Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
 
-    Public Sub TestPointInside(ByVal by1x As Double, ByVal by1y As Double, ByVal by2x As Double, ByVal by2y As Double, ByRef countplang As Short)
+    Public Sub TestTotalParcelEdge(ByVal east1 As Double, ByVal north1 As Double, ByVal east2 As Double, ByVal north2 As Double, ByRef isEdge As Short)
         Dim i As Short
         Dim j As Short
-        countplang = 0
+        isEdge = 0
         For i = 1 To SurveyCalculator.ࡰ
             If SurveyCalculator.iu(i) <> 0 Then
                 For j = 1 To SurveyCalculator.ࡱ(i)
-                    If by1x = SurveyCalculator.ࡴ(i, j) And by1y = SurveyCalculator.ࡳ(i, j) Then
-                        If by2x = SurveyCalculator.ࡴ(i, j + 1) And by2y = SurveyCalculator.ࡳ(i, j + 1) Then
-                            countplang = 1
+                    If east1 = SurveyCalculator.ࡴ(i, j) And north1 = SurveyCalculator.ࡳ(i, j) Then
+                        If east2 = SurveyCalculator.ࡴ(i, j + 1) And north2 = SurveyCalculator.ࡳ(i, j + 1) Then
+                            isEdge = 1
                             Exit Sub
                         End If
                     End If
@@ -21,16 +21,16 @@ Partial Public Class MainForm
         Next i
     End Sub
 
-    Public Sub TestPointOnBoundary(ByVal by1x As Double, ByVal by1y As Double, ByVal by2x As Double, ByVal by2y As Double, ByVal bb As Short, ByRef countplang As Short)
+    Public Sub TestSeparateParcelEdge(ByVal east1 As Double, ByVal north1 As Double, ByVal east2 As Double, ByVal north2 As Double, ByVal currentParcel As Short, ByRef isEdge As Short)
         Dim i As Short
         Dim j As Short
-        countplang = 0
-        For i = 1 To bb - 1
+        isEdge = 0
+        For i = 1 To currentParcel - 1
             If SurveyCalculator.it(i) <> 0 Then
                 For j = SurveyCalculator.ࢀ(i) To 2 Step -1
-                    If by1x = SurveyCalculator.ࢂ(i, j) And by1y = SurveyCalculator.ࢁ(i, j) Then
-                        If by2x = SurveyCalculator.ࢂ(i, j - 1) And by2y = SurveyCalculator.ࢁ(i, j - 1) Then
-                            countplang = 1
+                    If east1 = SurveyCalculator.ࢂ(i, j) And north1 = SurveyCalculator.ࢁ(i, j) Then
+                        If east2 = SurveyCalculator.ࢂ(i, j - 1) And north2 = SurveyCalculator.ࢁ(i, j - 1) Then
+                            isEdge = 1
                             Exit Sub
                         End If
                     End If
@@ -99,14 +99,14 @@ Partial Public Class MainForm
                     mnBuatPlangSeparate.Checked = False
                     mnBuatPlangRamim.Checked = False
                     seriesCheck.Checked = False
-                    ResultOption.Checked = False
-                    CompleteMenuItem.Checked = False
-                    TraverseMenuItem.Checked = False
-                    chkStep3.Checked = False
+                    OpenTraverseJobMenuItem.Checked = False
+                    KnownCoordinatesMenuItem.Checked = False
+                    ClosedTraverseMenuItem.Checked = False
+                    SideShotMenuItem.Checked = False
                     DetailMenuItem.Checked = False
                     table52Check.Checked = False
                     Ԍ.Checked = False
-                    Call PromptForSaveFile()
+                    Call SaveAndClearJob()
                     SurveyCalculator.ptype = "m"
                     Button1.Visible = True
                     Button1.Text = "เส้น"
@@ -130,14 +130,14 @@ Partial Public Class MainForm
                     mnBuatPlangSeparate.Checked = False
                     mnBuatPlangRamim.Checked = False
                     seriesCheck.Checked = False
-                    ResultOption.Checked = False
-                    CompleteMenuItem.Checked = False
-                    TraverseMenuItem.Checked = False
-                    chkStep3.Checked = False
+                    OpenTraverseJobMenuItem.Checked = False
+                    KnownCoordinatesMenuItem.Checked = False
+                    ClosedTraverseMenuItem.Checked = False
+                    SideShotMenuItem.Checked = False
                     DetailMenuItem.Checked = False
                     table52Check.Checked = False
                     Ԍ.Checked = False
-                    Call PromptForSaveFile()
+                    Call SaveAndClearJob()
                     SurveyCalculator.ptype = ""
                     MenuItem25.Text = "เปลี่ยนเป็นงานเส้น"
                     Button1.Visible = True
@@ -153,7 +153,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Public Sub PromptForSaveFile()
+    Public Sub SaveAndClearJob()
         Dim myDialog As New SaveFileDialog
         If SurveyCalculator.ptype = "" Then
             myDialog.Filter = "ไฟล์อักษร (*.txt)|*.txt"
@@ -167,7 +167,7 @@ Partial Public Class MainForm
                 SurveyCalculator.placename = myDialog.FileName
                 WriteSurveyFile()
             Case Windows.Forms.DialogResult.Cancel
-                Call ResetGrid()
+                Call ClearJobData()
                 MessageBox.Show("ยังไม่ได้บันทึก", "คำร้อง", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
                 myDialog.Dispose()
                 Exit Sub
@@ -178,7 +178,7 @@ Partial Public Class MainForm
         myDialog.Dispose()
         SaveMenuItem.Enabled = False
 
-        Call ResetGrid()
+        Call ClearJobData()
     End Sub
     Private Sub HandleExitClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem24.Click
         Call ConfirmExit()
@@ -188,7 +188,7 @@ Partial Public Class MainForm
         Dim mymsgbtn As MessageBoxButtons = MessageBoxButtons.YesNo
         Select Case MessageBox.Show("จัดเก็บข้อมูลก่อนเลิกทำงาน", "เลิกทำงาน", mymsgbtn, MessageBoxIcon.Information, MessageBoxDefaultButton.Button2)
             Case Windows.Forms.DialogResult.Yes
-                Call PromptForSaveFile()
+                Call SaveAndClearJob()
 
         End Select
         Me.Dispose()
@@ -230,38 +230,38 @@ Partial Public Class MainForm
     Private Sub DisableInputPanelOnLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles SecondInputTextBox.LostFocus
         SoftInputPanel.Enabled = False
     End Sub
-    Private Sub DisableInputPanelOnHide(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtField2.LostFocus
+    Private Sub txtField2_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtField2.LostFocus
         SoftInputPanel.Enabled = False
 
     End Sub
 
-    Public Function ContainsName(ByVal mystr As String) As Boolean
+    Public Function ContainsTraverseName(ByVal soughtName As String) As Boolean
         Dim condition As Boolean
         Dim i As Integer
         condition = False
         For i = 1 To RoundingModule.TraverseCount
-            If RoundingModule.TraverseNames(i - 1) = mystr Then
+            If RoundingModule.TraverseNames(i - 1) = soughtName Then
                 condition = True
                 Exit For
             End If
         Next i
-        ContainsName = condition
+        ContainsTraverseName = condition
     End Function
-    Public Function ContainsNameInGrid(ByVal mystr As String) As Boolean
+    Public Function ContainsSideShotName(ByVal soughtName As String) As Boolean
         Dim condition As Boolean
         Dim i As Integer
         Dim j As Integer
         condition = False
         For i = 1 To RoundingModule.SideShotStationCount
             For j = 1 To RoundingModule.ShotsPerStation(i)
-                If RoundingModule.SideShotNames(j - 1, i) = mystr Then
+                If RoundingModule.SideShotNames(j - 1, i) = soughtName Then
                     condition = True
-                    ContainsNameInGrid = condition
+                    ContainsSideShotName = condition
                     Exit Function
                 End If
             Next j
         Next i
-        ContainsNameInGrid = condition
+        ContainsSideShotName = condition
     End Function
 
     Private Sub SaveDocument(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click, SaveMenuItem.Click
@@ -360,27 +360,27 @@ Partial Public Class MainForm
         SurveyCalculator.ChangeParcelStep = 1
         SurveyCalculator.cpic = False
         SurveyCalculator.ZoomDone = False
-        btnCal.Visible = True
+        btnCancelCommand.Visible = True
     End Sub
     Private Sub BeginDeletePlot(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem28.Click
         SurveyCalculator.CurrentCommand = "delplang"
         Call DisableEditControls()
         SurveyCalculator.DeleteParcelStep = 1
         SurveyCalculator.ࡘ = 1
-        btnCal.Visible = True
+        btnCancelCommand.Visible = True
         Label1.Text = "ลบแปลง"
         Label2.Text = "เลือกแปลงที่ต้องการ"
         SurveyCalculator.cpic = False
         SurveyCalculator.ZoomDone = False
     End Sub
 
-    Private Sub ShowFirstPanel(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chk27.Click
+    Private Sub chk27_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chk27.Click
         chk28.Visible = True
         chk27.Visible = False
         SurveyCalculator.initpllab = 1
     End Sub
 
-    Private Sub ShowSecondPanel(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chk28.Click
+    Private Sub chk28_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chk28.Click
         chk28.Visible = False
         chk27.Visible = True
         SurveyCalculator.initpllab = 0
@@ -478,7 +478,7 @@ Partial Public Class MainForm
         SurveyCalculator.RenameParcelStep = 1
         SurveyCalculator.cpic = False
         SurveyCalculator.ZoomDone = False
-        btnCal.Visible = True
+        btnCancelCommand.Visible = True
     End Sub
 
     Private Sub DisableEditControls()
@@ -527,14 +527,14 @@ Partial Public Class MainForm
         Call DisableEditControls()
         SurveyCalculator.askStep = 1
         SurveyCalculator.ࡘ = 1
-        btnCal.Visible = True
+        btnCancelCommand.Visible = True
         Label1.Text = "ถามระยะ ภาคของทิศ"
         Label2.Text = "เลือกหมุดแรก"
         SurveyCalculator.AskToE = -9999.999999
         SurveyCalculator.AskToN = -9999.999999
     End Sub
 
-    Private Sub SetLayoutLeftHeavy(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnleft.Click
+    Private Sub btnleft_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnleft.Click
         SurveyCalculator.adplanx = 60
         SurveyCalculator.adplanendx = 40
         SurveyCalculator.adplany = 0
@@ -544,7 +544,7 @@ Partial Public Class MainForm
         Me.Refresh()
     End Sub
 
-    Private Sub SetLayoutRightHeavy(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rightLayoutMenu.Click, btnright.Click
+    Private Sub PanRight(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles panRightMenu.Click, btnright.Click
         SurveyCalculator.adplanx = 40
         SurveyCalculator.adplanendx = 60
         SurveyCalculator.adplany = 0
@@ -554,7 +554,7 @@ Partial Public Class MainForm
         Me.Refresh()
     End Sub
 
-    Private Sub SetLayoutTopHeavy(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnup.Click
+    Private Sub btnup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnup.Click
         SurveyCalculator.adplanx = 0
         SurveyCalculator.adplanendx = 0
         SurveyCalculator.adplany = 60
@@ -564,7 +564,7 @@ Partial Public Class MainForm
         Me.Refresh()
     End Sub
 
-    Private Sub SetLayoutBottomHeavy(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bottomLayoutMenu.Click, btndown.Click
+    Private Sub PanDown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles panDownMenu.Click, btndown.Click
         SurveyCalculator.adplanx = 0
         SurveyCalculator.adplanendx = 0
         SurveyCalculator.adplany = 40

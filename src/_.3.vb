@@ -5,13 +5,13 @@ Partial Public Class MainForm
 
     Public Sub SaveImage(ByVal pixelsPerUnit As Double, ByVal scaleText As String)
         Dim bmp As Bitmap
-        bmp = New Bitmap(GridWidth, GridHeight)
+        bmp = New Bitmap(ImageWidth, ImageHeight)
         Dim g As Graphics
         g = Graphics.FromImage(bmp)
         Dim redPen As Pen
         redPen = New Pen(Color.Red)
         Dim scaleFactor As Single
-        scaleFactor = ClickTolerance / 96
+        scaleFactor = ImageDpi / 96
         Dim smallFont As Font
         smallFont = New Font("tahoma", 8 * scaleFactor, FontStyle.Regular)
         Dim blackPen As Pen
@@ -129,15 +129,15 @@ Partial Public Class MainForm
             ComputeExtremes(SurveyCalculator.WalkPointCount - 1, 51)
         End If
 
-        originEast = SurveyCalculator.MinEast - ((GridWidth / pixelsPerUnit) - (SurveyCalculator.MaxEast - SurveyCalculator.MinEast)) / 2
-        originNorth = SurveyCalculator.MinNorth - ((GridHeight / pixelsPerUnit) - (SurveyCalculator.MaxNorth - SurveyCalculator.MinNorth)) / 2
+        originEast = SurveyCalculator.MinEast - ((ImageWidth / pixelsPerUnit) - (SurveyCalculator.MaxEast - SurveyCalculator.MinEast)) / 2
+        originNorth = SurveyCalculator.MinNorth - ((ImageHeight / pixelsPerUnit) - (SurveyCalculator.MaxNorth - SurveyCalculator.MinNorth)) / 2
 
         If RoundingModule.TieSetupCount > 0 Then
             For RoundingModule.SharedLoopJ = 1 To RoundingModule.TieSetupCount
                 For RoundingModule.SharedLoopI = 0 To RoundingModule.TiesPerSetup(RoundingModule.SharedLoopJ) - 1
                     SurveyCalculator.ScreenX1 = pixelsPerUnit * (RoundingModule.MarkerEast(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originEast)
-                    SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originNorth)
-                    g.DrawEllipse(blackPen, CInt(SurveyCalculator.ScreenX1 - 0.03937007874015748 * ClickTolerance), CInt(SurveyCalculator.ScreenY1 - 0.03937007874015748 * ClickTolerance), CInt(0.07874015748031496 * ClickTolerance), CInt(0.07874015748031496 * ClickTolerance))
+                    SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originNorth)
+                    g.DrawEllipse(blackPen, CInt(SurveyCalculator.ScreenX1 - 0.03937007874015748 * ImageDpi), CInt(SurveyCalculator.ScreenY1 - 0.03937007874015748 * ImageDpi), CInt(0.07874015748031496 * ImageDpi), CInt(0.07874015748031496 * ImageDpi))
                     g.DrawEllipse(blackPen, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), 1, 1)
                     currentChar = ""
                     charIndex = 1
@@ -173,9 +173,9 @@ Partial Public Class MainForm
                     If SurveyCalculator.ࡱ(RoundingModule.SharedLoopI) = 2 Then
                         If SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, 2) <> 0 And SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, 2) <> 0 Then
                             SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, 1) - originEast)
-                            SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, 1) - originNorth)
+                            SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, 1) - originNorth)
                             SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, 2) - originEast)
-                            SurveyCalculator.ScreenY2 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, 2) - originNorth)
+                            SurveyCalculator.ScreenY2 = ImageHeight - pixelsPerUnit * (SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, 2) - originNorth)
                             If SurveyCalculator.ࡾ(RoundingModule.SharedLoopI) = 0 Then
                                 g.DrawLine(SurveyCalculator.MagentaPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                             Else
@@ -186,17 +186,17 @@ Partial Public Class MainForm
                         For RoundingModule.SharedLoopJ = 1 To SurveyCalculator.ࡱ(RoundingModule.SharedLoopI) - 1
                             If SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 And SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 Then
                                 SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originEast)
-                                SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originNorth)
+                                SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originNorth)
                                 SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - originEast)
-                                SurveyCalculator.ScreenY2 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - originNorth)
+                                SurveyCalculator.ScreenY2 = ImageHeight - pixelsPerUnit * (SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - originNorth)
                                 If SurveyCalculator.ࡾ(RoundingModule.SharedLoopI) = 0 Then
                                     g.DrawLine(SurveyCalculator.MagentaPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                                 Else
                                     g.DrawLine(SurveyCalculator.BlackPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                                     GetQuadrantSigns(SurveyCalculator.CalculateBearing(SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
-                                    g.DrawLine(SurveyCalculator.RedPen, CInt(SurveyCalculator.ScreenX1 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ClickTolerance), CInt(SurveyCalculator.ScreenY1 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ClickTolerance), CInt(SurveyCalculator.ScreenX2 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ClickTolerance), CInt(SurveyCalculator.ScreenY2 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ClickTolerance))
-                                    g.FillEllipse(SurveyCalculator.WhiteBrush, CInt(SurveyCalculator.ScreenX2 - 0.03149606299212599 * ClickTolerance), CInt(SurveyCalculator.ScreenY2 - 0.03149606299212599 * ClickTolerance), CInt(0.06299212598425198 * ClickTolerance), CInt(0.06299212598425198 * ClickTolerance))
-                                    g.FillEllipse(SurveyCalculator.WhiteBrush, CInt(SurveyCalculator.ScreenX1 - 0.03149606299212599 * ClickTolerance), CInt(SurveyCalculator.ScreenY1 - 0.03149606299212599 * ClickTolerance), CInt(0.06299212598425198 * ClickTolerance), CInt(0.06299212598425198 * ClickTolerance))
+                                    g.DrawLine(SurveyCalculator.RedPen, CInt(SurveyCalculator.ScreenX1 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ImageDpi), CInt(SurveyCalculator.ScreenY1 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ImageDpi), CInt(SurveyCalculator.ScreenX2 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ImageDpi), CInt(SurveyCalculator.ScreenY2 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ImageDpi))
+                                    g.FillEllipse(SurveyCalculator.WhiteBrush, CInt(SurveyCalculator.ScreenX2 - 0.03149606299212599 * ImageDpi), CInt(SurveyCalculator.ScreenY2 - 0.03149606299212599 * ImageDpi), CInt(0.06299212598425198 * ImageDpi), CInt(0.06299212598425198 * ImageDpi))
+                                    g.FillEllipse(SurveyCalculator.WhiteBrush, CInt(SurveyCalculator.ScreenX1 - 0.03149606299212599 * ImageDpi), CInt(SurveyCalculator.ScreenY1 - 0.03149606299212599 * ImageDpi), CInt(0.06299212598425198 * ImageDpi), CInt(0.06299212598425198 * ImageDpi))
                                     g.DrawEllipse(blackPen, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), 1, 1)
                                     g.DrawEllipse(blackPen, CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2), 1, 1)
                                 End If
@@ -213,43 +213,43 @@ Partial Public Class MainForm
                     If SurveyCalculator.ࢀ(RoundingModule.SharedLoopI) = 2 Then
                         If SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, 2) <> 0 And SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, 2) <> 0 Then
                             SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, 1) - originEast)
-                            SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, 1) - originNorth)
+                            SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, 1) - originNorth)
                             SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, 2) - originEast)
-                            SurveyCalculator.ScreenY2 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, 2) - originNorth)
+                            SurveyCalculator.ScreenY2 = ImageHeight - pixelsPerUnit * (SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, 2) - originNorth)
                             If SurveyCalculator.ࢋ(RoundingModule.SharedLoopI) = 0 Then
                                 g.DrawLine(SurveyCalculator.MagentaPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                             Else
                                 GetQuadrantSignsAlt(SurveyCalculator.CalculateBearing(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, 1), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, 2), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, 2)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
-                                g.DrawLine(SurveyCalculator.GreenPen, CInt(SurveyCalculator.ScreenX1 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ClickTolerance), CInt(SurveyCalculator.ScreenY1 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ClickTolerance), CInt(SurveyCalculator.ScreenX2 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ClickTolerance), CInt(SurveyCalculator.ScreenY2 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ClickTolerance))
+                                g.DrawLine(SurveyCalculator.GreenPen, CInt(SurveyCalculator.ScreenX1 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ImageDpi), CInt(SurveyCalculator.ScreenY1 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ImageDpi), CInt(SurveyCalculator.ScreenX2 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ImageDpi), CInt(SurveyCalculator.ScreenY2 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ImageDpi))
                             End If
                         End If
                     ElseIf SurveyCalculator.ࢀ(RoundingModule.SharedLoopI) > 2 Then
                         For RoundingModule.SharedLoopJ = 1 To SurveyCalculator.ࢀ(RoundingModule.SharedLoopI) - 1
                             If SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 And SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 Then
                                 SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originEast)
-                                SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originNorth)
+                                SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originNorth)
                                 SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - originEast)
-                                SurveyCalculator.ScreenY2 = GridHeight - pixelsPerUnit * (SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - originNorth)
+                                SurveyCalculator.ScreenY2 = ImageHeight - pixelsPerUnit * (SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - originNorth)
                                 If SurveyCalculator.ࢋ(RoundingModule.SharedLoopI) = 0 Then
                                     g.DrawLine(SurveyCalculator.MagentaPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                                 Else
                                     SurveyCalculator.InsideFlag = 0
                                     SurveyCalculator.BoundaryFlag = 0
-                                    TestPointInside(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.InsideFlag)
+                                    TestTotalParcelEdge(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.InsideFlag)
                                     If SurveyCalculator.InsideFlag = 1 Then
                                         GetQuadrantSignsAlt(SurveyCalculator.CalculateBearing(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
                                     Else
                                         g.DrawLine(SurveyCalculator.BlackPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
-                                        TestPointOnBoundary(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), CShort(RoundingModule.SharedLoopI), SurveyCalculator.BoundaryFlag)
+                                        TestSeparateParcelEdge(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), CShort(RoundingModule.SharedLoopI), SurveyCalculator.BoundaryFlag)
                                         If SurveyCalculator.BoundaryFlag = 0 Then
                                             GetQuadrantSigns(SurveyCalculator.CalculateBearing(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
                                         ElseIf SurveyCalculator.BoundaryFlag = 1 Then
                                             GetQuadrantSignsAlt(SurveyCalculator.CalculateBearing(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
                                         End If
                                     End If
-                                    g.DrawLine(SurveyCalculator.GreenPen, CInt(SurveyCalculator.ScreenX1 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ClickTolerance), CInt(SurveyCalculator.ScreenY1 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ClickTolerance), CInt(SurveyCalculator.ScreenX2 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ClickTolerance), CInt(SurveyCalculator.ScreenY2 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ClickTolerance))
-                                    g.FillEllipse(SurveyCalculator.WhiteBrush, CInt(SurveyCalculator.ScreenX2 - 0.03149606299212599 * ClickTolerance), CInt(SurveyCalculator.ScreenY2 - 0.03149606299212599 * ClickTolerance), CInt(0.06299212598425198 * ClickTolerance), CInt(0.06299212598425198 * ClickTolerance))
-                                    g.FillEllipse(SurveyCalculator.WhiteBrush, CInt(SurveyCalculator.ScreenX1 - 0.03149606299212599 * ClickTolerance), CInt(SurveyCalculator.ScreenY1 - 0.03149606299212599 * ClickTolerance), CInt(0.06299212598425198 * ClickTolerance), CInt(0.06299212598425198 * ClickTolerance))
+                                    g.DrawLine(SurveyCalculator.GreenPen, CInt(SurveyCalculator.ScreenX1 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ImageDpi), CInt(SurveyCalculator.ScreenY1 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ImageDpi), CInt(SurveyCalculator.ScreenX2 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ImageDpi), CInt(SurveyCalculator.ScreenY2 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ImageDpi))
+                                    g.FillEllipse(SurveyCalculator.WhiteBrush, CInt(SurveyCalculator.ScreenX2 - 0.03149606299212599 * ImageDpi), CInt(SurveyCalculator.ScreenY2 - 0.03149606299212599 * ImageDpi), CInt(0.06299212598425198 * ImageDpi), CInt(0.06299212598425198 * ImageDpi))
+                                    g.FillEllipse(SurveyCalculator.WhiteBrush, CInt(SurveyCalculator.ScreenX1 - 0.03149606299212599 * ImageDpi), CInt(SurveyCalculator.ScreenY1 - 0.03149606299212599 * ImageDpi), CInt(0.06299212598425198 * ImageDpi), CInt(0.06299212598425198 * ImageDpi))
                                     g.DrawEllipse(blackPen, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), 1, 1)
                                     g.DrawEllipse(blackPen, CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2), 1, 1)
                                 End If
@@ -258,7 +258,7 @@ Partial Public Class MainForm
                     End If
                     If SurveyCalculator.ࢉ(RoundingModule.SharedLoopI) <> 0 Then
                         SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ࢉ(RoundingModule.SharedLoopI) - originEast)
-                        SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.ia(RoundingModule.SharedLoopI) - originNorth)
+                        SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.ia(RoundingModule.SharedLoopI) - originNorth)
                         plotAreaText = SurveyCalculator.FormatLandArea(SurveyCalculator.ࢋ(RoundingModule.SharedLoopI))
                         If SurveyCalculator.ࢍ(RoundingModule.SharedLoopI) = 0 And SurveyCalculator.ࢎ(RoundingModule.SharedLoopI) = 0 Then
                             g.DrawString(ToThaiDigits(SurveyCalculator.AreaDashText), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.CenterStringFormat)
@@ -277,9 +277,9 @@ Partial Public Class MainForm
                     If SurveyCalculator.ic(RoundingModule.SharedLoopI) = 2 Then
                         If SurveyCalculator.ie(RoundingModule.SharedLoopI, 2) <> 0 And SurveyCalculator.id(RoundingModule.SharedLoopI, 2) <> 0 Then
                             SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ie(RoundingModule.SharedLoopI, 1) - originEast)
-                            SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.id(RoundingModule.SharedLoopI, 1) - originNorth)
+                            SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.id(RoundingModule.SharedLoopI, 1) - originNorth)
                             SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ie(RoundingModule.SharedLoopI, 2) - originEast)
-                            SurveyCalculator.ScreenY2 = GridHeight - pixelsPerUnit * (SurveyCalculator.id(RoundingModule.SharedLoopI, 2) - originNorth)
+                            SurveyCalculator.ScreenY2 = ImageHeight - pixelsPerUnit * (SurveyCalculator.id(RoundingModule.SharedLoopI, 2) - originNorth)
                             If SurveyCalculator.im(RoundingModule.SharedLoopI) = 0 Then
                                 g.DrawLine(SurveyCalculator.MagentaPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                             Else
@@ -290,15 +290,15 @@ Partial Public Class MainForm
                         For RoundingModule.SharedLoopJ = 1 To SurveyCalculator.ic(RoundingModule.SharedLoopI) - 1
                             If SurveyCalculator.ie(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 And SurveyCalculator.id(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 Then
                                 SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ie(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originEast)
-                                SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.id(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originNorth)
+                                SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.id(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originNorth)
                                 SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ie(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - originEast)
-                                SurveyCalculator.ScreenY2 = GridHeight - pixelsPerUnit * (SurveyCalculator.id(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - originNorth)
+                                SurveyCalculator.ScreenY2 = ImageHeight - pixelsPerUnit * (SurveyCalculator.id(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - originNorth)
                                 If SurveyCalculator.im(RoundingModule.SharedLoopI) = 0 Then
                                     g.DrawLine(SurveyCalculator.MagentaPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                                 Else
                                     g.DrawLine(blackPen, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
-                                    g.FillEllipse(SurveyCalculator.WhiteBrush, CInt(SurveyCalculator.ScreenX2 - 0.03149606299212599 * ClickTolerance), CInt(SurveyCalculator.ScreenY2 - 0.03149606299212599 * ClickTolerance), CInt(0.06299212598425198 * ClickTolerance), CInt(0.06299212598425198 * ClickTolerance))
-                                    g.FillEllipse(SurveyCalculator.WhiteBrush, CInt(SurveyCalculator.ScreenX1 - 0.03149606299212599 * ClickTolerance), CInt(SurveyCalculator.ScreenY1 - 0.03149606299212599 * ClickTolerance), CInt(0.06299212598425198 * ClickTolerance), CInt(0.06299212598425198 * ClickTolerance))
+                                    g.FillEllipse(SurveyCalculator.WhiteBrush, CInt(SurveyCalculator.ScreenX2 - 0.03149606299212599 * ImageDpi), CInt(SurveyCalculator.ScreenY2 - 0.03149606299212599 * ImageDpi), CInt(0.06299212598425198 * ImageDpi), CInt(0.06299212598425198 * ImageDpi))
+                                    g.FillEllipse(SurveyCalculator.WhiteBrush, CInt(SurveyCalculator.ScreenX1 - 0.03149606299212599 * ImageDpi), CInt(SurveyCalculator.ScreenY1 - 0.03149606299212599 * ImageDpi), CInt(0.06299212598425198 * ImageDpi), CInt(0.06299212598425198 * ImageDpi))
                                     g.DrawEllipse(blackPen, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), 1, 1)
                                     g.DrawEllipse(blackPen, CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2), 1, 1)
                                 End If
@@ -307,7 +307,7 @@ Partial Public Class MainForm
                     End If
                     If SurveyCalculator.ik(RoundingModule.SharedLoopI) <> 0 Then
                         SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ik(RoundingModule.SharedLoopI) - originEast)
-                        SurveyCalculator.ScreenY1 = GridHeight - pixelsPerUnit * (SurveyCalculator.ij(RoundingModule.SharedLoopI) - originNorth)
+                        SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.ij(RoundingModule.SharedLoopI) - originNorth)
                         parcelAreaText = SurveyCalculator.FormatLandArea(SurveyCalculator.im(RoundingModule.SharedLoopI))
                         If SurveyCalculator.io(RoundingModule.SharedLoopI) = 0 And SurveyCalculator.ip(RoundingModule.SharedLoopI) = 0 Then
                             g.DrawString(ToThaiDigits(SurveyCalculator.AreaDashText), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.CenterStringFormat)
@@ -321,39 +321,39 @@ Partial Public Class MainForm
         End If
 
         If SurveyCalculator.PlacedPointCount > 1 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.PlacedPointCount - 1, 59)
+            DrawExportPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.PlacedPointCount - 1, 59)
         End If
         If SurveyCalculator.PerpPointCount > 1 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.PerpPointCount - 1, 58)
+            DrawExportPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.PerpPointCount - 1, 58)
         End If
         If SurveyCalculator.AngDistPointCount > 1 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.AngDistPointCount - 1, 57)
+            DrawExportPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.AngDistPointCount - 1, 57)
         End If
         If SurveyCalculator.AzDistPointCount > 1 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.AzDistPointCount - 1, 56)
+            DrawExportPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.AzDistPointCount - 1, 56)
         End If
         If SurveyCalculator.DistDistPointCount > 1 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.DistDistPointCount - 1, 55)
+            DrawExportPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.DistDistPointCount - 1, 55)
         End If
         If SurveyCalculator.SplitOnePointCount > 1 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.SplitOnePointCount - 1, 54)
+            DrawExportPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.SplitOnePointCount - 1, 54)
         End If
         If SurveyCalculator.SplitTwoPointCount > 1 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.SplitTwoPointCount - 1, 53)
+            DrawExportPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.SplitTwoPointCount - 1, 53)
         End If
         If SurveyCalculator.IntervalPointCount > 1 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.IntervalPointCount - 1, 52)
+            DrawExportPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.IntervalPointCount - 1, 52)
         End If
         If SurveyCalculator.WalkPointCount > 1 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.WalkPointCount - 1, 51)
+            DrawExportPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.WalkPointCount - 1, 51)
         End If
         If SurveyCalculator.KnownPointCount > 0 Then
-            DrawPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.KnownPointCount, 50)
+            DrawExportPoints(pixelsPerUnit, originEast, originNorth, bmp, g, SurveyCalculator.KnownPointCount, 50)
         End If
 
         Dim largeFont As Font
         largeFont = New Font("tahoma", 24.0!, FontStyle.Regular)
-        g.DrawString("มาตราส่วน   " & scaleText, largeFont, SurveyCalculator.BlackBrush, GridWidth - 3 * ClickTolerance, GridHeight - 1.8 * ClickTolerance, SurveyCalculator.CenterStringFormat)
+        g.DrawString("มาตราส่วน   " & scaleText, largeFont, SurveyCalculator.BlackBrush, ImageWidth - 3 * ImageDpi, ImageHeight - 1.8 * ImageDpi, SurveyCalculator.CenterStringFormat)
 
         Dim saveDialog As SaveFileDialog
         saveDialog = New SaveFileDialog()

@@ -47,8 +47,8 @@ Partial Public Class MainForm
         Me.zoomToggleMenuItem = New System.Windows.Forms.MenuItem
         Me.backMenuItem = New System.Windows.Forms.MenuItem
         Me.resetMeasurementMenuItem = New System.Windows.Forms.MenuItem
-        Me.rightLayoutMenu = New System.Windows.Forms.MenuItem
-        Me.bottomLayoutMenu = New System.Windows.Forms.MenuItem
+        Me.panRightMenu = New System.Windows.Forms.MenuItem
+        Me.panDownMenu = New System.Windows.Forms.MenuItem
         Me.pinSearchMenu = New System.Windows.Forms.MenuItem
         Me.mnuToggleAskButtons = New System.Windows.Forms.MenuItem
         Me.GridMenuItem = New System.Windows.Forms.MenuItem
@@ -67,7 +67,7 @@ Partial Public Class MainForm
         Me.mnPen = New System.Windows.Forms.MenuItem
         Me.intersectionMenuItem = New System.Windows.Forms.MenuItem
         Me.perpendicularMenuItem = New System.Windows.Forms.MenuItem
-        Me.rotate90MenuItem = New System.Windows.Forms.MenuItem
+        Me.rightAngleOffsetMenuItem = New System.Windows.Forms.MenuItem
         Me.azimuthDistanceMenuItem = New System.Windows.Forms.MenuItem
         Me.triangleDistancesMenuItem = New System.Windows.Forms.MenuItem
         Me.menuItem15 = New System.Windows.Forms.MenuItem
@@ -91,11 +91,11 @@ Partial Public Class MainForm
         Me.MenuItem33 = New System.Windows.Forms.MenuItem
         Me.menuItem7 = New System.Windows.Forms.MenuItem
         Me.HelpMenuItem = New System.Windows.Forms.MenuItem
-        Me.TraverseMenuItem = New System.Windows.Forms.MenuItem
-        Me.ResultOption = New System.Windows.Forms.MenuItem
-        Me.chkStep3 = New System.Windows.Forms.MenuItem
+        Me.ClosedTraverseMenuItem = New System.Windows.Forms.MenuItem
+        Me.OpenTraverseJobMenuItem = New System.Windows.Forms.MenuItem
+        Me.SideShotMenuItem = New System.Windows.Forms.MenuItem
         Me.DetailMenuItem = New System.Windows.Forms.MenuItem
-        Me.CompleteMenuItem = New System.Windows.Forms.MenuItem
+        Me.KnownCoordinatesMenuItem = New System.Windows.Forms.MenuItem
         Me.Ԍ = New System.Windows.Forms.MenuItem
         Me.mainMenuItem = New System.Windows.Forms.MenuItem
         Me.dataMenuItem = New System.Windows.Forms.MenuItem
@@ -118,15 +118,15 @@ Partial Public Class MainForm
         Me.btnfind1 = New System.Windows.Forms.Button
         Me.btnfind2 = New System.Windows.Forms.Button
         Me.pinList = New System.Windows.Forms.ListBox
-        Me.itemList = New System.Windows.Forms.ListBox
+        Me.allPinsList = New System.Windows.Forms.ListBox
         Me.PictureBox42 = New System.Windows.Forms.PictureBox
         Me.PictureBox41 = New System.Windows.Forms.PictureBox
         Me.PictureBox43 = New System.Windows.Forms.PictureBox
         Me.PictureBox44 = New System.Windows.Forms.PictureBox
         Me.PictureBox36 = New System.Windows.Forms.PictureBox
         Me.PictureBox39 = New System.Windows.Forms.PictureBox
-        Me.btnCal = New System.Windows.Forms.Button
-        Me.btnYesPlang = New System.Windows.Forms.Button
+        Me.btnCancelCommand = New System.Windows.Forms.Button
+        Me.btnRestartParcel = New System.Windows.Forms.Button
         Me.ButtonFinish = New System.Windows.Forms.Button
         Me.HintLabel = New System.Windows.Forms.Label
         Me.ZoomLabel = New System.Windows.Forms.Label
@@ -146,14 +146,14 @@ Partial Public Class MainForm
         Me.PanelABD = New System.Windows.Forms.Panel
         Me.workPanel = New System.Windows.Forms.Panel
         Me.CanvasPicture = New System.Windows.Forms.PictureBox
-        Me.also = New System.Windows.Forms.Panel
-        Me.also2 = New System.Windows.Forms.Panel
-        Me.also3 = New System.Windows.Forms.Panel
-        Me.also4 = New System.Windows.Forms.Panel
-        Me.also5 = New System.Windows.Forms.Panel
-        Me.also6 = New System.Windows.Forms.Panel
-        Me.also7 = New System.Windows.Forms.Panel
-        Me.also8 = New System.Windows.Forms.Panel
+        Me.toolbarPanel1 = New System.Windows.Forms.Panel
+        Me.toolbarPanel2 = New System.Windows.Forms.Panel
+        Me.toolbarPanel3 = New System.Windows.Forms.Panel
+        Me.toolbarPanel4 = New System.Windows.Forms.Panel
+        Me.toolbarPanel5 = New System.Windows.Forms.Panel
+        Me.toolbarPanel6 = New System.Windows.Forms.Panel
+        Me.toolbarPanel7 = New System.Windows.Forms.Panel
+        Me.toolbarPanel8 = New System.Windows.Forms.Panel
         Me.btnup = New System.Windows.Forms.PictureBox
         Me.btndown = New System.Windows.Forms.PictureBox
         Me.btnleft = New System.Windows.Forms.PictureBox
@@ -212,15 +212,15 @@ Partial Public Class MainForm
         Me.LabelPasswordHint = New System.Windows.Forms.Label
         Me.TextBox3 = New System.Windows.Forms.TextBox
         Me.Button9 = New System.Windows.Forms.Button
-        Me.visidetailly = New System.Windows.Forms.Panel
-        Me.askydetail = New System.Windows.Forms.Label
-        Me.wideinst = New System.Windows.Forms.TextBox
+        Me.findStationPanel = New System.Windows.Forms.Panel
+        Me.findStationLabel = New System.Windows.Forms.Label
+        Me.findDist1TextBox = New System.Windows.Forms.TextBox
         Me.lblScaleFind1 = New System.Windows.Forms.Label
-        Me.idthry = New System.Windows.Forms.TextBox
+        Me.findDist2TextBox = New System.Windows.Forms.TextBox
         Me.lblScaleFind2 = New System.Windows.Forms.Label
-        Me.height1 = New System.Windows.Forms.TextBox
-        Me.KAllSave = New System.Windows.Forms.Button
-        Me.EXS = New System.Windows.Forms.Button
+        Me.findAngleTextBox = New System.Windows.Forms.TextBox
+        Me.findLeftButton = New System.Windows.Forms.Button
+        Me.findRightButton = New System.Windows.Forms.Button
         Me.btnfindstation = New System.Windows.Forms.Button
         Me.btnfindok = New System.Windows.Forms.Button
         Me.Panel2 = New System.Windows.Forms.Panel
@@ -246,11 +246,11 @@ Partial Public Class MainForm
         Me.optionLabel2 = New System.Windows.Forms.Label
         Me.optionLabel3 = New System.Windows.Forms.Label
         Me.UnitComboBox = New System.Windows.Forms.ComboBox
-        Me.scaleOneButton = New System.Windows.Forms.TextBox
-        Me.scaleTwoButton = New System.Windows.Forms.TextBox
-        Me.scaleThreeButton = New System.Windows.Forms.TextBox
-        Me.scaleFourButton = New System.Windows.Forms.TextBox
-        Me.btngro = New System.Windows.Forms.Button
+        Me.scaleOneTextBox = New System.Windows.Forms.TextBox
+        Me.scaleTwoTextBox = New System.Windows.Forms.TextBox
+        Me.scaleThreeTextBox = New System.Windows.Forms.TextBox
+        Me.scaleFourTextBox = New System.Windows.Forms.TextBox
+        Me.btnToggleAllButtons = New System.Windows.Forms.Button
         Me.settings = New System.Windows.Forms.Button
         Me.Button6 = New System.Windows.Forms.Button
         Me.Panel6 = New System.Windows.Forms.Panel
@@ -258,12 +258,12 @@ Partial Public Class MainForm
         Me.Panel7 = New System.Windows.Forms.Panel
         Me.hide_panel_button = New System.Windows.Forms.Button
         Me.SidePanel = New System.Windows.Forms.Panel
-        Me.btnFreeMode = New System.Windows.Forms.Button
+        Me.btnScreenCoordinates = New System.Windows.Forms.Button
         Me.ask_button = New System.Windows.Forms.Button
-        Me.btn2p = New System.Windows.Forms.Button
-        Me.BotReCMben = New System.Windows.Forms.Button
-        Me.btnRecMben = New System.Windows.Forms.Button
-        Me.btnAngDlg = New System.Windows.Forms.Button
+        Me.btnIntersection = New System.Windows.Forms.Button
+        Me.btnPerpendicular = New System.Windows.Forms.Button
+        Me.btnRightAngleOffset = New System.Windows.Forms.Button
+        Me.btnAngleDistance = New System.Windows.Forms.Button
         Me.btnAzDist = New System.Windows.Forms.Button
         Me.btnTriangle = New System.Windows.Forms.Button
         Me.two_point_button = New System.Windows.Forms.Button
@@ -273,7 +273,7 @@ Partial Public Class MainForm
         Me.delete_button = New System.Windows.Forms.Button
         Me.undo_delete_button = New System.Windows.Forms.Button
         Me.move_button = New System.Windows.Forms.Button
-        Me.modeButton = New System.Windows.Forms.Button
+        Me.restartButton = New System.Windows.Forms.Button
         Me.btnfindstart = New System.Windows.Forms.Button
         Me.ZoomBT = New System.Windows.Forms.Button
         Me.ZoomInBT = New System.Windows.Forms.Button
@@ -320,7 +320,7 @@ Partial Public Class MainForm
         Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
         Me.pnlTotal.SuspendLayout()
         Me.pnlInput.SuspendLayout()
-        Me.visidetailly.SuspendLayout()
+        Me.findStationPanel.SuspendLayout()
         Me.Panel2.SuspendLayout()
         Me.Panel_alpha.SuspendLayout()
         Me.SidePanel.SuspendLayout()
@@ -365,8 +365,8 @@ Partial Public Class MainForm
         Me.ViewMenuItem.MenuItems.Add(Me.zoomOutMenuItem)
         Me.ViewMenuItem.MenuItems.Add(Me.zoomToggleMenuItem)
         Me.ViewMenuItem.MenuItems.Add(Me.resetMeasurementMenuItem)
-        Me.ViewMenuItem.MenuItems.Add(Me.rightLayoutMenu)
-        Me.ViewMenuItem.MenuItems.Add(Me.bottomLayoutMenu)
+        Me.ViewMenuItem.MenuItems.Add(Me.panRightMenu)
+        Me.ViewMenuItem.MenuItems.Add(Me.panDownMenu)
         Me.ViewMenuItem.MenuItems.Add(Me.pinSearchMenu)
         Me.ViewMenuItem.MenuItems.Add(Me.mnuToggleAskButtons)
         Me.ViewMenuItem.MenuItems.Add(Me.GridMenuItem)
@@ -400,11 +400,11 @@ Partial Public Class MainForm
         '
         'calculateMenu
         '
-        Me.calculateMenu.MenuItems.Add(Me.TraverseMenuItem)
-        Me.calculateMenu.MenuItems.Add(Me.ResultOption)
-        Me.calculateMenu.MenuItems.Add(Me.chkStep3)
+        Me.calculateMenu.MenuItems.Add(Me.ClosedTraverseMenuItem)
+        Me.calculateMenu.MenuItems.Add(Me.OpenTraverseJobMenuItem)
+        Me.calculateMenu.MenuItems.Add(Me.SideShotMenuItem)
         Me.calculateMenu.MenuItems.Add(Me.DetailMenuItem)
-        Me.calculateMenu.MenuItems.Add(Me.CompleteMenuItem)
+        Me.calculateMenu.MenuItems.Add(Me.KnownCoordinatesMenuItem)
         Me.calculateMenu.MenuItems.Add(Me.Ԍ)
         Me.calculateMenu.MenuItems.Add(Me.backMenuItem)
         Me.calculateMenu.MenuItems.Add(Me.mainMenuItem)
@@ -501,13 +501,13 @@ Partial Public Class MainForm
         '
         Me.resetMeasurementMenuItem.Text = "แสดงทั้งหมด"
         '
-        'rightLayoutMenu
+        'panRightMenu
         '
-        Me.rightLayoutMenu.Text = "เลื่อนไปทางขวา"
+        Me.panRightMenu.Text = "เลื่อนไปทางขวา"
         '
-        'bottomLayoutMenu
+        'panDownMenu
         '
-        Me.bottomLayoutMenu.Text = "เลื่อนลง"
+        Me.panDownMenu.Text = "เลื่อนลง"
         '
         'pinSearchMenu
         '
@@ -573,7 +573,7 @@ Partial Public Class MainForm
         Me.menuItem13.MenuItems.Add(Me.mnPen)
         Me.menuItem13.MenuItems.Add(Me.intersectionMenuItem)
         Me.menuItem13.MenuItems.Add(Me.perpendicularMenuItem)
-        Me.menuItem13.MenuItems.Add(Me.rotate90MenuItem)
+        Me.menuItem13.MenuItems.Add(Me.rightAngleOffsetMenuItem)
         Me.menuItem13.MenuItems.Add(Me.azimuthDistanceMenuItem)
         Me.menuItem13.MenuItems.Add(Me.triangleDistancesMenuItem)
         Me.menuItem13.Text = "สร้างหมุด"
@@ -590,9 +590,9 @@ Partial Public Class MainForm
         '
         Me.perpendicularMenuItem.Text = "หาจุดตั้งฉาก"
         '
-        'rotate90MenuItem
+        'rightAngleOffsetMenuItem
         '
-        Me.rotate90MenuItem.Text = "หาจุดสกัดฉาก"
+        Me.rightAngleOffsetMenuItem.Text = "หาจุดสกัดฉาก"
         '
         'azimuthDistanceMenuItem
         '
@@ -694,25 +694,25 @@ Partial Public Class MainForm
         '
         Me.HelpMenuItem.Text = "วิธีใช้"
         '
-        'TraverseMenuItem
+        'ClosedTraverseMenuItem
         '
-        Me.TraverseMenuItem.Text = "วงรอบปิด"
+        Me.ClosedTraverseMenuItem.Text = "วงรอบปิด"
         '
-        'ResultOption
+        'OpenTraverseJobMenuItem
         '
-        Me.ResultOption.Text = "วงรอบเปิด"
+        Me.OpenTraverseJobMenuItem.Text = "วงรอบเปิด"
         '
-        'chkStep3
+        'SideShotMenuItem
         '
-        Me.chkStep3.Text = "หมุดโด่"
+        Me.SideShotMenuItem.Text = "หมุดโด่"
         '
         'DetailMenuItem
         '
         Me.DetailMenuItem.Text = "โยงยึดหลักเขต"
         '
-        'CompleteMenuItem
+        'KnownCoordinatesMenuItem
         '
-        Me.CompleteMenuItem.Text = "พิกัดฉากสมบูรณ์"
+        Me.KnownCoordinatesMenuItem.Text = "พิกัดฉากสมบูรณ์"
         '
         'Ԍ
         '
@@ -853,13 +853,13 @@ Partial Public Class MainForm
         Me.pinList.TabIndex = 27
         Me.pinList.Visible = False
         '
-        'itemList
+        'allPinsList
         '
-        Me.itemList.Location = New System.Drawing.Point(0, 53)
-        Me.itemList.Name = "itemList"
-        Me.itemList.Size = New System.Drawing.Size(130, 80)
-        Me.itemList.TabIndex = 28
-        Me.itemList.Visible = False
+        Me.allPinsList.Location = New System.Drawing.Point(0, 53)
+        Me.allPinsList.Name = "itemList"
+        Me.allPinsList.Size = New System.Drawing.Size(130, 80)
+        Me.allPinsList.TabIndex = 28
+        Me.allPinsList.Visible = False
         '
         'PictureBox42
         '
@@ -897,23 +897,23 @@ Partial Public Class MainForm
         Me.PictureBox39.Name = "PictureBox39"
         Me.PictureBox39.Size = New System.Drawing.Size(16, 16)
         '
-        'btnCal
+        'btnCancelCommand
         '
-        Me.btnCal.Location = New System.Drawing.Point(180, 55)
-        Me.btnCal.Name = "btnCal"
-        Me.btnCal.Size = New System.Drawing.Size(60, 20)
-        Me.btnCal.TabIndex = 29
-        Me.btnCal.Text = "ยกเลิก"
-        Me.btnCal.Visible = False
+        Me.btnCancelCommand.Location = New System.Drawing.Point(180, 55)
+        Me.btnCancelCommand.Name = "btnCal"
+        Me.btnCancelCommand.Size = New System.Drawing.Size(60, 20)
+        Me.btnCancelCommand.TabIndex = 29
+        Me.btnCancelCommand.Text = "ยกเลิก"
+        Me.btnCancelCommand.Visible = False
         '
-        'btnYesPlang
+        'btnRestartParcel
         '
-        Me.btnYesPlang.Location = New System.Drawing.Point(120, 55)
-        Me.btnYesPlang.Name = "btnYesPlang"
-        Me.btnYesPlang.Size = New System.Drawing.Size(60, 20)
-        Me.btnYesPlang.TabIndex = 30
-        Me.btnYesPlang.Text = "แปลงใหม่"
-        Me.btnYesPlang.Visible = False
+        Me.btnRestartParcel.Location = New System.Drawing.Point(120, 55)
+        Me.btnRestartParcel.Name = "btnYesPlang"
+        Me.btnRestartParcel.Size = New System.Drawing.Size(60, 20)
+        Me.btnRestartParcel.TabIndex = 30
+        Me.btnRestartParcel.Text = "แปลงใหม่"
+        Me.btnRestartParcel.Visible = False
         '
         'ButtonFinish
         '
@@ -1067,59 +1067,59 @@ Partial Public Class MainForm
         '
         'also
         '
-        Me.also.Location = New System.Drawing.Point(0, 268)
-        Me.also.Name = "also"
-        Me.also.Size = New System.Drawing.Size(30, 26)
-        Me.also.TabIndex = 35
+        Me.toolbarPanel1.Location = New System.Drawing.Point(0, 268)
+        Me.toolbarPanel1.Name = "also"
+        Me.toolbarPanel1.Size = New System.Drawing.Size(30, 26)
+        Me.toolbarPanel1.TabIndex = 35
         '
-        'also2
+        'toolbarPanel2
         '
-        Me.also2.Location = New System.Drawing.Point(30, 268)
-        Me.also2.Name = "also2"
-        Me.also2.Size = New System.Drawing.Size(30, 26)
-        Me.also2.TabIndex = 36
+        Me.toolbarPanel2.Location = New System.Drawing.Point(30, 268)
+        Me.toolbarPanel2.Name = "also2"
+        Me.toolbarPanel2.Size = New System.Drawing.Size(30, 26)
+        Me.toolbarPanel2.TabIndex = 36
         '
-        'also3
+        'toolbarPanel3
         '
-        Me.also3.Location = New System.Drawing.Point(60, 268)
-        Me.also3.Name = "also3"
-        Me.also3.Size = New System.Drawing.Size(30, 26)
-        Me.also3.TabIndex = 37
+        Me.toolbarPanel3.Location = New System.Drawing.Point(60, 268)
+        Me.toolbarPanel3.Name = "also3"
+        Me.toolbarPanel3.Size = New System.Drawing.Size(30, 26)
+        Me.toolbarPanel3.TabIndex = 37
         '
-        'also4
+        'toolbarPanel4
         '
-        Me.also4.Location = New System.Drawing.Point(90, 268)
-        Me.also4.Name = "also4"
-        Me.also4.Size = New System.Drawing.Size(30, 26)
-        Me.also4.TabIndex = 38
+        Me.toolbarPanel4.Location = New System.Drawing.Point(90, 268)
+        Me.toolbarPanel4.Name = "also4"
+        Me.toolbarPanel4.Size = New System.Drawing.Size(30, 26)
+        Me.toolbarPanel4.TabIndex = 38
         '
-        'also5
+        'toolbarPanel5
         '
-        Me.also5.Location = New System.Drawing.Point(120, 268)
-        Me.also5.Name = "also5"
-        Me.also5.Size = New System.Drawing.Size(30, 26)
-        Me.also5.TabIndex = 39
+        Me.toolbarPanel5.Location = New System.Drawing.Point(120, 268)
+        Me.toolbarPanel5.Name = "also5"
+        Me.toolbarPanel5.Size = New System.Drawing.Size(30, 26)
+        Me.toolbarPanel5.TabIndex = 39
         '
-        'also6
+        'toolbarPanel6
         '
-        Me.also6.Location = New System.Drawing.Point(150, 268)
-        Me.also6.Name = "also6"
-        Me.also6.Size = New System.Drawing.Size(30, 26)
-        Me.also6.TabIndex = 40
+        Me.toolbarPanel6.Location = New System.Drawing.Point(150, 268)
+        Me.toolbarPanel6.Name = "also6"
+        Me.toolbarPanel6.Size = New System.Drawing.Size(30, 26)
+        Me.toolbarPanel6.TabIndex = 40
         '
-        'also7
+        'toolbarPanel7
         '
-        Me.also7.Location = New System.Drawing.Point(180, 268)
-        Me.also7.Name = "also7"
-        Me.also7.Size = New System.Drawing.Size(30, 26)
-        Me.also7.TabIndex = 41
+        Me.toolbarPanel7.Location = New System.Drawing.Point(180, 268)
+        Me.toolbarPanel7.Name = "also7"
+        Me.toolbarPanel7.Size = New System.Drawing.Size(30, 26)
+        Me.toolbarPanel7.TabIndex = 41
         '
-        'also8
+        'toolbarPanel8
         '
-        Me.also8.Location = New System.Drawing.Point(210, 268)
-        Me.also8.Name = "also8"
-        Me.also8.Size = New System.Drawing.Size(30, 26)
-        Me.also8.TabIndex = 42
+        Me.toolbarPanel8.Location = New System.Drawing.Point(210, 268)
+        Me.toolbarPanel8.Name = "also8"
+        Me.toolbarPanel8.Size = New System.Drawing.Size(30, 26)
+        Me.toolbarPanel8.TabIndex = 42
         '
         'btnup
         '
@@ -1604,38 +1604,38 @@ Partial Public Class MainForm
         Me.Button9.TabIndex = 19
         Me.Button9.Text = "ตกลง"
         '
-        'visidetailly
+        'findStationPanel
         '
-        Me.visidetailly.Controls.Add(Me.btnfindok)
-        Me.visidetailly.Controls.Add(Me.btnfindstation)
-        Me.visidetailly.Controls.Add(Me.EXS)
-        Me.visidetailly.Controls.Add(Me.KAllSave)
-        Me.visidetailly.Controls.Add(Me.height1)
-        Me.visidetailly.Controls.Add(Me.lblScaleFind2)
-        Me.visidetailly.Controls.Add(Me.idthry)
-        Me.visidetailly.Controls.Add(Me.lblScaleFind1)
-        Me.visidetailly.Controls.Add(Me.wideinst)
-        Me.visidetailly.Controls.Add(Me.askydetail)
-        Me.visidetailly.BackColor = System.Drawing.Color.LightSteelBlue
-        Me.visidetailly.Location = New System.Drawing.Point(0, 120)
-        Me.visidetailly.Name = "visidetailly"
-        Me.visidetailly.Size = New System.Drawing.Size(240, 148)
-        Me.visidetailly.TabIndex = 46
-        Me.visidetailly.Visible = False
+        Me.findStationPanel.Controls.Add(Me.btnfindok)
+        Me.findStationPanel.Controls.Add(Me.btnfindstation)
+        Me.findStationPanel.Controls.Add(Me.findRightButton)
+        Me.findStationPanel.Controls.Add(Me.findLeftButton)
+        Me.findStationPanel.Controls.Add(Me.findAngleTextBox)
+        Me.findStationPanel.Controls.Add(Me.lblScaleFind2)
+        Me.findStationPanel.Controls.Add(Me.findDist2TextBox)
+        Me.findStationPanel.Controls.Add(Me.lblScaleFind1)
+        Me.findStationPanel.Controls.Add(Me.findDist1TextBox)
+        Me.findStationPanel.Controls.Add(Me.findStationLabel)
+        Me.findStationPanel.BackColor = System.Drawing.Color.LightSteelBlue
+        Me.findStationPanel.Location = New System.Drawing.Point(0, 120)
+        Me.findStationPanel.Name = "visidetailly"
+        Me.findStationPanel.Size = New System.Drawing.Size(240, 148)
+        Me.findStationPanel.TabIndex = 46
+        Me.findStationPanel.Visible = False
         '
-        'askydetail
+        'findStationLabel
         '
-        Me.askydetail.Location = New System.Drawing.Point(2, 2)
-        Me.askydetail.Name = "askydetail"
-        Me.askydetail.Size = New System.Drawing.Size(236, 18)
-        Me.askydetail.Text = "หาพิกัดจุดตั้งกล้อง"
+        Me.findStationLabel.Location = New System.Drawing.Point(2, 2)
+        Me.findStationLabel.Name = "askydetail"
+        Me.findStationLabel.Size = New System.Drawing.Size(236, 18)
+        Me.findStationLabel.Text = "หาพิกัดจุดตั้งกล้อง"
         '
-        'wideinst
+        'findDist1TextBox
         '
-        Me.wideinst.Location = New System.Drawing.Point(74, 20)
-        Me.wideinst.Name = "wideinst"
-        Me.wideinst.Size = New System.Drawing.Size(100, 21)
-        Me.wideinst.TabIndex = 47
+        Me.findDist1TextBox.Location = New System.Drawing.Point(74, 20)
+        Me.findDist1TextBox.Name = "wideinst"
+        Me.findDist1TextBox.Size = New System.Drawing.Size(100, 21)
+        Me.findDist1TextBox.TabIndex = 47
         '
         'lblScaleFind1
         '
@@ -1644,12 +1644,12 @@ Partial Public Class MainForm
         Me.lblScaleFind1.Size = New System.Drawing.Size(30, 18)
         Me.lblScaleFind1.Text = "/40"
         '
-        'idthry
+        'findDist2TextBox
         '
-        Me.idthry.Location = New System.Drawing.Point(74, 42)
-        Me.idthry.Name = "idthry"
-        Me.idthry.Size = New System.Drawing.Size(100, 21)
-        Me.idthry.TabIndex = 48
+        Me.findDist2TextBox.Location = New System.Drawing.Point(74, 42)
+        Me.findDist2TextBox.Name = "idthry"
+        Me.findDist2TextBox.Size = New System.Drawing.Size(100, 21)
+        Me.findDist2TextBox.TabIndex = 48
         '
         'lblScaleFind2
         '
@@ -1658,28 +1658,28 @@ Partial Public Class MainForm
         Me.lblScaleFind2.Size = New System.Drawing.Size(30, 18)
         Me.lblScaleFind2.Text = "/40"
         '
-        'height1
+        'findAngleTextBox
         '
-        Me.height1.Location = New System.Drawing.Point(74, 64)
-        Me.height1.Name = "height1"
-        Me.height1.Size = New System.Drawing.Size(100, 21)
-        Me.height1.TabIndex = 49
+        Me.findAngleTextBox.Location = New System.Drawing.Point(74, 64)
+        Me.findAngleTextBox.Name = "height1"
+        Me.findAngleTextBox.Size = New System.Drawing.Size(100, 21)
+        Me.findAngleTextBox.TabIndex = 49
         '
-        'KAllSave
+        'findLeftButton
         '
-        Me.KAllSave.Location = New System.Drawing.Point(2, 90)
-        Me.KAllSave.Name = "KAllSave"
-        Me.KAllSave.Size = New System.Drawing.Size(56, 22)
-        Me.KAllSave.TabIndex = 50
-        Me.KAllSave.Text = "ซ้าย"
+        Me.findLeftButton.Location = New System.Drawing.Point(2, 90)
+        Me.findLeftButton.Name = "KAllSave"
+        Me.findLeftButton.Size = New System.Drawing.Size(56, 22)
+        Me.findLeftButton.TabIndex = 50
+        Me.findLeftButton.Text = "ซ้าย"
         '
         'EXS
         '
-        Me.EXS.Location = New System.Drawing.Point(60, 90)
-        Me.EXS.Name = "EXS"
-        Me.EXS.Size = New System.Drawing.Size(56, 22)
-        Me.EXS.TabIndex = 51
-        Me.EXS.Text = "ขวา"
+        Me.findRightButton.Location = New System.Drawing.Point(60, 90)
+        Me.findRightButton.Name = "EXS"
+        Me.findRightButton.Size = New System.Drawing.Size(56, 22)
+        Me.findRightButton.TabIndex = 51
+        Me.findRightButton.Text = "ขวา"
         '
         'btnfindstation
         '
@@ -1705,11 +1705,11 @@ Partial Public Class MainForm
         Me.Panel2.Controls.Add(Me.Panel6)
         Me.Panel2.Controls.Add(Me.Button6)
         Me.Panel2.Controls.Add(Me.settings)
-        Me.Panel2.Controls.Add(Me.btngro)
-        Me.Panel2.Controls.Add(Me.scaleFourButton)
-        Me.Panel2.Controls.Add(Me.scaleThreeButton)
-        Me.Panel2.Controls.Add(Me.scaleTwoButton)
-        Me.Panel2.Controls.Add(Me.scaleOneButton)
+        Me.Panel2.Controls.Add(Me.btnToggleAllButtons)
+        Me.Panel2.Controls.Add(Me.scaleFourTextBox)
+        Me.Panel2.Controls.Add(Me.scaleThreeTextBox)
+        Me.Panel2.Controls.Add(Me.scaleTwoTextBox)
+        Me.Panel2.Controls.Add(Me.scaleOneTextBox)
         Me.Panel2.Controls.Add(Me.UnitComboBox)
         Me.Panel2.Controls.Add(Me.optionLabel3)
         Me.Panel2.Controls.Add(Me.optionLabel2)
@@ -1926,41 +1926,41 @@ Partial Public Class MainForm
         Me.UnitComboBox.Size = New System.Drawing.Size(116, 22)
         Me.UnitComboBox.TabIndex = 73
         '
-        'scaleOneButton
+        'scaleOneTextBox
         '
-        Me.scaleOneButton.Location = New System.Drawing.Point(122, 184)
-        Me.scaleOneButton.Name = "scaleOneButton"
-        Me.scaleOneButton.Size = New System.Drawing.Size(29, 21)
-        Me.scaleOneButton.TabIndex = 74
+        Me.scaleOneTextBox.Location = New System.Drawing.Point(122, 184)
+        Me.scaleOneTextBox.Name = "scaleOneButton"
+        Me.scaleOneTextBox.Size = New System.Drawing.Size(29, 21)
+        Me.scaleOneTextBox.TabIndex = 74
         '
-        'scaleTwoButton
+        'scaleTwoTextBox
         '
-        Me.scaleTwoButton.Location = New System.Drawing.Point(151, 184)
-        Me.scaleTwoButton.Name = "scaleTwoButton"
-        Me.scaleTwoButton.Size = New System.Drawing.Size(29, 21)
-        Me.scaleTwoButton.TabIndex = 75
+        Me.scaleTwoTextBox.Location = New System.Drawing.Point(151, 184)
+        Me.scaleTwoTextBox.Name = "scaleTwoButton"
+        Me.scaleTwoTextBox.Size = New System.Drawing.Size(29, 21)
+        Me.scaleTwoTextBox.TabIndex = 75
         '
-        'scaleThreeButton
+        'scaleThreeTextBox
         '
-        Me.scaleThreeButton.Location = New System.Drawing.Point(180, 184)
-        Me.scaleThreeButton.Name = "scaleThreeButton"
-        Me.scaleThreeButton.Size = New System.Drawing.Size(29, 21)
-        Me.scaleThreeButton.TabIndex = 76
+        Me.scaleThreeTextBox.Location = New System.Drawing.Point(180, 184)
+        Me.scaleThreeTextBox.Name = "scaleThreeButton"
+        Me.scaleThreeTextBox.Size = New System.Drawing.Size(29, 21)
+        Me.scaleThreeTextBox.TabIndex = 76
         '
-        'scaleFourButton
+        'scaleFourTextBox
         '
-        Me.scaleFourButton.Location = New System.Drawing.Point(209, 184)
-        Me.scaleFourButton.Name = "scaleFourButton"
-        Me.scaleFourButton.Size = New System.Drawing.Size(29, 21)
-        Me.scaleFourButton.TabIndex = 77
+        Me.scaleFourTextBox.Location = New System.Drawing.Point(209, 184)
+        Me.scaleFourTextBox.Name = "scaleFourButton"
+        Me.scaleFourTextBox.Size = New System.Drawing.Size(29, 21)
+        Me.scaleFourTextBox.TabIndex = 77
         '
-        'btngro
+        'btnToggleAllButtons
         '
-        Me.btngro.Location = New System.Drawing.Point(2, 214)
-        Me.btngro.Name = "btngro"
-        Me.btngro.Size = New System.Drawing.Size(76, 20)
-        Me.btngro.TabIndex = 78
-        Me.btngro.Text = "ปิดทุกปุ่ม"
+        Me.btnToggleAllButtons.Location = New System.Drawing.Point(2, 214)
+        Me.btnToggleAllButtons.Name = "btngro"
+        Me.btnToggleAllButtons.Size = New System.Drawing.Size(76, 20)
+        Me.btnToggleAllButtons.TabIndex = 78
+        Me.btnToggleAllButtons.Text = "ปิดทุกปุ่ม"
         '
         'settings
         '
@@ -2022,7 +2022,7 @@ Partial Public Class MainForm
         Me.SidePanel.Controls.Add(Me.ZoomInBT)
         Me.SidePanel.Controls.Add(Me.ZoomBT)
         Me.SidePanel.Controls.Add(Me.btnfindstart)
-        Me.SidePanel.Controls.Add(Me.modeButton)
+        Me.SidePanel.Controls.Add(Me.restartButton)
         Me.SidePanel.Controls.Add(Me.move_button)
         Me.SidePanel.Controls.Add(Me.undo_delete_button)
         Me.SidePanel.Controls.Add(Me.delete_button)
@@ -2032,12 +2032,12 @@ Partial Public Class MainForm
         Me.SidePanel.Controls.Add(Me.two_point_button)
         Me.SidePanel.Controls.Add(Me.btnTriangle)
         Me.SidePanel.Controls.Add(Me.btnAzDist)
-        Me.SidePanel.Controls.Add(Me.btnAngDlg)
-        Me.SidePanel.Controls.Add(Me.btnRecMben)
-        Me.SidePanel.Controls.Add(Me.BotReCMben)
-        Me.SidePanel.Controls.Add(Me.btn2p)
+        Me.SidePanel.Controls.Add(Me.btnAngleDistance)
+        Me.SidePanel.Controls.Add(Me.btnRightAngleOffset)
+        Me.SidePanel.Controls.Add(Me.btnPerpendicular)
+        Me.SidePanel.Controls.Add(Me.btnIntersection)
         Me.SidePanel.Controls.Add(Me.ask_button)
-        Me.SidePanel.Controls.Add(Me.btnFreeMode)
+        Me.SidePanel.Controls.Add(Me.btnScreenCoordinates)
         Me.SidePanel.BackColor = System.Drawing.Color.WhiteSmoke
         Me.SidePanel.Location = New System.Drawing.Point(0, 32)
         Me.SidePanel.Name = "SidePanel"
@@ -2045,13 +2045,13 @@ Partial Public Class MainForm
         Me.SidePanel.TabIndex = 85
         Me.SidePanel.Visible = False
         '
-        'btnFreeMode
+        'btnScreenCoordinates
         '
-        Me.btnFreeMode.Location = New System.Drawing.Point(2, 2)
-        Me.btnFreeMode.Name = "btnFreeMode"
-        Me.btnFreeMode.Size = New System.Drawing.Size(116, 18)
-        Me.btnFreeMode.TabIndex = 86
-        Me.btnFreeMode.Text = "ดูพิกัดหน้าจอ"
+        Me.btnScreenCoordinates.Location = New System.Drawing.Point(2, 2)
+        Me.btnScreenCoordinates.Name = "btnFreeMode"
+        Me.btnScreenCoordinates.Size = New System.Drawing.Size(116, 18)
+        Me.btnScreenCoordinates.TabIndex = 86
+        Me.btnScreenCoordinates.Text = "ดูพิกัดหน้าจอ"
         '
         'ask_button
         '
@@ -2061,37 +2061,37 @@ Partial Public Class MainForm
         Me.ask_button.TabIndex = 87
         Me.ask_button.Text = "ถามมุมกับระยะ"
         '
-        'btn2p
+        'btnIntersection
         '
-        Me.btn2p.Location = New System.Drawing.Point(2, 21)
-        Me.btn2p.Name = "btn2p"
-        Me.btn2p.Size = New System.Drawing.Size(116, 18)
-        Me.btn2p.TabIndex = 88
-        Me.btn2p.Text = "หาจุดตัดกัน"
+        Me.btnIntersection.Location = New System.Drawing.Point(2, 21)
+        Me.btnIntersection.Name = "btn2p"
+        Me.btnIntersection.Size = New System.Drawing.Size(116, 18)
+        Me.btnIntersection.TabIndex = 88
+        Me.btnIntersection.Text = "หาจุดตัดกัน"
         '
-        'BotReCMben
+        'btnPerpendicular
         '
-        Me.BotReCMben.Location = New System.Drawing.Point(120, 21)
-        Me.BotReCMben.Name = "BotReCMben"
-        Me.BotReCMben.Size = New System.Drawing.Size(116, 18)
-        Me.BotReCMben.TabIndex = 89
-        Me.BotReCMben.Text = "หาจุดตั้งฉาก"
+        Me.btnPerpendicular.Location = New System.Drawing.Point(120, 21)
+        Me.btnPerpendicular.Name = "BotReCMben"
+        Me.btnPerpendicular.Size = New System.Drawing.Size(116, 18)
+        Me.btnPerpendicular.TabIndex = 89
+        Me.btnPerpendicular.Text = "หาจุดตั้งฉาก"
         '
-        'btnRecMben
+        'btnRightAngleOffset
         '
-        Me.btnRecMben.Location = New System.Drawing.Point(2, 40)
-        Me.btnRecMben.Name = "btnRecMben"
-        Me.btnRecMben.Size = New System.Drawing.Size(116, 18)
-        Me.btnRecMben.TabIndex = 90
-        Me.btnRecMben.Text = "หาจุดสกัดฉาก"
+        Me.btnRightAngleOffset.Location = New System.Drawing.Point(2, 40)
+        Me.btnRightAngleOffset.Name = "btnRecMben"
+        Me.btnRightAngleOffset.Size = New System.Drawing.Size(116, 18)
+        Me.btnRightAngleOffset.TabIndex = 90
+        Me.btnRightAngleOffset.Text = "หาจุดสกัดฉาก"
         '
-        'btnAngDlg
+        'btnAngleDistance
         '
-        Me.btnAngDlg.Location = New System.Drawing.Point(120, 40)
-        Me.btnAngDlg.Name = "btnAngDlg"
-        Me.btnAngDlg.Size = New System.Drawing.Size(116, 18)
-        Me.btnAngDlg.TabIndex = 91
-        Me.btnAngDlg.Text = "มุมราบกับระยะ"
+        Me.btnAngleDistance.Location = New System.Drawing.Point(120, 40)
+        Me.btnAngleDistance.Name = "btnAngDlg"
+        Me.btnAngleDistance.Size = New System.Drawing.Size(116, 18)
+        Me.btnAngleDistance.TabIndex = 91
+        Me.btnAngleDistance.Text = "มุมราบกับระยะ"
         '
         'btnAzDist
         '
@@ -2165,13 +2165,13 @@ Partial Public Class MainForm
         Me.move_button.TabIndex = 100
         Me.move_button.Text = "ย้ายชื่อหมุด"
         '
-        'modeButton
+        'restartButton
         '
-        Me.modeButton.Location = New System.Drawing.Point(120, 135)
-        Me.modeButton.Name = "modeButton"
-        Me.modeButton.Size = New System.Drawing.Size(116, 18)
-        Me.modeButton.TabIndex = 101
-        Me.modeButton.Text = "แก้ไขมุมระยะโยงยึด"
+        Me.restartButton.Location = New System.Drawing.Point(120, 135)
+        Me.restartButton.Name = "modeButton"
+        Me.restartButton.Size = New System.Drawing.Size(116, 18)
+        Me.restartButton.TabIndex = 101
+        Me.restartButton.Text = "แก้ไขมุมระยะโยงยึด"
         '
         'btnfindstart
         '
@@ -2549,7 +2549,7 @@ Partial Public Class MainForm
         Me.Controls.Add(Me.comboB)
         Me.Controls.Add(Me.SidePanel)
         Me.Controls.Add(Me.Panel2)
-        Me.Controls.Add(Me.visidetailly)
+        Me.Controls.Add(Me.findStationPanel)
         Me.Controls.Add(Me.pnlInput)
         Me.Controls.Add(Me.Panel4)
         Me.Controls.Add(Me.Panel3)
@@ -2568,14 +2568,14 @@ Partial Public Class MainForm
         Me.Controls.Add(Me.btnleft)
         Me.Controls.Add(Me.btndown)
         Me.Controls.Add(Me.btnup)
-        Me.Controls.Add(Me.also8)
-        Me.Controls.Add(Me.also7)
-        Me.Controls.Add(Me.also6)
-        Me.Controls.Add(Me.also5)
-        Me.Controls.Add(Me.also4)
-        Me.Controls.Add(Me.also3)
-        Me.Controls.Add(Me.also2)
-        Me.Controls.Add(Me.also)
+        Me.Controls.Add(Me.toolbarPanel8)
+        Me.Controls.Add(Me.toolbarPanel7)
+        Me.Controls.Add(Me.toolbarPanel6)
+        Me.Controls.Add(Me.toolbarPanel5)
+        Me.Controls.Add(Me.toolbarPanel4)
+        Me.Controls.Add(Me.toolbarPanel3)
+        Me.Controls.Add(Me.toolbarPanel2)
+        Me.Controls.Add(Me.toolbarPanel1)
         Me.Controls.Add(Me.CanvasPicture)
         Me.Controls.Add(Me.workPanel)
         Me.Controls.Add(Me.PanelABD)
@@ -2594,15 +2594,15 @@ Partial Public Class MainForm
         Me.Controls.Add(Me.ZoomLabel)
         Me.Controls.Add(Me.HintLabel)
         Me.Controls.Add(Me.ButtonFinish)
-        Me.Controls.Add(Me.btnYesPlang)
-        Me.Controls.Add(Me.btnCal)
+        Me.Controls.Add(Me.btnRestartParcel)
+        Me.Controls.Add(Me.btnCancelCommand)
         Me.Controls.Add(Me.PictureBox39)
         Me.Controls.Add(Me.PictureBox36)
         Me.Controls.Add(Me.PictureBox44)
         Me.Controls.Add(Me.PictureBox43)
         Me.Controls.Add(Me.PictureBox41)
         Me.Controls.Add(Me.PictureBox42)
-        Me.Controls.Add(Me.itemList)
+        Me.Controls.Add(Me.allPinsList)
         Me.Controls.Add(Me.pinList)
         Me.Controls.Add(Me.btnfind2)
         Me.Controls.Add(Me.btnfind1)
@@ -2621,7 +2621,7 @@ Partial Public Class MainForm
         Me.Text = ""
         Me.pnlTotal.ResumeLayout(False)
         Me.pnlInput.ResumeLayout(False)
-        Me.visidetailly.ResumeLayout(False)
+        Me.findStationPanel.ResumeLayout(False)
         Me.Panel2.ResumeLayout(False)
         Me.Panel_alpha.ResumeLayout(False)
         Me.SidePanel.ResumeLayout(False)
@@ -2646,10 +2646,10 @@ Partial Public Class MainForm
     Friend WithEvents exitMenu As System.Windows.Forms.MenuItem
     Friend WithEvents undoMenu As System.Windows.Forms.MenuItem
     Friend WithEvents redoMenu As System.Windows.Forms.MenuItem
-    Friend WithEvents scaleTwoButton As System.Windows.Forms.TextBox
-    Friend WithEvents scaleOneButton As System.Windows.Forms.TextBox
-    Friend WithEvents scaleThreeButton As System.Windows.Forms.TextBox
-    Friend WithEvents scaleFourButton As System.Windows.Forms.TextBox
+    Friend WithEvents scaleTwoTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents scaleOneTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents scaleThreeTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents scaleFourTextBox As System.Windows.Forms.TextBox
     Friend WithEvents scaleMenu As System.Windows.Forms.MenuItem
     Friend WithEvents scale500Menu As System.Windows.Forms.MenuItem
     Friend WithEvents scale1000Menu As System.Windows.Forms.MenuItem
@@ -2659,7 +2659,7 @@ Partial Public Class MainForm
     Friend WithEvents outputLabel As System.Windows.Forms.Label
     Friend WithEvents pinLabel As System.Windows.Forms.Label
     Friend WithEvents countLabel As System.Windows.Forms.Label
-    Friend WithEvents itemList As System.Windows.Forms.ListBox
+    Friend WithEvents allPinsList As System.Windows.Forms.ListBox
     Friend WithEvents pinSearchTextBox As System.Windows.Forms.TextBox
     Friend WithEvents searchButton As System.Windows.Forms.Button
     Friend WithEvents pinList As System.Windows.Forms.ListBox
@@ -2667,8 +2667,8 @@ Partial Public Class MainForm
     ' Controls of the pen down/up chain: total parcel, find station, perpendicular pick.
     Friend WithEvents pnlTotal As System.Windows.Forms.Panel
     Friend WithEvents lblTotal As System.Windows.Forms.Label
-    Friend WithEvents visidetailly As System.Windows.Forms.Panel
-    Friend WithEvents wideinst As System.Windows.Forms.TextBox
+    Friend WithEvents findStationPanel As System.Windows.Forms.Panel
+    Friend WithEvents findDist1TextBox As System.Windows.Forms.TextBox
     Friend WithEvents lblScaleFind1 As System.Windows.Forms.Label
     Friend WithEvents lblScaleFind2 As System.Windows.Forms.Label
     Friend WithEvents r1 As System.Windows.Forms.Label
@@ -2702,19 +2702,19 @@ Partial Public Class MainForm
     Friend WithEvents lbl_Y As System.Windows.Forms.Label
     Friend WithEvents btnNext As System.Windows.Forms.Button
     Friend WithEvents btnCancel As System.Windows.Forms.Button
-    Friend WithEvents btnCal As System.Windows.Forms.Button
-    Friend WithEvents btnYesPlang As System.Windows.Forms.Button
+    Friend WithEvents btnCancelCommand As System.Windows.Forms.Button
+    Friend WithEvents btnRestartParcel As System.Windows.Forms.Button
     Friend WithEvents ButtonBack As System.Windows.Forms.Button
     Friend WithEvents ButtonFinish As System.Windows.Forms.Button
     Friend WithEvents btadd As System.Windows.Forms.Button
     Friend WithEvents ZoomBT As System.Windows.Forms.Button
     Friend WithEvents ZoomInBT As System.Windows.Forms.Button
     Friend WithEvents ZoomOutBT As System.Windows.Forms.Button
-    Friend WithEvents btnFreeMode As System.Windows.Forms.Button
-    Friend WithEvents btn2p As System.Windows.Forms.Button
-    Friend WithEvents BotReCMben As System.Windows.Forms.Button
-    Friend WithEvents btnRecMben As System.Windows.Forms.Button
-    Friend WithEvents btnAngDlg As System.Windows.Forms.Button
+    Friend WithEvents btnScreenCoordinates As System.Windows.Forms.Button
+    Friend WithEvents btnIntersection As System.Windows.Forms.Button
+    Friend WithEvents btnPerpendicular As System.Windows.Forms.Button
+    Friend WithEvents btnRightAngleOffset As System.Windows.Forms.Button
+    Friend WithEvents btnAngleDistance As System.Windows.Forms.Button
     Friend WithEvents btnAzDist As System.Windows.Forms.Button
     Friend WithEvents btnTriangle As System.Windows.Forms.Button
     Friend WithEvents ask_button As System.Windows.Forms.Button
@@ -2772,9 +2772,9 @@ Partial Public Class MainForm
     Friend WithEvents btncacculator As System.Windows.Forms.PictureBox
     Friend WithEvents btnfindstart As System.Windows.Forms.Button
     Friend WithEvents btnfindstation As System.Windows.Forms.Button
-    Friend WithEvents KAllSave As System.Windows.Forms.Button
-    Friend WithEvents EXS As System.Windows.Forms.Button
-    Friend WithEvents btngro As System.Windows.Forms.Button
+    Friend WithEvents findLeftButton As System.Windows.Forms.Button
+    Friend WithEvents findRightButton As System.Windows.Forms.Button
+    Friend WithEvents btnToggleAllButtons As System.Windows.Forms.Button
     Friend WithEvents settings As System.Windows.Forms.Button
     Friend WithEvents Button6 As System.Windows.Forms.Button
     Friend WithEvents Button7 As System.Windows.Forms.Button
@@ -2788,12 +2788,12 @@ Partial Public Class MainForm
     Friend WithEvents chk28 As System.Windows.Forms.CheckBox
     Friend WithEvents chk35 As System.Windows.Forms.CheckBox
     Friend WithEvents rotateuse As System.Windows.Forms.CheckBox
-    Friend WithEvents idthry As System.Windows.Forms.TextBox
-    Friend WithEvents height1 As System.Windows.Forms.TextBox
+    Friend WithEvents findDist2TextBox As System.Windows.Forms.TextBox
+    Friend WithEvents findAngleTextBox As System.Windows.Forms.TextBox
     Friend WithEvents mnuToggleAskButtons As System.Windows.Forms.MenuItem
     Friend WithEvents askDistanceMenu As System.Windows.Forms.MenuItem
-    Friend WithEvents rightLayoutMenu As System.Windows.Forms.MenuItem
-    Friend WithEvents bottomLayoutMenu As System.Windows.Forms.MenuItem
+    Friend WithEvents panRightMenu As System.Windows.Forms.MenuItem
+    Friend WithEvents panDownMenu As System.Windows.Forms.MenuItem
     Friend WithEvents renamePlotMenu As System.Windows.Forms.MenuItem
     Friend WithEvents mainMenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents dataMenuItem As System.Windows.Forms.MenuItem
@@ -2814,15 +2814,15 @@ Partial Public Class MainForm
     Friend Shadows WithEvents cancelButton As System.Windows.Forms.Button
     Friend WithEvents deleteButton As System.Windows.Forms.Button
     ' Form1.8 toolbar/find-station/option widgets
-    Friend WithEvents also As System.Windows.Forms.Panel
-    Friend WithEvents also2 As System.Windows.Forms.Panel
-    Friend WithEvents also3 As System.Windows.Forms.Panel
-    Friend WithEvents also4 As System.Windows.Forms.Panel
-    Friend WithEvents also5 As System.Windows.Forms.Panel
-    Friend WithEvents also6 As System.Windows.Forms.Panel
-    Friend WithEvents also7 As System.Windows.Forms.Panel
-    Friend WithEvents also8 As System.Windows.Forms.Panel
-    Friend WithEvents askydetail As System.Windows.Forms.Label
+    Friend WithEvents toolbarPanel1 As System.Windows.Forms.Panel
+    Friend WithEvents toolbarPanel2 As System.Windows.Forms.Panel
+    Friend WithEvents toolbarPanel3 As System.Windows.Forms.Panel
+    Friend WithEvents toolbarPanel4 As System.Windows.Forms.Panel
+    Friend WithEvents toolbarPanel5 As System.Windows.Forms.Panel
+    Friend WithEvents toolbarPanel6 As System.Windows.Forms.Panel
+    Friend WithEvents toolbarPanel7 As System.Windows.Forms.Panel
+    Friend WithEvents toolbarPanel8 As System.Windows.Forms.Panel
+    Friend WithEvents findStationLabel As System.Windows.Forms.Label
     Friend WithEvents btnfind1 As System.Windows.Forms.Button
     Friend WithEvents btnfind2 As System.Windows.Forms.Button
     Friend WithEvents btnfindok As System.Windows.Forms.Button
@@ -2838,11 +2838,11 @@ Partial Public Class MainForm
     Friend WithEvents MenuItem32 As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem33 As System.Windows.Forms.MenuItem
     Friend WithEvents workPanel As System.Windows.Forms.Panel
-    Friend WithEvents TraverseMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents ResultOption As System.Windows.Forms.MenuItem
-    Friend WithEvents chkStep3 As System.Windows.Forms.MenuItem
+    Friend WithEvents ClosedTraverseMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents OpenTraverseJobMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents SideShotMenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents DetailMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents CompleteMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents KnownCoordinatesMenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents Ԍ As System.Windows.Forms.MenuItem
     Friend WithEvents seriesCheck As System.Windows.Forms.MenuItem
     Friend WithEvents table52Check As System.Windows.Forms.MenuItem

@@ -13,13 +13,13 @@ Partial Public Class MainForm
         writer.WriteLine(SurveyCalculator.ࡉ & "," & SurveyCalculator.ދ)
         writer.WriteLine(SurveyCalculator.ޏ & "," & SurveyCalculator.ސ)
         writer.WriteLine(SurveyCalculator.ࡃ & "," & SurveyCalculator.ࡄ)
-        setstatus()
-        setAdmin()
+        SaveLevelOrder()
+        SaveAdministratorOnly()
         If SurveyCalculator.mr <> "" Then
             writer.WriteLine(RoundingModule.CombinedScaleFactor)
         Else
             writer.WriteLine(RoundingModule.KFactorText & "," & RoundingModule.MeanHeightText & "," & RoundingModule.CombinedScaleFactor)
-            saveeZ()
+            SaveKAndHText()
         End If
         writer.WriteLine(RoundingModule.TraverseKind & "," & RoundingModule.SideShotFlag & "," & SurveyCalculator.क़)
 

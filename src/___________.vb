@@ -454,7 +454,7 @@ Partial Public Class ค่าพิกัดฉาก
                     RoundingModule.MarkerNorth(RoundingModule.SharedLoopI, 50) = Val(NorthBoxes(RoundingModule.SharedLoopI - 1).Text)
                     RoundingModule.MarkerEast(RoundingModule.SharedLoopI, 50) = Val(EastBoxes(RoundingModule.SharedLoopI - 1).Text)
                 Next
-                My.Forms.MainForm.CompleteMenuItem.Checked = True
+                My.Forms.MainForm.KnownCoordinatesMenuItem.Checked = True
             End If
         End If
     End Sub

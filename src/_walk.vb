@@ -359,7 +359,7 @@ Partial Public Class WalkForm
             Next
 
             For RoundingModule.SharedLoopK = 1 To markCount
-                If SurveyCalculator.ExistsLabelInGrid(51, RoundingModule.SharedLoopK, SurveyCalculator.य(RoundingModule.SharedLoopK - 1)) And SurveyCalculator.AllowDuplicateNames = 0 Then
+                If SurveyCalculator.MarkerNameExists(51, RoundingModule.SharedLoopK, SurveyCalculator.य(RoundingModule.SharedLoopK - 1)) And SurveyCalculator.AllowDuplicateNames = 0 Then
                     MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                     entryRejected = 1
                     computeBlocked = 1
@@ -420,7 +420,7 @@ Partial Public Class WalkForm
 
         My.Forms.MainForm.Ԍ.Checked = True
         SurveyCalculator.CurrentCommand = ""
-        My.Forms.MainForm.btnCal.Visible = False
+        My.Forms.MainForm.btnCancelCommand.Visible = False
         SurveyCalculator.ࡘ = 1
         SurveyCalculator.ॠ = 1
         My.Forms.MainForm.Visible = True
@@ -432,7 +432,7 @@ Partial Public Class WalkForm
 
     Private Sub CloseButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CloseButton.Click
         SurveyCalculator.CurrentCommand = ""
-        My.Forms.MainForm.btnCal.Visible = False
+        My.Forms.MainForm.btnCancelCommand.Visible = False
         SurveyCalculator.ॠ = 1
         InputPanel1.Enabled = False
         My.Forms.MainForm.Visible = True

@@ -743,7 +743,7 @@ Public Class closet
         End If
         RoundingModule.TraverseKind = 1
         SurveyCalculator.NewData = 0
-        My.Forms.MainForm.TraverseMenuItem.Checked = True
+        My.Forms.MainForm.ClosedTraverseMenuItem.Checked = True
     End Sub
 
     Private Sub BacksightBox_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles BacksightBox.GotFocus

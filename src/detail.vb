@@ -502,7 +502,7 @@ Public Class detail
             Exit Sub
         End If
         If SurveyCalculator.LookupMode = 1 Then
-            If SurveyCalculator.LookupEntry(backsightCombo(0).Text, SurveyCalculator.LookupIndex, SurveyCalculator.LookupNorth, SurveyCalculator.LookupEast) Then
+            If SurveyCalculator.FindTraversePoint(backsightCombo(0).Text, SurveyCalculator.LookupIndex, SurveyCalculator.LookupNorth, SurveyCalculator.LookupEast) Then
                 bearing = SurveyCalculator.CalculateBearing(SurveyCalculator.LookupEast, SurveyCalculator.LookupNorth, CDbl(eastText(0).Text), CDbl(northText(0).Text))
             Else
                 azimuthText(0).Text = ""

@@ -536,7 +536,7 @@ Public Class doa
             Exit Sub
         End If
         If SurveyCalculator.LookupMode = 1 Then
-            If SurveyCalculator.LookupEntry(cmbBacksight(0).Text, SurveyCalculator.LookupIndex, SurveyCalculator.LookupNorth, SurveyCalculator.LookupEast) Then
+            If SurveyCalculator.FindTraversePoint(cmbBacksight(0).Text, SurveyCalculator.LookupIndex, SurveyCalculator.LookupNorth, SurveyCalculator.LookupEast) Then
                 az = SurveyCalculator.CalculateBearing(CDbl(txtEast(0).Text), CDbl(txtNorth(0).Text), SurveyCalculator.LookupEast, SurveyCalculator.LookupNorth)
             Else
                 MessageBox.Show("กรุณาป้อนชื่อหมุดธงหลัง", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, _
@@ -888,7 +888,7 @@ Public Class doa
                     Next
                     btnaddsta.Visible = True
                     RoundingModule.SideShotFlag = 3
-                    My.Forms.MainForm.chkStep3.Checked = True
+                    My.Forms.MainForm.SideShotMenuItem.Checked = True
                 End If
             End If
         End If

@@ -16,8 +16,8 @@ Partial Public Class MainForm
             ࢋ(ࡿ) = 0.0
             SeparateSumN = 0.0
             SeparateDoubleArea = 0.0
-            Me.btnCal.Visible = True
-            Me.btnYesPlang.Visible = True
+            Me.btnCancelCommand.Visible = True
+            Me.btnRestartParcel.Visible = True
             ShowMarkers = False
             Me.mnBuatPlangSeparate.Checked = True
         Else
@@ -42,14 +42,14 @@ Partial Public Class MainForm
             RemainSumN = 0.0
             RemainDoubleArea = 0.0
             ShowMarkers = False
-            Me.btnCal.Visible = True
-            Me.btnYesPlang.Visible = True
+            Me.btnCancelCommand.Visible = True
+            Me.btnRestartParcel.Visible = True
         Else
             MessageBox.Show("ต้องขึ้นรูปแปลงรวมก่อน", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
         End If
     End Sub
 
-    Private Sub btnYesPlang_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnYesPlang.Click
+    Private Sub btnRestartParcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRestartParcel.Click
         Dim i As Integer
         If CurrentCommand = "total" Or CurrentCommand = "seperate" Or CurrentCommand = "remain" Then
             Me.Label2.Text = ""
@@ -96,7 +96,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub btnCal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCal.Click
+    Private Sub btnCancelCommand_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancelCommand.Click
         Dim i As Integer
 
         EnableEditControls()
@@ -106,8 +106,8 @@ Partial Public Class MainForm
             Select Case CurrentCommand
                 Case "total"
                     CurrentCommand = ""
-                    Me.btnCal.Visible = False
-                    Me.btnYesPlang.Visible = False
+                    Me.btnCancelCommand.Visible = False
+                    Me.btnRestartParcel.Visible = False
                     ࡘ = 1
                     For i = 1 To ࡱ(ࡰ)
                         ࡴ(ࡰ, i) = 0.0
@@ -120,8 +120,8 @@ Partial Public Class MainForm
                     TotalDoubleArea = 0.0
                 Case "seperate"
                     CurrentCommand = ""
-                    Me.btnCal.Visible = False
-                    Me.btnYesPlang.Visible = False
+                    Me.btnCancelCommand.Visible = False
+                    Me.btnRestartParcel.Visible = False
                     For i = 1 To ࢀ(ࡿ)
                         ࢂ(ࡿ, i) = 0.0
                         ࢁ(ࡿ, i) = 0.0
@@ -137,8 +137,8 @@ Partial Public Class MainForm
                     Me.AddPointButton.Enabled = False
                 Case "remain"
                     CurrentCommand = ""
-                    Me.btnCal.Visible = False
-                    Me.btnYesPlang.Visible = False
+                    Me.btnCancelCommand.Visible = False
+                    Me.btnRestartParcel.Visible = False
                     ࡘ = 1
                     For i = 1 To ic(ib)
                         ie(ib, i) = 0.0
@@ -220,7 +220,7 @@ Partial Public Class MainForm
                 Me.AutoScaleMode = AutoScaleMode.Dpi
             End If
 
-            Me.btnCal.Visible = False
+            Me.btnCancelCommand.Visible = False
             CurrentCommand = ""
             Me.Refresh()
             ࡘ = 1
@@ -232,18 +232,18 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub btnesc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles escButton.Click
+    Private Sub escButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles escButton.Click
         My.Forms.closet.Visible = True
         Me.Visible = False
     End Sub
 
-    Private Sub btnPen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnPen.Click
+    Private Sub mnPen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnPen.Click
         CurrentCommand = "pen"
         DisableEditControls()
         ࡘ = 1
         Me.Label1.Text = "เลือกตำแหน่งที่ต้องการ  "
         Me.Label2.Text = ""
-        Me.btnCal.Visible = True
+        Me.btnCancelCommand.Visible = True
         If minus_type = "10000" Then
             If auto_prename = 1 And TraverseKind = 0 And SideShotFlag = 0 And edit_mode = 0 Then
                 Me.lblAutoNumber.Visible = True
@@ -279,44 +279,44 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Public Sub DrawPoints(ByVal g As Graphics, ByVal num_row As Integer, ByVal link As Integer)
-        Dim sr As Boolean = False
-        Dim str_r As String = ""
-        Dim num_pos As Integer = 0
-        Dim num_start As Integer = 0
-        Dim check_ch As String = ""
-        Dim str_l As String
+    Public Sub DrawPoints(ByVal g As Graphics, ByVal rowCount As Integer, ByVal column As Integer)
+        Dim hasDash As Boolean = False
+        Dim secondPart As String = ""
+        Dim charPos As Integer = 0
+        Dim dashPos As Integer = 0
+        Dim ch As String = ""
+        Dim firstPart As String
 
-        For SharedLoopJ = 1 To num_row
-            If MarkerEast(SharedLoopJ, link) <> -9999.99999 And MarkerNorth(SharedLoopJ, link) <> -9999.99999 Then
-                ScreenX1 = ދ * (CanvasPicture.Width / ࡉ * (MarkerEast(SharedLoopJ, link) - ޏ))
-                ScreenY1 = ދ * (CanvasPicture.Height - CanvasPicture.Height / ࡉ * (MarkerNorth(SharedLoopJ, link) - ސ))
+        For SharedLoopJ = 1 To rowCount
+            If MarkerEast(SharedLoopJ, column) <> -9999.99999 And MarkerNorth(SharedLoopJ, column) <> -9999.99999 Then
+                ScreenX1 = ދ * (CanvasPicture.Width / ࡉ * (MarkerEast(SharedLoopJ, column) - ޏ))
+                ScreenY1 = ދ * (CanvasPicture.Height - CanvasPicture.Height / ࡉ * (MarkerNorth(SharedLoopJ, column) - ސ))
                 If check_detail_minute_tenthsecond = 1 Then
                     g.DrawEllipse(BlackPenThick, CInt(ScreenX1 - ډ * 3.0), CInt(ScreenY1 - ډ * 3.0), CInt(ډ * 7.0), CInt(ډ * 7.0))
                 End If
                 If check_detail_second_tenthsecond = 1 Then
-                    num_pos = 1
-                    str_l = ""
-                    str_r = ""
-                    check_ch = ""
-                    sr = False
+                    charPos = 1
+                    firstPart = ""
+                    secondPart = ""
+                    ch = ""
+                    hasDash = False
                     Do
-                        check_ch = Mid(MarkerNames(SharedLoopJ, link), num_pos, 1)
-                        If check_ch = "-" Then
-                            num_start = num_pos
-                            sr = True
+                        ch = Mid(MarkerNames(SharedLoopJ, column), charPos, 1)
+                        If ch = "-" Then
+                            dashPos = charPos
+                            hasDash = True
                             Exit Do
                         End If
-                        If num_pos > Len(MarkerNames(SharedLoopJ, link)) Then Exit Do
-                        num_pos = num_pos + 1
+                        If charPos > Len(MarkerNames(SharedLoopJ, column)) Then Exit Do
+                        charPos = charPos + 1
                     Loop
-                    If sr = True Then
-                        str_l = MarkerNames(SharedLoopJ, link).Substring(0, num_start - 1)
-                        str_r = Mid(MarkerNames(SharedLoopJ, link), num_start + 1, Len(MarkerNames(SharedLoopJ, link)) - num_start)
-                        g.DrawString(str_l, TahomaRegularSmall, BlackBrush, CSng(ScreenX1 + ډ * MarkerLabelDx(SharedLoopJ, link)), CSng(ScreenY1 + ډ * MarkerLabelDy(SharedLoopJ, link)), CenterStringFormat)
-                        g.DrawString(str_r, TahomaRegularSmall, BlackBrush, CSng(ScreenX1 + ډ * MarkerLabelDx(SharedLoopJ, link) - ډ * 1.0), CSng(ScreenY1 + ډ * MarkerLabelDy(SharedLoopJ, link) + ډ * 10.0), CenterStringFormat)
+                    If hasDash = True Then
+                        firstPart = MarkerNames(SharedLoopJ, column).Substring(0, dashPos - 1)
+                        secondPart = Mid(MarkerNames(SharedLoopJ, column), dashPos + 1, Len(MarkerNames(SharedLoopJ, column)) - dashPos)
+                        g.DrawString(firstPart, TahomaRegularSmall, BlackBrush, CSng(ScreenX1 + ډ * MarkerLabelDx(SharedLoopJ, column)), CSng(ScreenY1 + ډ * MarkerLabelDy(SharedLoopJ, column)), CenterStringFormat)
+                        g.DrawString(secondPart, TahomaRegularSmall, BlackBrush, CSng(ScreenX1 + ډ * MarkerLabelDx(SharedLoopJ, column) - ډ * 1.0), CSng(ScreenY1 + ډ * MarkerLabelDy(SharedLoopJ, column) + ډ * 10.0), CenterStringFormat)
                     Else
-                        g.DrawString(MarkerNames(SharedLoopJ, link), TahomaRegularSmall, BlackBrush, CSng(ScreenX1 + ډ * MarkerLabelDx(SharedLoopJ, link)), CSng(ScreenY1 + ډ * MarkerLabelDy(SharedLoopJ, link)), CenterStringFormat)
+                        g.DrawString(MarkerNames(SharedLoopJ, column), TahomaRegularSmall, BlackBrush, CSng(ScreenX1 + ډ * MarkerLabelDx(SharedLoopJ, column)), CSng(ScreenY1 + ډ * MarkerLabelDy(SharedLoopJ, column)), CenterStringFormat)
                     End If
                 End If
             End If
@@ -333,7 +333,7 @@ Partial Public Class MainForm
         OnePointArea = 0.0
 
         ࡘ = 1
-        Me.btnCal.Visible = True
+        Me.btnCancelCommand.Visible = True
         Me.Label1.Text = "จำกัดเนื้อที่1จุด"
         Me.Label2.Text = "เลือกหมุดเเรก"
         check_dis_ok = False

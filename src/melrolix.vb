@@ -7,7 +7,7 @@ Partial Public Class MainForm
    
 
     ''' <summary>
-    ''' Rebuilds the drop-down from the full list in itemList on each call. An empty prefix matches
+    ''' Rebuilds the drop-down from the full list in allPinsList on each call. An empty prefix matches
     ''' every name. The drop-down is shown only when at least one name matched.
     ''' </summary>
     Private Sub FilterPinList(ByVal sender As Object, ByVal e As System.EventArgs) Handles pinSearchTextBox.TextChanged
@@ -15,9 +15,9 @@ Partial Public Class MainForm
         Dim prefix As String = pinSearchTextBox.Text
         matched = 0
         pinList.Items.Clear()
-        For i As Integer = 0 To itemList.Items.Count - 1
-            If itemList.Items(i).ToString().StartsWith(prefix) Then
-                pinList.Items.Add(itemList.Items(i))
+        For i As Integer = 0 To allPinsList.Items.Count - 1
+            If allPinsList.Items(i).ToString().StartsWith(prefix) Then
+                pinList.Items.Add(allPinsList.Items(i))
                 matched = 1
             End If
         Next
@@ -286,7 +286,7 @@ Partial Public Class MainForm
     ''' The colour reset and hiding of the drop-down run after the search, whether or not the pin
     ''' was found.
     ''' </summary>
-    Private Sub OnSearchCompleted(ByVal sender As Object, ByVal e As System.EventArgs) Handles searchButton.Click
+    Private Sub searchButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles searchButton.Click
         SearchPin()
         pinSearchTextBox.BackColor = Color.White
         pinSearchTextBox.ForeColor = Color.Black
@@ -304,32 +304,32 @@ Partial Public Class MainForm
     End Sub
 
     ''' <summary>
-    ''' Selection sort of itemList over indices 0 to x inclusive, so x must be the last valid index
+    ''' Selection sort of allPinsList over indices 0 to x inclusive, so x must be the last valid index
     ''' (Count - 1), not the count. Items are compared with &lt;, which for strings gives string
     ''' order. It takes O(n²) comparisons.
     ''' </summary>
-    Private Sub SortPinList(ByVal x As Long)
-        Dim y As Long
-        Dim z As Long = x
-        For y = 0 To z
-            Dim minIndex As Long = y
-            For q As Long = y + 1 To x
-                If itemList.Items(CInt(q)) < itemList.Items(CInt(minIndex)) Then
+    Private Sub SortPinList(ByVal lastIndex As Long)
+        Dim position As Long
+        Dim z As Long = lastIndex
+        For position = 0 To z
+            Dim minIndex As Long = position
+            For q As Long = position + 1 To lastIndex
+                If allPinsList.Items(CInt(q)) < allPinsList.Items(CInt(minIndex)) Then
                     minIndex = q
                 End If
             Next
             ' A swap happens only when a smaller item lies later in the list, so items already in
             ' place are not rewritten.
-            If minIndex > y Then
-                SwapPinItems(minIndex, y)
+            If minIndex > position Then
+                SwapPinItems(minIndex, position)
             End If
         Next
     End Sub
 
     Private Sub SwapPinItems(ByVal a As Long, ByVal b As Long)
-        Dim t As String = itemList.Items(CInt(a))
-        itemList.Items(CInt(a)) = itemList.Items(CInt(b))
-        itemList.Items(CInt(b)) = t
+        Dim t As String = allPinsList.Items(CInt(a))
+        allPinsList.Items(CInt(a)) = allPinsList.Items(CInt(b))
+        allPinsList.Items(CInt(b)) = t
     End Sub
 
     ''' <summary>

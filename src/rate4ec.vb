@@ -13,7 +13,7 @@ Partial Public Class MainForm
     ''' where markers overlap the earlier group wins. On a miss the ByRef outputs are left as the
     ''' caller passed them and False is returned. The flag argument is not read.
     ''' </summary>
-    Public Function HitTestCell(ByVal x As Integer, ByVal y As Integer, ByRef itemIndex As Integer, ByRef groupIndex As Integer, ByRef label As String, ByVal flag As Boolean) As Boolean
+    Public Function HitTestMarkerLabel(ByVal x As Integer, ByVal y As Integer, ByRef itemIndex As Integer, ByRef groupIndex As Integer, ByRef label As String, ByVal flag As Boolean) As Boolean
         Dim found As Boolean = False
         Dim i As Integer
         Dim k As Integer
@@ -50,8 +50,8 @@ Partial Public Class MainForm
                     ' outside the Int32 range. The second draw subtracts the lq/lr nudge again, so
                     ' it sits at the un-nudged position plus ډ.
                     If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                        bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                        bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(k, i)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(k, i)), CInt(ډ * 9), CInt(ډ * 9))
+                        DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                        DrawWideHighlightCircle(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(k, i)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(k, i)), CInt(ډ * 9), CInt(ډ * 9))
                         found = True
                         itemIndex = k
                         groupIndex = i
@@ -75,8 +75,8 @@ Partial Public Class MainForm
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 59)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 59)), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawWideHighlightCircle(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 59)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 59)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 59
@@ -95,8 +95,8 @@ Partial Public Class MainForm
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 58)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 58)), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawWideHighlightCircle(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 58)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 58)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 58
@@ -115,8 +115,8 @@ Partial Public Class MainForm
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 57)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 57)), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawWideHighlightCircle(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 57)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 57)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 57
@@ -135,8 +135,8 @@ Partial Public Class MainForm
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 56)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 56)), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawWideHighlightCircle(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 56)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 56)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 56
@@ -155,8 +155,8 @@ Partial Public Class MainForm
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 55)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 55)), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawWideHighlightCircle(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 55)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 55)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 55
@@ -175,8 +175,8 @@ Partial Public Class MainForm
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 54)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 54)), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawWideHighlightCircle(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 54)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 54)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 54
@@ -195,8 +195,8 @@ Partial Public Class MainForm
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 53)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 53)), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawWideHighlightCircle(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 53)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 53)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 53
@@ -215,8 +215,8 @@ Partial Public Class MainForm
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 52)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 52)), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawWideHighlightCircle(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 52)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 52)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 52
@@ -235,8 +235,8 @@ Partial Public Class MainForm
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 51)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 51)), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawWideHighlightCircle(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 51)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 51)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 51
@@ -257,8 +257,8 @@ Partial Public Class MainForm
                 boxRight = boxLeft + ډ * 20
                 boxBottom = boxTop + ډ * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    bitmaps(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    bitmaps2(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 50)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 50)), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawWideHighlightCircle(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 50)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 50)), CInt(ډ * 9), CInt(ډ * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 50

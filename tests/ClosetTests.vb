@@ -36,7 +36,7 @@ Public Class ClosetTests
 
     <Fact>
     Public Sub ClosedLoopIsAdjustedByTheCompassRuleOntoItsStartAndMarkedOnTheMap()
-        lanrenix.My.Forms.MainForm.TraverseMenuItem.Checked = False
+        lanrenix.My.Forms.MainForm.ClosedTraverseMenuItem.Checked = False
         Dim texts = Compute("90.0001")
 
         Assert.Equal(1, texts.Count)
@@ -56,7 +56,7 @@ Public Class ClosetTests
         Assert.Equal(1000.0, RoundingModule.TraverseNorth(3), 6)
         Assert.Equal(1000.0, RoundingModule.TraverseEast(3), 6)
         Assert.Equal(1, RoundingModule.TraverseKind)
-        Assert.True(lanrenix.My.Forms.MainForm.TraverseMenuItem.Checked)
+        Assert.True(lanrenix.My.Forms.MainForm.ClosedTraverseMenuItem.Checked)
     End Sub
 
     <Fact>

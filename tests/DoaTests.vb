@@ -22,7 +22,7 @@ Public Class DoaTests
             JobFormRows.Row(Of TextBox)(form, "txtangle", i).Text = angles(i)
             JobFormRows.Row(Of TextBox)(form, "txtdist", i).Text = distances(i)
         Next
-        lanrenix.My.Forms.MainForm.chkStep3.Checked = False
+        lanrenix.My.Forms.MainForm.SideShotMenuItem.Checked = False
 
         Dim texts = FormDriver.Answering(Sub() form.btncompute.PerformClick())
         form.Dispose()
@@ -39,7 +39,7 @@ Public Class DoaTests
         Next
         Assert.Equal("A", RoundingModule.SideShotStationNames(1))
         Assert.Equal(3, RoundingModule.SideShotFlag)
-        Assert.True(lanrenix.My.Forms.MainForm.chkStep3.Checked)
+        Assert.True(lanrenix.My.Forms.MainForm.SideShotMenuItem.Checked)
     End Sub
 
     <Fact>

@@ -56,7 +56,7 @@ Public Class EditJobsTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If SurveyCalculator.CurrentCommand <> "" Then MapDriver.ClickOn(form.btnCal)
+        If SurveyCalculator.CurrentCommand <> "" Then MapDriver.ClickOn(form.btnCancelCommand)
         form.pnlInput.Visible = panelShown
         SurveyCalculator.KnownPointCount = 0
         RoundingModule.TieSetupCount = 0
@@ -143,7 +143,7 @@ Public Class EditJobsTests
         MapDriver.TapAt(form, New System.Drawing.Point(at.X - 40, at.Y + 30))
         Assert.InRange(SurveyCalculator.MarkerLabelDx(2, 50), -41, -39)
         Assert.InRange(SurveyCalculator.MarkerLabelDy(2, 50), 29, 31)
-        MapDriver.ClickOn(form.btnCal)
+        MapDriver.ClickOn(form.btnCancelCommand)
         ' a tap where the label now stands finds B; its old place finds nothing
         Assert.StartsWith("หมุด B |", Info(East(B) - 40 * SurveyCalculator.ࡉ / form.CanvasPicture.Width / SurveyCalculator.ދ, North(B) - 30 * SurveyCalculator.ࡉ / form.CanvasPicture.Height / SurveyCalculator.ދ))
         Assert.Equal(" | ", Info(East(B), North(B)))
@@ -168,7 +168,7 @@ Public Class EditJobsTests
         Assert.Equal(-9999.99999, RoundingModule.MarkerEast(5, 50))
         Assert.Equal({"หมุดโยงยึด ลบในฟอร์มโยงยึดหลักเขต "}, FormDriver.Answering(Sub() MapDriver.Tap(form, 999.9, 1000.5)))
         Assert.Equal(1000.5, RoundingModule.MarkerNorth(0, 1))
-        MapDriver.ClickOn(form.btnCal)
+        MapDriver.ClickOn(form.btnCancelCommand)
         Assert.Equal(" | ", Info(East(E), North(E)))
         MapDriver.ClickOn(form.undo_delete_button)
         Assert.Equal("ยกเลิกการลบหมุด  E", form.label1.Text)
@@ -241,14 +241,14 @@ Public Class EditJobsTests
         Assert.Equal("หน้าสำรวจ", form.lblField2.Text)
         Assert.Equal({"กรุณาป้อนหน้าสำรวจ เป็นตัวเลขเท่านั้น"}, Ok("12", "x"))
         Assert.Empty(Ok("12", "34"))
-        MapDriver.ClickOn(form.btnCal)
+        MapDriver.ClickOn(form.btnCancelCommand)
         Assert.Equal("แปลงที่ 7 เลขที่ดิน 12 หน้าสำรวจ 34 | เนื้อที่=1 งาน  ", Info(labelE, labelN))
         form.menuItem28.PerformClick()
         Assert.Equal({"ลบแปลงแยกที่ 7"}, FormDriver.Answering(DialogResult.No, Sub() MapDriver.Tap(form, labelE, labelN)))
         Assert.Equal(1, SurveyCalculator.it(1))
         Assert.Equal({"ลบแปลงแยกที่ 7"}, FormDriver.Answering(DialogResult.Yes, Sub() MapDriver.Tap(form, labelE, labelN)))
         Assert.Equal(0, SurveyCalculator.it(1))
-        MapDriver.ClickOn(form.btnCal)
+        MapDriver.ClickOn(form.btnCancelCommand)
         Assert.Equal(" | ", Info(labelE, labelN))
     End Sub
 
@@ -259,21 +259,21 @@ Public Class EditJobsTests
         Assert.False(form.askDistanceMenu.Enabled)
         Tap(A, B)
         Assert.Equal(3, SurveyCalculator.ࡱ(1))
-        MapDriver.ClickOn(form.btnYesPlang)
+        MapDriver.ClickOn(form.btnRestartParcel)
         Assert.Equal(1, SurveyCalculator.ࡱ(1))
         Assert.Equal(1, SurveyCalculator.ParcelStep)
         Assert.Equal("ขึ้นรูปแปลงรวม เลือกหมุดแรก ", form.label1.Text)
         Tap(C, D)
-        MapDriver.ClickOn(form.btnCal)
+        MapDriver.ClickOn(form.btnCancelCommand)
         Assert.Equal("", SurveyCalculator.CurrentCommand)
         Assert.Equal(1, SurveyCalculator.ࡱ(1))
         Assert.Equal(0.0, SurveyCalculator.TotalDoubleArea)
-        Assert.False(form.btnCal.Visible)
+        Assert.False(form.btnCancelCommand.Visible)
         Assert.True(form.renamePlotMenu.Enabled)
         form.mnBuatPlangSeparate.PerformClick() ' menuTotal stays checked once the total was begun
         Tap(A, B)
         Assert.Equal(3, SurveyCalculator.ࢀ(1))
-        MapDriver.ClickOn(form.modeButton) ' restarts the running command at its first step
+        MapDriver.ClickOn(form.restartButton) ' restarts the running command at its first step
         Assert.Equal(1, SurveyCalculator.ࢀ(1))
         Assert.Equal(1, SurveyCalculator.ParcelStep)
         Assert.Equal("seperate", SurveyCalculator.CurrentCommand)

@@ -13,7 +13,7 @@ Public Class FileJobsTests
     ' A job as a user makes it: a closed traverse computed by closet (A-B-C-D square from N 1000, E 1000) and two
     ' intersection points (column 59), one of them deleted (the -9999.99999 mark the delete command leaves).
     Private Shared Sub MakeJob(ByVal map As MainForm)
-        map.ResetGrid()
+        map.ClearJobData()
         ClosetTests.Compute("90.0001")
         RoundingModule.MarkerNames(1, 59) = "X1" : RoundingModule.MarkerNorth(1, 59) = 1050.25 : RoundingModule.MarkerEast(1, 59) = 950.5
         RoundingModule.MarkerNames(2, 59) = "X2" : RoundingModule.MarkerNorth(2, 59) = -9999.99999 : RoundingModule.MarkerEast(2, 59) = -9999.99999
@@ -117,18 +117,18 @@ Public Class FileJobsTests
             Assert.Equal(file, map.label2.Text)
 
             ' The program again, with its tables empty; its start reads back the settings the save kept.
-            map.ResetGrid()
+            map.ClearJobData()
             SurveyCalculator.levelOrder = 0 : SurveyCalculator.administratorOnly = 0
-            map.getstatus()
-            map.getAdmin()
+            map.LoadLevelOrder()
+            map.LoadAdministratorOnly()
             Assert.Equal(3, SurveyCalculator.levelOrder)
             Assert.Equal(1S, SurveyCalculator.administratorOnly)
-            map.TraverseMenuItem.Checked = False
+            map.ClosedTraverseMenuItem.Checked = False
             Assert.NotEqual(saved, JobFields())
             shown = FormDriver.ChoosingFile(file, Sub() map.openMenu.PerformClick())
             Assert.Empty(shown)
             AssertJobFields(saved)
-            Assert.True(map.TraverseMenuItem.Checked)
+            Assert.True(map.ClosedTraverseMenuItem.Checked)
             Assert.Equal(file, SurveyCalculator.placename)
             Assert.True(SameImage(before, Drawing(map)))
 
@@ -136,11 +136,11 @@ Public Class FileJobsTests
             RoundingModule.KFactorText = ""
             saved = JobFields()
             map.SaveMenuItem.PerformClick()
-            map.ResetGrid()
+            map.ClearJobData()
             Assert.Empty(FormDriver.ChoosingFile(file, Sub() map.openMenu.PerformClick()))
             AssertJobFields(saved)
         Finally
-            map.ResetGrid()
+            map.ClearJobData()
             map.SaveMenuItem.Enabled = False
             SurveyCalculator.levelOrder = 0 : SurveyCalculator.administratorOnly = 0
             System.IO.File.Delete(file)
@@ -176,7 +176,7 @@ Public Class FileJobsTests
             shown = FormDriver.ChoosingFile(broken, Sub() map.openMenu.PerformClick())
             Assert.Equal({"กรุณาเลือกไฟล์ใหม่ ข้อมูลไม่ถูกเวอร์ชั่น"}, shown)
         Finally
-            map.ResetGrid()
+            map.ClearJobData()
             System.IO.File.Delete(file)
             System.IO.File.Delete(broken)
         End Try
@@ -207,7 +207,7 @@ Public Class FileJobsTests
             Assert.Equal({"X1,1050.250,950.500", "X3,1020.125,1080.063"}, System.IO.File.ReadAllLines(file, System.Text.Encoding.Default))
             Assert.Equal(file, map.label2.Text)
         Finally
-            map.ResetGrid()
+            map.ClearJobData()
             System.IO.File.Delete(file)
         End Try
     End Sub
@@ -237,7 +237,7 @@ Public Class FileJobsTests
         Try
             MakeJob(map)
             ' Two points 3 units apart east, 2 north: at 1:1000 a unit is 40 x 1 mm on paper (x40 unless the work is
-            ' in "ซม."), at the image's ClickTolerance dpi.
+            ' in "ซม."), at the image's ImageDpi dpi.
             RoundingModule.MarkerNorth(1, 59) = 1000 : RoundingModule.MarkerEast(1, 59) = 1000
             RoundingModule.MarkerNorth(3, 59) = 1002 : RoundingModule.MarkerEast(3, 59) = 1003
             Dim shown = FormDriver.ChoosingFile(Nothing, Sub() map.scale1000Menu.PerformClick())
@@ -248,18 +248,18 @@ Public Class FileJobsTests
             Assert.Equal({"บันทึกไฟล์ภาพ" & vbCrLf & "มาตราส่วน 1:1000" & vbCrLf & "เรียบร้อยแล้ว"}, shown)
             Using image As New Bitmap(file)
                 Assert.Equal(Imaging.ImageFormat.Jpeg.Guid, image.RawFormat.Guid)
-                Assert.Equal(New Size(map.GridWidth, map.GridHeight), image.Size)
-                Dim perUnit = 0.03937007874015748 * map.ClickTolerance * 40
-                Dim originE = 1000 - (map.GridWidth / perUnit - 3) / 2, originN = 1000 - (map.GridHeight / perUnit - 2) / 2
+                Assert.Equal(New Size(map.ImageWidth, map.ImageHeight), image.Size)
+                Dim perUnit = 0.03937007874015748 * map.ImageDpi * 40
+                Dim originE = 1000 - (map.ImageWidth / perUnit - 3) / 2, originN = 1000 - (map.ImageHeight / perUnit - 2) / 2
                 For Each p In {New PointF(1000, 1000), New PointF(1003, 1002), New PointF(1001.5, 1001)}
-                    Dim x = CInt(perUnit * (p.X - originE)), y = CInt(map.GridHeight - perUnit * (p.Y - originN))
+                    Dim x = CInt(perUnit * (p.X - originE)), y = CInt(map.ImageHeight - perUnit * (p.Y - originN))
                     Dim dark = Enumerable.Range(-6, 13).Any(Function(d) image.GetPixel(x + d, y).GetBrightness() < 0.5 OrElse image.GetPixel(x, y + d).GetBrightness() < 0.5)
                     ' the two points are drawn where the scale puts them, nothing between them
                     Assert.Equal(p.X <> 1001.5, dark)
                 Next
             End Using
         Finally
-            map.ResetGrid()
+            map.ClearJobData()
             System.IO.File.Delete(file)
         End Try
     End Sub

@@ -2,8 +2,8 @@ Imports lanrenix
 
 ' Issue 3: a tap on the map finds the point drawn under it and nothing beside it; the survey-file reader's line splitters.
 Public Class HitTestTests
-    ' One point of each kind the map draws: a traverse point (HitTestBenchmark), a tie point (HitTestCell, picked at
-    ' its name, which the map draws lq/lr from the point) and a side shot (HitTestStation).
+    ' One point of each kind the map draws: a traverse point (HitTestTraversePoint), a tie point (HitTestMarkerLabel, picked at
+    ' its name, which the map draws lq/lr from the point) and a side shot (HitTestSideShot).
     <Theory>
     <InlineData("A", 1000.0, 1000.0, False)>
     <InlineData("T1", 1100.0, 1000.0, True)>

@@ -18,7 +18,7 @@ Public Class KnownCoordinatesTests
             Assert.Equal(norths(i - 1), lanrenix.RoundingModule.MarkerNorth(i, 50), 6)
             Assert.Equal(easts(i - 1), lanrenix.RoundingModule.MarkerEast(i, 50), 6)
         Next
-        Assert.True(lanrenix.My.Forms.MainForm.CompleteMenuItem.Checked)
+        Assert.True(lanrenix.My.Forms.MainForm.KnownCoordinatesMenuItem.Checked)
     End Sub
 
     <Fact>

@@ -6,11 +6,11 @@ Public Class NavigationTests
     ' closer: the control that closes it (the target's own, or the map's for a panel); hidesMap: whether the map hides
     ' while the target shows.
     <Theory>
-    <InlineData("TraverseMenuItem", "closet", "CloseButton", True)>
-    <InlineData("ResultOption", "OpenTraverseForm", "Button1", True)>
-    <InlineData("chkStep3", "doa", "Button1", True)>
+    <InlineData("ClosedTraverseMenuItem", "closet", "CloseButton", True)>
+    <InlineData("OpenTraverseJobMenuItem", "OpenTraverseForm", "Button1", True)>
+    <InlineData("SideShotMenuItem", "doa", "Button1", True)>
     <InlineData("DetailMenuItem", "detail", "CloseButton", True)>
-    <InlineData("CompleteMenuItem", "ค่าพิกัดฉาก", "CloseButton", True)>
+    <InlineData("KnownCoordinatesMenuItem", "ค่าพิกัดฉาก", "CloseButton", True)>
     <InlineData("Ԍ", "WalkForm", "CloseButton", True)>
     <InlineData("btncacculator", "Calculator", "CloseButton", False)>
     <InlineData("HelpMenuItem", "HelpForm", "CloseButton", False)>

@@ -66,7 +66,7 @@ Public Class OpenTraverseTests
 
     <Fact>
     Public Sub ComputeAdjustsTheTraverseOntoTheClosingStationAndMarksItOnTheMap()
-        lanrenix.My.Forms.MainForm.ResultOption.Checked = False
+        lanrenix.My.Forms.MainForm.OpenTraverseJobMenuItem.Checked = False
         SurveyCalculator.ClearFlag = 1
         EnterLinkTraverse("180.0010", "100.01")
 
@@ -82,7 +82,7 @@ Public Class OpenTraverseTests
         Assert.Equal(1000.0, RoundingModule.TraverseNorth(2), 6)
         Assert.Equal(1200.0, RoundingModule.TraverseEast(2), 6)
         Assert.Equal(1100.0, RoundingModule.TraverseEast(1), 2)
-        Assert.True(lanrenix.My.Forms.MainForm.ResultOption.Checked)
+        Assert.True(lanrenix.My.Forms.MainForm.OpenTraverseJobMenuItem.Checked)
         Assert.Equal(0, SurveyCalculator.ClearFlag)
     End Sub
 

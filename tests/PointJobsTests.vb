@@ -168,7 +168,7 @@ Public Class PointJobsTests
         End Try
     End Sub
 
-    ' J22 (k and H): the scale the OK of the pen's panel sets from k and the mean height H. btnPen_Click fills the k/H
+    ' J22 (k and H): the scale the OK of the pen's panel sets from k and the mean height H. mnPen_Click fills the k/H
     ' fields only when minus_type = "10000" (frmMap.vb:247), which nothing sets, so here the values are typed directly.
     <Fact>
     Public Sub PenScaleFromKAndHeight()
@@ -221,7 +221,7 @@ Public Class PointJobsTests
     Public Sub RightAngleOffsetFromAStationToALine()
         Dim form As MainForm = MapWith("P", 1100, 1000, "A", 1000, 1000, "B", 1100, 1200)
         Try
-            form.rotate90MenuItem.PerformClick()
+            form.rightAngleOffsetMenuItem.PerformClick()
             MapDriver.Tap(form, 1000, 1100)
             MapDriver.Tap(form, 1000, 1000)
             MapDriver.Tap(form, 1200, 1100)
@@ -241,7 +241,7 @@ Public Class PointJobsTests
     Public Sub AngleAndDistancePointFromStationAndBacksight()
         Dim form As MainForm = MapWith("S", 1000, 1000, "B", 1100, 1000)
         Try
-            MapDriver.ClickOn(form.btnAngDlg)
+            MapDriver.ClickOn(form.btnAngleDistance)
             MapDriver.Tap(form, 1000, 1000)
             MapDriver.Tap(form, 1000, 1100)
             Assert.True(form.pnlInput.Visible)
@@ -451,10 +451,10 @@ Public Class PointJobsTests
             MapDriver.ClickOn(form.btnfindstart)
             MapDriver.Tap(form, 1000, 1000)
             MapDriver.Tap(form, 1100, 1000)
-            Assert.True(form.visidetailly.Visible)
-            form.wideinst.Text = "60"
-            form.idthry.Text = "80"
-            form.height1.Text = "90.0000"
+            Assert.True(form.findStationPanel.Visible)
+            form.findDist1TextBox.Text = "60"
+            form.findDist2TextBox.Text = "80"
+            form.findAngleTextBox.Text = "90.0000"
             Assert.Empty(FormDriver.Answering(Sub() MapDriver.ClickOn(form.btnfindstation)))
             Assert.Equal(952, RoundingModule.MarkerNorth(1, 59), 6)
             Assert.Equal(1036, RoundingModule.MarkerEast(1, 59), 6)
@@ -475,14 +475,14 @@ Public Class PointJobsTests
             MapDriver.ClickOn(form.btnfindstart)
             MapDriver.Tap(form, 1000, 1000)
             MapDriver.Tap(form, 1100, 1000)
-            form.wideinst.Text = "60"
-            form.idthry.Text = ""
-            form.height1.Text = "90.0000"
+            form.findDist1TextBox.Text = "60"
+            form.findDist2TextBox.Text = ""
+            form.findAngleTextBox.Text = "90.0000"
             Assert.Equal({"กรุณาป้อนตัวเลขเท่านั้น"}, FormDriver.Answering(Sub() MapDriver.ClickOn(form.btnfindstation)))
-            Assert.True(form.visidetailly.Visible)
-            form.wideinst.Text = "10.2"
-            form.idthry.Text = "50"
-            form.height1.Text = "0.0000"
+            Assert.True(form.findStationPanel.Visible)
+            form.findDist1TextBox.Text = "10.2"
+            form.findDist2TextBox.Text = "50"
+            form.findAngleTextBox.Text = "0.0000"
             Assert.Equal({" ความยาวด้านไม่ถูกต้อง"}, FormDriver.Answering(Sub() MapDriver.ClickOn(form.btnfindstation)))
             Assert.Equal(0.0, RoundingModule.MarkerNorth(1, 59))
             Assert.False(form.pnlInput.Visible)
@@ -500,12 +500,12 @@ Public Class PointJobsTests
             MapDriver.ClickOn(form.btnfindstart)
             MapDriver.Tap(form, 1000, 1000)
             MapDriver.Tap(form, 1100, 1000)
-            form.wideinst.Text = "x"
-            Assert.Equal({"กรุณาป้อนตัวเลขเท่านั้น"}, FormDriver.Answering(Sub() MapDriver.Raise(form.wideinst, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))))
-            form.wideinst.Text = "60"
-            form.idthry.Text = "80"
-            form.height1.Text = "90.0000"
-            MapDriver.ClickOn(form.EXS)
+            form.findDist1TextBox.Text = "x"
+            Assert.Equal({"กรุณาป้อนตัวเลขเท่านั้น"}, FormDriver.Answering(Sub() MapDriver.Raise(form.findDist1TextBox, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))))
+            form.findDist1TextBox.Text = "60"
+            form.findDist2TextBox.Text = "80"
+            form.findAngleTextBox.Text = "90.0000"
+            MapDriver.ClickOn(form.findRightButton)
             Assert.Empty(FormDriver.Answering(Sub() MapDriver.ClickOn(form.btnfindstation)))
             Assert.Equal(952, RoundingModule.MarkerNorth(1, 59), 6)
             Assert.Equal(1036, RoundingModule.MarkerEast(1, 59), 6)

@@ -14,7 +14,7 @@ Public Class ViewJobsTests
 
     Public Sub New()
         form = MapDriver.Map()
-        form.ResetGrid()
+        form.ClearJobData()
         RoundingModule.TraverseKind = 1
         RoundingModule.TraverseCount = 4
         ReDim RoundingModule.TraverseNames(4), RoundingModule.TraverseAngles(4), RoundingModule.TraverseDistances(4), RoundingModule.TraverseAzimuths(4), RoundingModule.TraverseNorth(4), RoundingModule.TraverseEast(4)
@@ -36,7 +36,7 @@ Public Class ViewJobsTests
         SurveyCalculator.CurrentCommand = ""
         SurveyCalculator.ToolMode = ""
         MapDriver.ClickOn(form.MenuItem62)
-        form.ResetGrid()
+        form.ClearJobData()
         SurveyCalculator.KnownPointCount = 0
         form.Refresh()
     End Sub
@@ -87,7 +87,7 @@ Public Class ViewJobsTests
 
     <Fact>
     Public Sub J10_DetailPointsAloneAreFittedToTheirOwnExtent()
-        form.ResetGrid() ' a job of side shots only, away from the square drawn before
+        form.ClearJobData() ' a job of side shots only, away from the square drawn before
         SurveyCalculator.KnownPointCount = 0
         RoundingModule.TieSetupCount = 1 : RoundingModule.TiesPerSetup(1) = 2
         RoundingModule.MarkerNames(0, 1) = "D1" : RoundingModule.MarkerEast(0, 1) = 5000 : RoundingModule.MarkerNorth(0, 1) = 3000
@@ -115,11 +115,11 @@ Public Class ViewJobsTests
 
     <Fact>
     Public Sub J10_WhatAJobFormComputesIsShownEvenAfterTheEmptyMapWasZoomed()
-        form.ResetGrid() ' the program just started: no data, no data extremes yet, so the empty map's extent is 0
+        form.ClearJobData() ' the program just started: no data, no data extremes yet, so the empty map's extent is 0
         SurveyCalculator.MinEast = 0 : SurveyCalculator.MaxEast = 0 : SurveyCalculator.MinNorth = 0 : SurveyCalculator.MaxNorth = 0
         form.Refresh()
         MapDriver.ClickOn(form.btnin)
-        form.CompleteMenuItem.PerformClick()
+        form.KnownCoordinatesMenuItem.PerformClick()
         Dim known As lanrenix.ค่าพิกัดฉาก = lanrenix.My.MyProject.Forms.ค่าพิกัดฉาก
         Try
             Assert.True(known.Visible)
@@ -234,20 +234,20 @@ Public Class ViewJobsTests
 
     <Fact>
     Public Sub J15_ToolbarHidesAndShowsAllItsButtonsAndImageButtonsLookPressed()
-        Dim wasShown As Boolean = form.btngro.Text <> "เปิดทุกปุ่ม"
-        If Not wasShown Then MapDriver.ClickOn(form.btngro)
-        MapDriver.ClickOn(form.btngro)
-        Assert.Equal("เปิดทุกปุ่ม", form.btngro.Text)
+        Dim wasShown As Boolean = form.btnToggleAllButtons.Text <> "เปิดทุกปุ่ม"
+        If Not wasShown Then MapDriver.ClickOn(form.btnToggleAllButtons)
+        MapDriver.ClickOn(form.btnToggleAllButtons)
+        Assert.Equal("เปิดทุกปุ่ม", form.btnToggleAllButtons.Text)
         Assert.All({form.btnup, form.btndown, form.btnleft, form.btnright, form.btnin, form.btnout, form.btnbackview, form.btnbox, form.backview3}, Sub(b) Assert.False(b.Visible))
-        MapDriver.ClickOn(form.btngro)
-        Assert.Equal("ปิดทุกปุ่ม", form.btngro.Text)
+        MapDriver.ClickOn(form.btnToggleAllButtons)
+        Assert.Equal("ปิดทุกปุ่ม", form.btnToggleAllButtons.Text)
         Assert.All({form.btnup, form.btndown, form.btnleft, form.btnright, form.btnin, form.btnout, form.btnbackview, form.btnbox, form.backview3}, Sub(b) Assert.True(b.Visible))
         Dim press As New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0)
         MapDriver.Raise(form.btnin, "OnMouseDown", press)
         Assert.False(form.btnin.Visible)
         MapDriver.Raise(form.btnin, "OnMouseUp", press)
         Assert.True(form.btnin.Visible)
-        If Not wasShown Then MapDriver.ClickOn(form.btngro)
+        If Not wasShown Then MapDriver.ClickOn(form.btnToggleAllButtons)
     End Sub
 
     <Fact>
@@ -286,7 +286,7 @@ Public Class ViewJobsTests
 
     <Fact>
     Public Sub J18_ScreenCoordinatesReadBackTheWorldPointUnderTheTap()
-        MapDriver.ClickOn(form.btnFreeMode)
+        MapDriver.ClickOn(form.btnScreenCoordinates)
         Assert.Equal("xy", SurveyCalculator.CurrentCommand)
         Dim pixel As Double = SurveyCalculator.ࡉ / SurveyCalculator.ދ / form.CanvasPicture.Width
         For Each point In {New Double() {2000, 1000}, New Double() {2075, 1020}}
