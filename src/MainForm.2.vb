@@ -98,7 +98,6 @@ Partial Public Class MainForm
     Public ImageWidth As Integer = 1650
     Public ImageHeight As Integer = 1200
     Public ImageDpi As Integer = 150
-    'shows the room for error that you're buzzer has in clicking on dots
 
 #End Region
 
