@@ -56,10 +56,10 @@ End Sub
 
 Private Sub ResetView()
 Beep()
-SurveyCalculator.cpic = False
-SurveyCalculator.ދ = 1
+SurveyCalculator.PanPending = False
+SurveyCalculator.ZoomFactor = 1
 SurveyCalculator.ZoomDone = False
-SurveyCalculator.ࡘ = 0
+SurveyCalculator.KeepView = 0
 SurveyCalculator.lastestsave = SurveyCalculator.lastestsave + 1
 
 

@@ -114,7 +114,7 @@ Partial Public Class MainForm
                         Case 1
                             answer = MessageBox.Show("ลบแปลงรวม", "ยืนยันการลบรูปแปลงรวม", buttons, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button2)
                         Case 2
-                            answer = MessageBox.Show("ลบแปลงแยกที่ " & CStr(SurveyCalculator.ࢄ(SurveyCalculator.ParcelIndex)), "ยืนยันการลบรูปแปลงแยก", buttons, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button2)
+                            answer = MessageBox.Show("ลบแปลงแยกที่ " & CStr(SurveyCalculator.SeparateNumber(SurveyCalculator.ParcelIndex)), "ยืนยันการลบรูปแปลงแยก", buttons, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button2)
                         Case 3
                             answer = MessageBox.Show("ลบแปลงคง", "ยืนยันการลบรูปแปลงคง", buttons, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button2)
                     End Select
@@ -131,11 +131,11 @@ Partial Public Class MainForm
                     ' numbers stay in their arrays, and its slot index is not reused.
                     Select Case SurveyCalculator.ParcelKind
                         Case 3
-                            SurveyCalculator.ࢠ(SurveyCalculator.ParcelIndex) = 0
+                            SurveyCalculator.RemainActive(SurveyCalculator.ParcelIndex) = 0
                         Case 2
-                            SurveyCalculator.it(SurveyCalculator.ParcelIndex) = 0
+                            SurveyCalculator.SeparateActive(SurveyCalculator.ParcelIndex) = 0
                         Case 1
-                            SurveyCalculator.iu(SurveyCalculator.ParcelIndex) = 0
+                            SurveyCalculator.TotalActive(SurveyCalculator.ParcelIndex) = 0
                     End Select
                     SurveyCalculator.DeleteParcelStep = 1
                     Me.Refresh()
@@ -155,7 +155,7 @@ Partial Public Class MainForm
                         ' Each corner is counted only when PointHit is set, and PointHit is then
                         ' cleared. This stops one pick from being counted on two pen-ups.
                         If SurveyCalculator.PointHit Then
-                            SurveyCalculator.ࡱ(SurveyCalculator.ࡰ) += 1
+                            SurveyCalculator.TotalVertexCount(SurveyCalculator.TotalParcelCount) += 1
                             label1.Text = "เลือกหมุดต่อไป วนทวนเข็มนาฬิกา จนบรรจบหมุดแรก"
                             label2.Text = ""
                             SurveyCalculator.ParcelStep = 3
@@ -165,7 +165,7 @@ Partial Public Class MainForm
                     Case 3
                         If SurveyCalculator.PointHit Then
                             Me.Refresh()
-                            SurveyCalculator.ࡱ(SurveyCalculator.ࡰ) += 1
+                            SurveyCalculator.TotalVertexCount(SurveyCalculator.TotalParcelCount) += 1
                             label1.Text = "เลือกหมุดต่อไป วนทวนเข็มนาฬิกา จนบรรจบหมุดแรก"
                             label2.Text = ""
                             SurveyCalculator.PointHit = False
@@ -176,11 +176,11 @@ Partial Public Class MainForm
                             Me.Refresh()
                             MessageBox.Show("ได้รูปครบแล้ว", "คำนวณเนื้อที่แปลงรวม", MessageBoxButtons.OK, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button2)
                             label1.Text = "แปลงรวม"
-                            label2.Text = "เนื้อที่รวม =" & SurveyCalculator.FormatLandArea(SurveyCalculator.ࡾ(SurveyCalculator.ࡰ))
-                            ' Finishing clears CurrentCommand and ParcelStep and moves ࡰ to the
+                            label2.Text = "เนื้อที่รวม =" & SurveyCalculator.FormatLandArea(SurveyCalculator.TotalArea(SurveyCalculator.TotalParcelCount))
+                            ' Finishing clears CurrentCommand and ParcelStep and moves TotalParcelCount to the
                             ' next slot, so the next total parcel does not overwrite this one.
                             SurveyCalculator.CurrentCommand = ""
-                            SurveyCalculator.ࡰ += 1
+                            SurveyCalculator.TotalParcelCount += 1
                             SurveyCalculator.ParcelStep = 0
                             SurveyCalculator.PointHit = False
                             pnlTotal.Visible = False
@@ -197,7 +197,7 @@ Partial Public Class MainForm
                 Select Case SurveyCalculator.ParcelStep
                     Case 2
                         If SurveyCalculator.PointHit Then
-                            SurveyCalculator.ࢀ(SurveyCalculator.ࡿ) += 1
+                            SurveyCalculator.SeparateVertexCount(SurveyCalculator.SeparateParcelCount) += 1
                             label1.Text = "เลือกหมุดต่อไป วนทวนเข็มนาฬิกา จนบรรจบหมุดแรก"
                             label2.Text = ""
                             SurveyCalculator.ParcelStep = 3
@@ -207,7 +207,7 @@ Partial Public Class MainForm
                     Case 3
                         If SurveyCalculator.PointHit Then
                             Me.Refresh()
-                            SurveyCalculator.ࢀ(SurveyCalculator.ࡿ) += 1
+                            SurveyCalculator.SeparateVertexCount(SurveyCalculator.SeparateParcelCount) += 1
                             label1.Text = "เลือกหมุดต่อไป วนทวนเข็มนาฬิกา จนบรรจบหมุดแรก"
                             label2.Text = ""
                             SurveyCalculator.PointHit = False
@@ -217,9 +217,9 @@ Partial Public Class MainForm
                             SurveyCalculator.ShowMarkers = 1
                             Me.Refresh()
                             ' Unlike the total case, closing a separate parcel leaves CurrentCommand,
-                            ' ࡿ and ParcelStep unchanged. It only records the id and
+                            ' SeparateParcelCount and ParcelStep unchanged. It only records the id and
                             ' opens the input panel, prefilled with the parcel's current number.
-                            SurveyCalculator.ࢄ(SurveyCalculator.ࡿ) = SurveyCalculator.ࡿ
+                            SurveyCalculator.SeparateNumber(SurveyCalculator.SeparateParcelCount) = SurveyCalculator.SeparateParcelCount
                             pnlInput.Visible = True
                             ActionButton.Visible = False
                             lblField2.Visible = True
@@ -237,7 +237,7 @@ Partial Public Class MainForm
                             btnNext.Visible = False
                             ' Focus goes to the parcel number first, because that field is
                             ' prefilled and is the one most often changed.
-                            SecondInputTextBox.Text = CStr(SurveyCalculator.ࢄ(SurveyCalculator.ࡿ))
+                            SecondInputTextBox.Text = CStr(SurveyCalculator.SeparateNumber(SurveyCalculator.SeparateParcelCount))
                             SecondInputTextBox.Focus()
                             SurveyCalculator.PointHit = False
                         End If
@@ -251,7 +251,7 @@ Partial Public Class MainForm
                 Select Case SurveyCalculator.ParcelStep
                     Case 2
                         If SurveyCalculator.PointHit Then
-                            SurveyCalculator.ic(SurveyCalculator.ib) += 1
+                            SurveyCalculator.RemainVertexCount(SurveyCalculator.RemainParcelCount) += 1
                             label1.Text = "เลือกหมุดต่อไป วนทวนเข็มนาฬิกา จนบรรจบหมุดแรก"
                             label2.Text = ""
                             SurveyCalculator.ParcelStep = 3
@@ -261,7 +261,7 @@ Partial Public Class MainForm
                     Case 3
                         If SurveyCalculator.PointHit Then
                             Me.Refresh()
-                            SurveyCalculator.ic(SurveyCalculator.ib) += 1
+                            SurveyCalculator.RemainVertexCount(SurveyCalculator.RemainParcelCount) += 1
                             label1.Text = "เลือกหมุดต่อไป วนทวนเข็มนาฬิกา จนบรรจบหมุดแรก"
                             label2.Text = ""
                             SurveyCalculator.PointHit = False
@@ -809,7 +809,7 @@ Partial Public Class MainForm
                     lblField1.Text = "แปลงที่"
                     lblField2.Visible = True
                     lblField2.Font = SurveyCalculator.TahomaRegularTiny
-                    lblField2.Text = "(เดิม  " & CStr(SurveyCalculator.ࢄ(SurveyCalculator.ParcelIndex)) & ")"
+                    lblField2.Text = "(เดิม  " & CStr(SurveyCalculator.SeparateNumber(SurveyCalculator.ParcelIndex)) & ")"
                     txtField2.Visible = False
                     lblField3.Visible = False
                     SecondInputTextBox.Visible = False

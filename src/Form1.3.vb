@@ -9,7 +9,7 @@ Partial Public Class MainForm
         ' เปลี่ยนหมายเลขแปลงแยก
         If SurveyCalculator.CurrentCommand = "changenoplang" Then
             If IsNumeric(InputTextBox.Text) Then
-                SurveyCalculator.ࢄ(SurveyCalculator.ParcelIndex) = CInt(InputTextBox.Text)
+                SurveyCalculator.SeparateNumber(SurveyCalculator.ParcelIndex) = CInt(InputTextBox.Text)
                 Me.Refresh()
                 label1.Text = "เลือกแปลงแยกต่อไป"
                 label2.Text = ""
@@ -76,7 +76,7 @@ Partial Public Class MainForm
                     MessageBoxDefaultButton.Button1)
                 InputTextBox.Focus()
             Else
-                If SurveyCalculator.mr = "" Then
+                If SurveyCalculator.UnitMode = "" Then
                     SurveyCalculator.placename = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\" & InputTextBox.Text & ""
                 Else
                     SurveyCalculator.placename = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\" & InputTextBox.Text & ""
@@ -84,67 +84,67 @@ Partial Public Class MainForm
                 menuTotal.Checked = False
                 mnBuatPlangSeparate.Checked = False
                 mnBuatPlangRamim.Checked = False
-                ډ = 1
+                PixelScale = 1
                 RoundingModule.SideShotLastStation = 1
                 RoundingModule.TieLastSetup = 1
                 SurveyCalculator.IsModified = 0
-                SurveyCalculator.cpic = False
-                SurveyCalculator.adplanx = 0
-                SurveyCalculator.adplany = 0
-                SurveyCalculator.adplanendx = 0
-                SurveyCalculator.adplanendy = 0
+                SurveyCalculator.PanPending = False
+                SurveyCalculator.PanStartX = 0
+                SurveyCalculator.PanStartY = 0
+                SurveyCalculator.PanEndX = 0
+                SurveyCalculator.PanEndY = 0
                 SurveyCalculator.CurrentCommand = ""
                 SurveyCalculator.ToolMode = 1
                 SurveyCalculator.PlacedPointCount = 1
                 SurveyCalculator.PerpPointCount = 1
-                SurveyCalculator.ދ = 1.0
+                SurveyCalculator.ZoomFactor = 1.0
                 SurveyCalculator.GridVisible = False
                 SurveyCalculator.AngDistPointCount = 1
                 SurveyCalculator.AzDistPointCount = 1
                 SurveyCalculator.DistDistPointCount = 1
                 SurveyCalculator.SplitOnePointCount = 1
                 SurveyCalculator.SplitTwoPointCount = 1
-                SurveyCalculator.ࡰ = 1
+                SurveyCalculator.TotalParcelCount = 1
                 SurveyCalculator.PolygonIndex = 1
                 SurveyCalculator.MarkerCount = 1
                 SurveyCalculator.IsDrawing = False
-                SurveyCalculator.check = 1
-                SurveyCalculator.check2 = 1
-                SurveyCalculator.check3 = 1
+                SurveyCalculator.ShowTraverseLines = 1
+                SurveyCalculator.ShowTraverseNames = 1
+                SurveyCalculator.ShowTieLines = 1
                 SurveyCalculator.check_detail_minute_tenthsecond = 1
                 SurveyCalculator.check_tenthsecond = 1
                 SurveyCalculator.check_detail_second_tenthsecond = 1
                 PanelPenColor.BackColor = Color.Orange
-                SurveyCalculator.ࢀ = New Integer(60) {}
-                SurveyCalculator.ࢂ = New Double(60, 60) {}
-                SurveyCalculator.ࢁ = New Double(60, 60) {}
-                SurveyCalculator.ࢉ = New Double(60) {}
-                SurveyCalculator.ia = New Double(60) {}
-                SurveyCalculator.ࢄ = New Integer(60) {}
+                SurveyCalculator.SeparateVertexCount = New Integer(60) {}
+                SurveyCalculator.SeparateVertexE = New Double(60, 60) {}
+                SurveyCalculator.SeparateVertexN = New Double(60, 60) {}
+                SurveyCalculator.SeparateLabelE = New Double(60) {}
+                SurveyCalculator.SeparateLabelN = New Double(60) {}
+                SurveyCalculator.SeparateNumber = New Integer(60) {}
                 SurveyCalculator.SeparateFlags = New Integer(60) {}
-                SurveyCalculator.ie = New Double(60, 60) {}
-                SurveyCalculator.id = New Double(60, 60) {}
-                SurveyCalculator.ik = New Double(60) {}
-                SurveyCalculator.ij = New Double(60) {}
-                SurveyCalculator.ic = New Integer(60) {}
-                SurveyCalculator.ࡴ = New Double(60, 60) {}
-                SurveyCalculator.ࡳ = New Double(60, 60) {}
-                SurveyCalculator.ࡻ = New Double(60) {}
-                SurveyCalculator.ࡺ = New Double(60) {}
-                SurveyCalculator.ࡿ = 1
+                SurveyCalculator.RemainVertexE = New Double(60, 60) {}
+                SurveyCalculator.RemainVertexN = New Double(60, 60) {}
+                SurveyCalculator.RemainLabelE = New Double(60) {}
+                SurveyCalculator.RemainLabelN = New Double(60) {}
+                SurveyCalculator.RemainVertexCount = New Integer(60) {}
+                SurveyCalculator.TotalVertexE = New Double(60, 60) {}
+                SurveyCalculator.TotalVertexN = New Double(60, 60) {}
+                SurveyCalculator.TotalLabelE = New Double(60) {}
+                SurveyCalculator.TotalLabelN = New Double(60) {}
+                SurveyCalculator.SeparateParcelCount = 1
                 SurveyCalculator.SeparateStart = 1
-                SurveyCalculator.ib = 1
-                SurveyCalculator.ࢠ = New Integer(60) {}
-                SurveyCalculator.it = New Integer(60) {}
-                SurveyCalculator.iu = New Integer(60) {}
+                SurveyCalculator.RemainParcelCount = 1
+                SurveyCalculator.RemainActive = New Integer(60) {}
+                SurveyCalculator.SeparateActive = New Integer(60) {}
+                SurveyCalculator.TotalActive = New Integer(60) {}
                 For index = 0 To 59
-                    SurveyCalculator.ࢠ(index) = 1
+                    SurveyCalculator.RemainActive(index) = 1
                 Next
                 For index = 0 To 59
-                    SurveyCalculator.it(index) = 1
+                    SurveyCalculator.SeparateActive(index) = 1
                 Next
                 For index = 0 To 59
-                    SurveyCalculator.iu(index) = 1
+                    SurveyCalculator.TotalActive(index) = 1
                 Next
                 SurveyCalculator.CenterStringFormat.Alignment = StringAlignment.Center
                 SurveyCalculator.CenterStringFormat.LineAlignment = StringAlignment.Center
@@ -205,32 +205,32 @@ Partial Public Class MainForm
         If SurveyCalculator.CurrentCommand = "seperate" Then
             If IsNumeric(InputTextBox.Text) And IsNumeric(txtField2.Text) And IsNumeric(SecondInputTextBox.Text) Or _
                 IsNumeric(SecondInputTextBox.Text) And InputTextBox.Text = "" And txtField2.Text = "" Then
-                SurveyCalculator.ࢄ(SurveyCalculator.ࡿ) = CInt(SecondInputTextBox.Text)
+                SurveyCalculator.SeparateNumber(SurveyCalculator.SeparateParcelCount) = CInt(SecondInputTextBox.Text)
                 If InputTextBox.Text = "" Then
-                    SurveyCalculator.ࢍ(SurveyCalculator.ࡿ) = 0
+                    SurveyCalculator.SeparateLandNo(SurveyCalculator.SeparateParcelCount) = 0
                 Else
-                    SurveyCalculator.ࢍ(SurveyCalculator.ࡿ) = CLng(InputTextBox.Text)
+                    SurveyCalculator.SeparateLandNo(SurveyCalculator.SeparateParcelCount) = CLng(InputTextBox.Text)
                 End If
                 If txtField2.Text = "" Then
-                    SurveyCalculator.ࢎ(SurveyCalculator.ࡿ) = 0
+                    SurveyCalculator.SeparateSurveyPage(SurveyCalculator.SeparateParcelCount) = 0
                 Else
-                    SurveyCalculator.ࢎ(SurveyCalculator.ࡿ) = CLng(txtField2.Text)
+                    SurveyCalculator.SeparateSurveyPage(SurveyCalculator.SeparateParcelCount) = CLng(txtField2.Text)
                 End If
-                If SurveyCalculator.ࢍ(SurveyCalculator.ࡿ) = 0 And _
-                    SurveyCalculator.ࢎ(SurveyCalculator.ࡿ) = 0 Then
-                    label1.Text = "แปลงที่ " & SurveyCalculator.ࢄ(SurveyCalculator.ࡿ)
+                If SurveyCalculator.SeparateLandNo(SurveyCalculator.SeparateParcelCount) = 0 And _
+                    SurveyCalculator.SeparateSurveyPage(SurveyCalculator.SeparateParcelCount) = 0 Then
+                    label1.Text = "แปลงที่ " & SurveyCalculator.SeparateNumber(SurveyCalculator.SeparateParcelCount)
                 Else
-                    label1.Text = "แปลงที่ " & SurveyCalculator.ࢄ(SurveyCalculator.ࡿ) & _
-                        " เลขที่ดิน " & SurveyCalculator.ࢍ(SurveyCalculator.ࡿ) & _
-                        " หน้าสำรวจ  " & SurveyCalculator.ࢎ(SurveyCalculator.ࡿ)
+                    label1.Text = "แปลงที่ " & SurveyCalculator.SeparateNumber(SurveyCalculator.SeparateParcelCount) & _
+                        " เลขที่ดิน " & SurveyCalculator.SeparateLandNo(SurveyCalculator.SeparateParcelCount) & _
+                        " หน้าสำรวจ  " & SurveyCalculator.SeparateSurveyPage(SurveyCalculator.SeparateParcelCount)
                 End If
-                label2.Text = "เนื้อที่ = " & SurveyCalculator.FormatLandArea(SurveyCalculator.ࢋ(SurveyCalculator.ࡿ))
+                label2.Text = "เนื้อที่ = " & SurveyCalculator.FormatLandArea(SurveyCalculator.SeparateArea(SurveyCalculator.SeparateParcelCount))
                 SurveyCalculator.ParcelStep = 1
-                SurveyCalculator.ࢄ(SurveyCalculator.ࡿ + 1) = SurveyCalculator.ࢄ(SurveyCalculator.ࡿ) + 1
-                SurveyCalculator.ࡿ = SurveyCalculator.ࡿ + 1
-                SurveyCalculator.ࢀ(SurveyCalculator.ࡿ) = 1
+                SurveyCalculator.SeparateNumber(SurveyCalculator.SeparateParcelCount + 1) = SurveyCalculator.SeparateNumber(SurveyCalculator.SeparateParcelCount) + 1
+                SurveyCalculator.SeparateParcelCount = SurveyCalculator.SeparateParcelCount + 1
+                SurveyCalculator.SeparateVertexCount(SurveyCalculator.SeparateParcelCount) = 1
                 SurveyCalculator.SeparateDoubleArea = 0
-                SurveyCalculator.ࢋ(SurveyCalculator.ࡿ) = 0
+                SurveyCalculator.SeparateArea(SurveyCalculator.SeparateParcelCount) = 0
                 SurveyCalculator.SeparateSumE = 0
                 SurveyCalculator.SeparateSumN = 0
                 SurveyCalculator.IsDrawing = False
@@ -294,25 +294,25 @@ Partial Public Class MainForm
             If IsNumeric(InputTextBox.Text) And IsNumeric(txtField2.Text) Or _
                 InputTextBox.Text = "" And txtField2.Text = "" Then
                 If InputTextBox.Text = "" Then
-                    SurveyCalculator.io(SurveyCalculator.ib) = 0
+                    SurveyCalculator.RemainLandNo(SurveyCalculator.RemainParcelCount) = 0
                 Else
-                    SurveyCalculator.io(SurveyCalculator.ib) = CLng(InputTextBox.Text)
+                    SurveyCalculator.RemainLandNo(SurveyCalculator.RemainParcelCount) = CLng(InputTextBox.Text)
                 End If
                 If txtField2.Text = "" Then
-                    SurveyCalculator.ip(SurveyCalculator.ib) = 0
+                    SurveyCalculator.RemainSurveyPage(SurveyCalculator.RemainParcelCount) = 0
                 Else
-                    SurveyCalculator.ip(SurveyCalculator.ib) = CLng(txtField2.Text)
+                    SurveyCalculator.RemainSurveyPage(SurveyCalculator.RemainParcelCount) = CLng(txtField2.Text)
                 End If
-                If SurveyCalculator.io(SurveyCalculator.ib) = 0 And _
-                    SurveyCalculator.ip(SurveyCalculator.ib) = 0 Then
+                If SurveyCalculator.RemainLandNo(SurveyCalculator.RemainParcelCount) = 0 And _
+                    SurveyCalculator.RemainSurveyPage(SurveyCalculator.RemainParcelCount) = 0 Then
                     label1.Text = "แปลงคง"
                 Else
-                    label1.Text = "แปลงคง เลขที่ดิน " & SurveyCalculator.io(SurveyCalculator.ib) & _
-                        " หน้าสำรวจ  " & SurveyCalculator.ip(SurveyCalculator.ib)
+                    label1.Text = "แปลงคง เลขที่ดิน " & SurveyCalculator.RemainLandNo(SurveyCalculator.RemainParcelCount) & _
+                        " หน้าสำรวจ  " & SurveyCalculator.RemainSurveyPage(SurveyCalculator.RemainParcelCount)
                 End If
-                label2.Text = "เนื้อที่=" & SurveyCalculator.FormatLandArea(SurveyCalculator.im(SurveyCalculator.ib))
+                label2.Text = "เนื้อที่=" & SurveyCalculator.FormatLandArea(SurveyCalculator.RemainArea(SurveyCalculator.RemainParcelCount))
                 SurveyCalculator.CurrentCommand = ""
-                SurveyCalculator.ib = SurveyCalculator.ib + 1
+                SurveyCalculator.RemainParcelCount = SurveyCalculator.RemainParcelCount + 1
                 SurveyCalculator.ParcelStep = 0
                 SurveyCalculator.IsDrawing = False
                 SurveyCalculator.IsModified = 1
@@ -664,7 +664,7 @@ Partial Public Class MainForm
         ' แบ่งแปลงตามเนื้อที่ แนวขนานเส้นเดียว
         If SurveyCalculator.CurrentCommand = "1p" Then
             If IsNumeric(InputTextBox.Text) Then
-                If SurveyCalculator.mr = "" Then
+                If SurveyCalculator.UnitMode = "" Then
                     SurveyCalculator.TargetArea = SurveyCalculator.RaiNganWaCodeToSquareMetres(CSng(InputTextBox.Text)) * RoundingModule.CombinedScaleFactor ^ 2
                 Else
                     SurveyCalculator.TargetArea = SurveyCalculator.RaiNganWaCodeToRai(CDbl(InputTextBox.Text))
@@ -762,7 +762,7 @@ Partial Public Class MainForm
         ' แบ่งแปลงตามเนื้อที่ และภาคทิศ
         If SurveyCalculator.CurrentCommand = "2p" Then
             If IsNumeric(InputTextBox.Text) And IsNumeric(txtField2.Text) Then
-                If SurveyCalculator.mr = "" Then
+                If SurveyCalculator.UnitMode = "" Then
                     SurveyCalculator.SplitArea = SurveyCalculator.RaiNganWaCodeToSquareMetres(CSng(txtField2.Text)) * RoundingModule.CombinedScaleFactor ^ 2
                 Else
                     SurveyCalculator.SplitArea = SurveyCalculator.RaiNganWaCodeToRai(CDbl(txtField2.Text))
@@ -1010,11 +1010,11 @@ Partial Public Class MainForm
         If SurveyCalculator.CurrentCommand = "renameplang" Then
             If IsNumeric(InputTextBox.Text) And IsNumeric(txtField2.Text) Then
                 If SurveyCalculator.ParcelKind = 2 Then
-                    SurveyCalculator.ࢍ(SurveyCalculator.ParcelIndex) = CLng(Val(InputTextBox.Text))
-                    SurveyCalculator.ࢎ(SurveyCalculator.ParcelIndex) = CLng(Val(txtField2.Text))
+                    SurveyCalculator.SeparateLandNo(SurveyCalculator.ParcelIndex) = CLng(Val(InputTextBox.Text))
+                    SurveyCalculator.SeparateSurveyPage(SurveyCalculator.ParcelIndex) = CLng(Val(txtField2.Text))
                 ElseIf SurveyCalculator.ParcelKind = 3 Then
-                    SurveyCalculator.io(SurveyCalculator.ParcelIndex) = CLng(Val(InputTextBox.Text))
-                    SurveyCalculator.ip(SurveyCalculator.ParcelIndex) = CLng(Val(txtField2.Text))
+                    SurveyCalculator.RemainLandNo(SurveyCalculator.ParcelIndex) = CLng(Val(InputTextBox.Text))
+                    SurveyCalculator.RemainSurveyPage(SurveyCalculator.ParcelIndex) = CLng(Val(txtField2.Text))
                 End If
                 Me.Refresh()
                 label1.Text = "เลือกแปลงที่ดิน ต่อไป"

@@ -20,49 +20,49 @@ Partial Public Class MainForm
 
         Select Case CurrentCommand
             Case "editde"
-                ࡘ = 1
+                KeepView = 1
                 EditStep = 2
                 Label1.Text = "แก้ไขมุมระยะโยงยึด"
                 label2.Text = "เลือกหมุดโยงยึด"
             Case "rename"
                 Label1.Text = "เลือกชื่อหมุดที่ต้องการแก้ไข"
                 label2.Text = ""
-                ࡘ = 1
+                KeepView = 1
                 RenameStep = 1
-                cpic = False
+                PanPending = False
                 ZoomDone = False
             Case "pen"
-                ࡘ = 1
+                KeepView = 1
                 Label1.Text = "เลือกตำแหน่งที่ต้องการ  "
                 label2.Text = ""
             Case "distdist"
                 DistStep = 1
                 ' วัดฉ แบบด้านสามเหลี่ยม :"
-                ࡘ = 1
+                KeepView = 1
                 Label1.Text = "ด้านสามเหลี่ยม"
                 label2.Text = "เลือกหมุด (ด้านซ้าย)"
-                cpic = False
+                PanPending = False
                 ZoomDone = False
 
             Case "azdist"
                 AzStep = 1
                 ' ภาคทิศกับระยะ
-                ࡘ = 1
+                KeepView = 1
                 Label1.Text = "ภาคทิศกับระยะ"
                 label2.Text = "เลือกจุดตั้งกล้อง"
 
-                cpic = False
+                PanPending = False
 
 
                 ZoomDone = False
 
             Case "angdist"
                 AngStep = 1
-                ࡘ = 1
+                KeepView = 1
                 Label1.Text = "มุมราบกับระยะ"
                 label2.Text = "เลือกจุดตั้งกล้อง"
 
-                cpic = False
+                PanPending = False
                 ZoomDone = False
 
             Case "2p"
@@ -74,7 +74,7 @@ Partial Public Class MainForm
                 TwoPointSlot = 1
                 LimitedArea = 0
                 TwoPointArea = 0
-                ࡘ = 1
+                KeepView = 1
                 btnCancelCommand.Visible = True
                 If (PerpendicularMode = 0) Then
                     Label1.Text = "จำกัดเนื้อที่ 2 จุด"
@@ -84,7 +84,7 @@ Partial Public Class MainForm
 
                 End If
                 label2.Text = "เลือกหมุดเเรก"
-                cpic = False
+                PanPending = False
                 ZoomDone = False
 
             Case "1p"
@@ -96,53 +96,53 @@ Partial Public Class MainForm
                 OnePointSlot = 1
                 LimitedArea = 0
                 OnePointArea = 0
-                ࡘ = 1
+                KeepView = 1
                 btnCancelCommand.Visible = True
                 Label1.Text = "จำกัดเนื้อที่1จุด"
                 label2.Text = "เลือกหมุดเเรก"
-                cpic = False
+                PanPending = False
 
                 ZoomDone = False
             Case "inter"
                 InterStep = 1
                 Label1.Text = "หาจุดตัดกัน "
                 label2.Text = "เลือกหมุดแรกของเส้นที่หนึ่ง"
-                ࡘ = 1
-                cpic = False
+                KeepView = 1
+                PanPending = False
                 ZoomDone = False
             Case "re90"
                 Right90Step = 1
 
                 Label1.Text = "หาจุดสกัดฉาก "
                 label2.Text = "เลือกจุดตั้งกล้อง"
-                ࡘ = 1
-                cpic = False
+                KeepView = 1
+                PanPending = False
                 ZoomDone = False
 
             Case "askdist"
                 PerpStep = 1
-                ࡘ = 1
+                KeepView = 1
                 Label1.Text = "หาจุดตั้งฉาก "
                 label2.Text = "เลือกจุดตั้งกล้อง"
-                cpic = False
+                PanPending = False
 
                 ZoomDone = False
 
             Case "online"
                 If OnlineMode = "interval" Then
                     OnlineStep = 1
-                    ࡘ = 1
+                    KeepView = 1
                     Label1.Text = "Online ระยะช่วง"
                     label2.Text = "เลือกหมุดเเรก"
 
-                    cpic = False
+                    PanPending = False
                     ZoomDone = False
                 ElseIf OnlineMode = "walk" Then
                     OnlineStep = 1
-                    ࡘ = 1
+                    KeepView = 1
                     Label1.Text = "Online ระยะเดิน"
                     label2.Text = "เลือกหมุดเเรก"
-                    cpic = False
+                    PanPending = False
 
                     ZoomDone = False
                 End If
@@ -151,12 +151,12 @@ Partial Public Class MainForm
                 Label1.Text = "ขึ้นรูปแปลงคง เลือกหมุดแรก "
                 label2.Text = ""
                 ParcelStep = 1
-                ࡘ = 1
-                ic(ib) = 1
-                ik(ib) = 0
-                ij(ib) = 0
+                KeepView = 1
+                RemainVertexCount(RemainParcelCount) = 1
+                RemainLabelE(RemainParcelCount) = 0
+                RemainLabelN(RemainParcelCount) = 0
                 RemainDoubleArea = 0
-                im(ib) = 0
+                RemainArea(RemainParcelCount) = 0
                 RemainSumE = 0
                 RemainSumN = 0
                 btnCancelCommand.Visible = True
@@ -166,12 +166,12 @@ Partial Public Class MainForm
                 Label1.Text = "ขึ้นรูปแปลงแยก เลือกหมุดแรก "
                 label2.Text = ""
                 ParcelStep = 1
-                ࡘ = 1
-                ࢉ(ࡿ) = 0
-                ia(ࡿ) = 0
-                ࢀ(ࡿ) = 1
+                KeepView = 1
+                SeparateLabelE(SeparateParcelCount) = 0
+                SeparateLabelN(SeparateParcelCount) = 0
+                SeparateVertexCount(SeparateParcelCount) = 1
                 SeparateDoubleArea = 0
-                ࢋ(ࡿ) = 0
+                SeparateArea(SeparateParcelCount) = 0
                 SeparateSumE = 0
                 SeparateSumN = 0
                 btnCancelCommand.Visible = True
@@ -232,40 +232,40 @@ Partial Public Class MainForm
             End If
             ZoomLabel.Text = "เลือกมุมบนซ้ายของสี่เหลี่ยม"
             ZoomStep = 1
-            cpic = False
-            ࡘ = 1
+            PanPending = False
+            KeepView = 1
         End If
 
     End Sub
 
     Private Sub ZoomOut(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomOutBT.Click, zoomOutMenuItem.Click, btnout.Click
         If Not ZoomDone Then
-            If ދ >= 0.4 Then
-                ދ = ދ - 0.2
+            If ZoomFactor >= 0.4 Then
+                ZoomFactor = ZoomFactor - 0.2
                 zoomdir = -1
-                ࡘ = 1
+                KeepView = 1
                 Me.Refresh()
             End If
         End If
-        cpic = False
+        PanPending = False
         ZoomDone = False
-        ࡘ = 1
+        KeepView = 1
         zoomdir = 0
     End Sub
 
     Private Sub ZoomIn(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomInBT.Click, zoomInMenuItem.Click, btnin.Click
         ZoomDone = False
 
-        ދ = ދ + 0.2
+        ZoomFactor = ZoomFactor + 0.2
         zoomdir = 1
-        ࡘ = 1
+        KeepView = 1
         Me.Refresh()
         zoomdir = 0
     End Sub
 
     Private Sub StartCoordinateView(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnScreenCoordinates.Click, coordinateViewMenuItem.Click
         CurrentCommand = "xy"
-        ࡘ = 1
+        KeepView = 1
         Call DisableEditControls()
         Label1.Text = "ดูพิกัดหน้าจอ เลือกจุดที่ต้องการ "
         label2.Text = ""
@@ -279,9 +279,9 @@ Partial Public Class MainForm
 
         Label1.Text = "หาจุดตัดกัน "
         label2.Text = "เลือกหมุดแรกของเส้นที่หนึ่ง"
-        ࡘ = 1
+        KeepView = 1
 
-        cpic = False
+        PanPending = False
         ZoomDone = False
         btnCancelCommand.Visible = True
     End Sub
@@ -290,10 +290,10 @@ Partial Public Class MainForm
         CurrentCommand = "Ask"
         Call DisableEditControls()
         PerpStep = 1
-        ࡘ = 1
+        KeepView = 1
         Label1.Text = "หาจุดตั้งฉาก "
         label2.Text = "เลือกจุดตั้งกล้อง"
-        cpic = False
+        PanPending = False
         ZoomDone = False
         btnCancelCommand.Visible = True
 
@@ -306,8 +306,8 @@ Partial Public Class MainForm
 
         Label1.Text = "หาจุดสกัดฉาก "
         label2.Text = "เลือกจุดตั้งกล้อง"
-        ࡘ = 1
-        cpic = False
+        KeepView = 1
+        PanPending = False
         ZoomDone = False
         btnCancelCommand.Visible = True
 
@@ -317,10 +317,10 @@ Partial Public Class MainForm
         CurrentCommand = "angdist"
         Call DisableEditControls()
         AngStep = 1
-        ࡘ = 1
+        KeepView = 1
         Label1.Text = "มุมราบกับระยะ"
         label2.Text = "เลือกจุดตั้งกล้อง"
-        cpic = False
+        PanPending = False
         ZoomDone = False
         btnCancelCommand.Visible = True
     End Sub
@@ -329,10 +329,10 @@ Partial Public Class MainForm
         CurrentCommand = "azdist"
         Call DisableEditControls()
         AzStep = 1
-        ࡘ = 1
+        KeepView = 1
         Label1.Text = "ภาคทิศกับระยะ"
         label2.Text = "เลือกจุดตั้งกล้อง"
-        cpic = False
+        PanPending = False
         ZoomDone = False
         btnCancelCommand.Visible = True
 
@@ -342,11 +342,11 @@ Partial Public Class MainForm
         CurrentCommand = "distdist"
         Call DisableEditControls()
         DistStep = 1
-        ࡘ = 1
+        KeepView = 1
         ' วัดฉ แบบด้านสามเหลี่ยม :"
         Label1.Text = "ด้านสามเหลี่ยม"
         label2.Text = "เลือกหมุด (ด้านซ้าย)"
-        cpic = False
+        PanPending = False
         ZoomDone = False
         btnCancelCommand.Visible = True
     End Sub

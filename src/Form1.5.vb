@@ -104,7 +104,7 @@ Partial Public Class MainForm
                 Next i
                 OnePointSlot = 1
                 CurrentCommand = ""
-                ࡘ = 1
+                KeepView = 1
                 SplitOnePointCount = SplitOnePointCount + 1
                 Me.Refresh()
             Else
@@ -150,7 +150,7 @@ Partial Public Class MainForm
         CurrentCommand = "editde"
         DisableEditControls()
 
-        ࡘ = 1
+        KeepView = 1
         EditStep = 2
 
         label1.Text = "แก้ไขมุมระยะโยงยึด"
@@ -165,7 +165,7 @@ Partial Public Class MainForm
 
         AngleStep = 1
 
-        ࡘ = 1
+        KeepView = 1
 
         If ScaleUnit <> "1" Then
             lblScale.ForeColor = Color.OrangeRed
@@ -266,7 +266,7 @@ Partial Public Class MainForm
         TwoPointSlot = 1
         LimitedArea = 0
         TwoPointArea = 0
-        ࡘ = 1
+        KeepView = 1
         btnCancelCommand.Visible = True
         label1.Text = "จำกัดเนื้อที่ 2 จุด"
         label2.Text = "เลือกหมุดเเรก"
@@ -317,7 +317,7 @@ Partial Public Class MainForm
                 SlotN(i) = 0
             Next i
             TwoPointSlot = 1
-            ࡘ = 1
+            KeepView = 1
             CurrentCommand = ""
             invbri = 0
             Me.Refresh()
@@ -333,7 +333,7 @@ Partial Public Class MainForm
 
         OnlineMode = "interval"
         OnlineStep = 1
-        ࡘ = 1
+        KeepView = 1
 
         btnCancelCommand.Visible = True
         label1.Text = "Online ระยะช่วง"
@@ -348,7 +348,7 @@ Partial Public Class MainForm
 
         OnlineMode = "walk"
         OnlineStep = 1
-        ࡘ = 1
+        KeepView = 1
 
         btnCancelCommand.Visible = True
         label1.Text = "Online ระยะเดิน"
@@ -378,7 +378,7 @@ Partial Public Class MainForm
 
         DeleteStep = 1
 
-        ࡘ = 1
+        KeepView = 1
 
         btnCancelCommand.Visible = True
         label1.Text = "ลบหมุดหลักเขต"
@@ -395,7 +395,7 @@ Partial Public Class MainForm
             DeletedCount = DeletedCount - 1
             label1.Text = "ยกเลิกการลบหมุด  " & MarkerNames(DeletedRows(DeletedCount), DeletedColumns(DeletedCount))
             label2.Text = ""
-            ࡘ = 1
+            KeepView = 1
             disable_down_bri = False
             disable_up_bri = False
             MarkerEast(DeletedRows(DeletedCount), DeletedColumns(DeletedCount)) = DeletedEast(DeletedCount)
@@ -414,7 +414,7 @@ Partial Public Class MainForm
 
         disable_down_bri = False
         disable_up_bri = False
-        ࡘ = 1
+        KeepView = 1
         btnCancelCommand.Visible = True
     End Sub
 End Class

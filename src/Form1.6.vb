@@ -16,22 +16,22 @@ Partial Public Class MainForm
             For row = 0 To RoundingModule.ShotsPerStation(station) - 1
 
                 'ตรวจสอบตำแหน่ง x
-                e = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.SideShotEast(row, station) - SurveyCalculator.ޏ)) + (ډ * SurveyCalculator.SideShotLabelDx(row, station))
+                e = SurveyCalculator.ZoomFactor * (Me.CanvasPicture.Width / SurveyCalculator.ViewSpan * (RoundingModule.SideShotEast(row, station) - SurveyCalculator.ViewLeftE)) + (PixelScale * SurveyCalculator.SideShotLabelDx(row, station))
                 'ตรวจสอบตำแหน่ง y
-                f = SurveyCalculator.ދ * (Me.CanvasPicture.Height - (Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.SideShotNorth(row, station) - SurveyCalculator.ސ))) + (ډ * SurveyCalculator.SideShotLabelDy(row, station))
-                e -= ډ * 6
-                f -= ډ * 6
-                c = e + (ډ * 20)
-                g = f + (ډ * 20)
+                f = SurveyCalculator.ZoomFactor * (Me.CanvasPicture.Height - (Me.CanvasPicture.Height / SurveyCalculator.ViewSpan * (RoundingModule.SideShotNorth(row, station) - SurveyCalculator.ViewBottomN))) + (PixelScale * SurveyCalculator.SideShotLabelDy(row, station))
+                e -= PixelScale * 6
+                f -= PixelScale * 6
+                c = e + (PixelScale * 20)
+                g = f + (PixelScale * 20)
                 If ((x > e And x < c) Or (x < e And x > c)) And ((y > f And y < g) Or (y < f And y > g)) Then
                     If SurveyCalculator.CurrentCommand = "total" Or SurveyCalculator.CurrentCommand = "seperate" Or SurveyCalculator.CurrentCommand = "remain" Then
                         If SurveyCalculator.ShowMarkers Then
-                            DrawWideHighlightCircle(CInt(e + ډ * 1 - ډ * SurveyCalculator.SideShotLabelDx(row, station)), CInt(f + ډ * 1 - ډ * SurveyCalculator.SideShotLabelDy(row, station)), CInt(ډ * 9), CInt(ډ * 9))
-                            DrawHighlightCircle(CInt(e), CInt(f), CInt(ډ * 9), CInt(ډ * 9))
+                            DrawWideHighlightCircle(CInt(e + PixelScale * 1 - PixelScale * SurveyCalculator.SideShotLabelDx(row, station)), CInt(f + PixelScale * 1 - PixelScale * SurveyCalculator.SideShotLabelDy(row, station)), CInt(PixelScale * 9), CInt(PixelScale * 9))
+                            DrawHighlightCircle(CInt(e), CInt(f), CInt(PixelScale * 9), CInt(PixelScale * 9))
                         End If
                     Else
-                        DrawHighlightCircle(CInt(e), CInt(f), CInt(ډ * 9), CInt(ډ * 9))
-                        DrawWideHighlightCircle(CInt(e + ډ * 1 - ډ * SurveyCalculator.SideShotLabelDx(row, station)), CInt(f + ډ * 1 - ډ * SurveyCalculator.SideShotLabelDy(row, station)), CInt(ډ * 9), CInt(ډ * 9))
+                        DrawHighlightCircle(CInt(e), CInt(f), CInt(PixelScale * 9), CInt(PixelScale * 9))
+                        DrawWideHighlightCircle(CInt(e + PixelScale * 1 - PixelScale * SurveyCalculator.SideShotLabelDx(row, station)), CInt(f + PixelScale * 1 - PixelScale * SurveyCalculator.SideShotLabelDy(row, station)), CInt(PixelScale * 9), CInt(PixelScale * 9))
                     End If
                     GoTo exits
                 End If
@@ -52,22 +52,22 @@ ends:
         Dim e, c, f, g As Double
         For cs = 0 To RoundingModule.TraverseCount - 1
             'ตรวจสอบตำแหน่ง x
-            e = SurveyCalculator.ދ * (Me.CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.TraverseEast(cs) - SurveyCalculator.ޏ)) + (ډ * SurveyCalculator.TraverseLabelDx(cs))
+            e = SurveyCalculator.ZoomFactor * (Me.CanvasPicture.Width / SurveyCalculator.ViewSpan * (RoundingModule.TraverseEast(cs) - SurveyCalculator.ViewLeftE)) + (PixelScale * SurveyCalculator.TraverseLabelDx(cs))
             'ตรวจสอบตำแหน่ง y
-            f = SurveyCalculator.ދ * (Me.CanvasPicture.Height - (Me.CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.TraverseNorth(cs) - SurveyCalculator.ސ))) + (ډ * SurveyCalculator.TraverseLabelDy(cs))
-            e -= ډ * 6
-            f -= ډ * 6
-            c = e + (ډ * 20)
-            g = f + (ډ * 20)
+            f = SurveyCalculator.ZoomFactor * (Me.CanvasPicture.Height - (Me.CanvasPicture.Height / SurveyCalculator.ViewSpan * (RoundingModule.TraverseNorth(cs) - SurveyCalculator.ViewBottomN))) + (PixelScale * SurveyCalculator.TraverseLabelDy(cs))
+            e -= PixelScale * 6
+            f -= PixelScale * 6
+            c = e + (PixelScale * 20)
+            g = f + (PixelScale * 20)
             If ((x > e And x < c) Or (x < e And x > c)) And ((y > f And y < g) Or (y < f And y > g)) Then
                 If SurveyCalculator.CurrentCommand = "total" Or SurveyCalculator.CurrentCommand = "seperate" Or SurveyCalculator.CurrentCommand = "remain" Then
                     If SurveyCalculator.ShowMarkers Then
-                        DrawHighlightCircle(CInt(e), CInt(f), CInt(ډ * 9), CInt(ډ * 9))
-                        DrawWideHighlightCircle(CInt(e + ډ * 1 - ډ * SurveyCalculator.TraverseLabelDx(cs)), CInt(f + ډ * 1 - ډ * SurveyCalculator.TraverseLabelDy(cs)), CInt(ډ * 9), CInt(ډ * 9))
+                        DrawHighlightCircle(CInt(e), CInt(f), CInt(PixelScale * 9), CInt(PixelScale * 9))
+                        DrawWideHighlightCircle(CInt(e + PixelScale * 1 - PixelScale * SurveyCalculator.TraverseLabelDx(cs)), CInt(f + PixelScale * 1 - PixelScale * SurveyCalculator.TraverseLabelDy(cs)), CInt(PixelScale * 9), CInt(PixelScale * 9))
                     End If
                 Else
-                    DrawHighlightCircle(CInt(e), CInt(f), CInt(ډ * 9), CInt(ډ * 9))
-                    DrawWideHighlightCircle(CInt(e + ډ * 1 - ډ * SurveyCalculator.TraverseLabelDx(cs)), CInt(f + ډ * 1 - ډ * SurveyCalculator.TraverseLabelDy(cs)), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawHighlightCircle(CInt(e), CInt(f), CInt(PixelScale * 9), CInt(PixelScale * 9))
+                    DrawWideHighlightCircle(CInt(e + PixelScale * 1 - PixelScale * SurveyCalculator.TraverseLabelDx(cs)), CInt(f + PixelScale * 1 - PixelScale * SurveyCalculator.TraverseLabelDy(cs)), CInt(PixelScale * 9), CInt(PixelScale * 9))
                 End If
                 GoTo exits
             End If
@@ -85,40 +85,40 @@ ends:
         DisableEditControls()
         label1.Text = "เลือกหมุด ที่ต้องการเปลี่ยนชื่อ"
         label2.Text = ""
-        SurveyCalculator.ࡘ = 1
+        SurveyCalculator.KeepView = 1
         SurveyCalculator.RenameStep = 1
-        SurveyCalculator.cpic = False
+        SurveyCalculator.PanPending = False
         SurveyCalculator.ZoomDone = False
         btnCancelCommand.Visible = True
     End Sub
 
     Private Sub MenuItem47_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem47.CheckedChanged
         If MenuItem47.Checked Then
-            SurveyCalculator.check = 1
+            SurveyCalculator.ShowTraverseLines = 1
             MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
             MenuItem61.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
         Else
-            SurveyCalculator.check = 0
+            SurveyCalculator.ShowTraverseLines = 0
             MenuItem62.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
         End If
     End Sub
     Private Sub MenuItem48_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem48.CheckedChanged
         If MenuItem48.Checked Then
-            SurveyCalculator.check2 = 1
+            SurveyCalculator.ShowTraverseNames = 1
             MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
             MenuItem61.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
         Else
-            SurveyCalculator.check2 = 0
+            SurveyCalculator.ShowTraverseNames = 0
             MenuItem62.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
         End If
     End Sub
     Private Sub MenuItem49_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem49.CheckedChanged
         If MenuItem49.Checked Then
-            SurveyCalculator.check3 = 1
+            SurveyCalculator.ShowTieLines = 1
             MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
             MenuItem61.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
         Else
-            SurveyCalculator.check3 = 0
+            SurveyCalculator.ShowTieLines = 0
             MenuItem62.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
         End If
     End Sub
@@ -203,10 +203,10 @@ ends:
 
     Private Sub NavigateBack(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles backMenuItem.Click
 
-        If SurveyCalculator.no1data = 1 Then
+        If SurveyCalculator.TraverseReentryAllowed = 1 Then
             My.Forms.closet.Visible = True
             Me.Visible = False
-            SurveyCalculator.ࡘ = 0
+            SurveyCalculator.KeepView = 0
         Else
             MessageBox.Show("คำนวณวงรอบแล้ว ไม่สามารถป้อนวงรอบเก่าได้", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
         End If

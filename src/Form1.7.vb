@@ -7,19 +7,19 @@ Partial Public Class MainForm
     ''' the old entries in place.
     ''' </summary>
     Public Sub ClearJobData()
-        SurveyCalculator.ࡘ = 0
-        SurveyCalculator.cpic = False
+        SurveyCalculator.KeepView = 0
+        SurveyCalculator.PanPending = False
         SurveyCalculator.ZoomDone = False
         pinList.Visible = False
         pinList.Items.Clear()
         allPinsList.Items.Clear()
         pinSearchTextBox.Focus()
-        SurveyCalculator.ދ = 1
+        SurveyCalculator.ZoomFactor = 1
         CombinedScaleFactor = 1
-        SurveyCalculator.adplanx = 0
-        SurveyCalculator.adplany = 0
-        SurveyCalculator.adplanendx = 0
-        SurveyCalculator.adplanendy = 0
+        SurveyCalculator.PanStartX = 0
+        SurveyCalculator.PanStartY = 0
+        SurveyCalculator.PanEndX = 0
+        SurveyCalculator.PanEndY = 0
         TraverseKind = 0
         SideShotFlag = 0
         ClosedStartN = 0
@@ -205,52 +205,52 @@ Partial Public Class MainForm
         SurveyCalculator.KnownPointCount = 0
         ' Total, separate and remaining parcels are one-based and reset to a count of 1. Each entry's flag
         ' becomes 1, and its point grid is cleared up to its own point count.
-        If (SurveyCalculator.ࡰ > 1) Then
-            For SharedLoopI = 1 To SurveyCalculator.ࡰ
-                SurveyCalculator.ࡺ(SharedLoopI) = 0
-                SurveyCalculator.ࡻ(SharedLoopI) = 0
-                SurveyCalculator.ࡾ(SharedLoopI) = 0
-                SurveyCalculator.iu(SharedLoopI) = 1
-                ' ࡱ (vertex count) is not reset here, so the old point counts remain.
-                For SharedLoopJ = 1 To SurveyCalculator.ࡱ(SharedLoopI)
-                    SurveyCalculator.ࡳ(SharedLoopI, SharedLoopJ) = 0
-                    SurveyCalculator.ࡴ(SharedLoopI, SharedLoopJ) = 0
+        If (SurveyCalculator.TotalParcelCount > 1) Then
+            For SharedLoopI = 1 To SurveyCalculator.TotalParcelCount
+                SurveyCalculator.TotalLabelN(SharedLoopI) = 0
+                SurveyCalculator.TotalLabelE(SharedLoopI) = 0
+                SurveyCalculator.TotalArea(SharedLoopI) = 0
+                SurveyCalculator.TotalActive(SharedLoopI) = 1
+                ' TotalVertexCount (vertex count) is not reset here, so the old point counts remain.
+                For SharedLoopJ = 1 To SurveyCalculator.TotalVertexCount(SharedLoopI)
+                    SurveyCalculator.TotalVertexN(SharedLoopI, SharedLoopJ) = 0
+                    SurveyCalculator.TotalVertexE(SharedLoopI, SharedLoopJ) = 0
                 Next
             Next
         End If
-        SurveyCalculator.ࡰ = 1
-        If (SurveyCalculator.ࡿ > 1) Then
-            For SharedLoopI = 1 To SurveyCalculator.ࡿ
-                SurveyCalculator.ia(SharedLoopI) = 0
-                SurveyCalculator.ࢉ(SharedLoopI) = 0
-                SurveyCalculator.ࢍ(SharedLoopI) = 0
-                SurveyCalculator.ࢎ(SharedLoopI) = 0
-                SurveyCalculator.ࢋ(SharedLoopI) = 0
-                SurveyCalculator.it(SharedLoopI) = 1
-                ' ࢀ is not reset, matching the total parcels.
-                For SharedLoopJ = 1 To SurveyCalculator.ࢀ(SharedLoopI)
-                    SurveyCalculator.ࢁ(SharedLoopI, SharedLoopJ) = 0
-                    SurveyCalculator.ࢂ(SharedLoopI, SharedLoopJ) = 0
+        SurveyCalculator.TotalParcelCount = 1
+        If (SurveyCalculator.SeparateParcelCount > 1) Then
+            For SharedLoopI = 1 To SurveyCalculator.SeparateParcelCount
+                SurveyCalculator.SeparateLabelN(SharedLoopI) = 0
+                SurveyCalculator.SeparateLabelE(SharedLoopI) = 0
+                SurveyCalculator.SeparateLandNo(SharedLoopI) = 0
+                SurveyCalculator.SeparateSurveyPage(SharedLoopI) = 0
+                SurveyCalculator.SeparateArea(SharedLoopI) = 0
+                SurveyCalculator.SeparateActive(SharedLoopI) = 1
+                ' SeparateVertexCount is not reset, matching the total parcels.
+                For SharedLoopJ = 1 To SurveyCalculator.SeparateVertexCount(SharedLoopI)
+                    SurveyCalculator.SeparateVertexN(SharedLoopI, SharedLoopJ) = 0
+                    SurveyCalculator.SeparateVertexE(SharedLoopI, SharedLoopJ) = 0
                 Next
             Next
         End If
-        SurveyCalculator.ࡿ = 1
-        If (SurveyCalculator.ib > 1) Then
-            For SharedLoopI = 1 To SurveyCalculator.ib
-                SurveyCalculator.ij(SharedLoopI) = 0
-                SurveyCalculator.ik(SharedLoopI) = 0
-                SurveyCalculator.io(SharedLoopI) = 0
-                SurveyCalculator.ip(SharedLoopI) = 0
-                SurveyCalculator.im(SharedLoopI) = 0
-                SurveyCalculator.ࢠ(SharedLoopI) = 1
+        SurveyCalculator.SeparateParcelCount = 1
+        If (SurveyCalculator.RemainParcelCount > 1) Then
+            For SharedLoopI = 1 To SurveyCalculator.RemainParcelCount
+                SurveyCalculator.RemainLabelN(SharedLoopI) = 0
+                SurveyCalculator.RemainLabelE(SharedLoopI) = 0
+                SurveyCalculator.RemainLandNo(SharedLoopI) = 0
+                SurveyCalculator.RemainSurveyPage(SharedLoopI) = 0
+                SurveyCalculator.RemainArea(SharedLoopI) = 0
+                SurveyCalculator.RemainActive(SharedLoopI) = 1
                 ' ic is not reset, matching the total parcels.
-                For SharedLoopJ = 1 To SurveyCalculator.ic(SharedLoopI)
-                    SurveyCalculator.id(SharedLoopI, SharedLoopJ) = 0
-                    SurveyCalculator.ie(SharedLoopI, SharedLoopJ) = 0
+                For SharedLoopJ = 1 To SurveyCalculator.RemainVertexCount(SharedLoopI)
+                    SurveyCalculator.RemainVertexN(SharedLoopI, SharedLoopJ) = 0
+                    SurveyCalculator.RemainVertexE(SharedLoopI, SharedLoopJ) = 0
                 Next
             Next
         End If
-        SurveyCalculator.ib = 1
+        SurveyCalculator.RemainParcelCount = 1
     End Sub
 
     ''' <summary>

@@ -200,7 +200,7 @@ Partial Public Class MainForm
     Private Sub StartPerpendicularTwoPoint(ByVal sender As System.Object, ByVal e As System.EventArgs)
         SurveyCalculator.CurrentCommand = "2p"
         SurveyCalculator.PerpendicularMode = 1
-        SurveyCalculator.subset2p = 1
+        SurveyCalculator.PerpendicularLine = 1
         Me.r1.BackColor = Color.Yellow
         Me.r2.BackColor = Color.White
         DisableEditControls()
@@ -208,16 +208,16 @@ Partial Public Class MainForm
         SurveyCalculator.TwoPointSlot = 1
         SurveyCalculator.LimitedArea = 0
         SurveyCalculator.TwoPointArea = 0
-        SurveyCalculator.ࡘ = 1
+        SurveyCalculator.KeepView = 1
         Me.btnCancelCommand.Visible = True
         Me.label1.Text = "จำกัดเนื้อที่ 2 จุดแบบตั้งฉาก"
         Me.label2.Text = "เลือกหมุดเเรก"
-        SurveyCalculator.cpic = False
+        SurveyCalculator.PanPending = False
         SurveyCalculator.ZoomDone = False
     End Sub
 
     Private Sub r1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles r1.Click
-        SurveyCalculator.subset2p = 1
+        SurveyCalculator.PerpendicularLine = 1
         Me.txtField2.Focus()
         Me.r1.BackColor = Color.Yellow
         Me.r2.BackColor = Color.White
@@ -229,7 +229,7 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub r2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles r2.Click
-        SurveyCalculator.subset2p = 2
+        SurveyCalculator.PerpendicularLine = 2
         Me.txtField2.Focus()
         Me.r2.BackColor = Color.Yellow
         Me.r1.BackColor = Color.White
@@ -254,12 +254,12 @@ Partial Public Class MainForm
         SurveyCalculator.CurrentCommand = "findsta"
         DisableEditControls()
         SurveyCalculator.FindStep = 1
-        SurveyCalculator.ࡘ = 1
+        SurveyCalculator.KeepView = 1
         Me.btnCancelCommand.Visible = True
         Me.label1.Text = "หาพิกัดจุดตั้งกล้อง"
         Me.label2.Text = "เลือกหมุดธงหลัง (ด้านซ้าย)"
-        SurveyCalculator.sub3 = 0
-        SurveyCalculator.cpic = False
+        SurveyCalculator.FindStationSide = 0
+        SurveyCalculator.PanPending = False
         SurveyCalculator.ZoomDone = False
     End Sub
 
@@ -275,7 +275,7 @@ Partial Public Class MainForm
         angleDeg = SurveyCalculator.DegreesMinutesToDecimal(CDbl(Me.findAngleTextBox.Text))
 
         Dim baseDistance As Double = Math.Sqrt((distance1 ^ 2) + (distance2 ^ 2) - (2 * distance2 * distance1 * Math.Cos(angleDeg * 3.14159265358979 / 180)))
-        If SurveyCalculator.sub3 <> 0 Then
+        If SurveyCalculator.FindStationSide <> 0 Then
             knownAngleCos = (distance2 ^ 2 - distance1 ^ 2 + baseDistance ^ 2) / (2 * distance2 * baseDistance)
         Else
             knownAngleCos = (distance1 ^ 2 - distance2 ^ 2 + baseDistance ^ 2) / (2 * distance1 * baseDistance)
@@ -287,7 +287,7 @@ Partial Public Class MainForm
             Me.findDist1TextBox.Text = ""
             Me.findDist2TextBox.Text = ""
             Me.findAngleTextBox.Text = ""
-            SurveyCalculator.sub3 = 0
+            SurveyCalculator.FindStationSide = 0
             Me.findLeftButton.BackColor = Color.Yellow
             Me.findRightButton.BackColor = Color.White
             SurveyCalculator.FindStep = 1
@@ -301,7 +301,7 @@ Partial Public Class MainForm
             knownAngle = (90 * 3.14159265358979) / 180
         End If
 
-        If SurveyCalculator.sub3 = 0 Then
+        If SurveyCalculator.FindStationSide = 0 Then
             bearing = SurveyCalculator.CalculateBearing(SurveyCalculator.FindE1, SurveyCalculator.FindN1, SurveyCalculator.FindE2, SurveyCalculator.FindN2)
             bearing += knownAngle
             RoundingModule.MarkerEast(SurveyCalculator.PlacedPointCount, 59) = SurveyCalculator.FindE1 + distance1 * RoundingModule.CombinedScaleFactor * Math.Sin(bearing)
@@ -318,7 +318,7 @@ Partial Public Class MainForm
             Me.findDist1TextBox.Text = ""
             Me.findDist2TextBox.Text = ""
             Me.findAngleTextBox.Text = ""
-            SurveyCalculator.sub3 = 0
+            SurveyCalculator.FindStationSide = 0
             Me.findLeftButton.BackColor = Color.Yellow
             Me.findRightButton.BackColor = Color.White
             SurveyCalculator.FindStep = 1
@@ -335,13 +335,13 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub findLeftButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles findLeftButton.Click
-        SurveyCalculator.sub3 = 0
+        SurveyCalculator.FindStationSide = 0
         Me.findLeftButton.BackColor = Color.Yellow
         Me.findRightButton.BackColor = Color.White
     End Sub
 
     Private Sub findRightButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles findRightButton.Click
-        SurveyCalculator.sub3 = 1
+        SurveyCalculator.FindStationSide = 1
         Me.findLeftButton.BackColor = Color.White
         Me.findRightButton.BackColor = Color.Yellow
     End Sub
@@ -351,7 +351,7 @@ Partial Public Class MainForm
         Me.findDist1TextBox.Text = ""
         Me.findDist2TextBox.Text = ""
         Me.findAngleTextBox.Text = ""
-        SurveyCalculator.sub3 = 0
+        SurveyCalculator.FindStationSide = 0
         Me.findLeftButton.BackColor = Color.Yellow
         Me.findRightButton.BackColor = Color.White
         SurveyCalculator.FindStep = 1

@@ -11,21 +11,21 @@ Partial Public Class MainForm
             If HitTestParcel(e.X, e.Y, ParcelIndex, ParcelKind, True) Then
                 If ParcelKind = 1 Then
                     label1.Text = "แปลงรวม   "
-                    label2.Text = "เนื้อที่ =" & FormatLandArea(ࡾ(ParcelIndex))
+                    label2.Text = "เนื้อที่ =" & FormatLandArea(TotalArea(ParcelIndex))
                 ElseIf ParcelKind = 3 Then
-                    If Not (io(ParcelIndex) = 0 And ip(ParcelIndex) = 0) Then
-                        label1.Text = "แปลงคง เลขที่ดิน " & io(ParcelIndex) & " หน้าสำรวจ " & ip(ParcelIndex)
+                    If Not (RemainLandNo(ParcelIndex) = 0 And RemainSurveyPage(ParcelIndex) = 0) Then
+                        label1.Text = "แปลงคง เลขที่ดิน " & RemainLandNo(ParcelIndex) & " หน้าสำรวจ " & RemainSurveyPage(ParcelIndex)
                     Else
                         label1.Text = "แปลงคง"
                     End If
-                    label2.Text = "เนื้อที่=" & FormatLandArea(im(ParcelIndex))
+                    label2.Text = "เนื้อที่=" & FormatLandArea(RemainArea(ParcelIndex))
                 Else
-                    If ࢍ(ParcelIndex) = 0 And ࢎ(ParcelIndex) = 0 Then
-                        label1.Text = "แปลงที่ " & ࢄ(ParcelIndex)
+                    If SeparateLandNo(ParcelIndex) = 0 And SeparateSurveyPage(ParcelIndex) = 0 Then
+                        label1.Text = "แปลงที่ " & SeparateNumber(ParcelIndex)
                     Else
-                        label1.Text = "แปลงที่ " & ࢄ(ParcelIndex) & " เลขที่ดิน " & ࢍ(ParcelIndex) & " หน้าสำรวจ " & ࢎ(ParcelIndex)
+                        label1.Text = "แปลงที่ " & SeparateNumber(ParcelIndex) & " เลขที่ดิน " & SeparateLandNo(ParcelIndex) & " หน้าสำรวจ " & SeparateSurveyPage(ParcelIndex)
                     End If
-                    label2.Text = "เนื้อที่=" & FormatLandArea(ࢋ(ParcelIndex))
+                    label2.Text = "เนื้อที่=" & FormatLandArea(SeparateArea(ParcelIndex))
                 End If
             End If
         End If
@@ -162,11 +162,11 @@ Partial Public Class MainForm
                     If Not PointHit Then
                         If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                             Beep()
-                            ࡴ(ࡰ, ࡱ(ࡰ)) = MarkerEast(PointGroup, PointIndex)
-                            ࡳ(ࡰ, ࡱ(ࡰ)) = MarkerNorth(PointGroup, PointIndex)
-                            TotalSumE += ࡴ(ࡰ, ࡱ(ࡰ))
-                            TotalSumN += ࡳ(ࡰ, ࡱ(ࡰ))
-                            TotalNames(ࡰ, ࡱ(ࡰ)) = PointName
+                            TotalVertexE(TotalParcelCount, TotalVertexCount(TotalParcelCount)) = MarkerEast(PointGroup, PointIndex)
+                            TotalVertexN(TotalParcelCount, TotalVertexCount(TotalParcelCount)) = MarkerNorth(PointGroup, PointIndex)
+                            TotalSumE += TotalVertexE(TotalParcelCount, TotalVertexCount(TotalParcelCount))
+                            TotalSumN += TotalVertexN(TotalParcelCount, TotalVertexCount(TotalParcelCount))
+                            TotalNames(TotalParcelCount, TotalVertexCount(TotalParcelCount)) = PointName
                             FirstGroup = PointGroup
                             FirstIndex = PointIndex
                             ParcelStep = 2
@@ -178,18 +178,18 @@ Partial Public Class MainForm
                         If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                             Beep()
                             If PointGroup = FirstGroup And PointIndex = FirstIndex Then
-                                ࡴ(ࡰ, ࡱ(ࡰ)) = MarkerEast(PointGroup, PointIndex)
-                                ࡳ(ࡰ, ࡱ(ࡰ)) = MarkerNorth(PointGroup, PointIndex)
-                                TotalSumE += ࡴ(ࡰ, ࡱ(ࡰ))
-                                TotalSumN += ࡳ(ࡰ, ࡱ(ࡰ))
-                                ࡻ(ࡰ) = TotalSumE / ࡱ(ࡰ)
-                                ࡺ(ࡰ) = TotalSumN / ࡱ(ࡰ)
-                                TotalNames(ࡰ, ࡱ(ࡰ)) = PointName
-                                AreaTerm = (ࡳ(ࡰ, ࡱ(ࡰ)) - ࡳ(ࡰ, ࡱ(ࡰ) - 1)) * (ࡴ(ࡰ, ࡱ(ࡰ)) + ࡴ(ࡰ, ࡱ(ࡰ) - 1))
+                                TotalVertexE(TotalParcelCount, TotalVertexCount(TotalParcelCount)) = MarkerEast(PointGroup, PointIndex)
+                                TotalVertexN(TotalParcelCount, TotalVertexCount(TotalParcelCount)) = MarkerNorth(PointGroup, PointIndex)
+                                TotalSumE += TotalVertexE(TotalParcelCount, TotalVertexCount(TotalParcelCount))
+                                TotalSumN += TotalVertexN(TotalParcelCount, TotalVertexCount(TotalParcelCount))
+                                TotalLabelE(TotalParcelCount) = TotalSumE / TotalVertexCount(TotalParcelCount)
+                                TotalLabelN(TotalParcelCount) = TotalSumN / TotalVertexCount(TotalParcelCount)
+                                TotalNames(TotalParcelCount, TotalVertexCount(TotalParcelCount)) = PointName
+                                AreaTerm = (TotalVertexN(TotalParcelCount, TotalVertexCount(TotalParcelCount)) - TotalVertexN(TotalParcelCount, TotalVertexCount(TotalParcelCount) - 1)) * (TotalVertexE(TotalParcelCount, TotalVertexCount(TotalParcelCount)) + TotalVertexE(TotalParcelCount, TotalVertexCount(TotalParcelCount) - 1))
                                 TotalDoubleArea += AreaTerm
-                                ࡾ(ࡰ) = Math.Abs(TotalDoubleArea) / 2 / CombinedScaleFactor / CombinedScaleFactor
-                                If mr = "" Then
-                                    ࡾ(ࡰ) = ࡾ(ࡰ) * 1600
+                                TotalArea(TotalParcelCount) = Math.Abs(TotalDoubleArea) / 2 / CombinedScaleFactor / CombinedScaleFactor
+                                If UnitMode = "" Then
+                                    TotalArea(TotalParcelCount) = TotalArea(TotalParcelCount) * 1600
                                 End If
                                 PointHit = True
                                 If TotalDoubleArea = 0 Then
@@ -198,12 +198,12 @@ Partial Public Class MainForm
                                     MessageBox.Show("เนื้อที่เป็น 0 ขึ้นรูปใหม่อีกครั้ง", "เลือกหมุดสุดท้ายผิดพลาด", MessageBoxButtons.OK, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button1)
                                     label1.Text = "ขึ้นรูปแปลงคง เลือกหมุดแรก "
                                     label2.Text = ""
-                                    ࡘ = 1
-                                    ࡱ(ࡰ) = 1
-                                    ࡺ(ࡰ) = 0
-                                    ࡻ(ࡰ) = 0
+                                    KeepView = 1
+                                    TotalVertexCount(TotalParcelCount) = 1
+                                    TotalLabelN(TotalParcelCount) = 0
+                                    TotalLabelE(TotalParcelCount) = 0
                                     TotalDoubleArea = 0
-                                    ࡾ(ࡰ) = 0
+                                    TotalArea(TotalParcelCount) = 0
                                     TotalSumE = 0
                                     TotalSumN = 0
                                     btnCancelCommand.Visible = True
@@ -211,18 +211,18 @@ Partial Public Class MainForm
                                 Else
                                     ParcelStep = 4
                                 End If
-                            ElseIf MarkerEast(PointGroup, PointIndex) = ࡴ(ࡰ, ࡱ(ࡰ) - 1) And MarkerNorth(PointGroup, PointIndex) = ࡳ(ࡰ, ࡱ(ࡰ) - 1) Then
+                            ElseIf MarkerEast(PointGroup, PointIndex) = TotalVertexE(TotalParcelCount, TotalVertexCount(TotalParcelCount) - 1) And MarkerNorth(PointGroup, PointIndex) = TotalVertexN(TotalParcelCount, TotalVertexCount(TotalParcelCount) - 1) Then
                                 label1.Text = "เลือกหมุดซ้ำ กรุณาเลือกหมุดอื่น"
                                 label2.Text = ""
                                 PointHit = False
                             Else
                                 ParcelStep = 3
-                                ࡴ(ࡰ, ࡱ(ࡰ)) = MarkerEast(PointGroup, PointIndex)
-                                ࡳ(ࡰ, ࡱ(ࡰ)) = MarkerNorth(PointGroup, PointIndex)
-                                TotalSumE += ࡴ(ࡰ, ࡱ(ࡰ))
-                                TotalSumN += ࡳ(ࡰ, ࡱ(ࡰ))
-                                TotalNames(ࡰ, ࡱ(ࡰ)) = PointName
-                                AreaTerm = (ࡳ(ࡰ, ࡱ(ࡰ)) - ࡳ(ࡰ, ࡱ(ࡰ) - 1)) * (ࡴ(ࡰ, ࡱ(ࡰ)) + ࡴ(ࡰ, ࡱ(ࡰ) - 1))
+                                TotalVertexE(TotalParcelCount, TotalVertexCount(TotalParcelCount)) = MarkerEast(PointGroup, PointIndex)
+                                TotalVertexN(TotalParcelCount, TotalVertexCount(TotalParcelCount)) = MarkerNorth(PointGroup, PointIndex)
+                                TotalSumE += TotalVertexE(TotalParcelCount, TotalVertexCount(TotalParcelCount))
+                                TotalSumN += TotalVertexN(TotalParcelCount, TotalVertexCount(TotalParcelCount))
+                                TotalNames(TotalParcelCount, TotalVertexCount(TotalParcelCount)) = PointName
+                                AreaTerm = (TotalVertexN(TotalParcelCount, TotalVertexCount(TotalParcelCount)) - TotalVertexN(TotalParcelCount, TotalVertexCount(TotalParcelCount) - 1)) * (TotalVertexE(TotalParcelCount, TotalVertexCount(TotalParcelCount)) + TotalVertexE(TotalParcelCount, TotalVertexCount(TotalParcelCount) - 1))
                                 TotalDoubleArea += AreaTerm
                                 PointHit = True
                             End If
@@ -237,11 +237,11 @@ Partial Public Class MainForm
                     If Not PointHit Then
                         If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                             Beep()
-                            ࢂ(ࡿ, ࢀ(ࡿ)) = MarkerEast(PointGroup, PointIndex)
-                            ࢁ(ࡿ, ࢀ(ࡿ)) = MarkerNorth(PointGroup, PointIndex)
-                            SeparateSumE += ࢂ(ࡿ, ࢀ(ࡿ))
-                            SeparateSumN += ࢁ(ࡿ, ࢀ(ࡿ))
-                            SeparateNames(ࡿ, ࢀ(ࡿ)) = PointName
+                            SeparateVertexE(SeparateParcelCount, SeparateVertexCount(SeparateParcelCount)) = MarkerEast(PointGroup, PointIndex)
+                            SeparateVertexN(SeparateParcelCount, SeparateVertexCount(SeparateParcelCount)) = MarkerNorth(PointGroup, PointIndex)
+                            SeparateSumE += SeparateVertexE(SeparateParcelCount, SeparateVertexCount(SeparateParcelCount))
+                            SeparateSumN += SeparateVertexN(SeparateParcelCount, SeparateVertexCount(SeparateParcelCount))
+                            SeparateNames(SeparateParcelCount, SeparateVertexCount(SeparateParcelCount)) = PointName
                             FirstGroup = PointGroup
                             FirstIndex = PointIndex
                             ParcelStep = 2
@@ -253,18 +253,18 @@ Partial Public Class MainForm
                         If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                             Beep()
                             If PointGroup = FirstGroup And PointIndex = FirstIndex Then
-                                ࢂ(ࡿ, ࢀ(ࡿ)) = MarkerEast(PointGroup, PointIndex)
-                                ࢁ(ࡿ, ࢀ(ࡿ)) = MarkerNorth(PointGroup, PointIndex)
-                                SeparateSumE += ࢂ(ࡿ, ࢀ(ࡿ))
-                                SeparateSumN += ࢁ(ࡿ, ࢀ(ࡿ))
-                                ࢉ(ࡿ) = SeparateSumE / ࢀ(ࡿ)
-                                ia(ࡿ) = SeparateSumN / ࢀ(ࡿ)
-                                SeparateNames(ࡿ, ࢀ(ࡿ)) = PointName
-                                AreaTerm = (ࢁ(ࡿ, ࢀ(ࡿ)) - ࢁ(ࡿ, ࢀ(ࡿ) - 1)) * (ࢂ(ࡿ, ࢀ(ࡿ)) + ࢂ(ࡿ, ࢀ(ࡿ) - 1))
+                                SeparateVertexE(SeparateParcelCount, SeparateVertexCount(SeparateParcelCount)) = MarkerEast(PointGroup, PointIndex)
+                                SeparateVertexN(SeparateParcelCount, SeparateVertexCount(SeparateParcelCount)) = MarkerNorth(PointGroup, PointIndex)
+                                SeparateSumE += SeparateVertexE(SeparateParcelCount, SeparateVertexCount(SeparateParcelCount))
+                                SeparateSumN += SeparateVertexN(SeparateParcelCount, SeparateVertexCount(SeparateParcelCount))
+                                SeparateLabelE(SeparateParcelCount) = SeparateSumE / SeparateVertexCount(SeparateParcelCount)
+                                SeparateLabelN(SeparateParcelCount) = SeparateSumN / SeparateVertexCount(SeparateParcelCount)
+                                SeparateNames(SeparateParcelCount, SeparateVertexCount(SeparateParcelCount)) = PointName
+                                AreaTerm = (SeparateVertexN(SeparateParcelCount, SeparateVertexCount(SeparateParcelCount)) - SeparateVertexN(SeparateParcelCount, SeparateVertexCount(SeparateParcelCount) - 1)) * (SeparateVertexE(SeparateParcelCount, SeparateVertexCount(SeparateParcelCount)) + SeparateVertexE(SeparateParcelCount, SeparateVertexCount(SeparateParcelCount) - 1))
                                 SeparateDoubleArea += AreaTerm
-                                ࢋ(ࡿ) = Math.Abs(SeparateDoubleArea) / 2 / CombinedScaleFactor / CombinedScaleFactor
-                                If mr = "" Then
-                                    ࢋ(ࡿ) = ࢋ(ࡿ) * 1600
+                                SeparateArea(SeparateParcelCount) = Math.Abs(SeparateDoubleArea) / 2 / CombinedScaleFactor / CombinedScaleFactor
+                                If UnitMode = "" Then
+                                    SeparateArea(SeparateParcelCount) = SeparateArea(SeparateParcelCount) * 1600
                                 End If
                                 PointHit = True
                                 If SeparateDoubleArea = 0 Then
@@ -273,12 +273,12 @@ Partial Public Class MainForm
                                     MessageBox.Show("เนื้อที่เป็น 0 ขึ้นรูปใหม่อีกครั้ง", "เลือกหมุดสุดท้ายผิดพลาด", MessageBoxButtons.OK, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button1)
                                     label1.Text = "ขึ้นรูปแปลงแยก เลือกหมุดแรก "
                                     label2.Text = ""
-                                    ࡘ = 1
-                                    ia(ࡿ) = 0
-                                    ࢉ(ࡿ) = 0
-                                    ࢀ(ࡿ) = 1
+                                    KeepView = 1
+                                    SeparateLabelN(SeparateParcelCount) = 0
+                                    SeparateLabelE(SeparateParcelCount) = 0
+                                    SeparateVertexCount(SeparateParcelCount) = 1
                                     SeparateDoubleArea = 0
-                                    ࢋ(ࡿ) = 0
+                                    SeparateArea(SeparateParcelCount) = 0
                                     SeparateSumE = 0
                                     SeparateSumN = 0
                                     btnCancelCommand.Visible = True
@@ -287,18 +287,18 @@ Partial Public Class MainForm
                                 Else
                                     ParcelStep = 4
                                 End If
-                            ElseIf MarkerEast(PointGroup, PointIndex) = ࢂ(ࡿ, ࢀ(ࡿ) - 1) And MarkerNorth(PointGroup, PointIndex) = ࢁ(ࡿ, ࢀ(ࡿ) - 1) Then
+                            ElseIf MarkerEast(PointGroup, PointIndex) = SeparateVertexE(SeparateParcelCount, SeparateVertexCount(SeparateParcelCount) - 1) And MarkerNorth(PointGroup, PointIndex) = SeparateVertexN(SeparateParcelCount, SeparateVertexCount(SeparateParcelCount) - 1) Then
                                 label1.Text = "เลือกหมุดซ้ำ กรุณาเลือกหมุดอื่น"
                                 label2.Text = ""
                                 PointHit = False
                             Else
                                 ParcelStep = 3
-                                ࢂ(ࡿ, ࢀ(ࡿ)) = MarkerEast(PointGroup, PointIndex)
-                                ࢁ(ࡿ, ࢀ(ࡿ)) = MarkerNorth(PointGroup, PointIndex)
-                                SeparateSumE += ࢂ(ࡿ, ࢀ(ࡿ))
-                                SeparateSumN += ࢁ(ࡿ, ࢀ(ࡿ))
-                                SeparateNames(ࡿ, ࢀ(ࡿ)) = PointName
-                                AreaTerm = (ࢁ(ࡿ, ࢀ(ࡿ)) - ࢁ(ࡿ, ࢀ(ࡿ) - 1)) * (ࢂ(ࡿ, ࢀ(ࡿ)) + ࢂ(ࡿ, ࢀ(ࡿ) - 1))
+                                SeparateVertexE(SeparateParcelCount, SeparateVertexCount(SeparateParcelCount)) = MarkerEast(PointGroup, PointIndex)
+                                SeparateVertexN(SeparateParcelCount, SeparateVertexCount(SeparateParcelCount)) = MarkerNorth(PointGroup, PointIndex)
+                                SeparateSumE += SeparateVertexE(SeparateParcelCount, SeparateVertexCount(SeparateParcelCount))
+                                SeparateSumN += SeparateVertexN(SeparateParcelCount, SeparateVertexCount(SeparateParcelCount))
+                                SeparateNames(SeparateParcelCount, SeparateVertexCount(SeparateParcelCount)) = PointName
+                                AreaTerm = (SeparateVertexN(SeparateParcelCount, SeparateVertexCount(SeparateParcelCount)) - SeparateVertexN(SeparateParcelCount, SeparateVertexCount(SeparateParcelCount) - 1)) * (SeparateVertexE(SeparateParcelCount, SeparateVertexCount(SeparateParcelCount)) + SeparateVertexE(SeparateParcelCount, SeparateVertexCount(SeparateParcelCount) - 1))
                                 SeparateDoubleArea += AreaTerm
                                 PointHit = True
                             End If
@@ -313,11 +313,11 @@ Partial Public Class MainForm
                     If Not PointHit Then
                         If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                             Beep()
-                            ie(ib, ic(ib)) = MarkerEast(PointGroup, PointIndex)
-                            id(ib, ic(ib)) = MarkerNorth(PointGroup, PointIndex)
-                            RemainSumE += ie(ib, ic(ib))
-                            RemainSumN += id(ib, ic(ib))
-                            RemainNames(ib, ic(ib)) = PointName
+                            RemainVertexE(RemainParcelCount, RemainVertexCount(RemainParcelCount)) = MarkerEast(PointGroup, PointIndex)
+                            RemainVertexN(RemainParcelCount, RemainVertexCount(RemainParcelCount)) = MarkerNorth(PointGroup, PointIndex)
+                            RemainSumE += RemainVertexE(RemainParcelCount, RemainVertexCount(RemainParcelCount))
+                            RemainSumN += RemainVertexN(RemainParcelCount, RemainVertexCount(RemainParcelCount))
+                            RemainNames(RemainParcelCount, RemainVertexCount(RemainParcelCount)) = PointName
                             FirstGroup = PointGroup
                             FirstIndex = PointIndex
                             ParcelStep = 2
@@ -330,18 +330,18 @@ Partial Public Class MainForm
                         If HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                             Beep()
                             If PointGroup = FirstGroup And PointIndex = FirstIndex Then
-                                ie(ib, ic(ib)) = MarkerEast(PointGroup, PointIndex)
-                                id(ib, ic(ib)) = MarkerNorth(PointGroup, PointIndex)
-                                RemainSumE += ie(ib, ic(ib))
-                                RemainSumN += id(ib, ic(ib))
-                                ik(ib) = RemainSumE / ic(ib)
-                                ij(ib) = RemainSumN / ic(ib)
-                                RemainNames(ib, ic(ib)) = PointName
-                                AreaTerm = (id(ib, ic(ib)) - id(ib, ic(ib) - 1)) * (ie(ib, ic(ib)) + ie(ib, ic(ib) - 1))
+                                RemainVertexE(RemainParcelCount, RemainVertexCount(RemainParcelCount)) = MarkerEast(PointGroup, PointIndex)
+                                RemainVertexN(RemainParcelCount, RemainVertexCount(RemainParcelCount)) = MarkerNorth(PointGroup, PointIndex)
+                                RemainSumE += RemainVertexE(RemainParcelCount, RemainVertexCount(RemainParcelCount))
+                                RemainSumN += RemainVertexN(RemainParcelCount, RemainVertexCount(RemainParcelCount))
+                                RemainLabelE(RemainParcelCount) = RemainSumE / RemainVertexCount(RemainParcelCount)
+                                RemainLabelN(RemainParcelCount) = RemainSumN / RemainVertexCount(RemainParcelCount)
+                                RemainNames(RemainParcelCount, RemainVertexCount(RemainParcelCount)) = PointName
+                                AreaTerm = (RemainVertexN(RemainParcelCount, RemainVertexCount(RemainParcelCount)) - RemainVertexN(RemainParcelCount, RemainVertexCount(RemainParcelCount) - 1)) * (RemainVertexE(RemainParcelCount, RemainVertexCount(RemainParcelCount)) + RemainVertexE(RemainParcelCount, RemainVertexCount(RemainParcelCount) - 1))
                                 RemainDoubleArea += AreaTerm
-                                im(ib) = Math.Abs(RemainDoubleArea) / 2 / CombinedScaleFactor / CombinedScaleFactor
-                                If mr = "" Then
-                                    im(ib) = im(ib) * 1600
+                                RemainArea(RemainParcelCount) = Math.Abs(RemainDoubleArea) / 2 / CombinedScaleFactor / CombinedScaleFactor
+                                If UnitMode = "" Then
+                                    RemainArea(RemainParcelCount) = RemainArea(RemainParcelCount) * 1600
                                 End If
                                 PointHit = True
                                 If RemainDoubleArea = 0 Then
@@ -350,12 +350,12 @@ Partial Public Class MainForm
                                     MessageBox.Show("เนื้อที่เป็น 0 ขึ้นรูปใหม่อีกครั้ง", "เลือกหมุดสุดท้ายผิดพลาด", MessageBoxButtons.OK, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button1)
                                     label1.Text = "ขึ้นรูปแปลงคง เลือกหมุดแรก "
                                     label2.Text = ""
-                                    ࡘ = 1
-                                    ic(ib) = 1
-                                    ij(ib) = 0
-                                    ik(ib) = 0
+                                    KeepView = 1
+                                    RemainVertexCount(RemainParcelCount) = 1
+                                    RemainLabelN(RemainParcelCount) = 0
+                                    RemainLabelE(RemainParcelCount) = 0
                                     RemainDoubleArea = 0
-                                    im(ib) = 0
+                                    RemainArea(RemainParcelCount) = 0
                                     RemainSumE = 0
                                     RemainSumN = 0
                                     btnCancelCommand.Visible = True
@@ -363,18 +363,18 @@ Partial Public Class MainForm
                                 Else
                                     ParcelStep = 4
                                 End If
-                            ElseIf MarkerEast(PointGroup, PointIndex) = ie(ib, ic(ib) - 1) And MarkerNorth(PointGroup, PointIndex) = id(ib, ic(ib) - 1) Then
+                            ElseIf MarkerEast(PointGroup, PointIndex) = RemainVertexE(RemainParcelCount, RemainVertexCount(RemainParcelCount) - 1) And MarkerNorth(PointGroup, PointIndex) = RemainVertexN(RemainParcelCount, RemainVertexCount(RemainParcelCount) - 1) Then
                                 label1.Text = "เลือกหมุดซ้ำ กรุณาเลือกหมุดอื่น"
                                 label2.Text = ""
                                 PointHit = False
                             Else
                                 ParcelStep = 3
-                                ie(ib, ic(ib)) = MarkerEast(PointGroup, PointIndex)
-                                id(ib, ic(ib)) = MarkerNorth(PointGroup, PointIndex)
-                                RemainSumE += ie(ib, ic(ib))
-                                RemainSumN += id(ib, ic(ib))
-                                RemainNames(ib, ic(ib)) = PointName
-                                AreaTerm = (id(ib, ic(ib)) - id(ib, ic(ib) - 1)) * (ie(ib, ic(ib)) + ie(ib, ic(ib) - 1))
+                                RemainVertexE(RemainParcelCount, RemainVertexCount(RemainParcelCount)) = MarkerEast(PointGroup, PointIndex)
+                                RemainVertexN(RemainParcelCount, RemainVertexCount(RemainParcelCount)) = MarkerNorth(PointGroup, PointIndex)
+                                RemainSumE += RemainVertexE(RemainParcelCount, RemainVertexCount(RemainParcelCount))
+                                RemainSumN += RemainVertexN(RemainParcelCount, RemainVertexCount(RemainParcelCount))
+                                RemainNames(RemainParcelCount, RemainVertexCount(RemainParcelCount)) = PointName
+                                AreaTerm = (RemainVertexN(RemainParcelCount, RemainVertexCount(RemainParcelCount)) - RemainVertexN(RemainParcelCount, RemainVertexCount(RemainParcelCount) - 1)) * (RemainVertexE(RemainParcelCount, RemainVertexCount(RemainParcelCount)) + RemainVertexE(RemainParcelCount, RemainVertexCount(RemainParcelCount) - 1))
                                 RemainDoubleArea += AreaTerm
                                 PointHit = True
                             End If
@@ -397,28 +397,28 @@ Partial Public Class MainForm
         If CurrentCommand = "pen" Then
             If Not pnlInput.Visible Then
                 If PlacedPointCount = 1 And TraverseKind = 0 And SideShotFlag = 0 And KnownPointCount = 0 Then
-                    If mr = "" Then
-                        ޏ = 400
-                        ސ = 400
-                        ࡃ = 600
-                        ࡄ = 600
+                    If UnitMode = "" Then
+                        ViewLeftE = 400
+                        ViewBottomN = 400
+                        ViewRightE = 600
+                        ViewTopN = 600
                     Else
-                        ޏ = 3
-                        ސ = 3
-                        ࡃ = 6
-                        ࡄ = 6
+                        ViewLeftE = 3
+                        ViewBottomN = 3
+                        ViewRightE = 6
+                        ViewTopN = 6
                     End If
-                    ࡉ = 1.1 * (ࡃ - ޏ)
+                    ViewSpan = 1.1 * (ViewRightE - ViewLeftE)
                 End If
                 Beep()
-                MarkerEast(PlacedPointCount, 59) = ࡉ * e.X / ދ / CanvasPicture.Width + ޏ
-                MarkerNorth(PlacedPointCount, 59) = (CanvasPicture.Height - e.Y / ދ) * ࡉ / CanvasPicture.Height + ސ
+                MarkerEast(PlacedPointCount, 59) = ViewSpan * e.X / ZoomFactor / CanvasPicture.Width + ViewLeftE
+                MarkerNorth(PlacedPointCount, 59) = (CanvasPicture.Height - e.Y / ZoomFactor) * ViewSpan / CanvasPicture.Height + ViewBottomN
             End If
         End If
 
         If CurrentCommand = "xy" Then
-            CursorE = ࡉ * MouseX / ދ / CanvasPicture.Width + ޏ
-            CursorN = (CanvasPicture.Height - MouseY / ދ) * ࡉ / CanvasPicture.Height + ސ
+            CursorE = ViewSpan * MouseX / ZoomFactor / CanvasPicture.Width + ViewLeftE
+            CursorN = (CanvasPicture.Height - MouseY / ZoomFactor) * ViewSpan / CanvasPicture.Height + ViewBottomN
             label1.Text = "พิกัดหน้าจอ"
             label2.Text = "N = " & Format(CursorN, DisplayText) & "   E = " & Format(CursorE, DisplayText)
         End If
@@ -887,16 +887,16 @@ Partial Public Class MainForm
                 Case 3
                     Beep()
                     If PickKind = 0 Then
-                        MarkerLabelDx(MoveGroup, MoveIndex) = (e.X - ދ * (CanvasPicture.Width / ࡉ * (MarkerEast(MoveGroup, MoveIndex) - ޏ))) / ډ
-                        MarkerLabelDy(MoveGroup, MoveIndex) = (e.Y - ދ * (CanvasPicture.Height - CanvasPicture.Height / ࡉ * (MarkerNorth(MoveGroup, MoveIndex) - ސ))) / ډ
+                        MarkerLabelDx(MoveGroup, MoveIndex) = (e.X - ZoomFactor * (CanvasPicture.Width / ViewSpan * (MarkerEast(MoveGroup, MoveIndex) - ViewLeftE))) / PixelScale
+                        MarkerLabelDy(MoveGroup, MoveIndex) = (e.Y - ZoomFactor * (CanvasPicture.Height - CanvasPicture.Height / ViewSpan * (MarkerNorth(MoveGroup, MoveIndex) - ViewBottomN))) / PixelScale
                         MoveStep = 4
                     ElseIf PickKind = -1 Then
-                        SideShotLabelDx(MoveStationGroup, MoveStationIndex) = (e.X - ދ * (CanvasPicture.Width / ࡉ * (SideShotEast(MoveStationGroup, MoveStationIndex) - ޏ))) / ډ
-                        SideShotLabelDy(MoveStationGroup, MoveStationIndex) = (e.Y - ދ * (CanvasPicture.Height - CanvasPicture.Height / ࡉ * (SideShotNorth(MoveStationGroup, MoveStationIndex) - ސ))) / ډ
+                        SideShotLabelDx(MoveStationGroup, MoveStationIndex) = (e.X - ZoomFactor * (CanvasPicture.Width / ViewSpan * (SideShotEast(MoveStationGroup, MoveStationIndex) - ViewLeftE))) / PixelScale
+                        SideShotLabelDy(MoveStationGroup, MoveStationIndex) = (e.Y - ZoomFactor * (CanvasPicture.Height - CanvasPicture.Height / ViewSpan * (SideShotNorth(MoveStationGroup, MoveStationIndex) - ViewBottomN))) / PixelScale
                         MoveStep = 4
                     Else
-                        TraverseLabelDx(MoveBenchmark) = (e.X - ދ * (CanvasPicture.Width / ࡉ * (TraverseEast(MoveBenchmark) - ޏ))) / ډ
-                        TraverseLabelDy(MoveBenchmark) = (e.Y - ދ * (CanvasPicture.Height - CanvasPicture.Height / ࡉ * (TraverseNorth(MoveBenchmark) - ސ))) / ډ
+                        TraverseLabelDx(MoveBenchmark) = (e.X - ZoomFactor * (CanvasPicture.Width / ViewSpan * (TraverseEast(MoveBenchmark) - ViewLeftE))) / PixelScale
+                        TraverseLabelDy(MoveBenchmark) = (e.Y - ZoomFactor * (CanvasPicture.Height - CanvasPicture.Height / ViewSpan * (TraverseNorth(MoveBenchmark) - ViewBottomN))) / PixelScale
                         MoveStep = 4
                     End If
             End Select

@@ -4,8 +4,8 @@ Imports VB = Microsoft.VisualBasic
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
     ''' <summary>
-    ''' Hit test for points in the RoundingModule tables. It only scans when holelast, holeselect1
-    ''' or holeselect2 is 1, and it returns the first point whose box contains (x1, y1). On a hit,
+    ''' Hit test for points in the RoundingModule tables. It only scans when SideShotHitGateA, SideShotHitGateB
+    ''' or SideShotHitGateC is 1, and it returns the first point whose box contains (x1, y1). On a hit,
     ''' x2 is the column x7, y2 is the row y7 and result is the point's name. On a miss it returns
     ''' False and leaves x2, y2 and result unchanged.
     ''' </summary>
@@ -17,37 +17,37 @@ Partial Public Class MainForm
         Dim boxRight As Double
         Dim boxLeft As Double
         Dim boxTop As Double
-        If SurveyCalculator.holelast = 1 Or SurveyCalculator.holeselect1 = 1 Or SurveyCalculator.holeselect2 = 1 Then
+        If SurveyCalculator.SideShotHitGateA = 1 Or SurveyCalculator.SideShotHitGateB = 1 Or SurveyCalculator.SideShotHitGateC = 1 Then
 
             For station = 1 To RoundingModule.SideShotStationCount
                 For row = 0 To RoundingModule.ShotsPerStation(station) - 1
-                    ' Map x to screen. Example: Width 400, ࡉ 100, ޏ 0, ދ 1, map x 25
+                    ' Map x to screen. Example: Width 400, ViewSpan 100, ViewLeftE 0, ZoomFactor 1, map x 25
                     ' gives 100.
-                    boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.SideShotEast(row, station) - SurveyCalculator.ޏ))
+                    boxLeft = SurveyCalculator.ZoomFactor * (CanvasPicture.Width / SurveyCalculator.ViewSpan * (RoundingModule.SideShotEast(row, station) - SurveyCalculator.ViewLeftE))
                     ' Screen y is flipped so larger map y is higher on screen. Example: Height
-                    ' 400, ࡉ 100, ސ 0, ދ 1, map y 25 gives 400 - 100 = 300.
-                    boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.SideShotNorth(row, station) - SurveyCalculator.ސ))
-                    ' The hit box spans 20 * ډ and starts 6 * ډ left of and above
-                    ' the point. Example: ډ 1, point (100, 50) gives x 94..114 and y
+                    ' 400, ViewSpan 100, ViewBottomN 0, ZoomFactor 1, map y 25 gives 400 - 100 = 300.
+                    boxTop = SurveyCalculator.ZoomFactor * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ViewSpan * (RoundingModule.SideShotNorth(row, station) - SurveyCalculator.ViewBottomN))
+                    ' The hit box spans 20 * PixelScale and starts 6 * PixelScale left of and above
+                    ' the point. Example: PixelScale 1, point (100, 50) gives x 94..114 and y
                     ' 44..64.
-                    boxLeft = boxLeft - ډ * 6
-                    boxTop = boxTop - ډ * 6
-                    boxRight = boxLeft + ډ * 20
+                    boxLeft = boxLeft - PixelScale * 6
+                    boxTop = boxTop - PixelScale * 6
+                    boxRight = boxLeft + PixelScale * 20
 
-                    ' Edges are excluded. The reversed comparisons still match when ډ is
+                    ' Edges are excluded. The reversed comparisons still match when PixelScale is
                     ' negative and the box bounds swap.
-                    If ((tapX > boxLeft And tapX < boxRight) Or (tapX < boxLeft And tapX > boxRight)) And ((tapY > boxTop And tapY < boxTop + ډ * 20) Or (tapY < boxTop And tapY > boxTop + ډ * 20)) Then
+                    If ((tapX > boxLeft And tapX < boxRight) Or (tapX < boxLeft And tapX > boxRight)) And ((tapY > boxTop And tapY < boxTop + PixelScale * 20) Or (tapY < boxTop And tapY > boxTop + PixelScale * 20)) Then
                         ' Outside the plot-building modes every hit is ringed except in "move";
                         ' inside them, only once ShowMarkers is set.
                         If SurveyCalculator.CurrentCommand <> "total" And SurveyCalculator.CurrentCommand <> "seperate" And SurveyCalculator.CurrentCommand <> "remain" Then
                             If SurveyCalculator.CurrentCommand <> "move" Then
-                                ' The wide circle spans 9 * ډ, starting 5 * ډ left
+                                ' The wide circle spans 9 * PixelScale, starting 5 * PixelScale left
                                 ' of and above the point.
-                                DrawWideHighlightCircle(CInt(boxLeft + ډ * 1), CInt(boxTop + ډ * 1), CInt(ډ * 9), CInt(ډ * 9))
+                                DrawWideHighlightCircle(CInt(boxLeft + PixelScale * 1), CInt(boxTop + PixelScale * 1), CInt(PixelScale * 9), CInt(PixelScale * 9))
                             End If
                         Else
                             If SurveyCalculator.ShowMarkers Then
-                                DrawWideHighlightCircle(CInt(boxLeft + ډ * 1), CInt(boxTop + ډ * 1), CInt(ډ * 9), CInt(ډ * 9))
+                                DrawWideHighlightCircle(CInt(boxLeft + PixelScale * 1), CInt(boxTop + PixelScale * 1), CInt(PixelScale * 9), CInt(PixelScale * 9))
                             End If
                         End If
                         found = True
@@ -106,21 +106,21 @@ Partial Public Class MainForm
         Me.label1.Text = "ขึ้นรูปแปลงรวม เลือกหมุดแรก "
         Me.label2.Text = ""
         SurveyCalculator.ParcelStep = 1
-        SurveyCalculator.ࡘ = 1
+        SurveyCalculator.KeepView = 1
         ' The plot being built starts with one corner, so HitTestParcel draws at most one boundary
         ' line for it.
-        SurveyCalculator.ࡱ(SurveyCalculator.ࡰ) = 1
+        SurveyCalculator.TotalVertexCount(SurveyCalculator.TotalParcelCount) = 1
         SurveyCalculator.select1 = 0
-        ' Clearing selectlang for the plot being built keeps HitTestParcel from returning it as a
+        ' Clearing TotalSelectable for the plot being built keeps HitTestParcel from returning it as a
         ' hit.
-        SurveyCalculator.selectlang(SurveyCalculator.ࡰ) = 0
+        SurveyCalculator.TotalSelectable(SurveyCalculator.TotalParcelCount) = 0
         SurveyCalculator.select2 = 0
         SurveyCalculator.select3 = 0
         Me.MenuItem14.Visible = True
         Me.MenuItem13.Visible = True
         ' The current plot's start pin is reset until the first pin is chosen.
-        SurveyCalculator.ࡺ(SurveyCalculator.ࡰ) = 0
-        SurveyCalculator.ࡻ(SurveyCalculator.ࡰ) = 0
+        SurveyCalculator.TotalLabelN(SurveyCalculator.TotalParcelCount) = 0
+        SurveyCalculator.TotalLabelE(SurveyCalculator.TotalParcelCount) = 0
         ' With ShowMarkers False, the hit tests draw no highlight in "total" mode until ShowMarkers is set,
         ' while still reporting hits.
         SurveyCalculator.ShowMarkers = False
@@ -143,10 +143,10 @@ Partial Public Class MainForm
         Dim vertexY As Double
         Dim boxBottom As Double
 
-        For parcel = 1 To SurveyCalculator.ib 'check เลือกพื้นทั้งหมดแล้วกดลบ
-            boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ik(parcel) - SurveyCalculator.ޏ))
-            boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ij(parcel) - SurveyCalculator.ސ))
-            ' Unlike HitTestSideShot, this box is a fixed 20 pixels and is not scaled by ډ.
+        For parcel = 1 To SurveyCalculator.RemainParcelCount 'check เลือกพื้นทั้งหมดแล้วกดลบ
+            boxLeft = SurveyCalculator.ZoomFactor * (CanvasPicture.Width / SurveyCalculator.ViewSpan * (SurveyCalculator.RemainLabelE(parcel) - SurveyCalculator.ViewLeftE))
+            boxTop = SurveyCalculator.ZoomFactor * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ViewSpan * (SurveyCalculator.RemainLabelN(parcel) - SurveyCalculator.ViewBottomN))
+            ' Unlike HitTestSideShot, this box is a fixed 20 pixels and is not scaled by PixelScale.
             boxLeft = boxLeft - 6
             boxTop = boxTop - 6
             boxRight = boxLeft + 20
@@ -157,22 +157,22 @@ Partial Public Class MainForm
                 ' any active hit. Inside them, drawing waits until ShowMarkers is set and the mode is not
                 ' "move".
                 If SurveyCalculator.CurrentCommand <> "total" And SurveyCalculator.CurrentCommand <> "seperate" And SurveyCalculator.CurrentCommand <> "remain" Then
-                    If SurveyCalculator.ࢠ(parcel) <> 0 Then
+                    If SurveyCalculator.RemainActive(parcel) <> 0 Then
                         DrawHighlightCircle(CInt(boxLeft + 1), CInt(boxTop + 1), 9, 9)
                     End If
-                    For vertex = 1 To SurveyCalculator.ic(parcel)
-                        vertexX = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ie(parcel, vertex) - SurveyCalculator.ޏ))
-                        vertexY = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.id(parcel, vertex) - SurveyCalculator.ސ))
+                    For vertex = 1 To SurveyCalculator.RemainVertexCount(parcel)
+                        vertexX = SurveyCalculator.ZoomFactor * (CanvasPicture.Width / SurveyCalculator.ViewSpan * (SurveyCalculator.RemainVertexE(parcel, vertex) - SurveyCalculator.ViewLeftE))
+                        vertexY = SurveyCalculator.ZoomFactor * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ViewSpan * (SurveyCalculator.RemainVertexN(parcel, vertex) - SurveyCalculator.ViewBottomN))
                         ' Boundary lines use the IndianRed pen in "delplang" mode and the magenta
                         ' pen otherwise.
                         If SurveyCalculator.CurrentCommand = "delplang" Then
-                            If SurveyCalculator.ࢠ(parcel) <> 0 Then
+                            If SurveyCalculator.RemainActive(parcel) <> 0 Then
                                 ' Lines run from the marker's screen point, since x3 + 6 undoes
                                 ' the box offset.
                                 DrawRedHighlightLine(CInt(boxLeft + 6), CInt(boxTop + 6), CInt(vertexX), CInt(vertexY))
                             End If
                         Else
-                            If SurveyCalculator.ࢠ(parcel) <> 0 Then
+                            If SurveyCalculator.RemainActive(parcel) <> 0 Then
                                 DrawHighlightLine(CInt(boxLeft + 6), CInt(boxTop + 6), CInt(vertexX), CInt(vertexY))
                             End If
                         End If
@@ -180,18 +180,18 @@ Partial Public Class MainForm
                 Else
                     If SurveyCalculator.ShowMarkers Then
                         If SurveyCalculator.CurrentCommand <> "move" Then
-                            If SurveyCalculator.ࢠ(parcel) <> 0 And SurveyCalculator.areaselect(parcel) <> 0 Then
+                            If SurveyCalculator.RemainActive(parcel) <> 0 And SurveyCalculator.RemainSelectable(parcel) <> 0 Then
                                 DrawHighlightCircle(CInt(boxLeft + 1), CInt(boxTop + 1), 9, 9)
                             End If
-                            For vertex = 1 To SurveyCalculator.ic(parcel)
-                                vertexX = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ie(parcel, vertex) - SurveyCalculator.ޏ))
-                                vertexY = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.id(parcel, vertex) - SurveyCalculator.ސ))
+                            For vertex = 1 To SurveyCalculator.RemainVertexCount(parcel)
+                                vertexX = SurveyCalculator.ZoomFactor * (CanvasPicture.Width / SurveyCalculator.ViewSpan * (SurveyCalculator.RemainVertexE(parcel, vertex) - SurveyCalculator.ViewLeftE))
+                                vertexY = SurveyCalculator.ZoomFactor * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ViewSpan * (SurveyCalculator.RemainVertexN(parcel, vertex) - SurveyCalculator.ViewBottomN))
                                 If SurveyCalculator.CurrentCommand = "delplang" Then
-                                    If SurveyCalculator.ࢠ(parcel) <> 0 Then
+                                    If SurveyCalculator.RemainActive(parcel) <> 0 Then
                                         DrawRedHighlightLine(CInt(boxLeft + 6), CInt(boxTop + 6), CInt(vertexX), CInt(vertexY))
                                     End If
                                 Else
-                                    If SurveyCalculator.ࢠ(parcel) <> 0 Then
+                                    If SurveyCalculator.RemainActive(parcel) <> 0 Then
                                         DrawHighlightLine(CInt(boxLeft + 6), CInt(boxTop + 6), CInt(vertexX), CInt(vertexY))
                                     End If
                                 End If
@@ -202,7 +202,7 @@ Partial Public Class MainForm
 
                 ' An area that is hit but not both active and selected still gets its highlight
                 ' drawn, yet the scan goes on to later areas, plots and holes.
-                If SurveyCalculator.ࢠ(parcel) <> 0 And SurveyCalculator.areaselect(parcel) <> 0 Then
+                If SurveyCalculator.RemainActive(parcel) <> 0 And SurveyCalculator.RemainSelectable(parcel) <> 0 Then
                     result = True
                     y2 = 3
                     x2 = parcel
@@ -211,9 +211,9 @@ Partial Public Class MainForm
             End If
         Next parcel
 
-        For parcel = 1 To SurveyCalculator.ࡰ
-            boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࡻ(parcel) - SurveyCalculator.ޏ))
-            boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࡺ(parcel) - SurveyCalculator.ސ))
+        For parcel = 1 To SurveyCalculator.TotalParcelCount
+            boxLeft = SurveyCalculator.ZoomFactor * (CanvasPicture.Width / SurveyCalculator.ViewSpan * (SurveyCalculator.TotalLabelE(parcel) - SurveyCalculator.ViewLeftE))
+            boxTop = SurveyCalculator.ZoomFactor * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ViewSpan * (SurveyCalculator.TotalLabelN(parcel) - SurveyCalculator.ViewBottomN))
             boxLeft = boxLeft - 6
             boxTop = boxTop - 6
             boxRight = boxLeft + 20
@@ -221,18 +221,18 @@ Partial Public Class MainForm
 
             If ((tapX > boxLeft And tapX < boxRight) Or (tapX < boxLeft And tapX > boxRight)) And ((tapY > boxTop And tapY < boxBottom) Or (tapY < boxTop And tapY > boxBottom)) Then
                 If SurveyCalculator.CurrentCommand <> "total" And SurveyCalculator.CurrentCommand <> "seperate" And SurveyCalculator.CurrentCommand <> "remain" Then
-                    If SurveyCalculator.iu(parcel) <> 0 Then
+                    If SurveyCalculator.TotalActive(parcel) <> 0 Then
                         DrawHighlightCircle(CInt(boxLeft + 1), CInt(boxTop + 1), 9, 9)
                     End If
-                    For vertex = 1 To SurveyCalculator.ࡱ(parcel)
-                        vertexX = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࡴ(parcel, vertex) - SurveyCalculator.ޏ))
-                        vertexY = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࡳ(parcel, vertex) - SurveyCalculator.ސ))
+                    For vertex = 1 To SurveyCalculator.TotalVertexCount(parcel)
+                        vertexX = SurveyCalculator.ZoomFactor * (CanvasPicture.Width / SurveyCalculator.ViewSpan * (SurveyCalculator.TotalVertexE(parcel, vertex) - SurveyCalculator.ViewLeftE))
+                        vertexY = SurveyCalculator.ZoomFactor * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ViewSpan * (SurveyCalculator.TotalVertexN(parcel, vertex) - SurveyCalculator.ViewBottomN))
                         If SurveyCalculator.CurrentCommand = "delplang" Then
-                            If SurveyCalculator.iu(parcel) <> 0 Then
+                            If SurveyCalculator.TotalActive(parcel) <> 0 Then
                                 DrawRedHighlightLine(CInt(boxLeft + 6), CInt(boxTop + 6), CInt(vertexX), CInt(vertexY))
                             End If
                         Else
-                            If SurveyCalculator.iu(parcel) <> 0 Then
+                            If SurveyCalculator.TotalActive(parcel) <> 0 Then
                                 DrawHighlightLine(CInt(boxLeft + 6), CInt(boxTop + 6), CInt(vertexX), CInt(vertexY))
                             End If
                         End If
@@ -240,18 +240,18 @@ Partial Public Class MainForm
                 Else
                     If SurveyCalculator.ShowMarkers Then
                         If SurveyCalculator.CurrentCommand <> "move" Then
-                            If SurveyCalculator.iu(parcel) <> 0 And SurveyCalculator.selectlang(parcel) <> 0 Then
+                            If SurveyCalculator.TotalActive(parcel) <> 0 And SurveyCalculator.TotalSelectable(parcel) <> 0 Then
                                 DrawHighlightCircle(CInt(boxLeft + 1), CInt(boxTop + 1), 9, 9)
                             End If
-                            For vertex = 1 To SurveyCalculator.ࡱ(parcel)
-                                vertexX = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࡴ(parcel, vertex) - SurveyCalculator.ޏ))
-                                vertexY = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࡳ(parcel, vertex) - SurveyCalculator.ސ))
+                            For vertex = 1 To SurveyCalculator.TotalVertexCount(parcel)
+                                vertexX = SurveyCalculator.ZoomFactor * (CanvasPicture.Width / SurveyCalculator.ViewSpan * (SurveyCalculator.TotalVertexE(parcel, vertex) - SurveyCalculator.ViewLeftE))
+                                vertexY = SurveyCalculator.ZoomFactor * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ViewSpan * (SurveyCalculator.TotalVertexN(parcel, vertex) - SurveyCalculator.ViewBottomN))
                                 If SurveyCalculator.CurrentCommand = "delplang" Then
-                                    If SurveyCalculator.iu(parcel) <> 0 Then
+                                    If SurveyCalculator.TotalActive(parcel) <> 0 Then
                                         DrawRedHighlightLine(CInt(boxLeft + 6), CInt(boxTop + 6), CInt(vertexX), CInt(vertexY))
                                     End If
                                 Else
-                                    If SurveyCalculator.iu(parcel) <> 0 Then
+                                    If SurveyCalculator.TotalActive(parcel) <> 0 Then
                                         DrawHighlightLine(CInt(boxLeft + 6), CInt(boxTop + 6), CInt(vertexX), CInt(vertexY))
                                     End If
                                 End If
@@ -261,7 +261,7 @@ Partial Public Class MainForm
                 End If
 
                 ' A plot counts as a hit only when it is both active and selected.
-                If SurveyCalculator.iu(parcel) <> 0 And SurveyCalculator.selectlang(parcel) <> 0 Then
+                If SurveyCalculator.TotalActive(parcel) <> 0 And SurveyCalculator.TotalSelectable(parcel) <> 0 Then
                     result = True
                     y2 = 1
                     x2 = parcel
@@ -270,9 +270,9 @@ Partial Public Class MainForm
             End If
         Next parcel
 
-        For parcel = 1 To SurveyCalculator.ࡿ
-            boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࢉ(parcel) - SurveyCalculator.ޏ))
-            boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ia(parcel) - SurveyCalculator.ސ))
+        For parcel = 1 To SurveyCalculator.SeparateParcelCount
+            boxLeft = SurveyCalculator.ZoomFactor * (CanvasPicture.Width / SurveyCalculator.ViewSpan * (SurveyCalculator.SeparateLabelE(parcel) - SurveyCalculator.ViewLeftE))
+            boxTop = SurveyCalculator.ZoomFactor * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ViewSpan * (SurveyCalculator.SeparateLabelN(parcel) - SurveyCalculator.ViewBottomN))
             boxLeft = boxLeft - 6
             boxTop = boxTop - 6
             boxRight = boxLeft + 20
@@ -280,18 +280,18 @@ Partial Public Class MainForm
 
             If ((tapX > boxLeft And tapX < boxRight) Or (tapX < boxLeft And tapX > boxRight)) And ((tapY > boxTop And tapY < boxBottom) Or (tapY < boxTop And tapY > boxBottom)) Then
                 If SurveyCalculator.CurrentCommand <> "total" And SurveyCalculator.CurrentCommand <> "seperate" And SurveyCalculator.CurrentCommand <> "remain" Then
-                    If SurveyCalculator.it(parcel) <> 0 And SurveyCalculator.ࢄ(parcel) <> 0 Then
+                    If SurveyCalculator.SeparateActive(parcel) <> 0 And SurveyCalculator.SeparateNumber(parcel) <> 0 Then
                         DrawHighlightCircle(CInt(boxLeft + 1), CInt(boxTop + 1), 9, 9)
                     End If
-                    For vertex = 1 To SurveyCalculator.ࢀ(parcel)
-                        vertexX = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࢂ(parcel, vertex) - SurveyCalculator.ޏ))
-                        vertexY = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࢁ(parcel, vertex) - SurveyCalculator.ސ))
+                    For vertex = 1 To SurveyCalculator.SeparateVertexCount(parcel)
+                        vertexX = SurveyCalculator.ZoomFactor * (CanvasPicture.Width / SurveyCalculator.ViewSpan * (SurveyCalculator.SeparateVertexE(parcel, vertex) - SurveyCalculator.ViewLeftE))
+                        vertexY = SurveyCalculator.ZoomFactor * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ViewSpan * (SurveyCalculator.SeparateVertexN(parcel, vertex) - SurveyCalculator.ViewBottomN))
                         If SurveyCalculator.CurrentCommand = "delplang" Then
-                            If SurveyCalculator.it(parcel) <> 0 Then
+                            If SurveyCalculator.SeparateActive(parcel) <> 0 Then
                                 DrawRedHighlightLine(CInt(boxLeft + 6), CInt(boxTop + 6), CInt(vertexX), CInt(vertexY))
                             End If
                         Else
-                            If SurveyCalculator.it(parcel) <> 0 Then
+                            If SurveyCalculator.SeparateActive(parcel) <> 0 Then
                                 DrawHighlightLine(CInt(boxLeft + 6), CInt(boxTop + 6), CInt(vertexX), CInt(vertexY))
                             End If
                         End If
@@ -299,18 +299,18 @@ Partial Public Class MainForm
                 Else
                     If SurveyCalculator.ShowMarkers Then
                         If SurveyCalculator.CurrentCommand <> "move" Then
-                            If SurveyCalculator.it(parcel) <> 0 And SurveyCalculator.ࢄ(parcel) <> 0 Then
+                            If SurveyCalculator.SeparateActive(parcel) <> 0 And SurveyCalculator.SeparateNumber(parcel) <> 0 Then
                                 DrawHighlightCircle(CInt(boxLeft + 1), CInt(boxTop + 1), 9, 9)
                             End If
-                            For vertex = 1 To SurveyCalculator.ࢀ(parcel)
-                                vertexX = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (SurveyCalculator.ࢂ(parcel, vertex) - SurveyCalculator.ޏ))
-                                vertexY = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (SurveyCalculator.ࢁ(parcel, vertex) - SurveyCalculator.ސ))
+                            For vertex = 1 To SurveyCalculator.SeparateVertexCount(parcel)
+                                vertexX = SurveyCalculator.ZoomFactor * (CanvasPicture.Width / SurveyCalculator.ViewSpan * (SurveyCalculator.SeparateVertexE(parcel, vertex) - SurveyCalculator.ViewLeftE))
+                                vertexY = SurveyCalculator.ZoomFactor * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ViewSpan * (SurveyCalculator.SeparateVertexN(parcel, vertex) - SurveyCalculator.ViewBottomN))
                                 If SurveyCalculator.CurrentCommand = "delplang" Then
-                                    If SurveyCalculator.it(parcel) <> 0 Then
+                                    If SurveyCalculator.SeparateActive(parcel) <> 0 Then
                                         DrawRedHighlightLine(CInt(boxLeft + 6), CInt(boxTop + 6), CInt(vertexX), CInt(vertexY))
                                     End If
                                 Else
-                                    If SurveyCalculator.it(parcel) <> 0 Then
+                                    If SurveyCalculator.SeparateActive(parcel) <> 0 Then
                                         DrawHighlightLine(CInt(boxLeft + 6), CInt(boxTop + 6), CInt(vertexX), CInt(vertexY))
                                     End If
                                 End If
@@ -320,7 +320,7 @@ Partial Public Class MainForm
                 End If
 
                 ' A hole counts only when it is set and has a nonzero pendstart.
-                If SurveyCalculator.it(parcel) <> 0 AndAlso SurveyCalculator.ࢄ(parcel) <> 0 Then
+                If SurveyCalculator.SeparateActive(parcel) <> 0 AndAlso SurveyCalculator.SeparateNumber(parcel) <> 0 Then
                     result = True
                     y2 = 2
                     x2 = parcel

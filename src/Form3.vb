@@ -102,30 +102,30 @@ Partial Public Class MainForm
             LoadImages()
 
             SurveyCalculator.IsModified = 0
-            SurveyCalculator.cpic = False
-            SurveyCalculator.adplanx = 0
-            SurveyCalculator.adplany = 0
-            SurveyCalculator.adplanendx = 0
-            SurveyCalculator.adplanendy = 0
+            SurveyCalculator.PanPending = False
+            SurveyCalculator.PanStartX = 0
+            SurveyCalculator.PanStartY = 0
+            SurveyCalculator.PanEndX = 0
+            SurveyCalculator.PanEndY = 0
             SurveyCalculator.CurrentCommand = ""
             SurveyCalculator.ToolMode = 1
 
             SurveyCalculator.PlacedPointCount = 1
             SurveyCalculator.PerpPointCount = 1
-            SurveyCalculator.ދ = 1
+            SurveyCalculator.ZoomFactor = 1
             SurveyCalculator.GridVisible = False
             SurveyCalculator.AngDistPointCount = 1
             SurveyCalculator.AzDistPointCount = 1
             SurveyCalculator.DistDistPointCount = 1
             SurveyCalculator.SplitOnePointCount = 1
             SurveyCalculator.SplitTwoPointCount = 1
-            SurveyCalculator.ࡰ = 1
+            SurveyCalculator.TotalParcelCount = 1
             SurveyCalculator.PolygonIndex = 1
             SurveyCalculator.MarkerCount = 1
             SurveyCalculator.IsDrawing = False
-            SurveyCalculator.check = 1
-            SurveyCalculator.check2 = 1
-            SurveyCalculator.check3 = 1
+            SurveyCalculator.ShowTraverseLines = 1
+            SurveyCalculator.ShowTraverseNames = 1
+            SurveyCalculator.ShowTieLines = 1
             SurveyCalculator.check_detail_minute_tenthsecond = 1
             SurveyCalculator.check_tenthsecond = 1
             SurveyCalculator.check_detail_second_tenthsecond = 1
@@ -142,39 +142,39 @@ Partial Public Class MainForm
             SurveyCalculator.setting18 = 1
             PanelPenColor.BackColor = Color.Orange
 
-            ReDim SurveyCalculator.ࢀ(60)
-            ReDim SurveyCalculator.ࢂ(60, 60)
-            ReDim SurveyCalculator.ࢁ(60, 60)
-            ReDim SurveyCalculator.ࢉ(60)
-            ReDim SurveyCalculator.ia(60)
-            ReDim SurveyCalculator.ࢄ(60)
+            ReDim SurveyCalculator.SeparateVertexCount(60)
+            ReDim SurveyCalculator.SeparateVertexE(60, 60)
+            ReDim SurveyCalculator.SeparateVertexN(60, 60)
+            ReDim SurveyCalculator.SeparateLabelE(60)
+            ReDim SurveyCalculator.SeparateLabelN(60)
+            ReDim SurveyCalculator.SeparateNumber(60)
             ReDim SurveyCalculator.SeparateFlags(60)
-            ReDim SurveyCalculator.ie(60, 60)
-            ReDim SurveyCalculator.id(60, 60)
-            ReDim SurveyCalculator.ik(60)
-            ReDim SurveyCalculator.ij(60)
-            ReDim SurveyCalculator.ic(60)
-            ReDim SurveyCalculator.ࡴ(60, 60)
-            ReDim SurveyCalculator.ࡳ(60, 60)
-            ReDim SurveyCalculator.ࡻ(60)
-            ReDim SurveyCalculator.ࡺ(60)
-            SurveyCalculator.ࡿ = 1
+            ReDim SurveyCalculator.RemainVertexE(60, 60)
+            ReDim SurveyCalculator.RemainVertexN(60, 60)
+            ReDim SurveyCalculator.RemainLabelE(60)
+            ReDim SurveyCalculator.RemainLabelN(60)
+            ReDim SurveyCalculator.RemainVertexCount(60)
+            ReDim SurveyCalculator.TotalVertexE(60, 60)
+            ReDim SurveyCalculator.TotalVertexN(60, 60)
+            ReDim SurveyCalculator.TotalLabelE(60)
+            ReDim SurveyCalculator.TotalLabelN(60)
+            SurveyCalculator.SeparateParcelCount = 1
             SurveyCalculator.SeparateStart = 1
-            SurveyCalculator.ib = 1
-            ReDim SurveyCalculator.ࢠ(60)
-            ReDim SurveyCalculator.it(60)
-            ReDim SurveyCalculator.iu(60)
+            SurveyCalculator.RemainParcelCount = 1
+            ReDim SurveyCalculator.RemainActive(60)
+            ReDim SurveyCalculator.SeparateActive(60)
+            ReDim SurveyCalculator.TotalActive(60)
 
             For z = 0 To 59
-                SurveyCalculator.ࢠ(z) = 1
+                SurveyCalculator.RemainActive(z) = 1
             Next z
 
             For z = 0 To 59
-                SurveyCalculator.it(z) = 1
+                SurveyCalculator.SeparateActive(z) = 1
             Next z
 
             For z = 0 To 59
-                SurveyCalculator.iu(z) = 1
+                SurveyCalculator.TotalActive(z) = 1
             Next z
 
             SurveyCalculator.CenterStringFormat.Alignment = StringAlignment.Center

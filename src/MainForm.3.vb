@@ -8,7 +8,7 @@ Partial Public Class MainForm
         Dim result As System.Windows.Forms.DialogResult
         Dim openDialog As New OpenFileDialog
 
-        If SurveyCalculator.mr = "16f493d95e0ec30dd8399ea4654a5b8d1970a6f38521fa5d7509a13f0ed86333" Then
+        If SurveyCalculator.UnitMode = "16f493d95e0ec30dd8399ea4654a5b8d1970a6f38521fa5d7509a13f0ed86333" Then
             openDialog.Filter = ""
         Else
             openDialog.Filter = ""
@@ -29,7 +29,7 @@ Partial Public Class MainForm
                 SideShotMenuItem.Checked = False
                 DetailMenuItem.Checked = False
                 table52Check.Checked = False
-                Ԍ.Checked = False
+                WalkFormMenuItem.Checked = False
 
                 ' อ่าน
                 reader = New System.IO.StreamReader(openDialog.FileName)
@@ -46,21 +46,21 @@ Partial Public Class MainForm
 
                 line = reader.ReadLine
                 SplitPair(line, part1, part2)
-                SurveyCalculator.ࡉ = CDbl(part1)
-                SurveyCalculator.ދ = CDbl(part2)
+                SurveyCalculator.ViewSpan = CDbl(part1)
+                SurveyCalculator.ZoomFactor = CDbl(part2)
 
                 line = reader.ReadLine
                 SplitPair(line, part1, part2)
-                SurveyCalculator.ޏ = CDbl(part1)
-                SurveyCalculator.ސ = CDbl(part2)
+                SurveyCalculator.ViewLeftE = CDbl(part1)
+                SurveyCalculator.ViewBottomN = CDbl(part2)
 
                 line = reader.ReadLine
                 SplitPair(line, part1, part2)
-                SurveyCalculator.ࡃ = CDbl(part1)
-                SurveyCalculator.ࡄ = CDbl(part2)
+                SurveyCalculator.ViewRightE = CDbl(part1)
+                SurveyCalculator.ViewTopN = CDbl(part2)
 
                 line = reader.ReadLine
-                If SurveyCalculator.mr = "" Then
+                If SurveyCalculator.UnitMode = "" Then
                     SplitTriple(line, part1, part2, part3)
                     RoundingModule.KFactorText = part1
                     RoundingModule.MeanHeightText = part2
@@ -76,11 +76,11 @@ Partial Public Class MainForm
                 If RoundingModule.SideShotFlag = 3 Then
                     SideShotMenuItem.Checked = True
                 End If
-                SurveyCalculator.क़ = CInt(part3)
-                If RoundingModule.TraverseKind = 1 And SurveyCalculator.क़ = 0 Then
+                SurveyCalculator.TraverseCoordsOnly = CInt(part3)
+                If RoundingModule.TraverseKind = 1 And SurveyCalculator.TraverseCoordsOnly = 0 Then
                     ClosedTraverseMenuItem.Checked = True
                 End If
-                If RoundingModule.TraverseKind = 2 And SurveyCalculator.क़ = 0 Then
+                If RoundingModule.TraverseKind = 2 And SurveyCalculator.TraverseCoordsOnly = 0 Then
                     OpenTraverseJobMenuItem.Checked = True
                 End If
 
@@ -125,12 +125,12 @@ Partial Public Class MainForm
                 ReDim RoundingModule.TraverseEast(RoundingModule.TraverseCount)
                 ReDim RoundingModule.TraverseAzimuths(RoundingModule.TraverseCount)
 
-                If SurveyCalculator.क़ = 1 And RoundingModule.TraverseCount > 0 Then
+                If SurveyCalculator.TraverseCoordsOnly = 1 And RoundingModule.TraverseCount > 0 Then
                     seriesCheck.Checked = True
                 End If
 
                 If RoundingModule.TraverseCount > 1 Then
-                    If SurveyCalculator.क़ = 0 Then
+                    If SurveyCalculator.TraverseCoordsOnly = 0 Then
                         For i = 1 To RoundingModule.TraverseCount
                             line = reader.ReadLine
                             SplitTriple(line, part1, part2, part3)
@@ -142,7 +142,7 @@ Partial Public Class MainForm
 
                     For i = 1 To RoundingModule.TraverseCount
                         line = reader.ReadLine
-                        If SurveyCalculator.क़ = 0 Then
+                        If SurveyCalculator.TraverseCoordsOnly = 0 Then
                             SplitTriple(line, part1, part2, part3)
                             RoundingModule.TraverseNorth(i - 1) = CDbl(part1)
                             RoundingModule.TraverseEast(i - 1) = CDbl(part2)
@@ -390,7 +390,7 @@ Partial Public Class MainForm
                 SurveyCalculator.WalkPointCount = CInt(line)
                 RoundingModule.SharedLoopJ = 51
                 If SurveyCalculator.WalkPointCount > 1 Then
-                    Ԍ.Checked = True
+                    WalkFormMenuItem.Checked = True
                     For i = 1 To SurveyCalculator.WalkPointCount - 1
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
@@ -427,133 +427,133 @@ Partial Public Class MainForm
                 End If
 
                 line = reader.ReadLine
-                SurveyCalculator.ࡰ = CInt(line)
-                If SurveyCalculator.ࡰ > 1 Then
+                SurveyCalculator.TotalParcelCount = CInt(line)
+                If SurveyCalculator.TotalParcelCount > 1 Then
                     menuTotal.Checked = True
-                    For i = 1 To SurveyCalculator.ࡰ
+                    For i = 1 To SurveyCalculator.TotalParcelCount
                         line = reader.ReadLine
-                        SurveyCalculator.ࡱ(i) = CInt(line)
-                        If SurveyCalculator.ࡱ(i) > 1 Then
-                            For RoundingModule.SharedLoopJ = 1 To SurveyCalculator.ࡱ(i)
+                        SurveyCalculator.TotalVertexCount(i) = CInt(line)
+                        If SurveyCalculator.TotalVertexCount(i) > 1 Then
+                            For RoundingModule.SharedLoopJ = 1 To SurveyCalculator.TotalVertexCount(i)
                                 line = reader.ReadLine
                                 SplitPair(line, part1, part2)
-                                SurveyCalculator.ࡳ(i, RoundingModule.SharedLoopJ) = CDbl(part1)
-                                SurveyCalculator.ࡴ(i, RoundingModule.SharedLoopJ) = CDbl(part2)
+                                SurveyCalculator.TotalVertexN(i, RoundingModule.SharedLoopJ) = CDbl(part1)
+                                SurveyCalculator.TotalVertexE(i, RoundingModule.SharedLoopJ) = CDbl(part2)
                             Next
                         End If
                     Next
                 End If
 
                 line = reader.ReadLine
-                SurveyCalculator.ࡿ = CInt(line)
-                If SurveyCalculator.ࡿ > 1 Then
+                SurveyCalculator.SeparateParcelCount = CInt(line)
+                If SurveyCalculator.SeparateParcelCount > 1 Then
                     mnBuatPlangSeparate.Checked = True
-                    For i = 1 To SurveyCalculator.ࡿ
+                    For i = 1 To SurveyCalculator.SeparateParcelCount
                         line = reader.ReadLine
-                        SurveyCalculator.ࢀ(i) = CInt(line)
-                        If SurveyCalculator.ࢀ(i) > 1 Then
-                            For RoundingModule.SharedLoopJ = 1 To SurveyCalculator.ࢀ(i)
+                        SurveyCalculator.SeparateVertexCount(i) = CInt(line)
+                        If SurveyCalculator.SeparateVertexCount(i) > 1 Then
+                            For RoundingModule.SharedLoopJ = 1 To SurveyCalculator.SeparateVertexCount(i)
                                 line = reader.ReadLine
                                 SplitPair(line, part1, part2)
-                                SurveyCalculator.ࢁ(i, RoundingModule.SharedLoopJ) = CDbl(part1)
-                                SurveyCalculator.ࢂ(i, RoundingModule.SharedLoopJ) = CDbl(part2)
+                                SurveyCalculator.SeparateVertexN(i, RoundingModule.SharedLoopJ) = CDbl(part1)
+                                SurveyCalculator.SeparateVertexE(i, RoundingModule.SharedLoopJ) = CDbl(part2)
                             Next
                         End If
                     Next
                 End If
 
                 line = reader.ReadLine
-                SurveyCalculator.ib = CInt(line)
-                If SurveyCalculator.ib > 1 Then
+                SurveyCalculator.RemainParcelCount = CInt(line)
+                If SurveyCalculator.RemainParcelCount > 1 Then
                     mnBuatPlangRamim.Checked = True
-                    For i = 1 To SurveyCalculator.ib
+                    For i = 1 To SurveyCalculator.RemainParcelCount
                         line = reader.ReadLine
-                        SurveyCalculator.ic(i) = CInt(line)
-                        If SurveyCalculator.ic(i) > 1 Then
-                            For RoundingModule.SharedLoopJ = 1 To SurveyCalculator.ic(i)
+                        SurveyCalculator.RemainVertexCount(i) = CInt(line)
+                        If SurveyCalculator.RemainVertexCount(i) > 1 Then
+                            For RoundingModule.SharedLoopJ = 1 To SurveyCalculator.RemainVertexCount(i)
                                 line = reader.ReadLine
                                 SplitPair(line, part1, part2)
-                                SurveyCalculator.id(i, RoundingModule.SharedLoopJ) = CDbl(part1)
-                                SurveyCalculator.ie(i, RoundingModule.SharedLoopJ) = CDbl(part2)
+                                SurveyCalculator.RemainVertexN(i, RoundingModule.SharedLoopJ) = CDbl(part1)
+                                SurveyCalculator.RemainVertexE(i, RoundingModule.SharedLoopJ) = CDbl(part2)
                             Next
                         End If
                     Next
                 End If
 
-                If SurveyCalculator.ࡰ > 1 Then
-                    For i = 1 To SurveyCalculator.ࡰ
+                If SurveyCalculator.TotalParcelCount > 1 Then
+                    For i = 1 To SurveyCalculator.TotalParcelCount
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.ࡺ(i) = CDbl(part1)
-                        SurveyCalculator.ࡻ(i) = CDbl(part2)
+                        SurveyCalculator.TotalLabelN(i) = CDbl(part1)
+                        SurveyCalculator.TotalLabelE(i) = CDbl(part2)
                     Next
                 End If
 
-                If SurveyCalculator.ࡿ > 1 Then
-                    For i = 1 To SurveyCalculator.ࡿ
+                If SurveyCalculator.SeparateParcelCount > 1 Then
+                    For i = 1 To SurveyCalculator.SeparateParcelCount
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.ia(i) = CDbl(part1)
-                        SurveyCalculator.ࢉ(i) = CDbl(part2)
+                        SurveyCalculator.SeparateLabelN(i) = CDbl(part1)
+                        SurveyCalculator.SeparateLabelE(i) = CDbl(part2)
                     Next
                 End If
 
-                If SurveyCalculator.ib > 1 Then
-                    For i = 1 To SurveyCalculator.ib
+                If SurveyCalculator.RemainParcelCount > 1 Then
+                    For i = 1 To SurveyCalculator.RemainParcelCount
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.ij(i) = CDbl(part1)
-                        SurveyCalculator.ik(i) = CDbl(part2)
+                        SurveyCalculator.RemainLabelN(i) = CDbl(part1)
+                        SurveyCalculator.RemainLabelE(i) = CDbl(part2)
                     Next
                 End If
 
-                If SurveyCalculator.ࡰ > 1 Then
-                    For i = 1 To SurveyCalculator.ࡰ
+                If SurveyCalculator.TotalParcelCount > 1 Then
+                    For i = 1 To SurveyCalculator.TotalParcelCount
                         line = reader.ReadLine
-                        SurveyCalculator.ࡾ(i) = CDbl(line)
+                        SurveyCalculator.TotalArea(i) = CDbl(line)
                     Next
                 End If
 
-                If SurveyCalculator.ࡿ > 1 Then
-                    For i = 1 To SurveyCalculator.ࡿ
+                If SurveyCalculator.SeparateParcelCount > 1 Then
+                    For i = 1 To SurveyCalculator.SeparateParcelCount
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
-                        SurveyCalculator.ࢍ(i) = CLng(part1)
-                        SurveyCalculator.ࢎ(i) = CLng(part2)
-                        SurveyCalculator.ࢋ(i) = CDbl(part3)
+                        SurveyCalculator.SeparateLandNo(i) = CLng(part1)
+                        SurveyCalculator.SeparateSurveyPage(i) = CLng(part2)
+                        SurveyCalculator.SeparateArea(i) = CDbl(part3)
                     Next
                 End If
 
-                If SurveyCalculator.ib > 1 Then
-                    For i = 1 To SurveyCalculator.ib
+                If SurveyCalculator.RemainParcelCount > 1 Then
+                    For i = 1 To SurveyCalculator.RemainParcelCount
                         line = reader.ReadLine
                         SplitTriple(line, part1, part2, part3)
-                        SurveyCalculator.io(i) = CLng(part1)
-                        SurveyCalculator.ip(i) = CLng(part2)
-                        SurveyCalculator.im(i) = CDbl(part3)
+                        SurveyCalculator.RemainLandNo(i) = CLng(part1)
+                        SurveyCalculator.RemainSurveyPage(i) = CLng(part2)
+                        SurveyCalculator.RemainArea(i) = CDbl(part3)
                     Next
                 End If
 
-                If SurveyCalculator.ࡰ > 1 Then
-                    For i = 1 To SurveyCalculator.ࡰ
+                If SurveyCalculator.TotalParcelCount > 1 Then
+                    For i = 1 To SurveyCalculator.TotalParcelCount
                         line = reader.ReadLine
-                        SurveyCalculator.iu(i) = CInt(line)
+                        SurveyCalculator.TotalActive(i) = CInt(line)
                     Next
                 End If
 
-                If SurveyCalculator.ࡿ > 1 Then
-                    For i = 1 To SurveyCalculator.ࡿ
+                If SurveyCalculator.SeparateParcelCount > 1 Then
+                    For i = 1 To SurveyCalculator.SeparateParcelCount
                         line = reader.ReadLine
                         SplitPair(line, part1, part2)
-                        SurveyCalculator.ࢄ(i) = CInt(part1)
-                        SurveyCalculator.it(i) = CInt(part2)
+                        SurveyCalculator.SeparateNumber(i) = CInt(part1)
+                        SurveyCalculator.SeparateActive(i) = CInt(part2)
                     Next
                 End If
 
-                If SurveyCalculator.ib > 1 Then
-                    For i = 1 To SurveyCalculator.ib
+                If SurveyCalculator.RemainParcelCount > 1 Then
+                    For i = 1 To SurveyCalculator.RemainParcelCount
                         line = reader.ReadLine
-                        SurveyCalculator.ࢠ(i) = CInt(line)
+                        SurveyCalculator.RemainActive(i) = CInt(line)
                     Next
                 End If
                 Catch ex As Exception
@@ -564,7 +564,7 @@ Partial Public Class MainForm
                 End Try
 
                 SurveyCalculator.placename = openDialog.FileName
-                SurveyCalculator.ࡘ = 1
+                SurveyCalculator.KeepView = 1
                 Me.Refresh()
 
                 workPanel.Enabled = True

@@ -77,34 +77,34 @@ Partial Public Class MainForm
     Private Sub ClosedTraverseMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClosedTraverseMenuItem.Click
         My.Forms.closet.Visible = True
         Me.Visible = False
-        SurveyCalculator.ࡘ = 0
+        SurveyCalculator.KeepView = 0
     End Sub
 
     Private Sub OpenTraverseJobMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenTraverseJobMenuItem.Click
         My.Forms.OpenTraverseForm.Visible = True
         Me.Visible = False
-        SurveyCalculator.ࡘ = 0
+        SurveyCalculator.KeepView = 0
     End Sub
 
     Private Sub SideShotMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SideShotMenuItem.Click
         My.Forms.doa.Visible = True
         Me.Visible = False
-        SurveyCalculator.ࡘ = 0
+        SurveyCalculator.KeepView = 0
     End Sub
 
     Private Sub DetailMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DetailMenuItem.Click
         My.Forms.detail.Visible = True
         Me.Visible = False
-        SurveyCalculator.ࡘ = 0
+        SurveyCalculator.KeepView = 0
     End Sub
 
     Private Sub KnownCoordinatesMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles KnownCoordinatesMenuItem.Click
         My.Forms.ค่าพิกัดฉาก.Visible = True
         Me.Visible = False
-        SurveyCalculator.ࡘ = 0
+        SurveyCalculator.KeepView = 0
     End Sub
 
-    Private Sub Ԍ_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Ԍ.Click
+    Private Sub WalkFormMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WalkFormMenuItem.Click
         My.Forms.WalkForm.Visible = True
         Me.Visible = False
     End Sub

@@ -15,18 +15,18 @@ Partial Public Class MainForm
         While SurveyCalculator.ToolMode <> "zoom"
 
             If SurveyCalculator.ZoomButtonDown = 1 Then
-                SurveyCalculator.adplanendx = e.X
-                SurveyCalculator.adplanendy = e.Y
+                SurveyCalculator.PanEndX = e.X
+                SurveyCalculator.PanEndY = e.Y
 
                 ' Hides only when both offsets are under 30; start (10,10) and end (35,50) give 25
                 ' and 40, so the rectangle shows.
-                If Math.Abs(SurveyCalculator.adplanendx - SurveyCalculator.adplanx) < 30 And Math.Abs(SurveyCalculator.adplanendy - SurveyCalculator.adplany) < 30 Then
-                    SurveyCalculator.cpic = False
+                If Math.Abs(SurveyCalculator.PanEndX - SurveyCalculator.PanStartX) < 30 And Math.Abs(SurveyCalculator.PanEndY - SurveyCalculator.PanStartY) < 30 Then
+                    SurveyCalculator.PanPending = False
                     Exit Sub
                 End If
 
-                SurveyCalculator.cpic = True
-                SurveyCalculator.ࡘ = 1
+                SurveyCalculator.PanPending = True
+                SurveyCalculator.KeepView = 1
                 Me.Refresh()
             End If
 
@@ -37,7 +37,7 @@ Partial Public Class MainForm
         SurveyCalculator.ZoomEndX = e.X
         SurveyCalculator.ZoomEndY = e.Y
         SurveyCalculator.ZoomDone = False
-        SurveyCalculator.cpic = False
+        SurveyCalculator.PanPending = False
         ' Repaint first so the outline drawn next is not erased.
         Me.Refresh()
 

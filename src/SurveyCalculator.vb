@@ -511,10 +511,10 @@ Friend Module SurveyCalculator
     Public SelectionGraphics As System.Drawing.Graphics
     ' HitTestParcel / HitTestSideShot / HitTestTraversePoint gates: set by no file, so they start where a tap can hit
     ' (a total/remaining parcel is selectable unless its build has just started: menuTotal_Click clears its slot)
-    Public selectlang() As Integer = System.Linq.Enumerable.ToArray(System.Linq.Enumerable.Repeat(1, 61))
-    Public areaselect() As Integer = System.Linq.Enumerable.ToArray(System.Linq.Enumerable.Repeat(1, 61))
+    Public TotalSelectable() As Integer = System.Linq.Enumerable.ToArray(System.Linq.Enumerable.Repeat(1, 61))
+    Public RemainSelectable() As Integer = System.Linq.Enumerable.ToArray(System.Linq.Enumerable.Repeat(1, 61))
     Public select1 As Integer, select2 As Integer, select3 As Integer
-    Public holelast As Integer = 1, holeselect1 As Integer, holeselect2 As Integer, PointLayerA As Integer = 1, PointLayerB As Integer, PointLayerC As Integer
+    Public SideShotHitGateA As Integer = 1, SideShotHitGateB As Integer, SideShotHitGateC As Integer, TraverseHitGateA As Integer = 1, TraverseHitGateB As Integer, TraverseHitGateC As Integer
 
     ' licence: the code Form3_Load computes (Form1.3 compares the typed password with it) and the code setregistry saves
     Public serialNumber As String, ez As String
@@ -545,19 +545,19 @@ Friend Module SurveyCalculator
     ' Form1.4 / Form1.5 / frmMap / Form1.6 states with no counterpart found
     Public lastmod As String = "", lastmodData As String = "", invbri As Integer, disable_down_bri As Boolean, disable_up_bri As Boolean
     Public minus_type As String = "", auto_prename As Integer, edit_mode As Integer, check_dis_ok As Boolean, find_zero As Boolean
-    ' no1data: 1 = the traverse may still be entered again (NavigateBack); set nowhere, so it starts 1
-    Public alphavalue As Integer = 2, no1data As Integer = 1
+    ' TraverseReentryAllowed: 1 = the traverse may still be entered again (NavigateBack); set nowhere, so it starts 1
+    Public alphavalue As Integer = 2, TraverseReentryAllowed As Integer = 1
 
     ' view: extent, zoom factor (starts 1: the paint divides by it), left E / bottom N, right E / top N
-    Public ࡉ As Double, ދ As Double = 1, ޏ As Double, ސ As Double, ࡃ As Double, ࡄ As Double
-    Public ࡘ As Integer
-    Public mr As String = ""
-    Public cpic As Boolean, ZoomDone As Boolean
-    Public adplanx As Double, adplany As Double, adplanendx As Double, adplanendy As Double
+    Public ViewSpan As Double, ZoomFactor As Double = 1, ViewLeftE As Double, ViewBottomN As Double, ViewRightE As Double, ViewTopN As Double
+    Public KeepView As Integer
+    Public UnitMode As String = ""
+    Public PanPending As Boolean, ZoomDone As Boolean
+    Public PanStartX As Double, PanStartY As Double, PanEndX As Double, PanEndY As Double
     Public ZoomStartX As Integer, ZoomEndX As Integer, ZoomStartY As Integer, ZoomEndY As Integer
     Public zoomdir As Integer, lastestsave As Integer, undoFlag As Integer
     Public viewStateHistory(29) As Double, originXHistory(29) As Double, originYHistory(29) As Double, panXHistory(29) As Double, panYHistory(29) As Double, usepicHistory(29) As Double
-    Public ࢤ As Double, ࢥ As Double, ࢦ As Double, ࢧ As Double, ࢢ As Double, ࢣ As Double, ࢱ As Double, ࢲ As Double, ࢳ As Double
+    Public FocusPixelX As Double, FocusPixelY As Double, CanvasCenterX As Double, CanvasCenterY As Double, ZoomCenterE As Double, ZoomCenterN As Double, ZoomRectCenterX As Double, ZoomRectCenterY As Double, ZoomRectSide As Double
     Public MinEast As Double, MinNorth As Double, MaxEast As Double, MaxNorth As Double
     Public ScreenX1 As Single, ScreenY1 As Single, ScreenX2 As Single, ScreenY2 As Single
     Public OffsetX As Single, OffsetY As Single
@@ -565,15 +565,15 @@ Friend Module SurveyCalculator
     ' label offsets: details and columns (as MarkerEast), shots (as SideShotEast), traverse
     Public MarkerLabelDx(60, 100) As Double, MarkerLabelDy(60, 100) As Double, SideShotLabelDx(60, 60) As Double, SideShotLabelDy(60, 60) As Double, TraverseLabelDx(60) As Double, TraverseLabelDy(60) As Double
     ' parcels: total, separate, remaining (count, vertex counts, vertices E/N, area, label E/N, active)
-    Public ࡰ As Integer, ࡱ(60) As Integer, ࡴ(60, 60) As Double, ࡳ(60, 60) As Double, ࡾ(60) As Double, ࡻ(60) As Double, ࡺ(60) As Double, iu(60) As Integer
-    Public ࡿ As Integer, ࢀ(60) As Integer, ࢂ(60, 60) As Double, ࢁ(60, 60) As Double, ࢋ(60) As Double, ࢉ(60) As Double, ia(60) As Double, it(60) As Integer, ࢍ(60) As Long, ࢎ(60) As Long, ࢄ(60) As Integer
-    Public ib As Integer, ic(60) As Integer, ie(60, 60) As Double, id(60, 60) As Double, im(60) As Double, ik(60) As Double, ij(60) As Double, ࢠ(60) As Integer, io(60) As Long, ip(60) As Long
+    Public TotalParcelCount As Integer, TotalVertexCount(60) As Integer, TotalVertexE(60, 60) As Double, TotalVertexN(60, 60) As Double, TotalArea(60) As Double, TotalLabelE(60) As Double, TotalLabelN(60) As Double, TotalActive(60) As Integer
+    Public SeparateParcelCount As Integer, SeparateVertexCount(60) As Integer, SeparateVertexE(60, 60) As Double, SeparateVertexN(60, 60) As Double, SeparateArea(60) As Double, SeparateLabelE(60) As Double, SeparateLabelN(60) As Double, SeparateActive(60) As Integer, SeparateLandNo(60) As Long, SeparateSurveyPage(60) As Long, SeparateNumber(60) As Integer
+    Public RemainParcelCount As Integer, RemainVertexCount(60) As Integer, RemainVertexE(60, 60) As Double, RemainVertexN(60, 60) As Double, RemainArea(60) As Double, RemainLabelE(60) As Double, RemainLabelN(60) As Double, RemainActive(60) As Integer, RemainLandNo(60) As Long, RemainSurveyPage(60) As Long
     ' "ask" (station, backsight, foresight), "askdistaz", 1p/2p polygon
     Public AngleE0 As Double, AngleN0 As Double, AngleSign0 As Short, AngleE1 As Double, AngleN1 As Double, AngleSign1 As Short, AngleE2 As Double, AngleN2 As Double, AngleSign2 As Short
     Public AskFromE As Double, AskFromN As Double, AskToE As Double, AskToN As Double
     Public SlotE(60) As Double, SlotN(60) As Double, OnePointSlot As Integer, TwoPointSlot As Integer
     ' display flags (option CheckBoxes MenuItem47/48/49/50/53/52); the paint reads them before any box changes
-    Public check As Integer = 1, check2 As Integer = 1, check3 As Integer = 1, check_detail_minute_tenthsecond As Integer = 1, check_tenthsecond As Integer = 1, check_detail_second_tenthsecond As Integer = 1
+    Public ShowTraverseLines As Integer = 1, ShowTraverseNames As Integer = 1, ShowTieLines As Integer = 1, check_detail_minute_tenthsecond As Integer = 1, check_tenthsecond As Integer = 1, check_detail_second_tenthsecond As Integer = 1
     ' pin search
     Public TargetX As Double, TargetY As Double, SearchText As String, CoordinateMode As String = "", ViewRange As Double = 100
     Public SaveFileName As String
@@ -581,7 +581,7 @@ Friend Module SurveyCalculator
     ' work system: "" = metre, "m" = เส้น (_.2 ConfirmModeChange; ANNEX1's modeText)
     Public ptype As String = ""
     ' parcels/columns flag written as the 3rd value of the TraverseKind line (_.vb writer; MainForm.3's LabelMode)
-    Public क़ As Integer
+    Public TraverseCoordsOnly As Integer
     ' parcel labels shown (chk27/chk28)
     Public initpllab As Integer
     ' default name of the point export (ANNEX1 ExportMenuItem_Click)
@@ -595,9 +595,9 @@ Friend Module SurveyCalculator
     Public setting17 As Integer, setting18 As Integer
     Public counter1 As Integer, counter2 As Integer, counter3 As Integer, counter4 As Integer, counter5 As Integer, counter6 As Integer
     ' find-station side (0 = left/backsight, 1 = right) and the rotate option (Form1.8)
-    Public sub3 As Integer, rotatetype As Integer
+    Public FindStationSide As Integer, rotatetype As Integer
     ' "2p" perpendicular start: which online line the typed azimuth belongs to (1 / 2; r1 / r2, Form1.8)
-    Public subset2p As Integer
+    Public PerpendicularLine As Integer
 
     ' OpenTraverseForm's refill flag (ActivePage in RD.vb): its close sets 1, its Activated refills the boxes and sets 0.
     Public RefreshFlag As Integer
@@ -646,9 +646,9 @@ Friend Module SurveyCalculator
     Public PointNames() As String, PointNorths() As Double, PointEasts() As Double
 
     ' WalkForm: refill flag, licence pair (set nowhere), rows it checks and marks, running distances
-    Public ॠ As Integer
+    Public WalkRefreshFlag As Integer
     Public mp, mo As String
-    Public य(60) As String, र(60) As Double, ब(60) As Double, भ As Double
+    Public WalkMarkNames(60) As String, WalkEnteredChainages(60) As Double, WalkChainages(60) As Double, WalkDistanceToEnd As Double
 
     ' sincos, TriangleForm
     Public dcfs As Graphics

@@ -7,11 +7,11 @@ Partial Public Class MainForm
         Dim i As Short
         Dim j As Short
         isEdge = 0
-        For i = 1 To SurveyCalculator.ࡰ
-            If SurveyCalculator.iu(i) <> 0 Then
-                For j = 1 To SurveyCalculator.ࡱ(i)
-                    If east1 = SurveyCalculator.ࡴ(i, j) And north1 = SurveyCalculator.ࡳ(i, j) Then
-                        If east2 = SurveyCalculator.ࡴ(i, j + 1) And north2 = SurveyCalculator.ࡳ(i, j + 1) Then
+        For i = 1 To SurveyCalculator.TotalParcelCount
+            If SurveyCalculator.TotalActive(i) <> 0 Then
+                For j = 1 To SurveyCalculator.TotalVertexCount(i)
+                    If east1 = SurveyCalculator.TotalVertexE(i, j) And north1 = SurveyCalculator.TotalVertexN(i, j) Then
+                        If east2 = SurveyCalculator.TotalVertexE(i, j + 1) And north2 = SurveyCalculator.TotalVertexN(i, j + 1) Then
                             isEdge = 1
                             Exit Sub
                         End If
@@ -26,10 +26,10 @@ Partial Public Class MainForm
         Dim j As Short
         isEdge = 0
         For i = 1 To currentParcel - 1
-            If SurveyCalculator.it(i) <> 0 Then
-                For j = SurveyCalculator.ࢀ(i) To 2 Step -1
-                    If east1 = SurveyCalculator.ࢂ(i, j) And north1 = SurveyCalculator.ࢁ(i, j) Then
-                        If east2 = SurveyCalculator.ࢂ(i, j - 1) And north2 = SurveyCalculator.ࢁ(i, j - 1) Then
+            If SurveyCalculator.SeparateActive(i) <> 0 Then
+                For j = SurveyCalculator.SeparateVertexCount(i) To 2 Step -1
+                    If east1 = SurveyCalculator.SeparateVertexE(i, j) And north1 = SurveyCalculator.SeparateVertexN(i, j) Then
+                        If east2 = SurveyCalculator.SeparateVertexE(i, j - 1) And north2 = SurveyCalculator.SeparateVertexN(i, j - 1) Then
                             isEdge = 1
                             Exit Sub
                         End If
@@ -45,7 +45,7 @@ Partial Public Class MainForm
     Private Sub ShowSidePanel(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chk35.Click
         SidePanel.Visible = True
         SidePanel.BringToFront()
-        SurveyCalculator.ࡘ = 1
+        SurveyCalculator.KeepView = 1
     End Sub
     Private Sub SwitchToLineWork(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
         MenuItem11.Enabled = True
@@ -105,7 +105,7 @@ Partial Public Class MainForm
                     SideShotMenuItem.Checked = False
                     DetailMenuItem.Checked = False
                     table52Check.Checked = False
-                    Ԍ.Checked = False
+                    WalkFormMenuItem.Checked = False
                     Call SaveAndClearJob()
                     SurveyCalculator.ptype = "m"
                     Button1.Visible = True
@@ -136,7 +136,7 @@ Partial Public Class MainForm
                     SideShotMenuItem.Checked = False
                     DetailMenuItem.Checked = False
                     table52Check.Checked = False
-                    Ԍ.Checked = False
+                    WalkFormMenuItem.Checked = False
                     Call SaveAndClearJob()
                     SurveyCalculator.ptype = ""
                     MenuItem25.Text = "เปลี่ยนเป็นงานเส้น"
@@ -302,50 +302,50 @@ Partial Public Class MainForm
     Private Sub HandleArrowKey(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.Up Then
 
-            SurveyCalculator.adplanx = 0
-            SurveyCalculator.adplanendx = 0
-            SurveyCalculator.adplany = 60
-            SurveyCalculator.adplanendy = 40
-            SurveyCalculator.cpic = True
-            SurveyCalculator.ࡘ = 1
+            SurveyCalculator.PanStartX = 0
+            SurveyCalculator.PanEndX = 0
+            SurveyCalculator.PanStartY = 60
+            SurveyCalculator.PanEndY = 40
+            SurveyCalculator.PanPending = True
+            SurveyCalculator.KeepView = 1
             Me.Refresh()
         End If
         If e.KeyCode = Keys.Down Then
 
-            SurveyCalculator.adplanx = 0
-            SurveyCalculator.adplanendx = 0
-            SurveyCalculator.adplany = 40
-            SurveyCalculator.adplanendy = 60
-            SurveyCalculator.cpic = True
-            SurveyCalculator.ࡘ = 1
+            SurveyCalculator.PanStartX = 0
+            SurveyCalculator.PanEndX = 0
+            SurveyCalculator.PanStartY = 40
+            SurveyCalculator.PanEndY = 60
+            SurveyCalculator.PanPending = True
+            SurveyCalculator.KeepView = 1
             Me.Refresh()
         End If
         If e.KeyCode = Keys.Left Then
 
-            SurveyCalculator.adplanx = 60
-            SurveyCalculator.adplanendx = 40
-            SurveyCalculator.adplany = 0
-            SurveyCalculator.adplanendy = 0
-            SurveyCalculator.cpic = True
-            SurveyCalculator.ࡘ = 1
+            SurveyCalculator.PanStartX = 60
+            SurveyCalculator.PanEndX = 40
+            SurveyCalculator.PanStartY = 0
+            SurveyCalculator.PanEndY = 0
+            SurveyCalculator.PanPending = True
+            SurveyCalculator.KeepView = 1
             Me.Refresh()
         End If
         If e.KeyCode = Keys.Right Then
 
-            SurveyCalculator.adplanx = 40
-            SurveyCalculator.adplanendx = 60
-            SurveyCalculator.adplany = 0
-            SurveyCalculator.adplanendy = 0
-            SurveyCalculator.cpic = True
-            SurveyCalculator.ࡘ = 1
+            SurveyCalculator.PanStartX = 40
+            SurveyCalculator.PanEndX = 60
+            SurveyCalculator.PanStartY = 0
+            SurveyCalculator.PanEndY = 0
+            SurveyCalculator.PanPending = True
+            SurveyCalculator.KeepView = 1
             Me.Refresh()
         End If
         If e.KeyCode = Keys.Enter Then
 
-            SurveyCalculator.cpic = False
-            SurveyCalculator.ދ = 1
+            SurveyCalculator.PanPending = False
+            SurveyCalculator.ZoomFactor = 1
             SurveyCalculator.ZoomDone = False
-            SurveyCalculator.ࡘ = 0
+            SurveyCalculator.KeepView = 0
             SurveyCalculator.lastestsave = SurveyCalculator.lastestsave + 1
             Me.Refresh()
         End If
@@ -356,9 +356,9 @@ Partial Public Class MainForm
         Call DisableEditControls()
         Label1.Text = "เลือกแปลงแยกที่ต้องการแก้ไข"
         Label2.Text = ""
-        SurveyCalculator.ࡘ = 1
+        SurveyCalculator.KeepView = 1
         SurveyCalculator.ChangeParcelStep = 1
-        SurveyCalculator.cpic = False
+        SurveyCalculator.PanPending = False
         SurveyCalculator.ZoomDone = False
         btnCancelCommand.Visible = True
     End Sub
@@ -366,11 +366,11 @@ Partial Public Class MainForm
         SurveyCalculator.CurrentCommand = "delplang"
         Call DisableEditControls()
         SurveyCalculator.DeleteParcelStep = 1
-        SurveyCalculator.ࡘ = 1
+        SurveyCalculator.KeepView = 1
         btnCancelCommand.Visible = True
         Label1.Text = "ลบแปลง"
         Label2.Text = "เลือกแปลงที่ต้องการ"
-        SurveyCalculator.cpic = False
+        SurveyCalculator.PanPending = False
         SurveyCalculator.ZoomDone = False
     End Sub
 
@@ -455,14 +455,14 @@ Partial Public Class MainForm
     Private Sub GoBackOneStep(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnbackview.Click
         If SurveyCalculator.lastestsave > 1 Then
             SurveyCalculator.lastestsave = SurveyCalculator.lastestsave - 1
-            SurveyCalculator.ࡉ = SurveyCalculator.viewStateHistory(SurveyCalculator.lastestsave)
-            SurveyCalculator.ޏ = SurveyCalculator.originXHistory(SurveyCalculator.lastestsave)
-            SurveyCalculator.ސ = SurveyCalculator.originYHistory(SurveyCalculator.lastestsave)
-            SurveyCalculator.ࡃ = SurveyCalculator.panXHistory(SurveyCalculator.lastestsave)
-            SurveyCalculator.ࡄ = SurveyCalculator.panYHistory(SurveyCalculator.lastestsave)
-            SurveyCalculator.ދ = SurveyCalculator.usepicHistory(SurveyCalculator.lastestsave)
-            SurveyCalculator.ࡘ = 1
-            SurveyCalculator.cpic = False
+            SurveyCalculator.ViewSpan = SurveyCalculator.viewStateHistory(SurveyCalculator.lastestsave)
+            SurveyCalculator.ViewLeftE = SurveyCalculator.originXHistory(SurveyCalculator.lastestsave)
+            SurveyCalculator.ViewBottomN = SurveyCalculator.originYHistory(SurveyCalculator.lastestsave)
+            SurveyCalculator.ViewRightE = SurveyCalculator.panXHistory(SurveyCalculator.lastestsave)
+            SurveyCalculator.ViewTopN = SurveyCalculator.panYHistory(SurveyCalculator.lastestsave)
+            SurveyCalculator.ZoomFactor = SurveyCalculator.usepicHistory(SurveyCalculator.lastestsave)
+            SurveyCalculator.KeepView = 1
+            SurveyCalculator.PanPending = False
             SurveyCalculator.ZoomDone = False
             SurveyCalculator.undoFlag = 1
             Me.Refresh()
@@ -474,9 +474,9 @@ Partial Public Class MainForm
         Call DisableEditControls()
         Label1.Text = "เลือกแปลงที่ดินที่ต้องการแก้ไข"
         Label2.Text = ""
-        SurveyCalculator.ࡘ = 1
+        SurveyCalculator.KeepView = 1
         SurveyCalculator.RenameParcelStep = 1
-        SurveyCalculator.cpic = False
+        SurveyCalculator.PanPending = False
         SurveyCalculator.ZoomDone = False
         btnCancelCommand.Visible = True
     End Sub
@@ -526,7 +526,7 @@ Partial Public Class MainForm
         lblScale.Visible = True
         Call DisableEditControls()
         SurveyCalculator.askStep = 1
-        SurveyCalculator.ࡘ = 1
+        SurveyCalculator.KeepView = 1
         btnCancelCommand.Visible = True
         Label1.Text = "ถามระยะ ภาคของทิศ"
         Label2.Text = "เลือกหมุดแรก"
@@ -535,42 +535,42 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub btnleft_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnleft.Click
-        SurveyCalculator.adplanx = 60
-        SurveyCalculator.adplanendx = 40
-        SurveyCalculator.adplany = 0
-        SurveyCalculator.adplanendy = 0
-        SurveyCalculator.cpic = True
-        SurveyCalculator.ࡘ = 1
+        SurveyCalculator.PanStartX = 60
+        SurveyCalculator.PanEndX = 40
+        SurveyCalculator.PanStartY = 0
+        SurveyCalculator.PanEndY = 0
+        SurveyCalculator.PanPending = True
+        SurveyCalculator.KeepView = 1
         Me.Refresh()
     End Sub
 
     Private Sub PanRight(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles panRightMenu.Click, btnright.Click
-        SurveyCalculator.adplanx = 40
-        SurveyCalculator.adplanendx = 60
-        SurveyCalculator.adplany = 0
-        SurveyCalculator.adplanendy = 0
-        SurveyCalculator.cpic = True
-        SurveyCalculator.ࡘ = 1
+        SurveyCalculator.PanStartX = 40
+        SurveyCalculator.PanEndX = 60
+        SurveyCalculator.PanStartY = 0
+        SurveyCalculator.PanEndY = 0
+        SurveyCalculator.PanPending = True
+        SurveyCalculator.KeepView = 1
         Me.Refresh()
     End Sub
 
     Private Sub btnup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnup.Click
-        SurveyCalculator.adplanx = 0
-        SurveyCalculator.adplanendx = 0
-        SurveyCalculator.adplany = 60
-        SurveyCalculator.adplanendy = 40
-        SurveyCalculator.cpic = True
-        SurveyCalculator.ࡘ = 1
+        SurveyCalculator.PanStartX = 0
+        SurveyCalculator.PanEndX = 0
+        SurveyCalculator.PanStartY = 60
+        SurveyCalculator.PanEndY = 40
+        SurveyCalculator.PanPending = True
+        SurveyCalculator.KeepView = 1
         Me.Refresh()
     End Sub
 
     Private Sub PanDown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles panDownMenu.Click, btndown.Click
-        SurveyCalculator.adplanx = 0
-        SurveyCalculator.adplanendx = 0
-        SurveyCalculator.adplany = 40
-        SurveyCalculator.adplanendy = 60
-        SurveyCalculator.cpic = True
-        SurveyCalculator.ࡘ = 1
+        SurveyCalculator.PanStartX = 0
+        SurveyCalculator.PanEndX = 0
+        SurveyCalculator.PanStartY = 40
+        SurveyCalculator.PanEndY = 60
+        SurveyCalculator.PanPending = True
+        SurveyCalculator.KeepView = 1
         Me.Refresh()
     End Sub
 

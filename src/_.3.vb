@@ -168,32 +168,32 @@ Partial Public Class MainForm
         End If
 
         If menuTotal.Checked Then
-            For RoundingModule.SharedLoopI = 1 To SurveyCalculator.ࡰ
-                If SurveyCalculator.iu(RoundingModule.SharedLoopI) = 1 Then
-                    If SurveyCalculator.ࡱ(RoundingModule.SharedLoopI) = 2 Then
-                        If SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, 2) <> 0 And SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, 2) <> 0 Then
-                            SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, 1) - originEast)
-                            SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, 1) - originNorth)
-                            SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, 2) - originEast)
-                            SurveyCalculator.ScreenY2 = ImageHeight - pixelsPerUnit * (SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, 2) - originNorth)
-                            If SurveyCalculator.ࡾ(RoundingModule.SharedLoopI) = 0 Then
+            For RoundingModule.SharedLoopI = 1 To SurveyCalculator.TotalParcelCount
+                If SurveyCalculator.TotalActive(RoundingModule.SharedLoopI) = 1 Then
+                    If SurveyCalculator.TotalVertexCount(RoundingModule.SharedLoopI) = 2 Then
+                        If SurveyCalculator.TotalVertexE(RoundingModule.SharedLoopI, 2) <> 0 And SurveyCalculator.TotalVertexN(RoundingModule.SharedLoopI, 2) <> 0 Then
+                            SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.TotalVertexE(RoundingModule.SharedLoopI, 1) - originEast)
+                            SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.TotalVertexN(RoundingModule.SharedLoopI, 1) - originNorth)
+                            SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.TotalVertexE(RoundingModule.SharedLoopI, 2) - originEast)
+                            SurveyCalculator.ScreenY2 = ImageHeight - pixelsPerUnit * (SurveyCalculator.TotalVertexN(RoundingModule.SharedLoopI, 2) - originNorth)
+                            If SurveyCalculator.TotalArea(RoundingModule.SharedLoopI) = 0 Then
                                 g.DrawLine(SurveyCalculator.MagentaPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                             Else
                                 g.DrawLine(SurveyCalculator.BlackPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                             End If
                         End If
-                    ElseIf SurveyCalculator.ࡱ(RoundingModule.SharedLoopI) > 2 Then
-                        For RoundingModule.SharedLoopJ = 1 To SurveyCalculator.ࡱ(RoundingModule.SharedLoopI) - 1
-                            If SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 And SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 Then
-                                SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originEast)
-                                SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originNorth)
-                                SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - originEast)
-                                SurveyCalculator.ScreenY2 = ImageHeight - pixelsPerUnit * (SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - originNorth)
-                                If SurveyCalculator.ࡾ(RoundingModule.SharedLoopI) = 0 Then
+                    ElseIf SurveyCalculator.TotalVertexCount(RoundingModule.SharedLoopI) > 2 Then
+                        For RoundingModule.SharedLoopJ = 1 To SurveyCalculator.TotalVertexCount(RoundingModule.SharedLoopI) - 1
+                            If SurveyCalculator.TotalVertexE(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 And SurveyCalculator.TotalVertexN(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 Then
+                                SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.TotalVertexE(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originEast)
+                                SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.TotalVertexN(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originNorth)
+                                SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.TotalVertexE(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - originEast)
+                                SurveyCalculator.ScreenY2 = ImageHeight - pixelsPerUnit * (SurveyCalculator.TotalVertexN(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - originNorth)
+                                If SurveyCalculator.TotalArea(RoundingModule.SharedLoopI) = 0 Then
                                     g.DrawLine(SurveyCalculator.MagentaPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                                 Else
                                     g.DrawLine(SurveyCalculator.BlackPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
-                                    GetQuadrantSigns(SurveyCalculator.CalculateBearing(SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࡴ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࡳ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
+                                    GetQuadrantSigns(SurveyCalculator.CalculateBearing(SurveyCalculator.TotalVertexE(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.TotalVertexN(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.TotalVertexE(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.TotalVertexN(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
                                     g.DrawLine(SurveyCalculator.RedPen, CInt(SurveyCalculator.ScreenX1 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ImageDpi), CInt(SurveyCalculator.ScreenY1 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ImageDpi), CInt(SurveyCalculator.ScreenX2 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ImageDpi), CInt(SurveyCalculator.ScreenY2 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ImageDpi))
                                     g.FillEllipse(SurveyCalculator.WhiteBrush, CInt(SurveyCalculator.ScreenX2 - 0.03149606299212599 * ImageDpi), CInt(SurveyCalculator.ScreenY2 - 0.03149606299212599 * ImageDpi), CInt(0.06299212598425198 * ImageDpi), CInt(0.06299212598425198 * ImageDpi))
                                     g.FillEllipse(SurveyCalculator.WhiteBrush, CInt(SurveyCalculator.ScreenX1 - 0.03149606299212599 * ImageDpi), CInt(SurveyCalculator.ScreenY1 - 0.03149606299212599 * ImageDpi), CInt(0.06299212598425198 * ImageDpi), CInt(0.06299212598425198 * ImageDpi))
@@ -208,43 +208,43 @@ Partial Public Class MainForm
         End If
 
         If mnBuatPlangSeparate.Checked Then
-            For RoundingModule.SharedLoopI = 1 To SurveyCalculator.ࡿ
-                If SurveyCalculator.it(RoundingModule.SharedLoopI) = 1 Then
-                    If SurveyCalculator.ࢀ(RoundingModule.SharedLoopI) = 2 Then
-                        If SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, 2) <> 0 And SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, 2) <> 0 Then
-                            SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, 1) - originEast)
-                            SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, 1) - originNorth)
-                            SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, 2) - originEast)
-                            SurveyCalculator.ScreenY2 = ImageHeight - pixelsPerUnit * (SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, 2) - originNorth)
-                            If SurveyCalculator.ࢋ(RoundingModule.SharedLoopI) = 0 Then
+            For RoundingModule.SharedLoopI = 1 To SurveyCalculator.SeparateParcelCount
+                If SurveyCalculator.SeparateActive(RoundingModule.SharedLoopI) = 1 Then
+                    If SurveyCalculator.SeparateVertexCount(RoundingModule.SharedLoopI) = 2 Then
+                        If SurveyCalculator.SeparateVertexE(RoundingModule.SharedLoopI, 2) <> 0 And SurveyCalculator.SeparateVertexN(RoundingModule.SharedLoopI, 2) <> 0 Then
+                            SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.SeparateVertexE(RoundingModule.SharedLoopI, 1) - originEast)
+                            SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.SeparateVertexN(RoundingModule.SharedLoopI, 1) - originNorth)
+                            SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.SeparateVertexE(RoundingModule.SharedLoopI, 2) - originEast)
+                            SurveyCalculator.ScreenY2 = ImageHeight - pixelsPerUnit * (SurveyCalculator.SeparateVertexN(RoundingModule.SharedLoopI, 2) - originNorth)
+                            If SurveyCalculator.SeparateArea(RoundingModule.SharedLoopI) = 0 Then
                                 g.DrawLine(SurveyCalculator.MagentaPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                             Else
-                                GetQuadrantSignsAlt(SurveyCalculator.CalculateBearing(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, 1), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, 2), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, 2)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
+                                GetQuadrantSignsAlt(SurveyCalculator.CalculateBearing(SurveyCalculator.SeparateVertexE(RoundingModule.SharedLoopI, 1), SurveyCalculator.SeparateVertexN(RoundingModule.SharedLoopI, 1), SurveyCalculator.SeparateVertexE(RoundingModule.SharedLoopI, 2), SurveyCalculator.SeparateVertexN(RoundingModule.SharedLoopI, 2)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
                                 g.DrawLine(SurveyCalculator.GreenPen, CInt(SurveyCalculator.ScreenX1 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ImageDpi), CInt(SurveyCalculator.ScreenY1 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ImageDpi), CInt(SurveyCalculator.ScreenX2 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ImageDpi), CInt(SurveyCalculator.ScreenY2 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ImageDpi))
                             End If
                         End If
-                    ElseIf SurveyCalculator.ࢀ(RoundingModule.SharedLoopI) > 2 Then
-                        For RoundingModule.SharedLoopJ = 1 To SurveyCalculator.ࢀ(RoundingModule.SharedLoopI) - 1
-                            If SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 And SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 Then
-                                SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originEast)
-                                SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originNorth)
-                                SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - originEast)
-                                SurveyCalculator.ScreenY2 = ImageHeight - pixelsPerUnit * (SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - originNorth)
-                                If SurveyCalculator.ࢋ(RoundingModule.SharedLoopI) = 0 Then
+                    ElseIf SurveyCalculator.SeparateVertexCount(RoundingModule.SharedLoopI) > 2 Then
+                        For RoundingModule.SharedLoopJ = 1 To SurveyCalculator.SeparateVertexCount(RoundingModule.SharedLoopI) - 1
+                            If SurveyCalculator.SeparateVertexE(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 And SurveyCalculator.SeparateVertexN(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 Then
+                                SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.SeparateVertexE(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originEast)
+                                SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.SeparateVertexN(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originNorth)
+                                SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.SeparateVertexE(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - originEast)
+                                SurveyCalculator.ScreenY2 = ImageHeight - pixelsPerUnit * (SurveyCalculator.SeparateVertexN(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - originNorth)
+                                If SurveyCalculator.SeparateArea(RoundingModule.SharedLoopI) = 0 Then
                                     g.DrawLine(SurveyCalculator.MagentaPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                                 Else
                                     SurveyCalculator.InsideFlag = 0
                                     SurveyCalculator.BoundaryFlag = 0
-                                    TestTotalParcelEdge(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.InsideFlag)
+                                    TestTotalParcelEdge(SurveyCalculator.SeparateVertexE(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.SeparateVertexN(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.SeparateVertexE(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.SeparateVertexN(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.InsideFlag)
                                     If SurveyCalculator.InsideFlag = 1 Then
-                                        GetQuadrantSignsAlt(SurveyCalculator.CalculateBearing(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
+                                        GetQuadrantSignsAlt(SurveyCalculator.CalculateBearing(SurveyCalculator.SeparateVertexE(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.SeparateVertexN(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.SeparateVertexE(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.SeparateVertexN(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
                                     Else
                                         g.DrawLine(SurveyCalculator.BlackPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
-                                        TestSeparateParcelEdge(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), CShort(RoundingModule.SharedLoopI), SurveyCalculator.BoundaryFlag)
+                                        TestSeparateParcelEdge(SurveyCalculator.SeparateVertexE(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.SeparateVertexN(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.SeparateVertexE(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.SeparateVertexN(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), CShort(RoundingModule.SharedLoopI), SurveyCalculator.BoundaryFlag)
                                         If SurveyCalculator.BoundaryFlag = 0 Then
-                                            GetQuadrantSigns(SurveyCalculator.CalculateBearing(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
+                                            GetQuadrantSigns(SurveyCalculator.CalculateBearing(SurveyCalculator.SeparateVertexE(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.SeparateVertexN(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.SeparateVertexE(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.SeparateVertexN(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
                                         ElseIf SurveyCalculator.BoundaryFlag = 1 Then
-                                            GetQuadrantSignsAlt(SurveyCalculator.CalculateBearing(SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.ࢂ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.ࢁ(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
+                                            GetQuadrantSignsAlt(SurveyCalculator.CalculateBearing(SurveyCalculator.SeparateVertexE(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.SeparateVertexN(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ), SurveyCalculator.SeparateVertexE(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1), SurveyCalculator.SeparateVertexN(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1)), SurveyCalculator.OffsetX, SurveyCalculator.OffsetY)
                                         End If
                                     End If
                                     g.DrawLine(SurveyCalculator.GreenPen, CInt(SurveyCalculator.ScreenX1 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ImageDpi), CInt(SurveyCalculator.ScreenY1 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ImageDpi), CInt(SurveyCalculator.ScreenX2 + SurveyCalculator.OffsetX / 2 * 0.6 / 25.4 * ImageDpi), CInt(SurveyCalculator.ScreenY2 + SurveyCalculator.OffsetY / 2 * 0.6 / 25.4 * ImageDpi))
@@ -256,14 +256,14 @@ Partial Public Class MainForm
                             End If
                         Next
                     End If
-                    If SurveyCalculator.ࢉ(RoundingModule.SharedLoopI) <> 0 Then
-                        SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ࢉ(RoundingModule.SharedLoopI) - originEast)
-                        SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.ia(RoundingModule.SharedLoopI) - originNorth)
-                        plotAreaText = SurveyCalculator.FormatLandArea(SurveyCalculator.ࢋ(RoundingModule.SharedLoopI))
-                        If SurveyCalculator.ࢍ(RoundingModule.SharedLoopI) = 0 And SurveyCalculator.ࢎ(RoundingModule.SharedLoopI) = 0 Then
+                    If SurveyCalculator.SeparateLabelE(RoundingModule.SharedLoopI) <> 0 Then
+                        SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.SeparateLabelE(RoundingModule.SharedLoopI) - originEast)
+                        SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.SeparateLabelN(RoundingModule.SharedLoopI) - originNorth)
+                        plotAreaText = SurveyCalculator.FormatLandArea(SurveyCalculator.SeparateArea(RoundingModule.SharedLoopI))
+                        If SurveyCalculator.SeparateLandNo(RoundingModule.SharedLoopI) = 0 And SurveyCalculator.SeparateSurveyPage(RoundingModule.SharedLoopI) = 0 Then
                             g.DrawString(ToThaiDigits(SurveyCalculator.AreaDashText), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.CenterStringFormat)
                         Else
-                            g.DrawString(ToThaiDigits(SurveyCalculator.ࢍ(RoundingModule.SharedLoopI) & " (" & SurveyCalculator.ࢎ(RoundingModule.SharedLoopI) & ")"), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.CenterStringFormat)
+                            g.DrawString(ToThaiDigits(SurveyCalculator.SeparateLandNo(RoundingModule.SharedLoopI) & " (" & SurveyCalculator.SeparateSurveyPage(RoundingModule.SharedLoopI) & ")"), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.CenterStringFormat)
                             g.DrawString(ToThaiDigits(SurveyCalculator.AreaDashText), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1 + 10 * scaleFactor, SurveyCalculator.CenterStringFormat)
                         End If
                     End If
@@ -272,28 +272,28 @@ Partial Public Class MainForm
         End If
 
         If mnBuatPlangRamim.Checked Then
-            For RoundingModule.SharedLoopI = 1 To SurveyCalculator.ib
-                If SurveyCalculator.ࢠ(RoundingModule.SharedLoopI) = 1 Then
-                    If SurveyCalculator.ic(RoundingModule.SharedLoopI) = 2 Then
-                        If SurveyCalculator.ie(RoundingModule.SharedLoopI, 2) <> 0 And SurveyCalculator.id(RoundingModule.SharedLoopI, 2) <> 0 Then
-                            SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ie(RoundingModule.SharedLoopI, 1) - originEast)
-                            SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.id(RoundingModule.SharedLoopI, 1) - originNorth)
-                            SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ie(RoundingModule.SharedLoopI, 2) - originEast)
-                            SurveyCalculator.ScreenY2 = ImageHeight - pixelsPerUnit * (SurveyCalculator.id(RoundingModule.SharedLoopI, 2) - originNorth)
-                            If SurveyCalculator.im(RoundingModule.SharedLoopI) = 0 Then
+            For RoundingModule.SharedLoopI = 1 To SurveyCalculator.RemainParcelCount
+                If SurveyCalculator.RemainActive(RoundingModule.SharedLoopI) = 1 Then
+                    If SurveyCalculator.RemainVertexCount(RoundingModule.SharedLoopI) = 2 Then
+                        If SurveyCalculator.RemainVertexE(RoundingModule.SharedLoopI, 2) <> 0 And SurveyCalculator.RemainVertexN(RoundingModule.SharedLoopI, 2) <> 0 Then
+                            SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.RemainVertexE(RoundingModule.SharedLoopI, 1) - originEast)
+                            SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.RemainVertexN(RoundingModule.SharedLoopI, 1) - originNorth)
+                            SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.RemainVertexE(RoundingModule.SharedLoopI, 2) - originEast)
+                            SurveyCalculator.ScreenY2 = ImageHeight - pixelsPerUnit * (SurveyCalculator.RemainVertexN(RoundingModule.SharedLoopI, 2) - originNorth)
+                            If SurveyCalculator.RemainArea(RoundingModule.SharedLoopI) = 0 Then
                                 g.DrawLine(SurveyCalculator.MagentaPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                             Else
                                 g.DrawLine(blackPen, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                             End If
                         End If
-                    ElseIf SurveyCalculator.ic(RoundingModule.SharedLoopI) > 2 Then
-                        For RoundingModule.SharedLoopJ = 1 To SurveyCalculator.ic(RoundingModule.SharedLoopI) - 1
-                            If SurveyCalculator.ie(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 And SurveyCalculator.id(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 Then
-                                SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ie(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originEast)
-                                SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.id(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originNorth)
-                                SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.ie(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - originEast)
-                                SurveyCalculator.ScreenY2 = ImageHeight - pixelsPerUnit * (SurveyCalculator.id(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - originNorth)
-                                If SurveyCalculator.im(RoundingModule.SharedLoopI) = 0 Then
+                    ElseIf SurveyCalculator.RemainVertexCount(RoundingModule.SharedLoopI) > 2 Then
+                        For RoundingModule.SharedLoopJ = 1 To SurveyCalculator.RemainVertexCount(RoundingModule.SharedLoopI) - 1
+                            If SurveyCalculator.RemainVertexE(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 And SurveyCalculator.RemainVertexN(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) <> 0 Then
+                                SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.RemainVertexE(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originEast)
+                                SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.RemainVertexN(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ) - originNorth)
+                                SurveyCalculator.ScreenX2 = pixelsPerUnit * (SurveyCalculator.RemainVertexE(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - originEast)
+                                SurveyCalculator.ScreenY2 = ImageHeight - pixelsPerUnit * (SurveyCalculator.RemainVertexN(RoundingModule.SharedLoopI, RoundingModule.SharedLoopJ + 1) - originNorth)
+                                If SurveyCalculator.RemainArea(RoundingModule.SharedLoopI) = 0 Then
                                     g.DrawLine(SurveyCalculator.MagentaPenHeavy, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
                                 Else
                                     g.DrawLine(blackPen, CInt(SurveyCalculator.ScreenX1), CInt(SurveyCalculator.ScreenY1), CInt(SurveyCalculator.ScreenX2), CInt(SurveyCalculator.ScreenY2))
@@ -305,14 +305,14 @@ Partial Public Class MainForm
                             End If
                         Next
                     End If
-                    If SurveyCalculator.ik(RoundingModule.SharedLoopI) <> 0 Then
-                        SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.ik(RoundingModule.SharedLoopI) - originEast)
-                        SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.ij(RoundingModule.SharedLoopI) - originNorth)
-                        parcelAreaText = SurveyCalculator.FormatLandArea(SurveyCalculator.im(RoundingModule.SharedLoopI))
-                        If SurveyCalculator.io(RoundingModule.SharedLoopI) = 0 And SurveyCalculator.ip(RoundingModule.SharedLoopI) = 0 Then
+                    If SurveyCalculator.RemainLabelE(RoundingModule.SharedLoopI) <> 0 Then
+                        SurveyCalculator.ScreenX1 = pixelsPerUnit * (SurveyCalculator.RemainLabelE(RoundingModule.SharedLoopI) - originEast)
+                        SurveyCalculator.ScreenY1 = ImageHeight - pixelsPerUnit * (SurveyCalculator.RemainLabelN(RoundingModule.SharedLoopI) - originNorth)
+                        parcelAreaText = SurveyCalculator.FormatLandArea(SurveyCalculator.RemainArea(RoundingModule.SharedLoopI))
+                        If SurveyCalculator.RemainLandNo(RoundingModule.SharedLoopI) = 0 And SurveyCalculator.RemainSurveyPage(RoundingModule.SharedLoopI) = 0 Then
                             g.DrawString(ToThaiDigits(SurveyCalculator.AreaDashText), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.CenterStringFormat)
                         Else
-                            g.DrawString(ToThaiDigits(SurveyCalculator.io(RoundingModule.SharedLoopI) & " (" & SurveyCalculator.ip(RoundingModule.SharedLoopI) & ")"), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.CenterStringFormat)
+                            g.DrawString(ToThaiDigits(SurveyCalculator.RemainLandNo(RoundingModule.SharedLoopI) & " (" & SurveyCalculator.RemainSurveyPage(RoundingModule.SharedLoopI) & ")"), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1, SurveyCalculator.CenterStringFormat)
                             g.DrawString(ToThaiDigits(SurveyCalculator.AreaDashText), smallFont, SurveyCalculator.BlackBrush, SurveyCalculator.ScreenX1, SurveyCalculator.ScreenY1 + 10 * scaleFactor, SurveyCalculator.CenterStringFormat)
                         End If
                     End If

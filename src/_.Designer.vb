@@ -96,7 +96,7 @@ Partial Public Class MainForm
         Me.SideShotMenuItem = New System.Windows.Forms.MenuItem
         Me.DetailMenuItem = New System.Windows.Forms.MenuItem
         Me.KnownCoordinatesMenuItem = New System.Windows.Forms.MenuItem
-        Me.Ԍ = New System.Windows.Forms.MenuItem
+        Me.WalkFormMenuItem = New System.Windows.Forms.MenuItem
         Me.mainMenuItem = New System.Windows.Forms.MenuItem
         Me.dataMenuItem = New System.Windows.Forms.MenuItem
         Me.computeMenuItem = New System.Windows.Forms.MenuItem
@@ -405,7 +405,7 @@ Partial Public Class MainForm
         Me.calculateMenu.MenuItems.Add(Me.SideShotMenuItem)
         Me.calculateMenu.MenuItems.Add(Me.DetailMenuItem)
         Me.calculateMenu.MenuItems.Add(Me.KnownCoordinatesMenuItem)
-        Me.calculateMenu.MenuItems.Add(Me.Ԍ)
+        Me.calculateMenu.MenuItems.Add(Me.WalkFormMenuItem)
         Me.calculateMenu.MenuItems.Add(Me.backMenuItem)
         Me.calculateMenu.MenuItems.Add(Me.mainMenuItem)
         Me.calculateMenu.MenuItems.Add(Me.dataMenuItem)
@@ -714,9 +714,9 @@ Partial Public Class MainForm
         '
         Me.KnownCoordinatesMenuItem.Text = "พิกัดฉากสมบูรณ์"
         '
-        'Ԍ
+        'WalkFormMenuItem
         '
-        Me.Ԍ.Text = "Online ระยะเดิน"
+        Me.WalkFormMenuItem.Text = "Online ระยะเดิน"
         '
         'mainMenuItem
         '
@@ -2843,7 +2843,7 @@ Partial Public Class MainForm
     Friend WithEvents SideShotMenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents DetailMenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents KnownCoordinatesMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents Ԍ As System.Windows.Forms.MenuItem
+    Friend WithEvents WalkFormMenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents seriesCheck As System.Windows.Forms.MenuItem
     Friend WithEvents table52Check As System.Windows.Forms.MenuItem
     ' licence screen (Form3)

@@ -10,18 +10,18 @@ Partial Public Class MainForm
         writer = New System.IO.StreamWriter(SurveyCalculator.placename) 'sets filename to save as
 
         writer.WriteLine("")
-        writer.WriteLine(SurveyCalculator.ࡉ & "," & SurveyCalculator.ދ)
-        writer.WriteLine(SurveyCalculator.ޏ & "," & SurveyCalculator.ސ)
-        writer.WriteLine(SurveyCalculator.ࡃ & "," & SurveyCalculator.ࡄ)
+        writer.WriteLine(SurveyCalculator.ViewSpan & "," & SurveyCalculator.ZoomFactor)
+        writer.WriteLine(SurveyCalculator.ViewLeftE & "," & SurveyCalculator.ViewBottomN)
+        writer.WriteLine(SurveyCalculator.ViewRightE & "," & SurveyCalculator.ViewTopN)
         SaveLevelOrder()
         SaveAdministratorOnly()
-        If SurveyCalculator.mr <> "" Then
+        If SurveyCalculator.UnitMode <> "" Then
             writer.WriteLine(RoundingModule.CombinedScaleFactor)
         Else
             writer.WriteLine(RoundingModule.KFactorText & "," & RoundingModule.MeanHeightText & "," & RoundingModule.CombinedScaleFactor)
             SaveKAndHText()
         End If
-        writer.WriteLine(RoundingModule.TraverseKind & "," & RoundingModule.SideShotFlag & "," & SurveyCalculator.क़)
+        writer.WriteLine(RoundingModule.TraverseKind & "," & RoundingModule.SideShotFlag & "," & SurveyCalculator.TraverseCoordsOnly)
 
         If RoundingModule.TraverseKind = 1 Then
             writer.WriteLine(RoundingModule.ClosedBacksightName & "," & RoundingModule.ClosedStartAzimuth)
@@ -36,13 +36,13 @@ Partial Public Class MainForm
 
         writer.WriteLine(RoundingModule.TraverseCount)
         If RoundingModule.TraverseCount > 1 Then
-            If SurveyCalculator.क़ = 0 Then
+            If SurveyCalculator.TraverseCoordsOnly = 0 Then
                 For i = 1 To RoundingModule.TraverseCount
                     writer.WriteLine(RoundingModule.TraverseNames(i - 1) & "," & RoundingModule.TraverseAngles(i - 1) & "," & RoundingModule.TraverseDistances(i - 1))
                 Next i
             End If
             For i = 1 To RoundingModule.TraverseCount
-                If SurveyCalculator.क़ = 0 Then
+                If SurveyCalculator.TraverseCoordsOnly = 0 Then
                     writer.WriteLine(RoundingModule.TraverseNorth(i - 1) & "," & RoundingModule.TraverseEast(i - 1) & "," & RoundingModule.TraverseAzimuths(i - 1))
                 Else
                     writer.WriteLine(RoundingModule.TraverseNames(i - 1) & "," & RoundingModule.TraverseNorth(i - 1) & "," & RoundingModule.TraverseEast(i - 1))
@@ -196,85 +196,85 @@ Partial Public Class MainForm
         End If
 
         LoadProgressBar.Value = 75
-        writer.WriteLine(SurveyCalculator.ࡰ)
-        If SurveyCalculator.ࡰ > 1 Then
-            For i = 1 To SurveyCalculator.ࡰ
-                writer.WriteLine(SurveyCalculator.ࡱ(i))
-                If SurveyCalculator.ࡱ(i) > 1 Then
-                    For j = 1 To SurveyCalculator.ࡱ(i)
-                        writer.WriteLine(SurveyCalculator.ࡳ(i, j) & "," & SurveyCalculator.ࡴ(i, j))
+        writer.WriteLine(SurveyCalculator.TotalParcelCount)
+        If SurveyCalculator.TotalParcelCount > 1 Then
+            For i = 1 To SurveyCalculator.TotalParcelCount
+                writer.WriteLine(SurveyCalculator.TotalVertexCount(i))
+                If SurveyCalculator.TotalVertexCount(i) > 1 Then
+                    For j = 1 To SurveyCalculator.TotalVertexCount(i)
+                        writer.WriteLine(SurveyCalculator.TotalVertexN(i, j) & "," & SurveyCalculator.TotalVertexE(i, j))
                     Next j
                 End If
             Next i
         End If
 
-        writer.WriteLine(SurveyCalculator.ࡿ)
-        If SurveyCalculator.ࡿ > 1 Then
-            For i = 1 To SurveyCalculator.ࡿ
-                writer.WriteLine(SurveyCalculator.ࢀ(i))
-                If SurveyCalculator.ࢀ(i) > 1 Then
-                    For j = 1 To SurveyCalculator.ࢀ(i)
-                        writer.WriteLine(SurveyCalculator.ࢁ(i, j) & "," & SurveyCalculator.ࢂ(i, j))
+        writer.WriteLine(SurveyCalculator.SeparateParcelCount)
+        If SurveyCalculator.SeparateParcelCount > 1 Then
+            For i = 1 To SurveyCalculator.SeparateParcelCount
+                writer.WriteLine(SurveyCalculator.SeparateVertexCount(i))
+                If SurveyCalculator.SeparateVertexCount(i) > 1 Then
+                    For j = 1 To SurveyCalculator.SeparateVertexCount(i)
+                        writer.WriteLine(SurveyCalculator.SeparateVertexN(i, j) & "," & SurveyCalculator.SeparateVertexE(i, j))
                     Next j
                 End If
             Next i
         End If
 
-        writer.WriteLine(SurveyCalculator.ib)
-        If SurveyCalculator.ib > 1 Then
-            For i = 1 To SurveyCalculator.ib
-                writer.WriteLine(SurveyCalculator.ic(i))
-                If SurveyCalculator.ic(i) > 1 Then
-                    For j = 1 To SurveyCalculator.ic(i)
-                        writer.WriteLine(SurveyCalculator.id(i, j) & "," & SurveyCalculator.ie(i, j))
+        writer.WriteLine(SurveyCalculator.RemainParcelCount)
+        If SurveyCalculator.RemainParcelCount > 1 Then
+            For i = 1 To SurveyCalculator.RemainParcelCount
+                writer.WriteLine(SurveyCalculator.RemainVertexCount(i))
+                If SurveyCalculator.RemainVertexCount(i) > 1 Then
+                    For j = 1 To SurveyCalculator.RemainVertexCount(i)
+                        writer.WriteLine(SurveyCalculator.RemainVertexN(i, j) & "," & SurveyCalculator.RemainVertexE(i, j))
                     Next j
                 End If
             Next i
         End If
 
-        If SurveyCalculator.ࡰ > 1 Then
-            For i = 1 To SurveyCalculator.ࡰ
-                writer.WriteLine(SurveyCalculator.ࡺ(i) & "," & SurveyCalculator.ࡻ(i))
+        If SurveyCalculator.TotalParcelCount > 1 Then
+            For i = 1 To SurveyCalculator.TotalParcelCount
+                writer.WriteLine(SurveyCalculator.TotalLabelN(i) & "," & SurveyCalculator.TotalLabelE(i))
             Next i
         End If
-        If SurveyCalculator.ࡿ > 1 Then
-            For i = 1 To SurveyCalculator.ࡿ
-                writer.WriteLine(SurveyCalculator.ia(i) & "," & SurveyCalculator.ࢉ(i))
+        If SurveyCalculator.SeparateParcelCount > 1 Then
+            For i = 1 To SurveyCalculator.SeparateParcelCount
+                writer.WriteLine(SurveyCalculator.SeparateLabelN(i) & "," & SurveyCalculator.SeparateLabelE(i))
             Next i
         End If
-        If SurveyCalculator.ib > 1 Then
-            For i = 1 To SurveyCalculator.ib
-                writer.WriteLine(SurveyCalculator.ij(i) & "," & SurveyCalculator.ik(i))
+        If SurveyCalculator.RemainParcelCount > 1 Then
+            For i = 1 To SurveyCalculator.RemainParcelCount
+                writer.WriteLine(SurveyCalculator.RemainLabelN(i) & "," & SurveyCalculator.RemainLabelE(i))
             Next i
         End If
-        If SurveyCalculator.ࡰ > 1 Then
-            For i = 1 To SurveyCalculator.ࡰ
-                writer.WriteLine(SurveyCalculator.ࡾ(i))
+        If SurveyCalculator.TotalParcelCount > 1 Then
+            For i = 1 To SurveyCalculator.TotalParcelCount
+                writer.WriteLine(SurveyCalculator.TotalArea(i))
             Next i
         End If
-        If SurveyCalculator.ࡿ > 1 Then
-            For i = 1 To SurveyCalculator.ࡿ
-                writer.WriteLine(SurveyCalculator.ࢍ(i) & "," & SurveyCalculator.ࢎ(i) & "," & SurveyCalculator.ࢋ(i))
+        If SurveyCalculator.SeparateParcelCount > 1 Then
+            For i = 1 To SurveyCalculator.SeparateParcelCount
+                writer.WriteLine(SurveyCalculator.SeparateLandNo(i) & "," & SurveyCalculator.SeparateSurveyPage(i) & "," & SurveyCalculator.SeparateArea(i))
             Next i
         End If
-        If SurveyCalculator.ib > 1 Then
-            For i = 1 To SurveyCalculator.ib
-                writer.WriteLine(SurveyCalculator.io(i) & "," & SurveyCalculator.ip(i) & "," & SurveyCalculator.im(i))
+        If SurveyCalculator.RemainParcelCount > 1 Then
+            For i = 1 To SurveyCalculator.RemainParcelCount
+                writer.WriteLine(SurveyCalculator.RemainLandNo(i) & "," & SurveyCalculator.RemainSurveyPage(i) & "," & SurveyCalculator.RemainArea(i))
             Next i
         End If
-        If SurveyCalculator.ࡰ > 1 Then
-            For i = 1 To SurveyCalculator.ࡰ
-                writer.WriteLine(SurveyCalculator.iu(i))
+        If SurveyCalculator.TotalParcelCount > 1 Then
+            For i = 1 To SurveyCalculator.TotalParcelCount
+                writer.WriteLine(SurveyCalculator.TotalActive(i))
             Next i
         End If
-        If SurveyCalculator.ࡿ > 1 Then
-            For i = 1 To SurveyCalculator.ࡿ
-                writer.WriteLine(SurveyCalculator.ࢄ(i) & "," & SurveyCalculator.it(i))
+        If SurveyCalculator.SeparateParcelCount > 1 Then
+            For i = 1 To SurveyCalculator.SeparateParcelCount
+                writer.WriteLine(SurveyCalculator.SeparateNumber(i) & "," & SurveyCalculator.SeparateActive(i))
             Next i
         End If
-        If SurveyCalculator.ib > 1 Then
-            For i = 1 To SurveyCalculator.ib
-                writer.WriteLine(SurveyCalculator.ࢠ(i))
+        If SurveyCalculator.RemainParcelCount > 1 Then
+            For i = 1 To SurveyCalculator.RemainParcelCount
+                writer.WriteLine(SurveyCalculator.RemainActive(i))
             Next i
         End If
 

@@ -37,7 +37,7 @@ Partial Public Class WalkForm
 
     Private Sub Walk_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         Dim ss As Integer
-        If SurveyCalculator.ॠ = 1 Then
+        If SurveyCalculator.WalkRefreshFlag = 1 Then
             StartPinLabel.Text = SurveyCalculator.OnlineName1
             StartNorthingLabel.Text = Format(SurveyCalculator.OnlineN1, SurveyCalculator.DisplayText)
             StartEastingLabel.Text = Format(SurveyCalculator.OnlineE1, SurveyCalculator.DisplayText)
@@ -50,7 +50,7 @@ Partial Public Class WalkForm
                 chainageBoxes(ss - 1).Text = ""
                 segmentBoxes(ss - 1).Text = ""
             Next
-            SurveyCalculator.ॠ = 0
+            SurveyCalculator.WalkRefreshFlag = 0
         End If
     End Sub
 
@@ -322,8 +322,8 @@ Partial Public Class WalkForm
 
         If entryMissing <> 1 Then
             For RoundingModule.SharedLoopI = 1 To markCount
-                SurveyCalculator.य(RoundingModule.SharedLoopI - 1) = walkPinBoxes(RoundingModule.SharedLoopI - 1).Text
-                SurveyCalculator.र(RoundingModule.SharedLoopI - 1) = CDbl(chainageBoxes(RoundingModule.SharedLoopI - 1).Text)
+                SurveyCalculator.WalkMarkNames(RoundingModule.SharedLoopI - 1) = walkPinBoxes(RoundingModule.SharedLoopI - 1).Text
+                SurveyCalculator.WalkEnteredChainages(RoundingModule.SharedLoopI - 1) = CDbl(chainageBoxes(RoundingModule.SharedLoopI - 1).Text)
             Next
 
             For RoundingModule.SharedLoopI = 1 To markCount
@@ -344,7 +344,7 @@ Partial Public Class WalkForm
             For RoundingModule.SharedLoopJ = 1 To RoundingModule.TieSetupCount
                 For RoundingModule.SharedLoopI = 1 To RoundingModule.TiesPerSetup(RoundingModule.SharedLoopJ)
                     For RoundingModule.SharedLoopK = 1 To markCount
-                        If RoundingModule.MarkerNames(RoundingModule.SharedLoopI - 1, RoundingModule.SharedLoopJ) = SurveyCalculator.य(RoundingModule.SharedLoopK - 1) Then
+                        If RoundingModule.MarkerNames(RoundingModule.SharedLoopI - 1, RoundingModule.SharedLoopJ) = SurveyCalculator.WalkMarkNames(RoundingModule.SharedLoopK - 1) Then
                             MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                             entryRejected = 1
                             computeBlocked = 1
@@ -359,7 +359,7 @@ Partial Public Class WalkForm
             Next
 
             For RoundingModule.SharedLoopK = 1 To markCount
-                If SurveyCalculator.MarkerNameExists(51, RoundingModule.SharedLoopK, SurveyCalculator.य(RoundingModule.SharedLoopK - 1)) And SurveyCalculator.AllowDuplicateNames = 0 Then
+                If SurveyCalculator.MarkerNameExists(51, RoundingModule.SharedLoopK, SurveyCalculator.WalkMarkNames(RoundingModule.SharedLoopK - 1)) And SurveyCalculator.AllowDuplicateNames = 0 Then
                     MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่", "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                     entryRejected = 1
                     computeBlocked = 1
@@ -374,7 +374,7 @@ Partial Public Class WalkForm
 
         If entryRejected <> 1 Then
             For RoundingModule.SharedLoopI = 1 To markCount
-                SurveyCalculator.ब(RoundingModule.SharedLoopI) = CDbl(chainageBoxes(RoundingModule.SharedLoopI - 1).Text)
+                SurveyCalculator.WalkChainages(RoundingModule.SharedLoopI) = CDbl(chainageBoxes(RoundingModule.SharedLoopI - 1).Text)
             Next
             computeBlocked = 0
         End If
@@ -386,43 +386,43 @@ Partial Public Class WalkForm
         End If
 
         If Val(EndChainageTextBox.Text) <> SurveyCalculator.OnlineDistance Then
-            SurveyCalculator.ब(0) = 0
+            SurveyCalculator.WalkChainages(0) = 0
             For RoundingModule.SharedLoopI = 1 To markCount
-                SurveyCalculator.ब(RoundingModule.SharedLoopI) = SurveyCalculator.OnlineDistance / CDbl(EndChainageTextBox.Text) * Val(segmentBoxes(RoundingModule.SharedLoopI - 1).Text) + SurveyCalculator.ब(RoundingModule.SharedLoopI - 1)
+                SurveyCalculator.WalkChainages(RoundingModule.SharedLoopI) = SurveyCalculator.OnlineDistance / CDbl(EndChainageTextBox.Text) * Val(segmentBoxes(RoundingModule.SharedLoopI - 1).Text) + SurveyCalculator.WalkChainages(RoundingModule.SharedLoopI - 1)
             Next
         End If
 
         If markCount = 1 Then
             RoundingModule.MarkerNames(SurveyCalculator.WalkPointCount, 51) = walkPinBoxes(0).Text
-            SurveyCalculator.भ = Math.Abs(SurveyCalculator.OnlineDistance - SurveyCalculator.ब(1))
-            If Math.Sign(SurveyCalculator.OnlineDistance - SurveyCalculator.ब(1)) <> -1 Then
-                RoundingModule.MarkerNorth(SurveyCalculator.WalkPointCount, 51) = (SurveyCalculator.ब(1) * SurveyCalculator.OnlineN2 + SurveyCalculator.भ * SurveyCalculator.OnlineN1) / SurveyCalculator.OnlineDistance
-                RoundingModule.MarkerEast(SurveyCalculator.WalkPointCount, 51) = (SurveyCalculator.ब(1) * SurveyCalculator.OnlineE2 + SurveyCalculator.भ * SurveyCalculator.OnlineE1) / SurveyCalculator.OnlineDistance
+            SurveyCalculator.WalkDistanceToEnd = Math.Abs(SurveyCalculator.OnlineDistance - SurveyCalculator.WalkChainages(1))
+            If Math.Sign(SurveyCalculator.OnlineDistance - SurveyCalculator.WalkChainages(1)) <> -1 Then
+                RoundingModule.MarkerNorth(SurveyCalculator.WalkPointCount, 51) = (SurveyCalculator.WalkChainages(1) * SurveyCalculator.OnlineN2 + SurveyCalculator.WalkDistanceToEnd * SurveyCalculator.OnlineN1) / SurveyCalculator.OnlineDistance
+                RoundingModule.MarkerEast(SurveyCalculator.WalkPointCount, 51) = (SurveyCalculator.WalkChainages(1) * SurveyCalculator.OnlineE2 + SurveyCalculator.WalkDistanceToEnd * SurveyCalculator.OnlineE1) / SurveyCalculator.OnlineDistance
             Else
-                RoundingModule.MarkerNorth(SurveyCalculator.WalkPointCount, 51) = (SurveyCalculator.ब(1) * SurveyCalculator.OnlineN2 - SurveyCalculator.भ * SurveyCalculator.OnlineN1) / SurveyCalculator.OnlineDistance
-                RoundingModule.MarkerEast(SurveyCalculator.WalkPointCount, 51) = (SurveyCalculator.ब(1) * SurveyCalculator.OnlineE2 - SurveyCalculator.भ * SurveyCalculator.OnlineE1) / SurveyCalculator.OnlineDistance
+                RoundingModule.MarkerNorth(SurveyCalculator.WalkPointCount, 51) = (SurveyCalculator.WalkChainages(1) * SurveyCalculator.OnlineN2 - SurveyCalculator.WalkDistanceToEnd * SurveyCalculator.OnlineN1) / SurveyCalculator.OnlineDistance
+                RoundingModule.MarkerEast(SurveyCalculator.WalkPointCount, 51) = (SurveyCalculator.WalkChainages(1) * SurveyCalculator.OnlineE2 - SurveyCalculator.WalkDistanceToEnd * SurveyCalculator.OnlineE1) / SurveyCalculator.OnlineDistance
             End If
             SurveyCalculator.WalkPointCount = SurveyCalculator.WalkPointCount + 1
         Else
             For RoundingModule.SharedLoopI = 1 To markCount
                 RoundingModule.MarkerNames(SurveyCalculator.WalkPointCount, 51) = walkPinBoxes(RoundingModule.SharedLoopI - 1).Text
-                SurveyCalculator.भ = Math.Abs(SurveyCalculator.OnlineDistance - SurveyCalculator.ब(RoundingModule.SharedLoopI))
-                If Math.Sign(SurveyCalculator.OnlineDistance - SurveyCalculator.ब(RoundingModule.SharedLoopI)) <> -1 Then
-                    RoundingModule.MarkerNorth(SurveyCalculator.WalkPointCount, 51) = (SurveyCalculator.ब(RoundingModule.SharedLoopI) * SurveyCalculator.OnlineN2 + SurveyCalculator.भ * SurveyCalculator.OnlineN1) / SurveyCalculator.OnlineDistance
-                    RoundingModule.MarkerEast(SurveyCalculator.WalkPointCount, 51) = (SurveyCalculator.ब(RoundingModule.SharedLoopI) * SurveyCalculator.OnlineE2 + SurveyCalculator.भ * SurveyCalculator.OnlineE1) / SurveyCalculator.OnlineDistance
+                SurveyCalculator.WalkDistanceToEnd = Math.Abs(SurveyCalculator.OnlineDistance - SurveyCalculator.WalkChainages(RoundingModule.SharedLoopI))
+                If Math.Sign(SurveyCalculator.OnlineDistance - SurveyCalculator.WalkChainages(RoundingModule.SharedLoopI)) <> -1 Then
+                    RoundingModule.MarkerNorth(SurveyCalculator.WalkPointCount, 51) = (SurveyCalculator.WalkChainages(RoundingModule.SharedLoopI) * SurveyCalculator.OnlineN2 + SurveyCalculator.WalkDistanceToEnd * SurveyCalculator.OnlineN1) / SurveyCalculator.OnlineDistance
+                    RoundingModule.MarkerEast(SurveyCalculator.WalkPointCount, 51) = (SurveyCalculator.WalkChainages(RoundingModule.SharedLoopI) * SurveyCalculator.OnlineE2 + SurveyCalculator.WalkDistanceToEnd * SurveyCalculator.OnlineE1) / SurveyCalculator.OnlineDistance
                 Else
-                    RoundingModule.MarkerNorth(SurveyCalculator.WalkPointCount, 51) = (SurveyCalculator.ब(RoundingModule.SharedLoopI) * SurveyCalculator.OnlineN2 - SurveyCalculator.भ * SurveyCalculator.OnlineN1) / SurveyCalculator.OnlineDistance
-                    RoundingModule.MarkerEast(SurveyCalculator.WalkPointCount, 51) = (SurveyCalculator.ब(RoundingModule.SharedLoopI) * SurveyCalculator.OnlineE2 - SurveyCalculator.भ * SurveyCalculator.OnlineE1) / SurveyCalculator.OnlineDistance
+                    RoundingModule.MarkerNorth(SurveyCalculator.WalkPointCount, 51) = (SurveyCalculator.WalkChainages(RoundingModule.SharedLoopI) * SurveyCalculator.OnlineN2 - SurveyCalculator.WalkDistanceToEnd * SurveyCalculator.OnlineN1) / SurveyCalculator.OnlineDistance
+                    RoundingModule.MarkerEast(SurveyCalculator.WalkPointCount, 51) = (SurveyCalculator.WalkChainages(RoundingModule.SharedLoopI) * SurveyCalculator.OnlineE2 - SurveyCalculator.WalkDistanceToEnd * SurveyCalculator.OnlineE1) / SurveyCalculator.OnlineDistance
                 End If
                 SurveyCalculator.WalkPointCount = SurveyCalculator.WalkPointCount + 1
             Next
         End If
 
-        My.Forms.MainForm.Ԍ.Checked = True
+        My.Forms.MainForm.WalkFormMenuItem.Checked = True
         SurveyCalculator.CurrentCommand = ""
         My.Forms.MainForm.btnCancelCommand.Visible = False
-        SurveyCalculator.ࡘ = 1
-        SurveyCalculator.ॠ = 1
+        SurveyCalculator.KeepView = 1
+        SurveyCalculator.WalkRefreshFlag = 1
         My.Forms.MainForm.Visible = True
         Me.Visible = False
         InputPanel1.Enabled = False
@@ -433,7 +433,7 @@ Partial Public Class WalkForm
     Private Sub CloseButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CloseButton.Click
         SurveyCalculator.CurrentCommand = ""
         My.Forms.MainForm.btnCancelCommand.Visible = False
-        SurveyCalculator.ॠ = 1
+        SurveyCalculator.WalkRefreshFlag = 1
         InputPanel1.Enabled = False
         My.Forms.MainForm.Visible = True
         Me.Visible = False
@@ -445,14 +445,14 @@ Partial Public Class WalkForm
         txt = CType(sender, System.Windows.Forms.TextBox)
         updatingSegments = True
         segmentBoxes(0).Text = chainageBoxes(0).Text
-        SurveyCalculator.ब(0) = Val(chainageBoxes(0).Text)
+        SurveyCalculator.WalkChainages(0) = Val(chainageBoxes(0).Text)
         i = 1
         Do While i < 60 AndAlso walkPinBoxes(i).Text <> ""
-            SurveyCalculator.ब(i) = Val(chainageBoxes(i).Text) - Val(chainageBoxes(i - 1).Text)
-            If SurveyCalculator.ब(i) = 0 Then
+            SurveyCalculator.WalkChainages(i) = Val(chainageBoxes(i).Text) - Val(chainageBoxes(i - 1).Text)
+            If SurveyCalculator.WalkChainages(i) = 0 Then
                 segmentBoxes(i).Text = ""
             Else
-                segmentBoxes(i).Text = CStr(SurveyCalculator.ब(i))
+                segmentBoxes(i).Text = CStr(SurveyCalculator.WalkChainages(i))
             End If
             i = i + 1
         Loop
@@ -466,14 +466,14 @@ Partial Public Class WalkForm
         txt = CType(sender, System.Windows.Forms.TextBox)
         If updatingSegments Then Exit Sub
         segmentBoxes(0).Text = chainageBoxes(0).Text
-        SurveyCalculator.ब(0) = Val(chainageBoxes(0).Text)
+        SurveyCalculator.WalkChainages(0) = Val(chainageBoxes(0).Text)
         k = 1
         Do While k < 60 AndAlso walkPinBoxes(k).Text <> ""
-            SurveyCalculator.ब(k) = Val(segmentBoxes(k).Text)
-            If SurveyCalculator.ब(k) = 0 Then
+            SurveyCalculator.WalkChainages(k) = Val(segmentBoxes(k).Text)
+            If SurveyCalculator.WalkChainages(k) = 0 Then
                 chainageBoxes(k).Text = ""
             Else
-                chainageBoxes(k).Text = CStr(Val(chainageBoxes(k - 1).Text) + SurveyCalculator.ब(k))
+                chainageBoxes(k).Text = CStr(Val(chainageBoxes(k - 1).Text) + SurveyCalculator.WalkChainages(k))
             End If
             k = k + 1
         Loop
@@ -718,7 +718,7 @@ Partial Public Class WalkForm
         Dim tolerance As Double
         Dim expected As Double
         Dim measured As Double
-        If SurveyCalculator.mr <> "" Then
+        If SurveyCalculator.UnitMode <> "" Then
             measured = CDbl(EndChainageTextBox.Text) / 40
             expected = SurveyCalculator.OnlineDistance / 40
         Else
@@ -729,7 +729,7 @@ Partial Public Class WalkForm
         If Math.Abs(measured - expected) <= tolerance Then
             MessageBox.Show("ความคลาดเคลื่อนอยู่ในเกณฑ์", "ผ่านเกณฑ์", MessageBoxButtons.OK, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button1)
         Else
-            If SurveyCalculator.mr = "" Then
+            If SurveyCalculator.UnitMode = "" Then
                 MessageBox.Show("ความคลาดเคลื่อนเกินเกณฑ์" & vbCrLf & "ค่าแตกต่างที่ยอมรับได้ " & vbCrLf & _
                     Format(tolerance, "0.000000") & " เส้น" & vbCrLf & vbCrLf & "ระยะที่คำนวณได้" & vbCrLf & _
                     Format(SurveyCalculator.OnlineDistance, SurveyCalculator.DisplayText) & "เส้น" & vbCrLf & vbCrLf & "ระยะที่วัดได้ต้องมีค่า " & vbCrLf & "ระหว่าง " & _

@@ -9,11 +9,11 @@ Partial Public Class MainForm
             Me.Label1.Text = "ขึ้นรูปแปลงแยก เลือกหมุดแรก "
             Me.Label2.Text = ""
             ParcelStep = 1
-            ࡘ = 1
-            ࢄ(ࡿ) = ࡿ
-            ࢀ(ࡿ) = 1
+            KeepView = 1
+            SeparateNumber(SeparateParcelCount) = SeparateParcelCount
+            SeparateVertexCount(SeparateParcelCount) = 1
             SeparateSumE = 0.0
-            ࢋ(ࡿ) = 0.0
+            SeparateArea(SeparateParcelCount) = 0.0
             SeparateSumN = 0.0
             SeparateDoubleArea = 0.0
             Me.btnCancelCommand.Visible = True
@@ -30,15 +30,15 @@ Partial Public Class MainForm
             DisableEditControls()
             Me.mnBuatPlangRamim.Checked = True
             CurrentCommand = "remain"
-            ik(ib) = 0.0
-            ij(ib) = 0.0
+            RemainLabelE(RemainParcelCount) = 0.0
+            RemainLabelN(RemainParcelCount) = 0.0
             Me.Label1.Text = "ขึ้นรูปแปลงคง เลือกหมุดแรก "
             Me.Label2.Text = ""
             ParcelStep = 1
-            ࡘ = 1
-            ic(ib) = 1
+            KeepView = 1
+            RemainVertexCount(RemainParcelCount) = 1
             RemainSumE = 0.0
-            im(ib) = 0.0
+            RemainArea(RemainParcelCount) = 0.0
             RemainSumN = 0.0
             RemainDoubleArea = 0.0
             ShowMarkers = False
@@ -55,43 +55,43 @@ Partial Public Class MainForm
             Me.Label2.Text = ""
             Select Case CurrentCommand
                 Case "total"
-                    For i = 1 To ࡱ(ࡰ)
-                        ࡴ(ࡰ, i) = 0.0
-                        ࡳ(ࡰ, i) = 0.0
+                    For i = 1 To TotalVertexCount(TotalParcelCount)
+                        TotalVertexE(TotalParcelCount, i) = 0.0
+                        TotalVertexN(TotalParcelCount, i) = 0.0
                     Next
-                    ࡱ(ࡰ) = 1
+                    TotalVertexCount(TotalParcelCount) = 1
                     TotalSumE = 0.0
-                    ࡾ(ࡰ) = 0.0
+                    TotalArea(TotalParcelCount) = 0.0
                     TotalSumN = 0.0
                     TotalDoubleArea = 0.0
                     ParcelStep = 1
                     Me.Label1.Text = "ขึ้นรูปแปลงรวม เลือกหมุดแรก "
                 Case "seperate"
-                    For i = 1 To ࢀ(ࡿ)
-                        ࢂ(ࡿ, i) = 0.0
-                        ࢁ(ࡿ, i) = 0.0
+                    For i = 1 To SeparateVertexCount(SeparateParcelCount)
+                        SeparateVertexE(SeparateParcelCount, i) = 0.0
+                        SeparateVertexN(SeparateParcelCount, i) = 0.0
                     Next
-                    ࢀ(ࡿ) = 1
+                    SeparateVertexCount(SeparateParcelCount) = 1
                     SeparateSumE = 0.0
-                    ࢋ(ࡿ) = 0.0
+                    SeparateArea(SeparateParcelCount) = 0.0
                     SeparateSumN = 0.0
                     SeparateDoubleArea = 0.0
                     ParcelStep = 1
                     Me.Label1.Text = "ขึ้นรูปแปลงแยก เลือกหมุดแรก "
                 Case "remain"
-                    For i = 1 To ic(ib)
-                        ie(ib, i) = 0.0
-                        id(ib, i) = 0.0
+                    For i = 1 To RemainVertexCount(RemainParcelCount)
+                        RemainVertexE(RemainParcelCount, i) = 0.0
+                        RemainVertexN(RemainParcelCount, i) = 0.0
                     Next
-                    ic(ib) = 1
+                    RemainVertexCount(RemainParcelCount) = 1
                     RemainSumE = 0.0
-                    im(ib) = 0.0
+                    RemainArea(RemainParcelCount) = 0.0
                     RemainSumN = 0.0
                     RemainDoubleArea = 0.0
                     ParcelStep = 1
                     Me.Label1.Text = "ขึ้นรูปแปลงคง เลือกหมุดแรก "
             End Select
-            ࡘ = 1
+            KeepView = 1
             Me.Refresh()
         End If
     End Sub
@@ -108,30 +108,30 @@ Partial Public Class MainForm
                     CurrentCommand = ""
                     Me.btnCancelCommand.Visible = False
                     Me.btnRestartParcel.Visible = False
-                    ࡘ = 1
-                    For i = 1 To ࡱ(ࡰ)
-                        ࡴ(ࡰ, i) = 0.0
-                        ࡳ(ࡰ, i) = 0.0
+                    KeepView = 1
+                    For i = 1 To TotalVertexCount(TotalParcelCount)
+                        TotalVertexE(TotalParcelCount, i) = 0.0
+                        TotalVertexN(TotalParcelCount, i) = 0.0
                     Next
-                    ࡱ(ࡰ) = 1
+                    TotalVertexCount(TotalParcelCount) = 1
                     TotalSumE = 0.0
-                    ࡾ(ࡰ) = 0.0
+                    TotalArea(TotalParcelCount) = 0.0
                     TotalSumN = 0.0
                     TotalDoubleArea = 0.0
                 Case "seperate"
                     CurrentCommand = ""
                     Me.btnCancelCommand.Visible = False
                     Me.btnRestartParcel.Visible = False
-                    For i = 1 To ࢀ(ࡿ)
-                        ࢂ(ࡿ, i) = 0.0
-                        ࢁ(ࡿ, i) = 0.0
+                    For i = 1 To SeparateVertexCount(SeparateParcelCount)
+                        SeparateVertexE(SeparateParcelCount, i) = 0.0
+                        SeparateVertexN(SeparateParcelCount, i) = 0.0
                     Next
-                    ࢀ(ࡿ) = 1
+                    SeparateVertexCount(SeparateParcelCount) = 1
                     SeparateSumE = 0.0
-                    ࢋ(ࡿ) = 0.0
+                    SeparateArea(SeparateParcelCount) = 0.0
                     SeparateSumN = 0.0
                     SeparateDoubleArea = 0.0
-                    ࡘ = 1
+                    KeepView = 1
                     Me.Label1.Text = ""
                     Me.Label2.Text = ""
                     Me.AddPointButton.Enabled = False
@@ -139,19 +139,19 @@ Partial Public Class MainForm
                     CurrentCommand = ""
                     Me.btnCancelCommand.Visible = False
                     Me.btnRestartParcel.Visible = False
-                    ࡘ = 1
-                    For i = 1 To ic(ib)
-                        ie(ib, i) = 0.0
-                        id(ib, i) = 0.0
+                    KeepView = 1
+                    For i = 1 To RemainVertexCount(RemainParcelCount)
+                        RemainVertexE(RemainParcelCount, i) = 0.0
+                        RemainVertexN(RemainParcelCount, i) = 0.0
                     Next
-                    ic(ib) = 1
+                    RemainVertexCount(RemainParcelCount) = 1
                     RemainSumE = 0.0
-                    im(ib) = 0.0
+                    RemainArea(RemainParcelCount) = 0.0
                     RemainSumN = 0.0
                     RemainDoubleArea = 0.0
             End Select
             Me.Refresh()
-            ࡘ = 1
+            KeepView = 1
         End If
 
         If CurrentCommand = "pen" Or CurrentCommand = "move" _
@@ -223,7 +223,7 @@ Partial Public Class MainForm
             Me.btnCancelCommand.Visible = False
             CurrentCommand = ""
             Me.Refresh()
-            ࡘ = 1
+            KeepView = 1
             Me.Label1.Text = ""
             Me.Label2.Text = ""
             Me.Label5.Visible = False
@@ -240,7 +240,7 @@ Partial Public Class MainForm
     Private Sub mnPen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnPen.Click
         CurrentCommand = "pen"
         DisableEditControls()
-        ࡘ = 1
+        KeepView = 1
         Me.Label1.Text = "เลือกตำแหน่งที่ต้องการ  "
         Me.Label2.Text = ""
         Me.btnCancelCommand.Visible = True
@@ -289,10 +289,10 @@ Partial Public Class MainForm
 
         For SharedLoopJ = 1 To rowCount
             If MarkerEast(SharedLoopJ, column) <> -9999.99999 And MarkerNorth(SharedLoopJ, column) <> -9999.99999 Then
-                ScreenX1 = ދ * (CanvasPicture.Width / ࡉ * (MarkerEast(SharedLoopJ, column) - ޏ))
-                ScreenY1 = ދ * (CanvasPicture.Height - CanvasPicture.Height / ࡉ * (MarkerNorth(SharedLoopJ, column) - ސ))
+                ScreenX1 = ZoomFactor * (CanvasPicture.Width / ViewSpan * (MarkerEast(SharedLoopJ, column) - ViewLeftE))
+                ScreenY1 = ZoomFactor * (CanvasPicture.Height - CanvasPicture.Height / ViewSpan * (MarkerNorth(SharedLoopJ, column) - ViewBottomN))
                 If check_detail_minute_tenthsecond = 1 Then
-                    g.DrawEllipse(BlackPenThick, CInt(ScreenX1 - ډ * 3.0), CInt(ScreenY1 - ډ * 3.0), CInt(ډ * 7.0), CInt(ډ * 7.0))
+                    g.DrawEllipse(BlackPenThick, CInt(ScreenX1 - PixelScale * 3.0), CInt(ScreenY1 - PixelScale * 3.0), CInt(PixelScale * 7.0), CInt(PixelScale * 7.0))
                 End If
                 If check_detail_second_tenthsecond = 1 Then
                     charPos = 1
@@ -313,10 +313,10 @@ Partial Public Class MainForm
                     If hasDash = True Then
                         firstPart = MarkerNames(SharedLoopJ, column).Substring(0, dashPos - 1)
                         secondPart = Mid(MarkerNames(SharedLoopJ, column), dashPos + 1, Len(MarkerNames(SharedLoopJ, column)) - dashPos)
-                        g.DrawString(firstPart, TahomaRegularSmall, BlackBrush, CSng(ScreenX1 + ډ * MarkerLabelDx(SharedLoopJ, column)), CSng(ScreenY1 + ډ * MarkerLabelDy(SharedLoopJ, column)), CenterStringFormat)
-                        g.DrawString(secondPart, TahomaRegularSmall, BlackBrush, CSng(ScreenX1 + ډ * MarkerLabelDx(SharedLoopJ, column) - ډ * 1.0), CSng(ScreenY1 + ډ * MarkerLabelDy(SharedLoopJ, column) + ډ * 10.0), CenterStringFormat)
+                        g.DrawString(firstPart, TahomaRegularSmall, BlackBrush, CSng(ScreenX1 + PixelScale * MarkerLabelDx(SharedLoopJ, column)), CSng(ScreenY1 + PixelScale * MarkerLabelDy(SharedLoopJ, column)), CenterStringFormat)
+                        g.DrawString(secondPart, TahomaRegularSmall, BlackBrush, CSng(ScreenX1 + PixelScale * MarkerLabelDx(SharedLoopJ, column) - PixelScale * 1.0), CSng(ScreenY1 + PixelScale * MarkerLabelDy(SharedLoopJ, column) + PixelScale * 10.0), CenterStringFormat)
                     Else
-                        g.DrawString(MarkerNames(SharedLoopJ, column), TahomaRegularSmall, BlackBrush, CSng(ScreenX1 + ډ * MarkerLabelDx(SharedLoopJ, column)), CSng(ScreenY1 + ډ * MarkerLabelDy(SharedLoopJ, column)), CenterStringFormat)
+                        g.DrawString(MarkerNames(SharedLoopJ, column), TahomaRegularSmall, BlackBrush, CSng(ScreenX1 + PixelScale * MarkerLabelDx(SharedLoopJ, column)), CSng(ScreenY1 + PixelScale * MarkerLabelDy(SharedLoopJ, column)), CenterStringFormat)
                     End If
                 End If
             End If
@@ -332,7 +332,7 @@ Partial Public Class MainForm
         LimitedArea = 0.0
         OnePointArea = 0.0
 
-        ࡘ = 1
+        KeepView = 1
         Me.btnCancelCommand.Visible = True
         Me.Label1.Text = "จำกัดเนื้อที่1จุด"
         Me.Label2.Text = "เลือกหมุดเเรก"

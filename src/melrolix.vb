@@ -43,27 +43,27 @@ Partial Public Class MainForm
                 ' divided by 40. With TargetX 500 and ViewRange 100, m1 gives 400 to 600, any
                 ' other mode 497.5 to 502.5.
                 If SurveyCalculator.CoordinateMode = "m1" Or SurveyCalculator.CoordinateMode = "m2" Then
-                    SurveyCalculator.ޏ = SurveyCalculator.TargetX - SurveyCalculator.ViewRange
-                    SurveyCalculator.ࡃ = SurveyCalculator.TargetX + SurveyCalculator.ViewRange
-                    SurveyCalculator.ސ = SurveyCalculator.TargetY - SurveyCalculator.ViewRange
-                    SurveyCalculator.ࡄ = SurveyCalculator.TargetY + SurveyCalculator.ViewRange
+                    SurveyCalculator.ViewLeftE = SurveyCalculator.TargetX - SurveyCalculator.ViewRange
+                    SurveyCalculator.ViewRightE = SurveyCalculator.TargetX + SurveyCalculator.ViewRange
+                    SurveyCalculator.ViewBottomN = SurveyCalculator.TargetY - SurveyCalculator.ViewRange
+                    SurveyCalculator.ViewTopN = SurveyCalculator.TargetY + SurveyCalculator.ViewRange
                 Else
-                    SurveyCalculator.ޏ = SurveyCalculator.TargetX - SurveyCalculator.ViewRange / 40
-                    SurveyCalculator.ࡃ = SurveyCalculator.TargetX + SurveyCalculator.ViewRange / 40
-                    SurveyCalculator.ސ = SurveyCalculator.TargetY - SurveyCalculator.ViewRange / 40
-                    SurveyCalculator.ࡄ = SurveyCalculator.TargetY + SurveyCalculator.ViewRange / 40
+                    SurveyCalculator.ViewLeftE = SurveyCalculator.TargetX - SurveyCalculator.ViewRange / 40
+                    SurveyCalculator.ViewRightE = SurveyCalculator.TargetX + SurveyCalculator.ViewRange / 40
+                    SurveyCalculator.ViewBottomN = SurveyCalculator.TargetY - SurveyCalculator.ViewRange / 40
+                    SurveyCalculator.ViewTopN = SurveyCalculator.TargetY + SurveyCalculator.ViewRange / 40
                 End If
-                SurveyCalculator.ࡘ = 1
-                SurveyCalculator.cpic = False
+                SurveyCalculator.KeepView = 1
+                SurveyCalculator.PanPending = False
                 SurveyCalculator.ZoomDone = False
                 ' The window is square, so both branches give the same span: 2 * ViewRange, or
                 ' ViewRange / 20 outside m1 and m2.
-                If SurveyCalculator.ࡃ - SurveyCalculator.ޏ > SurveyCalculator.ࡄ - SurveyCalculator.ސ Then
-                    SurveyCalculator.ࡉ = SurveyCalculator.ࡃ - SurveyCalculator.ޏ
+                If SurveyCalculator.ViewRightE - SurveyCalculator.ViewLeftE > SurveyCalculator.ViewTopN - SurveyCalculator.ViewBottomN Then
+                    SurveyCalculator.ViewSpan = SurveyCalculator.ViewRightE - SurveyCalculator.ViewLeftE
                 Else
-                    SurveyCalculator.ࡉ = SurveyCalculator.ࡄ - SurveyCalculator.ސ
+                    SurveyCalculator.ViewSpan = SurveyCalculator.ViewTopN - SurveyCalculator.ViewBottomN
                 End If
-                SurveyCalculator.ދ = 1
+                SurveyCalculator.ZoomFactor = 1
                 ' lastestsave (the view-history slot) is bumped before the repaint so the
                 ' redraw records the new window in its own slot.
                 SurveyCalculator.lastestsave = SurveyCalculator.lastestsave + 1
@@ -239,7 +239,7 @@ Partial Public Class MainForm
             End If
         End If
 
-        If SurveyCalculator.check = 1 Then
+        If SurveyCalculator.ShowTraverseLines = 1 Then
             ' The series, OpenBacksightName and OpenForesightName checks run only when TraverseCount is above 1, so a single
             ' series entry or a match on OpenBacksightName or OpenForesightName is not found when TraverseCount is 1 or less.
             If RoundingModule.TraverseCount > 1 Then

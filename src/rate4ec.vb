@@ -5,7 +5,7 @@ Partial Public Class MainForm
     ''' Every marker offset and size below is multiplied by this. It starts at 1, the plain pixel
     ''' size of the markers.
     ''' </summary>
-    Public ډ As Single = 1
+    Public PixelScale As Single = 1
 
     ''' <summary>
     ''' Tests one tap position (x, y) against every plotted marker and stops at the first hit. It
@@ -28,30 +28,30 @@ Partial Public Class MainForm
                 ' TiesPerSetup(i) is the item count of slot i, so a count of 0 skips that slot.
                 For k = 0 To RoundingModule.TiesPerSetup(i) - 1
                     ' The drawing position is the point's MarkerEast/MarkerNorth value scaled across the
-                    ' control size by ދ/ࡉ, plus a per-point nudge lq/lr scaled by ډ. The same
+                    ' control size by ZoomFactor/ViewSpan, plus a per-point nudge lq/lr scaled by PixelScale. The same
                     ' formula is repeated for every group, so a change here must be copied to all
                     ' of them.
-                    boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MarkerEast(k, i) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.MarkerLabelDx(k, i)
+                    boxLeft = SurveyCalculator.ZoomFactor * (CanvasPicture.Width / SurveyCalculator.ViewSpan * (RoundingModule.MarkerEast(k, i) - SurveyCalculator.ViewLeftE)) + PixelScale * SurveyCalculator.MarkerLabelDx(k, i)
                     ' The vertical term is taken from CanvasPicture.Height, so a larger MarkerNorth value gives a
                     ' smaller top, higher up the control.
-                    boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MarkerNorth(k, i) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.MarkerLabelDy(k, i)
+                    boxTop = SurveyCalculator.ZoomFactor * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ViewSpan * (RoundingModule.MarkerNorth(k, i) - SurveyCalculator.ViewBottomN)) + PixelScale * SurveyCalculator.MarkerLabelDy(k, i)
                     ' Shifting back by 6 and spanning 20 gives a tap area wider than the marker.
-                    ' For example, with ډ = 1 and a point at (100, 50), the box runs from (94, 44)
+                    ' For example, with PixelScale = 1 and a point at (100, 50), the box runs from (94, 44)
                     ' to (114, 64).
-                    boxLeft -= ډ * 6
-                    boxTop -= ډ * 6
-                    boxRight = boxLeft + ډ * 20
-                    boxBottom = boxTop + ډ * 20
+                    boxLeft -= PixelScale * 6
+                    boxTop -= PixelScale * 6
+                    boxRight = boxLeft + PixelScale * 20
+                    boxBottom = boxTop + PixelScale * 20
                     ' VB And binds tighter than Or, so each axis test reads "inside left-to-right,
-                    ' or inside right-to-left". The second form only matters when ډ is negative
+                    ' or inside right-to-left". The second form only matters when PixelScale is negative
                     ' and the box is reversed. The comparisons are strict, so a tap exactly on an
                     ' edge misses. On a hit the marker is redrawn before the outputs are set. CInt
                     ' rounds half to even and throws OverflowException if a coordinate lies
                     ' outside the Int32 range. The second draw subtracts the lq/lr nudge again, so
-                    ' it sits at the un-nudged position plus ډ.
+                    ' it sits at the un-nudged position plus PixelScale.
                     If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                        DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                        DrawWideHighlightCircle(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(k, i)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(k, i)), CInt(ډ * 9), CInt(ډ * 9))
+                        DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(PixelScale * 9), CInt(PixelScale * 9))
+                        DrawWideHighlightCircle(CInt(boxLeft + PixelScale * 1 - PixelScale * SurveyCalculator.MarkerLabelDx(k, i)), CInt(boxTop + PixelScale * 1 - PixelScale * SurveyCalculator.MarkerLabelDy(k, i)), CInt(PixelScale * 9), CInt(PixelScale * 9))
                         found = True
                         itemIndex = k
                         groupIndex = i
@@ -68,15 +68,15 @@ Partial Public Class MainForm
         ' and item 0 is never tested.
         If SurveyCalculator.PlacedPointCount > 1 Then
             For i = 1 To SurveyCalculator.PlacedPointCount - 1
-                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MarkerEast(i, 59) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.MarkerLabelDx(i, 59)
-                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MarkerNorth(i, 59) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.MarkerLabelDy(i, 59)
-                boxLeft -= ډ * 6
-                boxTop -= ډ * 6
-                boxRight = boxLeft + ډ * 20
-                boxBottom = boxTop + ډ * 20
+                boxLeft = SurveyCalculator.ZoomFactor * (CanvasPicture.Width / SurveyCalculator.ViewSpan * (RoundingModule.MarkerEast(i, 59) - SurveyCalculator.ViewLeftE)) + PixelScale * SurveyCalculator.MarkerLabelDx(i, 59)
+                boxTop = SurveyCalculator.ZoomFactor * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ViewSpan * (RoundingModule.MarkerNorth(i, 59) - SurveyCalculator.ViewBottomN)) + PixelScale * SurveyCalculator.MarkerLabelDy(i, 59)
+                boxLeft -= PixelScale * 6
+                boxTop -= PixelScale * 6
+                boxRight = boxLeft + PixelScale * 20
+                boxBottom = boxTop + PixelScale * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    DrawWideHighlightCircle(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 59)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 59)), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(PixelScale * 9), CInt(PixelScale * 9))
+                    DrawWideHighlightCircle(CInt(boxLeft + PixelScale * 1 - PixelScale * SurveyCalculator.MarkerLabelDx(i, 59)), CInt(boxTop + PixelScale * 1 - PixelScale * SurveyCalculator.MarkerLabelDy(i, 59)), CInt(PixelScale * 9), CInt(PixelScale * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 59
@@ -88,15 +88,15 @@ Partial Public Class MainForm
 
         If SurveyCalculator.PerpPointCount > 1 Then
             For i = 1 To SurveyCalculator.PerpPointCount - 1
-                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MarkerEast(i, 58) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.MarkerLabelDx(i, 58)
-                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MarkerNorth(i, 58) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.MarkerLabelDy(i, 58)
-                boxLeft -= ډ * 6
-                boxTop -= ډ * 6
-                boxRight = boxLeft + ډ * 20
-                boxBottom = boxTop + ډ * 20
+                boxLeft = SurveyCalculator.ZoomFactor * (CanvasPicture.Width / SurveyCalculator.ViewSpan * (RoundingModule.MarkerEast(i, 58) - SurveyCalculator.ViewLeftE)) + PixelScale * SurveyCalculator.MarkerLabelDx(i, 58)
+                boxTop = SurveyCalculator.ZoomFactor * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ViewSpan * (RoundingModule.MarkerNorth(i, 58) - SurveyCalculator.ViewBottomN)) + PixelScale * SurveyCalculator.MarkerLabelDy(i, 58)
+                boxLeft -= PixelScale * 6
+                boxTop -= PixelScale * 6
+                boxRight = boxLeft + PixelScale * 20
+                boxBottom = boxTop + PixelScale * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    DrawWideHighlightCircle(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 58)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 58)), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(PixelScale * 9), CInt(PixelScale * 9))
+                    DrawWideHighlightCircle(CInt(boxLeft + PixelScale * 1 - PixelScale * SurveyCalculator.MarkerLabelDx(i, 58)), CInt(boxTop + PixelScale * 1 - PixelScale * SurveyCalculator.MarkerLabelDy(i, 58)), CInt(PixelScale * 9), CInt(PixelScale * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 58
@@ -108,15 +108,15 @@ Partial Public Class MainForm
 
         If SurveyCalculator.AngDistPointCount > 1 Then
             For i = 1 To SurveyCalculator.AngDistPointCount - 1
-                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MarkerEast(i, 57) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.MarkerLabelDx(i, 57)
-                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MarkerNorth(i, 57) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.MarkerLabelDy(i, 57)
-                boxLeft -= ډ * 6
-                boxTop -= ډ * 6
-                boxRight = boxLeft + ډ * 20
-                boxBottom = boxTop + ډ * 20
+                boxLeft = SurveyCalculator.ZoomFactor * (CanvasPicture.Width / SurveyCalculator.ViewSpan * (RoundingModule.MarkerEast(i, 57) - SurveyCalculator.ViewLeftE)) + PixelScale * SurveyCalculator.MarkerLabelDx(i, 57)
+                boxTop = SurveyCalculator.ZoomFactor * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ViewSpan * (RoundingModule.MarkerNorth(i, 57) - SurveyCalculator.ViewBottomN)) + PixelScale * SurveyCalculator.MarkerLabelDy(i, 57)
+                boxLeft -= PixelScale * 6
+                boxTop -= PixelScale * 6
+                boxRight = boxLeft + PixelScale * 20
+                boxBottom = boxTop + PixelScale * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    DrawWideHighlightCircle(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 57)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 57)), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(PixelScale * 9), CInt(PixelScale * 9))
+                    DrawWideHighlightCircle(CInt(boxLeft + PixelScale * 1 - PixelScale * SurveyCalculator.MarkerLabelDx(i, 57)), CInt(boxTop + PixelScale * 1 - PixelScale * SurveyCalculator.MarkerLabelDy(i, 57)), CInt(PixelScale * 9), CInt(PixelScale * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 57
@@ -128,15 +128,15 @@ Partial Public Class MainForm
 
         If SurveyCalculator.AzDistPointCount > 1 Then
             For i = 1 To SurveyCalculator.AzDistPointCount - 1
-                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MarkerEast(i, 56) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.MarkerLabelDx(i, 56)
-                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MarkerNorth(i, 56) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.MarkerLabelDy(i, 56)
-                boxLeft -= ډ * 6
-                boxTop -= ډ * 6
-                boxRight = boxLeft + ډ * 20
-                boxBottom = boxTop + ډ * 20
+                boxLeft = SurveyCalculator.ZoomFactor * (CanvasPicture.Width / SurveyCalculator.ViewSpan * (RoundingModule.MarkerEast(i, 56) - SurveyCalculator.ViewLeftE)) + PixelScale * SurveyCalculator.MarkerLabelDx(i, 56)
+                boxTop = SurveyCalculator.ZoomFactor * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ViewSpan * (RoundingModule.MarkerNorth(i, 56) - SurveyCalculator.ViewBottomN)) + PixelScale * SurveyCalculator.MarkerLabelDy(i, 56)
+                boxLeft -= PixelScale * 6
+                boxTop -= PixelScale * 6
+                boxRight = boxLeft + PixelScale * 20
+                boxBottom = boxTop + PixelScale * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    DrawWideHighlightCircle(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 56)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 56)), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(PixelScale * 9), CInt(PixelScale * 9))
+                    DrawWideHighlightCircle(CInt(boxLeft + PixelScale * 1 - PixelScale * SurveyCalculator.MarkerLabelDx(i, 56)), CInt(boxTop + PixelScale * 1 - PixelScale * SurveyCalculator.MarkerLabelDy(i, 56)), CInt(PixelScale * 9), CInt(PixelScale * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 56
@@ -148,15 +148,15 @@ Partial Public Class MainForm
 
         If SurveyCalculator.DistDistPointCount > 1 Then
             For i = 1 To SurveyCalculator.DistDistPointCount - 1
-                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MarkerEast(i, 55) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.MarkerLabelDx(i, 55)
-                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MarkerNorth(i, 55) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.MarkerLabelDy(i, 55)
-                boxLeft -= ډ * 6
-                boxTop -= ډ * 6
-                boxRight = boxLeft + ډ * 20
-                boxBottom = boxTop + ډ * 20
+                boxLeft = SurveyCalculator.ZoomFactor * (CanvasPicture.Width / SurveyCalculator.ViewSpan * (RoundingModule.MarkerEast(i, 55) - SurveyCalculator.ViewLeftE)) + PixelScale * SurveyCalculator.MarkerLabelDx(i, 55)
+                boxTop = SurveyCalculator.ZoomFactor * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ViewSpan * (RoundingModule.MarkerNorth(i, 55) - SurveyCalculator.ViewBottomN)) + PixelScale * SurveyCalculator.MarkerLabelDy(i, 55)
+                boxLeft -= PixelScale * 6
+                boxTop -= PixelScale * 6
+                boxRight = boxLeft + PixelScale * 20
+                boxBottom = boxTop + PixelScale * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    DrawWideHighlightCircle(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 55)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 55)), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(PixelScale * 9), CInt(PixelScale * 9))
+                    DrawWideHighlightCircle(CInt(boxLeft + PixelScale * 1 - PixelScale * SurveyCalculator.MarkerLabelDx(i, 55)), CInt(boxTop + PixelScale * 1 - PixelScale * SurveyCalculator.MarkerLabelDy(i, 55)), CInt(PixelScale * 9), CInt(PixelScale * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 55
@@ -168,15 +168,15 @@ Partial Public Class MainForm
 
         If SurveyCalculator.SplitOnePointCount > 1 Then
             For i = 1 To SurveyCalculator.SplitOnePointCount - 1
-                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MarkerEast(i, 54) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.MarkerLabelDx(i, 54)
-                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MarkerNorth(i, 54) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.MarkerLabelDy(i, 54)
-                boxLeft -= ډ * 6
-                boxTop -= ډ * 6
-                boxRight = boxLeft + ډ * 20
-                boxBottom = boxTop + ډ * 20
+                boxLeft = SurveyCalculator.ZoomFactor * (CanvasPicture.Width / SurveyCalculator.ViewSpan * (RoundingModule.MarkerEast(i, 54) - SurveyCalculator.ViewLeftE)) + PixelScale * SurveyCalculator.MarkerLabelDx(i, 54)
+                boxTop = SurveyCalculator.ZoomFactor * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ViewSpan * (RoundingModule.MarkerNorth(i, 54) - SurveyCalculator.ViewBottomN)) + PixelScale * SurveyCalculator.MarkerLabelDy(i, 54)
+                boxLeft -= PixelScale * 6
+                boxTop -= PixelScale * 6
+                boxRight = boxLeft + PixelScale * 20
+                boxBottom = boxTop + PixelScale * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    DrawWideHighlightCircle(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 54)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 54)), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(PixelScale * 9), CInt(PixelScale * 9))
+                    DrawWideHighlightCircle(CInt(boxLeft + PixelScale * 1 - PixelScale * SurveyCalculator.MarkerLabelDx(i, 54)), CInt(boxTop + PixelScale * 1 - PixelScale * SurveyCalculator.MarkerLabelDy(i, 54)), CInt(PixelScale * 9), CInt(PixelScale * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 54
@@ -188,15 +188,15 @@ Partial Public Class MainForm
 
         If SurveyCalculator.SplitTwoPointCount > 1 Then
             For i = 1 To SurveyCalculator.SplitTwoPointCount - 1
-                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MarkerEast(i, 53) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.MarkerLabelDx(i, 53)
-                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MarkerNorth(i, 53) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.MarkerLabelDy(i, 53)
-                boxLeft -= ډ * 6
-                boxTop -= ډ * 6
-                boxRight = boxLeft + ډ * 20
-                boxBottom = boxTop + ډ * 20
+                boxLeft = SurveyCalculator.ZoomFactor * (CanvasPicture.Width / SurveyCalculator.ViewSpan * (RoundingModule.MarkerEast(i, 53) - SurveyCalculator.ViewLeftE)) + PixelScale * SurveyCalculator.MarkerLabelDx(i, 53)
+                boxTop = SurveyCalculator.ZoomFactor * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ViewSpan * (RoundingModule.MarkerNorth(i, 53) - SurveyCalculator.ViewBottomN)) + PixelScale * SurveyCalculator.MarkerLabelDy(i, 53)
+                boxLeft -= PixelScale * 6
+                boxTop -= PixelScale * 6
+                boxRight = boxLeft + PixelScale * 20
+                boxBottom = boxTop + PixelScale * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    DrawWideHighlightCircle(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 53)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 53)), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(PixelScale * 9), CInt(PixelScale * 9))
+                    DrawWideHighlightCircle(CInt(boxLeft + PixelScale * 1 - PixelScale * SurveyCalculator.MarkerLabelDx(i, 53)), CInt(boxTop + PixelScale * 1 - PixelScale * SurveyCalculator.MarkerLabelDy(i, 53)), CInt(PixelScale * 9), CInt(PixelScale * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 53
@@ -208,15 +208,15 @@ Partial Public Class MainForm
 
         If SurveyCalculator.IntervalPointCount > 1 Then
             For i = 1 To SurveyCalculator.IntervalPointCount - 1
-                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MarkerEast(i, 52) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.MarkerLabelDx(i, 52)
-                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MarkerNorth(i, 52) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.MarkerLabelDy(i, 52)
-                boxLeft -= ډ * 6
-                boxTop -= ډ * 6
-                boxRight = boxLeft + ډ * 20
-                boxBottom = boxTop + ډ * 20
+                boxLeft = SurveyCalculator.ZoomFactor * (CanvasPicture.Width / SurveyCalculator.ViewSpan * (RoundingModule.MarkerEast(i, 52) - SurveyCalculator.ViewLeftE)) + PixelScale * SurveyCalculator.MarkerLabelDx(i, 52)
+                boxTop = SurveyCalculator.ZoomFactor * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ViewSpan * (RoundingModule.MarkerNorth(i, 52) - SurveyCalculator.ViewBottomN)) + PixelScale * SurveyCalculator.MarkerLabelDy(i, 52)
+                boxLeft -= PixelScale * 6
+                boxTop -= PixelScale * 6
+                boxRight = boxLeft + PixelScale * 20
+                boxBottom = boxTop + PixelScale * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    DrawWideHighlightCircle(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 52)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 52)), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(PixelScale * 9), CInt(PixelScale * 9))
+                    DrawWideHighlightCircle(CInt(boxLeft + PixelScale * 1 - PixelScale * SurveyCalculator.MarkerLabelDx(i, 52)), CInt(boxTop + PixelScale * 1 - PixelScale * SurveyCalculator.MarkerLabelDy(i, 52)), CInt(PixelScale * 9), CInt(PixelScale * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 52
@@ -228,15 +228,15 @@ Partial Public Class MainForm
 
         If SurveyCalculator.WalkPointCount > 1 Then
             For i = 1 To SurveyCalculator.WalkPointCount - 1
-                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MarkerEast(i, 51) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.MarkerLabelDx(i, 51)
-                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MarkerNorth(i, 51) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.MarkerLabelDy(i, 51)
-                boxLeft -= ډ * 6
-                boxTop -= ډ * 6
-                boxRight = boxLeft + ډ * 20
-                boxBottom = boxTop + ډ * 20
+                boxLeft = SurveyCalculator.ZoomFactor * (CanvasPicture.Width / SurveyCalculator.ViewSpan * (RoundingModule.MarkerEast(i, 51) - SurveyCalculator.ViewLeftE)) + PixelScale * SurveyCalculator.MarkerLabelDx(i, 51)
+                boxTop = SurveyCalculator.ZoomFactor * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ViewSpan * (RoundingModule.MarkerNorth(i, 51) - SurveyCalculator.ViewBottomN)) + PixelScale * SurveyCalculator.MarkerLabelDy(i, 51)
+                boxLeft -= PixelScale * 6
+                boxTop -= PixelScale * 6
+                boxRight = boxLeft + PixelScale * 20
+                boxBottom = boxTop + PixelScale * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    DrawWideHighlightCircle(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 51)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 51)), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(PixelScale * 9), CInt(PixelScale * 9))
+                    DrawWideHighlightCircle(CInt(boxLeft + PixelScale * 1 - PixelScale * SurveyCalculator.MarkerLabelDx(i, 51)), CInt(boxTop + PixelScale * 1 - PixelScale * SurveyCalculator.MarkerLabelDy(i, 51)), CInt(PixelScale * 9), CInt(PixelScale * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 51
@@ -250,15 +250,15 @@ Partial Public Class MainForm
         ' already tests one item.
         If SurveyCalculator.KnownPointCount > 0 Then
             For i = 1 To SurveyCalculator.KnownPointCount
-                boxLeft = SurveyCalculator.ދ * (CanvasPicture.Width / SurveyCalculator.ࡉ * (RoundingModule.MarkerEast(i, 50) - SurveyCalculator.ޏ)) + ډ * SurveyCalculator.MarkerLabelDx(i, 50)
-                boxTop = SurveyCalculator.ދ * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ࡉ * (RoundingModule.MarkerNorth(i, 50) - SurveyCalculator.ސ)) + ډ * SurveyCalculator.MarkerLabelDy(i, 50)
-                boxLeft -= ډ * 6
-                boxTop -= ډ * 6
-                boxRight = boxLeft + ډ * 20
-                boxBottom = boxTop + ډ * 20
+                boxLeft = SurveyCalculator.ZoomFactor * (CanvasPicture.Width / SurveyCalculator.ViewSpan * (RoundingModule.MarkerEast(i, 50) - SurveyCalculator.ViewLeftE)) + PixelScale * SurveyCalculator.MarkerLabelDx(i, 50)
+                boxTop = SurveyCalculator.ZoomFactor * (CanvasPicture.Height - CanvasPicture.Height / SurveyCalculator.ViewSpan * (RoundingModule.MarkerNorth(i, 50) - SurveyCalculator.ViewBottomN)) + PixelScale * SurveyCalculator.MarkerLabelDy(i, 50)
+                boxLeft -= PixelScale * 6
+                boxTop -= PixelScale * 6
+                boxRight = boxLeft + PixelScale * 20
+                boxBottom = boxTop + PixelScale * 20
                 If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
-                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(ډ * 9), CInt(ډ * 9))
-                    DrawWideHighlightCircle(CInt(boxLeft + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDx(i, 50)), CInt(boxTop + ډ * 1 - ډ * SurveyCalculator.MarkerLabelDy(i, 50)), CInt(ډ * 9), CInt(ډ * 9))
+                    DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(PixelScale * 9), CInt(PixelScale * 9))
+                    DrawWideHighlightCircle(CInt(boxLeft + PixelScale * 1 - PixelScale * SurveyCalculator.MarkerLabelDx(i, 50)), CInt(boxTop + PixelScale * 1 - PixelScale * SurveyCalculator.MarkerLabelDy(i, 50)), CInt(PixelScale * 9), CInt(PixelScale * 9))
                     found = True
                     itemIndex = i
                     groupIndex = 50

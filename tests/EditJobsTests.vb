@@ -45,9 +45,9 @@ Public Class EditJobsTests
         SurveyCalculator.MarkerLabelDy(0, 1) = 0
         RoundingModule.CombinedScaleFactor = 1
         For slot = 1 To 3 ' the parcels' active flags, as Form3_Load sets them once the licence passes
-            SurveyCalculator.iu(slot) = 1 : SurveyCalculator.it(slot) = 1 : SurveyCalculator.ࢠ(slot) = 1
+            SurveyCalculator.TotalActive(slot) = 1 : SurveyCalculator.SeparateActive(slot) = 1 : SurveyCalculator.RemainActive(slot) = 1
         Next
-        SurveyCalculator.ࡰ = 1 : SurveyCalculator.ࡿ = 1 : SurveyCalculator.ib = 1
+        SurveyCalculator.TotalParcelCount = 1 : SurveyCalculator.SeparateParcelCount = 1 : SurveyCalculator.RemainParcelCount = 1
         SurveyCalculator.DisplayText = "0.000"
         form = MapDriver.Map()
         panelShown = form.pnlInput.Visible
@@ -60,9 +60,9 @@ Public Class EditJobsTests
         form.pnlInput.Visible = panelShown
         SurveyCalculator.KnownPointCount = 0
         RoundingModule.TieSetupCount = 0
-        SurveyCalculator.ࡰ = 1 : SurveyCalculator.ࡿ = 1 : SurveyCalculator.ib = 1
+        SurveyCalculator.TotalParcelCount = 1 : SurveyCalculator.SeparateParcelCount = 1 : SurveyCalculator.RemainParcelCount = 1
         SurveyCalculator.TotalSumE = 0 : SurveyCalculator.TotalSumN = 0 : SurveyCalculator.TotalDoubleArea = 0
-        SurveyCalculator.selectlang(1) = 1
+        SurveyCalculator.TotalSelectable(1) = 1
         SurveyCalculator.ParcelStep = 0
         SurveyCalculator.DeletedCount = 1
         form.menuTotal.Checked = False : form.mnBuatPlangSeparate.Checked = False : form.mnBuatPlangRamim.Checked = False
@@ -145,7 +145,7 @@ Public Class EditJobsTests
         Assert.InRange(SurveyCalculator.MarkerLabelDy(2, 50), 29, 31)
         MapDriver.ClickOn(form.btnCancelCommand)
         ' a tap where the label now stands finds B; its old place finds nothing
-        Assert.StartsWith("หมุด B |", Info(East(B) - 40 * SurveyCalculator.ࡉ / form.CanvasPicture.Width / SurveyCalculator.ދ, North(B) - 30 * SurveyCalculator.ࡉ / form.CanvasPicture.Height / SurveyCalculator.ދ))
+        Assert.StartsWith("หมุด B |", Info(East(B) - 40 * SurveyCalculator.ViewSpan / form.CanvasPicture.Width / SurveyCalculator.ZoomFactor, North(B) - 30 * SurveyCalculator.ViewSpan / form.CanvasPicture.Height / SurveyCalculator.ZoomFactor))
         Assert.Equal(" | ", Info(East(B), North(B)))
         Dim file = System.IO.Path.GetTempFileName()
         Try
@@ -203,16 +203,16 @@ Public Class EditJobsTests
     Public Sub SeparateAndRemainingParcelsAddUpToTheTotalParcel()
         Assert.Equal({"ต้องขึ้นรูปแปลงรวมก่อน"}, FormDriver.Answering(Sub() form.mnBuatPlangSeparate.PerformClick()))
         BuildParcels()
-        Assert.Equal(1600, SurveyCalculator.ࡾ(1), 6)
-        Assert.Equal("1 ไร่  ", SurveyCalculator.FormatLandArea(SurveyCalculator.ࡾ(1)))
+        Assert.Equal(1600, SurveyCalculator.TotalArea(1), 6)
+        Assert.Equal("1 ไร่  ", SurveyCalculator.FormatLandArea(SurveyCalculator.TotalArea(1)))
         Assert.Equal("1-0-00", SurveyCalculator.AreaDashText)
-        Assert.Equal(400, SurveyCalculator.ࢋ(1), 6)
-        Assert.Equal(400, SurveyCalculator.ࢋ(2), 6)
-        Assert.Equal(800, SurveyCalculator.im(1), 6)
-        Assert.Equal("แปลงคง | เนื้อที่=2 งาน  ", Info(SurveyCalculator.ik(1), SurveyCalculator.ij(1)))
+        Assert.Equal(400, SurveyCalculator.SeparateArea(1), 6)
+        Assert.Equal(400, SurveyCalculator.SeparateArea(2), 6)
+        Assert.Equal(800, SurveyCalculator.RemainArea(1), 6)
+        Assert.Equal("แปลงคง | เนื้อที่=2 งาน  ", Info(SurveyCalculator.RemainLabelE(1), SurveyCalculator.RemainLabelN(1)))
         Assert.Equal("", SurveyCalculator.CurrentCommand)
         Assert.True(form.mnBuatPlangRamim.Checked)
-        Assert.Equal("แปลงที่ 2 | เนื้อที่=1 งาน  ", Info(SurveyCalculator.ࢉ(2), SurveyCalculator.ia(2)))
+        Assert.Equal("แปลงที่ 2 | เนื้อที่=1 งาน  ", Info(SurveyCalculator.SeparateLabelE(2), SurveyCalculator.SeparateLabelN(2)))
     End Sub
 
     <Fact>
@@ -223,15 +223,15 @@ Public Class EditJobsTests
                                          End Sub)
         Assert.Equal({"เนื้อที่เป็น 0 ขึ้นรูปใหม่อีกครั้ง"}, shown)
         Assert.Equal(1, SurveyCalculator.ParcelStep)
-        Assert.Equal(1, SurveyCalculator.ࡰ)
+        Assert.Equal(1, SurveyCalculator.TotalParcelCount)
         Assert.Equal({"ได้รูปครบแล้ว"}, FormDriver.Answering(Sub() Tap(A, B, C, A)))
-        Assert.Equal(800, SurveyCalculator.ࡾ(1), 6)
+        Assert.Equal(800, SurveyCalculator.TotalArea(1), 6)
     End Sub
 
     <Fact>
     Public Sub ParcelIsRenumberedGivenItsLandNumberAndDeleted()
         BuildParcels()
-        Dim labelE = SurveyCalculator.ࢉ(1), labelN = SurveyCalculator.ia(1)
+        Dim labelE = SurveyCalculator.SeparateLabelE(1), labelN = SurveyCalculator.SeparateLabelN(1)
         form.menuItem27.PerformClick()
         MapDriver.Tap(form, labelE, labelN)
         Assert.Equal("(เดิม  1)", form.lblField2.Text)
@@ -245,9 +245,9 @@ Public Class EditJobsTests
         Assert.Equal("แปลงที่ 7 เลขที่ดิน 12 หน้าสำรวจ 34 | เนื้อที่=1 งาน  ", Info(labelE, labelN))
         form.menuItem28.PerformClick()
         Assert.Equal({"ลบแปลงแยกที่ 7"}, FormDriver.Answering(DialogResult.No, Sub() MapDriver.Tap(form, labelE, labelN)))
-        Assert.Equal(1, SurveyCalculator.it(1))
+        Assert.Equal(1, SurveyCalculator.SeparateActive(1))
         Assert.Equal({"ลบแปลงแยกที่ 7"}, FormDriver.Answering(DialogResult.Yes, Sub() MapDriver.Tap(form, labelE, labelN)))
-        Assert.Equal(0, SurveyCalculator.it(1))
+        Assert.Equal(0, SurveyCalculator.SeparateActive(1))
         MapDriver.ClickOn(form.btnCancelCommand)
         Assert.Equal(" | ", Info(labelE, labelN))
     End Sub
@@ -258,23 +258,23 @@ Public Class EditJobsTests
         Assert.False(form.renamePlotMenu.Enabled)
         Assert.False(form.askDistanceMenu.Enabled)
         Tap(A, B)
-        Assert.Equal(3, SurveyCalculator.ࡱ(1))
+        Assert.Equal(3, SurveyCalculator.TotalVertexCount(1))
         MapDriver.ClickOn(form.btnRestartParcel)
-        Assert.Equal(1, SurveyCalculator.ࡱ(1))
+        Assert.Equal(1, SurveyCalculator.TotalVertexCount(1))
         Assert.Equal(1, SurveyCalculator.ParcelStep)
         Assert.Equal("ขึ้นรูปแปลงรวม เลือกหมุดแรก ", form.label1.Text)
         Tap(C, D)
         MapDriver.ClickOn(form.btnCancelCommand)
         Assert.Equal("", SurveyCalculator.CurrentCommand)
-        Assert.Equal(1, SurveyCalculator.ࡱ(1))
+        Assert.Equal(1, SurveyCalculator.TotalVertexCount(1))
         Assert.Equal(0.0, SurveyCalculator.TotalDoubleArea)
         Assert.False(form.btnCancelCommand.Visible)
         Assert.True(form.renamePlotMenu.Enabled)
         form.mnBuatPlangSeparate.PerformClick() ' menuTotal stays checked once the total was begun
         Tap(A, B)
-        Assert.Equal(3, SurveyCalculator.ࢀ(1))
+        Assert.Equal(3, SurveyCalculator.SeparateVertexCount(1))
         MapDriver.ClickOn(form.restartButton) ' restarts the running command at its first step
-        Assert.Equal(1, SurveyCalculator.ࢀ(1))
+        Assert.Equal(1, SurveyCalculator.SeparateVertexCount(1))
         Assert.Equal(1, SurveyCalculator.ParcelStep)
         Assert.Equal("seperate", SurveyCalculator.CurrentCommand)
     End Sub
@@ -287,12 +287,12 @@ Public Class EditJobsTests
                       Dim p = MapDriver.ScreenOf(form, east, north)
                       Return form.HitTestParcel(p.X + 2, p.Y + 2, index, kind, True)
                   End Function
-        Assert.True(hit(SurveyCalculator.ik(1), SurveyCalculator.ij(1)))
+        Assert.True(hit(SurveyCalculator.RemainLabelE(1), SurveyCalculator.RemainLabelN(1)))
         Assert.Equal({1, 3}, {index, kind})
-        Assert.True(hit(SurveyCalculator.ࢉ(2), SurveyCalculator.ia(2)))
+        Assert.True(hit(SurveyCalculator.SeparateLabelE(2), SurveyCalculator.SeparateLabelN(2)))
         Assert.Equal({2, 2}, {index, kind})
-        SurveyCalculator.it(2) = 0 ' a deleted parcel is no longer found, and the outputs stay
-        Assert.False(hit(SurveyCalculator.ࢉ(2), SurveyCalculator.ia(2)))
+        SurveyCalculator.SeparateActive(2) = 0 ' a deleted parcel is no longer found, and the outputs stay
+        Assert.False(hit(SurveyCalculator.SeparateLabelE(2), SurveyCalculator.SeparateLabelN(2)))
         Assert.Equal({2, 2}, {index, kind})
         Assert.False(hit(East(E) + 0.3, North(E) + 0.3))
     End Sub

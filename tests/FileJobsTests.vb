@@ -19,18 +19,18 @@ Public Class FileJobsTests
         RoundingModule.MarkerNames(2, 59) = "X2" : RoundingModule.MarkerNorth(2, 59) = -9999.99999 : RoundingModule.MarkerEast(2, 59) = -9999.99999
         RoundingModule.MarkerNames(3, 59) = "X3" : RoundingModule.MarkerNorth(3, 59) = 1020.125 : RoundingModule.MarkerEast(3, 59) = 1080.0626
         SurveyCalculator.PlacedPointCount = 4
-        SurveyCalculator.ࡘ = 0
+        SurveyCalculator.KeepView = 0
         map.Refresh()
     End Sub
 
     ' Everything the survey file (F1) holds for this job, field by field.
     Private Shared Function JobFields() As List(Of Object)
         Dim f As New List(Of Object) From {
-            SurveyCalculator.ࡉ, SurveyCalculator.ދ, SurveyCalculator.ޏ, SurveyCalculator.ސ, SurveyCalculator.ࡃ, SurveyCalculator.ࡄ,
+            SurveyCalculator.ViewSpan, SurveyCalculator.ZoomFactor, SurveyCalculator.ViewLeftE, SurveyCalculator.ViewBottomN, SurveyCalculator.ViewRightE, SurveyCalculator.ViewTopN,
             RoundingModule.KFactorText, RoundingModule.MeanHeightText, RoundingModule.CombinedScaleFactor,
-            RoundingModule.TraverseKind, RoundingModule.SideShotFlag, SurveyCalculator.क़, RoundingModule.ClosedBacksightName, RoundingModule.ClosedStartAzimuth,
+            RoundingModule.TraverseKind, RoundingModule.SideShotFlag, SurveyCalculator.TraverseCoordsOnly, RoundingModule.ClosedBacksightName, RoundingModule.ClosedStartAzimuth,
             RoundingModule.ClosedStartN, RoundingModule.ClosedStartE, RoundingModule.TraverseCount, RoundingModule.SideShotStationCount, RoundingModule.TieSetupCount,
-            SurveyCalculator.PlacedPointCount, SurveyCalculator.KnownPointCount, SurveyCalculator.ࡰ, SurveyCalculator.ࡿ, SurveyCalculator.ib}
+            SurveyCalculator.PlacedPointCount, SurveyCalculator.KnownPointCount, SurveyCalculator.TotalParcelCount, SurveyCalculator.SeparateParcelCount, SurveyCalculator.RemainParcelCount}
         For i = 0 To RoundingModule.TraverseCount - 1
             f.AddRange({RoundingModule.TraverseNames(i), RoundingModule.TraverseAngles(i), RoundingModule.TraverseDistances(i), RoundingModule.TraverseNorth(i),
                         RoundingModule.TraverseEast(i), RoundingModule.TraverseAzimuths(i), SurveyCalculator.TraverseLabelDx(i), SurveyCalculator.TraverseLabelDy(i)})
@@ -56,7 +56,7 @@ Public Class FileJobsTests
 
     Private Shared Function Drawing(ByVal map As MainForm) As Bitmap
         map.Refresh()
-        Return New Bitmap(CType(GetType(MainForm).GetField("ڍ", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(map), Bitmap))
+        Return New Bitmap(CType(GetType(MainForm).GetField("MapBitmap", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(map), Bitmap))
     End Function
 
     Private Shared Function SameImage(ByVal a As Bitmap, ByVal b As Bitmap) As Boolean

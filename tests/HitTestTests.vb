@@ -33,7 +33,7 @@ Public Class HitTestTests
             map.Refresh()
             Application.DoEvents()
             Dim p As System.Drawing.Point = MapDriver.ScreenOf(map, east, north)
-            If atName Then p.Offset(CInt(map.ډ * 11), CInt(map.ډ * 9))
+            If atName Then p.Offset(CInt(map.PixelScale * 11), CInt(map.PixelScale * 9))
 
             map.label1.Text = ""
             MapDriver.TapAt(map, New System.Drawing.Point(p.X + 2, p.Y + 2))

@@ -9,7 +9,7 @@ Imports lanrenix
 Friend Module MapDriver
     Public Function Map() As MainForm
         Dim form As MainForm = lanrenix.My.MyProject.Forms.MainForm
-        SurveyCalculator.ࡘ = 0 ' the next paint fits the view to the data the test holds
+        SurveyCalculator.KeepView = 0 ' the next paint fits the view to the data the test holds
         If Not form.Visible Then FormDriver.Answering(Sub() form.Show())
         Application.DoEvents()
         Return form
@@ -18,8 +18,8 @@ Friend Module MapDriver
     ''' <summary>Where the paint and the hit tests put the world point (E, N) on the form.</summary>
     Public Function ScreenOf(ByVal form As MainForm, ByVal east As Double, ByVal north As Double) As System.Drawing.Point
         Dim width As Double = form.CanvasPicture.Width, height As Double = form.CanvasPicture.Height
-        Return New System.Drawing.Point(CInt(SurveyCalculator.ދ * (width / SurveyCalculator.ࡉ * (east - SurveyCalculator.ޏ))),
-                         CInt(SurveyCalculator.ދ * (height - height / SurveyCalculator.ࡉ * (north - SurveyCalculator.ސ))))
+        Return New System.Drawing.Point(CInt(SurveyCalculator.ZoomFactor * (width / SurveyCalculator.ViewSpan * (east - SurveyCalculator.ViewLeftE))),
+                         CInt(SurveyCalculator.ZoomFactor * (height - height / SurveyCalculator.ViewSpan * (north - SurveyCalculator.ViewBottomN))))
     End Function
 
     ''' <summary>A tap (pen down, then up) at the form position p.</summary>

@@ -11,7 +11,7 @@ Public Class NavigationTests
     <InlineData("SideShotMenuItem", "doa", "Button1", True)>
     <InlineData("DetailMenuItem", "detail", "CloseButton", True)>
     <InlineData("KnownCoordinatesMenuItem", "ค่าพิกัดฉาก", "CloseButton", True)>
-    <InlineData("Ԍ", "WalkForm", "CloseButton", True)>
+    <InlineData("WalkFormMenuItem", "WalkForm", "CloseButton", True)>
     <InlineData("btncacculator", "Calculator", "CloseButton", False)>
     <InlineData("HelpMenuItem", "HelpForm", "CloseButton", False)>
     <InlineData("infoMenuItem", "HelpForm", "CloseButton", True)>
@@ -65,13 +65,13 @@ Public Class NavigationTests
     <Fact>
     Public Sub BackToTraverseEntryIsRefusedOnceTheTraverseIsComputed()
         Dim map As MainForm = MapDriver.Map()
-        SurveyCalculator.no1data = 0
+        SurveyCalculator.TraverseReentryAllowed = 0
         Try
             Dim shown = FormDriver.Answering(Sub() map.backMenuItem.PerformClick())
             Assert.Equal({"คำนวณวงรอบแล้ว ไม่สามารถป้อนวงรอบเก่าได้"}, shown)
             Assert.True(map.Visible)
         Finally
-            SurveyCalculator.no1data = 1
+            SurveyCalculator.TraverseReentryAllowed = 1
         End Try
     End Sub
 

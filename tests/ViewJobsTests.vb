@@ -42,7 +42,7 @@ Public Class ViewJobsTests
     End Sub
 
     Private Function Canvas() As Bitmap
-        Return CType(GetType(MainForm).GetField("ڍ", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form), Bitmap)
+        Return CType(GetType(MainForm).GetField("MapBitmap", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form), Bitmap)
     End Function
 
     ''' <summary>How many pixels of the drawn map in the box (dx1..dx2, dy1..dy2) around the world point are not white.</summary>
@@ -68,7 +68,7 @@ Public Class ViewJobsTests
     End Sub
 
     Private Function View() As Double()
-        Return {SurveyCalculator.ࡉ, SurveyCalculator.ދ, SurveyCalculator.ޏ, SurveyCalculator.ސ}
+        Return {SurveyCalculator.ViewSpan, SurveyCalculator.ZoomFactor, SurveyCalculator.ViewLeftE, SurveyCalculator.ViewBottomN}
     End Function
 
     <Fact>
@@ -93,14 +93,14 @@ Public Class ViewJobsTests
         RoundingModule.MarkerNames(0, 1) = "D1" : RoundingModule.MarkerEast(0, 1) = 5000 : RoundingModule.MarkerNorth(0, 1) = 3000
         RoundingModule.MarkerNames(1, 1) = "D2" : RoundingModule.MarkerEast(1, 1) = 5100 : RoundingModule.MarkerNorth(1, 1) = 3100
         form.Refresh()
-        Assert.Equal(100 * 5 / 3, SurveyCalculator.ࡉ, 6) ' the data's 100 m padded by a third on each side
+        Assert.Equal(100 * 5 / 3, SurveyCalculator.ViewSpan, 6) ' the data's 100 m padded by a third on each side
         AssertNear(Centre(), MapDriver.ScreenOf(form, 5050, 3050))
     End Sub
 
     <Fact>
     Public Sub J10_DisplayOptionsAndPresetsSwitchTheLayersTheyName()
         MapDriver.ClickOn(form.MenuItem61) ' "แปลงรวม": traverse lines and names and tie lines off; circles, mark names, parcels on
-        Assert.Equal({0, 0, 0, 1, 1, 1}, {SurveyCalculator.check, SurveyCalculator.check2, SurveyCalculator.check3, SurveyCalculator.check_detail_minute_tenthsecond, SurveyCalculator.check_detail_second_tenthsecond, SurveyCalculator.check_tenthsecond})
+        Assert.Equal({0, 0, 0, 1, 1, 1}, {SurveyCalculator.ShowTraverseLines, SurveyCalculator.ShowTraverseNames, SurveyCalculator.ShowTieLines, SurveyCalculator.check_detail_minute_tenthsecond, SurveyCalculator.check_detail_second_tenthsecond, SurveyCalculator.check_tenthsecond})
         form.Refresh()
         Assert.Equal(0, Inked(2050, 1000, -3, 3, -2, 2)) ' traverse line
         Assert.Equal(0, Inked(2100, 1000, 6, 18, 6, 16)) ' traverse name (MenuItem48 "ชื่อหมุดวงรอบ")
@@ -153,19 +153,19 @@ Public Class ViewJobsTests
         AssertNear(Centre(), MapDriver.ScreenOf(form, middle(0), middle(1)))
         Dim span As Double = MapDriver.ScreenOf(form, 2100, 1000).X - MapDriver.ScreenOf(form, 2000, 1000).X
         MapDriver.ClickOn(form.btnin)
-        Assert.Equal(1.2, SurveyCalculator.ދ, 6)
+        Assert.Equal(1.2, SurveyCalculator.ZoomFactor, 6)
         AssertNear(Centre(), MapDriver.ScreenOf(form, middle(0), middle(1)))
         Assert.InRange(MapDriver.ScreenOf(form, 2100, 1000).X - MapDriver.ScreenOf(form, 2000, 1000).X, span * 1.2 - 2, span * 1.2 + 2)
         form.zoomOutMenuItem.PerformClick()
         form.zoomOutMenuItem.PerformClick()
         form.zoomOutMenuItem.PerformClick()
         form.zoomOutMenuItem.PerformClick()
-        Assert.Equal(0.4, SurveyCalculator.ދ, 6)
+        Assert.Equal(0.4, SurveyCalculator.ZoomFactor, 6)
         AssertNear(Centre(), MapDriver.ScreenOf(form, middle(0), middle(1)))
         MapDriver.ClickOn(form.btnout)
-        Assert.Equal(0.2, SurveyCalculator.ދ, 6)
+        Assert.Equal(0.2, SurveyCalculator.ZoomFactor, 6)
         MapDriver.ClickOn(form.btnout) ' below 0.4 zoom out does nothing
-        Assert.Equal(0.2, SurveyCalculator.ދ, 6)
+        Assert.Equal(0.2, SurveyCalculator.ZoomFactor, 6)
     End Sub
 
     <Fact>
@@ -173,7 +173,7 @@ Public Class ViewJobsTests
         MapDriver.ClickOn(form.btnbox)
         Assert.Equal("zoom", SurveyCalculator.ToolMode)
         Assert.Equal("เลือกมุมบนซ้ายของสี่เหลี่ยม", form.ZoomLabel.Text)
-        Dim before As Double = SurveyCalculator.ࡉ
+        Dim before As Double = SurveyCalculator.ViewSpan
         Dim corner As Point = MapDriver.ScreenOf(form, 2100, 1100)
         Dim start As New Point(corner.X - 20, corner.Y - 20), finish As New Point(corner.X + 40, corner.Y + 20)
         MapDriver.Raise(form, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, start.X, start.Y, 0))
@@ -182,26 +182,26 @@ Public Class ViewJobsTests
         Assert.Equal("", SurveyCalculator.ToolMode)
         Assert.False(form.ZoomLabel.Visible)
         ' the larger side (60 px) becomes the canvas width; the rectangle's middle, 10 px right of P3, the canvas middle
-        Assert.Equal(before * 60 / form.CanvasPicture.Width, SurveyCalculator.ࡉ, 6)
+        Assert.Equal(before * 60 / form.CanvasPicture.Width, SurveyCalculator.ViewSpan, 6)
         Dim p3 As Point = MapDriver.ScreenOf(form, 2100, 1100)
         AssertNear(New Point(Centre().X - CInt(10 * form.CanvasPicture.Width / 60), Centre().Y), p3)
     End Sub
 
     <Fact>
     Public Sub J13_ArrowKeysAndArrowButtonsPanByAFifthOfTheirStep()
-        Dim left0 As Double = SurveyCalculator.ޏ, bottom0 As Double = SurveyCalculator.ސ
-        Dim metresPerPixel As Double = SurveyCalculator.ࡉ / SurveyCalculator.ދ / form.CanvasPicture.Width
+        Dim left0 As Double = SurveyCalculator.ViewLeftE, bottom0 As Double = SurveyCalculator.ViewBottomN
+        Dim metresPerPixel As Double = SurveyCalculator.ViewSpan / SurveyCalculator.ZoomFactor / form.CanvasPicture.Width
         MapDriver.Raise(form, "OnKeyDown", New KeyEventArgs(Keys.Left))
-        Assert.Equal(left0 + 20 * metresPerPixel, SurveyCalculator.ޏ, 6) ' one handler on KeyDown: one step
+        Assert.Equal(left0 + 20 * metresPerPixel, SurveyCalculator.ViewLeftE, 6) ' one handler on KeyDown: one step
         MapDriver.Raise(form, "OnKeyDown", New KeyEventArgs(Keys.Right))
-        Assert.Equal(left0, SurveyCalculator.ޏ, 6)
+        Assert.Equal(left0, SurveyCalculator.ViewLeftE, 6)
         MapDriver.ClickOn(form.btnup)
-        Assert.True(SurveyCalculator.ސ < bottom0)
+        Assert.True(SurveyCalculator.ViewBottomN < bottom0)
         MapDriver.ClickOn(form.btndown)
-        Assert.Equal(bottom0, SurveyCalculator.ސ, 6)
+        Assert.Equal(bottom0, SurveyCalculator.ViewBottomN, 6)
         MapDriver.ClickOn(form.btnleft)
         MapDriver.ClickOn(form.btnright)
-        Assert.Equal(left0, SurveyCalculator.ޏ, 6)
+        Assert.Equal(left0, SurveyCalculator.ViewLeftE, 6)
     End Sub
 
     <Fact>
@@ -210,7 +210,7 @@ Public Class ViewJobsTests
         form.zoomInMenuItem.PerformClick()
         Dim zoomed As Double() = View()
         MapDriver.Raise(form, "OnKeyDown", New KeyEventArgs(Keys.Up))
-        Assert.NotEqual(zoomed(3), SurveyCalculator.ސ)
+        Assert.NotEqual(zoomed(3), SurveyCalculator.ViewBottomN)
         MapDriver.ClickOn(form.btnbackview)
         Assert.Equal(zoomed, View())
         MapDriver.ClickOn(form.btnbackview)
@@ -228,8 +228,8 @@ Public Class ViewJobsTests
         SurveyCalculator.lastestsave = 28
         form.zoomInMenuItem.PerformClick()
         Assert.Equal(1, SurveyCalculator.lastestsave)
-        Assert.Equal(SurveyCalculator.ދ, SurveyCalculator.usepicHistory(1))
-        Assert.Equal(SurveyCalculator.ޏ, SurveyCalculator.originXHistory(1))
+        Assert.Equal(SurveyCalculator.ZoomFactor, SurveyCalculator.usepicHistory(1))
+        Assert.Equal(SurveyCalculator.ViewLeftE, SurveyCalculator.originXHistory(1))
     End Sub
 
     <Fact>
@@ -288,7 +288,7 @@ Public Class ViewJobsTests
     Public Sub J18_ScreenCoordinatesReadBackTheWorldPointUnderTheTap()
         MapDriver.ClickOn(form.btnScreenCoordinates)
         Assert.Equal("xy", SurveyCalculator.CurrentCommand)
-        Dim pixel As Double = SurveyCalculator.ࡉ / SurveyCalculator.ދ / form.CanvasPicture.Width
+        Dim pixel As Double = SurveyCalculator.ViewSpan / SurveyCalculator.ZoomFactor / form.CanvasPicture.Width
         For Each point In {New Double() {2000, 1000}, New Double() {2075, 1020}}
             MapDriver.TapAt(form, MapDriver.ScreenOf(form, point(0), point(1)))
             Assert.Equal("พิกัดหน้าจอ", form.label1.Text)

@@ -45,7 +45,7 @@ Public Class WalkTests
             Assert.Equal(1048, lanrenix.RoundingModule.MarkerNorth(3, 51), 6)
             Assert.Equal(2064, lanrenix.RoundingModule.MarkerEast(3, 51), 6)
             Dim map = lanrenix.My.Forms.MainForm
-            Assert.True(map.Ԍ.Checked)
+            Assert.True(map.WalkFormMenuItem.Checked)
             Assert.True(map.Visible)
             Assert.False(form.Visible)
         Finally
