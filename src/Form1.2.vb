@@ -86,7 +86,7 @@ Partial Public Class MainForm
                     ' becomes "2.5000" or "4000.000".
                     If lblScale.Text = "x 1" Then
                         label2.Text = "ระยะ " & Format(SurveyCalculator.AskDistance, SurveyCalculator.DisplayText) & "    ภาคทิศ " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AskDistAzAzimuth * 180 / 3.14159265358979)
-                    ElseIf SurveyCalculator.ScaleUnit = xb9d8bb5e6df032aa.StringDecoder.Decode("appa", 1527648131) Then
+                    ElseIf SurveyCalculator.ScaleUnit = xb9d8bb5e6df032aa.ResourceStrings.GetString("appa", 1527648131) Then
                         label2.Text = "ระยะ " & Format(SurveyCalculator.AskDistance / 40, "0.0000") & "    ภาคทิศ " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AskDistAzAzimuth * 180 / 3.14159265358979)
                     Else
                         label2.Text = "ระยะ " & Format(SurveyCalculator.AskDistance * 40, "0.000") & "    ภาคทิศ " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AskDistAzAzimuth * 180 / 3.14159265358979)
@@ -341,7 +341,7 @@ Partial Public Class MainForm
                     findStationPanel.Visible = True
                     ' The x40 or /40 labels follow the decoded ScaleUnit value, in the same way as
                     ' the distance conversion in the ask modes.
-                    If SurveyCalculator.ScaleUnit = xb9d8bb5e6df032aa.StringDecoder.Decode("cjdh", 1221751589) Then
+                    If SurveyCalculator.ScaleUnit = xb9d8bb5e6df032aa.ResourceStrings.GetString("cjdh", 1221751589) Then
                         lblScaleFind2.Text = "x40"
                         lblScaleFind1.Text = "x40"
                     Else
@@ -380,7 +380,7 @@ Partial Public Class MainForm
             End Select
         End If
 
-        If SurveyCalculator.CurrentCommand = xb9d8bb5e6df032aa.StringDecoder.Decode("bigifhni", 184583752) Then
+        If SurveyCalculator.CurrentCommand = xb9d8bb5e6df032aa.ResourceStrings.GetString("bigifhni", 184583752) Then
             Select Case SurveyCalculator.PerpStep
                 Case 2
                     label1.Text = "เลือกหมุดธงหลัง"
@@ -450,7 +450,7 @@ Partial Public Class MainForm
                     Me.AutoScaleDimensions = New SizeF(96.0F, 96.0F)
                     Me.AutoScaleMode = AutoScaleMode.Dpi
                     lblScaleField2.Visible = True
-                    If SurveyCalculator.ScaleUnit = xb9d8bb5e6df032aa.StringDecoder.Decode("gcld", 1880898233) Then
+                    If SurveyCalculator.ScaleUnit = xb9d8bb5e6df032aa.ResourceStrings.GetString("gcld", 1880898233) Then
                         lblScaleField2.Text = "x40"
                     Else
                         lblScaleField2.Text = "/40"
@@ -480,7 +480,7 @@ Partial Public Class MainForm
                     Me.AutoScaleDimensions = New SizeF(96.0F, 96.0F)
                     Me.AutoScaleMode = AutoScaleMode.Dpi
                     lblScaleField2.Visible = True
-                    If SurveyCalculator.ScaleUnit = xb9d8bb5e6df032aa.StringDecoder.Decode("bppc", 429207428) Then
+                    If SurveyCalculator.ScaleUnit = xb9d8bb5e6df032aa.ResourceStrings.GetString("bppc", 429207428) Then
                         lblScaleField2.Text = "x40"
                     Else
                         lblScaleField2.Text = "/40"
@@ -513,7 +513,7 @@ Partial Public Class MainForm
                     Me.AutoScaleDimensions = New SizeF(96.0F, 96.0F)
                     Me.AutoScaleMode = AutoScaleMode.Dpi
                     lblScaleField1.Visible = True
-                    If SurveyCalculator.ScaleUnit = xb9d8bb5e6df032aa.StringDecoder.Decode("hjne", 1678658858) Then
+                    If SurveyCalculator.ScaleUnit = xb9d8bb5e6df032aa.ResourceStrings.GetString("hjne", 1678658858) Then
                         lblScaleField1.Text = "x40"
                     Else
                         lblScaleField1.Text = "/40"
@@ -600,7 +600,7 @@ Partial Public Class MainForm
                     label1.Text = "หมุด " & SurveyCalculator.AngleName0 & "-" & SurveyCalculator.AngleName1 & "-" & SurveyCalculator.AngleName2
                     If lblScale.Text = "x 1" Then
                         label2.Text = "ระยะ " & Format(SurveyCalculator.AngleDistance, SurveyCalculator.DisplayText) & "    มุม " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AngleValue * 180 / 3.14159265358979)
-                    ElseIf SurveyCalculator.ScaleUnit = xb9d8bb5e6df032aa.StringDecoder.Decode("ocio", 1576462273) Then
+                    ElseIf SurveyCalculator.ScaleUnit = xb9d8bb5e6df032aa.ResourceStrings.GetString("ocio", 1576462273) Then
                         label2.Text = "ระยะ " & Format(SurveyCalculator.AngleDistance / 40, "0.0000") & "    มุม " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AngleValue * 180 / 3.14159265358979)
                     Else
                         label2.Text = "ระยะ " & Format(SurveyCalculator.AngleDistance * 40, "0.000") & "    มุม " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AngleValue * 180 / 3.14159265358979)

@@ -35,7 +35,7 @@ Partial Public Class OpenTraverseForm
             Me.Visible = False
         End If
         If TraverseCount <= 2 Then
-            MessageBox.Show("กรุณาป้อนค่าตั้งแต่ 3 หมุดขึ้นไป", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1163491753), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            MessageBox.Show("กรุณาป้อนค่าตั้งแต่ 3 หมุดขึ้นไป", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 1163491753), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             Exit Sub
         End If
 
@@ -54,76 +54,76 @@ Partial Public Class OpenTraverseForm
 
         If DataName1.Text = "" Then
             _headerInputError = 1
-            MessageBox.Show("กรุณาป้อนชื่อหมุดธงหลัง", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1581175435), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            MessageBox.Show("กรุณาป้อนชื่อหมุดธงหลัง", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 1581175435), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataName1.Focus()
         End If
         If DataName2.Text = "" Then
             _headerInputError = 1
-            MessageBox.Show("กรุณาป้อนชื่อหมุดแรกออก", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 844715634), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            MessageBox.Show("กรุณาป้อนชื่อหมุดแรกออก", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 844715634), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataName2.Focus()
         End If
         If DataName3.Text = "" Then
             _headerInputError = 1
-            MessageBox.Show("กรุณาป้อนชื่อหมุดแรกเข้าบรรจบ", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 2057998221), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            MessageBox.Show("กรุณาป้อนชื่อหมุดแรกเข้าบรรจบ", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 2057998221), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataName3.Focus()
         End If
         If DataName4.Text = "" Then
             _headerInputError = 1
-            MessageBox.Show("กรุณาป้อนชื่อหมุดธงหน้า", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 531442984), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            MessageBox.Show("กรุณาป้อนชื่อหมุดธงหน้า", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 531442984), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataName4.Focus()
         End If
         If DataAzimuthOut.Text = "" Then
             _headerInputError = 1
-            MessageBox.Show("กรุณาป้อนค่าภาคทิศแรกออก", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 622686804), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            MessageBox.Show("กรุณาป้อนค่าภาคทิศแรกออก", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 622686804), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataAzimuthOut.Focus()
         ElseIf Not IsNumeric(DataAzimuthOut.Text) Then
             _headerInputError = 1
-            MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1124278534), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 1124278534), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataAzimuthOut.Focus()
         End If
         If DataNOut.Text = "" Then
             _headerInputError = 1
-            MessageBox.Show("กรุณาป้อนค่าพิกัดทิศเหนือของหมุดแรกออก", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1700085687), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            MessageBox.Show("กรุณาป้อนค่าพิกัดทิศเหนือของหมุดแรกออก", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 1700085687), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataNOut.Focus()
         ElseIf Not IsNumeric(DataNOut.Text) Then
             _headerInputError = 1
-            MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1429134379), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 1429134379), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataNOut.Focus()
         End If
         If DataEOut.Text = "" Then
             _headerInputError = 1
-            MessageBox.Show("กรุณาป้อนค่าพิกัดทิศตะวันออกของหมุดแรกออก", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1208137392), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            MessageBox.Show("กรุณาป้อนค่าพิกัดทิศตะวันออกของหมุดแรกออก", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 1208137392), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataEOut.Focus()
         ElseIf Not IsNumeric(DataEOut.Text) Then
             _headerInputError = 1
-            MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1769615596), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 1769615596), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataEOut.Focus()
         End If
         If DataAzimuthIn.Text = "" Then
             _headerInputError = 1
-            MessageBox.Show("กรุณาป้อนค่าภาคทิศเข้าบรรจบ", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1947478524), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            MessageBox.Show("กรุณาป้อนค่าภาคทิศเข้าบรรจบ", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 1947478524), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataAzimuthIn.Focus()
         ElseIf Not IsNumeric(DataAzimuthIn.Text) Then
             _headerInputError = 1
-            MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 951459086), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 951459086), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataAzimuthIn.Focus()
         End If
         If DataK.Text = "" Then
             _headerInputError = 1
-            MessageBox.Show("กรุณาป้อนค่า K", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 977502125), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            MessageBox.Show("กรุณาป้อนค่า K", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 977502125), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataK.Focus()
         ElseIf Not IsNumeric(DataK.Text) Then
             _headerInputError = 1
-            MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 142564321), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 142564321), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataK.Focus()
         End If
         If DataHAv.Text = "" Then
             _headerInputError = 1
-            MessageBox.Show("กรุณาป้อนค่าความสูงเฉลี่ย", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1149416279), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            MessageBox.Show("กรุณาป้อนค่าความสูงเฉลี่ย", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 1149416279), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataHAv.Focus()
         ElseIf Not IsNumeric(DataHAv.Text) Then
             _headerInputError = 1
-            MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1762085686), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 1762085686), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataHAv.Focus()
         End If
         If SurveyCalculator.EnteredCode <> SurveyCalculator.ExpectedCode Then
@@ -131,20 +131,20 @@ Partial Public Class OpenTraverseForm
         End If
         If DataNIn.Text = "" Then
             _headerInputError = 1
-            MessageBox.Show("กรุณาป้อนค่าพิกัดทิศเหนือของหมุดเข้าบรรจบ", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1419452829), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            MessageBox.Show("กรุณาป้อนค่าพิกัดทิศเหนือของหมุดเข้าบรรจบ", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 1419452829), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataNIn.Focus()
         ElseIf Not IsNumeric(DataNIn.Text) Then
             _headerInputError = 1
-            MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1490639320), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 1490639320), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataNIn.Focus()
         End If
         If DataEIn.Text = "" Then
             _headerInputError = 1
-            MessageBox.Show("กรุณาป้อนค่าพิกัดทิศตะวันออกของหมุดเข้าบรรจบ", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1345930730), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            MessageBox.Show("กรุณาป้อนค่าพิกัดทิศตะวันออกของหมุดเข้าบรรจบ", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 1345930730), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataEIn.Focus()
         ElseIf Not IsNumeric(DataEIn.Text) Then
             _headerInputError = 1
-            MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 23395075), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 23395075), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataEIn.Focus()
         End If
         If SurveyCalculator.EnteredCode <> SurveyCalculator.ExpectedCode Then
@@ -181,7 +181,7 @@ Partial Public Class OpenTraverseForm
             For SharedLoopI = 1 To TraverseCount
                 If StationTextBoxes(SharedLoopI - 1).Text = "" Then
                     _rowInputError = 1
-                    MessageBox.Show("กรุณาป้อนชื่อหมุด ลำดับที่ " & SharedLoopI, xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1380318059), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                    MessageBox.Show("กรุณาป้อนชื่อหมุด ลำดับที่ " & SharedLoopI, xb9d8bb5e6df032aa.ResourceStrings.GetString("", 1380318059), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                     If Not InputPanel1.Enabled Then
                         InputPanel1.Enabled = True
                     End If
@@ -189,7 +189,7 @@ Partial Public Class OpenTraverseForm
                 If AngleTextBoxes(SharedLoopI - 1).Text <> "" Then
                     If Not IsNumeric(AngleTextBoxes(SharedLoopI - 1).Text) Then
                         _rowInputError = 1
-                        MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 30794842), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                        MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 30794842), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                         VScrollBar1.Value = CInt(Fix((SharedLoopI - 1) / 4))
                         AngleTextBoxes(SharedLoopI - 1).Focus()
                         If Not InputPanel1.Enabled Then
@@ -198,19 +198,19 @@ Partial Public Class OpenTraverseForm
                     End If
                 Else
                     _rowInputError = 1
-                    MessageBox.Show("กรุณาป้อนค่ามุมราบ ลำดับที่ " & SharedLoopI, xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1416436863), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                    MessageBox.Show("กรุณาป้อนค่ามุมราบ ลำดับที่ " & SharedLoopI, xb9d8bb5e6df032aa.ResourceStrings.GetString("", 1416436863), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 End If
             Next
             For SharedLoopI = 1 To TraverseCount
                 If DistanceTextBoxes(SharedLoopI - 1).Text = "" Then
                     _rowInputError = 1
-                    MessageBox.Show("กรุณาป้อนระยะทาง ลำดับที่ " & SharedLoopI, xb9d8bb5e6df032aa.ResourceStrings.GetText("", 192789061), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                    MessageBox.Show("กรุณาป้อนระยะทาง ลำดับที่ " & SharedLoopI, xb9d8bb5e6df032aa.ResourceStrings.GetString("", 192789061), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                     If Not InputPanel1.Enabled Then
                         InputPanel1.Enabled = True
                     End If
                 ElseIf Not IsNumeric(DistanceTextBoxes(SharedLoopI - 1).Text) Then
                     _rowInputError = 1
-                    MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1952121052), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                    MessageBox.Show("กรุณาป้อนค่าตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 1952121052), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                     VScrollBar1.Value = CInt(Fix((SharedLoopI - 1) / 4))
                     DistanceTextBoxes(SharedLoopI - 1).Focus()
                     If Not InputPanel1.Enabled Then
@@ -230,7 +230,7 @@ Partial Public Class OpenTraverseForm
                         If TraverseNames(SharedLoopI - 1) = TraverseNames(SharedLoopJ) Then
                             If TraverseNames(SharedLoopJ) <> TraverseNames(TraverseCount - 1) Then
                                 _duplicateNameError = 2
-                                MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อหมุดใหม่", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 837405601), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                                MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อหมุดใหม่", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 837405601), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                                 VScrollBar1.Value = CInt(Fix(SharedLoopJ / 4))
                                 StationTextBoxes(SharedLoopJ).Focus()
                                 If Not InputPanel1.Enabled Then
@@ -238,7 +238,7 @@ Partial Public Class OpenTraverseForm
                                 End If
                             ElseIf TraverseNames(SharedLoopI - 1) = TraverseNames(0) Then
                                 _duplicateNameError = 2
-                                MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อหมุดใหม่", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 684741001), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                                MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อหมุดใหม่", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 684741001), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                                 VScrollBar1.Value = CInt(Fix((TraverseCount - 1) / 4))
                                 StationTextBoxes(TraverseCount - 1).Focus()
                                 If Not InputPanel1.Enabled Then
@@ -246,7 +246,7 @@ Partial Public Class OpenTraverseForm
                                 End If
                             Else
                                 _duplicateNameError = 2
-                                MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อหมุดใหม่", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 360004855), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                                MessageBox.Show("ชื่อหมุดซ้ำ กรุณาป้อนชื่อหมุดใหม่", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 360004855), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                                 VScrollBar1.Value = CInt(Fix((SharedLoopI - 1) / 4))
                                 StationTextBoxes(SharedLoopI - 1).Focus()
                                 If Not InputPanel1.Enabled Then
@@ -317,7 +317,7 @@ Partial Public Class OpenTraverseForm
                     For SharedLoopI = 1 To TraverseCount - 1
                         TotalDistance += TraverseDistances(SharedLoopI)
                     Next
-                    If SurveyCalculator.AdjustmentMode = xb9d8bb5e6df032aa.ResourceStrings.GetText("", 522170769) Then
+                    If SurveyCalculator.AdjustmentMode = xb9d8bb5e6df032aa.ResourceStrings.GetString("", 522170769) Then
                         HeightFactor = 6358211.105 / (6358211.105 + MeanHeight)
                         CombinedScaleFactor = HeightFactor * ScaleFactorK
                     Else
@@ -362,7 +362,7 @@ Partial Public Class OpenTraverseForm
                     TotalCorrectionN = SpanN - SumDeltaN
                     TotalCorrectionE = SpanE - SumDeltaE
 
-                    If SurveyCalculator.AdjustmentMode = xb9d8bb5e6df032aa.ResourceStrings.GetText("", 796164497) Then
+                    If SurveyCalculator.AdjustmentMode = xb9d8bb5e6df032aa.ResourceStrings.GetString("", 796164497) Then
                         For SharedLoopI = 1 To TraverseCount - 1
                             DeltaNCorrections(SharedLoopI) = TraverseDistances(SharedLoopI) * TotalCorrectionN / TotalDistance
                             DeltaECorrections(SharedLoopI) = TraverseDistances(SharedLoopI) * TotalCorrectionE / TotalDistance
@@ -439,7 +439,7 @@ Partial Public Class OpenTraverseForm
                         SurveyCalculator.ClearFlag = 0
                         My.Forms.MainForm.OpenTraverseJobMenuItem.Checked = True
                     Else
-                        MessageBox.Show("กรุณาป้อนชื่อหมุดเข้าบรรจบใหม่", xb9d8bb5e6df032aa.ResourceStrings.GetText("", 1517816811), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                        MessageBox.Show("กรุณาป้อนชื่อหมุดเข้าบรรจบใหม่", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 1517816811), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                         StationTextBoxes(TraverseCount - 1).Focus()
                     End If
                 End If

@@ -136,7 +136,7 @@ Partial Public Class MainForm
 			' only when PlacedPointCount exceeds 1 while TraverseKind, SideShotFlag and KnownPointCount are all 0. The window chosen
 			' depends on mr.
 			If SurveyCalculator.PlacedPointCount > 1 And RoundingModule.TraverseKind = 0 And RoundingModule.SideShotFlag = 0 And SurveyCalculator.KnownPointCount = 0 Then
-				If SurveyCalculator.UnitMode = xb9d8bb5e6df032aa.ӟ._Ӡ("jpfl", 271234444) Then
+				If SurveyCalculator.UnitMode = xb9d8bb5e6df032aa.ResourceStrings.GetString("jpfl", 271234444) Then
 					SurveyCalculator.ViewLeftE = 400
 					SurveyCalculator.ViewBottomN = 400
 					SurveyCalculator.ViewRightE = 600

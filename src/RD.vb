@@ -173,7 +173,7 @@ Partial Public Class OpenTraverseForm
             If StationTextBoxes(CurrentIndex).Text <> "" Then
                 AngleTextBoxes(CurrentIndex).Focus()
             Else
-                MessageBox.Show("กรุณาป้อนชื่อหมุด", xb9d8bb5e6df032aa.StringTable.GetString("", 1455975007), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                MessageBox.Show("กรุณาป้อนชื่อหมุด", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 1455975007), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 StationTextBoxes(CurrentIndex).Text = ""
                 StationTextBoxes(CurrentIndex).Focus()
             End If
@@ -185,7 +185,7 @@ Partial Public Class OpenTraverseForm
 
         If e.KeyChar = ControlChars.Cr Then ' If Enter Pressed
             If Not IsNumeric(box.Text) Then
-                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.StringTable.GetString("", 1350599770), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 1350599770), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 box.Text = ""
                 box.Focus()
             ElseIf CurrentIndex <> 0 Then
@@ -209,14 +209,14 @@ Partial Public Class OpenTraverseForm
             End If
 
             If Not IsNumeric(box.Text) Then
-                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.StringTable.GetString("", 1503804418), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 1503804418), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 box.Text = ""
                 box.Focus()
                 Exit Sub
             End If
 
             If box.Modified Then ' typed since its last conversion
-                If SurveyCalculator.ScaleUnit = xb9d8bb5e6df032aa.StringTable.GetString("", 1383041906) Then
+                If SurveyCalculator.ScaleUnit = xb9d8bb5e6df032aa.ResourceStrings.GetString("", 1383041906) Then
                     box.Text = CStr(SurveyCalculator.UnitFactor * CDbl(box.Text))
                 Else
                     box.Text = CStr(CDbl(box.Text) / SurveyCalculator.UnitFactor)
@@ -248,7 +248,7 @@ Partial Public Class OpenTraverseForm
                 DataName2.Focus()
                 Exit Sub
             Loop
-            MessageBox.Show("กรุณาป้อนชื่อหมุดธงหลัง", xb9d8bb5e6df032aa.StringTable.GetString("", 1887977250), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            MessageBox.Show("กรุณาป้อนชื่อหมุดธงหลัง", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 1887977250), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataName1.Text = ""
             DataName1.Focus()
         End If
@@ -261,7 +261,7 @@ Partial Public Class OpenTraverseForm
     Private Sub DataName2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataName2.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
             If DataName2.Text = "" Then
-                MessageBox.Show("กรุณาป้อนชื่อหมุดแรกออก", xb9d8bb5e6df032aa.StringTable.GetString("", 378863628), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                MessageBox.Show("กรุณาป้อนชื่อหมุดแรกออก", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 378863628), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 DataName2.Text = ""
                 DataName2.Focus()
             Else
@@ -279,7 +279,7 @@ Partial Public Class OpenTraverseForm
             If IsNumeric(DataNOut.Text) Then
                 DataEOut.Focus()
             Else
-                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.StringTable.GetString("", 9304310), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 9304310), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 DataNOut.Text = ""
                 DataNOut.Focus()
             End If
@@ -293,7 +293,7 @@ Partial Public Class OpenTraverseForm
     Private Sub DataEOut_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataEOut.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
             Do Until IsNumeric(DataEOut.Text)
-                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.StringTable.GetString("", 1678562654), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 1678562654), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 DataEOut.Text = ""
                 DataEOut.Focus()
                 Exit Sub
@@ -314,7 +314,7 @@ Partial Public Class OpenTraverseForm
                 DataNOut.Focus()
                 Exit Sub
             Loop
-            MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.StringTable.GetString("", 1892692977), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 1892692977), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataAzimuthOut.Text = ""
             DataAzimuthOut.Focus()
         End If
@@ -327,7 +327,7 @@ Partial Public Class OpenTraverseForm
     Private Sub DataK_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataK.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
             Do Until IsNumeric(DataK.Text)
-                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.StringTable.GetString("", 1075242140), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 1075242140), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 DataK.Text = ""
                 DataK.Focus()
                 Exit Sub
@@ -343,7 +343,7 @@ Partial Public Class OpenTraverseForm
     Private Sub DataHAv_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataHAv.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
             If Not IsNumeric(DataHAv.Text) Then
-                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.StringTable.GetString("", 1151283932), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 1151283932), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 DataHAv.Text = ""
                 DataHAv.Focus()
             Else
@@ -359,7 +359,7 @@ Partial Public Class OpenTraverseForm
     Private Sub DataName3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataName3.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
             Do While DataName3.Text = ""
-                MessageBox.Show("กรุณาป้อนชื่อหมุดเข้าบรรจบ", xb9d8bb5e6df032aa.StringTable.GetString("", 1148394302), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                MessageBox.Show("กรุณาป้อนชื่อหมุดเข้าบรรจบ", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 1148394302), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 DataName3.Text = ""
                 DataName3.Focus()
                 Exit Sub
@@ -378,7 +378,7 @@ Partial Public Class OpenTraverseForm
                 InputPanel1.Enabled = False
                 Exit Sub
             Loop
-            MessageBox.Show("กรุณาป้อนชื่อหมุดธงหน้า", xb9d8bb5e6df032aa.StringTable.GetString("", 481643253), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            MessageBox.Show("กรุณาป้อนชื่อหมุดธงหน้า", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 481643253), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             DataName4.Text = ""
             btn1.Focus()
             InputPanel1.Enabled = False
@@ -392,7 +392,7 @@ Partial Public Class OpenTraverseForm
     Private Sub DataNIn_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataNIn.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
             If Not IsNumeric(DataNIn.Text) Then
-                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.StringTable.GetString("", 1011221960), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 1011221960), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 DataNIn.Text = ""
                 DataNIn.Focus()
             Else
@@ -408,7 +408,7 @@ Partial Public Class OpenTraverseForm
     Private Sub DataEIn_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataEIn.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
             If Not IsNumeric(DataEIn.Text) Then
-                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.StringTable.GetString("", 793118476), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 793118476), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 DataEIn.Text = ""
                 DataEIn.Focus()
             Else
@@ -424,7 +424,7 @@ Partial Public Class OpenTraverseForm
     Private Sub DataAzimuthIn_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataAzimuthIn.KeyPress
         If Asc(e.KeyChar) = 13 Then ' If Enter Pressed
             Do Until IsNumeric(DataAzimuthIn.Text)
-                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.StringTable.GetString("", 352776655), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+                MessageBox.Show("กรุณาป้อนตัวเลขเท่านั้น", xb9d8bb5e6df032aa.ResourceStrings.GetString("", 352776655), MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
                 DataAzimuthIn.Text = ""
                 btn1.Focus()
                 InputPanel1.Enabled = False
@@ -485,7 +485,7 @@ Partial Public Class OpenTraverseForm
     Private Sub OnUnitButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn1.Click
         ' Changing the unit button between x1 and the scaled unit
         If btn1.Text = "x1" Then
-            If SurveyCalculator.ScaleUnit = xb9d8bb5e6df032aa.StringTable.GetString("", 1057577243) Then
+            If SurveyCalculator.ScaleUnit = xb9d8bb5e6df032aa.ResourceStrings.GetString("", 1057577243) Then
                 btn1.Text = "x40"
             Else
                 btn1.Text = "/40"

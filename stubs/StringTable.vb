@@ -2,26 +2,8 @@
 ' It decodes nothing: every call returns an empty string, and no hidden text is put in its place.
 Namespace Global.xb9d8bb5e6df032aa
     Friend Class ResourceStrings
-        Public Shared Function GetText(ByVal key As String, ByVal id As Integer) As String
+        Public Shared Function GetString(ByVal key As String, ByVal id As Integer) As String
             Return ""
-        End Function
-        Public Shared Function GetString(ByVal key As String, ByVal id As Integer) As String
-            Return GetText(key, id)
-        End Function
-    End Class
-    Friend Class StringDecoder
-        Public Shared Function Decode(ByVal key As String, ByVal id As Integer) As String
-            Return ResourceStrings.GetText(key, id)
-        End Function
-    End Class
-    Friend Class StringTable
-        Public Shared Function GetString(ByVal key As String, ByVal id As Integer) As String
-            Return ResourceStrings.GetText(key, id)
-        End Function
-    End Class
-    Friend Class ӟ
-        Public Shared Function _Ӡ(ByVal key As String, ByVal id As Integer) As String
-            Return ResourceStrings.GetText(key, id)
         End Function
     End Class
 End Namespace
