@@ -1,74 +1,112 @@
+Imports System.Runtime.InteropServices
+
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
+#Region " Windows Form Designer generated code "
+
     ''' <summary>
-    ''' Each field is WithEvents, so any Sub whose Handles clause names it is attached through
-    ''' the field itself. Assigning a new control detaches those handlers from the old one and
-    ''' attaches them to the new one, and assigning Nothing leaves them attached to nothing.
-    ''' Because the fields are Friend, other code in this assembly can reach the controls
-    ''' directly, so a rename must follow every such use.
+    ''' InitializeComponent creates and assigns the WithEvents controls below, so they are Nothing
+    ''' until this call returns.
     ''' </summary>
-    Friend WithEvents ActionButton As System.Windows.Forms.Button
-    Friend WithEvents ResetTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents InputTextBox As System.Windows.Forms.TextBox
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+        'Add any initialization after the InitializeComponent() call
+    End Sub
+
     ''' <summary>
-    ''' InputPanel drives the device's on-screen keyboard: setting Enabled to True shows it and
-    ''' False hides it. EnabledChanged fires whether code or the user changes it, so a handler
-    ''' cannot assume this form caused the change.
+    ''' A job form hides itself and shows the map again: the map redraws what it has just computed.
     ''' </summary>
-    Friend WithEvents SoftInputPanel As Microsoft.WindowsCE.Forms.InputPanel
-    Friend WithEvents SecondInputTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents InfoLabel As System.Windows.Forms.Label
-    Friend WithEvents AddPointButton As System.Windows.Forms.Button
-    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
-    Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
-    Friend WithEvents ConfirmButton As System.Windows.Forms.Button
-    Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
-    Friend WithEvents ShowPanelMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents MainPanel As System.Windows.Forms.Panel
-    Friend WithEvents PictureBox4 As System.Windows.Forms.PictureBox
-    Friend WithEvents TitleLabel As System.Windows.Forms.Label
-    Friend WithEvents HintLabel As System.Windows.Forms.Label
-    Friend WithEvents ErrorLabel As System.Windows.Forms.Label
-    Friend WithEvents DetailLabel As System.Windows.Forms.Label
-    Friend WithEvents FooterLabel As System.Windows.Forms.Label
-    Friend WithEvents OkButton As System.Windows.Forms.Button
-    Friend WithEvents ExitMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents SidePanel As System.Windows.Forms.Panel
-    Friend WithEvents CaptionLabel As System.Windows.Forms.Label
-    Friend WithEvents AutoSaveCheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents ShowHintCheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents EnableLoggingCheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents ReadOnlyCheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents ShowTimestampCheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents CompactViewCheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents ValueLabel As System.Windows.Forms.Label
-    Friend WithEvents MessageLabel As System.Windows.Forms.Label
-    Friend WithEvents ResetButton As System.Windows.Forms.Button
-    Friend WithEvents HelpButton As System.Windows.Forms.Button
-    Friend WithEvents ApplyButton2 As System.Windows.Forms.Button
-    Friend WithEvents CloseButton As System.Windows.Forms.Button
-    Friend WithEvents OpenMenuItem2 As System.Windows.Forms.MenuItem
-    Friend WithEvents NewMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents PrintMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents ThumbnailPictureBox As System.Windows.Forms.PictureBox
-    Friend WithEvents LoadProgressBar As System.Windows.Forms.ProgressBar
-    Friend WithEvents PathTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents UndoMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents RedoMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents CopyMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents PasteMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents DeleteMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents FooterPanel As System.Windows.Forms.Panel
-    Friend WithEvents NoteLabel As System.Windows.Forms.Label
-    Friend WithEvents SubmitButton As System.Windows.Forms.Button
-    Friend WithEvents BrowseButton As System.Windows.Forms.Button
-    Friend WithEvents ClearButton2 As System.Windows.Forms.Button
-    Friend WithEvents SettingsMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents AboutMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents HelpMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents EditMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents ViewMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents ToolsMenuItem As System.Windows.Forms.MenuItem
-    Friend WithEvents WindowMenuItem As System.Windows.Forms.MenuItem
+    Private Sub MainForm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+        Me.Refresh()
+    End Sub
+
+    Dim initializing As Boolean
+
+    ''' <summary>
+    ''' WithEvents lets methods with Handles clauses receive this control's events. Assigning a
+    ''' different control to the field moves those handlers to the new one.
+    ''' </summary>
+    Friend WithEvents ToolIconPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents CanvasPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents OpenMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents ClearButton As System.Windows.Forms.Button
+    Friend WithEvents SaveMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents UndoMenuItem2 As System.Windows.Forms.MenuItem
+    Friend WithEvents RedoMenuItem2 As System.Windows.Forms.MenuItem
+    Friend WithEvents ColorPickPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents ThicknessPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents EraserPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents PencilPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents LinePicture As System.Windows.Forms.PictureBox
+    Friend WithEvents RectanglePicture As System.Windows.Forms.PictureBox
+    Friend WithEvents EllipsePicture As System.Windows.Forms.PictureBox
+    Friend WithEvents ExitMenuItem2 As System.Windows.Forms.MenuItem
+    Friend WithEvents PrintButton As System.Windows.Forms.Button
+    Friend WithEvents CoordinatesLabel As System.Windows.Forms.Label
+    Friend WithEvents AboutMenuItem2 As System.Windows.Forms.MenuItem
+    Friend WithEvents HelpMenuItem2 As System.Windows.Forms.MenuItem
+    Friend WithEvents FillPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents ResetButton2 As System.Windows.Forms.Button
+    Friend WithEvents ToolNameLabel As System.Windows.Forms.Label
+    Friend WithEvents HighlightPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents ShadowPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents GridPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents ZoomPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents PalettePicture As System.Windows.Forms.PictureBox
+    Friend WithEvents TextPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents SprayPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents MagnifierPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents SnapToGridCheckBox As System.Windows.Forms.CheckBox
+    Friend WithEvents GridMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents OpenFileButton As System.Windows.Forms.Button
+    Friend WithEvents SaveFileButton As System.Windows.Forms.Button
+    Friend WithEvents NewMenuItem2 As System.Windows.Forms.MenuItem
+    Friend WithEvents ToolPanel As System.Windows.Forms.Panel
+    Friend WithEvents PositionLabel As System.Windows.Forms.Label
+    Friend WithEvents ZoomLabel As System.Windows.Forms.Label
+    Friend WithEvents SizeLabel As System.Windows.Forms.Label
+    Friend WithEvents ColorLabel As System.Windows.Forms.Label
+    Friend WithEvents ThicknessLabel As System.Windows.Forms.Label
+    Friend WithEvents ColorButton As System.Windows.Forms.Button
+    Friend WithEvents BackgroundButton As System.Windows.Forms.Button
+    Friend WithEvents ForegroundButton As System.Windows.Forms.Button
+    Friend WithEvents ApplyButton As System.Windows.Forms.Button
+    Friend WithEvents CaptionTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents WidthTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents HeightTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents ExportMenuItem As System.Windows.Forms.MenuItem
+
+#End Region
+
+#Region "Attributes Changeable"
+    ''' <summary>
+    ''' No initializer, so this stays Nothing until assigned, unlike CurrentFileName below, which
+    ''' starts as an empty string. Code reading it must allow for Nothing.
+    ''' </summary>
+    Public DocumentTitle As String
+    Public CurrentFileName As String = ""
+    ''' <summary>
+    ''' Dim at class level makes this Private, so only this class can change it, unlike the Public
+    ''' fields around it.
+    ''' </summary>
+    Dim ScaleFactor As Double = 2
+    Public ImageWidth As Integer = 1650
+    Public ImageHeight As Integer = 1200
+    Public ImageDpi As Integer = 150
+
+#End Region
+
+#Region "Change File Name"
+    Dim TitleText As String
+    ''' <summary>
+    ''' Stays Nothing until some code creates it, so it must be assigned before any of its members
+    ''' are used.
+    ''' </summary>
+    Dim TitleTimer As Timer
+#End Region
 End Class
