@@ -243,7 +243,7 @@ Partial Public Class MainForm
                 SurveyCalculator.RemainSurveyPage(SharedLoopI) = 0
                 SurveyCalculator.RemainArea(SharedLoopI) = 0
                 SurveyCalculator.RemainActive(SharedLoopI) = 1
-                ' ic is not reset, matching the total parcels.
+                ' RemainVertexCount is not reset, matching the total parcels.
                 For SharedLoopJ = 1 To SurveyCalculator.RemainVertexCount(SharedLoopI)
                     SurveyCalculator.RemainVertexN(SharedLoopI, SharedLoopJ) = 0
                     SurveyCalculator.RemainVertexE(SharedLoopI, SharedLoopJ) = 0

@@ -1673,7 +1673,7 @@ Partial Public Class MainForm
         Me.findLeftButton.TabIndex = 50
         Me.findLeftButton.Text = "ซ้าย"
         '
-        'EXS
+        'findRightButton
         '
         Me.findRightButton.Location = New System.Drawing.Point(60, 90)
         Me.findRightButton.Name = "EXS"
@@ -2813,7 +2813,7 @@ Partial Public Class MainForm
     Friend WithEvents renameButton As System.Windows.Forms.Button
     Friend Shadows WithEvents cancelButton As System.Windows.Forms.Button
     Friend WithEvents deleteButton As System.Windows.Forms.Button
-    ' Form1.8 toolbar/find-station/option widgets
+    ' toolbar, find-station and option widgets
     Friend WithEvents toolbarPanel1 As System.Windows.Forms.Panel
     Friend WithEvents toolbarPanel2 As System.Windows.Forms.Panel
     Friend WithEvents toolbarPanel3 As System.Windows.Forms.Panel

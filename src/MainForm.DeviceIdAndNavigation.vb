@@ -97,7 +97,7 @@ Partial Public Class MainForm
         fileNameTextBox.Focus()
     End Sub
 
-    ' The new-file panel's buttons: create runs the input panel's new-job branch (Form1.3) with the typed name.
+    ' The new-file panel's buttons: create runs the input panel's new-job branch with the typed name.
     Private Sub CreateButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles createButton.Click
         filePanel.Visible = False
         InputTextBox.Text = fileNameTextBox.Text

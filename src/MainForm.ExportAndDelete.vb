@@ -60,7 +60,7 @@ SurveyCalculator.PanPending = False
 SurveyCalculator.ZoomFactor = 1
 SurveyCalculator.ZoomDone = False
 SurveyCalculator.KeepView = 0
-SurveyCalculator.lastestsave = SurveyCalculator.lastestsave + 1
+SurveyCalculator.ViewHistoryIndex = SurveyCalculator.ViewHistoryIndex + 1
 
 
 Me.Refresh()

@@ -28,7 +28,7 @@ Partial Public Class MainForm
                 ' TiesPerSetup(i) is the item count of slot i, so a count of 0 skips that slot.
                 For k = 0 To RoundingModule.TiesPerSetup(i) - 1
                     ' The drawing position is the point's MarkerEast/MarkerNorth value scaled across the
-                    ' control size by ZoomFactor/ViewSpan, plus a per-point nudge lq/lr scaled by PixelScale. The same
+                    ' control size by ZoomFactor/ViewSpan, plus a per-point nudge MarkerLabelDx/MarkerLabelDy scaled by PixelScale. The same
                     ' formula is repeated for every group, so a change here must be copied to all
                     ' of them.
                     boxLeft = SurveyCalculator.ZoomFactor * (CanvasPicture.Width / SurveyCalculator.ViewSpan * (RoundingModule.MarkerEast(k, i) - SurveyCalculator.ViewLeftE)) + PixelScale * SurveyCalculator.MarkerLabelDx(k, i)
@@ -47,7 +47,7 @@ Partial Public Class MainForm
                     ' and the box is reversed. The comparisons are strict, so a tap exactly on an
                     ' edge misses. On a hit the marker is redrawn before the outputs are set. CInt
                     ' rounds half to even and throws OverflowException if a coordinate lies
-                    ' outside the Int32 range. The second draw subtracts the lq/lr nudge again, so
+                    ' outside the Int32 range. The second draw subtracts the MarkerLabelDx/MarkerLabelDy nudge again, so
                     ' it sits at the un-nudged position plus PixelScale.
                     If (x > boxLeft And x < boxRight Or x < boxLeft And x > boxRight) And (y > boxTop And y < boxBottom Or y < boxTop And y > boxBottom) Then
                         DrawHighlightCircle(CInt(boxLeft), CInt(boxTop), CInt(PixelScale * 9), CInt(PixelScale * 9))

@@ -361,7 +361,7 @@ Partial Public Class MainForm
         Return outp
     End Function
 
-    ' decodeSerial reads the stored serial back block by block. The first commit has no decoder, and the
+    ' decodeSerial reads the stored serial back block by block. No decoder exists, and the
     ' code table it would invert (changeinp2out) is blanked, so no block decodes: serialNumber1 stays "",
     ' never equals serialNumber, and an unregistered start shows the registration panel.
     Public Function decodeBlock(ByVal block As String) As String

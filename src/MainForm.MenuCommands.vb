@@ -346,7 +346,7 @@ Partial Public Class MainForm
             SurveyCalculator.ZoomFactor = 1
             SurveyCalculator.ZoomDone = False
             SurveyCalculator.KeepView = 0
-            SurveyCalculator.lastestsave = SurveyCalculator.lastestsave + 1
+            SurveyCalculator.ViewHistoryIndex = SurveyCalculator.ViewHistoryIndex + 1
             Me.Refresh()
         End If
 
@@ -453,14 +453,14 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub GoBackOneStep(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnbackview.Click
-        If SurveyCalculator.lastestsave > 1 Then
-            SurveyCalculator.lastestsave = SurveyCalculator.lastestsave - 1
-            SurveyCalculator.ViewSpan = SurveyCalculator.viewStateHistory(SurveyCalculator.lastestsave)
-            SurveyCalculator.ViewLeftE = SurveyCalculator.originXHistory(SurveyCalculator.lastestsave)
-            SurveyCalculator.ViewBottomN = SurveyCalculator.originYHistory(SurveyCalculator.lastestsave)
-            SurveyCalculator.ViewRightE = SurveyCalculator.panXHistory(SurveyCalculator.lastestsave)
-            SurveyCalculator.ViewTopN = SurveyCalculator.panYHistory(SurveyCalculator.lastestsave)
-            SurveyCalculator.ZoomFactor = SurveyCalculator.usepicHistory(SurveyCalculator.lastestsave)
+        If SurveyCalculator.ViewHistoryIndex > 1 Then
+            SurveyCalculator.ViewHistoryIndex = SurveyCalculator.ViewHistoryIndex - 1
+            SurveyCalculator.ViewSpan = SurveyCalculator.ViewSpanHistory(SurveyCalculator.ViewHistoryIndex)
+            SurveyCalculator.ViewLeftE = SurveyCalculator.ViewLeftEHistory(SurveyCalculator.ViewHistoryIndex)
+            SurveyCalculator.ViewBottomN = SurveyCalculator.ViewBottomNHistory(SurveyCalculator.ViewHistoryIndex)
+            SurveyCalculator.ViewRightE = SurveyCalculator.ViewRightEHistory(SurveyCalculator.ViewHistoryIndex)
+            SurveyCalculator.ViewTopN = SurveyCalculator.ViewTopNHistory(SurveyCalculator.ViewHistoryIndex)
+            SurveyCalculator.ZoomFactor = SurveyCalculator.ZoomFactorHistory(SurveyCalculator.ViewHistoryIndex)
             SurveyCalculator.KeepView = 1
             SurveyCalculator.PanPending = False
             SurveyCalculator.ZoomDone = False

@@ -134,7 +134,7 @@ Partial Public Class MainForm
 
 			' The data bounds are ignored here, and a fixed square window is used. This happens
 			' only when PlacedPointCount exceeds 1 while TraverseKind, SideShotFlag and KnownPointCount are all 0. The window chosen
-			' depends on mr.
+			' depends on UnitMode.
 			If SurveyCalculator.PlacedPointCount > 1 And RoundingModule.TraverseKind = 0 And RoundingModule.SideShotFlag = 0 And SurveyCalculator.KnownPointCount = 0 Then
 				If SurveyCalculator.UnitMode = xb9d8bb5e6df032aa.ResourceStrings.GetString("jpfl", 271234444) Then
 					SurveyCalculator.ViewLeftE = 400
@@ -192,7 +192,7 @@ Partial Public Class MainForm
 			SurveyCalculator.CanvasCenterX = Me.CanvasPicture.Width / 2
 			SurveyCalculator.ViewLeftE -= SurveyCalculator.ViewSpan / SurveyCalculator.ZoomFactor / Me.CanvasPicture.Width * (SurveyCalculator.CanvasCenterX - SurveyCalculator.FocusPixelX)
 			SurveyCalculator.ViewBottomN += SurveyCalculator.ViewSpan / SurveyCalculator.ZoomFactor / Me.CanvasPicture.Height * (SurveyCalculator.CanvasCenterY - SurveyCalculator.FocusPixelY)
-			SurveyCalculator.lastestsave += 1
+			SurveyCalculator.ViewHistoryIndex += 1
 			SurveyCalculator.zoomdir = 0
 		End If
 
@@ -208,7 +208,7 @@ Partial Public Class MainForm
 			SurveyCalculator.CanvasCenterX = Me.CanvasPicture.Width / 2
 			SurveyCalculator.ViewLeftE -= SurveyCalculator.ViewSpan / SurveyCalculator.ZoomFactor / Me.CanvasPicture.Width * (SurveyCalculator.CanvasCenterX - SurveyCalculator.FocusPixelX)
 			SurveyCalculator.ViewBottomN += SurveyCalculator.ViewSpan / SurveyCalculator.ZoomFactor / Me.CanvasPicture.Height * (SurveyCalculator.CanvasCenterY - SurveyCalculator.FocusPixelY)
-			SurveyCalculator.lastestsave += 1
+			SurveyCalculator.ViewHistoryIndex += 1
 			SurveyCalculator.zoomdir = 0
 		End If
 
@@ -235,7 +235,7 @@ Partial Public Class MainForm
 			SurveyCalculator.CanvasCenterX = Me.CanvasPicture.Width / 2
 			SurveyCalculator.ViewLeftE -= SurveyCalculator.ViewSpan / SurveyCalculator.ZoomFactor / Me.CanvasPicture.Width * (SurveyCalculator.CanvasCenterX - SurveyCalculator.FocusPixelX)
 			SurveyCalculator.ViewBottomN += SurveyCalculator.ViewSpan / SurveyCalculator.ZoomFactor / Me.CanvasPicture.Height * (SurveyCalculator.CanvasCenterY - SurveyCalculator.FocusPixelY)
-			SurveyCalculator.lastestsave += 1
+			SurveyCalculator.ViewHistoryIndex += 1
 			SurveyCalculator.ZoomDone = False
 		End If
 
@@ -245,22 +245,22 @@ Partial Public Class MainForm
 			' downward.
 			SurveyCalculator.ViewLeftE -= SurveyCalculator.ViewSpan / SurveyCalculator.ZoomFactor / Me.CanvasPicture.Width * (SurveyCalculator.PanEndX - SurveyCalculator.PanStartX)
 			SurveyCalculator.ViewBottomN += SurveyCalculator.ViewSpan / SurveyCalculator.ZoomFactor / Me.CanvasPicture.Height * (SurveyCalculator.PanEndY - SurveyCalculator.PanStartY)
-			SurveyCalculator.lastestsave += 1
+			SurveyCalculator.ViewHistoryIndex += 1
 			SurveyCalculator.PanPending = False
 		End If
 
 		' view history
 		If SurveyCalculator.undoFlag = 0 Then
-			' lastestsave is set back to 1 on reaching 29, so slot 29 is never written and slots 1..28 are
-			' reused in a ring. Each view change above advances lastestsave first, so it gets its own slot.
+			' ViewHistoryIndex is set back to 1 on reaching 29, so slot 29 is never written and slots 1..28 are
+			' reused in a ring. Each view change above advances ViewHistoryIndex first, so it gets its own slot.
 			' A paint with no change rewrites the current slot.
-			If SurveyCalculator.lastestsave = 29 Then SurveyCalculator.lastestsave = 1
-			SurveyCalculator.viewStateHistory(SurveyCalculator.lastestsave) = SurveyCalculator.ViewSpan
-			SurveyCalculator.originXHistory(SurveyCalculator.lastestsave) = SurveyCalculator.ViewLeftE
-			SurveyCalculator.originYHistory(SurveyCalculator.lastestsave) = SurveyCalculator.ViewBottomN
-			SurveyCalculator.panXHistory(SurveyCalculator.lastestsave) = SurveyCalculator.ViewRightE
-			SurveyCalculator.panYHistory(SurveyCalculator.lastestsave) = SurveyCalculator.ViewTopN
-			SurveyCalculator.usepicHistory(SurveyCalculator.lastestsave) = SurveyCalculator.ZoomFactor
+			If SurveyCalculator.ViewHistoryIndex = 29 Then SurveyCalculator.ViewHistoryIndex = 1
+			SurveyCalculator.ViewSpanHistory(SurveyCalculator.ViewHistoryIndex) = SurveyCalculator.ViewSpan
+			SurveyCalculator.ViewLeftEHistory(SurveyCalculator.ViewHistoryIndex) = SurveyCalculator.ViewLeftE
+			SurveyCalculator.ViewBottomNHistory(SurveyCalculator.ViewHistoryIndex) = SurveyCalculator.ViewBottomN
+			SurveyCalculator.ViewRightEHistory(SurveyCalculator.ViewHistoryIndex) = SurveyCalculator.ViewRightE
+			SurveyCalculator.ViewTopNHistory(SurveyCalculator.ViewHistoryIndex) = SurveyCalculator.ViewTopN
+			SurveyCalculator.ZoomFactorHistory(SurveyCalculator.ViewHistoryIndex) = SurveyCalculator.ZoomFactor
 		Else
 			' A non-zero undoFlag skips recording for exactly one paint and is then cleared.
 			SurveyCalculator.undoFlag = 0

@@ -64,9 +64,9 @@ Partial Public Class MainForm
                     SurveyCalculator.ViewSpan = SurveyCalculator.ViewTopN - SurveyCalculator.ViewBottomN
                 End If
                 SurveyCalculator.ZoomFactor = 1
-                ' lastestsave (the view-history slot) is bumped before the repaint so the
+                ' ViewHistoryIndex (the view-history slot) is bumped before the repaint so the
                 ' redraw records the new window in its own slot.
-                SurveyCalculator.lastestsave = SurveyCalculator.lastestsave + 1
+                SurveyCalculator.ViewHistoryIndex = SurveyCalculator.ViewHistoryIndex + 1
                 Me.Refresh()
             Else
                 ' The not-found message is written into the search box itself in a tiny font,

@@ -119,7 +119,7 @@ Partial Public Class OpenTraverseForm
         Me.DataK.Size = New System.Drawing.Size(48, 19)
         Me.DataK.TabIndex = 26
         '
-        'ElevNOut
+        'DataAzimuthOut
         '
         Me.DataAzimuthOut.AcceptsReturn = True
         Me.DataAzimuthOut.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -256,7 +256,7 @@ Partial Public Class OpenTraverseForm
         Me.DataEIn.Size = New System.Drawing.Size(59, 18)
         Me.DataEIn.TabIndex = 44
         '
-        'ElevNIn
+        'DataAzimuthIn
         '
         Me.DataAzimuthIn.AcceptsReturn = True
         Me.DataAzimuthIn.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))

@@ -466,14 +466,14 @@ Friend Module SurveyCalculator
     ' the running command
     Public CurrentCommand As String = ""
     Public ScaleUnit As String = ""
-    ' steps of the commands (pen-down in Form1.vb moves odd steps on, pen-up in Form1.2.vb the even ones)
+    ' steps of the commands (pen-down moves the odd steps on, pen-up the even ones)
     Public AskStep As Integer, AngleStep As Integer, ParcelStep As Integer, DeleteParcelStep As Integer, ChangeParcelStep As Integer
     Public FindStep As Integer, PerpStep As Integer, Right90Step As Integer, AngStep As Integer, AzStep As Integer, DistStep As Integer
     Public InterStep As Integer, OnePointStep As Integer, TwoPointStep As Integer, OnlineStep As Integer, DeleteStep As Integer
     Public EditStep As Integer, MoveStep As Integer, RenameStep As Integer, RenameParcelStep As Integer
     ' corner picked on pen-down, counted on pen-up; highlight shown in the parcel modes
     Public PointHit As Boolean, ShowMarkers As Boolean
-    ' zoom window state that pen-up clears after the repaint (Form1.2.vb:327; no file sets it)
+    ' zoom window state that pen-up clears after the repaint
     Public ZoomActive As Boolean
     Public MouseX As Integer, MouseY As Integer, CursorE As Double, CursorN As Double
     ' hit-test outputs: traverse point, detail/column point, station shot, parcel
@@ -504,7 +504,7 @@ Friend Module SurveyCalculator
     Public TotalSumE As Double, TotalSumN As Double, TotalDoubleArea As Double, TotalNames(60, 60) As String
     Public SeparateSumE As Double, SeparateSumN As Double, SeparateDoubleArea As Double, SeparateNames(60, 60) As String
     Public RemainSumE As Double, RemainSumN As Double, RemainDoubleArea As Double, RemainNames(60, 60) As String
-    ' deleted points (undo stack; its base is 1: Form1.5's undo refuses below 2, the start no file sets)
+    ' deleted points (undo stack; its base is 1: the undo refuses below 2)
     Public DeletedCount As Integer = 1, DeletedEast(100) As Double, DeletedNorth(100) As Double, DeletedRows(100) As Integer, DeletedColumns(100) As Integer
     Public RenameTarget As Integer
     ' Graphics of the hit-test highlight (DrawHighlightCircle, DrawWideHighlightCircle, DrawRedHighlightLine and DrawHighlightLine create it; pen-up disposes it)
@@ -516,11 +516,11 @@ Friend Module SurveyCalculator
     Public select1 As Integer, select2 As Integer, select3 As Integer
     Public SideShotHitGateA As Integer = 1, SideShotHitGateB As Integer, SideShotHitGateC As Integer, TraverseHitGateA As Integer = 1, TraverseHitGateB As Integer, TraverseHitGateC As Integer
 
-    ' licence: the code Form3_Load computes (Form1.3 compares the typed password with it) and the code setregistry saves
+    ' licence: the code Form3_Load computes (the input panel's OK compares the typed password with it) and the code setregistry saves
     Public serialNumber As String, ez As String
-    ' current survey file path (placename; _.vb calls it mh)
+    ' current survey file path
     Public placename As String = ""
-    ' overlay tool ("zoom") and its step; drag-pan button state (no setter in the first commit)
+    ' overlay tool ("zoom") and its step; drag-pan button state
     Public ToolMode As String = "", ZoomStep As Integer, ZoomButtonDown As Integer
     ' 1 = a typed point name may repeat an existing one
     Public AllowDuplicateNames As Integer
@@ -536,13 +536,13 @@ Friend Module SurveyCalculator
     Public DistA As Double, DistB As Double, DistBase As Double, CosAngle As Double, AngleDeg As Double, BearingDeg As Double
     ' edit tie angle/distance
     Public EditedTieAzimuths(60, 100) As Double
-    ' Form1.3 states with no counterpart found
-    ' The new-job block of the input panel's OK (Form1.3.vb:72) tests the blanked "" (its literal is lost): FileCommand
+    ' input panel states
+    ' The new-job block of the input panel's OK tests the blanked "" (its literal is lost): FileCommand
     ' holds "none" but while the new-file panel's create button runs it, else every OK of every command starts a new job.
     Public FileCommand As String = "none", DrawMode As Integer, IsModified As Integer, IsDrawing As Boolean, GridVisible As Boolean
     Public LabelRenamed As Integer, ParcelRenamed As Integer, ParcelNumberChanged As Integer
     Public SeparateFlags(60) As Integer, SeparateStart As Integer, PolygonIndex As Integer, MarkerCount As Integer
-    ' Form1.4 / Form1.5 / frmMap / Form1.6 states with no counterpart found
+    ' command states
     Public lastmod As String = "", lastmodData As String = "", invbri As Integer, disable_down_bri As Boolean, disable_up_bri As Boolean
     Public minus_type As String = "", auto_prename As Integer, edit_mode As Integer, check_dis_ok As Boolean, find_zero As Boolean
     ' TraverseReentryAllowed: 1 = the traverse may still be entered again (NavigateBack); set nowhere, so it starts 1
@@ -555,8 +555,8 @@ Friend Module SurveyCalculator
     Public PanPending As Boolean, ZoomDone As Boolean
     Public PanStartX As Double, PanStartY As Double, PanEndX As Double, PanEndY As Double
     Public ZoomStartX As Integer, ZoomEndX As Integer, ZoomStartY As Integer, ZoomEndY As Integer
-    Public zoomdir As Integer, lastestsave As Integer, undoFlag As Integer
-    Public viewStateHistory(29) As Double, originXHistory(29) As Double, originYHistory(29) As Double, panXHistory(29) As Double, panYHistory(29) As Double, usepicHistory(29) As Double
+    Public zoomdir As Integer, ViewHistoryIndex As Integer, undoFlag As Integer
+    Public ViewSpanHistory(29) As Double, ViewLeftEHistory(29) As Double, ViewBottomNHistory(29) As Double, ViewRightEHistory(29) As Double, ViewTopNHistory(29) As Double, ZoomFactorHistory(29) As Double
     Public FocusPixelX As Double, FocusPixelY As Double, CanvasCenterX As Double, CanvasCenterY As Double, ZoomCenterE As Double, ZoomCenterN As Double, ZoomRectCenterX As Double, ZoomRectCenterY As Double, ZoomRectSide As Double
     Public MinEast As Double, MinNorth As Double, MaxEast As Double, MaxNorth As Double
     Public ScreenX1 As Single, ScreenY1 As Single, ScreenX2 As Single, ScreenY2 As Single
@@ -578,13 +578,13 @@ Friend Module SurveyCalculator
     Public TargetX As Double, TargetY As Double, SearchText As String, CoordinateMode As String = "", ViewRange As Double = 100
     Public SaveFileName As String
 
-    ' work system: "" = metre, "m" = เส้น (_.2 ConfirmModeChange; ANNEX1's modeText)
+    ' work system: "" = metre, "m" = เส้น (ConfirmModeChange)
     Public ptype As String = ""
-    ' parcels/columns flag written as the 3rd value of the TraverseKind line (_.vb writer; MainForm.3's LabelMode)
+    ' 1 = traverse points saved as name,N,E only: the 3rd value of the TraverseKind line of the survey file
     Public TraverseCoordsOnly As Integer
     ' parcel labels shown (chk27/chk28)
     Public initpllab As Integer
-    ' default name of the point export (ANNEX1 ExportMenuItem_Click)
+    ' default name of the point export (ExportMenuItem_Click)
     Public thaititle As String = ""
     ' Form7 new-file panel message
     Public ExistingFileMessage As String = ""
@@ -594,16 +594,16 @@ Friend Module SurveyCalculator
     Public administratorOnly As Short
     Public setting17 As Integer, setting18 As Integer
     Public counter1 As Integer, counter2 As Integer, counter3 As Integer, counter4 As Integer, counter5 As Integer, counter6 As Integer
-    ' find-station side (0 = left/backsight, 1 = right) and the rotate option (Form1.8)
+    ' find-station side (0 = left/backsight, 1 = right) and the rotate option
     Public FindStationSide As Integer, rotatetype As Integer
-    ' "2p" perpendicular start: which online line the typed azimuth belongs to (1 / 2; r1 / r2, Form1.8)
+    ' "2p" perpendicular start: which online line the typed azimuth belongs to (1 / 2; r1 / r2)
     Public PerpendicularLine As Integer
 
-    ' OpenTraverseForm's refill flag (ActivePage in RD.vb): its close sets 1, its Activated refills the boxes and sets 0.
+    ' OpenTraverseForm's refill flag: its close sets 1, its Activated refills the boxes and sets 0.
     Public RefreshFlag As Integer
-    ' OpenTraverseForm's distance multiplier, 1 or 40 (ZoomLevel in Form12.vb), switched by its x1/x40 button.
+    ' OpenTraverseForm's distance multiplier, 1 or 40, switched by its x1/x40 button.
     Public UnitFactor As Integer
-    ' 1: OpenTraverseForm opens with empty boxes (ResultFlag in Form10.vb); its compute sets 0.
+    ' 1: OpenTraverseForm opens with empty boxes; its compute sets 0.
     Public ClearFlag As Integer
     ' "ModeA" hides K and H on OpenTraverseForm, "ModeB" shows them.
     Public DisplayMode As String

@@ -281,7 +281,7 @@ Partial Class WalkForm
         Me.ProgressBar.Name = "ProgressBar1"
         Me.ProgressBar.Size = New System.Drawing.Size(237, 21)
         '
-        'txtstafinal
+        'FinalSegmentCaption
         '
         Me.FinalSegmentCaption.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.FinalSegmentCaption.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Bold)
@@ -292,7 +292,7 @@ Partial Class WalkForm
         Me.FinalSegmentCaption.TabIndex = 389
         Me.FinalSegmentCaption.Text = "ระยะสุดท้าย"
         '
-        'FinalDistanceTextBox
+        'FinalSegmentTextBox
         '
         Me.FinalSegmentTextBox.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Bold)
         Me.FinalSegmentTextBox.ForeColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
@@ -301,7 +301,7 @@ Partial Class WalkForm
         Me.FinalSegmentTextBox.Size = New System.Drawing.Size(64, 19)
         Me.FinalSegmentTextBox.TabIndex = 390
         '
-        'txtanglefinal
+        'EndChainageTextBox
         '
         Me.EndChainageTextBox.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Bold)
         Me.EndChainageTextBox.ForeColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))

@@ -84,7 +84,7 @@ Partial Class closet
         Me.KBox.Size = New System.Drawing.Size(57, 21)
         Me.KBox.TabIndex = 2
         '
-        'NameBox
+        'BacksightBox
         '
         Me.BacksightBox.AcceptsReturn = True
         Me.BacksightBox.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -95,7 +95,7 @@ Partial Class closet
         Me.BacksightBox.Size = New System.Drawing.Size(65, 21)
         Me.BacksightBox.TabIndex = 1
         '
-        'QuadrantBox
+        'AzimuthBox
         '
         Me.AzimuthBox.AcceptsReturn = True
         Me.AzimuthBox.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
@@ -134,7 +134,7 @@ Partial Class closet
         Me.Label9.Size = New System.Drawing.Size(25, 25)
         Me.Label9.Text = "N"
         '
-        'NameLabel
+        'BacksightLabel
         '
         Me.BacksightLabel.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Bold)
         Me.BacksightLabel.Location = New System.Drawing.Point(0, 5)

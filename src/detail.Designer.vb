@@ -47,7 +47,7 @@ Partial Class detail
         Me.ScaleButton = New System.Windows.Forms.Button
         Me.SuspendLayout()
         '
-        'PointNumberLabel
+        'SetupNumberLabel
         '
         Me.SetupNumberLabel.BackColor = System.Drawing.SystemColors.Highlight
         Me.SetupNumberLabel.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)

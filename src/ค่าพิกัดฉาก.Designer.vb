@@ -138,7 +138,7 @@ Partial Class ค่าพิกัดฉาก
         Me.PinLabel.Text = "หมุด"
         Me.PinLabel.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
-        'AngleLabel
+        'NorthLabel
         '
         Me.NorthLabel.BackColor = System.Drawing.SystemColors.Control
         Me.NorthLabel.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Bold)
@@ -149,7 +149,7 @@ Partial Class ค่าพิกัดฉาก
         Me.NorthLabel.Text = "N"
         Me.NorthLabel.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
-        'DistanceLabel
+        'EastLabel
         '
         Me.EastLabel.BackColor = System.Drawing.SystemColors.Control
         Me.EastLabel.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Bold)
@@ -186,7 +186,7 @@ Partial Class ค่าพิกัดฉาก
         Me.Timer1.Enabled = True
         Me.Timer1.Interval = 5
         '
-        'CalculationProgressBar
+        'RowBuildProgressBar
         '
         Me.RowBuildProgressBar.Location = New System.Drawing.Point(3, 3)
         Me.RowBuildProgressBar.Name = "ProgressBar1"
@@ -202,7 +202,7 @@ Partial Class ค่าพิกัดฉาก
         Me.CloseButton.TabIndex = 345
         Me.CloseButton.Text = "ปิด"
         '
-        'ZoneNameBox
+        'MarkerGroupBox
         '
         Me.MarkerGroupBox.AcceptsReturn = True
         Me.MarkerGroupBox.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))

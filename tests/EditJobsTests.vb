@@ -1,6 +1,6 @@
 Imports lanrenix
 
-' The map's edit jobs (J33-J43) run from their menu items and buttons and driven by taps: points renamed, labels
+' The map's edit jobs run from their menu items and buttons and driven by taps: points renamed, labels
 ' moved, computed points deleted and restored, ties edited, parcels built (total, separate, remaining), deleted,
 ' renumbered and given land numbers, and a running command cancelled or restarted.
 Public Class EditJobsTests
@@ -112,8 +112,8 @@ Public Class EditJobsTests
         Assert.Empty(Ok(""))
         form.mnBuatPlangRamim.PerformClick()
         Tap(C, D, A, E, C)
-        ' OK ends the command (CurrentCommand = ""), so Form1.3:400's block, whose command literal the first commit
-        ' blanked to "", runs too: it warns "กรุณาป้อนชื่อหมุด" and clears the status lines (not this job's: not asserted)
+        ' OK ends the command (CurrentCommand = ""), so the perpendicular block of the input panel's OK, whose command
+        ' literal is blanked to "", runs too: it warns "กรุณาป้อนชื่อหมุด" and clears the status lines (not this job's: not asserted)
         Ok("", "")
     End Sub
 

@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports System.Drawing
 Imports lanrenix
 
-' J2-J9: the map's file jobs (new job, open, save / save as, export name,N,E, delete a file, JPEG at a scale,
+' The map's file jobs (new job, open, save / save as, export name,N,E, delete a file, JPEG at a scale,
 ' metre <-> เส้น, exit), driven through the map's own menu items, buttons and dialogs.
 Public Class FileJobsTests
     Private Shared Function TempFile(ByVal extension As String) As String

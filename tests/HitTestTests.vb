@@ -1,6 +1,6 @@
 Imports lanrenix
 
-' Issue 3: a tap on the map finds the point drawn under it and nothing beside it; the survey-file reader's line splitters.
+' A tap on the map finds the point drawn under it and nothing beside it; the survey-file reader's line splitters.
 Public Class HitTestTests
     ' One point of each kind the map draws: a traverse point (HitTestTraversePoint), a tie point (HitTestMarkerLabel, picked at
     ' its name, which the map draws lq/lr from the point) and a side shot (HitTestSideShot).

@@ -1,6 +1,6 @@
 Imports lanrenix
 
-' J1: the serial check of the map's Load stays in force on a machine that is not registered.
+' The serial check of the map's Load stays in force on a machine that is not registered.
 Public Class LicenceTests
     <Fact>
     Public Sub UnregisteredStartShowsTheRegistrationPanelWithTheMenusLocked()

@@ -1,6 +1,6 @@
 Imports lanrenix
 
-' The map's way to the other forms and panels and back (J44, J46-J54), and the unit-conversion number box (J55).
+' The map's way to the other forms and panels and back, and the unit-conversion number box.
 Public Class NavigationTests
     ' items: the map's items a user taps in turn; target: the name the program opens (My.Forms.<target>);
     ' closer: the control that closes it (the target's own, or the map's for a panel); hidesMap: whether the map hides
@@ -75,7 +75,7 @@ Public Class NavigationTests
         End Try
     End Sub
 
-    ' J55: the number box lights up on focus; Enter and leaving it refuse what is not a number.
+    ' The number box lights up on focus; Enter and leaving it refuse what is not a number.
     <Theory>
     <InlineData("abc", False)>
     <InlineData("12.5", True)>

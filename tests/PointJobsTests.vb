@@ -1,6 +1,6 @@
 Imports lanrenix
 
-' J20-J32: the map's queries and point computations, each run from its menu item or button, with taps where the
+' The map's queries and point computations, each run from its menu item or button, with taps where the
 ' points are drawn and typed values in the input panel.
 Public Class PointJobsTests
     Private Shared restore As Action
@@ -105,7 +105,7 @@ Public Class PointJobsTests
         Return FormDriver.Answering(Sub() MapDriver.ClickOn(button))
     End Function
 
-    ' J20: distance and azimuth from the first tapped point to the second, and on to the next one (chained).
+    ' Distance and azimuth from the first tapped point to the second, and on to the next one (chained).
     <Fact>
     Public Sub DistanceAndAzimuthBetweenTappedPointsChainToTheNextPoint()
         Dim form As MainForm = MapWith("A", 1000, 1000, "B", 1000, 1100, "C", 1100, 1100)
@@ -126,7 +126,7 @@ Public Class PointJobsTests
         End Try
     End Sub
 
-    ' J21: the angle at the station from the backsight to each foresight, and the distance to the foresight.
+    ' The angle at the station from the backsight to each foresight, and the distance to the foresight.
     <Fact>
     Public Sub AngleAndDistanceAtAStationForEachForesight()
         Dim form As MainForm = MapWith("S", 1000, 1000, "B", 1100, 1000, "F1", 1000, 1100, "F2", 900, 1000)
@@ -146,7 +146,7 @@ Public Class PointJobsTests
         End Try
     End Sub
 
-    ' J22: a tap places a point where it is drawn; its name must be given and unique.
+    ' A tap places a point where it is drawn; its name must be given and unique.
     <Fact>
     Public Sub PenPlacesANamedPointAtTheTap()
         Dim form As MainForm = MapWith("A", 1000, 1000, "B", 1100, 1100)
@@ -168,8 +168,8 @@ Public Class PointJobsTests
         End Try
     End Sub
 
-    ' J22 (k and H): the scale the OK of the pen's panel sets from k and the mean height H. mnPen_Click fills the k/H
-    ' fields only when minus_type = "10000" (frmMap.vb:247), which nothing sets, so here the values are typed directly.
+    ' The scale the OK of the pen's panel sets from k and the mean height H. mnPen_Click fills the k/H
+    ' fields only when minus_type = "10000", which nothing sets, so here the values are typed directly.
     <Fact>
     Public Sub PenScaleFromKAndHeight()
         Dim form As MainForm = MapWith("A", 1000, 1000, "B", 1100, 1100)
@@ -183,7 +183,7 @@ Public Class PointJobsTests
         End Try
     End Sub
 
-    ' J23: the point where two lines, each given by two tapped points, cross (column 59).
+    ' The point where two lines, each given by two tapped points, cross (column 59).
     <Fact>
     Public Sub IntersectionOfTwoCrossingLines()
         Dim form As MainForm = MapWith("A", 1000, 1000, "B", 1100, 1100, "C", 1000, 1100, "D", 1100, 1000)
@@ -195,7 +195,7 @@ Public Class PointJobsTests
             MapDriver.Tap(form, 1000, 1100)
             Assert.True(form.pnlInput.Visible)
             Assert.Equal({"ชื่อหมุดซ้ำ กรุณาป้อนชื่อใหม่"}, Ok(form, form.ActionButton, "C"))
-            Ok(form, form.ActionButton, "X") ' the perpendicular block's blanked "" (Form1.3.vb:400) then also asks for a name
+            Ok(form, form.ActionButton, "X") ' the perpendicular block's blanked "" then also asks for a name
             Assert.Equal(2, SurveyCalculator.PlacedPointCount)
             Assert.Equal("X", RoundingModule.MarkerNames(1, 59))
             Assert.Equal(1050, RoundingModule.MarkerNorth(1, 59), 6)
@@ -216,7 +216,7 @@ Public Class PointJobsTests
         End Try
     End Sub
 
-    ' J25: the foot of the perpendicular from the tapped station to the tapped line (column 58).
+    ' The foot of the perpendicular from the tapped station to the tapped line (column 58).
     <Fact>
     Public Sub RightAngleOffsetFromAStationToALine()
         Dim form As MainForm = MapWith("P", 1100, 1000, "A", 1000, 1000, "B", 1100, 1200)
@@ -236,7 +236,7 @@ Public Class PointJobsTests
         End Try
     End Sub
 
-    ' J26: the angle is turned clockwise from the backsight at the station (column 57).
+    ' The angle is turned clockwise from the backsight at the station (column 57).
     <Fact>
     Public Sub AngleAndDistancePointFromStationAndBacksight()
         Dim form As MainForm = MapWith("S", 1000, 1000, "B", 1100, 1000)
@@ -256,7 +256,7 @@ Public Class PointJobsTests
         End Try
     End Sub
 
-    ' J27: azimuth 45°00'00" and 100 m from (1000, 1000) give N 1070.711, E 1070.711 (column 56).
+    ' Azimuth 45°00'00" and 100 m from (1000, 1000) give N 1070.711, E 1070.711 (column 56).
     <Fact>
     Public Sub AzimuthAndDistancePlacesThePointInColumn56()
         Dim form As MainForm = MapWith("A", 1000, 1000, "B", 1200, 1200)
@@ -275,7 +275,7 @@ Public Class PointJobsTests
         End Try
     End Sub
 
-    ' J28: the point 60 m from the left and 80 m from the right point, 100 m apart (law of cosines; column 55).
+    ' The point 60 m from the left and 80 m from the right point, 100 m apart (law of cosines; column 55).
     <Fact>
     Public Sub PointFromTwoDistances()
         Dim form As MainForm = MapWith("L", 1000, 1000, "R", 1000, 1100)
@@ -303,7 +303,7 @@ Public Class PointJobsTests
         End Try
     End Sub
 
-    ' J28: sides that make no triangle with the base (10 + 10 < 100) are refused and the command ends.
+    ' Sides that make no triangle with the base (10 + 10 < 100) are refused and the command ends.
     <Fact>
     Public Sub TwoDistancesThatMakeNoTriangleAreRefused()
         Dim form As MainForm = MapWith("L", 1000, 1000, "R", 1000, 1100)
@@ -322,7 +322,7 @@ Public Class PointJobsTests
         End Try
     End Sub
 
-    ' J29: a 40 x 40 m square split into two 800 m² parts by one line from the south side's midpoint (column 54).
+    ' A 40 x 40 m square split into two 800 m² parts by one line from the south side's midpoint (column 54).
     <Fact>
     Public Sub SplitASquareInHalfWithOneLine()
         Dim form As MainForm = MapWith("SW", 1000, 1000, "M", 1000, 1020, "SE", 1000, 1040, "NE", 1040, 1040, "NW", 1040, 1000)
@@ -347,7 +347,7 @@ Public Class PointJobsTests
         End Try
     End Sub
 
-    ' J29: an area the line cannot cut off (more than the whole 1600 m² square) is refused.
+    ' An area the line cannot cut off (more than the whole 1600 m² square) is refused.
     <Fact>
     Public Sub SplitAreaBeyondTheOnlineLineIsRefused()
         Dim form As MainForm = MapWith("SW", 1000, 1000, "M", 1000, 1020, "SE", 1000, 1040, "NE", 1040, 1040, "NW", 1040, 1000)
@@ -366,7 +366,7 @@ Public Class PointJobsTests
         End Try
     End Sub
 
-    ' J30: a trapezoid (bottom 60 m, top 40 m, 40 m high, east side slanted) split by an east-west line into a
+    ' A trapezoid (bottom 60 m, top 40 m, 40 m high, east side slanted) split by an east-west line into a
     ' 1000 m² part: h = (60 - √2600) / 0.5 on both sides (column 53).
     <Fact>
     Public Sub SplitAnAreaWithTwoLines()
@@ -397,7 +397,7 @@ Public Class PointJobsTests
         End Try
     End Sub
 
-    ' J31: the online walk takes the tapped line to the walk form WalkForm, whose marks land in column 51.
+    ' The online walk takes the tapped line to the walk form, whose marks land in column 51.
     <Fact>
     Public Sub OnlineWalkContinuesInTheWalkForm()
         Dim form As MainForm = MapWith("A", 1000, 1000, "B", 1060, 1080)
@@ -423,7 +423,7 @@ Public Class PointJobsTests
         End Try
     End Sub
 
-    ' J31: the online interval hands the tapped line to the same form (pnlInterval is WalkForm).
+    ' The online interval hands the tapped line to the same form.
     <Fact>
     Public Sub OnlineIntervalOpensTheFormOfTheLine()
         Dim form As MainForm = MapWith("A", 1000, 1000, "B", 1060, 1080)
@@ -443,7 +443,7 @@ Public Class PointJobsTests
         End Try
     End Sub
 
-    ' J32: the station 60 m from the backsight and 80 m from the foresight, 90° between them, 100 m apart.
+    ' The station 60 m from the backsight and 80 m from the foresight, 90° between them, 100 m apart.
     <Fact>
     Public Sub FindTheInstrumentStation()
         Dim form As MainForm = MapWith("L", 1000, 1000, "R", 1000, 1100)
@@ -466,7 +466,7 @@ Public Class PointJobsTests
         End Try
     End Sub
 
-    ' J32: compute clicked with a field left empty is refused; sides in line with the pins (angle 0) that round to a
+    ' Compute clicked with a field left empty is refused; sides in line with the pins (angle 0) that round to a
     ' cosine past -1 end the command with nothing stored and no name asked for.
     <Fact>
     Public Sub FindStationRefusesAnEmptyFieldAndSidesThatMakeNoTriangle()
@@ -492,7 +492,7 @@ Public Class PointJobsTests
         End Try
     End Sub
 
-    ' J32: worked from the foresight's end (EXS), the solution is the same station; a non-number is refused on Enter.
+    ' Worked from the foresight's end (findRightButton), the solution is the same station; a non-number is refused on Enter.
     <Fact>
     Public Sub FindStationFromTheForesightEndGivesTheSameStation()
         Dim form As MainForm = MapWith("L", 1000, 1000, "R", 1000, 1100)

@@ -2,7 +2,7 @@ Imports System.Drawing
 Imports System.Reflection
 Imports lanrenix
 
-' J10-J19: the map's drawing and view jobs, driven on the program's map as a user drives them.
+' The map's drawing and view jobs, driven on the program's map as a user drives them.
 Public Class ViewJobsTests
     Implements IDisposable
 
@@ -28,7 +28,7 @@ Public Class ViewJobsTests
         RoundingModule.MarkerNorth(1, 50) = 1050
         RoundingModule.MarkerEast(1, 50) = 2050
         SurveyCalculator.CurrentCommand = ""
-        SurveyCalculator.lastestsave = 1
+        SurveyCalculator.ViewHistoryIndex = 1
         form.Refresh()
     End Sub
 
@@ -225,11 +225,11 @@ Public Class ViewJobsTests
 
     <Fact>
     Public Sub J14_HistoryRingOfTwentyEightViewsStartsAgainAtTheFirstSlot()
-        SurveyCalculator.lastestsave = 28
+        SurveyCalculator.ViewHistoryIndex = 28
         form.zoomInMenuItem.PerformClick()
-        Assert.Equal(1, SurveyCalculator.lastestsave)
-        Assert.Equal(SurveyCalculator.ZoomFactor, SurveyCalculator.usepicHistory(1))
-        Assert.Equal(SurveyCalculator.ViewLeftE, SurveyCalculator.originXHistory(1))
+        Assert.Equal(1, SurveyCalculator.ViewHistoryIndex)
+        Assert.Equal(SurveyCalculator.ZoomFactor, SurveyCalculator.ZoomFactorHistory(1))
+        Assert.Equal(SurveyCalculator.ViewLeftE, SurveyCalculator.ViewLeftEHistory(1))
     End Sub
 
     <Fact>

@@ -1,6 +1,6 @@
 ' WalkForm (online walk "Online ระยะเดิน"): marks by running distance on the line between the two points picked on the map.
 Public Class WalkTests
-    ' The map's pick (Form1.vb online step): A at 1000/2000, B at 1060/2080, 100 m apart; column 51 starts at row 1.
+    ' The map's pick (pen-down's online step): A at 1000/2000, B at 1060/2080, 100 m apart; column 51 starts at row 1.
     Private Shared Sub PickLineAB()
         lanrenix.SurveyCalculator.OnlineName1 = "A"
         lanrenix.SurveyCalculator.OnlineN1 = 1000
