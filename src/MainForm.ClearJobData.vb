@@ -265,10 +265,10 @@ Partial Public Class MainForm
         ElseIf (angle = 1.570796326794895) Then
             signX = 0
             signY = -2
-        ElseIf (angle > 1.570796326794895 And angle <= 3.14159265358979) Then
+        ElseIf (angle > 1.570796326794895 And angle <= PiValue) Then
             signX = 2
             signY = -2
-        ElseIf (angle > 3.14159265358979 And angle < 4.712388980384685) Then
+        ElseIf (angle > PiValue And angle < 4.712388980384685) Then
             signX = 2 : signY = 2
         ElseIf (angle = 4.712388980384685) Then
             signX = 0
@@ -290,10 +290,10 @@ Partial Public Class MainForm
         ElseIf (angle = 1.570796326794895) Then
             signX = 0
             signY = 2
-        ElseIf (angle > 1.570796326794895 And angle <= 3.14159265358979) Then
+        ElseIf (angle > 1.570796326794895 And angle <= PiValue) Then
             signX = -2
             signY = 2
-        ElseIf (angle > 3.14159265358979 And angle < 4.712388980384685) Then
+        ElseIf (angle > PiValue And angle < 4.712388980384685) Then
             signX = -2
             signY = -2
         ElseIf (angle = 4.712388980384685) Then

@@ -437,9 +437,9 @@ Partial Public Class MainForm
                         SurveyCalculator.AngN1, SurveyCalculator.AngE2, SurveyCalculator.AngN2)
                     SurveyCalculator.AngBearing += SurveyCalculator.AngleDecimal
                     RoundingModule.MarkerEast(SurveyCalculator.AngDistPointCount, 57) = SurveyCalculator.AngE1 + SurveyCalculator.AngDistance * _
-                        RoundingModule.CombinedScaleFactor * Math.Sin(SurveyCalculator.AngBearing * 3.14159265358979 / 180)
+                        RoundingModule.CombinedScaleFactor * Math.Sin(SurveyCalculator.AngBearing * PiValue / 180)
                     RoundingModule.MarkerNorth(SurveyCalculator.AngDistPointCount, 57) = SurveyCalculator.AngN1 + SurveyCalculator.AngDistance * _
-                        RoundingModule.CombinedScaleFactor * Math.Cos(SurveyCalculator.AngBearing * 3.14159265358979 / 180)
+                        RoundingModule.CombinedScaleFactor * Math.Cos(SurveyCalculator.AngBearing * PiValue / 180)
                     SurveyCalculator.AngDistPointCount = SurveyCalculator.AngDistPointCount + 1
                     SurveyCalculator.AngDistDone = 1
                     pnlInput.Visible = False
@@ -487,9 +487,9 @@ Partial Public Class MainForm
                     SurveyCalculator.AzimuthDeg = SurveyCalculator.DegreesMinutesToDecimal(SurveyCalculator.InputAngle)
                     SurveyCalculator.InputDistance = CDbl(txtField2.Text)
                     RoundingModule.MarkerEast(SurveyCalculator.AzDistPointCount, 56) = SurveyCalculator.AzE + SurveyCalculator.InputDistance * _
-                        RoundingModule.CombinedScaleFactor * Math.Sin(SurveyCalculator.AzimuthDeg * 3.14159265358979 / 180)
+                        RoundingModule.CombinedScaleFactor * Math.Sin(SurveyCalculator.AzimuthDeg * PiValue / 180)
                     RoundingModule.MarkerNorth(SurveyCalculator.AzDistPointCount, 56) = SurveyCalculator.AzN + SurveyCalculator.InputDistance * _
-                        RoundingModule.CombinedScaleFactor * Math.Cos(SurveyCalculator.AzimuthDeg * 3.14159265358979 / 180)
+                        RoundingModule.CombinedScaleFactor * Math.Cos(SurveyCalculator.AzimuthDeg * PiValue / 180)
                     SurveyCalculator.AzDistDone = 1
                     SurveyCalculator.AzDistPointCount = SurveyCalculator.AzDistPointCount + 1
                     pnlInput.Visible = False
@@ -565,20 +565,20 @@ Partial Public Class MainForm
                         SurveyCalculator.CurrentCommand = ""
                     Else
                         If SurveyCalculator.CosAngle > 0 Then
-                            SurveyCalculator.AngleDeg = Math.Atan(Math.Sqrt(1 - SurveyCalculator.CosAngle ^ 2) / SurveyCalculator.CosAngle) * 180 / 3.14159265358979
+                            SurveyCalculator.AngleDeg = Math.Atan(Math.Sqrt(1 - SurveyCalculator.CosAngle ^ 2) / SurveyCalculator.CosAngle) * 180 / PiValue
                         ElseIf SurveyCalculator.CosAngle = 0 Then
                             SurveyCalculator.AngleDeg = 90
                         Else
-                            SurveyCalculator.AngleDeg = (3.14159265358979 - Math.Atan(Math.Sqrt(1 - SurveyCalculator.CosAngle ^ 2) / _
-                                Math.Abs(SurveyCalculator.CosAngle))) * 180 / 3.14159265358979
+                            SurveyCalculator.AngleDeg = (PiValue - Math.Atan(Math.Sqrt(1 - SurveyCalculator.CosAngle ^ 2) / _
+                                Math.Abs(SurveyCalculator.CosAngle))) * 180 / PiValue
                         End If
                         SurveyCalculator.BearingDeg = 57.29577951308238 * SurveyCalculator.CalculateBearing(SurveyCalculator.DistE1, _
                             SurveyCalculator.DistN1, SurveyCalculator.DistE2, SurveyCalculator.DistN2)
                         SurveyCalculator.BearingDeg += SurveyCalculator.AngleDeg
                         RoundingModule.MarkerEast(SurveyCalculator.DistDistPointCount, 55) = SurveyCalculator.DistE1 + SurveyCalculator.DistA * _
-                            RoundingModule.CombinedScaleFactor * Math.Sin(SurveyCalculator.BearingDeg * 3.14159265358979 / 180)
+                            RoundingModule.CombinedScaleFactor * Math.Sin(SurveyCalculator.BearingDeg * PiValue / 180)
                         RoundingModule.MarkerNorth(SurveyCalculator.DistDistPointCount, 55) = SurveyCalculator.DistN1 + SurveyCalculator.DistA * _
-                            RoundingModule.CombinedScaleFactor * Math.Cos(SurveyCalculator.BearingDeg * 3.14159265358979 / 180)
+                            RoundingModule.CombinedScaleFactor * Math.Cos(SurveyCalculator.BearingDeg * PiValue / 180)
                         TitleLabel.Text = "กรุณาป้อนข้อมูล"
                         lblField1.Text = "ชื่อหมุด"
                         lblField2.Text = ""
@@ -629,10 +629,10 @@ Partial Public Class MainForm
                 End If
                 RoundingModule.MarkerNorth(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) = RoundingModule.TieStationNorth(SurveyCalculator.EditColumn) + _
                     RoundingModule.CombinedScaleFactor * RoundingModule.TieDistances(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) * _
-                    Math.Cos(SurveyCalculator.EditedTieAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) * 3.14159265358979 / 180)
+                    Math.Cos(SurveyCalculator.EditedTieAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) * PiValue / 180)
                 RoundingModule.MarkerEast(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) = RoundingModule.TieStationEast(SurveyCalculator.EditColumn) + _
                     RoundingModule.CombinedScaleFactor * RoundingModule.TieDistances(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) * _
-                    Math.Sin(SurveyCalculator.EditedTieAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) * 3.14159265358979 / 180)
+                    Math.Sin(SurveyCalculator.EditedTieAzimuths(SurveyCalculator.EditRow, SurveyCalculator.EditColumn) * PiValue / 180)
                 Me.Refresh()
                 label1.Text = "เลือกหมุดหลักเขตที่ต้องการต่อไป "
                 label2.Text = ""
@@ -773,10 +773,10 @@ Partial Public Class MainForm
                 SurveyCalculator.Line2Slope = (SurveyCalculator.LineE3 - SurveyCalculator.LineE4) / (SurveyCalculator.LineN3 - SurveyCalculator.LineN4)
                 SurveyCalculator.LineConstant = -SurveyCalculator.LineSlope * SurveyCalculator.LineN1 + SurveyCalculator.LineE1
                 SurveyCalculator.Line2Constant = -SurveyCalculator.Line2Slope * SurveyCalculator.LineN3 + SurveyCalculator.LineE3
-                SurveyCalculator.CoefP = (SurveyCalculator.LineSlope - Math.Tan(SurveyCalculator.SplitAzimuth * 3.14159265358979 / 180)) / _
-                    (SurveyCalculator.Line2Slope - Math.Tan(SurveyCalculator.SplitAzimuth * 3.14159265358979 / 180))
+                SurveyCalculator.CoefP = (SurveyCalculator.LineSlope - Math.Tan(SurveyCalculator.SplitAzimuth * PiValue / 180)) / _
+                    (SurveyCalculator.Line2Slope - Math.Tan(SurveyCalculator.SplitAzimuth * PiValue / 180))
                 SurveyCalculator.CoefQ = (SurveyCalculator.LineConstant - SurveyCalculator.Line2Constant) / _
-                    (SurveyCalculator.Line2Slope - Math.Tan(SurveyCalculator.SplitAzimuth * 3.14159265358979 / 180))
+                    (SurveyCalculator.Line2Slope - Math.Tan(SurveyCalculator.SplitAzimuth * PiValue / 180))
                 SurveyCalculator.CoefR = SurveyCalculator.Line2Slope * SurveyCalculator.CoefP
                 SurveyCalculator.CoefS = SurveyCalculator.Line2Slope * SurveyCalculator.CoefQ + SurveyCalculator.Line2Constant
                 SurveyCalculator.QuadA = SurveyCalculator.CoefR - SurveyCalculator.CoefP * SurveyCalculator.LineSlope

@@ -95,61 +95,61 @@ ends:
     Private Sub MenuItem47_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem47.CheckedChanged
         If MenuItem47.Checked Then
             SurveyCalculator.ShowTraverseLines = 1
-            MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
-            MenuItem61.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+            MenuItem63.BackColor = Color.FromArgb(128, 192, 255)
+            MenuItem61.BackColor = Color.FromArgb(128, 192, 255)
         Else
             SurveyCalculator.ShowTraverseLines = 0
-            MenuItem62.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+            MenuItem62.BackColor = Color.FromArgb(128, 192, 255)
         End If
     End Sub
     Private Sub MenuItem48_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem48.CheckedChanged
         If MenuItem48.Checked Then
             SurveyCalculator.ShowTraverseNames = 1
-            MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
-            MenuItem61.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+            MenuItem63.BackColor = Color.FromArgb(128, 192, 255)
+            MenuItem61.BackColor = Color.FromArgb(128, 192, 255)
         Else
             SurveyCalculator.ShowTraverseNames = 0
-            MenuItem62.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+            MenuItem62.BackColor = Color.FromArgb(128, 192, 255)
         End If
     End Sub
     Private Sub MenuItem49_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem49.CheckedChanged
         If MenuItem49.Checked Then
             SurveyCalculator.ShowTieLines = 1
-            MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
-            MenuItem61.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+            MenuItem63.BackColor = Color.FromArgb(128, 192, 255)
+            MenuItem61.BackColor = Color.FromArgb(128, 192, 255)
         Else
             SurveyCalculator.ShowTieLines = 0
-            MenuItem62.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+            MenuItem62.BackColor = Color.FromArgb(128, 192, 255)
         End If
     End Sub
     Private Sub MenuItem50_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem50.CheckedChanged
         If MenuItem50.Checked Then
             SurveyCalculator.check_detail_minute_tenthsecond = 1
-            MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+            MenuItem63.BackColor = Color.FromArgb(128, 192, 255)
         Else
             SurveyCalculator.check_detail_minute_tenthsecond = 0
-            MenuItem62.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
-            MenuItem61.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+            MenuItem62.BackColor = Color.FromArgb(128, 192, 255)
+            MenuItem61.BackColor = Color.FromArgb(128, 192, 255)
         End If
     End Sub
     Private Sub MenuItem53_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem53.CheckedChanged
         If MenuItem53.Checked Then
             SurveyCalculator.check_tenthsecond = 1
-            MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+            MenuItem63.BackColor = Color.FromArgb(128, 192, 255)
         Else
             SurveyCalculator.check_tenthsecond = 0
-            MenuItem62.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
-            MenuItem61.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+            MenuItem62.BackColor = Color.FromArgb(128, 192, 255)
+            MenuItem61.BackColor = Color.FromArgb(128, 192, 255)
         End If
     End Sub
     Private Sub MenuItem52_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem52.CheckedChanged
         If MenuItem52.Checked Then
             SurveyCalculator.check_detail_second_tenthsecond = 1
-            MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+            MenuItem63.BackColor = Color.FromArgb(128, 192, 255)
         Else
             SurveyCalculator.check_detail_second_tenthsecond = 0
-            MenuItem62.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
-            MenuItem61.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+            MenuItem62.BackColor = Color.FromArgb(128, 192, 255)
+            MenuItem61.BackColor = Color.FromArgb(128, 192, 255)
         End If
     End Sub
 
@@ -172,8 +172,8 @@ ends:
         MenuItem53.Checked = True
         MenuItem52.Checked = True
         MenuItem61.BackColor = Color.Orange
-        MenuItem62.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
-        MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+        MenuItem62.BackColor = Color.FromArgb(128, 192, 255)
+        MenuItem63.BackColor = Color.FromArgb(128, 192, 255)
     End Sub
     Private Sub MenuItem62_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem62.Click
         MenuItem47.Checked = True
@@ -184,8 +184,8 @@ ends:
         MenuItem52.Checked = True
         MenuItem51.Checked = True
         MenuItem62.BackColor = Color.Orange
-        MenuItem61.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
-        MenuItem63.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+        MenuItem61.BackColor = Color.FromArgb(128, 192, 255)
+        MenuItem63.BackColor = Color.FromArgb(128, 192, 255)
     End Sub
     Private Sub MenuItem63_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem63.Click
         MenuItem47.Checked = False
@@ -196,8 +196,8 @@ ends:
         MenuItem52.Checked = False
         MenuItem51.Checked = False
         MenuItem63.BackColor = Color.Orange
-        MenuItem61.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
-        MenuItem62.BackColor = Color.FromArgb(CType(CType(128, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer))
+        MenuItem61.BackColor = Color.FromArgb(128, 192, 255)
+        MenuItem62.BackColor = Color.FromArgb(128, 192, 255)
 
     End Sub
 

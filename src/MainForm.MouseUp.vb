@@ -85,11 +85,11 @@ Partial Public Class MainForm
                     ' otherwise it is multiplied by 40 and shown to three. For example, 100
                     ' becomes "2.5000" or "4000.000".
                     If lblScale.Text = "x 1" Then
-                        label2.Text = "ระยะ " & Format(SurveyCalculator.AskDistance, SurveyCalculator.DisplayText) & "    ภาคทิศ " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AskDistAzAzimuth * 180 / 3.14159265358979)
+                        label2.Text = "ระยะ " & Format(SurveyCalculator.AskDistance, SurveyCalculator.DisplayText) & "    ภาคทิศ " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AskDistAzAzimuth * 180 / PiValue)
                     ElseIf SurveyCalculator.ScaleUnit = xb9d8bb5e6df032aa.ResourceStrings.GetString("appa", 1527648131) Then
-                        label2.Text = "ระยะ " & Format(SurveyCalculator.AskDistance / 40, "0.0000") & "    ภาคทิศ " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AskDistAzAzimuth * 180 / 3.14159265358979)
+                        label2.Text = "ระยะ " & Format(SurveyCalculator.AskDistance / 40, "0.0000") & "    ภาคทิศ " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AskDistAzAzimuth * 180 / PiValue)
                     Else
-                        label2.Text = "ระยะ " & Format(SurveyCalculator.AskDistance * 40, "0.000") & "    ภาคทิศ " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AskDistAzAzimuth * 180 / 3.14159265358979)
+                        label2.Text = "ระยะ " & Format(SurveyCalculator.AskDistance * 40, "0.000") & "    ภาคทิศ " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AskDistAzAzimuth * 180 / PiValue)
                     End If
                     ' The last target becomes the next origin, so each new pick measures the leg
                     ' from the previous point. That lets the user walk a chain of distances and
@@ -599,11 +599,11 @@ Partial Public Class MainForm
                     Me.Refresh()
                     label1.Text = "หมุด " & SurveyCalculator.AngleName0 & "-" & SurveyCalculator.AngleName1 & "-" & SurveyCalculator.AngleName2
                     If lblScale.Text = "x 1" Then
-                        label2.Text = "ระยะ " & Format(SurveyCalculator.AngleDistance, SurveyCalculator.DisplayText) & "    มุม " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AngleValue * 180 / 3.14159265358979)
+                        label2.Text = "ระยะ " & Format(SurveyCalculator.AngleDistance, SurveyCalculator.DisplayText) & "    มุม " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AngleValue * 180 / PiValue)
                     ElseIf SurveyCalculator.ScaleUnit = xb9d8bb5e6df032aa.ResourceStrings.GetString("ocio", 1576462273) Then
-                        label2.Text = "ระยะ " & Format(SurveyCalculator.AngleDistance / 40, "0.0000") & "    มุม " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AngleValue * 180 / 3.14159265358979)
+                        label2.Text = "ระยะ " & Format(SurveyCalculator.AngleDistance / 40, "0.0000") & "    มุม " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AngleValue * 180 / PiValue)
                     Else
-                        label2.Text = "ระยะ " & Format(SurveyCalculator.AngleDistance * 40, "0.000") & "    มุม " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AngleValue * 180 / 3.14159265358979)
+                        label2.Text = "ระยะ " & Format(SurveyCalculator.AngleDistance * 40, "0.000") & "    มุม " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AngleValue * 180 / PiValue)
                     End If
                     HintLabel.Visible = True
                     HintLabel.Text = " เลือกหมุดธงหน้าต่อไป"
@@ -701,7 +701,7 @@ Partial Public Class MainForm
                             ' CalculateBearing works in radians and FormatDegreesMinutes works in
                             ' degrees, so the result is multiplied by 180/π. For example,
                             ' 1.5707963 becomes 90.
-                            InputTextBox.Text = SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.CalculateBearing(SurveyCalculator.SlotE(1), SurveyCalculator.SlotN(1), SurveyCalculator.SlotE(2), SurveyCalculator.SlotN(2)) * 180 / 3.14159265358979)
+                            InputTextBox.Text = SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.CalculateBearing(SurveyCalculator.SlotE(1), SurveyCalculator.SlotN(1), SurveyCalculator.SlotE(2), SurveyCalculator.SlotN(2)) * 180 / PiValue)
                             txtField2.Focus()
                         Else
                             InputTextBox.Text = ""
@@ -713,10 +713,10 @@ Partial Public Class MainForm
                         ' 90 degrees and kept inside 0 to 360. Subtracting 270 is the same as
                         ' adding 90 and then taking off 360. For example, a bearing of 300 degrees
                         ' gives 390, which is shown as 30 degrees, while 120 degrees gives 210.
-                        If SurveyCalculator.CalculateBearing(SurveyCalculator.LineE3, SurveyCalculator.LineN3, SurveyCalculator.LineE4, SurveyCalculator.LineN4) * 180 / 3.14159265358979 + 90 >= 360 Then
-                            InputTextBox.Text = SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.CalculateBearing(SurveyCalculator.LineE3, SurveyCalculator.LineN3, SurveyCalculator.LineE4, SurveyCalculator.LineN4) * 180 / 3.14159265358979 - 270)
+                        If SurveyCalculator.CalculateBearing(SurveyCalculator.LineE3, SurveyCalculator.LineN3, SurveyCalculator.LineE4, SurveyCalculator.LineN4) * 180 / PiValue + 90 >= 360 Then
+                            InputTextBox.Text = SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.CalculateBearing(SurveyCalculator.LineE3, SurveyCalculator.LineN3, SurveyCalculator.LineE4, SurveyCalculator.LineN4) * 180 / PiValue - 270)
                         Else
-                            InputTextBox.Text = SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.CalculateBearing(SurveyCalculator.LineE3, SurveyCalculator.LineN3, SurveyCalculator.LineE4, SurveyCalculator.LineN4) * 180 / 3.14159265358979 + 90)
+                            InputTextBox.Text = SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.CalculateBearing(SurveyCalculator.LineE3, SurveyCalculator.LineN3, SurveyCalculator.LineE4, SurveyCalculator.LineN4) * 180 / PiValue + 90)
                         End If
                     End If
                     lblField3.Visible = False

@@ -88,23 +88,23 @@ Partial Public Class MainForm
         If SurveyCalculator.CurrentCommand = "askdistaz" Then
             Me.label1.Text = "หมุด " & SurveyCalculator.AskFromName & "  ->  " & SurveyCalculator.AskToName
             If Me.lblScale.Text = "x 1" Then
-                label2.Text = "ระยะ " & Format(SurveyCalculator.AskDistance, SurveyCalculator.DisplayText) & "    ภาคทิศ " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AskDistAzAzimuth * 180 / 3.14159265358979)
+                label2.Text = "ระยะ " & Format(SurveyCalculator.AskDistance, SurveyCalculator.DisplayText) & "    ภาคทิศ " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AskDistAzAzimuth * 180 / PiValue)
             Else
                 If SurveyCalculator.ScaleUnit = "/40" Then
-                    label2.Text = "ระยะ " & Format((SurveyCalculator.AskDistance / 40), "0.0000") & "    ภาคทิศ " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AskDistAzAzimuth * 180 / 3.14159265358979)
+                    label2.Text = "ระยะ " & Format((SurveyCalculator.AskDistance / 40), "0.0000") & "    ภาคทิศ " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AskDistAzAzimuth * 180 / PiValue)
                 Else
-                    label2.Text = "ระยะ " & Format((SurveyCalculator.AskDistance * 40), "0.000") & "    ภาคทิศ " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AskDistAzAzimuth * 180 / 3.14159265358979)
+                    label2.Text = "ระยะ " & Format((SurveyCalculator.AskDistance * 40), "0.000") & "    ภาคทิศ " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AskDistAzAzimuth * 180 / PiValue)
                 End If
             End If
         ElseIf SurveyCalculator.CurrentCommand = "ask" Then
             Me.label1.Text = "หมุด " & SurveyCalculator.AngleName0 & "-" & SurveyCalculator.AngleName1 & "-" & SurveyCalculator.AngleName2
             If Me.lblScale.Text = "x 1" Then
-                label2.Text = "ระยะ " & Format(SurveyCalculator.AngleDistance, SurveyCalculator.DisplayText) & "    มุม " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AngleValue * 180 / 3.14159265358979)
+                label2.Text = "ระยะ " & Format(SurveyCalculator.AngleDistance, SurveyCalculator.DisplayText) & "    มุม " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AngleValue * 180 / PiValue)
             Else
                 If SurveyCalculator.ScaleUnit = "/40" Then
-                    label2.Text = "ระยะ " & Format((SurveyCalculator.AngleDistance / 40), "0.0000") & "    มุม " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AngleValue * 180 / 3.14159265358979)
+                    label2.Text = "ระยะ " & Format((SurveyCalculator.AngleDistance / 40), "0.0000") & "    มุม " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AngleValue * 180 / PiValue)
                 Else
-                    label2.Text = "ระยะ " & Format((SurveyCalculator.AngleDistance * 40), "0.000") & "    มุม " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AngleValue * 180 / 3.14159265358979)
+                    label2.Text = "ระยะ " & Format((SurveyCalculator.AngleDistance * 40), "0.000") & "    มุม " & SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.AngleValue * 180 / PiValue)
                 End If
             End If
         End If
@@ -221,10 +221,10 @@ Partial Public Class MainForm
         Me.txtField2.Focus()
         Me.r1.BackColor = Color.Yellow
         Me.r2.BackColor = Color.White
-        If (SurveyCalculator.CalculateBearing(SurveyCalculator.LineE3, SurveyCalculator.LineN3, SurveyCalculator.LineE4, SurveyCalculator.LineN4) * 180 / 3.14159265358979) + 90 < 360 Then
-            Me.InputTextBox.Text = SurveyCalculator.FormatDegreesMinutes((SurveyCalculator.CalculateBearing(SurveyCalculator.LineE3, SurveyCalculator.LineN3, SurveyCalculator.LineE4, SurveyCalculator.LineN4) * 180 / 3.14159265358979) + 90)
+        If (SurveyCalculator.CalculateBearing(SurveyCalculator.LineE3, SurveyCalculator.LineN3, SurveyCalculator.LineE4, SurveyCalculator.LineN4) * 180 / PiValue) + 90 < 360 Then
+            Me.InputTextBox.Text = SurveyCalculator.FormatDegreesMinutes((SurveyCalculator.CalculateBearing(SurveyCalculator.LineE3, SurveyCalculator.LineN3, SurveyCalculator.LineE4, SurveyCalculator.LineN4) * 180 / PiValue) + 90)
         Else
-            Me.InputTextBox.Text = SurveyCalculator.FormatDegreesMinutes((SurveyCalculator.CalculateBearing(SurveyCalculator.LineE3, SurveyCalculator.LineN3, SurveyCalculator.LineE4, SurveyCalculator.LineN4) * 180 / 3.14159265358979) - 270)
+            Me.InputTextBox.Text = SurveyCalculator.FormatDegreesMinutes((SurveyCalculator.CalculateBearing(SurveyCalculator.LineE3, SurveyCalculator.LineN3, SurveyCalculator.LineE4, SurveyCalculator.LineN4) * 180 / PiValue) - 270)
         End If
     End Sub
 
@@ -233,16 +233,16 @@ Partial Public Class MainForm
         Me.txtField2.Focus()
         Me.r2.BackColor = Color.Yellow
         Me.r1.BackColor = Color.White
-        If (SurveyCalculator.CalculateBearing(SurveyCalculator.LineE1, SurveyCalculator.LineN1, SurveyCalculator.LineE2, SurveyCalculator.LineN2) * 180 / 3.14159265358979) + 90 < 360 Then
-            Me.InputTextBox.Text = SurveyCalculator.FormatDegreesMinutes((SurveyCalculator.CalculateBearing(SurveyCalculator.LineE1, SurveyCalculator.LineN1, SurveyCalculator.LineE2, SurveyCalculator.LineN2) * 180 / 3.14159265358979) + 90)
+        If (SurveyCalculator.CalculateBearing(SurveyCalculator.LineE1, SurveyCalculator.LineN1, SurveyCalculator.LineE2, SurveyCalculator.LineN2) * 180 / PiValue) + 90 < 360 Then
+            Me.InputTextBox.Text = SurveyCalculator.FormatDegreesMinutes((SurveyCalculator.CalculateBearing(SurveyCalculator.LineE1, SurveyCalculator.LineN1, SurveyCalculator.LineE2, SurveyCalculator.LineN2) * 180 / PiValue) + 90)
         Else
-            Me.InputTextBox.Text = SurveyCalculator.FormatDegreesMinutes((SurveyCalculator.CalculateBearing(SurveyCalculator.LineE1, SurveyCalculator.LineN1, SurveyCalculator.LineE2, SurveyCalculator.LineN2) * 180 / 3.14159265358979) - 270)
+            Me.InputTextBox.Text = SurveyCalculator.FormatDegreesMinutes((SurveyCalculator.CalculateBearing(SurveyCalculator.LineE1, SurveyCalculator.LineN1, SurveyCalculator.LineE2, SurveyCalculator.LineN2) * 180 / PiValue) - 270)
         End If
     End Sub
 
     Private Sub InputTextBox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InputTextBox.TextChanged
         If SurveyCalculator.CurrentCommand = "2p" And SurveyCalculator.PerpendicularMode = 0 And SurveyCalculator.TwoPointSlot = 2 And Me.txtField2.Visible Then
-            If (Me.InputTextBox.Text <> SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.CalculateBearing(SurveyCalculator.SlotE(1), SurveyCalculator.SlotN(1), SurveyCalculator.SlotE(2), SurveyCalculator.SlotN(2)) * 180 / 3.14159265358979)) Then
+            If (Me.InputTextBox.Text <> SurveyCalculator.FormatDegreesMinutes(SurveyCalculator.CalculateBearing(SurveyCalculator.SlotE(1), SurveyCalculator.SlotN(1), SurveyCalculator.SlotE(2), SurveyCalculator.SlotN(2)) * 180 / PiValue)) Then
                 Me.lblField1.Text = "  ภาคทิศ"
             Else
                 Me.lblField1.Text = "ภาคทิศ(ขนาน)"
@@ -274,7 +274,7 @@ Partial Public Class MainForm
         Dim distance2 As Double = CDbl(Me.findDist2TextBox.Text)
         angleDeg = SurveyCalculator.DegreesMinutesToDecimal(CDbl(Me.findAngleTextBox.Text))
 
-        Dim baseDistance As Double = Math.Sqrt((distance1 ^ 2) + (distance2 ^ 2) - (2 * distance2 * distance1 * Math.Cos(angleDeg * 3.14159265358979 / 180)))
+        Dim baseDistance As Double = Math.Sqrt((distance1 ^ 2) + (distance2 ^ 2) - (2 * distance2 * distance1 * Math.Cos(angleDeg * PiValue / 180)))
         If SurveyCalculator.FindStationSide <> 0 Then
             knownAngleCos = (distance2 ^ 2 - distance1 ^ 2 + baseDistance ^ 2) / (2 * distance2 * baseDistance)
         Else
@@ -296,9 +296,9 @@ Partial Public Class MainForm
         ElseIf knownAngleCos > 0 Then
             knownAngle = Math.Atan(Math.Sqrt(1 - (knownAngleCos ^ 2)) / knownAngleCos)
         ElseIf knownAngleCos <> 0 Then
-            knownAngle = 3.14159265358979 - Math.Atan(Math.Sqrt(1 - (knownAngleCos ^ 2)) / Math.Abs(knownAngleCos))
+            knownAngle = PiValue - Math.Atan(Math.Sqrt(1 - (knownAngleCos ^ 2)) / Math.Abs(knownAngleCos))
         Else
-            knownAngle = (90 * 3.14159265358979) / 180
+            knownAngle = (90 * PiValue) / 180
         End If
 
         If SurveyCalculator.FindStationSide = 0 Then

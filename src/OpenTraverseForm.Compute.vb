@@ -327,8 +327,8 @@ Partial Public Class OpenTraverseForm
                         TraverseGridDistances(SharedLoopI) = TraverseDistances(SharedLoopI) * CombinedScaleFactor
                     Next
                     For SharedLoopI = 1 To TraverseCount - 1
-                        TraverseDeltaN(SharedLoopI) = TraverseGridDistances(SharedLoopI) * Math.Cos(TraverseAzimuths(SharedLoopI - 1) * 3.14159265358979 / 180)
-                        TraverseDeltaE(SharedLoopI) = TraverseGridDistances(SharedLoopI) * Math.Sin(TraverseAzimuths(SharedLoopI - 1) * 3.14159265358979 / 180)
+                        TraverseDeltaN(SharedLoopI) = TraverseGridDistances(SharedLoopI) * Math.Cos(TraverseAzimuths(SharedLoopI - 1) * PiValue / 180)
+                        TraverseDeltaE(SharedLoopI) = TraverseGridDistances(SharedLoopI) * Math.Sin(TraverseAzimuths(SharedLoopI - 1) * PiValue / 180)
                     Next
 
                     PlusDeltaN = 0

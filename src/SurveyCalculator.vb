@@ -223,19 +223,19 @@ Friend Module SurveyCalculator
         If Math.Sign(dx) = 1 And Math.Sign(dy) = 1 Then
             bearing = angle
         ElseIf Math.Sign(dx) = 1 And Math.Sign(dy) = -1 Then
-            bearing = 3.14159265358979 - angle
+            bearing = PiValue - angle
         ElseIf Math.Sign(dx) = -1 And Math.Sign(dy) = -1 Then
-            bearing = 3.14159265358979 + angle
+            bearing = PiValue + angle
         ElseIf Math.Sign(dx) = -1 And Math.Sign(dy) = 1 Then
-            bearing = 2 * 3.14159265358979 - angle
+            bearing = 2 * PiValue - angle
         ElseIf Math.Sign(dx) = 0 And Math.Sign(dy) = 1 Then
             bearing = 0
         ElseIf Math.Sign(dx) = 0 And Math.Sign(dy) = -1 Then
-            bearing = 3.14159265358979
+            bearing = PiValue
         ElseIf Math.Sign(dx) = 1 And Math.Sign(dy) = 0 Then
-            bearing = 3.14159265358979 / 2
+            bearing = PiValue / 2
         ElseIf Math.Sign(dx) = -1 And Math.Sign(dy) = 0 Then
-            bearing = 3.14159265358979 * 3 / 2
+            bearing = PiValue * 3 / 2
         End If
         Return bearing
     End Function

@@ -86,7 +86,7 @@ Partial Public Class WalkForm
         i = 0
         walkPagePanels(i) = New System.Windows.Forms.Panel
         Me.Controls.Add(walkPagePanels(i))
-        walkPagePanels(i).BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
+        walkPagePanels(i).BackColor = System.Drawing.Color.FromArgb(192, 255, 192)
         walkPagePanels(i).Location = New System.Drawing.Point(7, 47)
         walkPagePanels(i).Name = "vsz1(" & i & ")"
         walkPagePanels(i).Size = New System.Drawing.Size(216, 130)
@@ -166,7 +166,7 @@ Partial Public Class WalkForm
             End Select
             walkPagePanels(i) = New System.Windows.Forms.Panel
             Me.Controls.Add(walkPagePanels(i))
-            walkPagePanels(i).BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
+            walkPagePanels(i).BackColor = System.Drawing.Color.FromArgb(192, 255, 192)
             walkPagePanels(i).Location = New System.Drawing.Point(7, 47)
             walkPagePanels(i).Name = "vsz1(" & i & ")"
             walkPagePanels(i).Size = New System.Drawing.Size(216, 130)

@@ -151,7 +151,7 @@ Public Class closet
         index = 0
         PinPagePanels(index) = New System.Windows.Forms.Panel()
         Me.Controls.Add(PinPagePanels(index))
-        PinPagePanels(index).BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
+        PinPagePanels(index).BackColor = System.Drawing.Color.FromArgb(192, 255, 255)
         PinPagePanels(index).Location = New System.Drawing.Point(11, 75)
         PinPagePanels(index).Name = "" & CStr(index) & ")"
         PinPagePanels(index).Size = New System.Drawing.Size(209, 169)
@@ -267,7 +267,7 @@ Public Class closet
             End Select
             PinPagePanels(index) = New System.Windows.Forms.Panel()
             Me.Controls.Add(PinPagePanels(index))
-            PinPagePanels(index).BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
+            PinPagePanels(index).BackColor = System.Drawing.Color.FromArgb(192, 255, 255)
             PinPagePanels(index).Location = New System.Drawing.Point(11, 75)
             PinPagePanels(index).Name = "" & CStr(index) & ")"
             PinPagePanels(index).Size = New System.Drawing.Size(209, 169)

@@ -510,7 +510,7 @@ Public Class detail
                 azimuthText(0).Focus()
                 Exit Sub
             End If
-            azimuthText(0).Text = SurveyCalculator.FormatDegreesMinutes(bearing * 180 / 3.14159265358979)
+            azimuthText(0).Text = SurveyCalculator.FormatDegreesMinutes(bearing * 180 / PiValue)
             Exit Sub
         End If
         If TraverseKind = 1 Then
@@ -818,8 +818,8 @@ Public Class detail
                 Next
                 For i = 1 To TieRowCount
                     For sta = currentSetup To currentSetup
-                        TieDeltaN(i - 1, sta) = TieGridDistances(i - 1, sta) * Math.Cos(TieAzimuths(i - 1, sta) * 3.14159265358979 / 180)
-                        TieDeltaE(i - 1, sta) = TieGridDistances(i - 1, sta) * Math.Sin(TieAzimuths(i - 1, sta) * 3.14159265358979 / 180)
+                        TieDeltaN(i - 1, sta) = TieGridDistances(i - 1, sta) * Math.Cos(TieAzimuths(i - 1, sta) * PiValue / 180)
+                        TieDeltaE(i - 1, sta) = TieGridDistances(i - 1, sta) * Math.Sin(TieAzimuths(i - 1, sta) * PiValue / 180)
                     Next
                 Next
                 For i = 1 To TieRowCount

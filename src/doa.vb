@@ -179,7 +179,7 @@ Public Class doa
 
         With txtEast(0)
             .AcceptsReturn = True
-            .BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(255, Byte), Integer))
+            .BackColor = System.Drawing.Color.FromArgb(255, 225, 255)
             .ForeColor = System.Drawing.Color.Navy
             .Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
             .Location = New System.Drawing.Point(146, 70)
@@ -190,7 +190,7 @@ Public Class doa
         End With
         With txtNorth(0)
             .AcceptsReturn = True
-            .BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(255, Byte), Integer))
+            .BackColor = System.Drawing.Color.FromArgb(255, 225, 255)
             .ForeColor = System.Drawing.Color.Navy
             .Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
             .Location = New System.Drawing.Point(24, 70)
@@ -200,7 +200,7 @@ Public Class doa
             .TabIndex = 295
         End With
         txtAzimuth(0).AcceptsReturn = True
-        txtAzimuth(0).BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
+        txtAzimuth(0).BackColor = System.Drawing.Color.FromArgb(192, 255, 192)
         txtAzimuth(0).ForeColor = System.Drawing.Color.Navy
         txtAzimuth(0).Location = New System.Drawing.Point(47, 47)
         cmbStation(0).Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
@@ -209,7 +209,7 @@ Public Class doa
         txtAzimuth(0).Size = New System.Drawing.Size(74, 21)
         txtAzimuth(0).TabIndex = 294
         With cmbBacksight(0)
-            .BackColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+            .BackColor = System.Drawing.Color.FromArgb(224, 224, 224)
             .Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
             .Location = New System.Drawing.Point(47, 3)
             .Name = "cmbcode1"
@@ -218,7 +218,7 @@ Public Class doa
             .DropDownStyle = ComboBoxStyle.DropDown
         End With
         With cmbStation(0)
-            .BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(225, Byte), Integer), CType(CType(255, Byte), Integer))
+            .BackColor = System.Drawing.Color.FromArgb(255, 225, 255)
             .Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
             .Location = New System.Drawing.Point(47, 25)
             .Name = "cmbpointty"
@@ -233,7 +233,7 @@ Public Class doa
         i = 0
         pnl(i) = New Panel()
         Me.Controls.Add(pnl(i))
-        pnl(i).BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
+        pnl(i).BackColor = System.Drawing.Color.FromArgb(192, 255, 255)
         pnl(i).Location = New System.Drawing.Point(5, 95)
         pnl(i).Name = "Panel" & "(" & i & ")"
         pnl(i).Size = New System.Drawing.Size(218, 132)
@@ -373,7 +373,7 @@ Public Class doa
             End Select
             pnl(i) = New Panel()
             Me.Controls.Add(pnl(i))
-            pnl(i).BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
+            pnl(i).BackColor = System.Drawing.Color.FromArgb(192, 255, 255)
             pnl(i).Location = New System.Drawing.Point(5, 95)
             pnl(i).Name = "Panel" & "(" & i & ")"
             pnl(i).Size = New System.Drawing.Size(218, 132)
@@ -545,7 +545,7 @@ Public Class doa
                 cmbBacksight(0).Focus()
                 Exit Sub
             End If
-            txtAzimuth(0).Text = SurveyCalculator.FormatDegreesMinutes(az * 180 / 3.14159265358979)
+            txtAzimuth(0).Text = SurveyCalculator.FormatDegreesMinutes(az * 180 / PiValue)
         Else
             If RoundingModule.TraverseKind = 1 Then
                 If cmbBacksight(0).Text = RoundingModule.TraverseNames(RoundingModule.SelectedStationIndex + 1) Then
@@ -876,8 +876,8 @@ Public Class doa
                     Next
                     For i = 1 To RoundingModule.SideShotRowCount
                         For j = sta_no To sta_no
-                            RoundingModule.SideShotDeltaN(i - 1, j) = Math.Cos(RoundingModule.SideShotAzimuths(i - 1, j) * 3.14159265358979 / 180) * RoundingModule.SideShotGridDistances(i - 1, j)
-                            RoundingModule.SideShotDeltaE(i - 1, j) = Math.Sin(RoundingModule.SideShotAzimuths(i - 1, j) * 3.14159265358979 / 180) * RoundingModule.SideShotGridDistances(i - 1, j)
+                            RoundingModule.SideShotDeltaN(i - 1, j) = Math.Cos(RoundingModule.SideShotAzimuths(i - 1, j) * PiValue / 180) * RoundingModule.SideShotGridDistances(i - 1, j)
+                            RoundingModule.SideShotDeltaE(i - 1, j) = Math.Sin(RoundingModule.SideShotAzimuths(i - 1, j) * PiValue / 180) * RoundingModule.SideShotGridDistances(i - 1, j)
                         Next
                     Next
                     For i = 1 To RoundingModule.SideShotRowCount

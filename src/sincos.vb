@@ -465,28 +465,28 @@ Partial Public Class sincos
                     If cosValue = 0 Then
                         angle = 90
                     Else
-                        angle = (3.14159265358979 - Math.Atan(Math.Sqrt((1 - Math.Pow(cosValue, 2))) / Math.Abs(cosValue))) * 180 / 3.14159265358979
+                        angle = (PiValue - Math.Atan(Math.Sqrt((1 - Math.Pow(cosValue, 2))) / Math.Abs(cosValue))) * 180 / PiValue
                     End If
                 Case Else
-                    angle = (Math.Atan(Math.Sqrt((1 - Math.Pow(cosValue, 2))) / cosValue)) * 180 / 3.14159265358979
+                    angle = (Math.Atan(Math.Sqrt((1 - Math.Pow(cosValue, 2))) / cosValue)) * 180 / PiValue
             End Select
         End If
     End Sub
 
     Public Sub ComputeThirdSide(ByVal side1 As Double, ByVal side2 As Double, ByVal includedAngle As Double, ByRef side3 As Double)
-        side3 = Math.Sqrt((Math.Pow(side1, 2) + Math.Pow(side2, 2)) - (2 * side1 * side2 * (Math.Cos((includedAngle * 3.14159265358979 / 180)))))
+        side3 = Math.Sqrt((Math.Pow(side1, 2) + Math.Pow(side2, 2)) - (2 * side1 * side2 * (Math.Cos((includedAngle * PiValue / 180)))))
     End Sub
 
     Public Sub ComputeSideFromTwoAngles(ByVal knownSide As Double, ByVal targetAngle As Double, ByVal otherAngle As Double, ByRef result As Double)
-        result = (Math.Sin((targetAngle * 3.14159265358979 / 180)) * knownSide) / (Math.Sin(((180 - targetAngle - otherAngle) * 3.14159265358979 / 180)))
+        result = (Math.Sin((targetAngle * PiValue / 180)) * knownSide) / (Math.Sin(((180 - targetAngle - otherAngle) * PiValue / 180)))
     End Sub
 
     Public Sub ComputeSideByLawOfSines(ByVal knownSide As Double, ByVal knownAngle As Double, ByVal targetAngle As Double, ByRef result As Double)
-        result = (Math.Sin((targetAngle * 3.14159265358979 / 180)) * knownSide) / (Math.Sin((knownAngle * 3.14159265358979 / 180)))
+        result = (Math.Sin((targetAngle * PiValue / 180)) * knownSide) / (Math.Sin((knownAngle * PiValue / 180)))
     End Sub
 
     Public Sub ComputeAmbiguousAngles(ByVal knownAngle As Double, ByVal oppositeSide As Double, ByVal otherSide As Double, ByRef angle1 As Double, ByRef angle2 As Double, ByRef valid As Short)
-        Dim sinValue As Double = otherSide * Math.Sin(knownAngle * 3.14159265358979 / 180) / oppositeSide
+        Dim sinValue As Double = otherSide * Math.Sin(knownAngle * PiValue / 180) / oppositeSide
         If sinValue > 1 Or sinValue < -1 Then
             MessageBox.Show(" ความยาวด้านไม่ถูกต้อง", "SINE LAW , COS LAW", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
             valid = 0
@@ -494,7 +494,7 @@ Partial Public Class sincos
         End If
         Select Case sinValue
             Case Is > 0
-                angle1 = Math.Asin(sinValue) * 180 / 3.14159265358979
+                angle1 = Math.Asin(sinValue) * 180 / PiValue
                 angle2 = 180 - angle1
             Case 0
                 angle1 = 0
