@@ -31,9 +31,9 @@ Partial Public Class MainForm
         End If
 
         If CurrentCommand = "" Or CurrentCommand = "ask" Or CurrentCommand = "askdistaz" Or CurrentCommand = "rename" Or CurrentCommand = "move" Then
-            If HitTestTraversePoint(e.X, e.Y, BenchmarkIndex, BenchmarkName, True) Then
-                label1.Text = "หมุด " & TraverseNames(BenchmarkIndex)
-                label2.Text = "N= " & Format(TraverseNorth(BenchmarkIndex), DisplayText) & "  E= " & Format(TraverseEast(BenchmarkIndex), DisplayText)
+            If HitTestTraversePoint(e.X, e.Y, TraversePointIndex, TraversePointName, True) Then
+                label1.Text = "หมุด " & TraverseNames(TraversePointIndex)
+                label2.Text = "N= " & Format(TraverseNorth(TraversePointIndex), DisplayText) & "  E= " & Format(TraverseEast(TraversePointIndex), DisplayText)
             End If
         End If
 
@@ -54,13 +54,13 @@ Partial Public Class MainForm
         If CurrentCommand = "askdistaz" Then
             Select Case AskStep
                 Case 1
-                    If HitTestTraversePoint(e.X, e.Y, BenchmarkIndex, BenchmarkName, True) Then
+                    If HitTestTraversePoint(e.X, e.Y, TraversePointIndex, TraversePointName, True) Then
                         Beep()
-                        AskFromE = TraverseEast(BenchmarkIndex)
-                        AskFromN = TraverseNorth(BenchmarkIndex)
+                        AskFromE = TraverseEast(TraversePointIndex)
+                        AskFromN = TraverseNorth(TraversePointIndex)
                         AskToE = -9999.999999
                         AskToN = -9999.999999
-                        AskFromName = BenchmarkName
+                        AskFromName = TraversePointName
                         AskStep = 2
                     ElseIf HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
@@ -80,15 +80,15 @@ Partial Public Class MainForm
                         AskStep = 2
                     End If
                 Case 2
-                    If HitTestTraversePoint(e.X, e.Y, BenchmarkIndex, BenchmarkName, True) Then
+                    If HitTestTraversePoint(e.X, e.Y, TraversePointIndex, TraversePointName, True) Then
                         Beep()
                         If Not AskToE = -9999.999999 And Not AskToN = -9999.999999 Then
                             AskFromE = AskToE
                             AskFromN = AskToN
                         End If
-                        AskToE = TraverseEast(BenchmarkIndex)
-                        AskToN = TraverseNorth(BenchmarkIndex)
-                        AskToName = BenchmarkName
+                        AskToE = TraverseEast(TraversePointIndex)
+                        AskToN = TraverseNorth(TraversePointIndex)
+                        AskToName = TraversePointName
                         If AskFromE = AskToE And AskFromN = AskToN Then
                             AskDistance = 0
                         Else
@@ -635,12 +635,12 @@ Partial Public Class MainForm
         If CurrentCommand = "ask" Then
             Select Case AngleStep
                 Case 1
-                    If HitTestTraversePoint(e.X, e.Y, BenchmarkIndex, BenchmarkName, True) Then
+                    If HitTestTraversePoint(e.X, e.Y, TraversePointIndex, TraversePointName, True) Then
                         Beep()
-                        AngleSign0 = CShort(Math.Sign(TraverseLabelDx(BenchmarkIndex)))
-                        AngleE0 = TraverseEast(BenchmarkIndex)
-                        AngleN0 = TraverseNorth(BenchmarkIndex)
-                        AngleName0 = BenchmarkName
+                        AngleSign0 = CShort(Math.Sign(TraverseLabelDx(TraversePointIndex)))
+                        AngleE0 = TraverseEast(TraversePointIndex)
+                        AngleN0 = TraverseNorth(TraversePointIndex)
+                        AngleName0 = TraversePointName
                         AngleStep = 2
                     ElseIf HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
@@ -658,12 +658,12 @@ Partial Public Class MainForm
                         AngleStep = 2
                     End If
                 Case 3
-                    If HitTestTraversePoint(e.X, e.Y, BenchmarkIndex, BenchmarkName, True) Then
+                    If HitTestTraversePoint(e.X, e.Y, TraversePointIndex, TraversePointName, True) Then
                         Beep()
-                        AngleSign1 = CShort(Math.Sign(TraverseLabelDx(BenchmarkIndex)))
-                        AngleE1 = TraverseEast(BenchmarkIndex)
-                        AngleN1 = TraverseNorth(BenchmarkIndex)
-                        AngleName1 = BenchmarkName
+                        AngleSign1 = CShort(Math.Sign(TraverseLabelDx(TraversePointIndex)))
+                        AngleE1 = TraverseEast(TraversePointIndex)
+                        AngleN1 = TraverseNorth(TraversePointIndex)
+                        AngleName1 = TraversePointName
                         AngleStep = 4
                     ElseIf HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()
@@ -681,12 +681,12 @@ Partial Public Class MainForm
                         AngleStep = 4
                     End If
                 Case 5
-                    If HitTestTraversePoint(e.X, e.Y, BenchmarkIndex, BenchmarkName, True) Then
+                    If HitTestTraversePoint(e.X, e.Y, TraversePointIndex, TraversePointName, True) Then
                         Beep()
-                        AngleSign2 = CShort(Math.Sign(TraverseLabelDx(BenchmarkIndex)))
-                        AngleE2 = TraverseEast(BenchmarkIndex)
-                        AngleN2 = TraverseNorth(BenchmarkIndex)
-                        AngleName2 = BenchmarkName
+                        AngleSign2 = CShort(Math.Sign(TraverseLabelDx(TraversePointIndex)))
+                        AngleE2 = TraverseEast(TraversePointIndex)
+                        AngleN2 = TraverseNorth(TraversePointIndex)
+                        AngleName2 = TraversePointName
                         If AngleE2 = AngleE0 And AngleN2 = AngleN0 Then
                             AngleDistance = 0
                         Else
@@ -873,7 +873,7 @@ Partial Public Class MainForm
                     ElseIf HitTestTraverseLabel(e.X, e.Y, MoveNameIndex, MoveNameText, True) Then
                         Beep()
                         MoveLabel = MoveNameText
-                        MoveBenchmark = MoveNameIndex
+                        MoveTraversePoint = MoveNameIndex
                         PickKind = 1
                         MoveStep = 2
                     ElseIf HitTestSideShotLabel(e.X, e.Y, MoveMarkerGroup, MoveMarkerIndex, MoveMarkerName, True) Then
@@ -895,8 +895,8 @@ Partial Public Class MainForm
                         SideShotLabelDy(MoveStationGroup, MoveStationIndex) = (e.Y - ZoomFactor * (CanvasPicture.Height - CanvasPicture.Height / ViewSpan * (SideShotNorth(MoveStationGroup, MoveStationIndex) - ViewBottomN))) / PixelScale
                         MoveStep = 4
                     Else
-                        TraverseLabelDx(MoveBenchmark) = (e.X - ZoomFactor * (CanvasPicture.Width / ViewSpan * (TraverseEast(MoveBenchmark) - ViewLeftE))) / PixelScale
-                        TraverseLabelDy(MoveBenchmark) = (e.Y - ZoomFactor * (CanvasPicture.Height - CanvasPicture.Height / ViewSpan * (TraverseNorth(MoveBenchmark) - ViewBottomN))) / PixelScale
+                        TraverseLabelDx(MoveTraversePoint) = (e.X - ZoomFactor * (CanvasPicture.Width / ViewSpan * (TraverseEast(MoveTraversePoint) - ViewLeftE))) / PixelScale
+                        TraverseLabelDy(MoveTraversePoint) = (e.Y - ZoomFactor * (CanvasPicture.Height - CanvasPicture.Height / ViewSpan * (TraverseNorth(MoveTraversePoint) - ViewBottomN))) / PixelScale
                         MoveStep = 4
                     End If
             End Select
@@ -905,9 +905,9 @@ Partial Public Class MainForm
         If CurrentCommand = "rename" Then
             Select Case RenameStep
                 Case 1
-                    If HitTestTraversePoint(e.X, e.Y, BenchmarkIndex, BenchmarkName, True) Then
+                    If HitTestTraversePoint(e.X, e.Y, TraversePointIndex, TraversePointName, True) Then
                         Beep()
-                        PickKind = CShort(BenchmarkIndex)
+                        PickKind = CShort(TraversePointIndex)
                         RenameStep = 2
                     ElseIf HitTestMarkerLabel(e.X, e.Y, PointGroup, PointIndex, PointName, True) Then
                         Beep()

@@ -16,7 +16,7 @@ Partial Public Class MainForm
         If SurveyCalculator.CurrentCommand <> "move" And SurveyCalculator.CurrentCommand <> "rename" And SurveyCalculator.CurrentCommand <> "xy" And SurveyCalculator.ToolMode <> "move2p" Then
 
             If SurveyCalculator.CurrentCommand = "" Or SurveyCalculator.CurrentCommand = "ask" Or SurveyCalculator.CurrentCommand = "askdistaz" Or SurveyCalculator.CurrentCommand = "rename" Then
-                If HitTestTraversePoint(e.X, e.Y, SurveyCalculator.BenchmarkIndex, SurveyCalculator.BenchmarkName, True) Then
+                If HitTestTraversePoint(e.X, e.Y, SurveyCalculator.TraversePointIndex, SurveyCalculator.TraversePointName, True) Then
                     SurveyCalculator.SelectionGraphics.Dispose()
                     ' In ask and askdistaz modes no repaint happens here, because their own blocks
                     ' below repaint after updating the labels. In total, seperate and remain modes
@@ -846,7 +846,7 @@ Partial Public Class MainForm
                         btnNext.Visible = False
                         InputTextBox.Focus()
                         SurveyCalculator.RenameTarget = 1
-                    ElseIf HitTestTraversePoint(e.X, e.Y, SurveyCalculator.BenchmarkIndex, SurveyCalculator.BenchmarkName, True) Then
+                    ElseIf HitTestTraversePoint(e.X, e.Y, SurveyCalculator.TraversePointIndex, SurveyCalculator.TraversePointName, True) Then
                         Me.Refresh()
                         pnlInput.Visible = True
                         TitleLabel.Text = "กรุณาป้อนชื่อหมุดวงรอบ"

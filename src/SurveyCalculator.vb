@@ -477,12 +477,12 @@ Friend Module SurveyCalculator
     Public ZoomActive As Boolean
     Public MouseX As Integer, MouseY As Integer, CursorE As Double, CursorN As Double
     ' hit-test outputs: traverse point, detail/column point, station shot, parcel
-    Public BenchmarkIndex As Integer, BenchmarkName As String
+    Public TraversePointIndex As Integer, TraversePointName As String
     Public PointGroup As Integer, PointIndex As Integer, PointName As String
     Public StationGroup As Integer, StationIndex As Integer, StationName As String
     Public ParcelIndex As Integer, ParcelKind As Integer
     ' picked targets (move, rename, delete, edit)
-    Public MoveGroup As Integer, MoveIndex As Integer, MoveStationGroup As Integer, MoveStationIndex As Integer, MoveBenchmark As Integer
+    Public MoveGroup As Integer, MoveIndex As Integer, MoveStationGroup As Integer, MoveStationIndex As Integer, MoveTraversePoint As Integer
     Public PickKind As Short, MoveLabel As String, SelectedRow As String, SelectedColumn As String, EditRow As Integer, EditColumn As Integer
     Public MoveCellGroup As Integer, MoveCellIndex As Integer, MoveCellName As String, MoveNameIndex As Integer, MoveNameText As String
     Public MoveMarkerGroup As Integer, MoveMarkerIndex As Integer, MoveMarkerName As String, RenameParcelIndex As Integer
@@ -651,6 +651,6 @@ Friend Module SurveyCalculator
     Public WalkMarkNames(60) As String, WalkEnteredChainages(60) As Double, WalkChainages(60) As Double, WalkDistanceToEnd As Double
 
     ' sincos, TriangleForm
-    Public dcfs As Graphics
+    Public SketchGraphics As Graphics
     Public TriangleResetFlag As Integer
 End Module

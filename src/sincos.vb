@@ -562,16 +562,16 @@ Partial Public Class sincos
     End Sub
 
     Private Sub sincos_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
-        SurveyCalculator.dcfs = CreateGraphics()
+        SurveyCalculator.SketchGraphics = CreateGraphics()
 
         Dim scaleFactor As Double = e.Graphics.DpiX / 96
-        SurveyCalculator.dcfs.DrawLine(SurveyCalculator.IndianRedPen, CInt(scaleFactor * 125), CInt(scaleFactor * 72) _
+        SurveyCalculator.SketchGraphics.DrawLine(SurveyCalculator.IndianRedPen, CInt(scaleFactor * 125), CInt(scaleFactor * 72) _
             , CInt(scaleFactor * 63), CInt(scaleFactor * 153))
-        SurveyCalculator.dcfs.DrawLine(SurveyCalculator.IndianRedPen, CInt(scaleFactor * 177), CInt(scaleFactor * 153) _
+        SurveyCalculator.SketchGraphics.DrawLine(SurveyCalculator.IndianRedPen, CInt(scaleFactor * 177), CInt(scaleFactor * 153) _
             , CInt(scaleFactor * 63), CInt(scaleFactor * 153))
-        SurveyCalculator.dcfs.DrawLine(SurveyCalculator.IndianRedPen, CInt(scaleFactor * 125), CInt(scaleFactor * 72) _
+        SurveyCalculator.SketchGraphics.DrawLine(SurveyCalculator.IndianRedPen, CInt(scaleFactor * 125), CInt(scaleFactor * 72) _
             , CInt(scaleFactor * 177), CInt(scaleFactor * 153))
-        SurveyCalculator.dcfs.Dispose()
+        SurveyCalculator.SketchGraphics.Dispose()
     End Sub
 
     Private Sub txtanga_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtanga.GotFocus
