@@ -509,7 +509,7 @@ Friend Module SurveyCalculator
     Public RenameTarget As Integer
     ' Graphics of the hit-test highlight (DrawHighlightCircle, DrawWideHighlightCircle, DrawRedHighlightLine and DrawHighlightLine create it; pen-up disposes it)
     Public SelectionGraphics As System.Drawing.Graphics
-    ' HitTestParcel / HitTestSideShot / HitTestTraversePoint gates: set by no file, so they start where a tap can hit
+    ' HitTestParcel / HitTestSideShot / HitTestTraversePoint gates: set nowhere, so they start where a tap can hit
     ' (a total/remaining parcel is selectable unless its build has just started: menuTotal_Click clears its slot)
     Public TotalSelectable() As Integer = System.Linq.Enumerable.ToArray(System.Linq.Enumerable.Repeat(1, 61))
     Public RemainSelectable() As Integer = System.Linq.Enumerable.ToArray(System.Linq.Enumerable.Repeat(1, 61))

@@ -8,7 +8,7 @@ Public Class EditJobsTests
 
     ' A square 1 เส้น (40 m) a side, anticlockwise from A, and E at its centre, in column 50 (known coordinates, as
     ' ค่าพิกัดฉาก stores them); T is a tie (detail group 1) shot from station S at N 1000.5 E 999.8. The program reads
-    ' every area as เส้น² (mr is "" and set by no file), so the square is 1 ไร่.
+    ' every area as เส้น² (UnitMode is "" and set nowhere), so the square is 1 ไร่.
     Private Shared ReadOnly Names() As String = {"A", "B", "C", "D", "E"}
     Private Shared ReadOnly North() As Double = {1000, 1000, 1001, 1001, 1000.5}
     Private Shared ReadOnly East() As Double = {1000, 1001, 1001, 1000, 1000.5}
