@@ -72,7 +72,7 @@ Public Class ViewJobsTests
     End Function
 
     <Fact>
-    Public Sub J10_LoadedJobShowsTraverseNamesAndPoints()
+    Public Sub LoadedJobShowsTraverseNamesAndPoints()
         ' The fit pads the data by a third on each side: the whole square lies inside the canvas.
         For i As Integer = 0 To 3
             Dim p As Point = MapDriver.ScreenOf(form, East(i), North(i))
@@ -86,7 +86,7 @@ Public Class ViewJobsTests
     End Sub
 
     <Fact>
-    Public Sub J10_DetailPointsAloneAreFittedToTheirOwnExtent()
+    Public Sub DetailPointsAloneAreFittedToTheirOwnExtent()
         form.ClearJobData() ' a job of side shots only, away from the square drawn before
         SurveyCalculator.KnownPointCount = 0
         RoundingModule.TieSetupCount = 1 : RoundingModule.TiesPerSetup(1) = 2
@@ -98,7 +98,7 @@ Public Class ViewJobsTests
     End Sub
 
     <Fact>
-    Public Sub J10_DisplayOptionsAndPresetsSwitchTheLayersTheyName()
+    Public Sub DisplayOptionsAndPresetsSwitchTheLayersTheyName()
         MapDriver.ClickOn(form.MenuItem61) ' "แปลงรวม": traverse lines and names and tie lines off; circles, mark names, parcels on
         Assert.Equal({0, 0, 0, 1, 1, 1}, {SurveyCalculator.ShowTraverseLines, SurveyCalculator.ShowTraverseNames, SurveyCalculator.ShowTieLines, SurveyCalculator.check_detail_minute_tenthsecond, SurveyCalculator.check_detail_second_tenthsecond, SurveyCalculator.check_tenthsecond})
         form.Refresh()
@@ -114,7 +114,7 @@ Public Class ViewJobsTests
     End Sub
 
     <Fact>
-    Public Sub J10_WhatAJobFormComputesIsShownEvenAfterTheEmptyMapWasZoomed()
+    Public Sub WhatAJobFormComputesIsShownEvenAfterTheEmptyMapWasZoomed()
         form.ClearJobData() ' the program just started: no data, no data extremes yet, so the empty map's extent is 0
         SurveyCalculator.MinEast = 0 : SurveyCalculator.MaxEast = 0 : SurveyCalculator.MinNorth = 0 : SurveyCalculator.MaxNorth = 0
         form.Refresh()
@@ -148,7 +148,7 @@ Public Class ViewJobsTests
     End Sub
 
     <Fact>
-    Public Sub J11_ZoomInAndOutKeepTheCentreAndStopAtTheSmallestScale()
+    Public Sub ZoomInAndOutKeepTheCentreAndStopAtTheSmallestScale()
         Dim middle As Double() = {2050, 1050}
         AssertNear(Centre(), MapDriver.ScreenOf(form, middle(0), middle(1)))
         Dim span As Double = MapDriver.ScreenOf(form, 2100, 1000).X - MapDriver.ScreenOf(form, 2000, 1000).X
@@ -169,7 +169,7 @@ Public Class ViewJobsTests
     End Sub
 
     <Fact>
-    Public Sub J12_ZoomWindowDragsARectangleAndShowsItsInside()
+    Public Sub ZoomWindowDragsARectangleAndShowsItsInside()
         MapDriver.ClickOn(form.btnbox)
         Assert.Equal("zoom", SurveyCalculator.ToolMode)
         Assert.Equal("เลือกมุมบนซ้ายของสี่เหลี่ยม", form.ZoomLabel.Text)
@@ -188,7 +188,7 @@ Public Class ViewJobsTests
     End Sub
 
     <Fact>
-    Public Sub J13_ArrowKeysAndArrowButtonsPanByAFifthOfTheirStep()
+    Public Sub ArrowKeysAndArrowButtonsPanByAFifthOfTheirStep()
         Dim left0 As Double = SurveyCalculator.ViewLeftE, bottom0 As Double = SurveyCalculator.ViewBottomN
         Dim metresPerPixel As Double = SurveyCalculator.ViewSpan / SurveyCalculator.ZoomFactor / form.CanvasPicture.Width
         MapDriver.Raise(form, "OnKeyDown", New KeyEventArgs(Keys.Left))
@@ -205,7 +205,7 @@ Public Class ViewJobsTests
     End Sub
 
     <Fact>
-    Public Sub J14_PreviousViewStepsBackThroughTheHistoryAndWholeDrawingRefits()
+    Public Sub PreviousViewStepsBackThroughTheHistoryAndWholeDrawingRefits()
         Dim fitted As Double() = View()
         form.zoomInMenuItem.PerformClick()
         Dim zoomed As Double() = View()
@@ -224,7 +224,7 @@ Public Class ViewJobsTests
     End Sub
 
     <Fact>
-    Public Sub J14_HistoryRingOfTwentyEightViewsStartsAgainAtTheFirstSlot()
+    Public Sub HistoryRingOfTwentyEightViewsStartsAgainAtTheFirstSlot()
         SurveyCalculator.ViewHistoryIndex = 28
         form.zoomInMenuItem.PerformClick()
         Assert.Equal(1, SurveyCalculator.ViewHistoryIndex)
@@ -233,7 +233,7 @@ Public Class ViewJobsTests
     End Sub
 
     <Fact>
-    Public Sub J15_ToolbarHidesAndShowsAllItsButtonsAndImageButtonsLookPressed()
+    Public Sub ToolbarHidesAndShowsAllItsButtonsAndImageButtonsLookPressed()
         Dim wasShown As Boolean = form.btnToggleAllButtons.Text <> "เปิดทุกปุ่ม"
         If Not wasShown Then MapDriver.ClickOn(form.btnToggleAllButtons)
         MapDriver.ClickOn(form.btnToggleAllButtons)
@@ -251,7 +251,7 @@ Public Class ViewJobsTests
     End Sub
 
     <Fact>
-    Public Sub J16_PinSearchListsNamesByPrefixCentresOnTheChosenOneAndRefusesAnUnknownName()
+    Public Sub PinSearchListsNamesByPrefixCentresOnTheChosenOneAndRefusesAnUnknownName()
         form.pinSearchMenu.PerformClick()
         If Not form.pinSearchTextBox.Visible Then form.pinSearchMenu.PerformClick()
         MapDriver.Raise(form.pinSearchTextBox, "OnGotFocus", EventArgs.Empty)
@@ -273,7 +273,7 @@ Public Class ViewJobsTests
     End Sub
 
     <Fact>
-    Public Sub J17_TapOnAPointShowsItsNameAndCoordinates()
+    Public Sub TapOnAPointShowsItsNameAndCoordinates()
         MapDriver.Tap(form, 2100, 1000)
         Assert.Equal("หมุด P2", form.label1.Text)
         Assert.Equal("N= " & Format(1000.0, SurveyCalculator.DisplayText) & "  E= " & Format(2100.0, SurveyCalculator.DisplayText), form.label2.Text)
@@ -285,7 +285,7 @@ Public Class ViewJobsTests
     End Sub
 
     <Fact>
-    Public Sub J18_ScreenCoordinatesReadBackTheWorldPointUnderTheTap()
+    Public Sub ScreenCoordinatesReadBackTheWorldPointUnderTheTap()
         MapDriver.ClickOn(form.btnScreenCoordinates)
         Assert.Equal("xy", SurveyCalculator.CurrentCommand)
         Dim pixel As Double = SurveyCalculator.ViewSpan / SurveyCalculator.ZoomFactor / form.CanvasPicture.Width
@@ -299,7 +299,7 @@ Public Class ViewJobsTests
     End Sub
 
     <Fact>
-    Public Sub J19_ScaleLabelCyclesAndRewritesTheLastDistance()
+    Public Sub ScaleLabelCyclesAndRewritesTheLastDistance()
         SurveyCalculator.CurrentCommand = "askdistaz"
         SurveyCalculator.AskFromName = "P1"
         SurveyCalculator.AskToName = "P2"
