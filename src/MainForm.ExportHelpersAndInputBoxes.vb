@@ -103,8 +103,8 @@ Partial Public Class MainForm
         Return result
     End Function
 
-    Public Function ToThaiDigit(ByVal aa As String) As Object
-        Select Case aa
+    Public Function ToThaiDigit(ByVal digit As String) As Object
+        Select Case digit
             Case "0"
                 Return "๐"
             Case "1"
@@ -126,7 +126,7 @@ Partial Public Class MainForm
             Case "9"
                 Return "๙"
             Case Else
-                Return aa
+                Return digit
         End Select
     End Function
 

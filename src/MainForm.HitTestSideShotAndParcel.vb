@@ -5,9 +5,9 @@ Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
     ''' <summary>
     ''' Hit test for points in the RoundingModule tables. It only scans when SideShotHitGateA, SideShotHitGateB
-    ''' or SideShotHitGateC is 1, and it returns the first point whose box contains (x1, y1). On a hit,
-    ''' x2 is the column x7, y2 is the row y7 and result is the point's name. On a miss it returns
-    ''' False and leaves x2, y2 and result unchanged.
+    ''' or SideShotHitGateC is 1, and it returns the first point whose box contains (tapX, tapY). On a hit,
+    ''' shotRow is the point's row, shotStation its station and hitName the point's name. On a miss it
+    ''' returns False and leaves shotRow, shotStation and hitName unchanged.
     ''' </summary>
     Public Function HitTestSideShot(ByVal tapX As Integer, ByVal tapY As Integer, ByRef shotRow As Integer, ByRef shotStation As Integer, ByRef hitName As String, ByVal flag As Boolean) As Boolean
 
@@ -127,15 +127,15 @@ Partial Public Class MainForm
     End Sub
     ''' <summary>
     ''' Hit test over three kinds of marker in a fixed order: area starts first, then plot start
-    ''' pins, then holes. The first selectable hit ends the search. y2 gives the kind (3 for an
-    ''' area, 1 for a plot, 2 for a hole) and x2 its index. On a miss it returns False and leaves x2
-    ''' and y2 unchanged.
+    ''' pins, then holes. The first selectable hit ends the search. hitKind gives the kind (3 for an
+    ''' area, 1 for a plot, 2 for a hole) and hitParcel its index. On a miss it returns False and leaves
+    ''' hitParcel and hitKind unchanged.
     ''' </summary>
-    Function HitTestParcel(ByVal tapX As Integer, ByVal tapY As Integer, ByRef x2 As Integer, ByRef y2 As Integer, ByVal flag As Boolean) As Boolean
+    Function HitTestParcel(ByVal tapX As Integer, ByVal tapY As Integer, ByRef hitParcel As Integer, ByRef hitKind As Integer, ByVal flag As Boolean) As Boolean
         '------------------------------------------------------------
         Dim parcel As Integer
         Dim vertex As Integer
-        Dim result As Boolean
+        Dim found As Boolean
         Dim boxLeft As Double
         Dim vertexX As Double
         Dim boxRight As Double
@@ -167,7 +167,7 @@ Partial Public Class MainForm
                         ' pen otherwise.
                         If SurveyCalculator.CurrentCommand = "delplang" Then
                             If SurveyCalculator.RemainActive(parcel) <> 0 Then
-                                ' Lines run from the marker's screen point, since x3 + 6 undoes
+                                ' Lines run from the marker's screen point, since boxLeft + 6 undoes
                                 ' the box offset.
                                 DrawRedHighlightLine(CInt(boxLeft + 6), CInt(boxTop + 6), CInt(vertexX), CInt(vertexY))
                             End If
@@ -203,9 +203,9 @@ Partial Public Class MainForm
                 ' An area that is hit but not both active and selected still gets its highlight
                 ' drawn, yet the scan goes on to later areas, plots and holes.
                 If SurveyCalculator.RemainActive(parcel) <> 0 And SurveyCalculator.RemainSelectable(parcel) <> 0 Then
-                    result = True
-                    y2 = 3
-                    x2 = parcel
+                    found = True
+                    hitKind = 3
+                    hitParcel = parcel
                     GoTo 27
                 End If
             End If
@@ -262,9 +262,9 @@ Partial Public Class MainForm
 
                 ' A plot counts as a hit only when it is both active and selected.
                 If SurveyCalculator.TotalActive(parcel) <> 0 And SurveyCalculator.TotalSelectable(parcel) <> 0 Then
-                    result = True
-                    y2 = 1
-                    x2 = parcel
+                    found = True
+                    hitKind = 1
+                    hitParcel = parcel
                     GoTo 27
                 End If
             End If
@@ -321,9 +321,9 @@ Partial Public Class MainForm
 
                 ' A hole counts only when it is set and has a nonzero pendstart.
                 If SurveyCalculator.SeparateActive(parcel) <> 0 AndAlso SurveyCalculator.SeparateNumber(parcel) <> 0 Then
-                    result = True
-                    y2 = 2
-                    x2 = parcel
+                    found = True
+                    hitKind = 2
+                    hitParcel = parcel
                     GoTo 27
                 End If
             End If
@@ -332,7 +332,7 @@ Partial Public Class MainForm
 
 27:
 
-        Return result
+        Return found
 
     End Function
 End Class

@@ -47,14 +47,14 @@ ends:
         HitTestSideShotLabel = found
     End Function
 
-    Public Function HitTestTraverseLabel(ByVal x As Integer, ByVal y As Integer, ByRef h As Integer, ByRef hitName As String, ByVal flag As Boolean) As Boolean
-        Dim cs As Integer
+    Public Function HitTestTraverseLabel(ByVal x As Integer, ByVal y As Integer, ByRef hitIndex As Integer, ByRef hitName As String, ByVal flag As Boolean) As Boolean
+        Dim index As Integer
         Dim e, c, f, g As Double
-        For cs = 0 To RoundingModule.TraverseCount - 1
+        For index = 0 To RoundingModule.TraverseCount - 1
             'ตรวจสอบตำแหน่ง x
-            e = SurveyCalculator.ZoomFactor * (Me.CanvasPicture.Width / SurveyCalculator.ViewSpan * (RoundingModule.TraverseEast(cs) - SurveyCalculator.ViewLeftE)) + (PixelScale * SurveyCalculator.TraverseLabelDx(cs))
+            e = SurveyCalculator.ZoomFactor * (Me.CanvasPicture.Width / SurveyCalculator.ViewSpan * (RoundingModule.TraverseEast(index) - SurveyCalculator.ViewLeftE)) + (PixelScale * SurveyCalculator.TraverseLabelDx(index))
             'ตรวจสอบตำแหน่ง y
-            f = SurveyCalculator.ZoomFactor * (Me.CanvasPicture.Height - (Me.CanvasPicture.Height / SurveyCalculator.ViewSpan * (RoundingModule.TraverseNorth(cs) - SurveyCalculator.ViewBottomN))) + (PixelScale * SurveyCalculator.TraverseLabelDy(cs))
+            f = SurveyCalculator.ZoomFactor * (Me.CanvasPicture.Height - (Me.CanvasPicture.Height / SurveyCalculator.ViewSpan * (RoundingModule.TraverseNorth(index) - SurveyCalculator.ViewBottomN))) + (PixelScale * SurveyCalculator.TraverseLabelDy(index))
             e -= PixelScale * 6
             f -= PixelScale * 6
             c = e + (PixelScale * 20)
@@ -63,11 +63,11 @@ ends:
                 If SurveyCalculator.CurrentCommand = "total" Or SurveyCalculator.CurrentCommand = "seperate" Or SurveyCalculator.CurrentCommand = "remain" Then
                     If SurveyCalculator.ShowMarkers Then
                         DrawHighlightCircle(CInt(e), CInt(f), CInt(PixelScale * 9), CInt(PixelScale * 9))
-                        DrawWideHighlightCircle(CInt(e + PixelScale * 1 - PixelScale * SurveyCalculator.TraverseLabelDx(cs)), CInt(f + PixelScale * 1 - PixelScale * SurveyCalculator.TraverseLabelDy(cs)), CInt(PixelScale * 9), CInt(PixelScale * 9))
+                        DrawWideHighlightCircle(CInt(e + PixelScale * 1 - PixelScale * SurveyCalculator.TraverseLabelDx(index)), CInt(f + PixelScale * 1 - PixelScale * SurveyCalculator.TraverseLabelDy(index)), CInt(PixelScale * 9), CInt(PixelScale * 9))
                     End If
                 Else
                     DrawHighlightCircle(CInt(e), CInt(f), CInt(PixelScale * 9), CInt(PixelScale * 9))
-                    DrawWideHighlightCircle(CInt(e + PixelScale * 1 - PixelScale * SurveyCalculator.TraverseLabelDx(cs)), CInt(f + PixelScale * 1 - PixelScale * SurveyCalculator.TraverseLabelDy(cs)), CInt(PixelScale * 9), CInt(PixelScale * 9))
+                    DrawWideHighlightCircle(CInt(e + PixelScale * 1 - PixelScale * SurveyCalculator.TraverseLabelDx(index)), CInt(f + PixelScale * 1 - PixelScale * SurveyCalculator.TraverseLabelDy(index)), CInt(PixelScale * 9), CInt(PixelScale * 9))
                 End If
                 GoTo exits
             End If
@@ -75,8 +75,8 @@ ends:
         GoTo ends
 exits:
         HitTestTraverseLabel = True
-        h = cs
-        hitName = RoundingModule.TraverseNames(cs)
+        hitIndex = index
+        hitName = RoundingModule.TraverseNames(index)
 ends:
     End Function
 

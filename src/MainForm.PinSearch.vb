@@ -304,7 +304,7 @@ Partial Public Class MainForm
     End Sub
 
     ''' <summary>
-    ''' Selection sort of allPinsList over indices 0 to x inclusive, so x must be the last valid index
+    ''' Selection sort of allPinsList over indices 0 to lastIndex inclusive, so lastIndex must be the last valid index
     ''' (Count - 1), not the count. Items are compared with &lt;, which for strings gives string
     ''' order. It takes O(n²) comparisons.
     ''' </summary>

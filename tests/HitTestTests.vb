@@ -3,7 +3,7 @@ Imports lanrenix
 ' A tap on the map finds the point drawn under it and nothing beside it; the survey-file reader's line splitters.
 Public Class HitTestTests
     ' One point of each kind the map draws: a traverse point (HitTestTraversePoint), a tie point (HitTestMarkerLabel, picked at
-    ' its name, which the map draws lq/lr from the point) and a side shot (HitTestSideShot).
+    ' its name, which the map draws MarkerLabelDx/MarkerLabelDy from the point) and a side shot (HitTestSideShot).
     <Theory>
     <InlineData("A", 1000.0, 1000.0, False)>
     <InlineData("T1", 1100.0, 1000.0, True)>
